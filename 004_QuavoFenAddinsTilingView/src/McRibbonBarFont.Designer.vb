@@ -1,0 +1,41 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class McRibbonBarFont
+    Inherits QuavoFen.Controls.Common.Vb.McRibbonBar
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        components = New System.ComponentModel.Container
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+    End Sub
+
+    Private WithEvents cbFont As DevComponents.DotNetBar.ComboBoxItem
+
+    Private icFont As DevComponents.DotNetBar.ItemContainer
+    Private icParams As DevComponents.DotNetBar.ItemContainer
+    Private icParams2 As DevComponents.DotNetBar.ItemContainer
+    Private WithEvents biShadow As DevComponents.DotNetBar.ButtonItem
+    Private WithEvents biBold As DevComponents.DotNetBar.ButtonItem
+    Private WithEvents biItalic As DevComponents.DotNetBar.ButtonItem
+    Private WithEvents biUnder As DevComponents.DotNetBar.ButtonItem
+    Private WithEvents cpColor As DevComponents.DotNetBar.ColorPickerDropDown
+    Private WithEvents udSize As QuavoFen.Controls.Common.Vb.McUpDownItem
+
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class ctlCaptCustom
+    Inherits Addins.Capture.CaptureSubPanel
+
+End Class

@@ -1,0 +1,3 @@
+Partial Class ctlMultiFrameStatus
+
+End Class
