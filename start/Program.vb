@@ -1,0 +1,45 @@
+Imports QuavoFen.IQL.Application
+
+''' <summary>
+''' Does the host's part: creates the application, connects every add-in by its ProgId or full
+''' class name, and shows the main window built from the add-ins' ribbon markup.
+''' </summary>
+Public Module Program
+
+    ''' <summary>The add-ins of the program, in the order they are connected.</summary>
+    Public ReadOnly AddInNames As String() = {
+    }
+
+    Public Sub Main()
+        Windows.Forms.Application.EnableVisualStyles()
+        Dim app As McApplication = Start()
+        Windows.Forms.Application.Run(app.MainForm)
+        Shutdown(app)
+    End Sub
+
+    ''' <summary>Creates the application, connects the add-ins and builds the main window.</summary>
+    Public Function Start() As McApplication
+        Dim app As New McApplication()
+        Dim custom As Array = New Object() {}
+        For Each name As String In AddInNames
+            app.AddIns(name).Connect = True
+        Next
+        For Each name As String In AddInNames
+            CType(app.AddIns.ItemObject(name), Extensibility.IDTExtensibility2).OnStartupComplete(custom)
+        Next
+        Dim window As New MainWindow(app)
+        For Each name As String In AddInNames
+            Dim ribbon As IRibbonExtensibility = TryCast(app.AddIns.ItemObject(name), IRibbonExtensibility)
+            If ribbon IsNot Nothing Then window.AddRibbon(ribbon.GetCustomUI(name))
+        Next
+        Return app
+    End Function
+
+    ''' <summary>Disconnects the add-ins, last first.</summary>
+    Public Sub Shutdown(ByVal app As McApplication)
+        For Each name As String In AddInNames.Reverse()
+            app.AddIns(name).Connect = False
+        Next
+    End Sub
+
+End Module
