@@ -21,6 +21,7 @@ Public Enum eMMTool
     Ellipse = 32
     Rectangle = 33
     SplitTool = 34  'not a measurement column tool
+    IsAutoTrace = 256
 End Enum
 ''' <summary>
 ''' No value here repeats an eMMTool value. Keep new values clear of that range.
