@@ -27,6 +27,7 @@ Public Class MainWindow
         Controls.Add(Tabs)
         Controls.Add(menu)
         MainMenuStrip = menu
+        AddHandler app.Panels.PanelShown, Sub(name, panel) ShowPanel(panel)
     End Sub
 
     ''' <summary>

@@ -38,13 +38,13 @@ Partial Public Class AppearanceOptionsPanel
     ''' <summary>
     ''' Private alias for Options, so reads go through the same lazy lookup and cache.
     ''' </summary>
-    Private ReadOnly Property m_OptionsLoc() As QuavoFen.IQL.Features.McMMOptions
+    Private ReadOnly Property m_OptionsLoc() As McMMOptions
         Get
             Return Options
         End Get
     End Property
 
-    Public Property Options() As QuavoFen.IQL.Features.McMMOptions
+    Public Property Options() As McMMOptions
         Get
             If (gManualMeasurements Is Nothing) = True Then Stop
             ' Resolved lazily and cached on first read. Once cached, replacing
@@ -54,7 +54,7 @@ Partial Public Class AppearanceOptionsPanel
             Then _Options = gManualMeasurements.Options
             Return _Options
         End Get
-        Set(ByVal value As QuavoFen.IQL.Features.McMMOptions)
+        Set(ByVal value As McMMOptions)
             ' Assigning Nothing makes the next read fall back to gManualMeasurements.Options.
             _Options = value
             ' The dialog gets the same instance, so the panel and the dialog edit one options

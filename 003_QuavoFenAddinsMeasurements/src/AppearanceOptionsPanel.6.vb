@@ -5,9 +5,6 @@ Partial Public Class AppearanceOptionsPanel
     Public Delegate Sub ApplyLabelChangesEventEventHandler(ByVal flags As QuavoFen.Addins.Measurements.McMMData.enumSFDirtyFlags)
     Public Delegate Sub ApplyOutlineChangesEventEventHandler()
 
-    Public Event ApplyFontChanges As ApplyFontChangesEventEventHandler
-    Public Event ApplyOutlineChanges As ApplyOutlineChangesEventEventHandler
-    Public Event ApplyLabelChanges As ApplyLabelChangesEventEventHandler
 
     Private Sub ButtonLblClassColor_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonLblClassColor.Click
         ' While m_bIgnoreUpdates is set, a click changes neither the option nor the recorded
@@ -17,7 +14,7 @@ Partial Public Class AppearanceOptionsPanel
         m_OptionsLoc.LabelClassColor = Not (m_OptionsLoc.LabelClassColor)
         ' Runs after the flip, so the new value is what gets recorded.
         OptionsCommandFromObject(m_OptionsLoc).RecordProperty(OptionsCommand.Properties.LabelClassColor)
-        RaiseEvent ApplyFontChanges()
+        ApplyFontChanges()
     End Sub
 
 End Class

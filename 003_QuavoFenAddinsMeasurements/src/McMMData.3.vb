@@ -26,7 +26,6 @@ Partial Public Class McMMData
 
 #Region "Own Variables and Types"
 	
-	Friend WithEvents Features As CollectionFeatures
 #End Region
 
 

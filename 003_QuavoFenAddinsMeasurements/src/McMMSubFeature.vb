@@ -1467,7 +1467,7 @@ ErrHnd:
             ElseIf m_Options.SnapToImage = McMMOptions.mcmmSnapMethods.mcmmSnapWholeLine Then
                 tCurrPoints(0) = NewPoints(0)
                 tCurrPoints(1) = NewPoints(1)
-                tRet = GetProfilePoints(m_Options.CaliperWidth, m_Options.CaliperMatchLength, pObjFeatures, tCurrPoints, tNewPoints, False, Nothing)
+                tRet = modGlobals.GetProfilePoints(m_Options.CaliperWidth, m_Options.CaliperMatchLength, pObjFeatures, tCurrPoints, tNewPoints, False, Nothing)
                 If tRet > 0 Then
                     pObjFeatures.SetFeaturePoints(pObjIndex, tNewPoints)
                 End If

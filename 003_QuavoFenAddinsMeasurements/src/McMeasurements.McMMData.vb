@@ -10,20 +10,7 @@ Imports QuavoFen.IQL.Filters
 Partial Public Class McMMData
     Inherits QuavoFen.IQL.Framework.McOperator
 
-    Private m_MeasData As CollectionFeatures
-    Private s_mcgotTemplatIDToUse As mcGraphOverlayTemplates
-    Private m_ActiveTool As McMeasurements.enumMMTypes
-    Private s_bDoingConvertToPoly As Boolean
-
-    Private s_CapturedBackupState As Object
-    Private s_nLastBackupOperationFlags As Integer
-
-    Private m_HasHiddenFeatures As Boolean
-
-    Private WithEvents oMeasOverlay As McGraphOverlay
     Private WithEvents m_mcPoints As McPoints
-    Private WithEvents m_mcLines As McLines
-    Private WithEvents m_mcRegions As McRegions
 
 #Region "Populate Collection"
     Public Sub DeleteSelected()

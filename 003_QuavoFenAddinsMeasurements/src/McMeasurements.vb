@@ -354,6 +354,7 @@ Public Class McMeasurements
    End Property
    Private m_ActiveToolMM As enumMMTypes
    Private s_bInitialized As Boolean
+   Private m_StartUpCompleted As Boolean
    Private Sub SetDefaultGroupItem()
       With m_Options
          ' A value that carries the 256 flag, such as 260, matches no case here, so the stored
@@ -1457,6 +1458,10 @@ err:
       Class_Terminate_Renamed()
    End Sub
 
+   ''' <summary>The add-in installs no keyboard hook of its own, so there is nothing to release.</summary>
+   Private Sub UnHookKeyboard()
+   End Sub
+
    Private Sub LoadGlobalSettings(Optional ByVal NeedUpdate As Boolean = True)
       LoadGlobalSettingsRaw(MeasurementSettings, NeedUpdate)
    End Sub
@@ -2231,7 +2236,7 @@ err:
       InLine(1) = vLine(1)
 
       LocateEdgePoints =
-         GetProfilePoints(m_Options.CaliperWidth,
+         modGlobals.GetProfilePoints(m_Options.CaliperWidth,
                           m_Options.CaliperMatchLength,
                           Features, InLine, OutLine,
                           OneEdgeOnly, Nothing)
@@ -2367,7 +2372,7 @@ err:
 
    End Function
 
-   Public Event ToolbarButtonsChanged As IMcMeasurements.ToolbarButtonsChangedEventHandler
+   Public Event ToolbarButtonsChanged As IMcMeasurements.ToolbarButtonsChangedEventHandler Implements IMcMeasurements.ToolbarButtonsChanged
 
    Public Function IsButtonEnabled(ByVal ToolButton As enumMMTypesButtons) As Boolean Implements IMcMeasurements.IsButtonEnabled
       If Not GetActMD(False) Is Nothing Then

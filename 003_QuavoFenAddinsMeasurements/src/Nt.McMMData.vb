@@ -353,7 +353,6 @@ Partial Public Class McMMData
 
         UpdateDataTable(enumSFDirtyFlags.sfdfAll)
     End Sub
-    Private WithEvents m_mcPoints As McPoints, m_mcLines As McLines, m_mcRegions As McRegions
 
 
     Public Function CreateMask(Optional ByVal Flags As mcImageCreateFlags = 0) As McImage

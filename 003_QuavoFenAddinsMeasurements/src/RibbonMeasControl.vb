@@ -150,10 +150,10 @@ Partial Public Class RibbonMeasControl
     ''' Refreshes the panel only when the PanelControls bit is set in Flag. Other change flags and
     ''' the source and dirty arguments are ignored here.
     ''' </summary>
-    Private Sub mLocalEvents_UpdateData(ByVal Flag As QuavoFen.Globals.eChangeFlags, ByVal DataFrom As QuavoFen.Globals.eSource, ByVal DirtyFlags As QuavoFen.McMMData.enumSFDirtyFlags) Handles mLocalEvents.UpdateData
+    Private Sub mLocalEvents_UpdateData(ByVal Flag As Globals.eChangeFlags, ByVal DataFrom As Globals.eSource, ByVal DirtyFlags As McMMData.enumSFDirtyFlags) Handles mLocalEvents.UpdateData
         ' This is a bitwise And. Any nonzero result counts as True, so the bit may arrive combined
         ' with other flags.
-        If Flag And QuavoFen.Globals.eChangeFlags.PanelControls Then UpdateControls()
+        If Flag And Globals.eChangeFlags.PanelControls Then UpdateControls()
     End Sub
 #End Region
 

@@ -6,13 +6,9 @@ Imports QuavoFen.IQL.Features
 Imports QuavoFen.IQL.Filters.Hough
 
 Partial Module modGlobals
-    Private Property m_hTimer As System.Windows.Forms.Timer
 
 
-    Public Declare Function GetCursorPos Lib "user32" (ByRef lpPoint As LONGPOINT) As Integer
-    Public Declare Function SetCursorPos Lib "user32" (ByVal X As Integer, ByVal Y As Integer) As Integer
 
-    Public Declare Function WindowFromPoint Lib "user32" (ByVal xpoint As Integer, ByVal ypoint As Integer) As Integer
     
     Public Function AutoLock(ByVal method As McMMOptions.mcmmSnapMethods, ByVal ActIm As McImage, ByVal OrIm As McImage, ByRef rRect As LONGRECT, ByRef MousePoint As SINGLEPOINT, ByRef OutPoint As SINGLEPOINT, ByRef EdgeLine As Object) As Boolean
         Dim x As Object

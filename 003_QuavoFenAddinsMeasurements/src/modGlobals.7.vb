@@ -24,7 +24,6 @@ Imports QuavoFen.IQL.Filters.Volume
 
 Partial Module modGlobals
 
-    Public Property g_pApp As McApplication
 
     ''' <summary>
     ''' Returns Nothing when the masked image data cannot be reached, including when the access

@@ -28,9 +28,12 @@ Namespace QuavoFen.IQL.Application
         ''' <summary>The settings of one section of one module, kept for the session.</summary>
         Public Function Settings(ByVal moduleName As String, ByVal section As String) As Interop.McSettings
             Dim key As String = moduleName & "/" & section
-            If Not _settings.ContainsKey(key) Then _settings(key) = New Interop.McSettings()
+            If Not _settings.ContainsKey(key) Then _settings(key) = New McSettings()
             Return _settings(key)
         End Function
+
+        ''' <summary>The docked panels (gadgets) of the main window.</summary>
+        Public ReadOnly Property Panels As New McPanels()
     End Class
 
     ''' <summary>The add-ins that the application has connected, by ProgId or full class name.</summary>

@@ -1,0 +1,7 @@
+' Stand-in for the host's mcAutoScrollMethods enumeration (the values its callers name).
+Namespace QuavoFen.IQL.Display.Viewer
+    Public Enum mcAutoScrollMethods
+        mcAutoscrollBoth = 0
+        mcNoAutoScroll = 1
+    End Enum
+End Namespace

@@ -1,0 +1,6 @@
+' Stand-in for the host's mcRegionBorders enumeration (the values its callers name).
+Namespace QuavoFen.IQL.Features
+    Public Enum mcRegionBorders
+        None = 0
+    End Enum
+End Namespace
