@@ -37,7 +37,9 @@ Public Class MainWindow
     Public Sub AddRibbon(ByVal markup As String)
         Dim root As XElement = XElement.Parse(markup)
         For Each c As XElement In root.Elements("command")
-            _app.Commands.Register(c.@name, CType(Activator.CreateInstance(McAddIn.FindType(c.@type)), McCommand))
+            Dim cmd As McCommand = CType(Activator.CreateInstance(McAddIn.FindType(c.@type)), McCommand)
+            SetProperties(cmd, c)
+            _app.Commands.Register(c.@name, cmd)
         Next
         For Each p As XElement In root.Elements("panel")
             _app.Commands.Register(p.@name, New ShowPanelCommand(Me, p.@type, p.@label))
@@ -66,6 +68,20 @@ Public Class MainWindow
                 Next
                 page.Controls(0).Controls.Add(box)
             Next
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Sets the command's properties named by the markup's other attributes (Tool="Line"): enums
+    ''' by member name, other values converted from the text.
+    ''' </summary>
+    Private Shared Sub SetProperties(ByVal cmd As McCommand, ByVal markup As XElement)
+        For Each a As XAttribute In markup.Attributes()
+            If a.Name.LocalName = "name" OrElse a.Name.LocalName = "type" Then Continue For
+            Dim p As Reflection.PropertyInfo = cmd.GetType().GetProperty(a.Name.LocalName)
+            If p Is Nothing Then Throw New MissingMemberException(cmd.GetType().FullName, a.Name.LocalName)
+            Dim value As Object = If(p.PropertyType.IsEnum, [Enum].Parse(p.PropertyType, a.Value), Convert.ChangeType(a.Value, p.PropertyType, Globalization.CultureInfo.InvariantCulture))
+            p.SetValue(cmd, value)
         Next
     End Sub
 

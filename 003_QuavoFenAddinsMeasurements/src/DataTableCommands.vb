@@ -220,7 +220,7 @@ Public Class SetupGroupStatsCommand
     Protected Overrides Sub OnExecuted(ByVal commandSource As DevComponents.DotNetBar.ICommandSource, ByVal e As System.EventArgs)
         ' Recording is paused so that the calls made during setup are not recorded.
         Using New PauseRecording
-            GetDataTable.SetupGroupStats()
+            GetDataTable(True).SetupGroupStats()
         End Using
         MyBase.OnExecuted(commandSource, e)
     End Sub
@@ -244,13 +244,13 @@ Public Class SortTableCommand
         MyBase.OnPreviewExecuted(commandSource, e)
         ' Grids are looked up only when DataGrid was not set beforehand. The command is
         ' cancelled when they cannot be found.
-        If Not e.Cancel AndAlso DataGrid Is Nothing AndAlso Not GetTables(DataGrid, StatsGrid) Then e.Cancel = True
+        If Not e.Cancel AndAlso DataGrid Is Nothing AndAlso Not GetTables(DataGrid, StatsGrid, True, False) Then e.Cancel = True
     End Sub
 
 
     Protected Overrides Sub OnExecuted(ByVal commandSource As DevComponents.DotNetBar.ICommandSource, ByVal e As System.EventArgs)
         Dim mmtbl As McMMDataTable
-        mmtbl = GetDataTable()
+        mmtbl = GetDataTable(True)
 
         Dim sks As GridEXSortKeyCollection = DataGrid.RootTable.SortKeys
         ' Old sort keys are removed first, so the table sorts by this one column only. An

@@ -30,7 +30,7 @@ Public Class HistogramClassifyCommand
         ' called either.
         If m_md Is Nothing Then Exit Sub
 
-        With GetHistogram()
+        With GetHistogram(True)
             .ClassifyMeasurements()
         End With
 

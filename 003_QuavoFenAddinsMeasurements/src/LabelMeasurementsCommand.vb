@@ -51,7 +51,7 @@ Public Class LabelMeasurementsCommand
         ' set the current document as the input
         cmd.Input.Value = cmd.Application.ActiveDocument
 
-        cmd.Measurement = DirectCast(opt.Item(ind), MeasEntry)
+        cmd.Measurement = DirectCast(opt(ind), MeasEntry)
 
         Return cmd
 

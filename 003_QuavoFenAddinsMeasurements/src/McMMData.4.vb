@@ -425,7 +425,7 @@ Partial Public Class McMMData
 
                                 selObject2 = Nothing
                                 mcRgns.GetFeaturePoints(iDwSfIndex, selObject2)
-                                AddFeatureFromPoints(CType(mcMMSType.mcMMSTypeBlob, McMeasurements.enumMMSTypes), selObject2)
+                                AddFeatureFromPoints(McMeasurements.enumMMSTypes.mmtsPolygon, selObject2)
                                 dwSelSfIndexes.Add(iDwSfIndex)
                             End If
                         Next nInc

@@ -248,6 +248,28 @@ Imports QuavoFen.Commands.Overlays
     End Property
 
     ''' <summary>
+    ''' The number of subfeatures, counted as SubFeature indexes them: with IgnoreHidden only the
+    ''' non-hidden ones, with OnlyVisible only the shown ones.
+    ''' </summary>
+    Public ReadOnly Property SubFeatureCount(Optional ByVal IgnoreHidden As Boolean = True, Optional ByVal OnlyVisible As Boolean = False) As Integer
+        Get
+            If m_LargeBlob Then Return m_SubFeatures.Count
+            Dim n As Integer = 0
+            For Each sf As McMMSubFeature In m_SubFeatures
+                If (Not IgnoreHidden OrElse Not sf.Hidden) AndAlso (Not OnlyVisible OrElse sf.Show) Then n += 1
+            Next
+            Return n
+        End Get
+    End Property
+
+    ''' <summary>The feature containers by the index GetFeatures takes.</summary>
+    Public Enum mcmmfTypes
+        mcmmfPoint = 0
+        mcmmfLine = 1
+        mcmmfRegion = 2
+    End Enum
+
+    ''' <summary>
     ''' For a pitch the main subfeature is the first whose Flags are non-zero. For other types it is
     ''' the first subfeature. Returns Nothing when there are no subfeatures, or for a pitch with
     ''' none flagged.

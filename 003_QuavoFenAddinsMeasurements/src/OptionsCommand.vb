@@ -36,7 +36,7 @@ Public Class OptionsCommand
         MyBase.New(parent, obj)
         AddHandler Me.PreviewExecuted, AddressOf MyCommand_PreviewExecuted
         If (obj Is Nothing) Then
-            obj = ThisAddin.Options
+            obj = McMeasurements.ThisAddin.Options
             ReadFromObject(obj)
         End If
     End Sub
