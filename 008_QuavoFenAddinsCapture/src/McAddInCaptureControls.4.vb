@@ -330,8 +330,8 @@ Partial Public Class McAddInCaptureControls
         Return m_DeviceInfoList
 
     End Function
-    Private Function GetCaptDevice(ByVal CaptDevice As Object, ByRef iDevIndex As Integer, _
-                                   ByRef CaptDevInfo As CaptureDeviceInfo, _
+    Private Function GetCaptDevice(ByVal CaptDevice As Object, Optional ByRef iDevIndex As Integer = 0, _
+                                   Optional ByRef CaptDevInfo As CaptureDeviceInfo = Nothing, _
                                    Optional ByRef CaptDevObject As McCaptDevice = Nothing) As Boolean
         'Returns info about capture device given the index to the device, instance name of the device, or a direct reference to 
         'an existing device object. 

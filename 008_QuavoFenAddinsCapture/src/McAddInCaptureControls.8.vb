@@ -23,7 +23,6 @@ Imports QuavoFen.ObjectManager
 Partial Public Class McAddInCaptureControls
 #Region "Constants"
 
-    Public Const cDateTimeTextSizeDefault As Int32 = 12
 
 #End Region  'Constants
 

@@ -252,11 +252,11 @@ Partial Public Class McAddInCaptureControls
 #End Region 'Attributes
 
 #Region "Public Events"
-    Public Event SnapComplete As IMcAddInCaptureControls.SnapCompleteEventHandler
-    Public Event StreamComplete As IMcAddInCaptureControls.StreamCompleteEventHandler
-    Public Event PanelControlRemoved As IMcAddInCaptureControls.PanelControlRemovedEventHandler
-    Public Event MultiFrameAcquire As IMcAddInCaptureControls.MultiFrameAcquireEventHandler
-    Public Event UpdateFPSLabel As IMcAddInCaptureControls.UpdateFPSLabelEventHandler
+    Public Event SnapComplete As IMcAddInCaptureControls.SnapCompleteEventHandler Implements IMcAddInCaptureControls.SnapComplete
+    Public Event StreamComplete As IMcAddInCaptureControls.StreamCompleteEventHandler Implements IMcAddInCaptureControls.StreamComplete
+    Public Event PanelControlRemoved As IMcAddInCaptureControls.PanelControlRemovedEventHandler Implements IMcAddInCaptureControls.PanelControlRemoved
+    Public Event MultiFrameAcquire As IMcAddInCaptureControls.MultiFrameAcquireEventHandler Implements IMcAddInCaptureControls.MultiFrameAcquire
+    Public Event UpdateFPSLabel As IMcAddInCaptureControls.UpdateFPSLabelEventHandler Implements IMcAddInCaptureControls.UpdateFPSLabel
 
 #End Region 'Public Events
 

@@ -72,7 +72,7 @@ Public Class ctlCaptWhiteBal
     ''' <summary>
     ''' One range per region element, in the same order as m_CurValue.
     ''' </summary>
-    Private m_ControlRange() As QuavoFen.IQL.Capture.CaptAttrRange = New CaptAttrRange(3) {}
+    Private m_ControlRange() As CaptAttrRange = New CaptAttrRange(3) {}
     ''' <summary>
     ''' The sub-region as left, top, right, bottom. The spin boxes show left and top relative to its
     ''' origin, so a sub-region left of 200 and a ROI left of 260 shows 60.

@@ -6,6 +6,7 @@ Imports System.Windows.Forms
 Namespace QuavoFen.IQL.Application
 
     Public Class McApplication
+        Implements Interop.McApplication
         Private Shared _this As McApplication
 
         Public Sub New()
@@ -31,6 +32,82 @@ Namespace QuavoFen.IQL.Application
             If Not _settings.ContainsKey(key) Then _settings(key) = New Interop.McSettings()
             Return _settings(key)
         End Function
+
+        Public ReadOnly Property Panels As New McPanels(Me)
+        Public ReadOnly Property Windows As New McWindows(Me)
+        Public ReadOnly Property Engines As New McEngines()
+        Public ReadOnly Property Controllers As New McControllers()
+        Public ReadOnly Property Dialogs As New McCommandDialogs(Me)
+        ''' <summary>The capture manager of the application (one, shared by the add-ins).</summary>
+        Public ReadOnly Property Capture As New QuavoFen.IQL.Capture.McCapture()
+        Public ReadOnly Property Engine As New QuavoFen.IQL.Engine.McEngine()
+        ''' <summary>The messages ShowError was given, last last.</summary>
+        Public ReadOnly Property Errors As New List(Of String)
+
+        ''' <summary>A program folder, ending with a separator: the program's own, or where current settings are kept.</summary>
+        Public ReadOnly Property Path(ByVal type As mcPathType) As String
+            Get
+                If type = mcPathType.mcPathCurrSettings Then
+                    Dim dir As String = System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "QuavoFen", "Settings")
+                    System.IO.Directory.CreateDirectory(dir)
+                    Return dir & System.IO.Path.DirectorySeparatorChar
+                End If
+                Return AppDomain.CurrentDomain.BaseDirectory
+            End Get
+        End Property
+
+        ''' <summary>Reports an error: kept in Errors and written to the trace (no dialog in the stand-in).</summary>
+        Public Sub ShowError(ByVal message As String, Optional ByVal err As Object = Nothing, Optional ByVal source As String = Nothing, Optional ByVal helpId As Integer = 0, Optional ByVal number As Integer = 0) Implements Interop.McApplication.ShowError
+            Dim detail As String = If(TypeOf err Is Exception, CType(err, Exception).Message, If(TypeOf err Is ErrObject, CType(err, ErrObject).Description, Nothing))
+            Errors.Add(message & If(String.IsNullOrEmpty(detail), "", ": " & detail))
+            Diagnostics.Trace.WriteLine(Errors.Last())
+        End Sub
+
+        Private ReadOnly Property InteropAddIns As McAddIns Implements Interop.McApplication.AddIns
+            Get
+                Return AddIns
+            End Get
+        End Property
+
+        Private ReadOnly Property InteropCommands As McCommands Implements Interop.McApplication.Commands
+            Get
+                Return Commands
+            End Get
+        End Property
+
+        Private Function InteropSettings(ByVal moduleName As String, ByVal section As String) As Interop.McSettings Implements Interop.McApplication.Settings
+            Return Settings(moduleName, section)
+        End Function
+
+        Private ReadOnly Property InteropPath As String Implements Interop.McApplication.Path
+            Get
+                Return Path(mcPathType.mcPathApp)
+            End Get
+        End Property
+
+        Private ReadOnly Property InteropWindows As McWindows Implements Interop.McApplication.Windows
+            Get
+                Return Windows
+            End Get
+        End Property
+
+        Private ReadOnly Property InteropEngines As McEngines Implements Interop.McApplication.Engines
+            Get
+                Return Engines
+            End Get
+        End Property
+
+        Private ReadOnly Property InteropControllers As McControllers Implements Interop.McApplication.Controllers
+            Get
+                Return Controllers
+            End Get
+        End Property
+
+        Private ReadOnly Property InteropMainForm As Form Implements Interop.McApplication.MainForm
+            Get
+                Return MainForm
+            End Get
+        End Property
     End Class
 
     ''' <summary>The add-ins that the application has connected, by ProgId or full class name.</summary>
@@ -61,6 +138,7 @@ Namespace QuavoFen.IQL.Application
     End Class
 
     Public Class McAddIn
+        Implements VBIDE.AddIn
         Private ReadOnly _app As McApplication
         Private _object As Object
 
@@ -99,7 +177,7 @@ Namespace QuavoFen.IQL.Application
 
         ''' <summary>The class whose ProgId attribute or full name is the given name, in any assembly of the program.</summary>
         Public Shared Function FindType(ByVal name As String) As Type
-            For Each f As String In IO.Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory, "*.dll")
+            For Each f As String In System.IO.Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory, "*.dll")
                 Try
                     Assembly.LoadFrom(f)
                 Catch ex As BadImageFormatException
@@ -119,6 +197,16 @@ Namespace QuavoFen.IQL.Application
             Next
             Return Nothing
         End Function
+
+        ''' <summary>The add-in's object as the add-in sets it (VBIDE.AddIn.Object).</summary>
+        Private Property AddInObject As Object Implements VBIDE.AddIn.Object
+            Get
+                Return _object
+            End Get
+            Set(ByVal value As Object)
+                _object = value
+            End Set
+        End Property
     End Class
 
 End Namespace
@@ -127,14 +215,15 @@ Namespace QuavoFen.IQL.Application.Interop
 
     ''' <summary>One section of settings: values by key.</summary>
     Public Class McSettings
+        Implements IMcSettings
         Private ReadOnly _values As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
 
-        Public Function [Get](ByVal key As String, Optional ByVal defaultValue As Object = Nothing) As Object
+        Public Function [Get](ByVal key As String, Optional ByVal defaultValue As Object = Nothing) As Object Implements IMcSettings.Get
             Dim v As Object = Nothing
             Return If(_values.TryGetValue(key, v), v, defaultValue)
         End Function
 
-        Public Sub [Set](ByVal key As String, ByVal value As Object)
+        Public Sub [Set](ByVal key As String, ByVal value As Object) Implements IMcSettings.Set
             _values(key) = value
         End Sub
     End Class

@@ -20,6 +20,10 @@ Namespace QuavoFen.IQL.Capture
         Private _snapImage As McImage
         Private _streamTimer As Timer
         Private _streamFrames As McCaptFrames
+        Private _previewWindow As Object
+        Private _previewType As mcCaptPreviewWinType
+        Private _previewFrames As Integer
+        Private _previewStart As DateTime
 
         Friend Sub New(ByVal capture As McCapture, ByVal name As String, ByVal source As Integer)
             _capture = capture
@@ -32,12 +36,13 @@ Namespace QuavoFen.IQL.Capture
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrCamName, "CameraName", name, supportPvw:=False))
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrExposure, "Exposure", 20.0, 0.1, 10000.0, 0.1))
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrGain, "Gain", 1.0, 1.0, 10.0, 0.1))
-                .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrBinning, "Binning", 1, 1, 4, 1, New Object() {1, 2, 4}, New String() {"1x1", "2x2", "4x4"}))
+                .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrBinning, "Binning", New Integer() {1, 1}, 1, 4, 1))
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrBitsPerPixel, "BitDepth", 8, 8, 8, 1, New Object() {8}, New String() {"8 bit"}, False))
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrFrameRegion, "Region", New Integer() {0, 0, FullWidth, FullHeight}, supportPvw:=False))
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrWhiteBalance, "WhiteBalance", New Double() {1.0, 1.0, 1.0}, 0.1, 4.0, 0.01, supportPvw:=False))
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrAutoExpCmd, "AutoExposure", 0, supportPvw:=False))
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrWhiteBalCmd, "WhiteBalanceCmd", 0, supportPvw:=False))
+                .Add(New McCaptDevAttribute(Me, CType(200, mcCaptAttrIDs), "Preview FPS", 0.0, supportPvw:=False))
             End With
         End Sub
 
@@ -51,6 +56,14 @@ Namespace QuavoFen.IQL.Capture
         Public Property PreviewMode As mcCaptPreviewMode Implements IMcCaptDevice2.PreviewMode
         ''' <summary>The image the live preview draws into (Nothing until a preview starts).</summary>
         Public ReadOnly Property PreviewImage As McImage
+        ''' <summary>Preview frames a second since the preview started.</summary>
+        Public ReadOnly Property PreviewFps As Double
+            Get
+                Dim secs As Double = (DateTime.Now - _previewStart).TotalSeconds
+                Return If(IsPreviewOn AndAlso secs > 0, _previewFrames / secs, 0.0)
+            End Get
+        End Property
+
         ''' <summary>Frames made so far by this device.</summary>
         Public ReadOnly Property FrameCount As Integer
             Get
@@ -73,8 +86,17 @@ Namespace QuavoFen.IQL.Capture
             _IsOpen = False
         End Sub
 
+        ''' <summary>A device that belongs to no capture manager (its values only).</summary>
+        Public Sub New()
+            Me.New(Nothing, "", 0)
+        End Sub
+
+        Public Function IsSupported(ByVal id As Object) As McTriState
+            Return Attributes.IsSupported(id)
+        End Function
+
         Friend Sub OnAttributeChanged(ByVal attr As McCaptDevAttribute, ByVal prop As mcCaptDevAttributeProp)
-            _capture.OnAttributeChanged(Me, attr, CInt(prop))
+            If _capture IsNot Nothing Then _capture.OnAttributeChanged(Me, attr, CInt(prop))
         End Sub
 
         Private Function Num(ByVal id As mcCaptAttrIDs, ByVal preview As Boolean) As Double
@@ -89,11 +111,13 @@ Namespace QuavoFen.IQL.Capture
 
         ''' <summary>One frame: a diagonal wave pattern moving one step per frame, level = pattern x exposure/20 ms x gain.</summary>
         Public Function MakeFrame(ByVal preview As Boolean) As McImage
-            Dim bin As Integer = Math.Max(1, CInt(Num(mcCaptAttrIDs.mcCaptAttrBinning, preview)))
+            Dim binAttr As McCaptDevAttribute = Attributes(mcCaptAttrIDs.mcCaptAttrBinning)
+            Dim bins As Integer() = CType(If(preview, binAttr.PvwValue, binAttr.Value), Integer())
+            Dim binX As Integer = Math.Max(1, bins(0)), binY As Integer = Math.Max(1, bins(1))
             Dim region As Integer() = CType(Attributes(mcCaptAttrIDs.mcCaptAttrFrameRegion).Value, Integer())
             Dim wb As Double() = CType(Attributes(mcCaptAttrIDs.mcCaptAttrWhiteBalance).Value, Double())
             Dim scale As Double = Num(mcCaptAttrIDs.mcCaptAttrExposure, preview) / 20.0 * Num(mcCaptAttrIDs.mcCaptAttrGain, preview)
-            Dim w As Integer = Math.Max(1, region(2) \ bin), h As Integer = Math.Max(1, region(3) \ bin)
+            Dim w As Integer = Math.Max(1, region(2) \ binX), h As Integer = Math.Max(1, region(3) \ binY)
             Dim phase As Integer = _frameNumber * 8
             _frameNumber += 1
             Dim bmp As New Bitmap(w, h, PixelFormat.Format24bppRgb)
@@ -101,7 +125,7 @@ Namespace QuavoFen.IQL.Capture
             Dim row(data.Stride - 1) As Byte
             For y As Integer = 0 To h - 1
                 For x As Integer = 0 To w - 1
-                    Dim fx As Integer = region(0) + x * bin, fy As Integer = region(1) + y * bin
+                    Dim fx As Integer = region(0) + x * binX, fy As Integer = region(1) + y * binY
                     Dim p As Double = 0.5 + 0.4 * Math.Sin((fx + fy + phase) / 24.0)
                     Dim v As Double = p * 200.0 * scale
                     row(x * 3) = ToByte(v * wb(2))
@@ -111,7 +135,9 @@ Namespace QuavoFen.IQL.Capture
                 Runtime.InteropServices.Marshal.Copy(row, 0, data.Scan0 + y * data.Stride, data.Stride)
             Next
             bmp.UnlockBits(data)
-            Return New McImage(bmp) With {.Name = DevName}
+            Dim img As New McImage(DevName, bmp)
+            bmp.Dispose()
+            Return img
         End Function
 
         Private Shared Function ToByte(ByVal v As Double) As Byte
@@ -138,19 +164,26 @@ Namespace QuavoFen.IQL.Capture
             _capture.OnBeforePreview(Me, PreviewWindow, CType(CInt(If(PreviewType, 0)), mcCaptPreviewWinType))
             _PreviewImage = MakeFrame(True)
             _IsPreviewOn = True
+            _previewWindow = PreviewWindow
+            _previewType = CType(CInt(If(PreviewType, 0)), mcCaptPreviewWinType)
+            _previewFrames = 0
+            _previewStart = DateTime.Now
             _previewTimer = StartTimer(Math.Max(30, ExposureMs(True)), AddressOf PreviewTick)
-            _capture.OnAfterPreview(Me, PreviewWindow, CType(CInt(If(PreviewType, 0)), mcCaptPreviewWinType))
         End Sub
 
         Private Sub PreviewTick()
             If SuspendPreview = mcCaptPvwSuspendCmd.mcCaptPvwSuspendCmdDraw OrElse SuspendPreview = mcCaptPvwSuspendCmd.mcCaptPvwSnapShot Then Return
-            _PreviewImage.SetFrame(MakeFrame(True))
+            _PreviewImage.Bitmaps(0) = MakeFrame(True).Bitmaps(0)
+            _previewFrames += 1
+            Attributes("Preview FPS").Value = PreviewFps
             _previewTimer.Interval = Math.Max(30, ExposureMs(True))
         End Sub
 
         Public Sub EndPreview() Implements IMcCaptDevice2.EndPreview
             StopTimer(_previewTimer)
+            If Not _IsPreviewOn Then Return
             _IsPreviewOn = False
+            _capture.OnAfterPreview(Me, _previewWindow, _previewType)
         End Sub
 
         ''' <summary>Starts a snap: after the exposure time the frame is made and SnapComplete is raised; EndSnap hands the image over.</summary>
@@ -205,7 +238,7 @@ Namespace QuavoFen.IQL.Capture
             If bAbort OrElse Frames Is Nothing OrElse Frames.Count = 0 Then Return Nothing
             Dim img As McImage = Frames(0).Image
             For i As Integer = 1 To Frames.Count - 1
-                img.AddFrame(Frames(i).Image.Bitmap)
+                img.Bitmaps.Add(Frames(i).Image.Bitmaps(0))
             Next
             Return img
         End Function

@@ -51,7 +51,7 @@ Namespace QuavoFen.IQL.Capture
                 If kv.Value Is Nothing Then Continue For
                 root.Add(New XElement("Setting", New XAttribute("key", kv.Key), New XAttribute("type", kv.Value.GetType().FullName), New XAttribute("value", Text(kv.Value))))
             Next
-            IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(IO.Path.GetFullPath(path)))
+            System.IO.Directory.CreateDirectory(System.IO.Path.GetDirectoryName(System.IO.Path.GetFullPath(path)))
             root.Save(path)
         End Sub
 

@@ -1,34 +1,30 @@
-' Stand-in for the host engine's image: the pixels of one or more frames, held as bitmaps.
+' Stand-in for the engine's image: it holds a bitmap's pixels per frame.
 Imports System.Drawing
 
 Namespace QuavoFen.IQL.Engine
+
     Public Class McImage
         Private ReadOnly _frames As New List(Of Bitmap)
 
-        Public Sub New(ByVal bitmap As Bitmap)
-            _frames.Add(bitmap)
+        Public Sub New()
         End Sub
 
-        Public Property Name As String
+        ''' <summary>An image of the given frames (each copied as 32-bit ARGB).</summary>
+        Public Sub New(ByVal name As String, ByVal ParamArray frames As Bitmap())
+            Me.Name = name
+            For Each f As Bitmap In frames
+                _frames.Add(New Bitmap(f))
+            Next
+        End Sub
 
-        ''' <summary>The first frame's pixels.</summary>
-        Public ReadOnly Property Bitmap As Bitmap
+        ''' <summary>The pixels of each frame.</summary>
+        Public ReadOnly Property Bitmaps As List(Of Bitmap)
             Get
-                Return _frames(0)
+                Return _frames
             End Get
         End Property
 
-        Public ReadOnly Property Width As Integer
-            Get
-                Return _frames(0).Width
-            End Get
-        End Property
-
-        Public ReadOnly Property Height As Integer
-            Get
-                Return _frames(0).Height
-            End Get
-        End Property
+        Public Property Name As String = ""
 
         Public ReadOnly Property FrameCount As Integer
             Get
@@ -36,17 +32,16 @@ Namespace QuavoFen.IQL.Engine
             End Get
         End Property
 
-        Public Function FrameBitmap(ByVal index As Integer) As Bitmap
-            Return _frames(index)
-        End Function
+        Public ReadOnly Property Width As Integer
+            Get
+                Return If(_frames.Count = 0, 0, _frames(0).Width)
+            End Get
+        End Property
 
-        Public Sub AddFrame(ByVal bitmap As Bitmap)
-            _frames.Add(bitmap)
-        End Sub
-
-        ''' <summary>Replaces the pixels of the first frame with those of another image (a live preview's new frame).</summary>
-        Public Sub SetFrame(ByVal image As McImage)
-            _frames(0) = image.Bitmap
-        End Sub
+        Public ReadOnly Property Height As Integer
+            Get
+                Return If(_frames.Count = 0, 0, _frames(0).Height)
+            End Get
+        End Property
     End Class
 End Namespace

@@ -1,0 +1,8 @@
+' Stand-in for the engine's image-creation flags.
+Namespace QuavoFen.IQL.Engine
+    <Flags>
+    Public Enum mcImageCreateFlags
+        mcicfDefault = 0
+        mcicfNotVisible = 1
+    End Enum
+End Namespace

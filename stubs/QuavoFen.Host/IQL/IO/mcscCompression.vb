@@ -1,0 +1,6 @@
+' Stand-in for the host engine's file compressions.
+Namespace QuavoFen.IQL.IO
+    Public Enum mcscCompression
+        mcscCompressNone = 0
+    End Enum
+End Namespace
