@@ -4,5 +4,6 @@ Namespace QuavoFen.IQL.Engine
     Public Enum mcImageCreateFlags
         mcicfDefault = 0
         mcicfNotVisible = 1
+        mcImageCreateAlloc = 2
     End Enum
 End Namespace
