@@ -52,6 +52,15 @@ Namespace My.Resources
         '''<summary>
         '''  Looks up a localized string.
         '''</summary>
+        Friend ReadOnly Property _General() As String
+            Get
+                Return ResourceManager.GetString("_General", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string.
+        '''</summary>
         Friend ReadOnly Property _ModuleStatusBar() As String
             Get
                 Return ResourceManager.GetString("_ModuleStatusBar", resourceCulture)

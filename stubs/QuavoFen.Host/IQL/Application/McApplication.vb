@@ -31,6 +31,8 @@ Namespace QuavoFen.IQL.Application
             If Not _settings.ContainsKey(key) Then _settings(key) = New Interop.McSettings()
             Return _settings(key)
         End Function
+
+        Public ReadOnly Property SpatialCalibs As New Calibrations.McSpatialCalibs()
     End Class
 
     ''' <summary>The add-ins that the application has connected, by ProgId or full class name.</summary>

@@ -1,0 +1,23 @@
+' Stand-in for a channel of an image set: name, emission, tint, offsets, binning and display settings.
+Imports QuavoFen.IQL.Engine
+
+Namespace QuavoFen.IQL.Sets
+    Public Class McImageSetImageChannel
+        Private ReadOnly _contrast As New McLookupTable()
+
+        Public Property Name As String = ""
+        Public Property EmissionWavelength As Double
+        Public Property Tint As Integer = -1
+        Public Property XOffset As Integer
+        Public Property YOffset As Integer
+        Public Property ZOffset As Integer
+        Public Property XBinning As Integer = 1
+        Public Property YBinning As Integer = 1
+
+        Public ReadOnly Property ContrastSettings(ByVal index As Integer) As McLookupTable
+            Get
+                Return _contrast
+            End Get
+        End Property
+    End Class
+End Namespace

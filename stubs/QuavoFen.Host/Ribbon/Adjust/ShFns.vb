@@ -1,0 +1,40 @@
+' Stand-in for the Adjust ribbon's shared functions: channel tints and the gamma scale.
+Imports System.Drawing
+Imports QuavoFen.IQL.Engine
+
+Namespace QuavoFen.Ribbon.Adjust
+    Public Class ShFns
+        Private Shared ReadOnly Tints As New Dictionary(Of String, Color)(StringComparer.OrdinalIgnoreCase) From {
+            {"DAPI", Color.Blue}, {"Hoechst", Color.Blue}, {"Blue", Color.Blue},
+            {"FITC", Color.Lime}, {"GFP", Color.Lime}, {"Green", Color.Lime},
+            {"TRITC", Color.Red}, {"Cy3", Color.Red}, {"Texas Red", Color.Red}, {"Red", Color.Red},
+            {"Cy5", Color.Magenta}, {"YFP", Color.Yellow}, {"CFP", Color.Cyan}}
+
+        ''' <summary>The tint of a known channel name, Color.Empty otherwise; it is also put in color.</summary>
+        Public Shared Function GetTintColor(ByVal channelName As String, ByRef color As Color) As Color
+            If channelName Is Nothing OrElse Not Tints.TryGetValue(channelName, color) Then color = Color.Empty
+            Return color
+        End Function
+
+        ''' <summary>The tint of an image: its display tint, else its channel's tint, else the given colour.</summary>
+        Public Shared Function GetTintColor(ByVal image As McImage, ByVal defaultColor As Color) As Color
+            If image.LookupTable.DisplayTint >= 0 Then Return ColorFrom(image.LookupTable.DisplayTint)
+            Dim c As Color
+            If image.Properties.Exists("ChannelName") AndAlso Not GetTintColor(CStr(image.Properties("ChannelName")), c).IsEmpty Then Return c
+            Return If(defaultColor.IsEmpty, Color.White, defaultColor)
+        End Function
+
+        Public Shared Function ColorFrom(ByVal tint As Integer) As Color
+            Return ColorTranslator.FromOle(tint)
+        End Function
+
+        ''' <summary>Gamma 0.1 .. 10 on a 0 .. 100 scale, 1 at 50.</summary>
+        Public Shared Function NormalisedGamma(ByVal gamma As Double) As Integer
+            Return CInt(Math.Round(50 + 50 * Math.Log10(Math.Max(0.1, Math.Min(10, gamma)))))
+        End Function
+
+        Public Shared Function RealGamma(ByVal normalised As Integer) As Double
+            Return Math.Pow(10, (normalised - 50) / 50.0)
+        End Function
+    End Class
+End Namespace
