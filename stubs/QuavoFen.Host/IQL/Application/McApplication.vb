@@ -28,11 +28,35 @@ Namespace QuavoFen.IQL.Application
         ''' <summary>The settings of one section of one module, kept for the session.</summary>
         Public Function Settings(ByVal moduleName As String, ByVal section As String) As Interop.McSettings
             Dim key As String = moduleName & "/" & section
-            If Not _settings.ContainsKey(key) Then _settings(key) = New Interop.McSettings()
+            If Not _settings.ContainsKey(key) Then _settings(key) = New Interop.McSettings() With {.Changed = Sub(k, v) OnSettingChanged(moduleName, section, k, v)}
             Return _settings(key)
         End Function
 
         Public ReadOnly Property SpatialCalibs As New Calibrations.McSpatialCalibs()
+
+        ''' <summary>Raised when a setting of any module changes (McSettings.Set).</summary>
+        Public Event SettingChanged(ByVal [Module] As String, ByVal Section As String, ByVal Key As String, ByVal Value As Object)
+
+        Friend Sub OnSettingChanged(ByVal [Module] As String, ByVal Section As String, ByVal Key As String, ByVal Value As Object)
+            RaiseEvent SettingChanged([Module], Section, Key, Value)
+        End Sub
+
+        Private ReadOnly _operators As New Dictionary(Of Tuple(Of Object, String), Object)
+
+        ''' <summary>The operator of that name made for the object (an image's overlay), or Nothing.</summary>
+        Public Function GetOperator(ByVal name As String, ByVal target As Object) As Object
+            Dim o As Object = Nothing
+            _operators.TryGetValue(Tuple.Create(target, name), o)
+            Return o
+        End Function
+
+        ''' <summary>Makes an operator of the class (McGraphOverlay) for the object under a name.</summary>
+        Public Function CreateOperator(ByVal className As String, ByVal target As Object, ByVal name As String) As Object
+            Dim o As Object = Nothing
+            If className = "McGraphOverlay" Then o = New Display.Overlays.McGraphOverlay(name)
+            If o IsNot Nothing Then _operators(Tuple.Create(target, name)) = o
+            Return o
+        End Function
     End Class
 
     ''' <summary>The add-ins that the application has connected, by ProgId or full class name.</summary>
@@ -138,7 +162,11 @@ Namespace QuavoFen.IQL.Application.Interop
 
         Public Sub [Set](ByVal key As String, ByVal value As Object)
             _values(key) = value
+            If Changed IsNot Nothing Then Changed.Invoke(key, value)
         End Sub
+
+        ''' <summary>Told of each Set (the application raises SettingChanged from it).</summary>
+        Friend Property Changed As Action(Of String, Object)
     End Class
 
 End Namespace

@@ -130,6 +130,23 @@ Namespace QuavoFen.IQL.Engine
             RangeMin = 0
             RangeMax = 255
         End Sub
+
+        Private ReadOnly _frameObjects As New Dictionary(Of Integer, McFrame)
+
+        ''' <summary>The date of each frame (the file's time when opened, else the creation time).</summary>
+        Public ReadOnly Property FrameDates As New List(Of DateTime)
+
+        ''' <summary>A frame by index; a negative index is the active frame.</summary>
+        Public ReadOnly Property Frame(ByVal index As Integer) As McFrame
+            Get
+                If index < 0 Then index = ActiveFrameIndex
+                While FrameDates.Count < _frames.Count
+                    FrameDates.Add(If(String.IsNullOrEmpty(FileName), DateTime.UtcNow, IO.File.GetLastWriteTimeUtc(FileName)))
+                End While
+                If Not _frameObjects.ContainsKey(index) Then _frameObjects(index) = New McFrame(Me, index)
+                Return _frameObjects(index)
+            End Get
+        End Property
     End Class
 
 End Namespace

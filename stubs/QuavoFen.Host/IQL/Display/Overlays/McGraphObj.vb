@@ -1,0 +1,63 @@
+' Stand-in for a graphic object of an overlay: its two corner handles (its geometry), style bits,
+' colours, text and font.
+Namespace QuavoFen.IQL.Display.Overlays
+
+    Public Class McGraphObj
+        Private _style As mcGraphObjStyle = mcGraphObjStyle.mcGraphObjStyleVisible
+
+        Public Property UserData As Object
+        Public Property TextColor As Integer
+        Public Property Opacity As Integer = 100
+        Public Property FillStyle As mcGraphObjFillStyle
+        Public Property AutoSize As Boolean
+        Public Property WordBreak As Boolean
+        Public Property ZoomWithImage As Boolean
+        Public Overridable Property Text As String = ""
+        Public Property Font As Object = New McStdFont()
+        Public Property Near As Drawing.PointF
+        Public Property Far As Drawing.PointF
+        ''' <summary>True once the object is complete (NotifyCreationComplete).</summary>
+        Public Property IsComplete As Boolean
+
+        Public Property Style(ByVal bits As mcGraphObjStyle) As mcGraphObjStyle
+            Get
+                Return _style And bits
+            End Get
+            Set(ByVal value As mcGraphObjStyle)
+                _style = (_style And Not bits) Or (value And bits)
+            End Set
+        End Property
+
+        Public Sub NotifyCreationComplete()
+            IsComplete = True
+        End Sub
+
+        Public Sub SetHandle(ByVal handle As mcHandleNumber, ByVal x As Single, ByVal y As Single, ByVal notify As Boolean, ByVal constrain As Boolean)
+            If handle = mcHandleNumber.mcHandleNearCorner Then Near = New Drawing.PointF(x, y) Else Far = New Drawing.PointF(x, y)
+        End Sub
+
+        ''' <summary>The size: of the text in its font for an auto-sized text, else between the handles.</summary>
+        Public Overridable Sub GetSize(ByRef width As Single, ByRef height As Single)
+            width = Math.Abs(Far.X - Near.X)
+            height = Math.Abs(Far.Y - Near.Y)
+        End Sub
+    End Class
+
+    Public Class McGraphObjText
+        Inherits McGraphObj
+
+        Public Overrides Sub GetSize(ByRef width As Single, ByRef height As Single)
+            If Not AutoSize Then
+                MyBase.GetSize(width, height)
+                Return
+            End If
+            Dim f As stdole.Font = CType(Font, stdole.Font)
+            Using font As New Drawing.Font(f.Name, CSng(Math.Max(1D, f.Size)), Drawing.GraphicsUnit.Pixel)
+                Dim s As Drawing.Size = Windows.Forms.TextRenderer.MeasureText(If(Text, ""), font)
+                width = s.Width
+                height = s.Height
+            End Using
+        End Sub
+    End Class
+
+End Namespace

@@ -1,0 +1,39 @@
+' Stand-in for the display's viewer object (the logic behind AxMcView): the image and frame it
+' shows, zoom and pan; it tells of each change by PropertyChanged.
+Imports QuavoFen.IQL.Engine
+
+Namespace QuavoFen.IQL.Display.Viewer
+
+    Public Class McView
+        Public Event PropertyChanged(ByVal lPropertyDispID As mcViewPropertyDispID)
+
+        Private _image As McImage
+        Private _frame As Integer = -1
+
+        Public Property ImageToDisplay As McImage
+            Get
+                Return _image
+            End Get
+            Set(ByVal value As McImage)
+                _image = value
+                RaiseEvent PropertyChanged(mcViewPropertyDispID.mcViewPropImageToDisplay)
+            End Set
+        End Property
+
+        ''' <summary>The frame shown; -1 shows the image's active frame.</summary>
+        Public Property FrameToDisplay As Integer
+            Get
+                Return _frame
+            End Get
+            Set(ByVal value As Integer)
+                _frame = value
+                RaiseEvent PropertyChanged(mcViewPropertyDispID.mcViewPropFrameToDisplay)
+            End Set
+        End Property
+
+        Protected Sub OnPropertyChanged(ByVal id As mcViewPropertyDispID)
+            RaiseEvent PropertyChanged(id)
+        End Sub
+    End Class
+
+End Namespace

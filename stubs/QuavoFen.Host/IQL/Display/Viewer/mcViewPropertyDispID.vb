@@ -1,0 +1,9 @@
+' Stand-in for the display's property identifiers, raised by McView.PropertyChanged.
+Namespace QuavoFen.IQL.Display.Viewer
+    Public Enum mcViewPropertyDispID
+        mcViewPropImageToDisplay = 1
+        mcViewPropFrameToDisplay = 2
+        mcViewPropZoom = 3
+        mcViewPropPan = 4
+    End Enum
+End Namespace
