@@ -10,7 +10,7 @@ Namespace QuavoFen.IQL.Application
             DocumentView = view
             Text = title
             DocumentViews(view.GetType().Name) = view
-            Dim c As Control = TryCast(view.Control, Control)
+            Dim c As Control = If(TryCast(view, Control), TryCast(view.Control, Control))
             If c IsNot Nothing Then
                 c.Dock = DockStyle.Fill
                 Controls.Add(c)
