@@ -31,10 +31,9 @@ Namespace QuavoFen.Commands.Gadgets
             If ctrl Is Nothing Then
                 ctrl = CreatePanel()
                 If ctrl Is Nothing Then Return
-                ctrl.Name = PanelName
-                panels.Add(PanelName, ctrl)
+                panels.Add(ctrl, PanelName, If(String.IsNullOrEmpty(Text), PanelName, Text))
             Else
-                panels.Show(PanelName)
+                panels.ActiveControl = ctrl
             End If
         End Sub
     End Class

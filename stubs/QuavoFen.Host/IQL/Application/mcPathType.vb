@@ -1,25 +1,25 @@
-' Stand-in for the host's mcPathType enumeration (the values its callers name).
+' Stand-in for the host's kinds of program folders.
 Namespace QuavoFen.IQL.Application
     Public Enum mcPathType
-        MC_PATH_USERDOCS = 0
-        MeasurementsPath = 1
-        OptionsPath = 2
-        Settings = 3
-        mcAppPath = 4
-        mcData = 5
-        mcMicroscopyConfigPath = 6
-        mcPTImages = 7
-        mcPTMacros = 8
-        mcPTPath = 9
-        mcPTPrivateSettings = 10
-        mcPathApp = 11
-        mcPathApplication = 12
-        mcPathCapture = 13
-        mcPathCurrSettings = 14
-        mcPathCurrentDocumentsDirectory = 15
-        mcPathInitialization = 16
-        mcPathTypeCalibrations = 17
-        mcSetPath = 18
+        mcPathApp = 0
+        mcPathCurrSettings = 1
+        mcPathInitialization = 2
+        mcSetPath = 3
+        MC_PATH_USERDOCS = 4
+        MeasurementsPath = 5
+        OptionsPath = 6
+        Settings = 7
+        mcAppPath = 8
+        mcData = 9
+        mcMicroscopyConfigPath = 10
+        mcPTImages = 11
+        mcPTMacros = 12
+        mcPTPath = 13
+        mcPTPrivateSettings = 14
+        mcPathApplication = 15
+        mcPathCapture = 16
+        mcPathCurrentDocumentsDirectory = 17
+        mcPathTypeCalibrations = 18
         mcUserConfigPath = 19
         mcUserInfoPath = 20
     End Enum

@@ -1,33 +1,33 @@
-' Stand-in for the host's mcInterpretation enumeration (the values its callers name).
+' Stand-in for the host's colour interpretations of image pixels.
 Namespace QuavoFen.IQL.Engine
     Public Enum mcInterpretation
-        McBGR = 0
+        mcInterpMono = 0
+        mcInterpRGB = 1
         McRGB = 1
+        mcInterpretationRGB8 = 1
         mcInterpBGR = 2
-        mcInterpCFAbggr = 3
-        mcInterpCFAgbrg = 4
-        mcInterpCFAgrbg = 5
-        mcInterpCFArggb = 6
-        mcInterpMono = 7
-        mcInterpRGB = 8
-        mcInterpRGB555 = 9
-        mcInterpRGB565 = 10
-        mcInterpretBrightRegions = 11
-        mcInterpretationGray = 12
-        mcInterpretationLab = 13
-        mcInterpretationMono = 14
-        mcInterpretationPositive = 15
-        mcInterpretationRGB = 16
-        mcInterpretationRGB555 = 17
-        mcInterpretationRGB8 = 18
-        mcInterpretationRaw = 19
-        mc_Interpret_Color_CIELabD50 = 20
-        mc_Interpret_Color_CIELabD65 = 21
-        mc_Interpret_Color_RGB = 22
-        mc_Interpret_Complex = 23
-        mc_Interpret_Factor = 24
-        mc_Interpret_Integer = 25
-        mc_Interpret_Real = 26
-        mc_Interpret_RealSigned = 27
+        McBGR = 2
+        mcInterpRGB555 = 3
+        mcInterpretationRGB555 = 3
+        mcInterpRGB565 = 4
+        mcInterpCFArggb = 5
+        mcInterpCFAgrbg = 6
+        mcInterpCFAgbrg = 7
+        mcInterpCFAbggr = 8
+        mcInterpretBrightRegions = 9
+        mcInterpretationGray = 10
+        mcInterpretationLab = 11
+        mcInterpretationMono = 12
+        mcInterpretationPositive = 13
+        mcInterpretationRGB = 14
+        mcInterpretationRaw = 15
+        mc_Interpret_Color_CIELabD50 = 16
+        mc_Interpret_Color_CIELabD65 = 17
+        mc_Interpret_Color_RGB = 18
+        mc_Interpret_Complex = 19
+        mc_Interpret_Factor = 20
+        mc_Interpret_Integer = 21
+        mc_Interpret_Real = 22
+        mc_Interpret_RealSigned = 23
     End Enum
 End Namespace

@@ -1,11 +1,11 @@
-' Stand-in for the host's mcPixelDataType enumeration (the values its callers name).
+' Stand-in for the host's pixel data types.
 Namespace QuavoFen.IQL.Engine
     Public Enum mcPixelDataType
-        mcInteger = 0
-        mcPixelUnsigned = 1
-        mcPixelUnsigned16 = 2
-        mcTypeUInt = 3
-        mc_Image_Data_Real = 4
-        mcuint = 5
+        mcPixelUnsigned = 0
+        mcTypeUInt = 0
+        mcuint = 0
+        mcPixelUnsigned16 = 1
+        mcInteger = 2
+        mc_Image_Data_Real = 3
     End Enum
 End Namespace

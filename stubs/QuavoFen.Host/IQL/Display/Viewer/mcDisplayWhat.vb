@@ -1,10 +1,11 @@
-' Stand-in for the host's mcDisplayWhat enumeration (the values its callers name).
+' Stand-in for the host's kinds of what a display shows.
 Namespace QuavoFen.IQL.Display.Viewer
     Public Enum mcDisplayWhat
-        mcDispCapture = 0
-        mcDisplayNone = 1
-        mcDisplayWhatImage = 2
-        mcDisplayWhatSF = 3
-        mcWhatImageAndOverlays = 4
+        mcDispImage = 0
+        mcDispCapture = 1
+        mcDisplayNone = 2
+        mcDisplayWhatImage = 3
+        mcDisplayWhatSF = 4
+        mcWhatImageAndOverlays = 5
     End Enum
 End Namespace

@@ -1,13 +1,14 @@
-' Stand-in for the host's mcViewGroupEnum enumeration (the values its callers name).
+' Stand-in for the host's viewer groups.
 Namespace QuavoFen.IQL.Display.Viewer
     Public Enum mcViewGroupEnum
-        McViewGroup_VG_TILE = 0
-        mcCreateViewerGroup = 1
-        mcSecondaryViewer = 2
-        mcVGSelSubWindowGroup = 3
-        mcViewGroupFirst = 4
-        mcViewGroupSeq = 5
-        mcViewGroupSynchronize = 6
-        vgOverview = 7
+        mcPrimaryViewer = 0
+        mcSecondaryViewer = 1
+        McViewGroup_VG_TILE = 2
+        mcCreateViewerGroup = 3
+        mcVGSelSubWindowGroup = 4
+        mcViewGroupFirst = 5
+        mcViewGroupSeq = 6
+        mcViewGroupSynchronize = 7
+        vgOverview = 8
     End Enum
 End Namespace

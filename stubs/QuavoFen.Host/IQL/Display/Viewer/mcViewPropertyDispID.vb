@@ -1,19 +1,21 @@
-' Stand-in for the host's mcViewPropertyDispID enumeration (the values its callers name).
+' Stand-in for the display's property identifiers, raised by McView.PropertyChanged.
 Namespace QuavoFen.IQL.Display.Viewer
     Public Enum mcViewPropertyDispID
-        McView_IMAGETODISPLAY = 0
-        McView_SCROLL = 1
-        McView_ZOOMMAGNIFICATION = 2
-        VIEW_PROP_SEQUENCE_ACTIVE_FRAME_TIME = 3
-        VIEW_PROP_SEQUENCE_FRAME_RANGE = 4
-        mcViewPropFrameToDisplay = 5
-        mcViewPropImageToDisplay = 6
-        mcViewPropertyDispIDFrameToDisplay = 7
-        mcViewPropertyDispIDSequenceFrameTo = 8
-        mcViewPropertyImage = 9
-        mcViewPropertyMagnification = 10
-        mcviewProps_AutoZoomMode = 11
-        mcviewProps_FrameToDisplay = 12
-        mcviewProps_MagnificationValue = 13
+        mcViewPropImageToDisplay = 1
+        mcViewPropFrameToDisplay = 2
+        mcViewPropZoom = 3
+        mcViewPropPan = 4
+        McView_IMAGETODISPLAY = 5
+        McView_SCROLL = 6
+        McView_ZOOMMAGNIFICATION = 7
+        VIEW_PROP_SEQUENCE_ACTIVE_FRAME_TIME = 8
+        VIEW_PROP_SEQUENCE_FRAME_RANGE = 9
+        mcViewPropertyDispIDFrameToDisplay = 10
+        mcViewPropertyDispIDSequenceFrameTo = 11
+        mcViewPropertyImage = 12
+        mcViewPropertyMagnification = 13
+        mcviewProps_AutoZoomMode = 14
+        mcviewProps_FrameToDisplay = 15
+        mcviewProps_MagnificationValue = 16
     End Enum
 End Namespace

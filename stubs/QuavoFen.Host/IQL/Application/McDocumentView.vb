@@ -1,0 +1,43 @@
+' Stand-in for the host's default document view: a control showing the image of an McView (its
+' active frame), refreshed as the view's image changes and while its pixels change (a live preview).
+Imports System.Windows.Forms
+
+Namespace QuavoFen.IQL.Application
+    Public Class McDocumentView
+        Inherits UserControl
+        Implements IMcDocumentView
+
+        Private ReadOnly _box As New PictureBox With {.Dock = DockStyle.Fill, .SizeMode = PictureBoxSizeMode.Zoom}
+        Private ReadOnly _timer As New Timer With {.Interval = 100}
+
+        Public Sub New(ByVal view As QuavoFen.IQL.Display.Viewer.McView)
+            Me.View = view
+            Controls.Add(_box)
+            AddHandler view.PropertyChanged, Sub(id) RefreshImage()
+            AddHandler _timer.Tick, Sub() RefreshImage()
+            _timer.Start()
+            RefreshImage()
+        End Sub
+
+        Public ReadOnly Property View As QuavoFen.IQL.Display.Viewer.McView
+
+        Public ReadOnly Property Control As Object Implements IMcDocumentView.Control
+            Get
+                Return View
+            End Get
+        End Property
+
+        ''' <summary>Shows the view's image as it is now.</summary>
+        Public Sub RefreshImage()
+            Dim img As QuavoFen.IQL.Engine.McImage = View.ImageToDisplay
+            Dim bmp As Drawing.Image = Nothing
+            If img IsNot Nothing AndAlso img.FrameCount > 0 Then bmp = img.Bitmaps(Math.Max(0, Math.Min(img.FrameCount - 1, img.ActiveFrameIndex)))
+            If _box.Image IsNot bmp Then _box.Image = bmp Else _box.Invalidate()
+        End Sub
+
+        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+            If disposing Then _timer.Dispose()
+            MyBase.Dispose(disposing)
+        End Sub
+    End Class
+End Namespace
