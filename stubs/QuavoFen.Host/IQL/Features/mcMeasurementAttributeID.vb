@@ -1,4 +1,5 @@
 ' Stand-in for the host's mcMeasurementAttributeID enumeration (the values its callers name).
+' Attribute 11 is the result type of a measurement (0: one number a feature).
 Namespace QuavoFen.IQL.Features
     Public Enum mcMeasurementAttributeID
         mcMeasAttributeDataType = 0
@@ -12,8 +13,9 @@ Namespace QuavoFen.IQL.Features
         mcMeasurementNumberOfDimensions = 8
         mcMsrAttributeCartoonVarName = 9
         mcMsrAttributeCategories = 10
-        mcMsrAttributeMeasID = 11
-        mcMsrAttributeName = 12
-        mcMsrAttributePrerequisite = 13
+        mcMsrAttributeResultType = 11
+        mcMsrAttributeMeasID = 12
+        mcMsrAttributeName = 13
+        mcMsrAttributePrerequisite = 14
     End Enum
 End Namespace

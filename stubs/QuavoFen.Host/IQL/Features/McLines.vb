@@ -1,0 +1,17 @@
+' Stand-in for the engine's line features: one polyline a feature, measured by its length and
+' the angle from its first to its last point.
+Imports System.Drawing
+
+Namespace QuavoFen.IQL.Features
+    Public Class McLines
+        Inherits McFeatures
+
+        Protected Friend Overrides Function MeasureDefinitions() As List(Of McMeasure.Definition)
+            Return New List(Of McMeasure.Definition) From {
+                New McMeasure.Definition("mLnLength", "Length", "Length of the line", Function(p) Geometry.PathLength(p, False)),
+                New McMeasure.Definition("mLnLengthUncalib", "Length (pixels)", "Length of the line in pixels", Function(p) Geometry.PathLength(p, False)),
+                New McMeasure.Definition("mLnAngle", "Angle", "Angle of the line from its first to its last point, in degrees",
+                                         Function(p) Math.Atan2(-(CDbl(p(p.Count - 1).Y) - p(0).Y), CDbl(p(p.Count - 1).X) - p(0).X) * 180 / Math.PI)}
+        End Function
+    End Class
+End Namespace
