@@ -1,0 +1,27 @@
+Imports QuavoFen.IQL.Application
+Imports QuavoFen.IQL.Capture
+
+Partial Public Class ctlCaptWhiteBal
+
+    ''' <summary>
+    ''' Binds the section to a device: False (hidden) without a device or a white-balance attribute; otherwise it keeps the context, builds the controls and follows the device's attribute changes. McCapturePanel calls it twice; the handler is joined once.
+    ''' </summary>
+    Public Function Init(ByVal mcApplication As McApplication, ByVal mcCaptureAddIn As McAddInCaptureControls, ByVal mcCaptDevice As McCaptDevice, ByVal bPreview As Boolean) As Boolean
+        If mcCaptDevice Is Nothing Then Return False
+        If mcCaptDevice.Attributes.IsSupported(mcCaptAttrIDs.mcCaptAttrWhiteBalance) <> 1 Then Return False
+        If m_Capture IsNot Nothing Then RemoveHandler m_Capture.AttributeChanged, AddressOf CaptDevice_AttributeChanged
+        m_App = mcApplication
+        m_CaptControls = mcCaptureAddIn
+        m_Capture = mcApplication.Capture
+        m_CaptDevice = mcCaptDevice
+        m_CaptAttrs = mcCaptDevice.Attributes
+        m_WhiteBalAttrID = mcCaptAttrIDs.mcCaptAttrWhiteBalance
+        m_WhiteBalCmdAttrID = mcCaptAttrIDs.mcCaptAttrWhiteBalCmd
+        m_BinningAttrID = mcCaptAttrIDs.mcCaptAttrBinning
+        InitControls()
+        RefreshControls()
+        AddHandler m_Capture.AttributeChanged, AddressOf CaptDevice_AttributeChanged
+        Return True
+    End Function
+
+End Class
