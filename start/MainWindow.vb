@@ -25,6 +25,7 @@ Public Class MainWindow
         menu.Items.Add(file)
         Controls.Add(SideDock)
         Controls.Add(Tabs)
+        app.Panels.Container = SideDock
         Controls.Add(menu)
         MainMenuStrip = menu
     End Sub
@@ -33,10 +34,17 @@ Public Class MainWindow
     ''' Adds an add-in's ribbon markup: its commands and panels are registered by name, its tabs,
     ''' groups, buttons and controls are shown (the README describes the markup).
     ''' </summary>
-    Public Sub AddRibbon(ByVal markup As String)
+    Public Sub AddRibbon(ByVal markup As String, Optional ByVal addIn As Object = Nothing)
         Dim root As XElement = XElement.Parse(markup)
         For Each c As XElement In root.Elements("command")
-            _app.Commands.Register(c.@name, CType(Activator.CreateInstance(McAddIn.FindType(c.@type)), McCommand))
+            If c.@onAction IsNot Nothing Then
+                _app.Commands.Register(c.@name, New McCallbackCommand(addIn, c.@onAction))
+            Else
+                _app.Commands.Register(c.@name, CType(Activator.CreateInstance(McAddIn.FindType(c.@type)), McCommand))
+            End If
+        Next
+        For Each d As XElement In root.Elements("dialog")
+            _app.Dialogs.Register(d.@name, McAddIn.FindType(d.@type), d.@label)
         Next
         For Each p As XElement In root.Elements("panel")
             _app.Commands.Register(p.@name, New ShowPanelCommand(Me, p.@type, p.@label))

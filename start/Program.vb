@@ -8,6 +8,7 @@ Public Module Program
 
     ''' <summary>The add-ins of the program, in the order they are connected.</summary>
     Public ReadOnly AddInNames As String() = {
+        "QuavoFen.Addins.Capture.McAddInCaptureControls"
     }
 
     Public Sub Main()
@@ -30,13 +31,14 @@ Public Module Program
         Dim window As New MainWindow(app)
         For Each name As String In AddInNames
             Dim ribbon As IRibbonExtensibility = TryCast(app.AddIns.ItemObject(name), IRibbonExtensibility)
-            If ribbon IsNot Nothing Then window.AddRibbon(ribbon.GetCustomUI(name))
+            If ribbon IsNot Nothing Then window.AddRibbon(ribbon.GetCustomUI(name), ribbon)
         Next
         Return app
     End Function
 
     ''' <summary>Disconnects the add-ins, last first.</summary>
     Public Sub Shutdown(ByVal app As McApplication)
+        app.OnShutdown()
         For Each name As String In AddInNames.Reverse()
             app.AddIns(name).Connect = False
         Next

@@ -72,7 +72,7 @@ Public Interface IMcAddInCaptureControls
     ''' False.
     ''' </summary>
     Function TurnPreviewOffOn(ByVal CaptDevice As McCaptDevice, Optional ByVal bTurnOn As Boolean = False) As Boolean
-    Function FastFramesCount(ByVal CaptDevice As Object) As Integer
+    Function FastFramesCount(Optional ByVal CaptDevice As Object = -1) As Integer
 
     'Properties
     Property CaptOption(ByVal WhichOption As String, Optional ByVal bDefault As Boolean = False) As Boolean

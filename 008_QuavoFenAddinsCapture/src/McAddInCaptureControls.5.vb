@@ -452,7 +452,7 @@ Partial Public Class McAddInCaptureControls
     End Function
 
 
-    Public Function FastFramesCount(ByVal CaptDevice As Object) As Integer Implements IMcAddInCaptureControls.FastFramesCount
+    Public Function FastFramesCount(Optional ByVal CaptDevice As Object = -1) As Integer Implements IMcAddInCaptureControls.FastFramesCount
 
         Dim CaptDeviceInfo As New CaptureDeviceInfo
         Dim DevIndex As Integer

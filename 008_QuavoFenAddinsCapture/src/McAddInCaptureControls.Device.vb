@@ -16,15 +16,15 @@ Partial Public Class McAddInCaptureControls
         If m_App Is Nothing Then Return
         m_Capture = CType(m_App, McApplication).Capture
         AddHandler m_Capture.SnapComplete, AddressOf CaptDevice_SnapComplete
-        AddHandler m_Capture.StreamComplete, AddressOf CaptDevice_StreamComplete
-        AddHandler m_Capture.StreamFrame, AddressOf CaptDevice_StreamFrame
-        AddHandler m_Capture.AfterPreview, AddressOf CaptDevice_AfterPreview
-        If Not m_bAppEventsJoined Then
-            AddHandler m_AppWindows.BeforeClose, AddressOf m_AppWindows_BeforeClose
-            AddHandler m_App.Shutdown, AddressOf m_App_Shutdown
-            m_bAppEventsJoined = True
-        End If
+        JoinStreamAndWindowEvents()
         GetCurrentDeviceInfo()
+    End Sub
+
+    ''' <summary>
+    ''' Joins the stream, preview and window events to their handlers (McAddInCaptureControls.7.vb,
+    ''' in McAddInCaptureControls.Events.vb).
+    ''' </summary>
+    Partial Private Sub JoinStreamAndWindowEvents()
     End Sub
 
     Public Function OpenDevice(ByVal CaptDevice As Object, ByVal bMakeActiveDevice As Boolean) As Boolean Implements IMcAddInCaptureControls.OpenDevice

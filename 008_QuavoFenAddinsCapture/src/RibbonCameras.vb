@@ -835,7 +835,7 @@ Imports QuavoFen.IQL.Capture
 	Private Sub RibbonBar_ApplicationSettingChanged(ByVal mcApplication As IQL.Application.McApplication, ByVal [Module] As String, ByVal Section As String, ByVal Key As String, ByVal Value As Object) Handles Me.ApplicationSettingChanged
 		If Me.m_bIgnoreAppSettingChanged Then Return
 		If [Module] = "McAddInCaptureControls" Then
-			Dim iRes As Integer = m_CaptControls.AppSettings(False)
+			m_CaptControls.AppSettings(False)
 		End If
 	End Sub
 

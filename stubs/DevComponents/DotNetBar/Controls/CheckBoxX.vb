@@ -7,7 +7,7 @@ Namespace DevComponents.DotNetBar.Controls
 
         Protected Overrides Sub OnCheckedChanged(ByVal e As System.EventArgs)
             MyBase.OnCheckedChanged(e)
-            RaiseEvent CheckedChangedEx(Me, New CheckBoxXChangeEventArgs(Checked))
+            RaiseEvent CheckedChangedEx(Me, New CheckBoxXChangeEventArgs(If(Checked, Nothing, Me), If(Checked, Me, Nothing)))
         End Sub
         Public ReadOnly Property BackgroundStyle As New ElementStyle()
         Public Property CheckBoxStyle As eCheckBoxStyle

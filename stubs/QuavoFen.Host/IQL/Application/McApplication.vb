@@ -29,7 +29,7 @@ Namespace QuavoFen.IQL.Application
         ''' <summary>The settings of one section of one module, kept for the session.</summary>
         Public Function Settings(ByVal moduleName As String, ByVal section As String) As Interop.McSettings
             Dim key As String = moduleName & "/" & section
-            If Not _settings.ContainsKey(key) Then _settings(key) = New Interop.McSettings() With {.Changed = Sub(k, v) OnSettingChanged(moduleName, section, k, v)}
+            If Not _settings.ContainsKey(key) Then _settings(key) = New McSettings() With {.Changed = Sub(k, v) OnSettingChanged(moduleName, section, k, v)}
             Return _settings(key)
         End Function
 
@@ -40,12 +40,12 @@ Namespace QuavoFen.IQL.Application
         Public ReadOnly Property Dialogs As New McCommandDialogs(Me)
         ''' <summary>The capture manager of the application (one, shared by the add-ins).</summary>
         Public ReadOnly Property Capture As New QuavoFen.IQL.Capture.McCapture()
-        Public ReadOnly Property Engine As New QuavoFen.IQL.Engine.McEngine()
+        Public ReadOnly Property Engine As QuavoFen.IQL.Engine.McEngine = QuavoFen.IQL.Engine.McEngine.Instance
         ''' <summary>The messages ShowError was given, last last.</summary>
         Public ReadOnly Property Errors As New List(Of String)
 
         ''' <summary>A program folder, ending with a separator: the program's own, or where current settings are kept.</summary>
-        Public ReadOnly Property Path(ByVal type As mcPathType) As String
+        Public ReadOnly Property Path(Optional ByVal type As mcPathType = mcPathType.mcPathApp) As String
             Get
                 If type = mcPathType.mcPathCurrSettings Then
                     Dim dir As String = System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "QuavoFen", "Settings")
@@ -109,7 +109,72 @@ Namespace QuavoFen.IQL.Application
             End Get
         End Property
 
-        Public ReadOnly Property SpatialCalibs As New Calibrations.McSpatialCalibs()
+        Public Event Shutdown() Implements Interop.McApplication.Shutdown
+        Public ReadOnly Property Measurements As New McApplicationMeasurements()
+        Public ReadOnly Property Ribbon As New McRibbon()
+        ''' <summary>The spatial calibration add-in of the host.</summary>
+        Public ReadOnly Property SCalibration As QuavoFen.Addins.SCalibration.McSCalibration
+            Get
+                Return QuavoFen.Addins.SCalibration.McSCalibration.ThisAddin()
+            End Get
+        End Property
+        ''' <summary>The intensity calibration service (none in the stand-in).</summary>
+        Public ReadOnly Property ICalibration As Object Implements Interop.McApplication.ICalibration
+
+        Public ReadOnly Property Lenses As QuavoFen.IQL.Microscopy.Info.McLenses Implements Interop.McApplication.Lenses
+            Get
+                Return Engine.Lenses
+            End Get
+        End Property
+
+        Public ReadOnly Property Dyes As QuavoFen.IQL.Microscopy.Info.McDyes Implements Interop.McApplication.Dyes
+            Get
+                Return Engine.Dyes
+            End Get
+        End Property
+
+        ''' <summary>The application-wide operator of that name (none registered in the stand-in: Nothing).</summary>
+        Public Function GetOperator(ByVal name As String) As Object Implements Interop.McApplication.GetOperator
+            Return GetOperator(name, Nothing)
+        End Function
+
+        ''' <summary>Tells the add-ins that the application is closing.</summary>
+        Public Sub OnShutdown()
+            RaiseEvent Shutdown()
+        End Sub
+
+        ''' <summary>The text in the user's language (the stand-in has one language: the text itself).</summary>
+        Public Function Localized(ByVal text As String, Optional ByVal moduleName As String = "") As String
+            Return text
+        End Function
+
+        ''' <summary>Puts the controls' texts in the user's language (the stand-in has one language: unchanged).</summary>
+        Public Sub LocalizeControls(ByVal controls As Object, ByVal moduleName As String, ByVal properties As String)
+        End Sub
+
+        Private ReadOnly Property InteropDialogs As McCommandDialogs Implements Interop.McApplication.Dialogs
+            Get
+                Return Dialogs
+            End Get
+        End Property
+
+        Private ReadOnly Property InteropEngine As QuavoFen.IQL.Engine.McEngine Implements Interop.McApplication.Engine
+            Get
+                Return Engine
+            End Get
+        End Property
+
+        Private ReadOnly Property InteropMeasurements As McApplicationMeasurements Implements Interop.McApplication.Measurements
+            Get
+                Return Measurements
+            End Get
+        End Property
+
+        Public ReadOnly Property SpatialCalibs As Calibrations.McSpatialCalibs Implements Interop.McApplication.SpatialCalibs
+            Get
+                Return Engine.SpatialCalibs
+            End Get
+        End Property
 
         ''' <summary>Raised when a setting of any module changes (McSettings.Set).</summary>
         Public Event SettingChanged(ByVal [Module] As String, ByVal Section As String, ByVal Key As String, ByVal Value As Object)
@@ -239,6 +304,12 @@ End Namespace
 
 Namespace QuavoFen.IQL.Application.Interop
 
+    ''' <summary>
+    ''' Held in a module so that a file importing both QuavoFen.IQL.Application and this namespace
+    ''' means QuavoFen.IQL.Application.McSettings by the plain name McSettings.
+    ''' </summary>
+    <HideModuleName>
+    Public Module InteropSettings
     ''' <summary>One section of settings: values by key.</summary>
     Public Class McSettings
         Implements IMcSettings
@@ -257,5 +328,6 @@ Namespace QuavoFen.IQL.Application.Interop
         ''' <summary>Told of each Set (the application raises SettingChanged from it).</summary>
         Friend Property Changed As Action(Of String, Object)
     End Class
+    End Module
 
 End Namespace

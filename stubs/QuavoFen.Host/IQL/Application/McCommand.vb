@@ -46,6 +46,13 @@ Namespace QuavoFen.IQL.Application
 
         Protected Overridable Sub OnExecuted(ByVal commandSource As DevComponents.DotNetBar.ICommandSource, ByVal e As EventArgs)
         End Sub
+
+        Public Property ImageSmall As System.Drawing.Image
+
+        ''' <summary>The McCommand behind an item's command (Nothing when it is not one).</summary>
+        Public Shared Function FromCommand(ByVal command As DevComponents.DotNetBar.Command) As McCommand
+            Return TryCast(command, McCommand)
+        End Function
     End Class
 
     ''' <summary>The commands of the application, by name.</summary>

@@ -7,5 +7,6 @@ Namespace QuavoFen.IQL.Calibrations
         Public Property Unit As String = "pixel"
         ''' <summary>True while an image or another calibration refers to it.</summary>
         Public Property IsInUse As Boolean
+        Public Property UnitAbbrev As String = ""
     End Class
 End Namespace

@@ -10,5 +10,8 @@ Namespace QuavoFen.IQL.Calibrations
             Add(c)
             Return c
         End Function
+
+        ''' <summary>The system calibration (applied when no lens calibration applies).</summary>
+        Public Property SystemCalib As McSpatialCalib
     End Class
 End Namespace

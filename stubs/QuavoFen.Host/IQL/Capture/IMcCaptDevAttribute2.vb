@@ -17,7 +17,7 @@ Namespace QuavoFen.IQL.Capture
         ReadOnly Property TableValue As Object
         ReadOnly Property PvwTableValue As Object
         ReadOnly Property TableDesc As Object
-        Sub GetRangeExp(ByRef vMin As Object, ByRef vMax As Object, ByRef vStep As Object, ByRef vDef As Object, ByRef vTableVal As Object, ByRef vTableDesc As Object, ByRef lFlags As Object)
-        Sub GetPvwRangeExp(ByRef vMin As Object, ByRef vMax As Object, ByRef vStep As Object, ByRef vDef As Object, ByRef vTableVal As Object, ByRef vTableDesc As Object, ByRef lFlags As Object)
+        Sub GetRangeExp(ByRef vMin As Object, ByRef vMax As Object, Optional ByRef vStep As Object = Nothing, Optional ByRef vDef As Object = Nothing, Optional ByRef vTableVal As Object = Nothing, Optional ByRef vTableDesc As Object = Nothing, Optional ByRef lFlags As Object = Nothing)
+        Sub GetPvwRangeExp(ByRef vMin As Object, ByRef vMax As Object, Optional ByRef vStep As Object = Nothing, Optional ByRef vDef As Object = Nothing, Optional ByRef vTableVal As Object = Nothing, Optional ByRef vTableDesc As Object = Nothing, Optional ByRef lFlags As Object = Nothing)
     End Interface
 End Namespace

@@ -108,7 +108,7 @@ Namespace QuavoFen.IQL.Capture
             Return If(TypeOf [Default] Is Integer, CObj(CInt(d)), CObj(d))
         End Function
 
-        Public Sub GetRangeExp(ByRef vMin As Object, ByRef vMax As Object, ByRef vStep As Object, ByRef vDef As Object, ByRef vTableVal As Object, ByRef vTableDesc As Object, ByRef lFlags As Object) Implements IMcCaptDevAttribute2.GetRangeExp
+        Public Sub GetRangeExp(ByRef vMin As Object, ByRef vMax As Object, Optional ByRef vStep As Object = Nothing, Optional ByRef vDef As Object = Nothing, Optional ByRef vTableVal As Object = Nothing, Optional ByRef vTableDesc As Object = Nothing, Optional ByRef lFlags As Object = Nothing) Implements IMcCaptDevAttribute2.GetRangeExp
             vMin = Min
             vMax = Max
             vStep = [Step]
@@ -118,7 +118,7 @@ Namespace QuavoFen.IQL.Capture
             lFlags = If(_table IsNot Nothing, CInt(mcCaptAttRangeFlags.mcCaptAttrRangeTableValues), 0)
         End Sub
 
-        Public Sub GetPvwRangeExp(ByRef vMin As Object, ByRef vMax As Object, ByRef vStep As Object, ByRef vDef As Object, ByRef vTableVal As Object, ByRef vTableDesc As Object, ByRef lFlags As Object) Implements IMcCaptDevAttribute2.GetPvwRangeExp
+        Public Sub GetPvwRangeExp(ByRef vMin As Object, ByRef vMax As Object, Optional ByRef vStep As Object = Nothing, Optional ByRef vDef As Object = Nothing, Optional ByRef vTableVal As Object = Nothing, Optional ByRef vTableDesc As Object = Nothing, Optional ByRef lFlags As Object = Nothing) Implements IMcCaptDevAttribute2.GetPvwRangeExp
             GetRangeExp(vMin, vMax, vStep, vDef, vTableVal, vTableDesc, lFlags)
         End Sub
 

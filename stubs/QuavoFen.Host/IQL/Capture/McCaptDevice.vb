@@ -242,5 +242,10 @@ Namespace QuavoFen.IQL.Capture
             Next
             Return img
         End Function
+
+        ''' <summary>How many frames of the kind the device's buffer holds for a fast stream.</summary>
+        Public Function NumAvailFrames(ByVal frameType As mcCaptFrameType) As Integer
+            Return 100
+        End Function
     End Class
 End Namespace

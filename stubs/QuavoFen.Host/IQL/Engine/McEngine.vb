@@ -1,5 +1,47 @@
-' Stand-in for the host's image engine.
+' Stand-in for the host's imaging engine: one per process; it holds the images, spatial calibrations, lenses and dyes.
 Namespace QuavoFen.IQL.Engine
     Public Class McEngine
+        Public Shared ReadOnly Property Instance As New McEngine()
+
+        Public ReadOnly Property Images As New McImages()
+        Public ReadOnly Property SpatialCalibs As New QuavoFen.IQL.Calibrations.McSpatialCalibs()
+        Public ReadOnly Property Lenses As QuavoFen.IQL.Microscopy.Info.McLenses = New QuavoFen.IQL.Microscopy.Info.McLensesClass()
+        Public ReadOnly Property LensLibrary As QuavoFen.IQL.Microscopy.Info.McLenses = New QuavoFen.IQL.Microscopy.Info.McLensesClass()
+        Public ReadOnly Property Dyes As QuavoFen.IQL.Microscopy.Info.McDyes = New QuavoFen.IQL.Microscopy.Info.McDyesClass()
+
+        ''' <summary>Makes an engine object by class name; a new spatial calibration joins the engine's list.</summary>
+        Public Function CreateObject(ByVal className As String) As Object
+            Select Case className
+                Case "McSpatialCalib"
+                    Dim c As New QuavoFen.IQL.Calibrations.McSpatialCalib()
+                    SpatialCalibs.Add(c)
+                    Return c
+                Case "McImage"
+                    Return New McImage(New System.Drawing.Bitmap(1, 1))
+            End Select
+            Throw New ArgumentException("No engine class " & className)
+        End Function
+
+        Private ReadOnly _operators As New List(Of McObject)
+
+        ''' <summary>Makes an operator of the class (McGraphOverlay) under a name, for a target object (Type.Missing: none).</summary>
+        Public Function CreateOperator(ByVal className As String, ByVal target As Object, ByVal name As String) As Object
+            Dim o As Object = Nothing
+            If className = "McGraphOverlay" Then o = New QuavoFen.IQL.Display.Overlays.McGraphOverlay(name)
+            If o Is Nothing Then Throw New ArgumentException("No engine operator class " & className)
+            _operators.Add(New McObject(o, name, If(TypeOf target Is System.Reflection.Missing, Nothing, target)))
+            Return o
+        End Function
+
+        ''' <summary>The engine object of a value (an image).</summary>
+        Public Function McObject(ByVal value As Object) As McObject
+            Return New McObject(value, "", Nothing)
+        End Function
+
+        ''' <summary>The operator of that name made for the object's value or for no target, or Nothing.</summary>
+        Public Function McObjects(ByVal name As String, ByVal parent As McObject) As McObject
+            Dim v As Object = If(parent Is Nothing, Nothing, parent.Value)
+            Return _operators.FirstOrDefault(Function(o) o.Name = name AndAlso (o.Target Is Nothing OrElse o.Target Is v))
+        End Function
     End Class
 End Namespace

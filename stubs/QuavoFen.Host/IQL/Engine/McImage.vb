@@ -86,10 +86,13 @@ Namespace QuavoFen.IQL.Engine
         Public Property Modified As Boolean
         Public Property ActiveFrameIndex As Integer
 
-        Public ReadOnly Property DisplayName As String
+        Public Property DisplayName As String
             Get
                 Return Name
             End Get
+            Set(ByVal value As String)
+                Name = value
+            End Set
         End Property
 
         Public ReadOnly Property FrameCount As Integer
@@ -147,6 +150,52 @@ Namespace QuavoFen.IQL.Engine
                 Return _frameObjects(index)
             End Get
         End Property
+
+        ''' <summary>The measurements on the image, as the measurement add-in writes and reads them.</summary>
+        Public ReadOnly Property MeasurementsData As New McImageMeasurementsData()
+        Public Property IntensityCalibration As Object
+        ''' <summary>The file stream that saves the image (its format and compression).</summary>
+        Public ReadOnly Property File As New QuavoFen.IQL.IO.McStream()
+        Public Property Closed As Boolean
+
+        ''' <summary>1 for grey pixels (all three colour values equal in every frame), else 3.</summary>
+        Public ReadOnly Property NumberOfChannels As Integer
+            Get
+                For Each b As Bitmap In _frames
+                    For y As Integer = 0 To b.Height - 1 Step Math.Max(1, b.Height \ 16)
+                        For x As Integer = 0 To b.Width - 1 Step Math.Max(1, b.Width \ 16)
+                            Dim c As Color = b.GetPixel(x, y)
+                            If c.R <> c.G OrElse c.G <> c.B Then Return 3
+                        Next
+                    Next
+                Next
+                Return 1
+            End Get
+        End Property
+
+        ''' <summary>A copy converted to the type (the stand-in keeps 8-bit pixels, so the copy has the same pixels).</summary>
+        Public Function ConvertEx(ByVal type As McImageType, Optional ByVal flags As mcImageConversionFlags = 0, Optional ByVal a As Object = Nothing, Optional ByVal b As Object = Nothing, Optional ByVal createFlags As mcImageCreateFlags = 0) As McImage
+            Return New McImage(Name, _frames.ToArray())
+        End Function
+
+        Public Sub Close()
+            Closed = True
+        End Sub
+
+        ''' <summary>Moves frames of this image (count, or all with a negative count) to another image at a position (the end when negative).</summary>
+        Public Sub MoveFrames(ByVal start As Integer, ByVal count As Integer, ByVal target As McImage, ByVal position As Integer)
+            If start < 0 Then start = 0
+            Dim n As Integer = If(count < 0, _frames.Count - start, Math.Min(count, _frames.Count - start))
+            Dim moved As List(Of Bitmap) = _frames.GetRange(start, n)
+            _frames.RemoveRange(start, n)
+            If position < 0 OrElse position > target._frames.Count Then position = target._frames.Count
+            target._frames.InsertRange(position, moved)
+        End Sub
+
+        ''' <summary>An image of one frame, a copy of the bitmap.</summary>
+        Public Sub New(ByVal bitmap As Bitmap)
+            Me.New("", bitmap)
+        End Sub
     End Class
 
 End Namespace

@@ -1,5 +1,25 @@
-' Stand-in for the host engine's pixel type of an image.
+' Stand-in for the host engine's pixel type of an image: organisation, data type, colour
+' interpretation, bits per channel and channels. The stand-in keeps 8 or 16 bits per channel.
 Namespace QuavoFen.IQL.Engine
     Public Class McImageType
+        Public Property Organization As mcOrganization
+        Public Property DataType As mcPixelDataType
+        Public Property Interpretation As mcInterpretation
+        Public Property BitsPerChannel As Integer = 8
+        Public Property NumberOfChannels As Integer = 1
+
+        Public Sub Initialize(ByVal organization As mcOrganization, ByVal dataType As mcPixelDataType, ByVal interpretation As mcInterpretation, ByVal bits As Integer, ByVal channels As Integer)
+            Me.Organization = organization
+            Me.DataType = dataType
+            Me.Interpretation = interpretation
+            BitsPerChannel = bits
+            NumberOfChannels = channels
+        End Sub
+
+        Public ReadOnly Property IsValid As Boolean
+            Get
+                Return (BitsPerChannel = 8 OrElse BitsPerChannel = 16) AndAlso (NumberOfChannels = 1 OrElse NumberOfChannels = 3)
+            End Get
+        End Property
     End Class
 End Namespace

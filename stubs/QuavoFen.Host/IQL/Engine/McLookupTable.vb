@@ -4,6 +4,7 @@ Namespace QuavoFen.IQL.Engine
 
     Public Class McLookupTable
         Implements IMcLookupTablesEx
+        Implements IMcLookupTable2
 
         Public Property Brightness As Integer = 50
         Public Property Contrast As Integer = 50
@@ -32,6 +33,37 @@ Namespace QuavoFen.IQL.Engine
             If _map Is Nothing Then Realize()
             Return _map(Math.Min(255, Math.Max(0, value)))
         End Function
+
+        ''' <summary>Whether the black and white levels are used.</summary>
+        Public Property EnableBWLevels As Boolean = True
+
+        ''' <summary>Back to the full range: black 0, white 255, neutral brightness, contrast and gamma.</summary>
+        Public Sub Reset(Optional ByVal mode As mcLutResetMode = mcLutResetMode.mcLutResetSegments)
+            BlackLevel = 0
+            WhiteLevel = 255
+            Brightness = 50
+            Contrast = 50
+            Gamma = 1.0
+            _map = Nothing
+        End Sub
+
+        Private Property Lut2WhiteLevel As Double Implements IMcLookupTable2.WhiteLevel
+            Get
+                Return WhiteLevel
+            End Get
+            Set(ByVal value As Double)
+                WhiteLevel = value
+            End Set
+        End Property
+
+        Private Property Lut2BlackLevel As Double Implements IMcLookupTable2.BlackLevel
+            Get
+                Return BlackLevel
+            End Get
+            Set(ByVal value As Double)
+                BlackLevel = value
+            End Set
+        End Property
     End Class
 
 End Namespace

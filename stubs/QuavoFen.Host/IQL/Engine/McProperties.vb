@@ -22,6 +22,14 @@ Namespace QuavoFen.IQL.Engine
                 _values(Key(name, section)) = value
             End Set
         End Property
+
+        Public Sub Add(ByVal name As String, ByVal value As Object, Optional ByVal section As String = "")
+            _values(Key(name, section)) = value
+        End Sub
+
+        Public Sub Remove(ByVal name As String, Optional ByVal section As String = "")
+            _values.Remove(Key(name, section))
+        End Sub
     End Class
 
 End Namespace

@@ -2,5 +2,7 @@
 Namespace QuavoFen.IQL.IO
     Public Enum mcscCompression
         mcscCompressNone = 0
+        mcscCompressLZW = 1
+        mcscCompressJPEG = 2
     End Enum
 End Namespace

@@ -95,7 +95,7 @@ Namespace QuavoFen.Controls.Common.Vb
             Controls.Add(c)
         End Sub
 
-        Public Sub SetSuperToolTip(ByVal control As Object, Optional ByVal title As String = "DefName", Optional ByVal image As System.Drawing.Image = Nothing, Optional ByVal body As String = "DefTooltip", Optional ByVal [module] As String = Nothing)
+        Public Sub SetSuperToolTip(ByVal control As Object, Optional ByVal title As String = "DefName", Optional ByVal image As System.Drawing.Image = Nothing, Optional ByVal body As Object = "DefTooltip", Optional ByVal [module] As String = Nothing)
             Dim item As BaseItem = TryCast(control, BaseItem)
             If item IsNot Nothing Then item.Tooltip = title
         End Sub

@@ -38,9 +38,9 @@ Namespace QuavoFen.Controls.Common.Vb
         Public Overridable Sub SaveSettings(ByVal mcApplication As Interop.McApplication)
         End Sub
 
-        Public Sub SetSuperToolTip(ByVal control As Object, Optional ByVal title As String = "DefName", Optional ByVal image As System.Drawing.Image = Nothing, Optional ByVal body As String = "DefTooltip", Optional ByVal [module] As String = Nothing)
+        Public Sub SetSuperToolTip(ByVal control As Object, Optional ByVal title As String = "DefName", Optional ByVal image As System.Drawing.Image = Nothing, Optional ByVal body As Object = "DefTooltip", Optional ByVal [module] As String = Nothing)
             Dim c As Control = TryCast(control, Control)
-            If c IsNot Nothing Then _tips.SetToolTip(c, If(title = "DefName", body, title & vbCrLf & body))
+            If c IsNot Nothing Then _tips.SetToolTip(c, If(title = "DefName", "", title & vbCrLf) & If(TypeOf body Is String(), String.Join(vbCrLf, CType(body, String())), CStr(body)))
         End Sub
     End Class
 End Namespace

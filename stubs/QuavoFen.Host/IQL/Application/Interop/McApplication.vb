@@ -14,6 +14,15 @@ Namespace QuavoFen.IQL.Application.Interop
         ReadOnly Property Engines As McEngines
         ReadOnly Property Controllers As McControllers
         ReadOnly Property MainForm As System.Windows.Forms.Form
+        ReadOnly Property Dialogs As McCommandDialogs
+        ReadOnly Property Engine As QuavoFen.IQL.Engine.McEngine
+        ReadOnly Property Measurements As McApplicationMeasurements
+        ReadOnly Property Lenses As QuavoFen.IQL.Microscopy.Info.McLenses
+        ReadOnly Property Dyes As QuavoFen.IQL.Microscopy.Info.McDyes
+        ReadOnly Property SpatialCalibs As QuavoFen.IQL.Calibrations.McSpatialCalibs
+        ReadOnly Property ICalibration As Object
+        Function GetOperator(ByVal name As String) As Object
+        Event Shutdown()
         Sub ShowError(ByVal message As String, Optional ByVal err As Object = Nothing, Optional ByVal source As String = Nothing, Optional ByVal helpId As Integer = 0, Optional ByVal number As Integer = 0)
     End Interface
     End Module

@@ -1,0 +1,36 @@
+' Stand-in for the host's McImages: the open images; it announces changes of their properties.
+Namespace QuavoFen.IQL.Engine
+    Public Class McImages
+        Inherits System.Collections.ObjectModel.Collection(Of McImage)
+
+        ''' <summary>The property code of a change of an image's spatial calibration.</summary>
+        Public Const PropertySpatialCalibration As Integer = 9000
+
+        Public Event PropertyChanged(ByVal Image As McImage, ByVal iProperty As Integer)
+
+        ''' <summary>Opens an image file (PNG, TIFF, BMP, JPEG) as a new image.</summary>
+        Public Function Open(ByVal fileName As String) As McImage
+            Dim bmp As System.Drawing.Bitmap
+            Using src As New System.Drawing.Bitmap(fileName)
+                bmp = New System.Drawing.Bitmap(src)
+            End Using
+            Dim im As New McImage(bmp) With {.Name = System.IO.Path.GetFileName(fileName)}
+            Add(im)
+            Return im
+        End Function
+
+        Public Sub OnPropertyChanged(ByVal image As McImage, ByVal iProperty As Integer)
+            RaiseEvent PropertyChanged(image, iProperty)
+        End Sub
+
+        ''' <summary>Adds a new black image of the size, frames and quick type (grey or colour).</summary>
+        Public Overloads Function Add(ByVal name As String, ByVal width As Integer, ByVal height As Integer, ByVal frames As Integer, ByVal quickType As mcImageQuickTypes, Optional ByVal flags As mcImageCreateFlags = 0) As McImage
+            Dim im As New McImage() With {.Name = name}
+            For i As Integer = 1 To Math.Max(1, frames)
+                im.Bitmaps.Add(New System.Drawing.Bitmap(Math.Max(1, width), Math.Max(1, height)))
+            Next
+            Add(im)
+            Return im
+        End Function
+    End Class
+End Namespace

@@ -1,0 +1,21 @@
+' Stand-in for an engine object: a value (an image, an operator) under a name, with what it was made for.
+Namespace QuavoFen.IQL.Engine
+    Public Class McObject
+        Public Sub New(ByVal value As Object, ByVal name As String, ByVal target As Object)
+            Me.Value = value
+            Me.Name = name
+            Me.Target = target
+        End Sub
+
+        Public ReadOnly Property Value As Object
+        Public ReadOnly Property Name As String
+        Public ReadOnly Property Target As Object
+
+        ''' <summary>The value as an interface (the value itself).</summary>
+        Public ReadOnly Property [Interface] As Object
+            Get
+                Return Value
+            End Get
+        End Property
+    End Class
+End Namespace
