@@ -204,88 +204,40 @@ Namespace QuavoFen.IQL.Features
         End Function
 
         Public Property AutoDisplay As Boolean
-    End Class
 
-    ''' <summary>Plane geometry of feature points.</summary>
-    Friend Module Geometry
-        Public Function Area(ByVal pts As List(Of PointF)) As Double
-            Dim a As Double = 0
-            For i As Integer = 0 To pts.Count - 1
-                Dim p As PointF = pts(i), q As PointF = pts((i + 1) Mod pts.Count)
-                a += CDbl(p.X) * q.Y - CDbl(q.X) * p.Y
-            Next
-            Return Math.Abs(a) / 2
-        End Function
+        ''' <summary>The overlays the features show on.</summary>
+        Public ReadOnly Property DisplayOverlays As New McFeatureOverlays()
 
-        Public Function PathLength(ByVal pts As List(Of PointF), ByVal closed As Boolean) As Double
-            Dim l As Double = 0
-            Dim n As Integer = If(closed, pts.Count, pts.Count - 1)
-            For i As Integer = 0 To n - 1
-                Dim p As PointF = pts(i), q As PointF = pts((i + 1) Mod pts.Count)
-                l += Math.Sqrt((CDbl(q.X) - p.X) ^ 2 + (CDbl(q.Y) - p.Y) ^ 2)
-            Next
-            Return l
-        End Function
+        Private ReadOnly _shown As New Dictionary(Of Tuple(Of QuavoFen.IQL.Display.Overlays.McGraphOverlay, Integer), QuavoFen.IQL.Display.Overlays.McGraphObj)
 
-        Public Function MaxCaliper(ByVal pts As List(Of PointF)) As Double
-            Dim m As Double = 0
-            For i As Integer = 0 To pts.Count - 1
-                For j As Integer = i + 1 To pts.Count - 1
-                    m = Math.Max(m, Math.Sqrt((CDbl(pts(j).X) - pts(i).X) ^ 2 + (CDbl(pts(j).Y) - pts(i).Y) ^ 2))
+        ''' <summary>
+        ''' The graphic objects that show the features (one index, or all) on an overlay (or on
+        ''' every display overlay); each is made on the overlay the first time, spanning the
+        ''' feature's bounding box.
+        ''' </summary>
+        Public Function DisplayedObjects(Optional ByVal index As Integer = -1, Optional ByVal overlay As QuavoFen.IQL.Display.Overlays.McGraphOverlay = Nothing,
+                                         Optional ByVal reserved As Object = Nothing, Optional ByVal flags As Integer = 0) As QuavoFen.IQL.Display.Overlays.McDisplayedObjects
+            Dim overlays As IEnumerable(Of QuavoFen.IQL.Display.Overlays.McGraphOverlay) = If(overlay Is Nothing, DisplayOverlays, New QuavoFen.IQL.Display.Overlays.McGraphOverlay() {overlay})
+            Dim indexes As IEnumerable(Of Integer) = If(index < 0, Enumerable.Range(0, Items.Count), New Integer() {index})
+            Dim objs As New List(Of QuavoFen.IQL.Display.Overlays.McGraphObj)
+            For Each ov As QuavoFen.IQL.Display.Overlays.McGraphOverlay In overlays
+                For Each i As Integer In indexes
+                    Dim key = Tuple.Create(ov, _ids(i))
+                    Dim o As QuavoFen.IQL.Display.Overlays.McGraphObj = Nothing
+                    If Not _shown.TryGetValue(key, o) Then
+                        o = ov.Add("McGraphObjRect")
+                        _shown(key) = o
+                    End If
+                    Dim l, t, r, b As Single
+                    GetFeatureBoundingBox(i, l, t, r, b)
+                    o.Near = New PointF(l, t)
+                    o.Far = New PointF(r, b)
+                    o.UserData = Me
+                    objs.Add(o)
                 Next
             Next
-            Return m
+            Return New QuavoFen.IQL.Display.Overlays.McDisplayedObjects(objs)
         End Function
+    End Class
 
-        ''' <summary>The convex hull (monotone chain), counter-clockwise.</summary>
-        Public Function ConvexHull(ByVal pts As List(Of PointF)) As List(Of PointF)
-            Dim p As List(Of PointF) = pts.Distinct().OrderBy(Function(a) a.X).ThenBy(Function(a) a.Y).ToList()
-            If p.Count < 3 Then Return p
-            Dim cross As Func(Of PointF, PointF, PointF, Double) = Function(o, a, b) (CDbl(a.X) - o.X) * (CDbl(b.Y) - o.Y) - (CDbl(a.Y) - o.Y) * (CDbl(b.X) - o.X)
-            Dim h As New List(Of PointF)
-            For Each pt As PointF In p
-                While h.Count >= 2 AndAlso cross(h(h.Count - 2), h(h.Count - 1), pt) <= 0
-                    h.RemoveAt(h.Count - 1)
-                End While
-                h.Add(pt)
-            Next
-            Dim lower As Integer = h.Count + 1
-            For i As Integer = p.Count - 2 To 0 Step -1
-                While h.Count >= lower AndAlso cross(h(h.Count - 2), h(h.Count - 1), p(i)) <= 0
-                    h.RemoveAt(h.Count - 1)
-                End While
-                h.Add(p(i))
-            Next
-            h.RemoveAt(h.Count - 1)
-            Return h
-        End Function
-
-        Public Function DistanceToFeature(ByVal pts As List(Of PointF), ByVal pt As PointF, ByVal closed As Boolean) As Double
-            If pts.Count = 0 Then Return Double.MaxValue
-            If closed AndAlso Inside(pts, pt) Then Return 0
-            Dim best As Double = Math.Sqrt((CDbl(pts(0).X) - pt.X) ^ 2 + (CDbl(pts(0).Y) - pt.Y) ^ 2)
-            Dim n As Integer = If(closed, pts.Count, pts.Count - 1)
-            For i As Integer = 0 To n - 1
-                best = Math.Min(best, SegmentDistance(pts(i), pts((i + 1) Mod pts.Count), pt))
-            Next
-            Return best
-        End Function
-
-        Private Function SegmentDistance(ByVal a As PointF, ByVal b As PointF, ByVal p As PointF) As Double
-            Dim dx As Double = CDbl(b.X) - a.X, dy As Double = CDbl(b.Y) - a.Y
-            Dim len2 As Double = dx * dx + dy * dy
-            Dim t As Double = If(len2 = 0, 0, Math.Max(0, Math.Min(1, ((p.X - a.X) * dx + (p.Y - a.Y) * dy) / len2)))
-            Return Math.Sqrt((a.X + t * dx - p.X) ^ 2 + (a.Y + t * dy - p.Y) ^ 2)
-        End Function
-
-        Public Function Inside(ByVal pts As List(Of PointF), ByVal p As PointF) As Boolean
-            Dim c As Boolean = False
-            Dim j As Integer = pts.Count - 1
-            For i As Integer = 0 To pts.Count - 1
-                If ((pts(i).Y > p.Y) <> (pts(j).Y > p.Y)) AndAlso (p.X < (pts(j).X - pts(i).X) * (p.Y - pts(i).Y) / (pts(j).Y - pts(i).Y) + pts(i).X) Then c = Not c
-                j = i
-            Next
-            Return c
-        End Function
-    End Module
 End Namespace
