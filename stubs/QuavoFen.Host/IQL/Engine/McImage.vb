@@ -196,6 +196,32 @@ Namespace QuavoFen.IQL.Engine
         Public Sub New(ByVal bitmap As Bitmap)
             Me.New("", bitmap)
         End Sub
+
+        Private _regions As QuavoFen.IQL.Features.McRegions
+        Private _lines As QuavoFen.IQL.Features.McLines
+        Private _points As QuavoFen.IQL.Features.McPoints
+
+        ''' <summary>The image's own region features (what its threshold segments).</summary>
+        Public ReadOnly Property RegionFeatures As QuavoFen.IQL.Features.McRegions
+            Get
+                If _regions Is Nothing Then _regions = New QuavoFen.IQL.Features.McRegions With {.Image = Me}
+                Return _regions
+            End Get
+        End Property
+
+        Public ReadOnly Property LineFeatures As QuavoFen.IQL.Features.McLines
+            Get
+                If _lines Is Nothing Then _lines = New QuavoFen.IQL.Features.McLines With {.Image = Me}
+                Return _lines
+            End Get
+        End Property
+
+        Public ReadOnly Property PointFeatures As QuavoFen.IQL.Features.McPoints
+            Get
+                If _points Is Nothing Then _points = New QuavoFen.IQL.Features.McPoints With {.Image = Me}
+                Return _points
+            End Get
+        End Property
     End Class
 
 End Namespace

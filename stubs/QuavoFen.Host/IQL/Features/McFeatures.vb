@@ -205,6 +205,19 @@ Namespace QuavoFen.IQL.Features
 
         Public Property AutoDisplay As Boolean
 
+        ''' <summary>The image the features belong to.</summary>
+        Public Property Image As QuavoFen.IQL.Engine.McImage
+
+        Private _threshold As McThreshold
+
+        ''' <summary>The threshold that segments the image into these features.</summary>
+        Public ReadOnly Property Threshold As McThreshold
+            Get
+                If _threshold Is Nothing Then _threshold = New McThreshold(Me)
+                Return _threshold
+            End Get
+        End Property
+
         ''' <summary>The overlays the features show on.</summary>
         Public ReadOnly Property DisplayOverlays As New McFeatureOverlays()
 
