@@ -808,7 +808,7 @@ Public Class McRibbonBarSystemSettings
 
     Private Sub _application_AfterInitialize(ByVal Starting As Boolean) Handles _application.AfterInitialize
         ' Digit count used when formatting the effective magnification. The default is 3.
-        m_iDigitsAfterDecimal = CInt(m_mcApplication.Settings("Application", "Formats").Get("DigitsAfterDecimal", 3))
+        m_iDigitsAfterDecimal = CInt(_application.Settings("Application", "Formats").Get("DigitsAfterDecimal", 3))
         UpdateControls()
     End Sub
 
@@ -1092,8 +1092,8 @@ Public Class McRibbonBarSystemSettings
 
     Private Function CheckHasLensMag() As Boolean
         Dim pImage As McImage = Nothing
-        If Not m_mcApplication.ActiveDocument Is Nothing Then
-            pImage = TryCast(m_mcApplication.ActiveDocument.Data, McImage)
+        If Not _application.ActiveDocument Is Nothing Then
+            pImage = TryCast(_application.ActiveDocument.Data, McImage)
         End If
         If pImage Is Nothing Then Return False
         If pImage.Properties.Exists("Magnification", "") Then Return True
@@ -1101,8 +1101,8 @@ Public Class McRibbonBarSystemSettings
     End Function
     Private Function GetLensMag() As Double
         Dim pImage As McImage = Nothing
-        If Not m_mcApplication.ActiveDocument Is Nothing Then
-            pImage = TryCast(m_mcApplication.ActiveDocument.Data, McImage)
+        If Not _application.ActiveDocument Is Nothing Then
+            pImage = TryCast(_application.ActiveDocument.Data, McImage)
         End If
         If pImage Is Nothing Then Return 0
         If pImage.Properties.Exists("Magnification", "") Then Return CDbl(pImage.Properties.Item("Magnification", ""))

@@ -145,7 +145,7 @@ Public Class McSystemSettings
     ''' <value></value>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Default Public ReadOnly Property LensCalibs(Optional ByVal CameraName As String = "") As LensCalibrations
+    Public ReadOnly Property LensCalibs(Optional ByVal CameraName As String = "") As LensCalibrations
         Get
             Return Globals.LensCals(CameraName)
         End Get

@@ -13,7 +13,6 @@ Namespace DevComponents.DotNetBar
 
         Public Property Name As String = ""
         Public Property Text As String = ""
-        Public Property Enabled As Boolean = True
         Public Property Checked As Boolean
         Public Property Image As System.Drawing.Image
 
@@ -23,6 +22,26 @@ Namespace DevComponents.DotNetBar
 
         Public Overridable Sub Execute(ByVal commandSource As ICommandSource)
             RaiseEvent Executed(If(commandSource, CObj(Me)), System.EventArgs.Empty)
+        End Sub
+
+        ''' <summary>Raised when Enabled changes, so that the items bound to the command follow it.</summary>
+        Public Event EnabledChanged As System.EventHandler
+
+        Private _enabled As Boolean = True
+        Public Property Enabled As Boolean
+            Get
+                Return _enabled
+            End Get
+            Set(ByVal value As Boolean)
+                If _enabled = value Then Return
+                _enabled = value
+                RaiseEvent EnabledChanged(Me, System.EventArgs.Empty)
+            End Set
+        End Property
+
+        ''' <summary>Gives another command the handlers of this command's Executed event (a clone runs the same handlers).</summary>
+        Protected Sub CopyExecutedHandlersTo(ByVal other As Command)
+            other.ExecutedEvent = ExecutedEvent
         End Sub
     End Class
 

@@ -28,15 +28,18 @@ Namespace QuavoFen.IQL.Application
             Return c
         End Function
 
+        ''' <summary>A new instance of this command's class that also runs this command's Executed handlers.</summary>
         Public Function Clone() As McCommand
-            Return Instantiate()
+            Dim c As McCommand = Instantiate()
+            CopyExecutedHandlersTo(c)
+            Return c
         End Function
 
         Public Overrides Sub Execute(ByVal commandSource As DevComponents.DotNetBar.ICommandSource)
             Dim ce As New CancelEventArgs()
             OnPreviewExecuted(commandSource, ce)
-            RaiseEvent PreviewExecuted(Me, ce)
-            If ce.Cancel Then Return
+            RaiseEvent PreviewExecuted(If(commandSource, CObj(Me)), ce)
+            If ce.Cancel OrElse Not ValidateInput() Then Return
             OnExecuted(commandSource, EventArgs.Empty)
             MyBase.Execute(commandSource)
         End Sub
@@ -46,6 +49,44 @@ Namespace QuavoFen.IQL.Application
 
         Protected Overridable Sub OnExecuted(ByVal commandSource As DevComponents.DotNetBar.ICommandSource, ByVal e As EventArgs)
         End Sub
+
+        ''' <summary>Checked after the preview: False keeps the command from running.</summary>
+        Protected Overridable Function ValidateInput() As Boolean
+            Return True
+        End Function
+
+        ''' <summary>Runs the command with a parameter, as a ribbon item with that CommandParameter would.</summary>
+        Public Overloads Sub Execute(ByVal parameter As Object)
+            Dim source As DevComponents.DotNetBar.ICommandSource = TryCast(parameter, DevComponents.DotNetBar.ICommandSource)
+            If source Is Nothing Then source = New ParameterSource With {.Command = Me, .CommandParameter = parameter}
+            Execute(source)
+        End Sub
+
+        Private Class ParameterSource
+            Implements DevComponents.DotNetBar.ICommandSource
+            Public Property Command As DevComponents.DotNetBar.Command Implements DevComponents.DotNetBar.ICommandSource.Command
+            Public Property CommandParameter As Object Implements DevComponents.DotNetBar.ICommandSource.CommandParameter
+        End Class
+
+        ''' <summary>The kinds of script variables (McVariables) that commands look up.</summary>
+        Public Enum VariableScope
+            All = 0
+            mcMicroscopyLens = 1
+            mcMicroscopyDye = 2
+            mcSpatialCalibration = 3
+        End Enum
+
+        ''' <summary>How a command's parameters are written when it is recorded.</summary>
+        <Flags()> Public Enum RecordingFlags
+            None = 0
+            AllParameters = 1
+        End Enum
+
+        ''' <summary>Options of McCommandExtended.Record.</summary>
+        <Flags()> Public Enum RecordOptions
+            None = 0
+            Merge = 1
+        End Enum
     End Class
 
     ''' <summary>The commands of the application, by name.</summary>
@@ -68,6 +109,11 @@ Namespace QuavoFen.IQL.Application
             command.Name = name
             _items(name) = command
         End Sub
+
+        ''' <summary>True when this very instance is one of the application's commands (run from the ribbon).</summary>
+        Public Function Exists(ByVal command As McCommand) As Boolean
+            Return _items.ContainsValue(command)
+        End Function
     End Class
 
 End Namespace

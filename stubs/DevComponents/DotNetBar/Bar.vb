@@ -1,0 +1,24 @@
+' Stand-in for DevComponents.DotNetBar.Bar: a tool bar that shows its items in a row.
+Namespace DevComponents.DotNetBar
+    Public Class Bar
+        Inherits System.Windows.Forms.FlowLayoutPanel
+        Implements System.ComponentModel.ISupportInitialize
+
+        Public Sub New()
+            Items = New SubItemsCollection(Me)
+            WrapContents = False
+        End Sub
+
+        Public ReadOnly Property Items As SubItemsCollection
+        Public Property AntiAlias As Boolean
+        Public Property DockSide As eDockSide
+        Public Property Stretch As Boolean
+        Public Property Style As eDotNetBarStyle
+
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
+    End Class
+End Namespace

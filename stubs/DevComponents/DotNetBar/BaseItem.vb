@@ -1,0 +1,129 @@
+' Stand-in for DevComponents.DotNetBar.BaseItem: an item of a bar, shown by a Windows Forms control of its own.
+Imports System.Drawing
+Imports System.Windows.Forms
+
+Namespace DevComponents.DotNetBar
+    Public Class BaseItem
+        Inherits System.ComponentModel.Component
+        Implements ICommandSource
+
+        Public Event Click As EventHandler
+
+        Private _control As Control
+        Private _text As String = ""
+        Private _command As Command
+        Private _image As Image
+
+        Public Sub New()
+            SubItems = New SubItemsCollection(Me)
+        End Sub
+
+        Public Property Name As String = ""
+        Public Property Tag As Object
+        Public Property Tooltip As String = ""
+        Public Property CanCustomize As Boolean = True
+        Public Property GlobalItem As Boolean = True
+        Public Property KeyTips As String = ""
+        Public Property CommandParameter As Object Implements ICommandSource.CommandParameter
+        Public ReadOnly Property SubItems As SubItemsCollection
+
+        ''' <summary>The control that shows the item, made on first use.</summary>
+        Public ReadOnly Property ItemControl As Control
+            Get
+                If _control Is Nothing Then
+                    _control = CreateItemControl()
+                    _control.Text = _text
+                    AddHandler _control.Click, Sub(s, e) OnClick(e)
+                End If
+                Return _control
+            End Get
+        End Property
+
+        Protected Overridable Function CreateItemControl() As Control
+            Return New FlowLayoutPanel With {.AutoSize = True, .WrapContents = False, .Margin = New Padding(0)}
+        End Function
+
+        Public Overridable Property Text As String
+            Get
+                Return _text
+            End Get
+            Set(ByVal value As String)
+                _text = value
+                If _control IsNot Nothing Then _control.Text = value
+            End Set
+        End Property
+
+        Public Property Visible As Boolean
+            Get
+                Return ItemControl.Visible
+            End Get
+            Set(ByVal value As Boolean)
+                ItemControl.Visible = value
+            End Set
+        End Property
+
+        Public Property Enabled As Boolean
+            Get
+                Return ItemControl.Enabled
+            End Get
+            Set(ByVal value As Boolean)
+                ItemControl.Enabled = value
+            End Set
+        End Property
+
+        Public Property Width As Integer
+            Get
+                Return ItemControl.Width
+            End Get
+            Set(ByVal value As Integer)
+                ItemControl.Width = value
+            End Set
+        End Property
+
+        Public Property Font As Font
+            Get
+                Return ItemControl.Font
+            End Get
+            Set(ByVal value As Font)
+                ItemControl.Font = value
+            End Set
+        End Property
+
+        Public Overridable Property Image As Image
+            Get
+                Return _image
+            End Get
+            Set(ByVal value As Image)
+                _image = value
+            End Set
+        End Property
+
+        ''' <summary>The command that a click runs; the item is enabled while the command is.</summary>
+        Public Property Command As Command Implements ICommandSource.Command
+            Get
+                Return _command
+            End Get
+            Set(ByVal value As Command)
+                If _command IsNot Nothing Then RemoveHandler _command.EnabledChanged, AddressOf CommandEnabledChanged
+                _command = value
+                If _command IsNot Nothing Then
+                    AddHandler _command.EnabledChanged, AddressOf CommandEnabledChanged
+                    Enabled = _command.Enabled
+                End If
+            End Set
+        End Property
+
+        Private Sub CommandEnabledChanged(ByVal sender As Object, ByVal e As EventArgs)
+            Enabled = _command.Enabled
+        End Sub
+
+        Public Sub RaiseClick()
+            OnClick(EventArgs.Empty)
+        End Sub
+
+        Protected Overridable Sub OnClick(ByVal e As EventArgs)
+            RaiseEvent Click(Me, e)
+            If _command IsNot Nothing AndAlso _command.Enabled Then _command.Execute(Me)
+        End Sub
+    End Class
+End Namespace

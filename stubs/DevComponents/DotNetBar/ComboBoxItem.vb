@@ -1,0 +1,80 @@
+' Stand-in for DevComponents.DotNetBar.ComboBoxItem: a drop-down list in a bar (a ComboBoxEx holds its items).
+Imports System.Windows.Forms
+
+Namespace DevComponents.DotNetBar
+    Public Class ComboBoxItem
+        Inherits BaseItem
+
+        Public Event SelectedIndexChanged As EventHandler
+        Public Event ExpandChange As EventHandler
+
+        Public Property DropDownWidth As Integer
+        Public Property DropDownHeight As Integer
+
+        Private ReadOnly Property Combo As Controls.ComboBoxEx
+            Get
+                Return CType(ItemControl, Controls.ComboBoxEx)
+            End Get
+        End Property
+
+        Protected Overrides Function CreateItemControl() As Control
+            Dim c As New Controls.ComboBoxEx With {.DropDownStyle = ComboBoxStyle.DropDownList, .DrawMode = DrawMode.OwnerDrawFixed}
+            AddHandler c.SelectedIndexChanged, Sub(s, e) RaiseEvent SelectedIndexChanged(Me, e)
+            AddHandler c.DropDown, Sub(s, e) RaiseEvent ExpandChange(Me, e)
+            AddHandler c.DropDownClosed, Sub(s, e) RaiseEvent ExpandChange(Me, e)
+            Return c
+        End Function
+
+        Public ReadOnly Property Items As ComboBox.ObjectCollection
+            Get
+                Return Combo.Items
+            End Get
+        End Property
+
+        Public Property SelectedIndex As Integer
+            Get
+                Return Combo.SelectedIndex
+            End Get
+            Set(ByVal value As Integer)
+                Combo.SelectedIndex = value
+            End Set
+        End Property
+
+        Public Property SelectedItem As Object
+            Get
+                Return Combo.SelectedItem
+            End Get
+            Set(ByVal value As Object)
+                Combo.SelectedItem = value
+            End Set
+        End Property
+
+        Public Overrides Property Text As String
+            Get
+                Return Combo.Text
+            End Get
+            Set(ByVal value As String)
+                MyBase.Text = value
+            End Set
+        End Property
+
+        Public Property ComboWidth As Integer
+            Get
+                Return Combo.Width
+            End Get
+            Set(ByVal value As Integer)
+                Combo.Width = value
+            End Set
+        End Property
+
+        ''' <summary>True while the list is dropped down.</summary>
+        Public Property Expanded As Boolean
+            Get
+                Return Combo.DroppedDown
+            End Get
+            Set(ByVal value As Boolean)
+                Combo.DroppedDown = value
+            End Set
+        End Property
+    End Class
+End Namespace

@@ -1,0 +1,32 @@
+' Stand-in for DevComponents.DotNetBar.Controls.ComboBoxEx: a combo box that draws each entry's image and text.
+Imports System.Drawing
+Imports System.Windows.Forms
+
+Namespace DevComponents.DotNetBar.Controls
+    Public Class ComboBoxEx
+        Inherits ComboBox
+
+        Public Property Style As eDotNetBarStyle
+
+        Protected Overrides Sub OnDrawItem(ByVal e As DrawItemEventArgs)
+            e.DrawBackground()
+            If e.Index >= 0 AndAlso e.Index < Items.Count Then
+                Dim item As Object = Items(e.Index)
+                Dim x As Integer = e.Bounds.X
+                Dim img As Image = TryCast(CallByNameOrNothing(item, "Image"), Image)
+                If img IsNot Nothing Then
+                    e.Graphics.DrawImage(img, x, e.Bounds.Y, e.Bounds.Height, e.Bounds.Height)
+                    x += e.Bounds.Height + 2
+                End If
+                TextRenderer.DrawText(e.Graphics, GetItemText(item), e.Font, New Point(x, e.Bounds.Y), e.ForeColor)
+            End If
+            e.DrawFocusRectangle()
+            MyBase.OnDrawItem(e)
+        End Sub
+
+        Private Shared Function CallByNameOrNothing(ByVal item As Object, ByVal name As String) As Object
+            Dim p As Reflection.PropertyInfo = item.GetType().GetProperty(name)
+            Return If(p Is Nothing, Nothing, p.GetValue(item, Nothing))
+        End Function
+    End Class
+End Namespace

@@ -1,0 +1,23 @@
+' Stand-in for DevComponents.DotNetBar.LabelItem: a label in a bar.
+Imports System.Drawing
+Imports System.Windows.Forms
+
+Namespace DevComponents.DotNetBar
+    Public Class LabelItem
+        Inherits BaseItem
+
+        Protected Overrides Function CreateItemControl() As Control
+            Return New Label With {.AutoSize = False, .Height = 22, .TextAlign = ContentAlignment.MiddleLeft, .ImageAlign = ContentAlignment.MiddleLeft}
+        End Function
+
+        Public Overrides Property Image As Image
+            Get
+                Return MyBase.Image
+            End Get
+            Set(ByVal value As Image)
+                MyBase.Image = value
+                CType(ItemControl, Label).Image = value
+            End Set
+        End Property
+    End Class
+End Namespace

@@ -1,0 +1,39 @@
+' Stand-in for DevComponents.DotNetBar.SuperTooltip: rich tooltips for controls and items, shown as plain tooltips.
+Imports System.Text.RegularExpressions
+Imports System.Windows.Forms
+
+Namespace DevComponents.DotNetBar
+    Public Class SuperTooltip
+        Inherits System.ComponentModel.Component
+
+        Public Event BeforeTooltipDisplay As EventHandler(Of SuperTooltipEventArgs)
+
+        Public Property MaximumWidth As Integer
+        Private ReadOnly _tip As New ToolTip()
+        Private ReadOnly _infos As New Dictionary(Of Object, SuperTooltipInfo)
+
+        Public Function GetSuperTooltip(ByVal item As Object) As SuperTooltipInfo
+            Dim info As SuperTooltipInfo = Nothing
+            _infos.TryGetValue(item, info)
+            Return info
+        End Function
+
+        ''' <summary>Sets the tooltip of a control or item; the handlers of BeforeTooltipDisplay may change it as it shows.</summary>
+        Public Sub SetSuperTooltip(ByVal item As Object, ByVal info As SuperTooltipInfo)
+            Dim known As Boolean = _infos.ContainsKey(item)
+            _infos(item) = info
+            If known Then Return
+            Dim ctl As Control = If(TryCast(item, Control), TryCast(item, BaseItem)?.ItemControl)
+            If ctl IsNot Nothing Then AddHandler ctl.MouseEnter, Sub() ShowFor(item, ctl)
+        End Sub
+
+        Private Sub ShowFor(ByVal item As Object, ByVal ctl As Control)
+            Dim info As SuperTooltipInfo = GetSuperTooltip(item)
+            If info Is Nothing Then Return
+            RaiseEvent BeforeTooltipDisplay(Me, New SuperTooltipEventArgs(item, info))
+            Dim body As String = Regex.Replace(info.BodyText.Replace("<br/>", vbLf), "<[^>]+>", "").Replace("&lt;", "<").Replace("&gt;", ">")
+            _tip.ToolTipTitle = info.HeaderText
+            _tip.SetToolTip(ctl, body)
+        End Sub
+    End Class
+End Namespace

@@ -1,0 +1,8 @@
+' Stand-in for DevComponents.DotNetBar.eBorderType: the values the designers set.
+Namespace DevComponents.DotNetBar
+    Public Enum eBorderType
+        None
+        SingleLine
+        DoubleLine
+    End Enum
+End Namespace

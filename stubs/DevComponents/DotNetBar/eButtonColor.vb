@@ -1,0 +1,8 @@
+' Stand-in for DevComponents.DotNetBar.eButtonColor: the values the designers set.
+Namespace DevComponents.DotNetBar
+    Public Enum eButtonColor
+        Flat
+        BlueWithBackground
+        OrangeWithBackground
+    End Enum
+End Namespace

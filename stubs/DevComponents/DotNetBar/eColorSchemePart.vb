@@ -1,0 +1,14 @@
+' Stand-in for DevComponents.DotNetBar.eColorSchemePart: the values the designers set.
+Namespace DevComponents.DotNetBar
+    Public Enum eColorSchemePart
+        None
+        PanelBackground
+        PanelBackground2
+        PanelBorder
+        PanelText
+        ItemText
+        BarBackground
+        ItemPressedBackground
+        ItemPressedBackground2
+    End Enum
+End Namespace

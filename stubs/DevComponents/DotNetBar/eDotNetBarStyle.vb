@@ -1,0 +1,11 @@
+' Stand-in for DevComponents.DotNetBar.eDotNetBarStyle: the values the designers set.
+Namespace DevComponents.DotNetBar
+    Public Enum eDotNetBarStyle
+        OfficeXP
+        Office2003
+        VS2005
+        Office2007
+        StyleManagerControlled
+        Metro
+    End Enum
+End Namespace

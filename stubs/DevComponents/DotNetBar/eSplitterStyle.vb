@@ -1,0 +1,8 @@
+' Stand-in for DevComponents.DotNetBar.eSplitterStyle: the values the designers set.
+Namespace DevComponents.DotNetBar
+    Public Enum eSplitterStyle
+        [Default]
+        Office2003
+        Office2007
+    End Enum
+End Namespace

@@ -1,0 +1,7 @@
+' Stand-in for Janus.Windows.GridEX.BoundMode.
+Namespace Janus.Windows.GridEX
+    Public Enum BoundMode
+        Unbound
+        Bound
+    End Enum
+End Namespace

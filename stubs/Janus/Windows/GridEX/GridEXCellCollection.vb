@@ -1,0 +1,22 @@
+' Stand-in for Janus.Windows.GridEX.GridEXCellCollection: the cells of a row by column key.
+Namespace Janus.Windows.GridEX
+    Public Class GridEXCellCollection
+        Private ReadOnly _row As System.Windows.Forms.DataGridViewRow
+
+        Public Sub New(ByVal row As System.Windows.Forms.DataGridViewRow)
+            _row = row
+        End Sub
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Return _row.Cells.Count
+            End Get
+        End Property
+
+        Default Public ReadOnly Property Item(ByVal key As String) As GridEXCell
+            Get
+                Return New GridEXCell(_row.Cells(key))
+            End Get
+        End Property
+    End Class
+End Namespace

@@ -1,0 +1,31 @@
+' Stand-in for Janus.Windows.GridEX.GridEXColumnCollection: the grid's columns by key.
+Namespace Janus.Windows.GridEX
+    Public Class GridEXColumnCollection
+        Implements IEnumerable(Of GridEXColumn)
+
+        Private ReadOnly _grid As GridEX
+
+        Public Sub New(ByVal grid As GridEX)
+            _grid = grid
+        End Sub
+
+        Default Public ReadOnly Property Item(ByVal key As String) As GridEXColumn
+            Get
+                Dim c As System.Windows.Forms.DataGridViewColumn = _grid.Columns(key)
+                Return If(c Is Nothing, Nothing, New GridEXColumn(c))
+            End Get
+        End Property
+
+        Public Sub Clear()
+            _grid.Columns.Clear()
+        End Sub
+
+        Public Function GetEnumerator() As IEnumerator(Of GridEXColumn) Implements IEnumerable(Of GridEXColumn).GetEnumerator
+            Return _grid.Columns.Cast(Of System.Windows.Forms.DataGridViewColumn)().Select(Function(c) New GridEXColumn(c)).ToList().GetEnumerator()
+        End Function
+
+        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return GetEnumerator()
+        End Function
+    End Class
+End Namespace

@@ -1,0 +1,8 @@
+' Stand-in for Janus.Windows.GridEX.GridEXFormatStyle: alignment and image mode of a grid part (kept).
+Namespace Janus.Windows.GridEX
+    Public Class GridEXFormatStyle
+        Public Property LineAlignment As TextAlignment
+        Public Property TextAlignment As TextAlignment
+        Public Property BackgroundImageDrawMode As BackgroundImageDrawMode
+    End Class
+End Namespace

@@ -1,0 +1,30 @@
+' Stand-in for Janus.Windows.GridEX.GridEXSortKeyCollection: the grid's sort (one key, as a DataGridView sorts).
+Namespace Janus.Windows.GridEX
+    Public Class GridEXSortKeyCollection
+        Private ReadOnly _grid As GridEX
+
+        Public Sub New(ByVal grid As GridEX)
+            _grid = grid
+        End Sub
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Return If(_grid.SortedColumn Is Nothing, 0, 1)
+            End Get
+        End Property
+
+        Default Public ReadOnly Property Item(ByVal index As Integer) As GridEXSortKey
+            Get
+                If index <> 0 OrElse _grid.SortedColumn Is Nothing Then Throw New ArgumentOutOfRangeException(NameOf(index))
+                Return New GridEXSortKey(New GridEXColumn(_grid.SortedColumn), If(_grid.SortOrder = System.Windows.Forms.SortOrder.Descending, SortOrder.Descending, SortOrder.Ascending))
+            End Get
+        End Property
+
+        ''' <summary>Sorts the grid by the column of that key.</summary>
+        Public Sub Add(ByVal key As String, ByVal order As SortOrder)
+            Dim c As System.Windows.Forms.DataGridViewColumn = _grid.Columns(key)
+            If c Is Nothing Then Return
+            _grid.Sort(c, If(order = SortOrder.Descending, System.ComponentModel.ListSortDirection.Descending, System.ComponentModel.ListSortDirection.Ascending))
+        End Sub
+    End Class
+End Namespace

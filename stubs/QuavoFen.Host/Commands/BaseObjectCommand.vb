@@ -1,0 +1,65 @@
+' Stand-in for the host's QuavoFen.Commands.BaseObjectCommand(Of P): a command that carries some properties of an
+' object (one member of the enum P per property); the properties that were set are applied to an object by name.
+Imports System.ComponentModel
+Imports System.Reflection
+Imports QuavoFen.IQL.Application
+
+Namespace QuavoFen.Commands
+    Public Class BaseObjectCommand(Of P As Structure)
+        Inherits McCommandExtended
+
+        ''' <summary>The properties set on this command, in the order they were set.</summary>
+        Public _propertiesToSet As New List(Of P)
+
+        Public Sub New()
+            Me.New(Nothing, Nothing, "")
+        End Sub
+
+        Public Sub New(ByVal parent As McCommand)
+            Me.New(parent, Nothing, "")
+        End Sub
+
+        ''' <summary>With an object, the command starts with that object's values and nothing marked to set.</summary>
+        Public Sub New(ByVal parent As McCommand, ByVal obj As Object, ByVal name As String)
+            MyBase.New(parent, name)
+            If obj Is Nothing Then Return
+            For Each prop As P In [Enum].GetValues(GetType(P))
+                ReadProperty(obj, prop)
+            Next
+            _propertiesToSet.Clear()
+        End Sub
+
+        Protected Sub AddProp(ByVal prop As P)
+            If Not _propertiesToSet.Contains(prop) Then _propertiesToSet.Add(prop)
+        End Sub
+
+        ''' <summary>Sets each property set on this command on the given object.</summary>
+        Public Sub ApplyProperties(ByVal toObj As Object)
+            For Each prop As P In _propertiesToSet.ToList()
+                ApplyProperty(toObj, prop)
+            Next
+        End Sub
+
+        Protected Overridable Sub ApplyProperty(ByVal toObj As Object, ByVal prop As P)
+            FindProperty(toObj.GetType(), prop.ToString()).SetValue(toObj, FindProperty(Me.GetType(), prop.ToString()).GetValue(Me, Nothing), Nothing)
+        End Sub
+
+        Public Overridable Sub ReadProperty(ByVal fromObj As Object, ByVal prop As P)
+            FindProperty(Me.GetType(), prop.ToString()).SetValue(Me, FindProperty(fromObj.GetType(), prop.ToString()).GetValue(fromObj, Nothing), Nothing)
+        End Sub
+
+        Protected Overrides Function IsParameterRecorded(ByVal p As PropertyDescriptor) As Boolean
+            Return _propertiesToSet.Any(Function(x) x.ToString() = p.Name)
+        End Function
+
+        ''' <summary>The most derived public property of that name (a property may hide one of its base).</summary>
+        Private Shared Function FindProperty(ByVal t As Type, ByVal name As String) As PropertyInfo
+            While t IsNot Nothing
+                Dim pi As PropertyInfo = t.GetProperty(name, BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.DeclaredOnly)
+                If pi IsNot Nothing Then Return pi
+                t = t.BaseType
+            End While
+            Throw New MissingMemberException(name)
+        End Function
+    End Class
+End Namespace

@@ -1,0 +1,62 @@
+' Stand-in for the host's McUserControl: a control of an add-in that the host hands the application to; the
+' application goes on to the ribbon bars and controls inside it.
+Imports System.Windows.Forms
+Imports QuavoFen.IQL.Application
+
+Namespace QuavoFen.Controls.Common.Vb
+    Public Class McUserControl
+        Inherits UserControl
+        Implements System.ComponentModel.ISupportInitialize
+
+        Public Event ApplicationChanged(ByVal mcApplication As McApplication)
+
+        Private _application As McApplication
+        Private _tooltip As McSuperTooltip
+
+        Public Property Application As McApplication
+            Get
+                Return _application
+            End Get
+            Set(ByVal value As McApplication)
+                _application = value
+                PassApplication(Me, value)
+                OnApplicationChanged(value)
+            End Set
+        End Property
+
+        Private Shared Sub PassApplication(ByVal parent As Control, ByVal app As McApplication)
+            For Each c As Control In parent.Controls
+                If TypeOf c Is McUserControl Then
+                    CType(c, McUserControl).Application = app
+                ElseIf TypeOf c Is McRibbonBar Then
+                    CType(c, McRibbonBar).Application = app
+                Else
+                    PassApplication(c, app)
+                End If
+            Next
+        End Sub
+
+        Protected Overridable Sub OnApplicationChanged(ByVal app As McApplication)
+            RaiseEvent ApplicationChanged(app)
+        End Sub
+
+        Public ReadOnly Property ActiveImage As QuavoFen.IQL.Engine.McImage
+            Get
+                Return If(_application Is Nothing, Nothing, _application.ActiveImage)
+            End Get
+        End Property
+
+        Public ReadOnly Property MySuperTooltip As McSuperTooltip
+            Get
+                If _tooltip Is Nothing Then _tooltip = New McSuperTooltip()
+                Return _tooltip
+            End Get
+        End Property
+
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
+    End Class
+End Namespace

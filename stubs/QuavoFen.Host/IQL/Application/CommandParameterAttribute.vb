@@ -1,0 +1,7 @@
+' Stand-in for the host's CommandParameter attribute: marks a command property that scripts set and recording writes.
+Namespace QuavoFen.IQL.Application
+    <AttributeUsage(AttributeTargets.Property)>
+    Public Class CommandParameterAttribute
+        Inherits Attribute
+    End Class
+End Namespace

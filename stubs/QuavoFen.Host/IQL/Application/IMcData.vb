@@ -1,0 +1,10 @@
+' Stand-in for the host's IMcData: the kinds of data that can be selected.
+Namespace QuavoFen.IQL.Application
+    Public Interface IMcData
+        <Flags()> Enum DataTypes
+            None = 0
+            Image = 1
+            ImageSet = 2
+        End Enum
+    End Interface
+End Namespace

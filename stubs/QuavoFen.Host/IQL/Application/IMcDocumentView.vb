@@ -1,0 +1,7 @@
+' Stand-in for the host's IMcDocumentView: the view of a document, which tells when its zoom or other settings change.
+Namespace QuavoFen.IQL.Application
+    Public Interface IMcDocumentView
+        Delegate Sub ViewSettingsChangedEventHandler(ByVal sender As Object, ByVal e As ViewSettingsChangedEventArgs)
+        Event ViewSettingsChanged As ViewSettingsChangedEventHandler
+    End Interface
+End Namespace

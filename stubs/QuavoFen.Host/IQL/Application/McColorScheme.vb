@@ -1,0 +1,28 @@
+' Stand-in for the host's colour scheme: preferred colours, applied to grids.
+Imports System.Drawing
+
+Namespace QuavoFen.IQL.Application
+    Public Class McColorScheme
+        Public Enum McPreferredColors
+            Background
+            Text
+            Selection
+        End Enum
+
+        Public Event PreferredColorsChanged(ByVal preferredColors As Dictionary(Of McPreferredColors, Color))
+
+        Public ReadOnly Property PreferredColors As New Dictionary(Of McPreferredColors, Color) From {
+            {McPreferredColors.Background, SystemColors.Window}, {McPreferredColors.Text, SystemColors.WindowText}, {McPreferredColors.Selection, SystemColors.Highlight}}
+
+        Public Sub SetPreferredColor(ByVal part As McPreferredColors, ByVal c As Color)
+            PreferredColors(part) = c
+            RaiseEvent PreferredColorsChanged(PreferredColors)
+        End Sub
+
+        Public Sub UpdateGridEXColorScheme(ByVal grid As Janus.Windows.GridEX.GridEX)
+            grid.BackgroundColor = PreferredColors(McPreferredColors.Background)
+            grid.DefaultCellStyle.ForeColor = PreferredColors(McPreferredColors.Text)
+            grid.DefaultCellStyle.SelectionBackColor = PreferredColors(McPreferredColors.Selection)
+        End Sub
+    End Class
+End Namespace

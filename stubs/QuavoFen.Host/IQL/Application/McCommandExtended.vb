@@ -1,0 +1,124 @@
+' Stand-in for the host's McCommandExtended: a command with input/output arguments, a priority, scripting Run
+' overloads and recording (Record writes the command as script code into McApplication.RecordedCode).
+Imports System.ComponentModel
+Imports System.IO
+Imports System.Reflection
+
+Namespace QuavoFen.IQL.Application
+
+    Public Class McCommandExtended
+        Inherits McCommand
+
+        Public Sub New()
+            Me.New(Nothing, "")
+        End Sub
+
+        Public Sub New(ByVal parent As McCommand)
+            Me.New(parent, "")
+        End Sub
+
+        Public Sub New(ByVal parent As McCommand, ByVal name As String)
+            MyBase.New(parent)
+            Me.Parent = parent
+            If Not String.IsNullOrEmpty(name) Then MyBase.Name = name
+        End Sub
+
+        Public ReadOnly Property Parent As McCommand
+
+        Public ReadOnly Property Application As McApplication
+            Get
+                Return McApplication.ThisApplication
+            End Get
+        End Property
+
+        Public Property IsRecordable As Boolean = True
+        Public Property Priority As TaskPriority = TaskPriority.Normal
+        Public Property CanMergeProperties As Boolean = True
+
+        Private _instanceName As String
+        ''' <summary>The variable name of the command in recorded script code.</summary>
+        Public Property InstanceName As String
+            Get
+                If String.IsNullOrEmpty(_instanceName) Then
+                    Dim n As String = Me.GetType().Name
+                    _instanceName = Char.ToLowerInvariant(n(0)) & n.Substring(1)
+                End If
+                Return _instanceName
+            End Get
+            Set(ByVal value As String)
+                _instanceName = value
+            End Set
+        End Property
+
+        ''' <summary>The files the command reads or writes (the host lists them with the command).</summary>
+        Public Overridable ReadOnly Property ConfigFiles As String()
+            Get
+                Return New String() {}
+            End Get
+        End Property
+
+        ''' <summary>The input arguments, in the order of the properties Input, Input2, ...</summary>
+        Public Overridable Function GetInputArguments() As List(Of McCommandInputArgument)
+            Return (From p In Me.GetType().GetProperties(BindingFlags.Public Or BindingFlags.Instance)
+                    Where GetType(McCommandInputArgument).IsAssignableFrom(p.PropertyType) AndAlso p.GetIndexParameters().Length = 0
+                    Order By p.Name
+                    Select CType(p.GetValue(Me, Nothing), McCommandInputArgument)).Where(Function(a) a IsNot Nothing).Distinct().ToList()
+        End Function
+
+        ''' <summary>False when a required input has no value; the command is then not run.</summary>
+        Protected Overrides Function ValidateInput() As Boolean
+            Return GetInputArguments().All(Function(a) Not a.Required OrElse a.Value IsNot Nothing)
+        End Function
+
+        ''' <summary>Runs the command with the inputs set (the scripting entry).</summary>
+        Public Overridable Sub Run()
+            Execute()
+        End Sub
+
+        ''' <summary>Called by the Run overloads before they set the inputs.</summary>
+        Protected Overridable Sub OnRunning()
+        End Sub
+
+        ''' <summary>May this older recorded command take this one's properties instead of a new record.</summary>
+        Protected Overridable Function MergeProperties(ByVal older As McCommandExtended) As Boolean
+            Return False
+        End Function
+
+        ''' <summary>Whether a command parameter is written by Record.</summary>
+        Protected Overridable Function IsParameterRecorded(ByVal p As PropertyDescriptor) As Boolean
+            Return True
+        End Function
+
+        ''' <summary>Writes the command as script code (creation, parameters, Run) to the application's recorded code.</summary>
+        Public Sub Record(Optional ByVal options As RecordOptions = RecordOptions.None)
+            If Not IsRecordable OrElse Application Is Nothing Then Return
+            Using w As New StringWriter()
+                w.WriteLine("Dim {0} As New {1}", InstanceName, Me.GetType().FullName)
+                For Each p As PropertyDescriptor In TypeDescriptor.GetProperties(Me)
+                    If p.Attributes(GetType(CommandParameterAttribute)) IsNot Nothing AndAlso IsParameterRecorded(p) Then SaveParameterAsCode(w, "", p)
+                Next
+                w.WriteLine("{0}.Run()", InstanceName)
+                Application.RecordedCode.Append(w.ToString())
+            End Using
+        End Sub
+
+        ''' <summary>Writes one parameter as an assignment line of script code.</summary>
+        Public Overridable Sub SaveParameterAsCode(ByVal writer As TextWriter, ByVal tabs As String, ByVal p As PropertyDescriptor, Optional ByVal Flags As McCommand.RecordingFlags = 0)
+            writer.WriteLine("{0}{1}{2}.{3} = {4}", tabs, vbTab, InstanceName, p.Name, CodeLiteral(p.GetValue(Me)))
+        End Sub
+
+        Private Shared Function CodeLiteral(ByVal value As Object) As String
+            If value Is Nothing Then Return "Nothing"
+            If TypeOf value Is String Then Return """" & CStr(value).Replace("""", """""") & """"
+            If TypeOf value Is Boolean Then Return If(CBool(value), "True", "False")
+            If TypeOf value Is System.Drawing.Color Then
+                Dim c As System.Drawing.Color = CType(value, System.Drawing.Color)
+                Return String.Format("System.Drawing.Color.FromArgb({0}, {1}, {2}, {3})", c.A, c.R, c.G, c.B)
+            End If
+            If value.GetType().IsEnum Then Return value.GetType().FullName.Replace("+", ".") & "." & value.ToString()
+            If TypeOf value Is IConvertible Then Return Convert.ToString(value, Globalization.CultureInfo.InvariantCulture)
+            Return "Nothing"
+        End Function
+    End Class
+
+End Namespace

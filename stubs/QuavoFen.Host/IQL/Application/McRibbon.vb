@@ -1,0 +1,36 @@
+' Stand-in for the host's ribbon: the quick access toolbar's items, and the binding of item Tags to commands.
+Imports System.Windows.Forms
+Imports DevComponents.DotNetBar
+
+Namespace QuavoFen.IQL.Application
+    Public Class McRibbon
+        ''' <summary>Items the user put on the quick access toolbar, by name.</summary>
+        Public ReadOnly Property QuickToolbarItems As New QuickToolbarItemCollection()
+
+        Public Class QuickToolbarItemCollection
+            Inherits System.Collections.ObjectModel.KeyedCollection(Of String, BaseItem)
+
+            Protected Overrides Function GetKeyForItem(ByVal item As BaseItem) As String
+                Return item.Name
+            End Function
+        End Class
+
+        ''' <summary>Binds every item under the control whose Tag names a command of the application to that command.</summary>
+        Public Shared Sub ConvertTreeTagsToCommands(ByVal root As Control)
+            Dim app As McApplication = McApplication.ThisApplication
+            For Each c As Control In root.Controls
+                Dim items As SubItemsCollection = TryCast(If(TryCast(c, RibbonBar)?.Items, TryCast(c, Bar)?.Items), SubItemsCollection)
+                If items IsNot Nothing Then BindItems(app, items)
+                ConvertTreeTagsToCommands(c)
+            Next
+        End Sub
+
+        Private Shared Sub BindItems(ByVal app As McApplication, ByVal items As SubItemsCollection)
+            For Each i As BaseItem In items
+                Dim name As String = TryCast(i.Tag, String)
+                If Not String.IsNullOrEmpty(name) AndAlso app.Commands.Exists(name) Then i.Command = app.Commands(name)
+                BindItems(app, i.SubItems)
+            Next
+        End Sub
+    End Class
+End Namespace

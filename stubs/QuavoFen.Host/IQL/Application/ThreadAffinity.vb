@@ -1,0 +1,7 @@
+' Stand-in for the host's ThreadAffinity: the thread a command must run on.
+Namespace QuavoFen.IQL.Application
+    Public Enum ThreadAffinity
+        Any = 0
+        STA = 1
+    End Enum
+End Namespace

@@ -1,0 +1,12 @@
+' Stand-in for the host's ViewSettingsChangedEventArgs: the view's magnification in percent.
+Namespace QuavoFen.IQL.Application
+    Public Class ViewSettingsChangedEventArgs
+        Inherits EventArgs
+
+        Public Sub New(ByVal magnificationValue As Double)
+            Me.MagnificationValue = magnificationValue
+        End Sub
+
+        Public ReadOnly Property MagnificationValue As Double
+    End Class
+End Namespace

@@ -1,0 +1,97 @@
+' Stand-in for the host's McSpatialCalib: a spatial calibration (pixel size, unit, origin, angle, flags).
+Namespace QuavoFen.IQL.Calibrations
+    Public Class McSpatialCalib
+        Friend Parent As McSpatialCalibs
+
+        ''' <summary>Property codes of McSpatialCalibs.Changed.</summary>
+        Public Const PropertyName As Integer = 9001
+        Public Const PropertyValues As Integer = 9000
+
+        Private _name As String = ""
+        Private _pixelSizeX As Double = 1
+        Private _pixelSizeY As Double = 1
+        Private _unit As mcSpatialUnit
+        Private _flags As Integer
+
+        Private Sub Changed(ByVal code As Integer)
+            If Parent IsNot Nothing Then Parent.OnChanged(Me, code)
+        End Sub
+
+        Public Property Name As String
+            Get
+                Return _name
+            End Get
+            Set(ByVal value As String)
+                _name = value
+                Changed(PropertyName)
+            End Set
+        End Property
+
+        Public Property PixelSizeX As Double
+            Get
+                Return _pixelSizeX
+            End Get
+            Set(ByVal value As Double)
+                _pixelSizeX = value
+                Changed(PropertyValues)
+            End Set
+        End Property
+
+        Public Property PixelSizeY As Double
+            Get
+                Return _pixelSizeY
+            End Get
+            Set(ByVal value As Double)
+                _pixelSizeY = value
+                Changed(PropertyValues)
+            End Set
+        End Property
+
+        Public Property Unit As mcSpatialUnit
+            Get
+                Return _unit
+            End Get
+            Set(ByVal value As mcSpatialUnit)
+                _unit = value
+                Changed(PropertyValues)
+            End Set
+        End Property
+
+        Public Property Flags As Integer
+            Get
+                Return _flags
+            End Get
+            Set(ByVal value As Integer)
+                _flags = value
+                Changed(PropertyValues)
+            End Set
+        End Property
+
+        Public Property UnitName As String = ""
+        Public Property UnitAbbrev As String = ""
+        Public Property ConversionFactor As Double = 1
+        Public Property AngularOffset As Double
+        Public Property PixelOriginX As Double
+        Public Property PixelOriginY As Double
+
+        Public Function ToXml() As XElement
+            Return New XElement("SpatialCalibration", New XAttribute("Name", Name), New XAttribute("PixelSizeX", PixelSizeX), New XAttribute("PixelSizeY", PixelSizeY),
+                                New XAttribute("Unit", CInt(Unit)), New XAttribute("UnitName", UnitName), New XAttribute("UnitAbbrev", UnitAbbrev),
+                                New XAttribute("ConversionFactor", ConversionFactor), New XAttribute("AngularOffset", AngularOffset),
+                                New XAttribute("PixelOriginX", PixelOriginX), New XAttribute("PixelOriginY", PixelOriginY), New XAttribute("Flags", Flags))
+        End Function
+
+        Public Shared Function FromXml(ByVal e As XElement) As McSpatialCalib
+            Dim inv As Globalization.CultureInfo = Globalization.CultureInfo.InvariantCulture
+            Return New McSpatialCalib With {._name = If(e.@Name, ""), ._pixelSizeX = Double.Parse(e.@PixelSizeX, inv), ._pixelSizeY = Double.Parse(e.@PixelSizeY, inv),
+                ._unit = CType(Integer.Parse(e.@Unit, inv), mcSpatialUnit), .UnitName = If(e.@UnitName, ""), .UnitAbbrev = If(e.@UnitAbbrev, ""),
+                .ConversionFactor = Double.Parse(e.@ConversionFactor, inv), .AngularOffset = Double.Parse(e.@AngularOffset, inv),
+                .PixelOriginX = Double.Parse(e.@PixelOriginX, inv), .PixelOriginY = Double.Parse(e.@PixelOriginY, inv), ._flags = Integer.Parse(e.@Flags, inv)}
+        End Function
+
+        ''' <summary>True when the calibration is locked against changes (the locked flag).</summary>
+        Public Function IsLocked(ByVal reserved As Object) As Boolean
+            Return (_flags And mcCalibrationFlags.mcCalibrationFlagLocked) <> 0
+        End Function
+    End Class
+End Namespace

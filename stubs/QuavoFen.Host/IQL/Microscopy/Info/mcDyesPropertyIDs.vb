@@ -1,0 +1,8 @@
+' Stand-in for the host's mcDyesPropertyIDs: what changed in a dye list.
+Namespace QuavoFen.IQL.Microscopy.Info
+    Public Enum mcDyesPropertyIDs
+        mcDyeAdded
+        mcDyeClearCalibrations
+        mcDyeNewActive
+    End Enum
+End Namespace

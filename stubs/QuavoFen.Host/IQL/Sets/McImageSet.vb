@@ -1,0 +1,32 @@
+' Stand-in for the host's McImageSet: images at locations (channel, z, time, site), the current location and the channels.
+Namespace QuavoFen.IQL.Sets
+    Public Class McImageSet
+        Private ReadOnly _channels As New Dictionary(Of Integer, McImageSetImageChannel)
+
+        Public ReadOnly Property Sources As New List(Of McImageSetSource)
+        Public Property CurrentLocation As New McImageSetLocation()
+
+        Public Function GetCurrentLocation() As McImageSetLocation
+            Return CurrentLocation
+        End Function
+
+        Public Function GetSourceAtLocation(ByVal location As McImageSetLocation, ByVal match As mcImageSetLocationMatchTypes) As McImageSetSource
+            Return Sources.FirstOrDefault(Function(s) s.Location.Matches(location))
+        End Function
+
+        ''' <summary>The sources at the location along one dimension (all of them when count is negative).</summary>
+        Public Function GetSourcesAlongDimension(ByVal location As McImageSetLocation, ByVal dimension As mcImageSetDimensions, ByVal count As Integer) As List(Of McImageSetSource)
+            Dim found As List(Of McImageSetSource) = Sources.Where(Function(s) s.Location.Matches(location, dimension)).ToList()
+            Return If(count < 0, found, found.Take(count).ToList())
+        End Function
+
+        ''' <summary>The channel at the location's channel index.</summary>
+        Public ReadOnly Property Channels(ByVal location As McImageSetLocation) As McImageSetImageChannel
+            Get
+                Dim i As Integer = location.Value(mcImageSetDimensions.Channel)
+                If Not _channels.ContainsKey(i) Then _channels(i) = New McImageSetImageChannel()
+                Return _channels(i)
+            End Get
+        End Property
+    End Class
+End Namespace

@@ -1,0 +1,12 @@
+' Stand-in for the host's McImageSetSource: one image of an image set and its location.
+Namespace QuavoFen.IQL.Sets
+    Public Class McImageSetSource
+        Public Sub New(ByVal location As McImageSetLocation, ByVal image As QuavoFen.IQL.Engine.McImage)
+            Me.Location = location
+            Me.Image = image
+        End Sub
+
+        Public ReadOnly Property Location As McImageSetLocation
+        Public ReadOnly Property Image As QuavoFen.IQL.Engine.McImage
+    End Class
+End Namespace
