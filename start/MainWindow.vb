@@ -21,6 +21,7 @@ Public Class MainWindow
         Dim menu As New MenuStrip()
         Dim file As New ToolStripMenuItem("&File")
         file.DropDownItems.Add("&Open...", Nothing, AddressOf OpenClick)
+        file.DropDownItems.Add("&Import Settings...", Nothing, AddressOf ImportSettingsClick)
         file.DropDownItems.Add("E&xit", Nothing, Sub() Close())
         menu.Items.Add(file)
         Controls.Add(SideDock)
@@ -60,7 +61,7 @@ Public Class MainWindow
                             AddHandler b.Click, Sub() _app.Commands(name).Execute()
                             items.Controls.Add(b)
                         Case "control"
-                            items.Controls.Add(CType(Activator.CreateInstance(McAddIn.FindType(i.@type)), Control))
+                            items.Controls.Add(GiveApplication(CType(Activator.CreateInstance(McAddIn.FindType(i.@type)), Control)))
                     End Select
                 Next
                 page.Controls(0).Controls.Add(box)
@@ -84,13 +85,78 @@ Public Class MainWindow
         End Using
     End Sub
 
-    ''' <summary>Opens an image file in a document window.</summary>
+    ''' <summary>Opens an image file in a document window; the window's image is the active one while it is.</summary>
     Public Function OpenDocument(ByVal fileName As String) As Form
         Dim doc As New Form With {.Text = IO.Path.GetFileName(fileName), .MdiParent = Me}
-        doc.Controls.Add(New PictureBox With {.Dock = DockStyle.Fill, .SizeMode = PictureBoxSizeMode.Zoom, .Image = Image.FromFile(fileName)})
+        Dim view As New ImageView(_app.Images.Open(fileName))
+        Dim window As New McWindow(view, view)
+        doc.Controls.Add(view)
+        AddHandler doc.Activated, Sub() _app.Windows.Activate(window)
         doc.Show()
+        _app.Windows.Activate(window)
+        view.OnViewSettingsChanged()
         Return doc
     End Function
+
+    Private ReadOnly _controls As New List(Of QuavoFen.Controls.Common.Vb.McUserControl)
+
+    ''' <summary>Gives an add-in's control the application, as the host does when it shows the control.</summary>
+    Private Function GiveApplication(ByVal c As Control) As Control
+        Dim uc As QuavoFen.Controls.Common.Vb.McUserControl = TryCast(c, QuavoFen.Controls.Common.Vb.McUserControl)
+        If uc IsNot Nothing Then
+            uc.Application = _app
+            _controls.Add(uc)
+        End If
+        Return c
+    End Function
+
+    ''' <summary>Takes the application back from the add-ins' controls (they save their state), before the add-ins disconnect.</summary>
+    Public Sub ReleaseControls()
+        For Each uc As QuavoFen.Controls.Common.Vb.McUserControl In _controls
+            uc.Application = Nothing
+        Next
+        _controls.Clear()
+    End Sub
+
+    Private Sub ImportSettingsClick(ByVal sender As Object, ByVal e As EventArgs)
+        Using dlg As New FolderBrowserDialog With {.Description = "Settings folder of the older version"}
+            If dlg.ShowDialog(Me) = DialogResult.OK Then _app.ImportSettingsFrom(dlg.SelectedPath)
+        End Using
+    End Sub
+
+    ''' <summary>The document and view of an image window: the image, shown to fit; its zoom is told as view settings.</summary>
+    Private Class ImageView
+        Inherits PictureBox
+        Implements IMcDocument, IMcDocumentView
+
+        Public Event ViewSettingsChanged As IMcDocumentView.ViewSettingsChangedEventHandler Implements IMcDocumentView.ViewSettingsChanged
+
+        Private ReadOnly _image As QuavoFen.IQL.Engine.McImage
+
+        Public Sub New(ByVal image As QuavoFen.IQL.Engine.McImage)
+            _image = image
+            Dock = DockStyle.Fill
+            SizeMode = PictureBoxSizeMode.Zoom
+            Me.Image = image.Bitmap
+        End Sub
+
+        Public ReadOnly Property Data As Object Implements IMcDocument.Data
+            Get
+                Return _image
+            End Get
+        End Property
+
+        Public Sub OnViewSettingsChanged()
+            Dim b As Bitmap = _image.Bitmap
+            Dim zoom As Double = If(b.Width = 0 OrElse b.Height = 0, 100, 100 * Math.Min(Width / b.Width, Height / b.Height))
+            RaiseEvent ViewSettingsChanged(Me, New ViewSettingsChangedEventArgs(zoom))
+        End Sub
+
+        Protected Overrides Sub OnResize(ByVal e As EventArgs)
+            MyBase.OnResize(e)
+            If _image IsNot Nothing Then OnViewSettingsChanged()
+        End Sub
+    End Class
 
     ''' <summary>The command behind a markup panel: shows the panel's control, made once.</summary>
     Private Class ShowPanelCommand
@@ -106,8 +172,10 @@ Public Class MainWindow
         End Sub
 
         Protected Overrides Sub OnExecuted(ByVal commandSource As DevComponents.DotNetBar.ICommandSource, ByVal e As EventArgs)
-            If _panel Is Nothing Then _panel = CType(Activator.CreateInstance(McAddIn.FindType(_type)), Control)
+            Dim made As Boolean = _panel Is Nothing
+            If made Then _panel = CType(Activator.CreateInstance(McAddIn.FindType(_type)), Control)
             _window.ShowPanel(_panel)
+            If made Then _window.GiveApplication(_panel)
         End Sub
     End Class
 End Class

@@ -8,6 +8,7 @@ Public Module Program
 
     ''' <summary>The add-ins of the program, in the order they are connected.</summary>
     Public ReadOnly AddInNames As String() = {
+        "QuavoFen.Addins.SystemSettings.McSystemSettings"
     }
 
     Public Sub Main()
@@ -32,13 +33,20 @@ Public Module Program
             Dim ribbon As IRibbonExtensibility = TryCast(app.AddIns.ItemObject(name), IRibbonExtensibility)
             If ribbon IsNot Nothing Then window.AddRibbon(ribbon.GetCustomUI(name))
         Next
+        app.OnAfterInitialize(True)
         Return app
     End Function
 
     ''' <summary>Disconnects the add-ins, last first.</summary>
     Public Sub Shutdown(ByVal app As McApplication)
+        Dim window As MainWindow = TryCast(app.MainForm, MainWindow)
+        If window IsNot Nothing Then window.ReleaseControls()
         For Each name As String In AddInNames.Reverse()
             app.AddIns(name).Connect = False
+        Next
+        ' The add-ins that the parts connected themselves.
+        For Each a As McAddIn In app.AddIns.Connected
+            a.Connect = False
         Next
     End Sub
 
