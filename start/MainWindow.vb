@@ -9,7 +9,7 @@ Public Class MainWindow
     Inherits Form
 
     Private ReadOnly _app As McApplication
-    Public ReadOnly Tabs As New TabControl With {.Dock = DockStyle.Top, .Height = 120}
+    Public ReadOnly Tabs As New TabControl With {.Dock = DockStyle.Top, .Height = 180}
     Public ReadOnly SideDock As New Panel With {.Dock = DockStyle.Right, .Width = 320, .Visible = False}
 
     Public Sub New(ByVal app As McApplication)
@@ -51,7 +51,7 @@ Public Class MainWindow
             End If
             For Each g As XElement In t.Elements("group")
                 Dim box As New GroupBox With {.Text = g.@label, .AutoSize = True, .AutoSizeMode = AutoSizeMode.GrowAndShrink}
-                Dim items As New FlowLayoutPanel With {.Dock = DockStyle.Fill, .AutoSize = True, .WrapContents = False}
+                Dim items As New FlowLayoutPanel With {.Location = New Point(3, 16), .AutoSize = True, .AutoSizeMode = AutoSizeMode.GrowAndShrink, .WrapContents = False}
                 box.Controls.Add(items)
                 For Each i As XElement In g.Elements()
                     Select Case i.Name.LocalName

@@ -611,6 +611,7 @@ Public Class LensList
             settings.Set("m_Widths", m_Widths)
             settings = Nothing
             m_pLenses.Save(Globals.GetDefaultLensFileName(False))
+            m_pLenses = Nothing
             _lensCals = Nothing
             _allCols = Nothing
             m_mcColorScheme = Nothing

@@ -337,11 +337,13 @@ Public Class McRibbonBarSystemSettings
                 pCal = Me.SpatialCalibs.Item(nIndex)
             End If
 
+            ' The guard is lifted before SetSystem runs, so that SystemCalibChanged stores the choice in
+            ' LensCals; otherwise the next refill takes the old system calibration back.
+            m_Busy = False
             Dim cmd As New QuavoFen.Addins.SCalibration.Commands.SetSystem
             cmd.Input.Value = pCal
             cmd.Execute() : cmd = Nothing
 
-            m_Busy = False
         End If
     End Sub
 

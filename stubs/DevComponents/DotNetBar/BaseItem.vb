@@ -32,6 +32,7 @@ Namespace DevComponents.DotNetBar
             Get
                 If _control Is Nothing Then
                     _control = CreateItemControl()
+                    _control.Margin = New Padding(1)
                     _control.Text = _text
                     AddHandler _control.Click, Sub(s, e) OnClick(e)
                 End If

@@ -20,8 +20,8 @@ Namespace DevComponents.DotNetBar
         Protected Overrides Function CreateItemControl() As Control
             Dim c As New Controls.ComboBoxEx With {.DropDownStyle = ComboBoxStyle.DropDownList, .DrawMode = DrawMode.OwnerDrawFixed}
             AddHandler c.SelectedIndexChanged, Sub(s, e) RaiseEvent SelectedIndexChanged(Me, e)
-            AddHandler c.DropDown, Sub(s, e) RaiseEvent ExpandChange(Me, e)
-            AddHandler c.DropDownClosed, Sub(s, e) RaiseEvent ExpandChange(Me, e)
+            AddHandler c.DropDown, Sub(s, e) SetExpanded(True)
+            AddHandler c.DropDownClosed, Sub(s, e) SetExpanded(False)
             Return c
         End Function
 
@@ -67,14 +67,23 @@ Namespace DevComponents.DotNetBar
             End Set
         End Property
 
-        ''' <summary>True while the list is dropped down.</summary>
+        Private _expanded As Boolean
+
+        ''' <summary>True while the list is dropped down; a change raises ExpandChange.</summary>
         Public Property Expanded As Boolean
             Get
-                Return Combo.DroppedDown
+                Return _expanded
             End Get
             Set(ByVal value As Boolean)
                 Combo.DroppedDown = value
+                SetExpanded(value)
             End Set
         End Property
+
+        Private Sub SetExpanded(ByVal value As Boolean)
+            If _expanded = value Then Return
+            _expanded = value
+            RaiseEvent ExpandChange(Me, EventArgs.Empty)
+        End Sub
     End Class
 End Namespace

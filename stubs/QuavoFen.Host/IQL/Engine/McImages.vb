@@ -10,10 +10,8 @@ Namespace QuavoFen.IQL.Engine
 
         ''' <summary>Opens an image file (PNG, TIFF, BMP, JPEG) as a new image.</summary>
         Public Function Open(ByVal fileName As String) As McImage
-            Dim bmp As System.Drawing.Bitmap
-            Using src As New System.Drawing.Bitmap(fileName)
-                bmp = New System.Drawing.Bitmap(src)
-            End Using
+            ' Read from memory, so the file is not kept open and the pixel format (grey or colour) stays.
+            Dim bmp As New System.Drawing.Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(fileName)))
             Dim im As New McImage(bmp) With {.Name = IO.Path.GetFileName(fileName)}
             Add(im)
             Return im

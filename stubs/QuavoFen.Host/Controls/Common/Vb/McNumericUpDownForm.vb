@@ -1,20 +1,75 @@
 ' Stand-in for the host's McNumericUpDownForm: a numeric up-down of Double values, kept within its range.
+Imports System.Windows.Forms
+
 Namespace QuavoFen.Controls.Common.Vb
     Public Class McNumericUpDownForm
-        Inherits System.Windows.Forms.NumericUpDown
+        Inherits UserControl
+        Implements System.ComponentModel.ISupportInitialize
+
+        Public Event ValueChanged As EventHandler
+
+        Private ReadOnly _upDown As New NumericUpDown With {.Dock = DockStyle.Fill}
+
+        Public Sub New()
+            Height = _upDown.PreferredHeight
+            Controls.Add(_upDown)
+            AddHandler _upDown.ValueChanged, Sub(s, e) RaiseEvent ValueChanged(Me, e)
+        End Sub
 
         Public Property AutoSpin As Boolean
         Public Property ShowSlider As Boolean
         Public Property UpDownWidth As Long
 
-        ''' <summary>The value; one outside the range is set to the nearest end of it.</summary>
-        Public Shadows Property Value As Double
+        Public Property DecimalPlaces As Integer
             Get
-                Return CDbl(MyBase.Value)
+                Return _upDown.DecimalPlaces
             End Get
-            Set(ByVal v As Double)
-                MyBase.Value = Math.Min(Math.Max(CDec(v), Minimum), Maximum)
+            Set(ByVal v As Integer)
+                _upDown.DecimalPlaces = v
             End Set
         End Property
+
+        Public Property Increment As Double
+            Get
+                Return CDbl(_upDown.Increment)
+            End Get
+            Set(ByVal v As Double)
+                _upDown.Increment = CDec(v)
+            End Set
+        End Property
+
+        Public Property Minimum As Double
+            Get
+                Return CDbl(_upDown.Minimum)
+            End Get
+            Set(ByVal v As Double)
+                _upDown.Minimum = CDec(v)
+            End Set
+        End Property
+
+        Public Property Maximum As Double
+            Get
+                Return CDbl(_upDown.Maximum)
+            End Get
+            Set(ByVal v As Double)
+                _upDown.Maximum = CDec(v)
+            End Set
+        End Property
+
+        ''' <summary>The value; one outside the range is set to the nearest end of it.</summary>
+        Public Property Value As Double
+            Get
+                Return CDbl(_upDown.Value)
+            End Get
+            Set(ByVal v As Double)
+                _upDown.Value = Math.Min(Math.Max(CDec(v), _upDown.Minimum), _upDown.Maximum)
+            End Set
+        End Property
+
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
     End Class
 End Namespace
