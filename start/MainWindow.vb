@@ -26,6 +26,7 @@ Public Class MainWindow
         menu.Items.Add(file)
         Controls.Add(SideDock)
         Controls.Add(Tabs)
+        app.Panels.Container = SideDock
         Controls.Add(menu)
         MainMenuStrip = menu
     End Sub
@@ -34,10 +35,17 @@ Public Class MainWindow
     ''' Adds an add-in's ribbon markup: its commands and panels are registered by name, its tabs,
     ''' groups, buttons and controls are shown (the README describes the markup).
     ''' </summary>
-    Public Sub AddRibbon(ByVal markup As String)
+    Public Sub AddRibbon(ByVal markup As String, Optional ByVal addIn As Object = Nothing)
         Dim root As XElement = XElement.Parse(markup)
         For Each c As XElement In root.Elements("command")
-            _app.Commands.Register(c.@name, CType(Activator.CreateInstance(McAddIn.FindType(c.@type)), McCommand))
+            If c.@onAction IsNot Nothing Then
+                _app.Commands.Register(c.@name, New McCallbackCommand(addIn, c.@onAction))
+            Else
+                _app.Commands.Register(c.@name, CType(Activator.CreateInstance(McAddIn.FindType(c.@type)), McCommand))
+            End If
+        Next
+        For Each d As XElement In root.Elements("dialog")
+            _app.Dialogs.Register(d.@name, McAddIn.FindType(d.@type), d.@label)
         Next
         For Each p As XElement In root.Elements("panel")
             _app.Commands.Register(p.@name, New ShowPanelCommand(Me, p.@type, p.@label))
@@ -87,15 +95,11 @@ Public Class MainWindow
 
     ''' <summary>Opens an image file in a document window; the window's image is the active one while it is.</summary>
     Public Function OpenDocument(ByVal fileName As String) As Form
-        Dim doc As New Form With {.Text = IO.Path.GetFileName(fileName), .MdiParent = Me}
         Dim view As New ImageView(_app.Images.Open(fileName))
-        Dim window As New McWindow(view, view)
-        doc.Controls.Add(view)
-        AddHandler doc.Activated, Sub() _app.Windows.Activate(window)
-        doc.Show()
-        _app.Windows.Activate(window)
+        Dim window As McWindow = _app.Windows.Add(view)
+        window.Text = IO.Path.GetFileName(fileName)
         view.OnViewSettingsChanged()
-        Return doc
+        Return window
     End Function
 
     Private ReadOnly _controls As New List(Of QuavoFen.Controls.Common.Vb.McUserControl)
@@ -143,6 +147,12 @@ Public Class MainWindow
         Public ReadOnly Property Data As Object Implements IMcDocument.Data
             Get
                 Return _image
+            End Get
+        End Property
+
+        Public ReadOnly Property Control As Object Implements IMcDocumentView.Control
+            Get
+                Return Me
             End Get
         End Property
 

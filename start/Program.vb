@@ -8,7 +8,8 @@ Public Module Program
 
     ''' <summary>The add-ins of the program, in the order they are connected.</summary>
     Public ReadOnly AddInNames As String() = {
-        "QuavoFen.Addins.SystemSettings.McSystemSettings"
+        "QuavoFen.Addins.SystemSettings.McSystemSettings",
+        "QuavoFen.Addins.Capture.McAddInCaptureControls"
     }
 
     Public Sub Main()
@@ -31,7 +32,7 @@ Public Module Program
         Dim window As New MainWindow(app)
         For Each name As String In AddInNames
             Dim ribbon As IRibbonExtensibility = TryCast(app.AddIns.ItemObject(name), IRibbonExtensibility)
-            If ribbon IsNot Nothing Then window.AddRibbon(ribbon.GetCustomUI(name))
+            If ribbon IsNot Nothing Then window.AddRibbon(ribbon.GetCustomUI(name), ribbon)
         Next
         app.OnAfterInitialize(True)
         Return app
@@ -41,6 +42,7 @@ Public Module Program
     Public Sub Shutdown(ByVal app As McApplication)
         Dim window As MainWindow = TryCast(app.MainForm, MainWindow)
         If window IsNot Nothing Then window.ReleaseControls()
+        app.OnShutdown()
         For Each name As String In AddInNames.Reverse()
             app.AddIns(name).Connect = False
         Next

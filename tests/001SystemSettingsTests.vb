@@ -128,7 +128,7 @@ Public Class SystemSettingsTests
         SelectItem(CType(RibbonItem("ItemContainerDyes", "m_cbDye2").ItemControl, ComboBox), "FITC")
         Assert.Same(_app.Dyes("FITC"), LensCals.ActiveCameraDye)
         CType(RibbonItem("ItemContainerDyes", "ButtonItemDyeApply").ItemControl, Button).PerformClick()
-        Assert.Equal(_app.Dyes("FITC").Tint, CInt(im.Properties(McDye.TintProperty, "")))
+        Assert.Equal(_app.Dyes("FITC").Tint, im.LookupTable.DisplayTint)
     End Sub
 
     ' Job 2: the calibration picker sets the system calibration; the zoom row shows the effective magnification;

@@ -1,4 +1,5 @@
-' Stand-in for DevComponents.DotNetBar.BaseItem: an item of a bar, shown by a Windows Forms control of its own.
+' Stand-in for DevComponents.DotNetBar.BaseItem: an item of a bar (text, image, sub-items, click), shown by a
+' Windows Forms control of its own; a click runs the item's command.
 Imports System.Drawing
 Imports System.Windows.Forms
 
@@ -8,9 +9,13 @@ Namespace DevComponents.DotNetBar
         Implements ICommandSource
 
         Public Event Click As EventHandler
+        Public Event TextChanged As EventHandler
+        Public Event EnabledChanged As EventHandler
+        Public Event PopupOpen(ByVal sender As Object, ByVal e As PopupOpenEventArgs)
 
         Private _control As Control
         Private _text As String = ""
+        Private _enabled As Boolean = True
         Private _command As Command
         Private _image As Image
 
@@ -26,6 +31,9 @@ Namespace DevComponents.DotNetBar
         Public Property KeyTips As String = ""
         Public Property CommandParameter As Object Implements ICommandSource.CommandParameter
         Public ReadOnly Property SubItems As SubItemsCollection
+        Public Property Parent As BaseItem
+        Public Property MinimumSize As Size
+        Public Property Size As Size
 
         ''' <summary>The control that shows the item, made on first use.</summary>
         Public ReadOnly Property ItemControl As Control
@@ -34,7 +42,8 @@ Namespace DevComponents.DotNetBar
                     _control = CreateItemControl()
                     _control.Margin = New Padding(1)
                     _control.Text = _text
-                    AddHandler _control.Click, Sub(s, e) OnClick(e)
+                    _control.Enabled = _enabled
+                    AddHandler _control.Click, Sub(s, e) OnClick()
                 End If
                 Return _control
             End Get
@@ -49,8 +58,10 @@ Namespace DevComponents.DotNetBar
                 Return _text
             End Get
             Set(ByVal value As String)
+                If _text = value Then Return
                 _text = value
                 If _control IsNot Nothing Then _control.Text = value
+                RaiseEvent TextChanged(Me, EventArgs.Empty)
             End Set
         End Property
 
@@ -65,10 +76,13 @@ Namespace DevComponents.DotNetBar
 
         Public Property Enabled As Boolean
             Get
-                Return ItemControl.Enabled
+                Return _enabled
             End Get
             Set(ByVal value As Boolean)
-                ItemControl.Enabled = value
+                If _enabled = value Then Return
+                _enabled = value
+                If _control IsNot Nothing Then _control.Enabled = value
+                RaiseEvent EnabledChanged(Me, EventArgs.Empty)
             End Set
         End Property
 
@@ -118,12 +132,24 @@ Namespace DevComponents.DotNetBar
             Enabled = _command.Enabled
         End Sub
 
-        Public Sub RaiseClick()
-            OnClick(EventArgs.Empty)
+        Public Sub RecalcSize()
         End Sub
 
-        Protected Overridable Sub OnClick(ByVal e As EventArgs)
-            RaiseEvent Click(Me, e)
+        Public Sub Refresh()
+            If _control IsNot Nothing Then _control.Refresh()
+        End Sub
+
+        Public Sub RaiseClick()
+            OnClick()
+        End Sub
+
+        ''' <summary>Opens the item's drop-down (raises PopupOpen first).</summary>
+        Public Sub RaisePopupOpen()
+            RaiseEvent PopupOpen(Me, New PopupOpenEventArgs())
+        End Sub
+
+        Protected Overridable Sub OnClick()
+            RaiseEvent Click(Me, EventArgs.Empty)
             If _command IsNot Nothing AndAlso _command.Enabled Then _command.Execute(Me)
         End Sub
     End Class

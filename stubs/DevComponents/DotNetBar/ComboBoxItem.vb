@@ -10,6 +10,16 @@ Namespace DevComponents.DotNetBar
 
         Public Property DropDownWidth As Integer
         Public Property DropDownHeight As Integer
+        Public Property Stretch As Boolean
+
+        Public Property ItemHeight As Integer
+            Get
+                Return Combo.ItemHeight
+            End Get
+            Set(ByVal value As Integer)
+                Combo.ItemHeight = value
+            End Set
+        End Property
 
         Private ReadOnly Property Combo As Controls.ComboBoxEx
             Get

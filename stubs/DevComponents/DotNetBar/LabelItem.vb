@@ -6,6 +6,13 @@ Namespace DevComponents.DotNetBar
     Public Class LabelItem
         Inherits BaseItem
 
+        Public Property PaddingBottom As Integer
+        Public Property PaddingLeft As Integer
+        Public Property PaddingRight As Integer
+        Public Property PaddingTop As Integer
+        Public Property TextAlignment As StringAlignment
+        Public Property TextLineAlignment As StringAlignment
+
         Protected Overrides Function CreateItemControl() As Control
             Return New Label With {.AutoSize = False, .Height = 22, .TextAlign = ContentAlignment.MiddleLeft, .ImageAlign = ContentAlignment.MiddleLeft}
         End Function

@@ -1,4 +1,4 @@
-' Stand-in for DevComponents.DotNetBar.SubItemsCollection: the items of a bar or container, shown in its control.
+' Stand-in for DevComponents.DotNetBar.SubItemsCollection: the items under an item or a bar, shown in its control.
 Imports System.Windows.Forms
 
 Namespace DevComponents.DotNetBar
@@ -16,9 +16,13 @@ Namespace DevComponents.DotNetBar
             _ownerControl = owner
         End Sub
 
+        ''' <summary>Raised after an item is added, removed or replaced, or the collection is cleared.</summary>
+        Public Event Changed As EventHandler
+
         Private ReadOnly Property Container As Control
             Get
-                Return If(_ownerControl, _ownerItem.ItemControl)
+                If _ownerControl IsNot Nothing Then Return _ownerControl
+                Return If(_ownerItem Is Nothing, Nothing, _ownerItem.ItemControl)
             End Get
         End Property
 
@@ -35,21 +39,34 @@ Namespace DevComponents.DotNetBar
         End Property
 
         Protected Overrides Sub InsertItem(ByVal index As Integer, ByVal item As BaseItem)
+            item.Parent = _ownerItem
             MyBase.InsertItem(index, item)
-            Container.Controls.Add(item.ItemControl)
-            Container.Controls.SetChildIndex(item.ItemControl, index)
+            If Container IsNot Nothing Then
+                Container.Controls.Add(item.ItemControl)
+                Container.Controls.SetChildIndex(item.ItemControl, index)
+            End If
+            RaiseEvent Changed(Me, EventArgs.Empty)
         End Sub
 
         Protected Overrides Sub RemoveItem(ByVal index As Integer)
-            Container.Controls.Remove(Me(index).ItemControl)
+            If Container IsNot Nothing Then Container.Controls.Remove(Me(index).ItemControl)
             MyBase.RemoveItem(index)
+            RaiseEvent Changed(Me, EventArgs.Empty)
         End Sub
 
         Protected Overrides Sub ClearItems()
-            For Each i As BaseItem In Me
-                Container.Controls.Remove(i.ItemControl)
-            Next
+            If Container IsNot Nothing Then
+                For Each i As BaseItem In Me
+                    Container.Controls.Remove(i.ItemControl)
+                Next
+            End If
             MyBase.ClearItems()
+            RaiseEvent Changed(Me, EventArgs.Empty)
+        End Sub
+
+        Protected Overrides Sub SetItem(ByVal index As Integer, ByVal item As BaseItem)
+            RemoveItem(index)
+            InsertItem(index, item)
         End Sub
     End Class
 End Namespace

@@ -9,6 +9,7 @@ Namespace DevComponents.DotNetBar
         Public Event BeforeTooltipDisplay As EventHandler(Of SuperTooltipEventArgs)
 
         Public Property MaximumWidth As Integer
+        Public Property LicenseKey As String
         Private ReadOnly _tip As New ToolTip()
         Private ReadOnly _infos As New Dictionary(Of Object, SuperTooltipInfo)
 

@@ -4,5 +4,7 @@ Namespace DevComponents.DotNetBar
         Flat
         BlueWithBackground
         OrangeWithBackground
+        MagentaWithBackground
+        Office2007WithBackground
     End Enum
 End Namespace

@@ -7,5 +7,6 @@ Namespace DevComponents.DotNetBar
         Office2007
         StyleManagerControlled
         Metro
+        Office2010
     End Enum
 End Namespace

@@ -14,6 +14,9 @@ Namespace DevComponents.Editors
         Public Property Image As System.Drawing.Image
         Public Property ImageIndex As Integer = -1
         Public Property Tag As Object
+        Public Property Value As Object
+        Public Property FontStyle As System.Drawing.FontStyle
+        Public Property ForeColor As System.Drawing.Color
 
         Public Overrides Function ToString() As String
             Return Text

@@ -8,6 +8,14 @@ Namespace DevComponents.DotNetBar.Controls
 
         Public Property Style As eDotNetBarStyle
 
+        ''' <summary>Fills the list with the installed font families.</summary>
+        Public Sub LoadFonts()
+            Items.Clear()
+            For Each f As FontFamily In FontFamily.Families
+                Items.Add(f.Name)
+            Next
+        End Sub
+
         Protected Overrides Sub OnDrawItem(ByVal e As DrawItemEventArgs)
             e.DrawBackground()
             If e.Index >= 0 AndAlso e.Index < Items.Count Then

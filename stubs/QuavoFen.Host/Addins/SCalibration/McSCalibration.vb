@@ -43,5 +43,13 @@ Namespace QuavoFen.Addins.SCalibration
 
         Public Sub OnBeginShutdown(ByRef custom As Array) Implements Extensibility.IDTExtensibility2.OnBeginShutdown
         End Sub
+
+        ''' <summary>How many times a calibration marker (scale bar) was put on the active image.</summary>
+        Public Property MarkersSet As Integer
+
+        ''' <summary>Puts the spatial-calibration marker (scale bar) on the active image.</summary>
+        Public Sub SetCalibrationMarker(ByVal bInteractive As Boolean)
+            MarkersSet += 1
+        End Sub
     End Class
 End Namespace

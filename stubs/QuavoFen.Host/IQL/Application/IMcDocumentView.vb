@@ -1,6 +1,8 @@
-' Stand-in for the host's IMcDocumentView: the view of a document, which tells when its zoom or other settings change.
+' Stand-in for the host's IMcDocumentView: the view of a document (its control), which tells when its zoom or other
+' settings change.
 Namespace QuavoFen.IQL.Application
     Public Interface IMcDocumentView
+        ReadOnly Property Control As Object
         Delegate Sub ViewSettingsChangedEventHandler(ByVal sender As Object, ByVal e As ViewSettingsChangedEventArgs)
         Event ViewSettingsChanged As ViewSettingsChangedEventHandler
     End Interface

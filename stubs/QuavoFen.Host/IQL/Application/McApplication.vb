@@ -8,7 +8,6 @@ Namespace QuavoFen.IQL.Application
     Public Class McApplication
         Inherits McEngineWrapper
         Implements Interop.McApplication
-
         Private Shared _this As McApplication
 
         Public Sub New()
@@ -31,22 +30,190 @@ Namespace QuavoFen.IQL.Application
         ''' <summary>The settings of one section of one module, kept for the session.</summary>
         Public Function Settings(ByVal moduleName As String, ByVal section As String) As Interop.McSettings
             Dim key As String = moduleName & "/" & section
-            If Not _settings.ContainsKey(key) Then _settings(key) = New Interop.McSettings(Me, moduleName, section)
+            If Not _settings.ContainsKey(key) Then _settings(key) = New McSettings() With {.Changed = Sub(k, v) OnSettingChanged(moduleName, section, k, v)}
             Return _settings(key)
+        End Function
+
+        Public ReadOnly Property Panels As New McPanels(Me)
+        Public ReadOnly Property Windows As New McWindows(Me)
+        Public ReadOnly Property Engines As New McEngines()
+        Public ReadOnly Property Controllers As New McControllers()
+        Public ReadOnly Property Dialogs As New McCommandDialogs(Me)
+        ''' <summary>The capture manager of the application (one, shared by the add-ins).</summary>
+        Public ReadOnly Property Capture As New QuavoFen.IQL.Capture.McCapture()
+        Public ReadOnly Property Engine As QuavoFen.IQL.Engine.McEngine = QuavoFen.IQL.Engine.McEngine.Instance
+        ''' <summary>The messages ShowError was given, last last.</summary>
+        Public ReadOnly Property Errors As New List(Of String)
+
+        ''' <summary>
+        ''' A program folder, ending with a separator: the program's own, or the user's settings folder (made when
+        ''' missing), where current settings, user information and calibrations are kept.
+        ''' </summary>
+        Public ReadOnly Property Path(Optional ByVal type As mcPathType = mcPathType.mcPathApp) As String
+            Get
+                Select Case type
+                    Case mcPathType.mcPathCurrSettings, mcPathType.mcUserInfoPath, mcPathType.mcUserConfigPath, mcPathType.mcPathTypeCalibrations, mcPathType.Settings
+                        Dim dir As String = System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "QuavoFen", "Settings")
+                        System.IO.Directory.CreateDirectory(dir)
+                        Return dir & System.IO.Path.DirectorySeparatorChar
+                End Select
+                Return AppDomain.CurrentDomain.BaseDirectory
+            End Get
+        End Property
+
+        ''' <summary>Reports an error: kept in Errors and written to the trace (no dialog in the stand-in).</summary>
+        Public Sub ShowError(ByVal message As String, Optional ByVal err As Object = Nothing, Optional ByVal source As String = Nothing, Optional ByVal helpId As Integer = 0, Optional ByVal number As Integer = 0) Implements Interop.McApplication.ShowError
+            Dim detail As String = If(TypeOf err Is Exception, CType(err, Exception).Message, If(TypeOf err Is ErrObject, CType(err, ErrObject).Description, Nothing))
+            Errors.Add(message & If(String.IsNullOrEmpty(detail), "", ": " & detail))
+            Diagnostics.Trace.WriteLine(Errors.Last())
+        End Sub
+
+        Private ReadOnly Property InteropAddIns As McAddIns Implements Interop.McApplication.AddIns
+            Get
+                Return AddIns
+            End Get
+        End Property
+
+        Private ReadOnly Property InteropCommands As McCommands Implements Interop.McApplication.Commands
+            Get
+                Return Commands
+            End Get
+        End Property
+
+        Private Function InteropSettings(ByVal moduleName As String, ByVal section As String) As Interop.McSettings Implements Interop.McApplication.Settings
+            Return Settings(moduleName, section)
+        End Function
+
+        Private ReadOnly Property InteropPath As String Implements Interop.McApplication.Path
+            Get
+                Return Path(mcPathType.mcPathApp)
+            End Get
+        End Property
+
+        Private ReadOnly Property InteropWindows As McWindows Implements Interop.McApplication.Windows
+            Get
+                Return Windows
+            End Get
+        End Property
+
+        Private ReadOnly Property InteropEngines As McEngines Implements Interop.McApplication.Engines
+            Get
+                Return Engines
+            End Get
+        End Property
+
+        Private ReadOnly Property InteropControllers As McControllers Implements Interop.McApplication.Controllers
+            Get
+                Return Controllers
+            End Get
+        End Property
+
+        Private ReadOnly Property InteropMainForm As Form Implements Interop.McApplication.MainForm
+            Get
+                Return MainForm
+            End Get
+        End Property
+
+        Public Event Shutdown() Implements Interop.McApplication.Shutdown
+        Public ReadOnly Property Measurements As New McApplicationMeasurements()
+        Public ReadOnly Property Ribbon As New McRibbon()
+        ''' <summary>The spatial calibration add-in of the host.</summary>
+        Public ReadOnly Property SCalibration As QuavoFen.Addins.SCalibration.McSCalibration
+            Get
+                Return QuavoFen.Addins.SCalibration.McSCalibration.ThisAddin()
+            End Get
+        End Property
+        ''' <summary>The intensity calibration service (none in the stand-in).</summary>
+        Public ReadOnly Property ICalibration As Object Implements Interop.McApplication.ICalibration
+
+        Public ReadOnly Property Lenses As QuavoFen.IQL.Microscopy.Info.McLenses Implements Interop.McApplication.Lenses
+            Get
+                Return Engine.Lenses
+            End Get
+        End Property
+
+        Public ReadOnly Property Dyes As QuavoFen.IQL.Microscopy.Info.McDyes Implements Interop.McApplication.Dyes
+            Get
+                Return Engine.Dyes
+            End Get
+        End Property
+
+        ''' <summary>The application-wide operator of that name (none registered in the stand-in: Nothing).</summary>
+        Public Function GetOperator(ByVal name As String) As Object Implements Interop.McApplication.GetOperator
+            Return GetOperator(name, Nothing)
+        End Function
+
+        ''' <summary>Tells the add-ins that the application is closing.</summary>
+        Public Sub OnShutdown()
+            RaiseEvent Shutdown()
+        End Sub
+
+        ''' <summary>The text in the user's language (the stand-in has one language: the text itself).</summary>
+        Public Function Localized(ByVal text As String, Optional ByVal moduleName As String = "") As String
+            Return text
+        End Function
+
+        ''' <summary>Puts the controls' texts in the user's language (the stand-in has one language: unchanged).</summary>
+        Public Sub LocalizeControls(ByVal controls As Object, ByVal moduleName As String, ByVal properties As String)
+        End Sub
+
+        Private ReadOnly Property InteropDialogs As McCommandDialogs Implements Interop.McApplication.Dialogs
+            Get
+                Return Dialogs
+            End Get
+        End Property
+
+        Private ReadOnly Property InteropEngine As QuavoFen.IQL.Engine.McEngine Implements Interop.McApplication.Engine
+            Get
+                Return Engine
+            End Get
+        End Property
+
+        Private ReadOnly Property InteropMeasurements As McApplicationMeasurements Implements Interop.McApplication.Measurements
+            Get
+                Return Measurements
+            End Get
+        End Property
+
+        Private ReadOnly Property InteropSpatialCalibs As Calibrations.McSpatialCalibs Implements Interop.McApplication.SpatialCalibs
+            Get
+                Return Engine.SpatialCalibs
+            End Get
+        End Property
+
+        ''' <summary>Raised when a setting of any module changes (McSettings.Set).</summary>
+        Public Event SettingChanged(ByVal [Module] As String, ByVal Section As String, ByVal Key As String, ByVal Value As Object)
+
+        Friend Sub OnSettingChanged(ByVal [Module] As String, ByVal Section As String, ByVal Key As String, ByVal Value As Object)
+            RaiseEvent SettingChanged([Module], Section, Key, Value)
+        End Sub
+
+        Private ReadOnly _operators As New Dictionary(Of Tuple(Of Object, String), Object)
+
+        ''' <summary>The operator of that name made for the object (an image's overlay), or Nothing.</summary>
+        Public Function GetOperator(ByVal name As String, ByVal target As Object) As Object
+            If target Is Nothing AndAlso String.Equals(name, "SCalibration", StringComparison.OrdinalIgnoreCase) Then Return QuavoFen.Addins.SCalibration.McSCalibration.ThisAddin()
+            Dim o As Object = Nothing
+            _operators.TryGetValue(Tuple.Create(target, name), o)
+            Return o
+        End Function
+
+        ''' <summary>Makes an operator of the class (McGraphOverlay) for the object under a name.</summary>
+        Public Function CreateOperator(ByVal className As String, ByVal target As Object, ByVal name As String) As Object
+            Dim o As Object = Nothing
+            If className = "McGraphOverlay" Then o = New Display.Overlays.McGraphOverlay(name)
+            If o IsNot Nothing Then _operators(Tuple.Create(target, name)) = o
+            Return o
         End Function
 
         Public Event AfterInitialize(ByVal Starting As Boolean)
         Public Event SelectedDataChanged(ByVal Flags As IMcData.DataTypes)
-        Public Event SettingChanged(ByVal [Module] As String, ByVal Section As String, ByVal Key As String, ByVal Value As Object)
         Public Event BeforeImportSettings(ByVal sender As Object, ByVal args As ImportSettingsArgs)
         Public Event ImportSettings(ByVal sender As Object, ByVal args As ImportSettingsArgs)
 
         Public ReadOnly Property Info As New McProductInfo()
         Public ReadOnly Property Log As New McLog()
         Public ReadOnly Property ColorScheme As New McColorScheme()
-        Public ReadOnly Property Ribbon As New McRibbon()
-        Public ReadOnly Property Windows As New McWindows(Me)
-        Public ReadOnly Property Panels As New McPanels()
         Public ReadOnly Property SelectedData As New McSelectedData(Me)
 
         ''' <summary>The script that runs now; the stand-in has no script engine, so there is none.</summary>
@@ -55,57 +222,14 @@ Namespace QuavoFen.IQL.Application
         ''' <summary>The script code that McCommandExtended.Record wrote (the host's macro recorder).</summary>
         Public ReadOnly Property RecordedCode As New System.Text.StringBuilder()
 
-        Public ReadOnly Property Lenses As QuavoFen.IQL.Microscopy.Info.McLenses
-            Get
-                Return Engine.Lenses
-            End Get
-        End Property
-
         Public ReadOnly Property LensLibrary As QuavoFen.IQL.Microscopy.Info.McLenses
             Get
                 Return Engine.LensLibrary
             End Get
         End Property
 
-        Public ReadOnly Property Dyes As QuavoFen.IQL.Microscopy.Info.McDyes
-            Get
-                Return Engine.Dyes
-            End Get
-        End Property
-
-        Private ReadOnly _operators As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
-
-        ''' <summary>A service of the host by name ("SCalibration", or one that an add-in registered), else the default.</summary>
-        Public Function GetOperator(ByVal name As String, Optional ByVal defaultValue As Object = Nothing) As Object
-            If String.Equals(name, "SCalibration", StringComparison.OrdinalIgnoreCase) Then Return QuavoFen.Addins.SCalibration.McSCalibration.ThisAddin
-            Dim op As Object = Nothing
-            Return If(_operators.TryGetValue(name, op), op, defaultValue)
-        End Function
-
-        Public Sub RegisterOperator(ByVal name As String, ByVal op As Object)
-            _operators(name) = op
-        End Sub
-
-        ''' <summary>The host's folders: the program's folder, or the user's settings folder (made when missing), ending in a separator.</summary>
-        Public Function Path(ByVal type As mcPathType) As String
-            Dim folder As String
-            Select Case type
-                Case mcPathType.mcAppPath, mcPathType.mcPathApplication
-                    folder = AppDomain.CurrentDomain.BaseDirectory
-                Case Else
-                    folder = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "QuavoFen", "Settings")
-                    IO.Directory.CreateDirectory(folder)
-            End Select
-            If Not folder.EndsWith(IO.Path.DirectorySeparatorChar.ToString()) Then folder &= IO.Path.DirectorySeparatorChar
-            Return folder
-        End Function
-
         Protected Overrides Sub OnActiveDocumentChanged()
             RaiseEvent SelectedDataChanged(IMcData.DataTypes.Image)
-        End Sub
-
-        Friend Sub OnSettingChanged(ByVal moduleName As String, ByVal section As String, ByVal key As String, ByVal value As Object)
-            RaiseEvent SettingChanged(moduleName, section, key, value)
         End Sub
 
         ''' <summary>Tells the add-ins that the program has started (or is ending).</summary>
@@ -132,8 +256,8 @@ Namespace QuavoFen.IQL.Application
             Private ReadOnly _new As String
 
             Public Sub New(ByVal oldFolder As String, ByVal newFolder As String)
-                _old = If(oldFolder.EndsWith(IO.Path.DirectorySeparatorChar.ToString()), oldFolder, oldFolder & IO.Path.DirectorySeparatorChar)
-                _new = If(newFolder.EndsWith(IO.Path.DirectorySeparatorChar.ToString()), newFolder, newFolder & IO.Path.DirectorySeparatorChar)
+                _old = If(oldFolder.EndsWith(System.IO.Path.DirectorySeparatorChar.ToString()), oldFolder, oldFolder & System.IO.Path.DirectorySeparatorChar)
+                _new = If(newFolder.EndsWith(System.IO.Path.DirectorySeparatorChar.ToString()), newFolder, newFolder & System.IO.Path.DirectorySeparatorChar)
             End Sub
 
             Public ReadOnly Property Categories As New List(Of String)
@@ -180,6 +304,7 @@ Namespace QuavoFen.IQL.Application
     End Class
 
     Public Class McAddIn
+        Implements VBIDE.AddIn
         Private ReadOnly _app As McApplication
         Private _object As Object
 
@@ -218,7 +343,7 @@ Namespace QuavoFen.IQL.Application
 
         ''' <summary>The class whose ProgId attribute or full name is the given name, in any assembly of the program.</summary>
         Public Shared Function FindType(ByVal name As String) As Type
-            For Each f As String In IO.Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory, "*.dll")
+            For Each f As String In System.IO.Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory, "*.dll")
                 Try
                     Assembly.LoadFrom(f)
                 Catch ex As BadImageFormatException
@@ -238,38 +363,46 @@ Namespace QuavoFen.IQL.Application
             Next
             Return Nothing
         End Function
+
+        ''' <summary>The add-in's object as the add-in sets it (VBIDE.AddIn.Object).</summary>
+        Private Property AddInObject As Object Implements VBIDE.AddIn.Object
+            Get
+                Return _object
+            End Get
+            Set(ByVal value As Object)
+                _object = value
+            End Set
+        End Property
     End Class
 
 End Namespace
 
 Namespace QuavoFen.IQL.Application.Interop
 
+    ''' <summary>
+    ''' Held in a module so that a file importing both QuavoFen.IQL.Application and this namespace
+    ''' means QuavoFen.IQL.Application.McSettings by the plain name McSettings.
+    ''' </summary>
+    <HideModuleName>
+    Public Module InteropSettings
     ''' <summary>One section of settings: values by key.</summary>
     Public Class McSettings
+        Implements IMcSettings
         Private ReadOnly _values As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
-        Private ReadOnly _app As QuavoFen.IQL.Application.McApplication
-        Private ReadOnly _module As String
-        Private ReadOnly _section As String
 
-        Public Sub New()
-        End Sub
-
-        ''' <summary>Settings whose changes the application announces (SettingChanged).</summary>
-        Friend Sub New(ByVal app As QuavoFen.IQL.Application.McApplication, ByVal moduleName As String, ByVal section As String)
-            _app = app
-            _module = moduleName
-            _section = section
-        End Sub
-
-        Public Function [Get](ByVal key As String, Optional ByVal defaultValue As Object = Nothing) As Object
+        Public Function [Get](ByVal key As String, Optional ByVal defaultValue As Object = Nothing) As Object Implements IMcSettings.Get
             Dim v As Object = Nothing
             Return If(_values.TryGetValue(key, v), v, defaultValue)
         End Function
 
-        Public Sub [Set](ByVal key As String, ByVal value As Object)
+        Public Sub [Set](ByVal key As String, ByVal value As Object) Implements IMcSettings.Set
             _values(key) = value
-            If _app IsNot Nothing Then _app.OnSettingChanged(_module, _section, key, value)
+            If Changed IsNot Nothing Then Changed.Invoke(key, value)
         End Sub
+
+        ''' <summary>Told of each Set (the application raises SettingChanged from it).</summary>
+        Friend Property Changed As Action(Of String, Object)
     End Class
+    End Module
 
 End Namespace

@@ -87,6 +87,13 @@ Namespace QuavoFen.IQL.Application
             None = 0
             Merge = 1
         End Enum
+
+        Public Property ImageSmall As System.Drawing.Image
+
+        ''' <summary>The McCommand behind an item's command (Nothing when it is not one).</summary>
+        Public Shared Function FromCommand(ByVal command As DevComponents.DotNetBar.Command) As McCommand
+            Return TryCast(command, McCommand)
+        End Function
     End Class
 
     ''' <summary>The commands of the application, by name.</summary>

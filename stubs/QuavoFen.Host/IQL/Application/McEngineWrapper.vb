@@ -5,22 +5,16 @@ Namespace QuavoFen.IQL.Application
     Public Class McEngineWrapper
         Private _activeDocument As IMcDocument
 
-        ''' <summary>The engine: one per process, as the host's.</summary>
-        Public ReadOnly Property Engine As McEngine
-            Get
-                Return McEngine.Instance
-            End Get
-        End Property
-
+        ''' <summary>The engine's spatial calibrations (the engine is one per process, as the host's).</summary>
         Public ReadOnly Property SpatialCalibs As QuavoFen.IQL.Calibrations.McSpatialCalibs
             Get
-                Return Engine.SpatialCalibs
+                Return McEngine.Instance.SpatialCalibs
             End Get
         End Property
 
         Public ReadOnly Property Images As McImages
             Get
-                Return Engine.Images
+                Return McEngine.Instance.Images
             End Get
         End Property
 

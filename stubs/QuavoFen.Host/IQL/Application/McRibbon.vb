@@ -4,6 +4,13 @@ Imports DevComponents.DotNetBar
 
 Namespace QuavoFen.IQL.Application
     Public Class McRibbon
+        Public ReadOnly Property RecentDocuments As New List(Of String)
+
+        Public Sub AddToRecentDocuments(ByVal path As String, Optional ByVal pinned As Boolean = False)
+            RecentDocuments.Remove(path)
+            RecentDocuments.Insert(0, path)
+        End Sub
+
         ''' <summary>Items the user put on the quick access toolbar, by name.</summary>
         Public ReadOnly Property QuickToolbarItems As New QuickToolbarItemCollection()
 

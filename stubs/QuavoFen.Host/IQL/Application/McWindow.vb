@@ -1,14 +1,33 @@
-' Stand-in for the host's McWindow: a document window, its document and its view.
+' Stand-in for a host document window: a form (an MDI child of the main window) showing a document view.
+Imports System.Windows.Forms
+
 Namespace QuavoFen.IQL.Application
     Public Class McWindow
+        Inherits Form
         Implements Interop.IMcWindow
 
-        Public Sub New(ByVal document As IMcDocument, ByVal view As IMcDocumentView)
-            Me.Document = document
+        Public Sub New(ByVal view As IMcDocumentView, ByVal title As String)
             DocumentView = view
+            Document = TryCast(view, IMcDocument)
+            Text = title
+            DocumentViews(view.GetType().Name) = view
+            Dim c As Control = If(TryCast(view, Control), TryCast(view.Control, Control))
+            If c IsNot Nothing Then
+                c.Dock = DockStyle.Fill
+                Controls.Add(c)
+            End If
         End Sub
 
-        Public ReadOnly Property Document As IMcDocument Implements Interop.IMcWindow.Document
         Public ReadOnly Property DocumentView As IMcDocumentView
+
+        ''' <summary>The document shown (the view itself when it is its own document).</summary>
+        Public Property Document As IMcDocument Implements Interop.IMcWindow.Document
+        Public ReadOnly Property DocumentViews As New Dictionary(Of String, IMcDocumentView)
+
+        Public Shadows ReadOnly Property Name As String Implements Interop.IMcWindow.Name
+            Get
+                Return Text
+            End Get
+        End Property
     End Class
 End Namespace

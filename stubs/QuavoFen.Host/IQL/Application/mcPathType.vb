@@ -2,10 +2,14 @@
 Namespace QuavoFen.IQL.Application
     Public Enum mcPathType
         mcAppPath = 0
-        mcPathApplication = 1
-        mcUserInfoPath = 2
-        mcUserConfigPath = 3
-        mcPathTypeCalibrations = 4
-        Settings = 5
+        mcPathApplication = 10
+        mcUserInfoPath = 11
+        mcUserConfigPath = 12
+        mcPathTypeCalibrations = 13
+        Settings = 14
+        mcPathApp = 0
+        mcPathCurrSettings = 1
+        mcPathInitialization = 2
+        mcSetPath = 3
     End Enum
 End Namespace

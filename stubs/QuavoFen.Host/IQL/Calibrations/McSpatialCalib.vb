@@ -73,6 +73,8 @@ Namespace QuavoFen.IQL.Calibrations
         Public Property AngularOffset As Double
         Public Property PixelOriginX As Double
         Public Property PixelOriginY As Double
+        ''' <summary>True while an image or another calibration refers to it.</summary>
+        Public Property IsInUse As Boolean
 
         Public Function ToXml() As XElement
             Return New XElement("SpatialCalibration", New XAttribute("Name", Name), New XAttribute("PixelSizeX", PixelSizeX), New XAttribute("PixelSizeY", PixelSizeY),

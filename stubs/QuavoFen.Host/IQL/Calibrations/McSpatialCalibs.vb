@@ -64,6 +64,14 @@ Namespace QuavoFen.IQL.Calibrations
             RaiseEvent Close(calib)
         End Sub
 
+        ''' <summary>Adds a calibration derived from another, its pixel size scaled by the factors.</summary>
+        Public Function AddDerived(ByVal source As McSpatialCalib, ByVal factorX As Double, ByVal factorY As Double, ByVal temporary As Boolean) As McSpatialCalib
+            Dim c As New McSpatialCalib With {.Name = source.Name & " (derived)", .Unit = source.Unit, .UnitAbbrev = source.UnitAbbrev,
+                .PixelSizeX = source.PixelSizeX / factorX, .PixelSizeY = source.PixelSizeY / factorY}
+            Add(c)
+            Return c
+        End Function
+
         Friend Sub OnChanged(ByVal calib As McSpatialCalib, ByVal code As Integer)
             RaiseEvent Changed(calib, code)
         End Sub

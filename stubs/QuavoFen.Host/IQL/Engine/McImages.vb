@@ -10,9 +10,7 @@ Namespace QuavoFen.IQL.Engine
 
         ''' <summary>Opens an image file (PNG, TIFF, BMP, JPEG) as a new image.</summary>
         Public Function Open(ByVal fileName As String) As McImage
-            ' Read from memory, so the file is not kept open and the pixel format (grey or colour) stays.
-            Dim bmp As New System.Drawing.Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(fileName)))
-            Dim im As New McImage(bmp) With {.Name = IO.Path.GetFileName(fileName)}
+            Dim im As McImage = McImage.Open(fileName)
             Add(im)
             Return im
         End Function
@@ -20,5 +18,15 @@ Namespace QuavoFen.IQL.Engine
         Public Sub OnPropertyChanged(ByVal image As McImage, ByVal iProperty As Integer)
             RaiseEvent PropertyChanged(image, iProperty)
         End Sub
+
+        ''' <summary>Adds a new black image of the size, frames and quick type (grey or colour).</summary>
+        Public Overloads Function Add(ByVal name As String, ByVal width As Integer, ByVal height As Integer, ByVal frames As Integer, ByVal quickType As mcImageQuickTypes, Optional ByVal flags As mcImageCreateFlags = 0) As McImage
+            Dim im As New McImage() With {.Name = name}
+            For i As Integer = 1 To Math.Max(1, frames)
+                im.Bitmaps.Add(New System.Drawing.Bitmap(Math.Max(1, width), Math.Max(1, height)))
+            Next
+            Add(im)
+            Return im
+        End Function
     End Class
 End Namespace

@@ -1,4 +1,4 @@
-' Stand-in for the host's ButtonXExpandable: a button that shows more of a panel while checked.
+' Stand-in for QuavoFen.Controls.Common.Vb.ButtonXExpandable: the header button of a collapsible section.
 Namespace QuavoFen.Controls.Common.Vb
     Public Class ButtonXExpandable
         Inherits DevComponents.DotNetBar.ButtonX

@@ -16,6 +16,8 @@ Namespace QuavoFen.Controls.Common.Vb
             AddHandler _upDown.ValueChanged, Sub(s, e) RaiseEvent ValueChanged(Me, e)
         End Sub
 
+        Public Property Caption As String
+        Public Property Tooltip As String
         Public Property AutoSpin As Boolean
         Public Property ShowSlider As Boolean
         Public Property UpDownWidth As Long

@@ -8,17 +8,17 @@ Namespace QuavoFen.Controls.Common.Vb
         Inherits UserControl
         Implements System.ComponentModel.ISupportInitialize
 
-        Public Event ApplicationChanged(ByVal mcApplication As McApplication)
+        Public Event ApplicationChanged(ByVal mcApplication As Interop.McApplication)
 
-        Private _application As McApplication
+        Protected m_mcApplication As Interop.McApplication
         Private _tooltip As McSuperTooltip
 
         Public Property Application As McApplication
             Get
-                Return _application
+                Return TryCast(m_mcApplication, McApplication)
             End Get
             Set(ByVal value As McApplication)
-                _application = value
+                m_mcApplication = value
                 PassApplication(Me, value)
                 OnApplicationChanged(value)
             End Set
@@ -42,7 +42,7 @@ Namespace QuavoFen.Controls.Common.Vb
 
         Public ReadOnly Property ActiveImage As QuavoFen.IQL.Engine.McImage
             Get
-                Return If(_application Is Nothing, Nothing, _application.ActiveImage)
+                Return If(Application Is Nothing, Nothing, Application.ActiveImage)
             End Get
         End Property
 
@@ -52,6 +52,12 @@ Namespace QuavoFen.Controls.Common.Vb
                 Return _tooltip
             End Get
         End Property
+
+        ''' <summary>Gives a control or item a tooltip: a title and a body (text or lines).</summary>
+        Public Sub SetSuperToolTip(ByVal control As Object, Optional ByVal title As String = "DefName", Optional ByVal image As System.Drawing.Image = Nothing, Optional ByVal body As Object = "DefTooltip", Optional ByVal [module] As String = Nothing)
+            Dim text As String = If(TypeOf body Is String(), String.Join(vbCrLf, CType(body, String())), CStr(body))
+            MySuperTooltip.AddSuperTooltip(control, If(title = "DefName", "", title), image, text, [module])
+        End Sub
 
         Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
         End Sub

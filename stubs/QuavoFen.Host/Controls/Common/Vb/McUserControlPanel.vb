@@ -1,15 +1,40 @@
-' Stand-in for the host's McUserControlPanel: a panel (gadget) control; once it has the application it is initialized.
+' Stand-in for the host's McUserControlPanel: a panel (gadget) control; the host attaches it to the application
+' under a key, then it is initialized; activating it raises PanelActivated.
 Imports QuavoFen.IQL.Application
 
 Namespace QuavoFen.Controls.Common.Vb
     Public Class McUserControlPanel
         Inherits McUserControl
+        Implements IMcPanelControl
 
+        Public Event ApplicationWillChange(ByVal mcApplication As Interop.McApplication, ByVal mcNewApplication As Interop.McApplication)
         Public Event PanelInitialized(ByVal mcApp As Interop.McApplication)
+        Public Event PanelActivated()
+
+        Public Property ControlKey As String Implements IMcPanelControl.ControlKey
+        Public Property UserParams As Object
+
+        Public Sub Attach(ByVal app As Interop.McApplication, ByVal key As String, ByVal params As Object)
+            ControlKey = key
+            UserParams = params
+            RaiseEvent ApplicationWillChange(m_mcApplication, app)
+            Application = TryCast(app, McApplication)
+            If app IsNot Nothing Then LoadSettings(app)
+        End Sub
+
+        Public Sub Activate()
+            RaiseEvent PanelActivated()
+        End Sub
 
         Protected Overrides Sub OnApplicationChanged(ByVal app As McApplication)
             MyBase.OnApplicationChanged(app)
             If app IsNot Nothing Then RaiseEvent PanelInitialized(app)
+        End Sub
+
+        Public Overridable Sub LoadSettings(ByVal mcApplication As Interop.McApplication)
+        End Sub
+
+        Public Overridable Sub SaveSettings(ByVal mcApplication As Interop.McApplication)
         End Sub
     End Class
 End Namespace

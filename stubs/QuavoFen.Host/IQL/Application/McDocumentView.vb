@@ -1,0 +1,53 @@
+' Stand-in for the host's default document view: a control showing the image of an McView (its
+' active frame), refreshed as the view's image changes and while its pixels change (a live preview).
+Imports System.Windows.Forms
+
+Namespace QuavoFen.IQL.Application
+    Public Class McDocumentView
+        Inherits UserControl
+        Implements IMcDocumentView
+
+        Private ReadOnly _box As New PictureBox With {.Dock = DockStyle.Fill, .SizeMode = PictureBoxSizeMode.Zoom}
+        Private ReadOnly _timer As New Timer With {.Interval = 100}
+
+        Public Sub New(ByVal view As QuavoFen.IQL.Display.Viewer.McView)
+            Me.View = view
+            Controls.Add(_box)
+            AddHandler view.PropertyChanged, Sub(id) RefreshImage()
+            AddHandler _timer.Tick, Sub() RefreshImage()
+            _timer.Start()
+            RefreshImage()
+        End Sub
+
+        Public ReadOnly Property View As QuavoFen.IQL.Display.Viewer.McView
+
+        Public ReadOnly Property Control As Object Implements IMcDocumentView.Control
+            Get
+                Return View
+            End Get
+        End Property
+
+        ''' <summary>Shows the view's image as it is now.</summary>
+        Public Sub RefreshImage()
+            Dim img As QuavoFen.IQL.Engine.McImage = View.ImageToDisplay
+            Dim bmp As Drawing.Image = Nothing
+            If img IsNot Nothing AndAlso img.FrameCount > 0 Then bmp = img.Bitmaps(Math.Max(0, Math.Min(img.FrameCount - 1, img.ActiveFrameIndex)))
+            If _box.Image IsNot bmp Then _box.Image = bmp Else _box.Invalidate()
+        End Sub
+
+        Public Event ViewSettingsChanged As IMcDocumentView.ViewSettingsChangedEventHandler Implements IMcDocumentView.ViewSettingsChanged
+
+        ''' <summary>The image is shown to fit, so a new size is a new zoom (in percent).</summary>
+        Protected Overrides Sub OnResize(ByVal e As EventArgs)
+            MyBase.OnResize(e)
+            Dim img As QuavoFen.IQL.Engine.McImage = If(View Is Nothing, Nothing, View.ImageToDisplay)
+            If img Is Nothing OrElse img.Width = 0 OrElse img.Height = 0 Then Return
+            RaiseEvent ViewSettingsChanged(Me, New ViewSettingsChangedEventArgs(100 * Math.Min(Width / img.Width, Height / img.Height)))
+        End Sub
+
+        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+            If disposing Then _timer.Dispose()
+            MyBase.Dispose(disposing)
+        End Sub
+    End Class
+End Namespace

@@ -1,0 +1,102 @@
+' Stand-in for the display's graphic overlay of an image: a named list of graphic objects that
+' the display draws over the image.
+Namespace QuavoFen.IQL.Display.Overlays
+
+    Public Class McGraphOverlay
+        Implements IEnumerable(Of McGraphObj)
+
+        Public Event ObjectAboutToBeDeleted(ByVal Overlay As McGraphOverlay, ByVal [Object] As McGraphObj)
+
+        Private ReadOnly _items As New List(Of McGraphObj)
+
+        Public Sub New(ByVal name As String)
+            Me.Name = name
+        End Sub
+
+        Public ReadOnly Property Name As String
+        Public ReadOnly Property Views As New McOverlayViews()
+
+        ''' <summary>Adds an object of the given class name ("McGraphObjText", else a plain object).</summary>
+        Public Function Add(ByVal typeName As String, Optional ByVal flags As Integer = 0, Optional ByVal visible As Boolean = True) As McGraphObj
+            Dim o As McGraphObj = If(typeName = "McGraphObjText", New McGraphObjText(), New McGraphObj())
+            If typeName = "McGraphObjRect" Then o = New McGraphObjRect()
+            o.Overlay = Me
+            o.Style(mcGraphObjStyle.mcGraphObjStyleVisible) = If(visible, mcGraphObjStyle.mcGraphObjStyleVisible, 0)
+            _items.Add(o)
+            Return o
+        End Function
+
+        Public Sub Remove(ByVal o As McGraphObj)
+            RaiseEvent ObjectAboutToBeDeleted(Me, o)
+            _items.Remove(o)
+        End Sub
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Return _items.Count
+            End Get
+        End Property
+
+        Public Function GetEnumerator() As IEnumerator(Of McGraphObj) Implements IEnumerable(Of McGraphObj).GetEnumerator
+            Return _items.GetEnumerator()
+        End Function
+
+        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return _items.GetEnumerator()
+        End Function
+
+        Public Event ObjectMoved(ByVal Overlay As McGraphOverlay, ByVal GraphObject As McGraphObj)
+        Public Event ObjectHandleMoved(ByVal Overlay As McGraphOverlay, ByVal GraphObject As McGraphObj, ByVal Handle As Integer)
+        Public Event ToolDeselected(ByVal Overlay As McGraphOverlay, ByVal Tool As Object, ByVal GraphObjClassName As String, ByVal TemplateID As Integer)
+
+        Public Property Visible As Boolean = True
+        ''' <summary>The tool in use (McGraphToolSelect selects and moves objects).</summary>
+        Public Property Tool As String = ""
+
+        ''' <summary>The object at a position counted from 1.</summary>
+        Default Public ReadOnly Property Item(ByVal index As Integer) As McGraphObj
+            Get
+                Return If(index >= 1 AndAlso index <= _items.Count, _items(index - 1), Nothing)
+            End Get
+        End Property
+
+        Public Function SelectTool(ByVal toolName As String, ByVal className As String, ByVal templateId As Integer) As Boolean
+            Tool = toolName
+            Return True
+        End Function
+
+        ''' <summary>Moves an object (as a user drags it) and tells of it.</summary>
+        Public Sub MoveObject(ByVal o As McGraphObj, ByVal x As Single, ByVal y As Single)
+            o.SetPosition(x, y, True, False)
+            RaiseEvent ObjectMoved(Me, o)
+        End Sub
+
+        ''' <summary>Moves a handle of an object (as a user drags it) and tells of it.</summary>
+        Public Sub MoveHandle(ByVal o As McGraphObj, ByVal handle As Integer, ByVal x As Single, ByVal y As Single)
+            o.SetHandle(CType(handle, mcHandleNumber), x, y, True, False)
+            RaiseEvent ObjectHandleMoved(Me, o, handle)
+        End Sub
+    End Class
+
+    ''' <summary>Which viewer groups draw the overlay.</summary>
+    Public Class McOverlayViews
+        Public Property ViewerGroupsToTrack As Integer
+
+        Private ReadOnly _views As New List(Of Object)
+
+        Public Sub RemoveAll()
+            _views.Clear()
+        End Sub
+
+        Public Sub Add(ByVal view As Object)
+            _views.Add(view)
+        End Sub
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Return _views.Count
+            End Get
+        End Property
+    End Class
+
+End Namespace

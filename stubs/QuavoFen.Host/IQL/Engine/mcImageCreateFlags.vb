@@ -1,0 +1,9 @@
+' Stand-in for the engine's image-creation flags.
+Namespace QuavoFen.IQL.Engine
+    <Flags>
+    Public Enum mcImageCreateFlags
+        mcicfDefault = 0
+        mcicfNotVisible = 1
+        mcImageCreateAlloc = 2
+    End Enum
+End Namespace
