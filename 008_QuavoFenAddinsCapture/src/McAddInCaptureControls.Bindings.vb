@@ -39,13 +39,14 @@ Partial Public Class McAddInCaptureControls
     End Property
     Public ReadOnly Property CurrentDevicesInfo() As ArrayList
         Get
-            ' The list is only valid after InitializeCapture. A failed initialisation yields
-            ' Nothing, so callers must handle that as well as an empty list.
+            ' The list is read again from the capture object, so a change of the EnableSimulation
+            ' setting shows at once. A failed initialisation yields Nothing, so callers must handle
+            ' that as well as an empty list.
             If m_Capture Is Nothing Then
                 Call InitializeCapture()
                 If m_Capture Is Nothing Then Return Nothing
             End If
-            Return m_DeviceInfoList
+            Return GetCurrentDeviceInfo()
         End Get
     End Property
     Public ReadOnly Property IsAcquiring(ByVal CaptDevice As Object) As Boolean Implements IMcAddInCaptureControls.IsAcquiring

@@ -779,7 +779,7 @@ Imports QuavoFen.IQL.Capture
 	Private Sub AppAfterInitialize(ByVal Starting As Boolean)
 		InitSettings()
 	End Sub
-	Private Sub m_App_SettingChanged(ByVal [Module] As String, ByVal Section As String, ByVal Key As String, ByVal Value As Object)
+	Private Sub m_App_SettingChanged(ByVal [Module] As String, ByVal Section As String, ByVal Key As String, ByVal Value As Object) Handles m_App.SettingChanged
 		If [Module] = My.Resources.Resources._sModule AndAlso Section = "Global" AndAlso Key = "EnableSimulation" Then
 			' InitCapture returns early while this flag is set. Clearing it forces the add-in
 			' connection, device list and active device to be rebuilt.

@@ -36,9 +36,15 @@ Namespace QuavoFen.IQL.Application
         ''' <summary>The window whose title is this name (Nothing when there is none).</summary>
         Default Public ReadOnly Property Item(ByVal name As String, Optional ByVal index As Integer = -1) As McWindow
             Get
-                Return _items.FirstOrDefault(Function(w) w.Text = name)
+                Return _items.FirstOrDefault(Function(w) w.Text = name OrElse ImageName(w) = name)
             End Get
         End Property
+
+        ''' <summary>The name of the image a window shows (Nothing when it shows none).</summary>
+        Private Shared Function ImageName(ByVal w As McWindow) As String
+            Dim v As QuavoFen.IQL.Display.Viewer.McView = TryCast(w.DocumentView.Control, QuavoFen.IQL.Display.Viewer.McView)
+            Return If(v IsNot Nothing AndAlso v.ImageToDisplay IsNot Nothing, v.ImageToDisplay.Name, Nothing)
+        End Function
 
         Public ReadOnly Property Count As Integer
             Get

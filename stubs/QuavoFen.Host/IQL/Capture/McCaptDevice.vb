@@ -37,6 +37,7 @@ Namespace QuavoFen.IQL.Capture
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrExposure, "Exposure", 20.0, 0.1, 10000.0, 0.1))
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrGain, "Gain", 1.0, 1.0, 10.0, 0.1))
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrBinning, "Binning", New Integer() {1, 1}, 1, 4, 1))
+                .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrFrameInterpretation, "Interpretation", CInt(QuavoFen.IQL.Engine.mcInterpretation.mcInterpretationRGB8), supportPvw:=False))
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrBitsPerPixel, "BitDepth", 8, 8, 8, 1, New Object() {8}, New String() {"8 bit"}, False))
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrFrameRegion, "Region", New Integer() {0, 0, FullWidth, FullHeight}, supportPvw:=False))
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrWhiteBalance, "WhiteBalance", New Double() {1.0, 1.0, 1.0}, 0.1, 4.0, 0.01, supportPvw:=False))
@@ -84,6 +85,13 @@ Namespace QuavoFen.IQL.Capture
             StopTimer(_snapTimer)
             StopTimer(_streamTimer)
             _IsOpen = False
+        End Sub
+
+        ''' <summary>An acquired image joins the engine's images and shows in a new document window of the application.</summary>
+        Private Shared Sub ShowNewImage(ByVal img As McImage)
+            McEngine.Instance.Images.Add(img)
+            Dim app As QuavoFen.IQL.Application.McApplication = QuavoFen.IQL.Application.McApplication.ThisApplication
+            If app IsNot Nothing Then app.Windows.Add(app.Controllers.CreateDocumentView(img, "McImageView"))
         End Sub
 
         ''' <summary>A device that belongs to no capture manager (its values only).</summary>
@@ -163,6 +171,10 @@ Namespace QuavoFen.IQL.Capture
             If Not IsOpen Then Throw New InvalidOperationException(DevName & " is not open")
             _capture.OnBeforePreview(Me, PreviewWindow, CType(CInt(If(PreviewType, 0)), mcCaptPreviewWinType))
             _PreviewImage = MakeFrame(True)
+            Dim view As QuavoFen.IQL.Display.Viewer.McView = TryCast(PreviewWindow, QuavoFen.IQL.Display.Viewer.McView)
+            If view IsNot Nothing Then
+                If view.ImageToDisplay IsNot Nothing Then _PreviewImage = view.ImageToDisplay Else view.SetImageToDisplay(_PreviewImage)
+            End If
             _IsPreviewOn = True
             _previewWindow = PreviewWindow
             _previewType = CType(CInt(If(PreviewType, 0)), mcCaptPreviewWinType)
@@ -203,6 +215,7 @@ Namespace QuavoFen.IQL.Capture
             bTurnPreviewBack = IsPreviewOn
             Dim img As McImage = If(bAbort, Nothing, _snapImage)
             _snapImage = Nothing
+            If img IsNot Nothing Then ShowNewImage(img)
             Return img
         End Function
 
@@ -240,6 +253,7 @@ Namespace QuavoFen.IQL.Capture
             For i As Integer = 1 To Frames.Count - 1
                 img.Bitmaps.Add(Frames(i).Image.Bitmaps(0))
             Next
+            ShowNewImage(img)
             Return img
         End Function
 

@@ -18,10 +18,12 @@ Namespace QuavoFen.IQL.Capture
         Public Sub New()
             Devices = New McCaptDevices()
             Devices.Add(New McCaptDevice(Me, SimulationDeviceName, 0))
+            _active = Devices(0)
         End Sub
 
         Public ReadOnly Property Devices As McCaptDevices Implements IMcCapture.Devices
 
+        ''' <summary>The device chosen last (at first the first device; it opens when it is selected).</summary>
         Public ReadOnly Property ActiveDevice As McCaptDevice Implements IMcCapture.ActiveDevice
             Get
                 Return _active
