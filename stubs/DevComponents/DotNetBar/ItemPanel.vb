@@ -21,7 +21,7 @@ Namespace DevComponents.DotNetBar
                                       End Sub
         End Sub
 
-        Public ReadOnly Property Items As New SubItemsCollection(Nothing)
+        Public ReadOnly Property Items As New SubItemsCollection(CType(Nothing, BaseItem))
         Public Property LicenseKey As String
         Public ReadOnly Property BackgroundStyle As New ElementStyle()
         Public Property ContainerControlProcessDialogKey As Boolean

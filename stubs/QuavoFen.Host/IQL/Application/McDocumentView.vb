@@ -35,6 +35,16 @@ Namespace QuavoFen.IQL.Application
             If _box.Image IsNot bmp Then _box.Image = bmp Else _box.Invalidate()
         End Sub
 
+        Public Event ViewSettingsChanged As IMcDocumentView.ViewSettingsChangedEventHandler Implements IMcDocumentView.ViewSettingsChanged
+
+        ''' <summary>The image is shown to fit, so a new size is a new zoom (in percent).</summary>
+        Protected Overrides Sub OnResize(ByVal e As EventArgs)
+            MyBase.OnResize(e)
+            Dim img As QuavoFen.IQL.Engine.McImage = If(View Is Nothing, Nothing, View.ImageToDisplay)
+            If img Is Nothing OrElse img.Width = 0 OrElse img.Height = 0 Then Return
+            RaiseEvent ViewSettingsChanged(Me, New ViewSettingsChangedEventArgs(100 * Math.Min(Width / img.Width, Height / img.Height)))
+        End Sub
+
         Protected Overrides Sub Dispose(ByVal disposing As Boolean)
             If disposing Then _timer.Dispose()
             MyBase.Dispose(disposing)

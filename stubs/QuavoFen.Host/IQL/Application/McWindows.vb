@@ -8,6 +8,8 @@ Namespace QuavoFen.IQL.Application
 
         Public Delegate Sub BeforeCloseEventHandler(ByVal Window As Interop.IMcWindow, ByRef bCancel As Boolean)
         Public Event BeforeClose As BeforeCloseEventHandler
+        Public Event Activating(ByVal Window As Interop.IMcWindow, ByRef bHandled As Boolean)
+        Public Event Deactivating(ByVal Window As Interop.IMcWindow, ByRef bHandled As Boolean)
 
         Private ReadOnly _app As McApplication
         Private ReadOnly _items As New List(Of McWindow)
@@ -26,19 +28,42 @@ Namespace QuavoFen.IQL.Application
                                           RaiseEvent BeforeClose(w, cancel)
                                           e.Cancel = cancel
                                       End Sub
-            AddHandler w.FormClosed, Sub() _items.Remove(w)
+            AddHandler w.FormClosed, Sub()
+                                         _items.Remove(w)
+                                         If ActiveWindow Is w Then Activate(Nothing)
+                                     End Sub
+            AddHandler w.Activated, Sub() Activate(w)
             Dim main As Form = _app.MainForm
             If main IsNot Nothing AndAlso main.IsMdiContainer Then w.MdiParent = main
             w.Show()
+            Activate(w)
             Return w
         End Function
+
+        Public ReadOnly Property ActiveWindow As McWindow
+
+        ''' <summary>Makes a window the active one (Nothing: none is): its document becomes the application's active document.</summary>
+        Public Sub Activate(ByVal window As McWindow)
+            If window Is _ActiveWindow Then Return
+            Dim handled As Boolean
+            If _ActiveWindow IsNot Nothing Then RaiseEvent Deactivating(_ActiveWindow, handled)
+            _ActiveWindow = window
+            _app.ActiveDocument = If(window Is Nothing, Nothing, window.Document)
+            If window IsNot Nothing Then RaiseEvent Activating(window, handled)
+        End Sub
 
         ''' <summary>The window whose title is this name (Nothing when there is none).</summary>
         Default Public ReadOnly Property Item(ByVal name As String, Optional ByVal index As Integer = -1) As McWindow
             Get
-                Return _items.FirstOrDefault(Function(w) w.Text = name)
+                Return _items.FirstOrDefault(Function(w) w.Text = name OrElse ImageName(w) = name)
             End Get
         End Property
+
+        ''' <summary>The name of the image a window shows (Nothing when it shows none).</summary>
+        Private Shared Function ImageName(ByVal w As McWindow) As String
+            Dim v As QuavoFen.IQL.Display.Viewer.McView = TryCast(w.DocumentView.Control, QuavoFen.IQL.Display.Viewer.McView)
+            Return If(v IsNot Nothing AndAlso v.ImageToDisplay IsNot Nothing, v.ImageToDisplay.Name, Nothing)
+        End Function
 
         Public ReadOnly Property Count As Integer
             Get

@@ -1,6 +1,12 @@
-' Stand-in for the host's kinds of program folders.
+' Stand-in for the host's mcPathType: the folders that McApplication.Path gives (several names for one folder).
 Namespace QuavoFen.IQL.Application
     Public Enum mcPathType
+        mcAppPath = 0
+        mcPathApplication = 10
+        mcUserInfoPath = 11
+        mcUserConfigPath = 12
+        mcPathTypeCalibrations = 13
+        Settings = 14
         mcPathApp = 0
         mcPathCurrSettings = 1
         mcPathInitialization = 2
@@ -8,19 +14,13 @@ Namespace QuavoFen.IQL.Application
         MC_PATH_USERDOCS = 4
         MeasurementsPath = 5
         OptionsPath = 6
-        Settings = 7
-        mcAppPath = 8
-        mcData = 9
-        mcMicroscopyConfigPath = 10
-        mcPTImages = 11
-        mcPTMacros = 12
-        mcPTPath = 13
-        mcPTPrivateSettings = 14
-        mcPathApplication = 15
-        mcPathCapture = 16
-        mcPathCurrentDocumentsDirectory = 17
-        mcPathTypeCalibrations = 18
-        mcUserConfigPath = 19
-        mcUserInfoPath = 20
+        mcData = 7
+        mcMicroscopyConfigPath = 8
+        mcPTImages = 9
+        mcPTMacros = 15
+        mcPTPath = 16
+        mcPTPrivateSettings = 17
+        mcPathCapture = 18
+        mcPathCurrentDocumentsDirectory = 19
     End Enum
 End Namespace

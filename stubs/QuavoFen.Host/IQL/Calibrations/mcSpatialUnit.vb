@@ -1,32 +1,34 @@
-' Stand-in for the host's mcSpatialUnit enumeration (the values its callers name).
+' Stand-in for the host's mcSpatialUnit: units of a spatial calibration.
 Namespace QuavoFen.IQL.Calibrations
     Public Enum mcSpatialUnit
-        eCalibPixelUnit = 0
-        mcSpatialUnitUserDefined = 1
-        mcSpatialUnitcentimeter = 2
-        mcSpatialUnitfoot = 3
-        mcSpatialUnitinch = 4
-        mcSpatialUnitkilometer = 5
-        mcSpatialUnitmeter = 6
-        mcSpatialUnitmicrometer = 7
-        mcSpatialUnitmil = 8
-        mcSpatialUnitmile = 9
-        mcSpatialUnitmillimeter = 10
-        mcSpatialUnitnanometer = 11
-        mcSpatialUnityard = 12
-        mcUnitCentimeter = 13
-        mcUnitFoot = 14
-        mcUnitInch = 15
-        mcUnitKilometer = 16
-        mcUnitMeter = 17
-        mcUnitMicrometer = 18
-        mcUnitMil = 19
-        mcUnitMile = 20
-        mcUnitMillimeter = 21
-        mcUnitNanometer = 22
-        mcUnitYard = 23
-        msuMicrometer = 24
-        muPixel = 25
-        um = 26
+        mcSpatialUnitPixel = 0
+        mcSpatialUnitMicron = 1
+        mcSpatialUnitMillimeter = 2
+        mcSpatialUnitUserDefined = 99
+        eCalibPixelUnit = 3
+        mcSpatialUnitcentimeter = 4
+        mcSpatialUnitfoot = 5
+        mcSpatialUnitinch = 6
+        mcSpatialUnitkilometer = 7
+        mcSpatialUnitmeter = 8
+        mcSpatialUnitmicrometer = 9
+        mcSpatialUnitmil = 10
+        mcSpatialUnitmile = 11
+        mcSpatialUnitnanometer = 12
+        mcSpatialUnityard = 13
+        mcUnitCentimeter = 14
+        mcUnitFoot = 15
+        mcUnitInch = 16
+        mcUnitKilometer = 17
+        mcUnitMeter = 18
+        mcUnitMicrometer = 19
+        mcUnitMil = 20
+        mcUnitMile = 21
+        mcUnitMillimeter = 22
+        mcUnitNanometer = 23
+        mcUnitYard = 24
+        msuMicrometer = 25
+        muPixel = 26
+        um = 27
     End Enum
 End Namespace

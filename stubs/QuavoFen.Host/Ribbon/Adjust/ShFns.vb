@@ -24,6 +24,12 @@ Namespace QuavoFen.Ribbon.Adjust
             Return If(defaultColor.IsEmpty, Color.White, defaultColor)
         End Function
 
+        ''' <summary>The value with the given digits after the decimal point; unless fixed, trailing zeros are dropped.</summary>
+        Public Shared Function Format(ByVal value As Double, ByVal digits As Integer, ByVal fixedDigits As Boolean) As String
+            If fixedDigits Then Return value.ToString("F" & digits)
+            Return Math.Round(value, digits).ToString("0." & New String("#"c, Math.Max(digits, 0)))
+        End Function
+
         Public Shared Function ColorFrom(ByVal tint As Integer) As Color
             Return ColorTranslator.FromOle(tint)
         End Function

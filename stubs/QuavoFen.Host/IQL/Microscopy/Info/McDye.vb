@@ -10,7 +10,6 @@ Namespace QuavoFen.IQL.Microscopy.Info
 
         ''' <summary>The image property names a dye writes, in the namespace "".</summary>
         Public Shared ReadOnly ImagePropertyNames As String() = {"Dye", "EmissionWavelength", "ExcitationWavelength"}
-        Public Const TintProperty As String = "Tint"
 
         Public Property Name As String
             Get
@@ -53,11 +52,11 @@ Namespace QuavoFen.IQL.Microscopy.Info
 
         ''' <summary>Shows the image in the dye's colour (its display tint).</summary>
         Public Sub ApplyTint(ByVal image As McImage)
-            image.Properties(TintProperty, "") = Tint
+            image.LookupTable.DisplayTint = Tint
         End Sub
 
         Public Sub RemoveTint(ByVal image As McImage)
-            image.Properties.Remove(TintProperty, "")
+            image.LookupTable.DisplayTint = -1
         End Sub
 
         Friend Function ToXml() As XElement
