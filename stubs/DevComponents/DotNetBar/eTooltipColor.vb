@@ -2,5 +2,6 @@
 Namespace DevComponents.DotNetBar
     Public Enum eTooltipColor
         Office2003
+        [Default]
     End Enum
 End Namespace

@@ -1,0 +1,8 @@
+' Stand-in for the host's interaction kinds of a command.
+Namespace QuavoFen.IQL.Application
+    <Flags>
+    Public Enum InteractionFlags
+        None = 0
+        MouseResponsiveDrag = 1
+    End Enum
+End Namespace

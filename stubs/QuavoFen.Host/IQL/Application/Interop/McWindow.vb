@@ -1,0 +1,12 @@
+' Stand-in for the host's document-window interop interface: a window and its document. It is
+' held in a module so that a file importing both QuavoFen.IQL.Application and its Interop
+' namespace still means the window class by the plain name McWindow.
+Namespace QuavoFen.IQL.Application.Interop
+    <HideModuleName>
+    Public Module InteropWindow
+    Public Interface McWindow
+        Inherits IMcWindow
+        ReadOnly Property Document As IMcDocument
+    End Interface
+    End Module
+End Namespace

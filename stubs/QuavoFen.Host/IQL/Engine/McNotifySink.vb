@@ -1,0 +1,9 @@
+' Stand-in for the engine's notification sink interface: it receives the special notifications
+' of the object it is attached to.
+Namespace QuavoFen.IQL.Engine
+    Public Interface McNotifySink
+        Event SpecialNotify(ByVal pmcobjSource As Object, ByVal NotifyCode As Integer, ByVal Param As Object, ByRef pbCancel As Boolean)
+        Sub AttachToObject(ByVal source As Object)
+        Sub DetachFromObject(ByVal source As Object)
+    End Interface
+End Namespace
