@@ -15,12 +15,12 @@ Public Class MMClasses
     End Sub
 
     ''' <summary>The class of this value; a value with no class yet gets a new one.</summary>
-    Default Public ReadOnly Property Item(ByVal value As Integer) As MMClassDescr
+    Default Public ReadOnly Property Item(ByVal classValue As Integer) As MMClassDescr
         Get
             Dim cd As MMClassDescr = Nothing
-            If Not Items.TryGetValue(value, cd) Then
-                cd = NewClass(value, Nothing)
-                Items.Add(value, cd)
+            If Not Items.TryGetValue(classValue, cd) Then
+                cd = NewClass(classValue, Nothing)
+                Items.Add(classValue, cd)
                 RaiseEvent ClassesChanged()
             End If
             Return cd

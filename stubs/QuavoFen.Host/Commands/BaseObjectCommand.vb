@@ -5,7 +5,7 @@ Imports System.Reflection
 Imports QuavoFen.IQL.Application
 
 Namespace QuavoFen.Commands
-    Public Class BaseObjectCommand(Of P As Structure)
+    Public Class BaseObjectCommand(Of P)
         Inherits McCommandExtended
 
         ''' <summary>The properties set on this command, in the order they were set.</summary>
@@ -34,7 +34,7 @@ Namespace QuavoFen.Commands
         End Sub
 
         ''' <summary>Sets each property set on this command on the given object.</summary>
-        Public Sub ApplyProperties(ByVal toObj As Object)
+        Public Overridable Sub ApplyProperties(ByVal toObj As Object)
             For Each prop As P In _propertiesToSet.ToList()
                 ApplyProperty(toObj, prop)
             Next

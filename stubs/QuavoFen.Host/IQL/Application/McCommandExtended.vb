@@ -76,7 +76,7 @@ Namespace QuavoFen.IQL.Application
         End Sub
 
         ''' <summary>Called by the Run overloads before they set the inputs.</summary>
-        Protected Overridable Sub OnRunning()
+        Public Overridable Sub OnRunning()
         End Sub
 
         ''' <summary>May this older recorded command take this one's properties instead of a new record.</summary>
@@ -119,6 +119,17 @@ Namespace QuavoFen.IQL.Application
             If TypeOf value Is IConvertible Then Return Convert.ToString(value, Globalization.CultureInfo.InvariantCulture)
             Return "Nothing"
         End Function
+
+        ''' <summary>The text that asks the user for the command's input.</summary>
+        Public Overridable Property Prompt As String = ""
+
+        ''' <summary>Raised before the command changes its target, so that an undo step can be saved.</summary>
+        Public Event SaveUndoState(ByVal commandSource As DevComponents.DotNetBar.ICommandSource, ByVal e As EventArgs)
+
+        ''' <summary>Saves an undo step before the command changes its target (raises SaveUndoState).</summary>
+        Protected Overridable Sub OnSaveUndoState(ByVal commandSource As DevComponents.DotNetBar.ICommandSource, ByVal e As EventArgs)
+            RaiseEvent SaveUndoState(commandSource, e)
+        End Sub
     End Class
 
 End Namespace

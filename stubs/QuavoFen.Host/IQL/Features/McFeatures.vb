@@ -23,9 +23,13 @@ Namespace QuavoFen.IQL.Features
             End Get
         End Property
 
+        Public Event FeatureRemoved(ByVal FeaturesObject As IMcFeatures, ByVal Index As Integer)
+        Public Event Restructured(ByVal FeaturesObject As IMcFeatures, ByVal FeatureCount As Integer)
+
         Public Overridable Sub Reset()
             Items.Clear()
             _ids.Clear()
+            RaiseEvent Restructured(Me, 0)
         End Sub
 
         ''' <summary>Fills points with the feature's points (SINGLEPOINT()); returns their number.</summary>
@@ -99,6 +103,7 @@ Namespace QuavoFen.IQL.Features
             ElseIf index < Items.Count Then
                 Items.RemoveAt(index)
                 _ids.RemoveAt(index)
+                RaiseEvent FeatureRemoved(Me, index)
             End If
         End Sub
 
@@ -126,6 +131,7 @@ Namespace QuavoFen.IQL.Features
             For Each f As List(Of PointF) In source.Items.ToList()
                 SetFeaturePoints(Items.Count, f)
             Next
+            RaiseEvent Restructured(Me, Items.Count)
         End Sub
 
         ''' <summary>A new container of the same kind with the same features.</summary>
@@ -229,7 +235,7 @@ Namespace QuavoFen.IQL.Features
         ''' feature's bounding box.
         ''' </summary>
         Public Function DisplayedObjects(Optional ByVal index As Integer = -1, Optional ByVal overlay As QuavoFen.IQL.Display.Overlays.McGraphOverlay = Nothing,
-                                         Optional ByVal reserved As Object = Nothing, Optional ByVal flags As Integer = 0) As QuavoFen.IQL.Display.Overlays.McDisplayedObjects
+                                         Optional ByVal reserved As Object = Nothing, Optional ByVal flags As Integer = 0) As McDisplayedObjects
             Dim overlays As IEnumerable(Of QuavoFen.IQL.Display.Overlays.McGraphOverlay) = If(overlay Is Nothing, DisplayOverlays, New QuavoFen.IQL.Display.Overlays.McGraphOverlay() {overlay})
             Dim indexes As IEnumerable(Of Integer) = If(index < 0, Enumerable.Range(0, Items.Count), New Integer() {index})
             Dim objs As New List(Of QuavoFen.IQL.Display.Overlays.McGraphObj)
@@ -249,7 +255,7 @@ Namespace QuavoFen.IQL.Features
                     objs.Add(o)
                 Next
             Next
-            Return New QuavoFen.IQL.Display.Overlays.McDisplayedObjects(objs)
+            Return New McDisplayedObjects(objs)
         End Function
     End Class
 

@@ -76,6 +76,28 @@ Namespace QuavoFen.IQL.Display.Overlays
             o.SetHandle(CType(handle, mcHandleNumber), x, y, True, False)
             RaiseEvent ObjectHandleMoved(Me, o, handle)
         End Sub
+
+        Public Event ObjectCreated(ByVal Overlay As McGraphOverlay, ByVal [Object] As McGraphObj)
+        Public Event ObjectSelected(ByVal Overlay As McGraphOverlay, ByVal [Object] As McGraphObj)
+        Public Event ObjectPropertyChanged(ByVal Overlay As McGraphOverlay, ByVal [Object] As McGraphObj, ByVal propertyId As Integer)
+        Public Event MoveSelected(ByVal Overlay As McGraphOverlay, ByVal [Object] As McGraphObj, ByVal AboutToMove As Integer)
+        Public Event ToolSelected(ByVal Overlay As McGraphOverlay, ByVal Tool As Object, ByVal GraphObjClassName As String, ByVal TemplateID As Integer)
+
+        ''' <summary>A user finished drawing an object with the active tool: it is added and told of.</summary>
+        Public Function CompleteDrawing(ByVal typeName As String, ByVal near As Drawing.PointF, ByVal far As Drawing.PointF) As McGraphObj
+            Dim o As McGraphObj = Add(typeName)
+            o.Near = near
+            o.Far = far
+            o.NotifyCreationComplete()
+            RaiseEvent ObjectCreated(Me, o)
+            Return o
+        End Function
+
+        ''' <summary>A user selected an object (a click with the selection tool).</summary>
+        Public Sub SelectObject(ByVal o As McGraphObj)
+            o.Selected = True
+            RaiseEvent ObjectSelected(Me, o)
+        End Sub
     End Class
 
     ''' <summary>Which viewer groups draw the overlay.</summary>

@@ -1,6 +1,8 @@
-' Stand-in for the display's graphic objects that show features: the objects of some features
+' Stand-in for the engine's displayed objects: the graphic objects that show features: the objects of some features
 ' of a container on an overlay. Each setter applies to every object of the set.
-Namespace QuavoFen.IQL.Display.Overlays
+Imports QuavoFen.IQL.Display.Overlays
+
+Namespace QuavoFen.IQL.Features
     Public Class McDisplayedObjects
         Implements IEnumerable(Of McGraphObj)
 
