@@ -25,7 +25,19 @@ Public Class SystemSettingsTests
         Windows.Forms.Application.DoEvents()
     End Sub
 
+    ''' <summary>Takes back what the test made (lenses named "Test ...", calibrations, the active lens and dye), so the saved files stay as they were.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
+        For Each l As McLens In _app.Lenses.Where(Function(x) x.Name.StartsWith("Test ")).ToList()
+            _app.Lenses.Remove(l.Name)
+        Next
+        For Each c As McSpatialCalib In _app.SpatialCalibs.Where(Function(x) x.Name.StartsWith("Test ")).ToList()
+            _app.SpatialCalibs.Remove(c)
+        Next
+        LensCals.ActiveCameraLens = Nothing
+        LensCals.ActiveCameraDye = Nothing
+        LensCals.SystemCameraCalib = Nothing
+        _app.Lenses.ActiveLens = Nothing
+        _app.Dyes.ActiveDye = Nothing
         QuavoFen.Start.Program.Shutdown(_app)
         _window.Dispose()
         Directory.Delete(_temp, True)
@@ -94,7 +106,7 @@ Public Class SystemSettingsTests
     End Function
 
     Private Shared Sub SelectItem(ByVal combo As ComboBox, ByVal text As String)
-        combo.SelectedIndex = combo.Items.Cast(Of Object)().ToList().FindIndex(Function(i) i.ToString() = text)
+        combo.SelectedIndex = combo.Items.Cast(Of Object)().ToList().FindIndex(Function(i) combo.GetItemText(i) = text)
     End Sub
 #End Region
 
@@ -103,23 +115,22 @@ Public Class SystemSettingsTests
     Public Sub ConnectLoadsLensesAndDyesAndDisconnectSavesThem()
         Assert.NotEqual(0, _app.Lenses.Count)
         Assert.NotNull(_app.Dyes("DAPI"))
-        Dim lens As McLens = NewLens("Saved on disconnect", 25)
+        Dim lens As McLens = NewLens("Test saved on disconnect", 25)
         QuavoFen.Start.Program.Shutdown(_app)
         Dim saved As String = File.ReadAllText(Path.Combine(_app.Path(mcPathType.mcUserInfoPath), "Lenses.xml"))
-        Assert.Contains("Saved on disconnect", saved)
-        _app.Lenses.Remove(lens.Name)
+        Assert.Contains("Test saved on disconnect", saved)
         _app.AddIns("QuavoFen.Addins.SystemSettings.McSystemSettings").Connect = True
     End Sub
 
     ' Job 2: the ribbon bar picks the active lens and dye and applies them to the opened image.
     <Fact>
     Public Sub RibbonBarPicksAndAppliesLensAndDye()
-        Dim lens As McLens = NewLens("Ribbon lens", 20)
+        Dim lens As McLens = NewLens("Test ribbon lens", 20)
         Dim im As McImage = OpenImage(True)
         Dim lenses As ComboBoxItem = CType(RibbonItem("ItemContainerLens", "ComboBoxItemLenses"), ComboBoxItem)
         lenses.Expanded = True
         lenses.Expanded = False
-        SelectItem(CType(lenses.ItemControl, ComboBox), "Ribbon lens")
+        SelectItem(CType(lenses.ItemControl, ComboBox), "Test ribbon lens")
         Assert.Same(lens, LensCals.ActiveCameraLens)
         Assert.Same(lens, _app.Lenses.ActiveLens)
         CType(RibbonItem("ItemContainerLens", "ButtonItemApplyLens").ItemControl, Button).PerformClick()
@@ -137,11 +148,11 @@ Public Class SystemSettingsTests
     Public Sub RibbonBarPicksCalibrationShowsMagnificationAndOpensPanels()
         _app.Settings("Application", "General").Set("SystemSettingsEx", 15)
         SelectItem(CType(RibbonItem("ItemContainerLens", "ComboBoxItemLenses").ItemControl, ComboBox), "(None)")
-        Dim cal As McSpatialCalib = NewCalib("Ribbon calibration", 0.5)
+        Dim cal As McSpatialCalib = NewCalib("Test ribbon calibration", 0.5)
         Dim im As McImage = OpenImage(False)
         Dim calCombo As ComboBoxItem = CType(RibbonItem("ItemContainerSpatial", "ComboBoxItemSysCalRibbon"), ComboBoxItem)
         Assert.True(calCombo.Visible)
-        SelectItem(CType(calCombo.ItemControl, ComboBox), "Ribbon calibration")
+        SelectItem(CType(calCombo.ItemControl, ComboBox), "Test ribbon calibration")
         Assert.Same(cal, _app.SpatialCalibs.SystemCalib)
         CType(RibbonItem("ItemContainerSpatial", "m_BtnApplySpatialCalibration").ItemControl, Button).PerformClick()
         Assert.Same(cal, im.SpatialCalibration)
@@ -161,5 +172,238 @@ Public Class SystemSettingsTests
         Assert.Single(_window.SideDock.Controls.OfType(Of QuavoFen.Addins.SCalibration.SpatialCalibrationPanel)())
         Assert.Single(_window.SideDock.Controls.OfType(Of LensList)())
         Assert.Single(_window.SideDock.Controls.OfType(Of DyesEditorPanel)())
+    End Sub
+    ' Job 3: the lens panel creates a lens, edits it, derives its calibration from another lens, sets it active, deletes it.
+    <Fact>
+    Public Sub LensPanelCreatesEditsDerivesAndDeletesALens()
+        Dim baseLens As McLens = NewLens("Test base lens", 10)
+        LensCals.SetCal(baseLens, NewCalib("Test base calibration", 1.0))
+        Dim panel As LensList = ShowLensPanel()
+        Dim count As Integer = _app.Lenses.Count
+        CType(BarItem(panel, "BarLens", "ButtonItemNewLens").ItemControl, Button).PerformClick()
+        Assert.Equal(count + 1, _app.Lenses.Count)
+        Dim lens As McLens = _app.Lenses(count)
+
+        Find(Of QuavoFen.Controls.Common.Vb.McNumericUpDownForm)(panel, "McNumericUpDownFormMagn").Value = 40
+        Find(Of ComboBox)(panel, "ComboBoxExMedium").Text = "Water"
+        Assert.Equal(40.0, lens.Magnification)
+        Assert.Equal(1.3333, lens.RefractiveIndex)
+        Assert.Contains(".Magnification = 40", _app.RecordedCode.ToString())
+
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick, Sub()
+                                   Dim dlg As DerivedCalibrationDlg = Windows.Forms.Application.OpenForms.OfType(Of DerivedCalibrationDlg)().FirstOrDefault()
+                                   If dlg Is Nothing OrElse Not dlg.Visible Then Return
+                                   timer.Stop()
+                                   dlg.TextBoxCalName.Text = "Test derived calibration"
+                                   Find(Of Button)(dlg, "ButtonOk").PerformClick()
+                               End Sub
+        timer.Start()
+        SelectItem(Find(Of ComboBox)(panel, "ComboBoxExSpatial"), "Derived from Test base lens")
+        Dim derived As McSpatialCalib = LensCals.GetCal(lens)
+        Assert.Equal("Test derived calibration", derived.Name)
+        Assert.Equal(0.25, derived.PixelSizeX, 6)
+
+        Find(Of Button)(panel, "ButtonXActive").PerformClick()
+        Assert.Same(lens, LensCals.ActiveCameraLens)
+        CType(BarItem(panel, "BarLens", "ButtonItemDel").ItemControl, Button).PerformClick()
+        Assert.Null(_app.Lenses(lens.Name))
+    End Sub
+
+    ' Job 4: "More" shows the lens library, filtered by manufacturer and magnification; ticking a favourite copies it into the list.
+    <Fact>
+    Public Sub LensLibraryFiltersAndCopiesAFavourite()
+        Dim panel As LensList = ShowLensPanel()
+        Dim more As Button = Find(Of Button)(panel, "ButtonMore")
+        If Not CType(more, ButtonX).Checked Then more.PerformClick()
+        Dim grid As Janus.Windows.GridEX.GridEX = Find(Of Janus.Windows.GridEX.GridEX)(panel, "GridEXData")
+        Assert.Equal(_app.LensLibrary.Count, grid.Rows.Count)
+        SelectItem(Find(Of ComboBox)(panel, "ComboBoxExManufacturers"), "Sample Instruments")
+        SelectItem(Find(Of ComboBox)(panel, "ComboBoxExMagnification"), "60")
+        Assert.Equal(2, grid.Rows.Count)
+        Dim name As String = CStr(grid.Rows(0).Cells("colName").Value)
+        _app.Lenses.Remove(name)
+        grid.CurrentCell = grid.Rows(0).Cells("colFavorite")
+        grid.Rows(0).Cells("colFavorite").Value = True
+        Dim copy As McLens = _app.Lenses(name)
+        Assert.NotNull(copy)
+        Assert.Equal(60.0, copy.Magnification)
+        _app.Lenses.Remove(name)
+    End Sub
+
+    ' Job 5: the lens commands of scripts create, modify, resolve, activate and delete lenses; SetSystemLens keeps the
+    ' system calibration in step with the lens.
+    <Fact>
+    Public Sub LensScriptCommandsWorkOnTheLensList()
+        Dim lens As McLens = NewLens("Test script lens", 63)
+        Dim modify As QuavoFen.Addins.SystemSettings.Commands.ModifyLens = QuavoFen.Addins.SystemSettings.Commands.ModifyLens.FromLens(lens)
+        modify.NumericalAperture = 1.4
+        modify.Execute()
+        Assert.Equal(1.4, lens.NumericalAperture)
+        Dim define As New DefineLensVarCommand()
+        define.Input.Value = "Test script lens"
+        define.Execute()
+        Assert.Same(lens, define.Output.Value)
+
+        Dim cal As McSpatialCalib = NewCalib("Test script calibration", 0.1)
+        LensCals.SetCal(lens, cal)
+        Dim setSystem As New QuavoFen.Addins.SystemSettings.Commands.SetSystemLens()
+        setSystem.Input.Value = lens
+        setSystem.Execute()
+        Assert.Same(lens, _app.Lenses.ActiveLens)
+        Assert.Same(cal, _app.SpatialCalibs.SystemCalib)
+
+        ShowLensPanel()
+        Dim activate As New QuavoFen.Addins.SystemSettings.Commands.SetActiveLens()
+        activate.Input.Value = lens
+        activate.Execute()
+        _app.Commands("Microscopy.Lens.Delete").Execute()
+        Assert.Null(_app.Lenses("Test script lens"))
+    End Sub
+
+    <Fact>
+    Public Sub DefineLensVarRejectsAnUnknownName()
+        Dim define As New DefineLensVarCommand()
+        define.Input.Value = "Test no such lens"
+        Dim ex As ArgumentException = Assert.Throws(Of ArgumentException)(Sub() define.Execute())
+        Assert.Contains("Test no such lens", ex.Message)
+    End Sub
+
+    ' Job 6: ApplyLens puts the lens and its calibration on every channel of an image set; Nothing takes the lens off.
+    <Fact>
+    Public Sub ApplyLensCoversEveryChannelAndNothingRemovesIt()
+        Dim lens As McLens = NewLens("Test set lens", 20)
+        Dim cal As McSpatialCalib = NewCalib("Test set calibration", 0.3)
+        LensCals.SetCal(lens, cal)
+        Dim imageSet As New McImageSet()
+        For c As Integer = 0 To 1
+            Dim loc As New McImageSetLocation()
+            loc.Value(mcImageSetDimensions.Channel) = c
+            imageSet.Sources.Add(New McImageSetSource(loc, New McImage(New Bitmap(8, 8))))
+        Next
+        Dim apply As New QuavoFen.Addins.SystemSettings.Commands.ApplyLens()
+        apply.Run(imageSet, lens)
+        For Each src As McImageSetSource In imageSet.Sources
+            Assert.Equal("Test set lens", src.Image.Properties("Lens", ""))
+            Assert.Same(cal, src.Image.SpatialCalibration)
+        Next
+        Dim remove As New QuavoFen.Addins.SystemSettings.Commands.ApplyLens()
+        remove.Run(imageSet.Sources(0).Image, Nothing)
+        Assert.False(imageSet.Sources(0).Image.Properties.Exists("Lens", ""))
+    End Sub
+
+    ' Job 7: the dye commands set the system dye, tint an image and a set's channel, remove the tint, apply the system dye by name.
+    <Fact>
+    Public Sub DyeCommandsTintAndRemoveTint()
+        Dim fitc As McDye = _app.Dyes("FITC")
+        Dim setDye As New QuavoFen.Addins.SystemSettings.Commands.SetSystemDye()
+        setDye.Input.Value = fitc
+        setDye.Execute()
+        Assert.Same(fitc, _app.Dyes.ActiveDye)
+        Dim im As McImage = OpenImage(True)
+        _app.Commands("Microscopy.Dye.Apply").Execute()
+        Assert.Equal(fitc.Tint, im.LookupTable.DisplayTint)
+        Dim remove As New QuavoFen.Addins.SystemSettings.Commands.ApplyDye()
+        remove.Run(im, Nothing)
+        Assert.Equal(-1, im.LookupTable.DisplayTint)
+
+        Dim imageSet As New McImageSet()
+        imageSet.Sources.Add(New McImageSetSource(New McImageSetLocation(), New McImage(New Bitmap(8, 8))))
+        Dim define As New DefineDyeVarCommand()
+        define.Input.Value = "DAPI"
+        define.Execute()
+        Dim onSet As New QuavoFen.Addins.SystemSettings.Commands.ApplyDye()
+        onSet.Run(imageSet, define.Output.Value)
+        Assert.Same(_app.Dyes("DAPI"), imageSet.Channels(imageSet.GetCurrentLocation()).Dye)
+        Assert.Equal(_app.Dyes("DAPI").Tint, imageSet.Sources(0).Image.LookupTable.DisplayTint)
+    End Sub
+
+    ' Job 8: "Capture.SystemSettings.Apply", run as the capture part runs it, puts the system lens, its calibration and the dye on a new image.
+    <Fact>
+    Public Sub CaptureApplyPutsSystemSettingsOnANewImage()
+        Dim lens As McLens = NewLens("Test capture lens", 50)
+        Dim cal As McSpatialCalib = NewCalib("Test capture calibration", 0.2)
+        LensCals.SetCal(lens, cal)
+        LensCals.ActiveCameraLens = lens
+        LensCals.ActiveCameraDye = _app.Dyes("Cy5")
+        Dim im As New McImage(New Bitmap(16, 16))
+        _app.Commands("Capture.SystemSettings.Apply").Execute(im)
+        Assert.Equal(50.0, CDbl(im.Properties("Magnification", "")))
+        Assert.Same(cal, im.SpatialCalibration)
+        Assert.Equal(_app.Dyes("Cy5").Tint, im.LookupTable.DisplayTint)
+    End Sub
+
+    ' Job 9: the lens file commands save and open the lens list, and export and import a .lcf package with the lens calibrations.
+    <Fact>
+    Public Sub LensFilesSaveOpenExportAndImport()
+        Dim lens As McLens = NewLens("Test file lens", 5)
+        Dim cal As McSpatialCalib = NewCalib("Test file calibration", 2.0)
+        LensCals.SetCal(lens, cal)
+        Dim xml As String = Path.Combine(_temp, "lenses.xml")
+        Dim save As New QuavoFen.Addins.SystemSettings.Commands.Save() With {.FileName = xml}
+        save.Execute()
+        Dim lcf As String = Path.Combine(_temp, "lenses.lcf")
+        Dim export As New QuavoFen.Addins.SystemSettings.Commands.Export() With {.FileName = lcf}
+        export.Execute()
+        Using zip As Ionic.Zip.ZipFile = Ionic.Zip.ZipFile.Read(lcf)
+            Assert.Equal({"Calibrations.iqc", "LensCalibrations.txt", "Lenses.xml"}, zip.EntryFileNames.OrderBy(Function(n) n).ToArray())
+        End Using
+
+        _app.Lenses.Remove(lens.Name)
+        Dim open As New QuavoFen.Addins.SystemSettings.Commands.Open() With {.FileName = xml}
+        open.Execute()
+        Assert.Equal(5.0, _app.Lenses("Test file lens").Magnification)
+
+        _app.Lenses.RemoveAll()
+        Dim import As New QuavoFen.Addins.SystemSettings.Commands.Import() With {.FileName = lcf}
+        import.Execute()
+        Dim imported As McLens = _app.Lenses("Test file lens")
+        Assert.NotNull(imported)
+        Assert.Same(cal, LensCals.GetCal(imported))
+    End Sub
+
+    ' Job 10: the lens calibrations of the camera are saved to LensCalibrations.txt and read back; without the capture
+    ' tier there is one camera, "", whatever camera is named.
+    <Fact>
+    Public Sub LensCalibrationsAreSavedPerCameraAndReadBack()
+        Dim lens As McLens = NewLens("Test camera lens", 4)
+        Dim cal As McSpatialCalib = NewCalib("Test camera calibration", 2.5)
+        LensCals.SetCal(lens, cal)
+        Assert.Same(LensCals, McSystemSettings.ThisAddin().LensCalibs("Capture Simulation"))
+        QuavoFen.Start.Program.Shutdown(_app)
+        Dim saved As String = File.ReadAllText(Path.Combine(_app.Path(mcPathType.mcPathTypeCalibrations), "LensCalibrations.txt"))
+        Assert.Contains("Test camera lens,Test camera calibration", saved)
+        Dim read As New LensCalibrations()
+        read.Load("")
+        Assert.Same(cal, read.GetCal(lens))
+        _app.AddIns("QuavoFen.Addins.SystemSettings.McSystemSettings").Connect = True
+    End Sub
+
+    <Fact>
+    Public Sub LensCalibrationsLoadStopsAtAnEmptyLineAndKeepsTheFirstEntry()
+        Dim lens As McLens = NewLens("Test load lens", 4)
+        Dim first As McSpatialCalib = NewCalib("Test first", 1)
+        Dim second As McSpatialCalib = NewCalib("Test second", 1)
+        Dim file As String = Path.Combine(_temp, "cals.txt")
+        IO.File.WriteAllLines(file, {"Test load lens,Test first", "Test load lens,Test second", "", "Test load lens,ActiveCameraLensName"})
+        Dim read As New LensCalibrations()
+        read.Load(file, False)
+        Assert.Same(first, read.GetCal(lens))
+        Assert.Null(read.ActiveCameraLens)
+    End Sub
+
+    ' Job 11: a settings import from an older version offers "Lenses" and copies Lenses.xml and the lens calibrations.
+    <Fact>
+    Public Sub SettingsImportCopiesTheLensFiles()
+        Dim old As String = Path.Combine(_temp, "old")
+        Directory.CreateDirectory(old)
+        File.WriteAllText(Path.Combine(old, "Lenses.xml"), "<Lenses />")
+        File.WriteAllText(Path.Combine(old, "LensCalibrationsTest cam.txt"), "a,b")
+        Dim categories As List(Of String) = _app.ImportSettingsFrom(old)
+        Assert.Contains("Lenses", categories)
+        Dim copied As String = Path.Combine(_app.Path(mcPathType.Settings), "LensCalibrationsTest cam.txt")
+        Assert.Equal("a,b", File.ReadAllText(copied))
+        Assert.Equal("<Lenses />", File.ReadAllText(Path.Combine(_app.Path(mcPathType.Settings), "Lenses.xml")))
+        File.Delete(copied)
     End Sub
 End Class

@@ -149,7 +149,7 @@ Public Class CameraCharacteristicsList
             Dim activeDevice As IMcCaptureManagerDevice2 = Nothing
             Dim cameras As List(Of IMcCaptureManagerDevice2) = FillCamerasList(activeDevice)
             Dim bReset As Boolean = False
-            If CameraList.Count = Count Then
+            If cameras.Count = Count Then
                 ' Any device name that is not already a key forces a full rebuild.
                 For Each dev As IMcCaptureManagerDevice2 In cameras
                     If Not ContainsKey(dev.Information.ExtendedName) Then

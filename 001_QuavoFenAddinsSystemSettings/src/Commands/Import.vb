@@ -88,7 +88,7 @@ Public Class Import
             End If
             'open lensCalibs
             If File.Exists(lcalibsPath) Then
-                LensCals.Load(lcalibsPath)
+                LensCals.Load(lcalibsPath, False)
                 File.Delete(lcalibsPath)
             End If
             ' Listeners are notified even when the archive held none of the three files.

@@ -59,9 +59,10 @@ Namespace DevComponents.DotNetBar
             End Set
         End Property
 
+        ''' <summary>The selected entry's text; the item's own text while nothing is selected.</summary>
         Public Overrides Property Text As String
             Get
-                Return Combo.Text
+                Return If(Combo.SelectedIndex >= 0, Combo.Text, MyBase.Text)
             End Get
             Set(ByVal value As String)
                 MyBase.Text = value
