@@ -154,8 +154,10 @@ Public Class SystemSettingsTests
         Assert.True(calCombo.Visible)
         SelectItem(CType(calCombo.ItemControl, ComboBox), "Test ribbon calibration")
         Assert.Same(cal, _app.SpatialCalibs.SystemCalib)
-        CType(RibbonItem("ItemContainerSpatial", "m_BtnApplySpatialCalibration").ItemControl, Button).PerformClick()
+        Dim apply As BaseItem = RibbonItem("ItemContainerSpatial", "m_BtnApplySpatialCalibration")
+        CType(apply.ItemControl, Button).PerformClick()
         Assert.Same(cal, im.SpatialCalibration)
+        Assert.False(apply.Enabled)
 
         im.Properties("Magnification", "") = 10.0
         Dim w As McWindow = _app.Windows.ActiveWindow

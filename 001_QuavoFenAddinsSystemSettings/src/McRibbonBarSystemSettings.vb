@@ -256,7 +256,7 @@ Public Class McRibbonBarSystemSettings
 
 #Region "         Master update functions  "
 
-    Private Sub Images_PropertyChanged(ByVal Image As McImage, ByVal iProperty As Integer)
+    Private Sub Images_PropertyChanged(ByVal Image As McImage, ByVal iProperty As Integer) Handles m_Images.PropertyChanged
 
         'to trap offsetChanged, DataChanged and 'CalibrationChanged
         ' When Image changed  EnableControlsimage -> update Controls

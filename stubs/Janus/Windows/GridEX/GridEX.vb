@@ -1,5 +1,6 @@
 ' Stand-in for Janus.Windows.GridEX.GridEX: a grid bound to a DataView (a DataGridView); check box cells are
 ' committed as they change, rows are formatted before they paint, and cells draw their image before the text.
+Imports System.Data
 Imports System.Drawing
 Imports System.Windows.Forms
 
@@ -59,6 +60,12 @@ Namespace Janus.Windows.GridEX
             Dim ds As Object = DataSource
             DataSource = Nothing
             DataSource = ds
+            Dim table As DataTable = If(TryCast(ds, DataView)?.Table, TryCast(ds, DataTable))
+            If table IsNot Nothing Then
+                For Each c As DataGridViewColumn In Columns
+                    If table.Columns.Contains(c.DataPropertyName) Then c.HeaderText = table.Columns(c.DataPropertyName).Caption
+                Next
+            End If
             If ColumnCount > 0 Then Columns(0).Frozen = FrozenColumns > 0
         End Sub
 
