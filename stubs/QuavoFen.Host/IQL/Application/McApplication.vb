@@ -57,6 +57,9 @@ Namespace QuavoFen.IQL.Application
             If o IsNot Nothing Then _operators(Tuple.Create(target, name)) = o
             Return o
         End Function
+
+        Public Property Title As String = "QuavoFen"
+        Public ReadOnly Property Images As New Engine.McImages()
     End Class
 
     ''' <summary>The add-ins that the application has connected, by ProgId or full class name.</summary>
@@ -125,7 +128,7 @@ Namespace QuavoFen.IQL.Application
 
         ''' <summary>The class whose ProgId attribute or full name is the given name, in any assembly of the program.</summary>
         Public Shared Function FindType(ByVal name As String) As Type
-            For Each f As String In IO.Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory, "*.dll")
+            For Each f As String In System.IO.Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory, "*.dll")
                 Try
                     Assembly.LoadFrom(f)
                 Catch ex As BadImageFormatException

@@ -1,0 +1,71 @@
+' Stand-in for the engine's file stream: the format to read or write with and its attributes.
+' The "flf" format reads raw pixels as its flat-file descriptor (the "Descriptor" attribute) says.
+Namespace QuavoFen.IQL.IO
+
+    Public Class McStream
+        Private ReadOnly _attributes As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
+
+        ''' <summary>The format, by extension without "*." (e.g. "tif", "flf"); empty picks it from the file name.</summary>
+        Public Property Format As String = ""
+        Public Property ReadWriteMode As mcfmFileMode = mcfmFileMode.mcfmRead
+        Public Property FileName As String = ""
+
+        Public Property Attributes(ByVal name As String) As Object
+            Get
+                Dim v As Object = Nothing
+                _attributes.TryGetValue(name, v)
+                Return v
+            End Get
+            Set(ByVal value As Object)
+                _attributes(name) = value
+            End Set
+        End Property
+
+        ''' <summary>Reads an image: as the raw descriptor says for "flf", else as an image file.</summary>
+        Public Function Read(ByVal fileName As String) As Engine.McImage
+            Dim fmt As String = Format
+            Format = ""
+            If String.Equals(fmt, "flf", StringComparison.OrdinalIgnoreCase) Then Return ReadFlatFile(fileName, CStr(Attributes("Descriptor")))
+            Return Engine.McImage.Open(fileName)
+        End Function
+
+        ''' <summary>
+        ''' Reads raw pixels: "IFFCL_GRAY|IFFCL_RGB { bits: width: height: start_offset: datatype:
+        ''' lsb_msb|msb_lsb line_offset: }" (line_offset is the bytes per line).
+        ''' </summary>
+        Private Shared Function ReadFlatFile(ByVal fileName As String, ByVal descriptorFile As String) As Engine.McImage
+            Dim text As String = System.IO.File.ReadAllText(descriptorFile)
+            Dim value As Func(Of String, String) = Function(key) System.Text.RegularExpressions.Regex.Match(text, key & ":\s*(\S+)").Groups(1).Value
+            Dim rgb As Boolean = text.Contains("IFFCL_RGB")
+            Dim bits As Integer = CInt(value("bits")), width As Integer = CInt(value("width")), height As Integer = CInt(value("height"))
+            Dim start As Long = CLng(value("start_offset")), msbFirst As Boolean = value("datatype") = "msb_lsb"
+            Dim bytesPerSample As Integer = Math.Max(1, (bits + 7) \ 8)
+            Dim channels As Integer = If(rgb, 3, 1)
+            Dim lineBytes As Integer = CInt(value("line_offset"))
+            If lineBytes <= 0 Then lineBytes = width * channels * bytesPerSample
+            Dim data As Byte() = System.IO.File.ReadAllBytes(fileName)
+            Dim bmp As New Drawing.Bitmap(width, height)
+            Dim maxValue As Double = Math.Pow(2, bits) - 1
+            For y As Integer = 0 To height - 1
+                For x As Integer = 0 To width - 1
+                    Dim c(2) As Integer
+                    For ch As Integer = 0 To channels - 1
+                        Dim p As Long = start + CLng(y) * lineBytes + (CLng(x) * channels + ch) * bytesPerSample
+                        Dim v As Long = 0
+                        For b As Integer = 0 To bytesPerSample - 1
+                            Dim byteValue As Long = If(p + b < data.Length, data(CInt(p + b)), 0)
+                            v = If(msbFirst, (v << 8) Or byteValue, v Or (byteValue << (8 * b)))
+                        Next
+                        c(ch) = CInt(Math.Min(255, Math.Round(v * 255 / Math.Max(1, maxValue))))
+                    Next
+                    If Not rgb Then c(1) = c(0) : c(2) = c(0)
+                    bmp.SetPixel(x, y, Drawing.Color.FromArgb(c(0), c(1), c(2)))
+                Next
+            Next
+            Dim img As New Engine.McImage(System.IO.Path.GetFileName(fileName), bmp)
+            img.FileName = fileName
+            Return img
+        End Function
+    End Class
+
+End Namespace

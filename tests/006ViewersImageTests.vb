@@ -1,0 +1,27 @@
+Imports QuavoFen.IQL.Application
+Imports QuavoFen.Viewers.Image
+
+''' <summary>Part 006 (Viewers.Image): its jobs as the start joins it.</summary>
+<Collection("Program")>
+Public Class ViewersImageTests
+
+    ''' <summary>Job 1, raw import: the dialog reads the layout from the file name, writes the descriptor, and the image opens through it.</summary>
+    <Fact>
+    Public Sub RawDataDialogImportsTheFileAsItsNameDescribes()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Dim raw As String = IO.Path.Combine(IO.Path.GetTempPath(), "cells_4_3_1_8.raw")
+        IO.File.WriteAllBytes(raw, Enumerable.Range(0, 12).Select(Function(i) CByte(i * 20)).ToArray())
+        Using dlg As New LoadRawData(raw, "")
+            dlg.Show()
+            Assert.Equal(4D, CType(dlg.Controls("nudWidth"), NumericUpDown).Value)
+            Assert.Equal(3D, CType(dlg.Controls("nudHeight"), NumericUpDown).Value)
+            Assert.Equal(8D, CType(dlg.Controls("nudBits"), NumericUpDown).Value)
+            CType(dlg.Controls("btnOK"), Button).PerformClick()
+            Dim img As QuavoFen.IQL.Engine.McImage = LoadRawData.LoadImage(raw, 0, dlg.Descriptor)
+            Assert.Equal(New Size(4, 3), New Size(img.Width, img.Height))
+            Assert.Equal(CByte(5 * 20), img.Bitmaps(0).GetPixel(1, 1).R)
+        End Using
+        QuavoFen.Start.Program.Shutdown(app)
+    End Sub
+
+End Class
