@@ -1,12 +1,15 @@
-' Stand-in for the engine's image creation flags (the names the callers use).
+' Stand-in for the engine's image-creation flags (the names the callers use).
 Namespace QuavoFen.IQL.Engine
     <Flags>
     Public Enum mcImageCreateFlags
+        mcicfDefault = 0
         mc_ImageCreate_Standard = 0
-        mcImageCreateFlagDontConvertAOI = 1
-        mcImageCreateFlagDontConvertLUT = 2
-        mc_ImageCreate_UndoBuffer = 4
-        mc_ImageCreate_UndoAllMemoryDevices = 8
-        mcicfCreateModifiableDuplicate = 16
+        mcicfNotVisible = 1
+        mcImageCreateAlloc = 2
+        mcImageCreateFlagDontConvertAOI = 4
+        mcImageCreateFlagDontConvertLUT = 8
+        mc_ImageCreate_UndoBuffer = 16
+        mc_ImageCreate_UndoAllMemoryDevices = 32
+        mcicfCreateModifiableDuplicate = 64
     End Enum
 End Namespace

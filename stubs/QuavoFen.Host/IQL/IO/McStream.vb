@@ -5,8 +5,9 @@ Namespace QuavoFen.IQL.IO
     Public Class McStream
         Private ReadOnly _attributes As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
 
-        ''' <summary>The format, by extension without "*." (e.g. "tif", "flf"); empty picks it from the file name.</summary>
-        Public Property Format As String = ""
+        ''' <summary>The format, by extension without "*." (e.g. "tif", "flf"); any but "flf" reads by the file's own format.</summary>
+        Public Property Format As String = "tif"
+        Public Property Compression As mcscCompression = mcscCompression.mcscCompressNone
         Public Property ReadWriteMode As mcfmFileMode = mcfmFileMode.mcfmRead
         Public Property FileName As String = ""
 
@@ -24,7 +25,7 @@ Namespace QuavoFen.IQL.IO
         ''' <summary>Reads an image: as the raw descriptor says for "flf", else as an image file.</summary>
         Public Function Read(ByVal fileName As String) As Engine.McImage
             Dim fmt As String = Format
-            Format = ""
+            Format = "tif"
             If String.Equals(fmt, "flf", StringComparison.OrdinalIgnoreCase) Then Return ReadFlatFile(fileName, CStr(Attributes("Descriptor")))
             Return Engine.McImage.Open(fileName)
         End Function

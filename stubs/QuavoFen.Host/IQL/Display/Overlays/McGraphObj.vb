@@ -41,6 +41,34 @@ Namespace QuavoFen.IQL.Display.Overlays
             width = Math.Abs(Far.X - Near.X)
             height = Math.Abs(Far.Y - Near.Y)
         End Sub
+
+        Public Property Selected As Boolean
+        Public Property FillColor As Integer
+        Public Property BorderColor As Integer
+        Public Property BorderWidth As Integer = 1
+        ''' <summary>The overlay the object belongs to.</summary>
+        Public Property Overlay As McGraphOverlay
+
+        ''' <summary>Moves the object so that its near corner is at (x, y), keeping its size.</summary>
+        Public Sub SetPosition(ByVal x As Single, ByVal y As Single, ByVal notify As Boolean, ByVal constrain As Boolean)
+            Dim dx As Single = x - Near.X, dy As Single = y - Near.Y
+            Near = New Drawing.PointF(x, y)
+            Far = New Drawing.PointF(Far.X + dx, Far.Y + dy)
+        End Sub
+
+        ''' <summary>The bounding box: left, top, right, bottom.</summary>
+        Public Sub GetBounds(ByRef left As Object, ByRef top As Object, ByRef right As Object, ByRef bottom As Object)
+            left = Math.Min(Near.X, Far.X)
+            top = Math.Min(Near.Y, Far.Y)
+            right = Math.Max(Near.X, Far.X)
+            bottom = Math.Max(Near.Y, Far.Y)
+        End Sub
+
+        ''' <summary>Takes the object off its overlay.</summary>
+        Public Sub Remove(Optional ByVal notify As Boolean = True)
+            If Overlay IsNot Nothing Then Overlay.Remove(Me)
+            Overlay = Nothing
+        End Sub
     End Class
 
     Public Class McGraphObjText

@@ -5,11 +5,21 @@ Namespace QuavoFen.IQL.Display.Overlays
         mcGraphObjStyleVisible = 1
         mcGraphObjStyleClippedText = 2
         mcGraphObjStyleWordWrap = 4
+        mcGraphObjStyleSelectable = 8
+        mcGraphObjStyleMovable = 16
+        mcGraphObjStyleResizeable = 32
+        mcGraphObjStyleEditable = 64
+        mcGraphObjStyleHandles = 128
+        mcGraphObjStyleCorners = 256
+        mcGraphObjStyleFill = 512
+        mcGraphObjStyleDashDot = 1024
+        mcGraphObjStyleAll = 2047
     End Enum
 
     Public Enum mcGraphObjFillStyle
         mcGraphObjFillStyleTransparent = 0
         mcGraphObjFillStyleSolid = 1
+        mcGraphObjFillSolid = 1
     End Enum
 
     Public Enum mcHandleNumber

@@ -34,6 +34,15 @@ Namespace QuavoFen.IQL.Display.Viewer
         Protected Sub OnPropertyChanged(ByVal id As mcViewPropertyDispID)
             RaiseEvent PropertyChanged(id)
         End Sub
+
+        Public Sub SetImageToDisplay(ByVal image As McImage, Optional ByVal frame As Integer = -1)
+            ImageToDisplay = image
+            FrameToDisplay = frame
+        End Sub
+
+        ''' <summary>The display behind the view (what it shows).</summary>
+        Public ReadOnly Property Display As New McDisplay()
+        Public Property ViewerGroup As mcViewGroupEnum
     End Class
 
 End Namespace
