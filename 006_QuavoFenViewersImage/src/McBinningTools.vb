@@ -5,9 +5,9 @@ Partial Public Class McBinningTools
 
     Protected m_bInit As Boolean
 
-    Private m_Binning As QuavoFen.IQL.Object.McBinning
+    Private m_Binning As McBinning
 
-    Public Delegate Sub BinningChangedEventHandler(ByVal sender As Object, ByVal binning As QuavoFen.IQL.Object.McBinning)
+    Public Delegate Sub BinningChangedEventHandler(ByVal sender As Object, ByVal binning As McBinning)
 
     Public Delegate Sub BinningResetEventHandler(ByVal sender As Object)
 
@@ -36,11 +36,11 @@ Partial Public Class McBinningTools
         EndInit()
     End Sub
 
-    Public Property Binning As IQL.Object.McBinning
+    Public Property Binning As McBinning
         Get
             Return m_Binning
         End Get
-        Set(value As IQL.Object.McBinning)
+        Set(value As McBinning)
             m_Binning = value
             UpdateControls()
         End Set
@@ -84,7 +84,7 @@ Partial Public Class McBinningTools
         RaiseEvent BinningReset(Me)
     End Sub
 
-    Private Sub McBinningTools_BinningChanged(sender As Object, binning As IQL.Object.McBinning) Handles Me.BinningChanged
+    Private Sub McBinningTools_BinningChanged(sender As Object, binning As McBinning) Handles Me.BinningChanged
         Dim vpvargs As New Dictionary(Of String, Object)
         ' Tag must hold the two source images at indexes 0 and 1.
         vpvargs.Add("Input", Me.Tag(0))

@@ -7,5 +7,6 @@ Namespace DevComponents.DotNetBar
         Public Property BorderColor As New ColorEx()
         Public Property ForeColor As New ColorEx()
         Public Property GradientAngle As Integer
+        Public Property Border As eBorderType
     End Class
 End Namespace

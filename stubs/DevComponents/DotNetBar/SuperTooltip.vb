@@ -15,5 +15,8 @@ Namespace DevComponents.DotNetBar
             _tips.TryGetValue(control, info)
             Return info
         End Function
+        Public Property IgnoreFormActiveState As Boolean
+        Public Property MaximumWidth As Integer
+        Public Property MinimumTooltipSize As System.Drawing.Size
     End Class
 End Namespace

@@ -2,5 +2,7 @@
 Namespace DevComponents.DotNetBar
     Public Enum eTooltipColor
         Office2003
+        System
+        Yellow
     End Enum
 End Namespace
