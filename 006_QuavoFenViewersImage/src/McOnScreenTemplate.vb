@@ -430,7 +430,7 @@ Partial Public Class McOnScreenTemplate
 		End If
     End Sub
 
-    Public Sub CloseForm(ByVal bCloseImmidiatelly As Boolean)
+    Public Sub CloseForm(Optional ByVal bCloseImmidiatelly As Boolean = True)
         If Not bCloseImmidiatelly Then
             ' The fade must be set before m_FormClosing, because SetDelayedOpacity ignores
             ' requests once closing is flagged.

@@ -17,5 +17,6 @@ Namespace DevComponents.Editors
         Public Overrides Function ToString() As String
             Return Text
         End Function
+        Public Property Image As System.Drawing.Image
     End Class
 End Namespace

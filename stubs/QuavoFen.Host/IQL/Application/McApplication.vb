@@ -29,7 +29,7 @@ Namespace QuavoFen.IQL.Application
         ''' <summary>The settings of one section of one module, kept for the session.</summary>
         Public Function Settings(ByVal moduleName As String, ByVal section As String) As Interop.McSettings
             Dim key As String = moduleName & "/" & section
-            If Not _settings.ContainsKey(key) Then _settings(key) = New Interop.McSettings() With {.Changed = Sub(k, v) OnSettingChanged(moduleName, section, k, v)}
+            If Not _settings.ContainsKey(key) Then _settings(key) = New McSettings() With {.Changed = Sub(k, v) OnSettingChanged(moduleName, section, k, v)}
             Return _settings(key)
         End Function
 
@@ -137,6 +137,15 @@ Namespace QuavoFen.IQL.Application
 
         Public Property Title As String = "QuavoFen"
         Public ReadOnly Property Images As New Engine.McImages()
+
+        ''' <summary>Raised before the application shuts down; a handler may cancel.</summary>
+        Public Event BeforeShutdown(ByRef Cancel As Boolean)
+
+        Public Function OnBeforeShutdown() As Boolean
+            Dim cancel As Boolean = False
+            RaiseEvent BeforeShutdown(cancel)
+            Return cancel
+        End Function
     End Class
 
     ''' <summary>The add-ins that the application has connected, by ProgId or full class name.</summary>

@@ -21,6 +21,10 @@ Namespace QuavoFen.Controls.Common.Vb
                 Return CDbl(MyBase.Value)
             End Get
             Set(ByVal v As Double)
+                If Double.IsNaN(v) Then
+                    Text = ""
+                    Return
+                End If
                 MyBase.Value = Math.Max(MyBase.Minimum, Math.Min(MyBase.Maximum, CDec(v)))
             End Set
         End Property

@@ -1,5 +1,5 @@
-' Stand-in for the engine's rectangle of singles (inclusive bounds).
-Namespace QuavoFen.IQL.Engine
+' Stand-in for the host's SINGLERECT value type: a rectangle by its edges.
+Namespace QuavoFen.IQL.ObjectManager
     Public Structure SINGLERECT
         Public left As Single
         Public top As Single
