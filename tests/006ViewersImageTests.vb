@@ -24,4 +24,29 @@ Public Class ViewersImageTests
         QuavoFen.Start.Program.Shutdown(app)
     End Sub
 
+    ''' <summary>Job 5, colour composite: each channel adds in its colour; a hidden channel drops out; undo takes a change back.</summary>
+    <Fact>
+    Public Sub ColourCompositeAddsVisibleChannelsInTheirColours()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Dim a As New QuavoFen.IQL.Engine.McImage("a", Grey(200)), b As New QuavoFen.IQL.Engine.McImage("b", Grey(100))
+        Dim doc As New McColorCompositeDocument()
+        doc.AddImages(New QuavoFen.IQL.Engine.McImage() {a, b})
+        Assert.Equal(Color.FromArgb(200, 100, 0).ToArgb(), doc.CreateImage().Bitmaps(0).GetPixel(1, 1).ToArgb())
+        Dim hidden As McDisplayInfo = doc.ImageDisplay(b)
+        hidden.State = CheckState.Unchecked
+        doc.ImageDisplay(b) = hidden
+        Assert.Equal(Color.FromArgb(200, 0, 0).ToArgb(), doc.CreateImage().Bitmaps(0).GetPixel(1, 1).ToArgb())
+        doc.UndoStack.Undo()
+        Assert.Equal(CheckState.Checked, doc.ImageDisplay(b).State)
+        QuavoFen.Start.Program.Shutdown(app)
+    End Sub
+
+    Private Shared Function Grey(ByVal value As Integer) As Bitmap
+        Dim bmp As New Bitmap(3, 3)
+        Using g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.FromArgb(value, value, value))
+        End Using
+        Return bmp
+    End Function
+
 End Class

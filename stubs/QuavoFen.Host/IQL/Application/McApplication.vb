@@ -6,6 +6,7 @@ Imports System.Windows.Forms
 Namespace QuavoFen.IQL.Application
 
     Public Class McApplication
+        Inherits McEngineWrapper
         Implements Interop.McApplication
         Private Shared _this As McApplication
 
@@ -118,22 +119,6 @@ Namespace QuavoFen.IQL.Application
             RaiseEvent SettingChanged([Module], Section, Key, Value)
         End Sub
 
-        Private ReadOnly _operators As New Dictionary(Of Tuple(Of Object, String), Object)
-
-        ''' <summary>The operator of that name made for the object (an image's overlay), or Nothing.</summary>
-        Public Function GetOperator(ByVal name As String, ByVal target As Object) As Object
-            Dim o As Object = Nothing
-            _operators.TryGetValue(Tuple.Create(target, name), o)
-            Return o
-        End Function
-
-        ''' <summary>Makes an operator of the class (McGraphOverlay) for the object under a name.</summary>
-        Public Function CreateOperator(ByVal className As String, ByVal target As Object, ByVal name As String) As Object
-            Dim o As Object = Nothing
-            If className = "McGraphOverlay" Then o = New Display.Overlays.McGraphOverlay(name)
-            If o IsNot Nothing Then _operators(Tuple.Create(target, name)) = o
-            Return o
-        End Function
 
         Public Property Title As String = "QuavoFen"
         Public ReadOnly Property Images As New Engine.McImages()

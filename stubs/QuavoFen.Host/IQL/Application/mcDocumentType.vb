@@ -1,9 +1,14 @@
-' Stand-in for the host's kinds of document data (named under two spellings by the parts).
+' Stand-in for the host's kinds of document data (the parts use several names for each).
 Namespace QuavoFen.IQL.Application
     Public Enum mcDocumentType
         MC_DOC_IMAGE = 1
         Image = 1
         MC_DOC_IMAGESET = 2
         ImageSet = 2
+        mcDTImageSet = 2
+        mcDocumentTypeImageSequence = 3
+        Slicer = 4
+        mc_doc_Measurement = 5
+        mcdtColorComposite = 6
     End Enum
 End Namespace

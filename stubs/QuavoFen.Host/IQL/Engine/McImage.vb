@@ -116,12 +116,14 @@ Namespace QuavoFen.IQL.Engine
         Public Property RangeMax As Double = 255
         Public Property SpatialCalibration As Calibrations.McSpatialCalib
 
-        ''' <summary>The display lookup tables (one for the stand-in): the same object as LookupTable.</summary>
-        Public ReadOnly Property LookupTables As McLookupTable
+        ''' <summary>The display lookup tables (one for the stand-in: LookupTable).</summary>
+        Public ReadOnly Property LookupTables As McLookupTables
             Get
-                Return LookupTable
+                If _luts Is Nothing Then _luts = New McLookupTables(LookupTable)
+                Return _luts
             End Get
         End Property
+        Private _luts As McLookupTables
 
         ''' <summary>Sets the range and the display levels to the full 8-bit range of the pixels.</summary>
         Public Sub ResetRange()
@@ -147,6 +149,40 @@ Namespace QuavoFen.IQL.Engine
                 Return _frameObjects(index)
             End Get
         End Property
+
+        Public Property IntensityCalibration As Calibrations.McIntensityCalib
+
+        ''' <summary>1 for a grey image (every pixel of the first frame has R = G = B), else 3.</summary>
+        Public ReadOnly Property NumberOfChannels As Integer
+            Get
+                If _frames.Count = 0 Then Return 1
+                Dim b As Bitmap = _frames(0)
+                For y As Integer = 0 To b.Height - 1 Step Math.Max(1, b.Height \ 32)
+                    For x As Integer = 0 To b.Width - 1 Step Math.Max(1, b.Width \ 32)
+                        Dim c As Color = b.GetPixel(x, y)
+                        If c.R <> c.G OrElse c.G <> c.B Then Return 3
+                    Next
+                Next
+                Return 1
+            End Get
+        End Property
+
+        ''' <summary>Every frame, in order.</summary>
+        Public Function Frames() As List(Of McFrame)
+            Return Enumerable.Range(0, FrameCount).Select(Function(i) Frame(i)).ToList()
+        End Function
+
+        ''' <summary>A new image of the given frames (all when Nothing) cropped to {left, top, width, height}.</summary>
+        Public Function CopyToNewImage(ByVal rect As Integer(), ByVal name As String, Optional ByVal flags As mcImageCreateFlags = 0, Optional ByVal dummy As Object = Nothing, Optional ByVal frameIndex As Integer = -1, Optional ByVal copyCalibrations As Boolean = True, Optional ByVal visible As Boolean = True, Optional ByVal frameList As Integer() = Nothing, Optional ByVal importFlags As mcImportPropertiesFlags = 0) As McImage
+            Dim r As New Rectangle(rect(0), rect(1), rect(2), rect(3))
+            Dim list As IEnumerable(Of Integer) = If(frameList, Enumerable.Range(0, FrameCount).ToArray())
+            Dim img As New McImage(name, list.Select(Function(i) _frames(i).Clone(r, _frames(i).PixelFormat)).ToArray())
+            If copyCalibrations Then
+                img.SpatialCalibration = SpatialCalibration
+                img.IntensityCalibration = IntensityCalibration
+            End If
+            Return img
+        End Function
     End Class
 
 End Namespace

@@ -3,6 +3,7 @@ Imports QuavoFen.IQL.Engine
 
 Namespace QuavoFen.IQL.Sets
     Public Class McImageSetImageChannel
+        Inherits McImageSetChannel
         Private ReadOnly _contrast As New McLookupTable()
 
         Public Property Name As String = ""
@@ -19,5 +20,6 @@ Namespace QuavoFen.IQL.Sets
                 Return _contrast
             End Get
         End Property
+        Public Property DisplayFlags As mcImageSetDisplayFlags
     End Class
 End Namespace

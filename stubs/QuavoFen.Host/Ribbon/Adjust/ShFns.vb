@@ -16,12 +16,12 @@ Namespace QuavoFen.Ribbon.Adjust
             Return color
         End Function
 
-        ''' <summary>The tint of an image: its display tint, else its channel's tint, else the given colour.</summary>
+        ''' <summary>The tint of an image: its display tint, else its channel's tint, else the given colour (Color.Empty: none known).</summary>
         Public Shared Function GetTintColor(ByVal image As McImage, ByVal defaultColor As Color) As Color
             If image.LookupTable.DisplayTint >= 0 Then Return ColorFrom(image.LookupTable.DisplayTint)
             Dim c As Color
             If image.Properties.Exists("ChannelName") AndAlso Not GetTintColor(CStr(image.Properties("ChannelName")), c).IsEmpty Then Return c
-            Return If(defaultColor.IsEmpty, Color.White, defaultColor)
+            Return defaultColor
         End Function
 
         Public Shared Function ColorFrom(ByVal tint As Integer) As Color
@@ -35,6 +35,20 @@ Namespace QuavoFen.Ribbon.Adjust
 
         Public Shared Function RealGamma(ByVal normalised As Integer) As Double
             Return Math.Pow(10, (normalised - 50) / 50.0)
+        End Function
+
+        ''' <summary>The OLE colour of a colour.</summary>
+        Public Shared Function IndexFrom(ByVal color As Color) As Integer
+            Return ColorTranslator.ToOle(color)
+        End Function
+
+        ''' <summary>The largest number of an array.</summary>
+        Public Shared Function Max(ByVal values As Object) As Double
+            Dim m As Double = Double.MinValue
+            For Each v As Object In CType(values, IEnumerable)
+                m = Math.Max(m, CDbl(v))
+            Next
+            Return If(m = Double.MinValue, 0, m)
         End Function
     End Class
 End Namespace

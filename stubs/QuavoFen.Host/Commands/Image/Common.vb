@@ -1,0 +1,42 @@
+' Stand-in for the host's image command helpers: luminance ranges of an image and whether it is
+' the live capture preview.
+Imports QuavoFen.IQL.Engine
+
+Namespace QuavoFen.Commands.Image
+    Public NotInheritable Class Common
+
+        ''' <summary>The grey values of the active frame (the brightest channel of each pixel), sorted.</summary>
+        Private Shared Function SortedLuminance(ByVal image As McImage) As Integer()
+            Dim b As System.Drawing.Bitmap = image.Bitmaps(Math.Max(0, Math.Min(image.FrameCount - 1, image.ActiveFrameIndex)))
+            Dim values As New List(Of Integer)(b.Width * b.Height)
+            For y As Integer = 0 To b.Height - 1
+                For x As Integer = 0 To b.Width - 1
+                    Dim c As System.Drawing.Color = b.GetPixel(x, y)
+                    values.Add(Math.Max(c.R, Math.Max(c.G, c.B)))
+                Next
+            Next
+            values.Sort()
+            Return values.ToArray()
+        End Function
+
+        ''' <summary>{black, white}: the levels that leave the given percent of the pixels out, half at each end.</summary>
+        Public Shared Function uGetBestFitLuminanceRange(ByVal image As McImage, ByVal percent As Single) As Double()
+            Dim v As Integer() = SortedLuminance(image)
+            If v.Length = 0 Then Return New Double() {image.RangeMin, image.RangeMax}
+            Dim cut As Integer = CInt(Math.Floor(v.Length * percent / 200.0))
+            Return New Double() {v(cut), v(v.Length - 1 - cut)}
+        End Function
+
+        ''' <summary>{darkest, brightest} grey value of the image.</summary>
+        Public Shared Function uGetTrueLuminanceRange(ByVal image As McImage) As Double()
+            Dim v As Integer() = SortedLuminance(image)
+            If v.Length = 0 Then Return New Double() {image.RangeMin, image.RangeMax}
+            Return New Double() {v(0), v(v.Length - 1)}
+        End Function
+
+        ''' <summary>True for the capture preview image (its "Preview" property is set).</summary>
+        Public Shared Function IsPreview(ByVal image As McImage) As Boolean
+            Return image IsNot Nothing AndAlso image.Properties.Exists("Preview")
+        End Function
+    End Class
+End Namespace

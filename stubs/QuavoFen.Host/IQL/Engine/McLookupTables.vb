@@ -1,0 +1,34 @@
+' Stand-in for the engine's lookup tables of an image (one per channel; the stand-in keeps one),
+' with the display tint.
+Namespace QuavoFen.IQL.Engine
+    Public Class McLookupTables
+        Implements IMcLookupTablesEx
+
+        Private ReadOnly _tables As New List(Of McLookupTable)
+
+        Public Sub New(Optional ByVal first As McLookupTable = Nothing)
+            _tables.Add(If(first, New McLookupTable()))
+        End Sub
+
+        Default Public ReadOnly Property Item(ByVal index As Integer) As McLookupTable
+            Get
+                Return _tables(index)
+            End Get
+        End Property
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Return _tables.Count
+            End Get
+        End Property
+
+        Public Property DisplayTint As Integer Implements IMcLookupTablesEx.DisplayTint
+            Get
+                Return _tables(0).DisplayTint
+            End Get
+            Set(ByVal value As Integer)
+                _tables(0).DisplayTint = value
+            End Set
+        End Property
+    End Class
+End Namespace

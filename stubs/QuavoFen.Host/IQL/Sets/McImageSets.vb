@@ -1,0 +1,18 @@
+' Stand-in for the host's collection of image sets.
+Namespace QuavoFen.IQL.Sets
+    Public Class McImageSets
+        Inherits List(Of McImageSet)
+
+        Public Overloads Sub Add(ByVal imageSet As McImageSet)
+            MyBase.Add(imageSet)
+            imageSet.ParentCollection = Me
+        End Sub
+
+        ''' <summary>Adds a new, empty set of that name.</summary>
+        Public Overloads Function Add(ByVal name As String) As McImageSet
+            Dim s As New McImageSet With {.Name = name}
+            Add(s)
+            Return s
+        End Function
+    End Class
+End Namespace
