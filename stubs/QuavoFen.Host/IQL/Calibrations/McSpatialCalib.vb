@@ -7,6 +7,7 @@ Namespace QuavoFen.IQL.Calibrations
         Public Property Unit As String = "pixel"
         ''' <summary>True while an image or another calibration refers to it.</summary>
         Public Property IsInUse As Boolean
+        Public Property UnitAbbrev As String = ""
 
         ''' <summary>True when both give the same pixel size in the same unit.</summary>
         Public Function IsEquivalent(ByVal other As McSpatialCalib, Optional ByVal ignoreName As Boolean = False) As Boolean

@@ -1,18 +1,35 @@
-' Stand-in for the engine's open images: opening files through the shared file stream.
+' Stand-in for the host's McImages: the open images; it announces changes of their properties.
 Namespace QuavoFen.IQL.Engine
-
     Public Class McImages
-        Inherits List(Of McImage)
+        Inherits System.Collections.ObjectModel.Collection(Of McImage)
+
+        ''' <summary>The property code of a change of an image's spatial calibration.</summary>
+        Public Const PropertySpatialCalibration As Integer = 9000
+
+        Public Event PropertyChanged(ByVal Image As McImage, ByVal iProperty As Integer)
 
         ''' <summary>The shared file stream: its format and attributes apply to the next Open.</summary>
         Public ReadOnly Property File As New IO.McStream()
 
-        ''' <summary>Opens an image file into a new image of the list.</summary>
-        Public Function Open(ByVal fileName As String, Optional ByVal flags As mcImageCreateFlags = mcImageCreateFlags.mc_ImageCreate_Standard) As McImage
-            Dim img As McImage = File.Read(fileName)
-            Add(img)
-            Return img
+        ''' <summary>Opens an image file (PNG, TIFF, BMP, JPEG; every page a frame; raw through the "flf" format) as a new image.</summary>
+        Public Function Open(ByVal fileName As String, Optional ByVal flags As mcImageCreateFlags = 0) As McImage
+            Dim im As McImage = File.Read(fileName)
+            Add(im)
+            Return im
+        End Function
+
+        Public Sub OnPropertyChanged(ByVal image As McImage, ByVal iProperty As Integer)
+            RaiseEvent PropertyChanged(image, iProperty)
+        End Sub
+
+        ''' <summary>Adds a new black image of the size, frames and quick type (grey or colour).</summary>
+        Public Overloads Function Add(ByVal name As String, ByVal width As Integer, ByVal height As Integer, ByVal frames As Integer, ByVal quickType As mcImageQuickTypes, Optional ByVal flags As mcImageCreateFlags = 0) As McImage
+            Dim im As New McImage() With {.Name = name}
+            For i As Integer = 1 To Math.Max(1, frames)
+                im.Bitmaps.Add(New System.Drawing.Bitmap(Math.Max(1, width), Math.Max(1, height)))
+            Next
+            Add(im)
+            Return im
         End Function
     End Class
-
 End Namespace

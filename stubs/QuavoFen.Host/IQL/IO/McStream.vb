@@ -1,26 +1,69 @@
-' Stand-in for the engine's file stream: the format to read or write with and its attributes.
-' The "flf" format reads raw pixels as its flat-file descriptor (the "Descriptor" attribute) says.
+' Stand-in for the host engine's image file stream: the format and compression a file is written
+' with, which pixel types and compressions each format takes, and per-format attributes (JPEG quality);
+' the "flf" format reads raw pixels as its flat-file descriptor (the "Descriptor" attribute) says.
 Namespace QuavoFen.IQL.IO
-
     Public Class McStream
-        Private ReadOnly _attributes As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
-
-        ''' <summary>The format, by extension without "*." (e.g. "tif", "flf"); any but "flf" reads by the file's own format.</summary>
         Public Property Format As String = "tif"
         Public Property Compression As mcscCompression = mcscCompression.mcscCompressNone
         Public Property ReadWriteMode As mcfmFileMode = mcfmFileMode.mcfmRead
         Public Property FileName As String = ""
+        Private ReadOnly _attributes As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
 
-        Public Property Attributes(ByVal name As String) As Object
+        Private Shared Function Key(ByVal format As String) As String
+            Return If(format, "").TrimStart("*"c, "."c).ToLowerInvariant()
+        End Function
+
+        ''' <summary>Whether the format writes images of the type (8-bit only for JPEG and BMP).</summary>
+        Public Function SupportsImageType(ByVal type As QuavoFen.IQL.Engine.McImageType) As Boolean
+            If type Is Nothing Then Return True
+            Select Case Key(Format)
+                Case "tif", "tiff", "png" : Return type.IsValid
+                Case "jpg", "jpeg", "bmp" : Return type.IsValid AndAlso type.BitsPerChannel = 8
+            End Select
+            Return False
+        End Function
+
+        ''' <summary>The format's own writer (JPEG has one with a quality attribute), else Nothing.</summary>
+        Public ReadOnly Property SubClass As Object
             Get
-                Dim v As Object = Nothing
-                _attributes.TryGetValue(name, v)
-                Return v
+                Return If(Key(Format) = "jpg" OrElse Key(Format) = "jpeg", Format, Nothing)
+            End Get
+        End Property
+
+        ''' <summary>A writer attribute: JPEG takes CompressionQuality (0-100), "flf" its Descriptor file; other names or formats throw.</summary>
+        Default Public Property Attributes(ByVal name As String) As Object
+            Get
+                Return _attributes(name)
             End Get
             Set(ByVal value As Object)
+                If Key(Format) = "flf" AndAlso String.Equals(name, "Descriptor", StringComparison.OrdinalIgnoreCase) Then
+                    _attributes(name) = value
+                    Return
+                End If
+                If SubClass Is Nothing OrElse Not String.Equals(name, "CompressionQuality", StringComparison.OrdinalIgnoreCase) Then Throw New ArgumentException("No attribute " & name & " for " & Format)
                 _attributes(name) = value
             End Set
         End Property
+
+        ''' <summary>The compressions the format writes: their names and values; returns their number.</summary>
+        Public Function GetCompressionTypes(ByVal format As String, ByVal mode As mcfmFileMode, ByVal type As Object, ByRef names As Object, ByRef values As Object) As Integer
+            Select Case Key(format)
+                Case "tif", "tiff"
+                    names = New String() {"None", "LZW"}
+                    values = New mcscCompression() {mcscCompression.mcscCompressNone, mcscCompression.mcscCompressLZW}
+                Case "jpg", "jpeg"
+                    names = New String() {"JPEG"}
+                    values = New mcscCompression() {mcscCompression.mcscCompressJPEG}
+                Case "png", "bmp"
+                    names = New String() {"None"}
+                    values = New mcscCompression() {mcscCompression.mcscCompressNone}
+                Case Else
+                    names = Nothing
+                    values = Nothing
+                    Return 0
+            End Select
+            Return CType(values, Array).Length
+        End Function
 
         ''' <summary>Reads an image: as the raw descriptor says for "flf", else as an image file.</summary>
         Public Function Read(ByVal fileName As String) As Engine.McImage
@@ -68,5 +111,4 @@ Namespace QuavoFen.IQL.IO
             Return img
         End Function
     End Class
-
 End Namespace
