@@ -234,7 +234,6 @@ Partial Public Class McGalleryView
 
     End Sub
 
-    Public Event ViewSettingsChanged As MCCommon.IMcDocumentView.ViewSettingsChangedEventHandler Implements MCCommon.IMcDocumentView.ViewSettingsChanged
 
     Public ReadOnly Property Controls() As System.Windows.Forms.Control() Implements MCCommon.IMcDocumentView.Controls
         Get
@@ -308,7 +307,6 @@ Partial Public Class McGalleryView
         End Get
     End Property
 
-    Public Event PropertyChanged As QuavoFen.IQL.Application.IMcFramesHost.PropertyChangedEventHandler Implements QuavoFen.IQL.Application.IMcFramesHost.PropertyChanged
 
     Public Sub UpdateToolbar(ByVal [Property] As Integer) Implements QuavoFen.IQL.Application.IMcFramesHost.UpdateToolbar
 

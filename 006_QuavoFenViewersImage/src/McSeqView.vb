@@ -23,6 +23,7 @@ Partial Public Class McSeqView
         Right
         Bottom
         BottomRight
+        mcSeqViewEngineWindow = SingleView
     End Enum
 
     Public Enum SeqViewerComposition

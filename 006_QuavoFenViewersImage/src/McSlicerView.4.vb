@@ -629,7 +629,6 @@ Public Partial Class McSlicerView
         End If
     End Sub
 
-    Public Event ViewSettingsChanged As QuavoFen.IQL.Application.IMcDocumentView.ViewSettingsChangedEventHandler Implements IMcDocumentView.ViewSettingsChanged
 
     Private Sub ButtonItemResetZoom_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonItemResetZoom.Click
         ResetZoom()

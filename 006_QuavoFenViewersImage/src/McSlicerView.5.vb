@@ -328,7 +328,6 @@ Partial Public Class McSlicerView
         End Get
     End Property
 
-    Public Event PropertyChanged As QuavoFen.IQL.Application.IMcFramesHost.PropertyChangedEventHandler Implements QuavoFen.IQL.Application.IMcFramesHost.PropertyChanged
     Public Sub UpdateToolbar(ByVal [Property] As Integer) Implements QuavoFen.IQL.Application.IMcFramesHost.UpdateToolbar
     End Sub
     Public Property UseActiveFrameRange() As Boolean Implements QuavoFen.IQL.Application.IMcFramesHost.UseActiveFrameRange

@@ -115,7 +115,7 @@ Partial Class McSlicerView
         '
         McSeqViewCenter.ActiveFrameRange = -1
         McSeqViewCenter.ColorCompositeView = False
-        McSeqViewCenter.Composition = QuavoFen.Controls.Common.Vb.McSeqView.SeqViewerComposition.Slices
+        McSeqViewCenter.Composition = McSeqView.SeqViewerComposition.Slices
         McSeqViewCenter.CrossHairColor = System.Drawing.Color.Empty
         resources.ApplyResources(McSeqViewCenter, "McSeqViewCenter")
         McSeqViewCenter.Name = "McSeqViewCenter"
@@ -129,7 +129,7 @@ Partial Class McSlicerView
         '
         McSeqViewRight.ActiveFrameRange = -1
         McSeqViewRight.ColorCompositeView = False
-        McSeqViewRight.Composition = QuavoFen.Controls.Common.Vb.McSeqView.SeqViewerComposition.Slices
+        McSeqViewRight.Composition = McSeqView.SeqViewerComposition.Slices
         McSeqViewRight.CrossHairColor = System.Drawing.Color.Empty
         resources.ApplyResources(McSeqViewRight, "McSeqViewRight")
         McSeqViewRight.Name = "McSeqViewRight"
@@ -143,7 +143,7 @@ Partial Class McSlicerView
         '
         McSeqViewBottom.ActiveFrameRange = -1
         McSeqViewBottom.ColorCompositeView = False
-        McSeqViewBottom.Composition = QuavoFen.Controls.Common.Vb.McSeqView.SeqViewerComposition.Slices
+        McSeqViewBottom.Composition = McSeqView.SeqViewerComposition.Slices
         McSeqViewBottom.CrossHairColor = System.Drawing.Color.Empty
         resources.ApplyResources(McSeqViewBottom, "McSeqViewBottom")
         McSeqViewBottom.Name = "McSeqViewBottom"

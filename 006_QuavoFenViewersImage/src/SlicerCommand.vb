@@ -120,7 +120,7 @@ Public Class CreateSlicerViewImageCommand
 
 
     <CommandParameterAttribute()> _
-    Public Property Pane As eSlicerPane
+    Public Property Pane As McSeqView.SeqViewerType
 
     Protected Overrides Sub OnExecuted(ByVal commandSource As DevComponents.DotNetBar.ICommandSource, ByVal e As System.EventArgs)
         MyBase.OnExecuted(commandSource, e)
