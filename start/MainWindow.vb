@@ -9,7 +9,7 @@ Public Class MainWindow
     Inherits Form
 
     Private ReadOnly _app As McApplication
-    Public ReadOnly Tabs As New TabControl With {.Dock = DockStyle.Top, .Height = 120}
+    Public ReadOnly Tabs As New TabControl With {.Dock = DockStyle.Top, .Height = 180}
     Public ReadOnly SideDock As New Panel With {.Dock = DockStyle.Right, .Width = 320, .Visible = False}
 
     Public Sub New(ByVal app As McApplication)
@@ -21,6 +21,7 @@ Public Class MainWindow
         Dim menu As New MenuStrip()
         Dim file As New ToolStripMenuItem("&File")
         file.DropDownItems.Add("&Open...", Nothing, AddressOf OpenClick)
+        file.DropDownItems.Add("&Import Settings...", Nothing, AddressOf ImportSettingsClick)
         file.DropDownItems.Add("E&xit", Nothing, Sub() Close())
         menu.Items.Add(file)
         Controls.Add(SideDock)
@@ -58,7 +59,7 @@ Public Class MainWindow
             End If
             For Each g As XElement In t.Elements("group")
                 Dim box As New GroupBox With {.Text = g.@label, .AutoSize = True, .AutoSizeMode = AutoSizeMode.GrowAndShrink}
-                Dim items As New FlowLayoutPanel With {.Dock = DockStyle.Fill, .AutoSize = True, .WrapContents = False}
+                Dim items As New FlowLayoutPanel With {.Location = New Point(3, 16), .AutoSize = True, .AutoSizeMode = AutoSizeMode.GrowAndShrink, .WrapContents = False}
                 box.Controls.Add(items)
                 For Each i As XElement In g.Elements()
                     Select Case i.Name.LocalName
@@ -68,7 +69,7 @@ Public Class MainWindow
                             AddHandler b.Click, Sub() _app.Commands(name).Execute()
                             items.Controls.Add(b)
                         Case "control"
-                            items.Controls.Add(CType(Activator.CreateInstance(McAddIn.FindType(i.@type)), Control))
+                            items.Controls.Add(GiveApplication(CType(Activator.CreateInstance(McAddIn.FindType(i.@type)), Control)))
                     End Select
                 Next
                 page.Controls(0).Controls.Add(box)
@@ -92,13 +93,121 @@ Public Class MainWindow
         End Using
     End Sub
 
-    ''' <summary>Opens an image file in a document window.</summary>
+    ''' <summary>Opens an image file in a document window; the window's image is the active one while it is.</summary>
     Public Function OpenDocument(ByVal fileName As String) As Form
-        Dim doc As New Form With {.Text = IO.Path.GetFileName(fileName), .MdiParent = Me}
-        doc.Controls.Add(New PictureBox With {.Dock = DockStyle.Fill, .SizeMode = PictureBoxSizeMode.Zoom, .Image = Image.FromFile(fileName)})
-        doc.Show()
-        Return doc
+        Dim view As New ImageView(_app.Images.Open(fileName))
+        Dim window As McWindow = _app.Windows.Add(view)
+        window.Text = IO.Path.GetFileName(fileName)
+        view.OnViewSettingsChanged()
+        Return window
     End Function
+
+    Private ReadOnly _controls As New List(Of QuavoFen.Controls.Common.Vb.McUserControl)
+
+    ''' <summary>Gives an add-in's control the application, as the host does when it shows the control.</summary>
+    Private Function GiveApplication(ByVal c As Control) As Control
+        Dim uc As QuavoFen.Controls.Common.Vb.McUserControl = TryCast(c, QuavoFen.Controls.Common.Vb.McUserControl)
+        If uc IsNot Nothing Then
+            uc.Application = _app
+            _controls.Add(uc)
+        End If
+        Return c
+    End Function
+
+    ''' <summary>Takes the application back from the add-ins' controls (they save their state), before the add-ins disconnect.</summary>
+    Public Sub ReleaseControls()
+        For Each uc As QuavoFen.Controls.Common.Vb.McUserControl In _controls
+            uc.Application = Nothing
+        Next
+        _controls.Clear()
+    End Sub
+
+    Private Sub ImportSettingsClick(ByVal sender As Object, ByVal e As EventArgs)
+        Using dlg As New FolderBrowserDialog With {.Description = "Settings folder of the older version"}
+            If dlg.ShowDialog(Me) = DialogResult.OK Then _app.ImportSettingsFrom(dlg.SelectedPath)
+        End Using
+    End Sub
+
+    ''' <summary>The document and view of an image window: the image, shown to fit; its zoom is told as view settings.</summary>
+    Private Class ImageView
+        Inherits PictureBox
+        Implements IMcDocument, IMcDocumentView
+
+        Public Event ViewSettingsChanged As IMcDocumentView.ViewSettingsChangedEventHandler Implements IMcDocumentView.ViewSettingsChanged
+
+        Private ReadOnly _image As QuavoFen.IQL.Engine.McImage
+
+        Public Sub New(ByVal image As QuavoFen.IQL.Engine.McImage)
+            _image = image
+            Dock = DockStyle.Fill
+            SizeMode = PictureBoxSizeMode.Zoom
+            Me.Image = image.Bitmap
+        End Sub
+
+        Public ReadOnly Property Data As Object Implements IMcDocument.Data
+            Get
+                Return _image
+            End Get
+        End Property
+
+        Public ReadOnly Property Control As Object Implements IMcDocumentView.Control
+            Get
+                Return Me
+            End Get
+        End Property
+
+        ' The rest of the document: an image file window, named after its image, saved by its image.
+        Public Event PropertyChanged(ByVal sender As Object, ByVal e As DocumentPropertyChangedEventArgs) Implements IMcDocument.PropertyChanged
+        Public ReadOnly Property DataType As mcDocumentType = mcDocumentType.MC_DOC_IMAGE Implements IMcDocument.DataType
+        Public ReadOnly Property Description As String = "" Implements IMcDocument.Description
+        Public ReadOnly Property DataProvider As IMcDataProvider Implements IMcDocument.DataProvider
+        Public ReadOnly Property Flags As mcDocumentFlags = mcDocumentFlags.MC_DOCFLAG_SAVEAS Implements IMcDocument.Flags
+        Public ReadOnly Property UndoStack As New QuavoFen.IQL.Engine.McUndoStack() Implements IMcDocument.UndoStack
+        Public ReadOnly Property DocumentName As String Implements IMcDocument.Name, IMcDocument.DisplayName
+            Get
+                Return _image.Name
+            End Get
+        End Property
+        Public ReadOnly Property FileName As String Implements IMcDocument.FileName
+            Get
+                Return _image.FileName
+            End Get
+        End Property
+        Public Property Modified As Boolean Implements IMcDocument.Modified
+            Get
+                Return _image.Modified
+            End Get
+            Set(ByVal value As Boolean)
+                _image.Modified = value
+            End Set
+        End Property
+        Public Function GetData(ByVal type As Type, ByVal parms As Dictionary(Of String, Object)) As Object Implements IMcDocument.GetData
+            Return If(type.IsInstanceOfType(_image), _image, Nothing)
+        End Function
+        Public Sub OnBeforeClose(ByRef Cancel As Boolean) Implements IMcDocument.OnBeforeClose
+        End Sub
+        Public Sub OnClose() Implements IMcDocument.OnClose
+        End Sub
+        Public Sub Reload() Implements IMcDocument.Reload
+        End Sub
+        Public Sub Save() Implements IMcDocument.Save
+            _image.SaveAs(_image.FileName)
+        End Sub
+        Public Sub SaveAs(Optional ByVal filename As String = "") Implements IMcDocument.SaveAs
+            _image.SaveAs(filename)
+        End Sub
+
+        Public Sub OnViewSettingsChanged()
+            Dim b As Bitmap = _image.Bitmap
+            Dim zoom As Double = If(b.Width = 0 OrElse b.Height = 0, 100, 100 * Math.Min(Width / b.Width, Height / b.Height))
+            RaiseEvent ViewSettingsChanged(Me, New ViewSettingsChangedEventArgs(zoom))
+        End Sub
+
+        Protected Overrides Sub OnResize(ByVal e As EventArgs)
+            MyBase.OnResize(e)
+            If _image IsNot Nothing Then OnViewSettingsChanged()
+        End Sub
+    End Class
 
     ''' <summary>The command behind a markup panel: shows the panel's control, made once.</summary>
     Private Class ShowPanelCommand
@@ -114,8 +223,10 @@ Public Class MainWindow
         End Sub
 
         Protected Overrides Sub OnExecuted(ByVal commandSource As DevComponents.DotNetBar.ICommandSource, ByVal e As EventArgs)
-            If _panel Is Nothing Then _panel = CType(Activator.CreateInstance(McAddIn.FindType(_type)), Control)
+            Dim made As Boolean = _panel Is Nothing
+            If made Then _panel = CType(Activator.CreateInstance(McAddIn.FindType(_type)), Control)
             _window.ShowPanel(_panel)
+            If made Then _window.GiveApplication(_panel)
         End Sub
     End Class
 End Class

@@ -337,11 +337,13 @@ Public Class McRibbonBarSystemSettings
                 pCal = Me.SpatialCalibs.Item(nIndex)
             End If
 
+            ' The guard is lifted before SetSystem runs, so that SystemCalibChanged stores the choice in
+            ' LensCals; otherwise the next refill takes the old system calibration back.
+            m_Busy = False
             Dim cmd As New QuavoFen.Addins.SCalibration.Commands.SetSystem
             cmd.Input.Value = pCal
             cmd.Execute() : cmd = Nothing
 
-            m_Busy = False
         End If
     End Sub
 
@@ -808,7 +810,7 @@ Public Class McRibbonBarSystemSettings
 
     Private Sub _application_AfterInitialize(ByVal Starting As Boolean) Handles _application.AfterInitialize
         ' Digit count used when formatting the effective magnification. The default is 3.
-        m_iDigitsAfterDecimal = CInt(m_mcApplication.Settings("Application", "Formats").Get("DigitsAfterDecimal", 3))
+        m_iDigitsAfterDecimal = CInt(_application.Settings("Application", "Formats").Get("DigitsAfterDecimal", 3))
         UpdateControls()
     End Sub
 
@@ -1092,8 +1094,8 @@ Public Class McRibbonBarSystemSettings
 
     Private Function CheckHasLensMag() As Boolean
         Dim pImage As McImage = Nothing
-        If Not m_mcApplication.ActiveDocument Is Nothing Then
-            pImage = TryCast(m_mcApplication.ActiveDocument.Data, McImage)
+        If Not _application.ActiveDocument Is Nothing Then
+            pImage = TryCast(_application.ActiveDocument.Data, McImage)
         End If
         If pImage Is Nothing Then Return False
         If pImage.Properties.Exists("Magnification", "") Then Return True
@@ -1101,8 +1103,8 @@ Public Class McRibbonBarSystemSettings
     End Function
     Private Function GetLensMag() As Double
         Dim pImage As McImage = Nothing
-        If Not m_mcApplication.ActiveDocument Is Nothing Then
-            pImage = TryCast(m_mcApplication.ActiveDocument.Data, McImage)
+        If Not _application.ActiveDocument Is Nothing Then
+            pImage = TryCast(_application.ActiveDocument.Data, McImage)
         End If
         If pImage Is Nothing Then Return 0
         If pImage.Properties.Exists("Magnification", "") Then Return CDbl(pImage.Properties.Item("Magnification", ""))

@@ -1,4 +1,4 @@
-' Stand-in for DevComponents.DotNetBar.eButtonTextAlignment.
+' Stand-in for DevComponents.DotNetBar.eButtonTextAlignment: the values the designers set.
 Namespace DevComponents.DotNetBar
     Public Enum eButtonTextAlignment
         Left

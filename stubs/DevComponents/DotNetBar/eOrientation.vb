@@ -1,4 +1,4 @@
-' Stand-in for DevComponents.DotNetBar.eOrientation.
+' Stand-in for DevComponents.DotNetBar.eOrientation: the values the designers set.
 Namespace DevComponents.DotNetBar
     Public Enum eOrientation
         Horizontal

@@ -1,13 +1,18 @@
-' Stand-in for the host's globals: a message box that the program's tests can answer.
+' Stand-in for the host's QuavoFen.IQL.Application.Globals: the message box of the program (the
+' one with buttons and title also keeps each message, so the program's tests can read them).
 Namespace QuavoFen.IQL.Application
-    Public Module Globals
-        ''' <summary>The messages shown, in order.</summary>
-        Public ReadOnly Property Messages As New List(Of String)
+    Public NotInheritable Class Globals
+        Public Shared Function MsgBox(ByVal prompt As String) As System.Windows.Forms.DialogResult
+            Return System.Windows.Forms.MessageBox.Show(prompt)
+        End Function
 
-        Public Function MsgBox(ByVal prompt As Object, Optional ByVal buttons As MsgBoxStyle = MsgBoxStyle.OkOnly, Optional ByVal title As Object = Nothing) As MsgBoxResult
+        ''' <summary>The messages shown with buttons and title, in order.</summary>
+        Public Shared ReadOnly Property Messages As New List(Of String)
+
+        Public Shared Function MsgBox(ByVal prompt As Object, ByVal buttons As MsgBoxStyle, Optional ByVal title As Object = Nothing) As MsgBoxResult
             Messages.Add(CStr(prompt))
             Console.Error.WriteLine(CStr(prompt))
             Return MsgBoxResult.Ok
         End Function
-    End Module
+    End Class
 End Namespace

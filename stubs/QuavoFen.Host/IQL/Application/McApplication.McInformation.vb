@@ -4,8 +4,6 @@ Namespace QuavoFen.IQL.Application
 
     Partial Public Class McApplication
 
-        Public ReadOnly Property Info As New McInformation()
-
         Public Class McInformation
             <Flags>
             Public Enum ProductTiers

@@ -1,13 +1,51 @@
-' Stand-in for the host's engine side of the application: the operators it makes for objects
-' (an image's graphic overlay, a colour-composite host).
-Namespace QuavoFen.IQL.Application
+' Stand-in for the host's McEngineWrapper (the application's engine side): the engine's collections, the active
+' document, and the operators it makes for objects (an image's graphic overlay, a colour-composite host).
+Imports QuavoFen.IQL.Engine
 
+Namespace QuavoFen.IQL.Application
     Public Class McEngineWrapper
+        Private _activeDocument As IMcDocument
+
+        ''' <summary>The engine's spatial calibrations (the engine is one per process, as the host's).</summary>
+        Public ReadOnly Property SpatialCalibs As QuavoFen.IQL.Calibrations.McSpatialCalibs
+            Get
+                Return McEngine.Instance.SpatialCalibs
+            End Get
+        End Property
+
+        Public ReadOnly Property Images As McImages
+            Get
+                Return McEngine.Instance.Images
+            End Get
+        End Property
+
+        ''' <summary>The document of the active window; setting it announces the change.</summary>
+        Public Property ActiveDocument As IMcDocument
+            Get
+                Return _activeDocument
+            End Get
+            Set(ByVal value As IMcDocument)
+                If _activeDocument Is value Then Return
+                _activeDocument = value
+                OnActiveDocumentChanged()
+            End Set
+        End Property
+
+        Public ReadOnly Property ActiveImage As McImage
+            Get
+                If _activeDocument Is Nothing Then Return Nothing
+                Return TryCast(_activeDocument.Data, McImage)
+            End Get
+        End Property
+
+        Protected Overridable Sub OnActiveDocumentChanged()
+        End Sub
 
         Private ReadOnly _operators As New Dictionary(Of Tuple(Of Object, String), Object)
 
         ''' <summary>The operator of that name made for the object (an image's overlay), or Nothing.</summary>
         Public Function GetOperator(ByVal name As String, ByVal target As Object) As Object
+            If target Is Nothing AndAlso String.Equals(name, "SCalibration", StringComparison.OrdinalIgnoreCase) Then Return QuavoFen.Addins.SCalibration.McSCalibration.ThisAddin()
             Dim o As Object = Nothing
             _operators.TryGetValue(Tuple.Create(target, name), o)
             Return o
@@ -24,5 +62,4 @@ Namespace QuavoFen.IQL.Application
             Return o
         End Function
     End Class
-
 End Namespace

@@ -8,6 +8,7 @@ Namespace QuavoFen.IQL.Application
 
         Public Sub New(ByVal view As IMcDocumentView, ByVal title As String)
             DocumentView = view
+            Document = TryCast(view, IMcDocument)
             Text = title
             DocumentViews(view.GetType().Name) = view
             Dim c As Control = If(TryCast(view, Control), TryCast(view.Control, Control))
@@ -18,6 +19,9 @@ Namespace QuavoFen.IQL.Application
         End Sub
 
         Public ReadOnly Property DocumentView As IMcDocumentView
+
+        ''' <summary>The document shown (the view itself when it is its own document).</summary>
+        Public Property Document As IMcDocument Implements Interop.IMcWindow.Document
         Public ReadOnly Property DocumentViews As New Dictionary(Of String, IMcDocumentView)
 
         Public Shadows ReadOnly Property Name As String Implements Interop.IMcWindow.Name

@@ -1,15 +1,12 @@
-' Stand-in for the host's source of an image set: an image and the frame of it at a location.
+' Stand-in for the host's McImageSetSource: one image of an image set and its location.
 Namespace QuavoFen.IQL.Sets
     Public Class McImageSetSource
-        Public Property Image As QuavoFen.IQL.Engine.McImage
-        Public Property FrameIndex As Integer
-        ''' <summary>The position of the source in the set, one entry per dimension (frames aside).</summary>
-        Public Property Position As Integer()
+        Public Sub New(ByVal location As McImageSetLocation, ByVal image As QuavoFen.IQL.Engine.McImage)
+            Me.Location = location
+            Me.Image = image
+        End Sub
 
-        Public ReadOnly Property Frame As Object
-            Get
-                Return FrameIndex
-            End Get
-        End Property
+        Public ReadOnly Property Location As McImageSetLocation
+        Public ReadOnly Property Image As QuavoFen.IQL.Engine.McImage
     End Class
 End Namespace
