@@ -23,6 +23,7 @@ Namespace DevComponents.DotNetBar
         Public ReadOnly Property BackgroundMouseOverStyle As New ElementStyle()
         Public ReadOnly Property TitleStyle As New ElementStyle()
         Public ReadOnly Property TitleStyleMouseOver As New ElementStyle()
+        Public Property TitleVisible As Boolean = True
 
         ''' <summary>Space between the items, in pixels.</summary>
         Public Property ItemSpacing As Integer

@@ -36,5 +36,7 @@ Namespace DevComponents.DotNetBar
             _tip.ToolTipTitle = info.HeaderText
             _tip.SetToolTip(ctl, body)
         End Sub
+        Public Property IgnoreFormActiveState As Boolean
+        Public Property MinimumTooltipSize As System.Drawing.Size
     End Class
 End Namespace

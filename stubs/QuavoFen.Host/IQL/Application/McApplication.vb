@@ -139,7 +139,7 @@ Namespace QuavoFen.IQL.Application
         End Property
 
         ''' <summary>The application-wide operator of that name (none registered in the stand-in: Nothing).</summary>
-        Public Function GetOperator(ByVal name As String) As Object Implements Interop.McApplication.GetOperator
+        Public Overloads Function GetOperator(ByVal name As String) As Object Implements Interop.McApplication.GetOperator
             Return GetOperator(name, Nothing)
         End Function
 
@@ -188,22 +188,16 @@ Namespace QuavoFen.IQL.Application
             RaiseEvent SettingChanged([Module], Section, Key, Value)
         End Sub
 
-        Private ReadOnly _operators As New Dictionary(Of Tuple(Of Object, String), Object)
 
-        ''' <summary>The operator of that name made for the object (an image's overlay), or Nothing.</summary>
-        Public Function GetOperator(ByVal name As String, ByVal target As Object) As Object
-            If target Is Nothing AndAlso String.Equals(name, "SCalibration", StringComparison.OrdinalIgnoreCase) Then Return QuavoFen.Addins.SCalibration.McSCalibration.ThisAddin()
-            Dim o As Object = Nothing
-            _operators.TryGetValue(Tuple.Create(target, name), o)
-            Return o
-        End Function
+        Public Property Title As String = "QuavoFen"
 
-        ''' <summary>Makes an operator of the class (McGraphOverlay) for the object under a name.</summary>
-        Public Function CreateOperator(ByVal className As String, ByVal target As Object, ByVal name As String) As Object
-            Dim o As Object = Nothing
-            If className = "McGraphOverlay" Then o = New Display.Overlays.McGraphOverlay(name)
-            If o IsNot Nothing Then _operators(Tuple.Create(target, name)) = o
-            Return o
+        ''' <summary>Raised before the application shuts down; a handler may cancel.</summary>
+        Public Event BeforeShutdown(ByRef Cancel As Boolean)
+
+        Public Function OnBeforeShutdown() As Boolean
+            Dim cancel As Boolean = False
+            RaiseEvent BeforeShutdown(cancel)
+            Return cancel
         End Function
 
         Public Event AfterInitialize(ByVal Starting As Boolean)
@@ -211,7 +205,7 @@ Namespace QuavoFen.IQL.Application
         Public Event BeforeImportSettings(ByVal sender As Object, ByVal args As ImportSettingsArgs)
         Public Event ImportSettings(ByVal sender As Object, ByVal args As ImportSettingsArgs)
 
-        Public ReadOnly Property Info As New McProductInfo()
+        Public ReadOnly Property Info As New McInformation()
         Public ReadOnly Property Log As New McLog()
         Public ReadOnly Property ColorScheme As New McColorScheme()
         Public ReadOnly Property SelectedData As New McSelectedData(Me)

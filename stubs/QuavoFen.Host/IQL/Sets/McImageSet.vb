@@ -28,5 +28,33 @@ Namespace QuavoFen.IQL.Sets
                 Return _channels(i)
             End Get
         End Property
+
+        Public Property Name As String = ""
+        Public Property ParentCollection As McImageSets
+
+        ''' <summary>The channels in order (a channel is made for each channel index a source is added at).</summary>
+        Public ReadOnly Property Channels As List(Of McImageSetImageChannel)
+            Get
+                Return _channels.OrderBy(Function(kv) kv.Key).Select(Function(kv) kv.Value).ToList()
+            End Get
+        End Property
+
+        Public ReadOnly Property Channels(ByVal index As Integer) As McImageSetImageChannel
+            Get
+                Return Channels()(index)
+            End Get
+        End Property
+
+        ''' <summary>Adds an image at a location (its frames along the extents' dimension).</summary>
+        Public Sub AddImage(ByVal image As QuavoFen.IQL.Engine.McImage, ByVal extents As McImageSetExtents, ByVal location As McImageSetLocations)
+            Dim l As McImageSetLocation = location.ToLocation()
+            Sources.Add(New McImageSetSource(l, image))
+            Dim c As McImageSetImageChannel = Channels(l)
+        End Sub
+
+        ''' <summary>True when the image is one of the set's sources.</summary>
+        Public Function IsImageASetMember(ByVal image As QuavoFen.IQL.Engine.McImage) As Boolean
+            Return Sources.Any(Function(s) s.Image Is image)
+        End Function
     End Class
 End Namespace

@@ -1,0 +1,15 @@
+' Stand-in for the host's McImageSetLocations: the index of a location along each dimension given.
+Namespace QuavoFen.IQL.Sets
+    Public Class McImageSetLocations
+        Inherits Dictionary(Of mcImageSetDimensions, Integer)
+
+        ''' <summary>The same position as a location of a set.</summary>
+        Public Function ToLocation() As McImageSetLocation
+            Dim l As New McImageSetLocation()
+            For Each kv As KeyValuePair(Of mcImageSetDimensions, Integer) In Me
+                l.Value(kv.Key) = kv.Value
+            Next
+            Return l
+        End Function
+    End Class
+End Namespace
