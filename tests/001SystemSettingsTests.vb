@@ -212,6 +212,19 @@ Public Class SystemSettingsTests
         Assert.Null(_app.Lenses(lens.Name))
     End Sub
 
+    ' Job 3: "Delete all" of the lens panel runs "Microscopy.Lens.DeleteAll" (a clone of it, as the panel does).
+    <Fact>
+    Public Sub DeleteAllRemovesEveryLensAndDeactivatesTheShownOne()
+        Dim kept As String = Path.Combine(_temp, "kept.xml")
+        _app.Lenses.Save(kept)
+        Dim panel As LensList = ShowLensPanel()
+        NewLens("Test delete all", 10)
+        _app.Commands("Microscopy.Lens.DeleteAll").Clone().Execute()
+        Assert.Equal(0, _app.Lenses.Count)
+        Assert.Equal("(None)", Find(Of ComboBox)(panel, "ComboBoxExLenses").Text)
+        _app.Lenses.Open(kept)
+    End Sub
+
     ' Job 4: "More" shows the lens library, filtered by manufacturer and magnification; ticking a favourite copies it into the list.
     <Fact>
     Public Sub LensLibraryFiltersAndCopiesAFavourite()

@@ -53,6 +53,10 @@ Public Class McSystemSettings
         ' Throws InvalidCastException if the application is not an McEngineWrapper. Assigning
         ' this WithEvents field is what connects the Close handler below.
         l_SpatialCalibs = CType(McApplication.ThisApplication, McEngineWrapper).SpatialCalibs
+        ' The lens panel runs "Microscopy.Lens.DeleteAll" by name; this add-in's handler does the work.
+        Dim deleteAll As New McCommand()
+        AddHandler deleteAll.Executed, AddressOf OnDeleteAllLenses
+        McApplication.ThisApplication.Commands.Register("Microscopy.Lens.DeleteAll", deleteAll)
     End Sub
 
     Public Sub OnDisconnection(ByVal RemoveMode As Extensibility.ext_DisconnectMode, ByRef custom As System.Array) Implements Extensibility.IDTExtensibility2.OnDisconnection
