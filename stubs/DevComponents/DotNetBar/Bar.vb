@@ -6,7 +6,6 @@ Namespace DevComponents.DotNetBar
 
         Public Sub New()
             Items = New SubItemsCollection(Me)
-            WrapContents = False
         End Sub
 
         Public ReadOnly Property Items As SubItemsCollection
