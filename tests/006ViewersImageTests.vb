@@ -41,6 +41,25 @@ Public Class ViewersImageTests
         QuavoFen.Start.Program.Shutdown(app)
     End Sub
 
+    ''' <summary>Job 6, active data overlay: with the time stamp on, the overlay on the viewed image shows the time of the frame the viewer moves to.</summary>
+    <Fact>
+    Public Sub ActiveDataOverlayStampsTheShownFramesTime()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        app.Settings("Capture", "ActiveOverlay").Set("DateTimeStamp_Visible", True)
+        Dim img As New QuavoFen.IQL.Engine.McImage("live", Grey(10), Grey(20))
+        img.Frame(1).Date = New DateTime(2026, 1, 2, 3, 4, 5, DateTimeKind.Utc)
+        Dim view As New QuavoFen.IQL.Display.Viewer.McView()
+        view.ImageToDisplay = img
+        Dim overlay As New McActiveDataOverlay(app, view)
+        overlay.UseUpdateMethod = McActiveDataOverlay.UpdateMethod.UpdateOnFrameChange
+        view.FrameToDisplay = 1
+        Dim stamp As QuavoFen.IQL.Display.Overlays.McGraphOverlay = CType(app.GetOperator("ActiveDataOverlay", img), QuavoFen.IQL.Display.Overlays.McGraphOverlay)
+        Assert.Equal(QuavoFen.Controls.Common.Vb.Common.FormatTime(img.Frame(1).Date.ToLocalTime()), stamp.Single().Text)
+        overlay.Clear()
+        app.Settings("Capture", "ActiveOverlay").Set("DateTimeStamp_Visible", False)
+        QuavoFen.Start.Program.Shutdown(app)
+    End Sub
+
     Private Shared Function Grey(ByVal value As Integer) As Bitmap
         Dim bmp As New Bitmap(3, 3)
         Using g As Graphics = Graphics.FromImage(bmp)
