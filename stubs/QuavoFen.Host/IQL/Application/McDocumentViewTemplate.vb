@@ -20,8 +20,32 @@ Namespace QuavoFen.IQL.Application
         Public Event StartPlaying As EventHandler
         Public Event StopPlaying As EventHandler
 
+        Private _colorCompositeView As Boolean
+        Private _viewSetLocation As QuavoFen.IQL.Sets.McImageSetLocations
+
+        ''' <summary>Whether the view shows the set's channels as a colour composite; a change is told by ColorCompositeViewChanged.</summary>
         Public Overridable Property ColorCompositeView As Boolean
+            Get
+                Return _colorCompositeView
+            End Get
+            Set(ByVal value As Boolean)
+                If value = _colorCompositeView Then Return
+                _colorCompositeView = value
+                RaiseEvent ColorCompositeViewChanged(value)
+            End Set
+        End Property
+
+        ''' <summary>The location of the set the view shows; a change is told by ViewSetLocationChanged.</summary>
         Public Overridable Property ViewSetLocation As QuavoFen.IQL.Sets.McImageSetLocations
+            Get
+                Return _viewSetLocation
+            End Get
+            Set(ByVal value As QuavoFen.IQL.Sets.McImageSetLocations)
+                Dim old As QuavoFen.IQL.Sets.McImageSetLocations = _viewSetLocation
+                _viewSetLocation = value
+                RaiseEvent ViewSetLocationChanged(value, old)
+            End Set
+        End Property
         Public ReadOnly Property ViewerDisplayDimensions As New McViewSetDimensions()
         Public ReadOnly Property ViewerAvailablePlayDimensions As New McViewSetDimensions()
         Public Property ViewerPlayDimension As mcViewDimension = mcViewDimension.None
@@ -42,5 +66,36 @@ Namespace QuavoFen.IQL.Application
             _IsPlaying = False
             RaiseEvent StopPlaying(sender, e)
         End Sub
+
+        Public Event ColorCompositeViewChanged(ByVal value As Boolean)
+        Public Event ViewSetLocationChanged(ByVal newLocation As QuavoFen.IQL.Sets.McImageSetLocations, ByVal oldLocation As QuavoFen.IQL.Sets.McImageSetLocations)
+
+        ''' <summary>A 3D mouse (SpaceNavigator) key went down or up; its motion is told by SpaceNavigatorSensorChanged.</summary>
+        Public Event SpaceNavigatorKeyPressed(ByVal keyCode As Integer, ByVal bUpElseDown As Boolean)
+        Public Event SpaceNavigatorSensorChanged(ByVal Translation As Point3D, ByVal Rotation As Rotation3D)
+
+        ''' <summary>Passes a 3D mouse's key and motion on to the view.</summary>
+        Public Sub OnSpaceNavigatorKey(ByVal keyCode As Integer, ByVal bUpElseDown As Boolean)
+            RaiseEvent SpaceNavigatorKeyPressed(keyCode, bUpElseDown)
+        End Sub
+
+        Public Sub OnSpaceNavigatorSensor(ByVal translation As Point3D, ByVal rotation As Rotation3D)
+            RaiseEvent SpaceNavigatorSensorChanged(translation, rotation)
+        End Sub
+
+        ''' <summary>A 3D mouse's translation.</summary>
+        Public Structure Point3D
+            Public X As Double
+            Public Y As Double
+            Public Z As Double
+        End Structure
+
+        ''' <summary>A 3D mouse's rotation: its axis and angle.</summary>
+        Public Structure Rotation3D
+            Public X As Double
+            Public Y As Double
+            Public Z As Double
+            Public Angle As Double
+        End Structure
     End Class
 End Namespace

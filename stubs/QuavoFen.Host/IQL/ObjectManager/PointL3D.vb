@@ -1,0 +1,15 @@
+' Stand-in for the host's PointL3D: a point (X, Y, Z) of integers that a command takes as a parameter.
+Namespace QuavoFen.IQL.ObjectManager
+    <System.ComponentModel.TypeConverter(GetType(System.ComponentModel.ExpandableObjectConverter))>
+    Public Structure PointL3D
+        Public Property X As Integer
+        Public Property Y As Integer
+        Public Property Z As Integer
+
+        Public Sub New(ByVal x As Integer, ByVal y As Integer, ByVal z As Integer)
+            Me.X = x
+            Me.Y = y
+            Me.Z = z
+        End Sub
+    End Structure
+End Namespace
