@@ -10,7 +10,7 @@ Public Class MainWindow
 
     Private ReadOnly _app As McApplication
     Public ReadOnly Tabs As New TabControl With {.Dock = DockStyle.Top, .Height = 180}
-    Public ReadOnly SideDock As New Panel With {.Dock = DockStyle.Right, .Width = 320, .Visible = False}
+    Public ReadOnly SideDock As New Panel With {.Dock = DockStyle.Right, .Width = 440, .Visible = False}
 
     Public Sub New(ByVal app As McApplication)
         _app = app
@@ -171,6 +171,47 @@ Public Class MainWindow
                 Return Me
             End Get
         End Property
+
+        ' The rest of the document: an image file window, named after its image, saved by its image.
+        Public Event PropertyChanged(ByVal sender As Object, ByVal e As DocumentPropertyChangedEventArgs) Implements IMcDocument.PropertyChanged
+        Public ReadOnly Property DataType As mcDocumentType = mcDocumentType.MC_DOC_IMAGE Implements IMcDocument.DataType
+        Public ReadOnly Property Description As String = "" Implements IMcDocument.Description
+        Public ReadOnly Property DataProvider As IMcDataProvider Implements IMcDocument.DataProvider
+        Public ReadOnly Property Flags As mcDocumentFlags = mcDocumentFlags.MC_DOCFLAG_SAVEAS Implements IMcDocument.Flags
+        Public ReadOnly Property UndoStack As New QuavoFen.IQL.Engine.McUndoStack() Implements IMcDocument.UndoStack
+        Public ReadOnly Property DocumentName As String Implements IMcDocument.Name, IMcDocument.DisplayName
+            Get
+                Return _image.Name
+            End Get
+        End Property
+        Public ReadOnly Property FileName As String Implements IMcDocument.FileName
+            Get
+                Return _image.FileName
+            End Get
+        End Property
+        Public Property Modified As Boolean Implements IMcDocument.Modified
+            Get
+                Return _image.Modified
+            End Get
+            Set(ByVal value As Boolean)
+                _image.Modified = value
+            End Set
+        End Property
+        Public Function GetData(ByVal type As Type, ByVal parms As Dictionary(Of String, Object)) As Object Implements IMcDocument.GetData
+            Return If(type.IsInstanceOfType(_image), _image, Nothing)
+        End Function
+        Public Sub OnBeforeClose(ByRef Cancel As Boolean) Implements IMcDocument.OnBeforeClose
+        End Sub
+        Public Sub OnClose() Implements IMcDocument.OnClose
+        End Sub
+        Public Sub Reload() Implements IMcDocument.Reload
+        End Sub
+        Public Sub Save() Implements IMcDocument.Save
+            _image.SaveAs(_image.FileName)
+        End Sub
+        Public Sub SaveAs(Optional ByVal filename As String = "") Implements IMcDocument.SaveAs
+            _image.SaveAs(filename)
+        End Sub
 
         Public Sub OnViewSettingsChanged()
             Dim b As Bitmap = _image.Bitmap

@@ -4,5 +4,9 @@ Namespace DevComponents.DotNetBar
         None
         SingleLine
         DoubleLine
+        Sunken
+        Raised
+        Etched
+        Bump
     End Enum
 End Namespace

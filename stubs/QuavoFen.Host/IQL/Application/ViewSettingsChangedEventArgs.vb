@@ -1,12 +1,30 @@
-' Stand-in for the host's ViewSettingsChangedEventArgs: the view's magnification in percent.
+' Stand-in for the host's ViewSettingsChangedEventArgs: a view's zoom (magnification in percent),
+' the size of its image and of what it adds around the image.
 Namespace QuavoFen.IQL.Application
     Public Class ViewSettingsChangedEventArgs
         Inherits EventArgs
+
+        Public Sub New()
+        End Sub
 
         Public Sub New(ByVal magnificationValue As Double)
             Me.MagnificationValue = magnificationValue
         End Sub
 
-        Public ReadOnly Property MagnificationValue As Double
+        ''' <summary>The magnification in percent.</summary>
+        Public Property MagnificationValue As Double = 100
+        ''' <summary>The size of what the view adds around the image (bars, panels).</summary>
+        Public DecorationSize As System.Drawing.Size
+        ''' <summary>The zoom mode (the viewer's auto-zoom mode; 0 is a fixed magnification).</summary>
+        Public AutoZoomMode As Integer
+        Public CanAutoZoomMode As Boolean = True
+        ''' <summary>The size of the document (the image) in pixels.</summary>
+        Public DocumentSize As System.Drawing.Size
+        Public HandleMagnification As Boolean = True
+        Public LogScale As Boolean = True
+        ''' <summary>Magnification limits and step, in percent.</summary>
+        Public MagnificationMaximum As Integer = 3200
+        Public MagnificationMinimum As Integer = 1
+        Public MagnificationStep As Integer = 10
     End Class
 End Namespace

@@ -1,21 +1,21 @@
-' Stand-in for the host's mcDocumentType enumeration (the values its callers name).
+' Stand-in for the host's kinds of document data (the parts use several names for each).
 Namespace QuavoFen.IQL.Application
     Public Enum mcDocumentType
-        Image = 0
-        ImageSet = 1
-        MC_DOC_IMAGE = 2
-        MC_DOC_IMAGESET = 3
+        MC_DOC_IMAGE = 1
+        Image = 1
+        MC_DOC_IMAGESET = 2
+        ImageSet = 2
+        mcDTImageSet = 2
+        mcDocumentTypeImageSequence = 3
         Slicer = 4
-        mcDTImageSet = 5
-        mcDocTypeImage = 6
+        mc_doc_Measurement = 5
+        mcdtColorComposite = 6
+        mcDocTypeImage = 0
         mcDocTypeImageSet = 7
         mcDocumentTypeImage = 8
-        mcDocumentTypeImageSequence = 9
-        mcDocumentTypeImageSet = 10
-        mcDocumentType_BitmapFactory = 11
-        mcImageDoc = 12
-        mc_doc_Measurement = 13
-        mcdtColorComposite = 14
-        mcdtImage = 15
+        mcDocumentTypeImageSet = 9
+        mcDocumentType_BitmapFactory = 10
+        mcImageDoc = 11
+        mcdtImage = 12
     End Enum
 End Namespace

@@ -95,5 +95,10 @@ Namespace QuavoFen.IQL.Calibrations
         Public Function IsLocked(ByVal reserved As Object) As Boolean
             Return (_flags And mcCalibrationFlags.mcCalibrationFlagLocked) <> 0
         End Function
+
+        ''' <summary>True when both give the same pixel size in the same unit (and name unless ignored).</summary>
+        Public Function IsEquivalent(ByVal other As McSpatialCalib, Optional ByVal ignoreName As Boolean = False) As Boolean
+            Return other IsNot Nothing AndAlso other.PixelSizeX = PixelSizeX AndAlso other.PixelSizeY = PixelSizeY AndAlso other.Unit = Unit AndAlso (ignoreName OrElse other.Name = Name)
+        End Function
     End Class
 End Namespace

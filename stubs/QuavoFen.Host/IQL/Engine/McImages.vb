@@ -8,9 +8,12 @@ Namespace QuavoFen.IQL.Engine
 
         Public Event PropertyChanged(ByVal Image As McImage, ByVal iProperty As Integer)
 
-        ''' <summary>Opens an image file (PNG, TIFF, BMP, JPEG) as a new image.</summary>
-        Public Function Open(ByVal fileName As String) As McImage
-            Dim im As McImage = McImage.Open(fileName)
+        ''' <summary>The shared file stream: its format and attributes apply to the next Open.</summary>
+        Public ReadOnly Property File As New IO.McStream()
+
+        ''' <summary>Opens an image file (PNG, TIFF, BMP, JPEG; every page a frame; raw through the "flf" format) as a new image.</summary>
+        Public Function Open(ByVal fileName As String, Optional ByVal flags As mcImageCreateFlags = 0) As McImage
+            Dim im As McImage = File.Read(fileName)
             Add(im)
             Return im
         End Function

@@ -5,5 +5,10 @@ Namespace QuavoFen.IQL.Sets
         ZPosition
         Time
         Site
+        mcisdChannel = Channel
+        mcisdLuminaires = Channel
+        mcisdFocalPlanes = ZPosition
+        mcisdTimes = Time
+        mcisdPositions = Site
     End Enum
 End Namespace
