@@ -16,6 +16,13 @@ Namespace QuavoFen.IQL.Features
         Public Property Interpretation As Object
         Public Property Smoothing As Integer
 
+        ''' <summary>The histogram of the container's image.</summary>
+        Public ReadOnly Property Histogram As QuavoFen.IQL.Operations.McHistogram
+            Get
+                Return New QuavoFen.IQL.Operations.McHistogram(_owner.Image)
+            End Get
+        End Property
+
         ''' <summary>The intensity range {low, high}; an index 0 or 1 reads or writes one end.</summary>
         Public Property IntensityRange(Optional ByVal index As Integer = -1) As Object
             Get
