@@ -1,6 +1,7 @@
 ' Stand-in for the engine's intensity calibration: a name and a unit.
 Namespace QuavoFen.IQL.Calibrations
     Public Class McIntensityCalib
+        Implements IMcIntensityCalib
         Public Property Name As String = ""
         Public Property UnitAbbrev As String = ""
 

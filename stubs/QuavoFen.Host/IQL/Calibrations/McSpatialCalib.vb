@@ -1,6 +1,7 @@
 ' Stand-in for the host's McSpatialCalib: a spatial calibration (pixel size, unit, origin, angle, flags).
 Namespace QuavoFen.IQL.Calibrations
     Public Class McSpatialCalib
+        Implements IMcSpatialCalib
         Friend Parent As McSpatialCalibs
 
         ''' <summary>Property codes of McSpatialCalibs.Changed.</summary>

@@ -1,0 +1,5 @@
+' Stand-in for the engine's spatial calibration interface.
+Namespace QuavoFen.IQL.Calibrations
+    Public Interface IMcSpatialCalib
+    End Interface
+End Namespace
