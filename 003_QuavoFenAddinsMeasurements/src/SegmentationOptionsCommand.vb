@@ -183,7 +183,7 @@ Public Class SegmentationOptionsCommand
         End If
     End Sub
 
-    Private WithEvents _countFeatureType As McMMData.NewFeaturesType
+    Private _countFeatureType As McMMData.NewFeaturesType
     ''' <summary>
     ''' Each setter passes its Properties member to AddProp. ApplyProperties tests that member
     ''' with IsActiveProperties, so a value assigned to the backing field alone is not applied.
@@ -198,7 +198,7 @@ Public Class SegmentationOptionsCommand
         End Set
     End Property
 
-    Private WithEvents _countFeatureShape As McMMData.NewFeaturesShape
+    Private _countFeatureShape As McMMData.NewFeaturesShape
     <CommandParameter()> Public Property CountFeatureShape() As McMMData.NewFeaturesShape
         Get
             Return _countFeatureShape

@@ -1,4 +1,4 @@
-' Stand-in for the host's mcSpatialUnit: units of a spatial calibration.
+' Stand-in for the host's mcSpatialUnit: units of a spatial calibration (muPixel is 4, the pixel unit the measurement code passes as a number).
 Namespace QuavoFen.IQL.Calibrations
     Public Enum mcSpatialUnit
         mcSpatialUnitPixel = 0
@@ -6,7 +6,7 @@ Namespace QuavoFen.IQL.Calibrations
         mcSpatialUnitMillimeter = 2
         mcSpatialUnitUserDefined = 99
         eCalibPixelUnit = 3
-        mcSpatialUnitcentimeter = 4
+        mcSpatialUnitcentimeter = 28
         mcSpatialUnitfoot = 5
         mcSpatialUnitinch = 6
         mcSpatialUnitkilometer = 7
@@ -28,7 +28,7 @@ Namespace QuavoFen.IQL.Calibrations
         mcUnitNanometer = 23
         mcUnitYard = 24
         msuMicrometer = 25
-        muPixel = 26
+        muPixel = 4
         um = 27
     End Enum
 End Namespace
