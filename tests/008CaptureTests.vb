@@ -1,8 +1,9 @@
+Imports DevComponents.DotNetBar
 Imports QuavoFen.IQL.Application
 Imports QuavoFen.IQL.Capture
 Imports QuavoFen.Addins.Capture
 
-''' <summary>Part 008 (Addins.Capture): the Cameras ribbon and capture panel, with the simulated camera.</summary>
+''' <summary>Part 008 (Addins.Capture): the Cameras ribbon and capture panel, run on the simulated camera.</summary>
 <Collection("Program")>
 Public Class CaptureTests
     Private Const ProgId As String = "QuavoFen.Addins.Capture.McAddInCaptureControls"
@@ -17,7 +18,7 @@ Public Class CaptureTests
         Return condition()
     End Function
 
-    ''' <summary>Starts the program with simulation turned on (as the panel's button does) and the camera active.</summary>
+    ''' <summary>Starts the program and turns simulation on (as the capture panel's button does).</summary>
     Private Shared Function StartWithCamera(ByRef addin As McAddInCaptureControls) As McApplication
         Dim app As McApplication = QuavoFen.Start.Program.Start()
         app.Settings("QuavoFen.Addins.Capture", "Global").Set("EnableSimulation", True)
@@ -25,22 +26,219 @@ Public Class CaptureTests
         Return app
     End Function
 
+    Private Shared Function Exposure(ByVal addin As McAddInCaptureControls) As Double
+        Return CDbl(addin.GetDevice(-1).Attributes(mcCaptAttrIDs.mcCaptAttrExposure).Value)
+    End Function
+
+    Private Shared Function FindItem(ByVal items As IEnumerable(Of BaseItem), ByVal name As String) As BaseItem
+        For Each i As BaseItem In items
+            If i.Name = name Then Return i
+            Dim found As BaseItem = FindItem(i.SubItems, name)
+            If found IsNot Nothing Then Return found
+        Next
+        Return Nothing
+    End Function
+
+    Private Shared Function FindRibbon(ByVal c As Control) As IEnumerable(Of RibbonCameras)
+        Dim all As New List(Of RibbonCameras)
+        For Each child As Control In c.Controls
+            If TypeOf child Is RibbonCameras Then all.Add(CType(child, RibbonCameras))
+            all.AddRange(FindRibbon(child))
+        Next
+        Return all
+    End Function
+
+    Private Shared Function Find(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
+        Return CType(parent.Controls.Find(name, True).First(), T)
+    End Function
+
+    Private Shared Function LastWindowImage(ByVal app As McApplication) As QuavoFen.IQL.Engine.McImage
+        Return CType(app.Windows.Cast(Of McWindow).Last().DocumentView.Control, QuavoFen.IQL.Display.Viewer.McView).ImageToDisplay
+    End Function
+
     <Fact>
-    Public Sub PreviewAndSnap()
+    Public Sub ConnectJoinsTheCaptureAndDisconnectSavesLastCaptureAndClosesTheCamera()
+        Dim addin As McAddInCaptureControls = Nothing
+        Dim app As McApplication = StartWithCamera(addin)
+        Dim lastCapture As String = IO.Path.Combine(app.Path(mcPathType.mcPathCurrSettings), "LastCapture.icq")
+        IO.File.Delete(lastCapture)
+        Assert.True(addin.OpenDevice(-1, True))
+        Dim device As McCaptDevice = addin.GetDevice(-1)
+        Assert.True(device.IsOpen)
+        QuavoFen.Start.Program.Shutdown(app)
+        Assert.True(IO.File.Exists(lastCapture))
+        Assert.False(device.IsOpen)
+    End Sub
+
+    <Fact>
+    Public Sub CamerasRibbonListsTheSimulatedCameraAndChoosingItMakesItActive()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Try
+            Dim ribbon As RibbonCameras = FindRibbon(app.MainForm).First()
+            Dim cameras As ButtonItem = CType(FindItem(ribbon.Items, "m_BtnCameras"), ButtonItem)
+            Assert.Equal(1, cameras.SubItems.Count)
+            app.Settings("QuavoFen.Addins.Capture", "Global").Set("EnableSimulation", True)
+            Dim simulation As BaseItem = cameras.SubItems.FirstOrDefault(Function(i) i.Text = "Simulation")
+            Assert.NotNull(simulation)
+            simulation.RaiseClick()
+            Dim addin As McAddInCaptureControls = CType(app.AddIns.ItemObject(ProgId), McAddInCaptureControls)
+            Assert.True(addin.GetDevice(-1).IsOpen)
+            Assert.True(CType(addin.CurrentDevicesInfo(0), CaptureDeviceInfo).ActiveDevice)
+        Finally
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub LivePreviewTogglesAndSnapPutsANamedImageInAWindow()
         Dim addin As McAddInCaptureControls = Nothing
         Dim app As McApplication = StartWithCamera(addin)
         Try
-            Assert.Equal(1, addin.CurrentDevicesInfo.Count)
-            Dim di As CaptureDeviceInfo = CType(addin.CurrentDevicesInfo(0), CaptureDeviceInfo)
-            Assert.True(addin.OpenDevice(-1, True), di.DeviceName & "|" & di.ActiveDevice & "|" & (app.Capture.ActiveDevice Is Nothing) & "|" & String.Join(";", app.Errors))
+            Assert.True(addin.OpenDevice(-1, True))
+            addin.CaptOption("AutoNameSnaps") = True
+            addin.CaptOption("NumberSuffix") = True
             app.Commands("CameraPreview").Execute()
-            Assert.True(addin.GetDevice(-1).IsPreviewOn, String.Join(";", app.Errors))
-            Dim nSnap As Integer = 0
-            AddHandler app.Capture.SnapComplete, Sub(d) nSnap += 1
+            Assert.True(addin.GetDevice(-1).IsPreviewOn)
+            Dim windows As Integer = app.Windows.Count
             app.Commands("CameraSnap").Execute()
-            Dim w1 As Integer = app.Windows.Count
-            Assert.True(WaitFor(Function() app.Windows.Count >= 2), w1 & "|" & app.Windows.Count & "|" & addin.IsAcquiring(-1) & "|" & addin.GetDevice(-1).FrameCount & "|" & app.Commands("CameraSnap").Text & "|" & nSnap & String.Join(";", app.Errors))
+            Assert.True(WaitFor(Function() app.Windows.Count = windows + 1 AndAlso Not addin.IsAcquiring(-1)))
+            Assert.StartsWith(addin.AutoNamePrefix, LastWindowImage(app).Name)
+            app.Commands("CameraPreview").Execute()
+            Assert.False(addin.GetDevice(-1).IsPreviewOn)
         Finally
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TimeLapseAcquiresTheFramesIntoOneSequence()
+        Dim addin As McAddInCaptureControls = Nothing
+        Dim app As McApplication = StartWithCamera(addin)
+        Try
+            Assert.True(addin.OpenDevice(-1, True))
+            addin.Frames = 3
+            addin.Timed = DateTime.Parse("00:00:00")
+            app.Commands("CameraMovie").Execute()
+            Dim windows As Integer = app.Windows.Count
+            Assert.True(addin.Acquire(-1, False))
+            Assert.True(WaitFor(Function() app.Windows.Count = windows + 1))
+            Assert.Equal(3, LastWindowImage(app).FrameCount)
+        Finally
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SnapsAreSavedToFilesWithUniqueNames()
+        Dim addin As McAddInCaptureControls = Nothing
+        Dim app As McApplication = StartWithCamera(addin)
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "p008snaps" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(folder)
+        Try
+            Assert.True(addin.OpenDevice(-1, True))
+            addin.CaptOption("AcquireFile") = True
+            addin.FilePath = folder & IO.Path.DirectorySeparatorChar
+            addin.FileFormat = "png"
+            For n As Integer = 1 To 2
+                Dim done As Boolean = False
+                AddHandler addin.SnapComplete, Sub(d) done = True
+                Assert.True(addin.Acquire(-1, False))
+                Assert.True(WaitFor(Function() done AndAlso Not addin.IsAcquiring(-1)))
+            Next
+            Assert.Equal(2, IO.Directory.GetFiles(folder, "*.png").Length)
+        Finally
+            QuavoFen.Start.Program.Shutdown(app)
+            IO.Directory.Delete(folder, True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub QuickCommandsStepExposureAndGain()
+        Dim addin As McAddInCaptureControls = Nothing
+        Dim app As McApplication = StartWithCamera(addin)
+        Try
+            Assert.True(addin.OpenDevice(-1, True))
+            Dim exp As Double = Exposure(addin)
+            Dim gain As Double = CDbl(addin.GetDevice(-1).Attributes(mcCaptAttrIDs.mcCaptAttrGain).Value)
+            app.Commands("CameraExposeUp").Execute()
+            app.Commands("CameraGainUp").Execute()
+            Assert.Equal(exp + 1, Exposure(addin))
+            Assert.Equal(gain + 1, CDbl(addin.GetDevice(-1).Attributes(mcCaptAttrIDs.mcCaptAttrGain).Value))
+        Finally
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CaptureSettingsPersistAcrossARestartAndResetToDefaults()
+        Dim addin As McAddInCaptureControls = Nothing
+        Dim app As McApplication = StartWithCamera(addin)
+        Assert.True(addin.OpenDevice(-1, True))
+        addin.GetDevice(-1).Attributes(mcCaptAttrIDs.mcCaptAttrExposure).Value = 77.0
+        QuavoFen.Start.Program.Shutdown(app)
+        app = StartWithCamera(addin)
+        Try
+            Assert.Equal(77.0, Exposure(addin))
+            app.Commands("CameraReset").Execute()
+            Assert.Equal(20.0, Exposure(addin))
+        Finally
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CapturePanelExposureChangesTheCameraAndTheFramesFollow()
+        Dim addin As McAddInCaptureControls = Nothing
+        Dim app As McApplication = StartWithCamera(addin)
+        Try
+            Assert.True(addin.OpenDevice(-1, True))
+            app.Commands("CameraSettings").Execute()
+            Dim panel As McCapturePanel = app.Panels.Keys.Select(Function(k) app.Panels.Control(k)).OfType(Of McCapturePanel)().Single()
+            Dim before As Integer = addin.GetDevice(-1).MakeFrame(False).Bitmaps(0).GetPixel(10, 10).G
+            Find(Of QuavoFen.Controls.Common.Vb.McNumericUpDownForm)(panel, "nudExpTime").Value = 10
+            Assert.True(WaitFor(Function() Exposure(addin) = 10.0))
+            Assert.True(addin.GetDevice(-1).MakeFrame(False).Bitmaps(0).GetPixel(10, 10).G < before)
+        Finally
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub PanelWithoutCameraOffersSimulationAndTheButtonTurnsItOn()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Try
+            Dim addin As McAddInCaptureControls = CType(app.AddIns.ItemObject(ProgId), McAddInCaptureControls)
+            Assert.Equal(0, addin.CurrentDevicesInfo.Count)
+            Dim panel As New McCapturePanel()
+            app.Panels.Add(panel, "Simulation", "Simulation")
+            Dim button As Button = Find(Of Button)(panel, "bxEnableSimulation")
+            Assert.True(button.Visible)
+            button.PerformClick()
+            Assert.Equal(1, addin.CurrentDevicesInfo.Count)
+        Finally
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CameraListRenamesACameraAndKeepsTheName()
+        Dim addin As McAddInCaptureControls = Nothing
+        Dim app As McApplication = StartWithCamera(addin)
+        IO.File.Delete(IO.Path.Combine(app.Path(mcPathType.mcPathCurrSettings), CaptDeviceSetupList.cFileName))
+        Dim form As New Form()
+        Try
+            Dim list As New ctlCaptureDevices With {.CaptDevSetupList = addin.CaptDeviceSetup, .Dock = DockStyle.Fill}
+            form.Controls.Add(list)
+            form.Show()
+            list.BeforePageDisplayed()
+            Find(Of ListView)(list, "lvCameras").Items(0).Selected = True
+            Find(Of TextBox)(list, "txtName").Text = "Bench camera"
+            Find(Of Button)(list, "btnRename").PerformClick()
+            list.AfterPageHidden()
+            Assert.Equal(1, list.CamerasRenamed)
+            Assert.Equal("Bench camera", addin.CaptDeviceSetup.GetDeviceInfo(0).Name)
+        Finally
+            form.Close()
             QuavoFen.Start.Program.Shutdown(app)
         End Try
     End Sub

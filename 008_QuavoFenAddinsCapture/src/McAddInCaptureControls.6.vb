@@ -268,7 +268,7 @@ Partial Public Class McAddInCaptureControls
                     'Apply saved user calibration
                     SettingsAddin = m_App.AddIns.ItemObject("QuavoFen.Addins.SystemSettings.McSystemSettings")
                     ' This is a late-bound call on the settings add-in, resolved at run time.
-                    scal = SettingsAddin.LensCals.GetCal(CurLens)
+                    scal = SettingsAddin.LensCalibs.GetCal(CurLens)
                     If scal IsNot Nothing Then
                         im.SpatialCalibration = scal
                         bSpatialOk = True

@@ -18,6 +18,7 @@ Namespace QuavoFen.IQL.Capture
         Private _previewTimer As Timer
         Private _snapTimer As Timer
         Private _snapImage As McImage
+        Private _snapFlags As Integer
         Private _streamTimer As Timer
         Private _streamFrames As McCaptFrames
         Private _previewWindow As Object
@@ -33,10 +34,10 @@ Namespace QuavoFen.IQL.Capture
             Attributes = New McCaptDevAttributes()
             With Attributes
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrDevPortName, "PortName", name, supportPvw:=False))
-                .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrCamName, "CameraName", name, supportPvw:=False))
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrExposure, "Exposure", 20.0, 0.1, 10000.0, 0.1))
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrGain, "Gain", 1.0, 1.0, 10.0, 0.1))
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrBinning, "Binning", New Integer() {1, 1}, 1, 4, 1))
+                .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrInterpretation, "ColorSpace", CInt(QuavoFen.IQL.Engine.mcInterpretation.mcInterpRGB), supportPvw:=False))
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrFrameInterpretation, "Interpretation", CInt(QuavoFen.IQL.Engine.mcInterpretation.mcInterpretationRGB8), supportPvw:=False))
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrBitsPerPixel, "BitDepth", 8, 8, 8, 1, New Object() {8}, New String() {"8 bit"}, False))
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrFrameRegion, "Region", New Integer() {0, 0, FullWidth, FullHeight}, supportPvw:=False))
@@ -198,11 +199,16 @@ Namespace QuavoFen.IQL.Capture
             _capture.OnAfterPreview(Me, _previewWindow, _previewType)
         End Sub
 
-        ''' <summary>Starts a snap: after the exposure time the frame is made and SnapComplete is raised; EndSnap hands the image over.</summary>
+        ''' <summary>
+        ''' Starts a snap: after the exposure time the frame is made and SnapComplete is raised; EndSnap
+        ''' hands the image over, shown in a new window when the flags are 0 (other flags: frames
+        ''' for a sequence that the caller builds).
+        ''' </summary>
         Public Sub BeginSnap(Optional ByVal ImageFlags As Object = Nothing, Optional ByVal Param As Object = Nothing) Implements IMcCaptDevice2.BeginSnap
             If Not IsOpen Then Throw New InvalidOperationException(DevName & " is not open")
             StopTimer(_snapTimer)
             _snapImage = Nothing
+            _snapFlags = CInt(If(ImageFlags, 0))
             _snapTimer = StartTimer(ExposureMs(False), Sub()
                                                            StopTimer(_snapTimer)
                                                            _snapImage = MakeFrame(False)
@@ -215,7 +221,7 @@ Namespace QuavoFen.IQL.Capture
             bTurnPreviewBack = IsPreviewOn
             Dim img As McImage = If(bAbort, Nothing, _snapImage)
             _snapImage = Nothing
-            If img IsNot Nothing Then ShowNewImage(img)
+            If img IsNot Nothing AndAlso _snapFlags = 0 Then ShowNewImage(img)
             Return img
         End Function
 

@@ -1,10 +1,11 @@
 ' Stand-in for the host engine's pixel type of an image: organisation, data type, colour
-' interpretation, bits per channel and channels. The stand-in keeps 8 or 16 bits per channel.
+' interpretation, bits per channel and channels (or component kind). The stand-in keeps 8 or 16
+' bits per channel of a known interpretation.
 Namespace QuavoFen.IQL.Engine
     Public Class McImageType
         Public Property Organization As mcOrganization
         Public Property DataType As mcPixelDataType
-        Public Property Interpretation As mcInterpretation
+        Public Property Interpretation As mcInterpretation = CType(-1, mcInterpretation)
         Public Property BitsPerChannel As Integer = 8
         Public Property NumberOfChannels As Integer = 1
 
@@ -18,7 +19,7 @@ Namespace QuavoFen.IQL.Engine
 
         Public ReadOnly Property IsValid As Boolean
             Get
-                Return (BitsPerChannel = 8 OrElse BitsPerChannel = 16) AndAlso (NumberOfChannels = 1 OrElse NumberOfChannels = 3)
+                Return (BitsPerChannel = 8 OrElse BitsPerChannel = 16) AndAlso Interpretation >= 0
             End Get
         End Property
     End Class

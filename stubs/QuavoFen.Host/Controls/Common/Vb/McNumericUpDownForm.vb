@@ -4,6 +4,19 @@ Namespace QuavoFen.Controls.Common.Vb
     Public Class McNumericUpDownForm
         Inherits System.Windows.Forms.NumericUpDown
 
+        Private _backColor As System.Drawing.Color = System.Drawing.Color.Empty
+
+        ''' <summary>The background; a transparent one leaves the spin box's own colour (it has no see-through mode).</summary>
+        Public Shadows Property BackColor As System.Drawing.Color
+            Get
+                Return If(_backColor.IsEmpty, MyBase.BackColor, _backColor)
+            End Get
+            Set(ByVal value As System.Drawing.Color)
+                _backColor = value
+                If value.A = 255 Then MyBase.BackColor = value
+            End Set
+        End Property
+
         Public Property Caption As String
         Public Property ShowSlider As Boolean
         Public Property UpDownWidth As Integer
