@@ -145,7 +145,7 @@ Public Class CaptureTests
                 Assert.True(addin.Acquire(-1, False))
                 Assert.True(WaitFor(Function() done AndAlso Not addin.IsAcquiring(-1)))
             Next
-            Assert.Equal(2, IO.Directory.GetFiles(folder, "*.png").Length)
+            Assert.True(2 = IO.Directory.GetFiles(folder, "*.png").Length, String.Join(",", IO.Directory.GetFiles(folder)) & "|" & String.Join(",", app.Windows.Cast(Of McWindow).Select(Function(w) CType(w.DocumentView.Control, QuavoFen.IQL.Display.Viewer.McView).ImageToDisplay.Name)) & "|" & String.Join(";", app.Errors))
         Finally
             QuavoFen.Start.Program.Shutdown(app)
             IO.Directory.Delete(folder, True)
@@ -195,8 +195,9 @@ Public Class CaptureTests
             app.Commands("CameraSettings").Execute()
             Dim panel As McCapturePanel = app.Panels.Keys.Select(Function(k) app.Panels.Control(k)).OfType(Of McCapturePanel)().Single()
             Dim before As Integer = addin.GetDevice(-1).MakeFrame(False).Bitmaps(0).GetPixel(10, 10).G
-            Find(Of QuavoFen.Controls.Common.Vb.McNumericUpDownForm)(panel, "nudExpTime").Value = 10
-            Assert.True(WaitFor(Function() Exposure(addin) = 10.0))
+            Dim nud As QuavoFen.Controls.Common.Vb.McNumericUpDownForm = Find(Of QuavoFen.Controls.Common.Vb.McNumericUpDownForm)(panel, "nudExpTime")
+            nud.Value = 10
+            Assert.True(WaitFor(Function() Exposure(addin) = 10.0), nud.Value & "|" & nud.Minimum & "|" & nud.Maximum & "|" & Exposure(addin) & "|" & nud.Visible & String.Join(";", app.Errors))
             Assert.True(addin.GetDevice(-1).MakeFrame(False).Bitmaps(0).GetPixel(10, 10).G < before)
         Finally
             QuavoFen.Start.Program.Shutdown(app)
@@ -211,9 +212,11 @@ Public Class CaptureTests
             Assert.Equal(0, addin.CurrentDevicesInfo.Count)
             Dim panel As New McCapturePanel()
             app.Panels.Add(panel, "Simulation", "Simulation")
-            Dim button As Button = Find(Of Button)(panel, "bxEnableSimulation")
-            Assert.True(button.Visible)
-            button.PerformClick()
+            Dim form As New Form()
+            form.Controls.Add(panel)
+            form.Show()
+            Assert.Equal("No Camera Found", Find(Of Label)(panel, "lxMessage").Text)
+            Find(Of Button)(panel, "bxEnableSimulation").PerformClick()
             Assert.Equal(1, addin.CurrentDevicesInfo.Count)
         Finally
             QuavoFen.Start.Program.Shutdown(app)

@@ -14,6 +14,8 @@ Partial Public Class ctlCaptFileOptions
         m_CaptControls = mcCaptureAddIn
         m_CaptDevice = mcCaptDevice
         m_CaptAttrs = mcCaptDevice.Attributes
+        m_ColorSpaceAttrID = mcCaptAttrIDs.mcCaptAttrInterpretation
+        m_BitsPerChanAttrID = mcCaptAttrIDs.mcCaptAttrBitsPerPixel
 
         InitCaptFileControls()
         AddHandler m_App.Capture.AttributeChanged, AddressOf CaptDevice_AttributeChanged

@@ -41,6 +41,15 @@ Partial Public Class ctlCaptMainControl
         AddHandler DynAETimer.Tick, AddressOf DynAERefresh
         DynAETimer.Interval = 1000
 
+        ' The exposure starts in milliseconds, as Reset sets it; a later Init keeps the user's unit.
+        If m_dExpUnitsFactor = 0 Then
+            m_bIgnoreControls = True
+            m_CaptExpUnits = CaptExpUnits.ceuMSec
+            cmbExpTimeUnits.SelectedIndex = 0
+            m_dExpUnitsFactor = 1
+            m_bIgnoreControls = False
+        End If
+
         m_LockState = CType(m_CaptControls.AcquirePreviewLock("CaptMainPanel"), CaptLockState)
         m_bPreview = (m_LockState = CaptLockState.clsPreview)
         InitControls()

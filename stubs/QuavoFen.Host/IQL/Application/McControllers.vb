@@ -17,13 +17,19 @@ Namespace QuavoFen.IQL.Application
             Return New McDocumentView(view)
         End Function
 
-        ''' <summary>The image file formats (extension and description) that can be written or read.</summary>
+        ''' <summary>
+        ''' The image file formats that can be written or read: each extension pattern with its
+        ''' name, into the dictionary given (or a new one).
+        ''' </summary>
         Public Sub GetDocumentFormats(ByVal docType As String, ByVal mode As IMcDocumentController.mcDocumentControllerMode, ByRef formats As Object, ByRef formatControls As Object)
-            Dim col As New Collection()
-            For Each f As String() In {New String() {"tif", "TIFF"}, New String() {"png", "PNG"}, New String() {"bmp", "Bitmap"}, New String() {"jpg", "JPEG"}}
-                col.Add(f(1) & " (*." & f(0) & ")|*." & f(0), f(0))
+            Dim d As IDictionary = TryCast(formats, IDictionary)
+            If d Is Nothing Then
+                d = New Dictionary(Of String, String)
+                formats = d
+            End If
+            For Each f As String() In {New String() {"*.tif;*.tiff", "TIFF"}, New String() {"*.png", "PNG"}, New String() {"*.bmp", "Bitmap"}, New String() {"*.jpg;*.jpeg", "JPEG"}}
+                d(f(0)) = f(1)
             Next
-            formats = col
         End Sub
     End Class
 End Namespace

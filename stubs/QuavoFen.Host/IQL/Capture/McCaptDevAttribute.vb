@@ -9,11 +9,16 @@ Namespace QuavoFen.IQL.Capture
         Private _pvwValue As Object
         Private ReadOnly _table As Object()
         Private ReadOnly _desc As String()
+        Private ReadOnly _rangeFlags As Integer
 
-        ''' <summary>A ranged attribute (min/max/step) or, with a table, one of the table's values.</summary>
+        ''' <summary>
+        ''' A ranged attribute (min/max/step) or, with a table, an index into the table's values
+        ''' (and descriptions); rangeFlags are the range flags GetRangeExp reports.
+        ''' </summary>
         Public Sub New(ByVal device As McCaptDevice, ByVal id As mcCaptAttrIDs, ByVal name As String, ByVal def As Object,
                        Optional ByVal min As Object = Nothing, Optional ByVal max As Object = Nothing, Optional ByVal [step] As Object = Nothing,
-                       Optional ByVal table As Object() = Nothing, Optional ByVal desc As String() = Nothing, Optional ByVal supportPvw As Boolean = True)
+                       Optional ByVal table As Object() = Nothing, Optional ByVal desc As String() = Nothing, Optional ByVal supportPvw As Boolean = True,
+                       Optional ByVal rangeFlags As Integer = 0)
             _device = device
             AttrID = id
             Me.Name = name
@@ -24,6 +29,7 @@ Namespace QuavoFen.IQL.Capture
             _table = table
             _desc = desc
             Me.SupportPvw = supportPvw
+            _rangeFlags = rangeFlags
             _value = CopyOf(def)
             _pvwValue = CopyOf(def)
         End Sub
@@ -103,7 +109,7 @@ Namespace QuavoFen.IQL.Capture
         End Property
 
         Private Function Clip(ByVal v As Object) As Object
-            If v Is Nothing OrElse TypeOf v Is Array OrElse TypeOf v Is String OrElse Min Is Nothing OrElse Max Is Nothing Then Return CopyOf(v)
+            If v Is Nothing OrElse TypeOf v Is Array OrElse TypeOf v Is String OrElse Min Is Nothing OrElse Max Is Nothing OrElse TypeOf Min Is Array Then Return CopyOf(v)
             Dim d As Double = Math.Max(CDbl(Min), Math.Min(CDbl(Max), CDbl(v)))
             Return If(TypeOf [Default] Is Integer, CObj(CInt(d)), CObj(d))
         End Function
@@ -115,7 +121,7 @@ Namespace QuavoFen.IQL.Capture
             vDef = [Default]
             vTableVal = _table
             vTableDesc = _desc
-            lFlags = If(_table IsNot Nothing, CInt(mcCaptAttRangeFlags.mcCaptAttrRangeTableValues), 0)
+            lFlags = _rangeFlags
         End Sub
 
         Public Sub GetPvwRangeExp(ByRef vMin As Object, ByRef vMax As Object, Optional ByRef vStep As Object = Nothing, Optional ByRef vDef As Object = Nothing, Optional ByRef vTableVal As Object = Nothing, Optional ByRef vTableDesc As Object = Nothing, Optional ByRef lFlags As Object = Nothing) Implements IMcCaptDevAttribute2.GetPvwRangeExp

@@ -36,12 +36,12 @@ Namespace QuavoFen.IQL.Capture
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrDevPortName, "PortName", name, supportPvw:=False))
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrExposure, "Exposure", 20.0, 0.1, 10000.0, 0.1))
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrGain, "Gain", 1.0, 1.0, 10.0, 0.1))
-                .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrBinning, "Binning", New Integer() {1, 1}, 1, 4, 1))
+                .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrBinning, "Binning", New Integer() {1, 1}, New Integer() {1, 1}, New Integer() {4, 4}, 1))
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrInterpretation, "ColorSpace", CInt(QuavoFen.IQL.Engine.mcInterpretation.mcInterpRGB), supportPvw:=False))
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrFrameInterpretation, "Interpretation", CInt(QuavoFen.IQL.Engine.mcInterpretation.mcInterpretationRGB8), supportPvw:=False))
-                .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrBitsPerPixel, "BitDepth", 8, 8, 8, 1, New Object() {8}, New String() {"8 bit"}, False))
-                .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrFrameRegion, "Region", New Integer() {0, 0, FullWidth, FullHeight}, supportPvw:=False))
-                .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrWhiteBalance, "WhiteBalance", New Double() {1.0, 1.0, 1.0}, 0.1, 4.0, 0.01, supportPvw:=False))
+                .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrBitsPerPixel, "BitDepth", 0, 0, 0, 1, New Object() {8}, New String() {"8 bit"}, False, 12))
+                .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrFrameRegion, "Region", New Integer() {0, 0, FullWidth - 1, FullHeight - 1}, New Integer() {0, 0, 0, 0}, New Integer() {FullWidth - 1, FullHeight - 1, FullWidth - 1, FullHeight - 1}, 1, supportPvw:=False))
+                .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrWhiteBalance, "WhiteBalance", New Double() {1.0, 1.0, 1.0}, New Double() {0.1, 0.1, 0.1}, New Double() {4.0, 4.0, 4.0}, 0.01, supportPvw:=False))
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrAutoExpCmd, "AutoExposure", 0, supportPvw:=False))
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrWhiteBalCmd, "WhiteBalanceCmd", 0, supportPvw:=False))
                 .Add(New McCaptDevAttribute(Me, CType(200, mcCaptAttrIDs), "Preview FPS", 0.0, supportPvw:=False))
@@ -118,7 +118,10 @@ Namespace QuavoFen.IQL.Capture
             Return Math.Max(1, CInt(Num(mcCaptAttrIDs.mcCaptAttrExposure, preview)))
         End Function
 
-        ''' <summary>One frame: a diagonal wave pattern moving one step per frame, level = pattern x exposure/20 ms x gain.</summary>
+        ''' <summary>
+        ''' One frame of the region (left, top, right, bottom, inclusive) at the binning: a diagonal
+        ''' wave pattern moving one step per frame, level = pattern x exposure/20 ms x gain.
+        ''' </summary>
         Public Function MakeFrame(ByVal preview As Boolean) As McImage
             Dim binAttr As McCaptDevAttribute = Attributes(mcCaptAttrIDs.mcCaptAttrBinning)
             Dim bins As Integer() = CType(If(preview, binAttr.PvwValue, binAttr.Value), Integer())
@@ -126,7 +129,7 @@ Namespace QuavoFen.IQL.Capture
             Dim region As Integer() = CType(Attributes(mcCaptAttrIDs.mcCaptAttrFrameRegion).Value, Integer())
             Dim wb As Double() = CType(Attributes(mcCaptAttrIDs.mcCaptAttrWhiteBalance).Value, Double())
             Dim scale As Double = Num(mcCaptAttrIDs.mcCaptAttrExposure, preview) / 20.0 * Num(mcCaptAttrIDs.mcCaptAttrGain, preview)
-            Dim w As Integer = Math.Max(1, region(2) \ binX), h As Integer = Math.Max(1, region(3) \ binY)
+            Dim w As Integer = Math.Max(1, (region(2) - region(0) + 1) \ binX), h As Integer = Math.Max(1, (region(3) - region(1) + 1) \ binY)
             Dim phase As Integer = _frameNumber * 8
             _frameNumber += 1
             Dim bmp As New Bitmap(w, h, PixelFormat.Format24bppRgb)

@@ -43,6 +43,8 @@ Namespace QuavoFen.IQL.Engine
 
         ''' <summary>Writes the image to a file; the extension picks the format (a multi-frame TIFF keeps every frame).</summary>
         Public Sub SaveAs(ByVal fileName As String)
+            ' Paths written for Windows ("\") name the same file here (the image writer does not map them).
+            If System.IO.Path.DirectorySeparatorChar <> "\"c Then fileName = fileName.Replace("\"c, System.IO.Path.DirectorySeparatorChar)
             Dim ext As String = System.IO.Path.GetExtension(fileName).ToLowerInvariant()
             If (ext = ".tif" OrElse ext = ".tiff") AndAlso _frames.Count > 1 Then
                 Dim codec As ImageCodecInfo = ImageCodecInfo.GetImageEncoders().First(Function(c) c.FormatID = ImageFormat.Tiff.Guid)

@@ -8,6 +8,7 @@ Namespace QuavoFen.Controls.Common.Vb
     Public Class McUserControlPanel
         Inherits UserControl
         Implements IMcPanelControl
+        Implements System.ComponentModel.ISupportInitialize
 
         Public Event ApplicationWillChange(ByVal mcApplication As Interop.McApplication, ByVal mcNewApplication As Interop.McApplication)
         Public Event ApplicationChanged(ByVal mcApplication As Interop.McApplication)
@@ -26,6 +27,12 @@ Namespace QuavoFen.Controls.Common.Vb
             m_mcApplication = app
             RaiseEvent ApplicationChanged(app)
             If app IsNot Nothing Then LoadSettings(app)
+        End Sub
+
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
         End Sub
 
         Public Sub Activate()
