@@ -1,34 +1,100 @@
-' Stand-in for DevComponents.DotNetBar.ComboBoxItem: a combo box item of a bar (items, selected index).
+' Stand-in for DevComponents.DotNetBar.ComboBoxItem: a drop-down list in a bar (a ComboBoxEx holds its items).
+Imports System.Windows.Forms
+
 Namespace DevComponents.DotNetBar
     Public Class ComboBoxItem
         Inherits BaseItem
 
-        Public Event SelectedIndexChanged As System.EventHandler
-        Public ReadOnly Property Items As New System.Collections.ArrayList
+        Public Event SelectedIndexChanged As EventHandler
+        Public Event ExpandChange As EventHandler
 
-        Private _index As Integer = -1
-        Public Property SelectedIndex As Integer
+        Public Property DropDownWidth As Integer
+        Public Property DropDownHeight As Integer
+        Public Property Stretch As Boolean
+
+        Public Property ItemHeight As Integer
             Get
-                Return _index
+                Return Combo.ItemHeight
             End Get
             Set(ByVal value As Integer)
-                If _index = value Then Return
-                _index = value
-                RaiseEvent SelectedIndexChanged(Me, System.EventArgs.Empty)
+                Combo.ItemHeight = value
             End Set
         End Property
 
-        Public ReadOnly Property SelectedItem As Object
+        Private ReadOnly Property Combo As Controls.ComboBoxEx
             Get
-                Return If(_index >= 0 AndAlso _index < Items.Count, Items(_index), Nothing)
+                Return CType(ItemControl, Controls.ComboBoxEx)
             End Get
         End Property
-        Public Property CanCustomize As Boolean = True
+
+        Protected Overrides Function CreateItemControl() As Control
+            Dim c As New Controls.ComboBoxEx With {.DropDownStyle = ComboBoxStyle.DropDownList, .DrawMode = DrawMode.OwnerDrawFixed}
+            AddHandler c.SelectedIndexChanged, Sub(s, e) RaiseEvent SelectedIndexChanged(Me, e)
+            AddHandler c.DropDown, Sub(s, e) SetExpanded(True)
+            AddHandler c.DropDownClosed, Sub(s, e) SetExpanded(False)
+            Return c
+        End Function
+
+        Public ReadOnly Property Items As ComboBox.ObjectCollection
+            Get
+                Return Combo.Items
+            End Get
+        End Property
+
+        Public Property SelectedIndex As Integer
+            Get
+                Return Combo.SelectedIndex
+            End Get
+            Set(ByVal value As Integer)
+                Combo.SelectedIndex = value
+            End Set
+        End Property
+
+        Public Property SelectedItem As Object
+            Get
+                Return Combo.SelectedItem
+            End Get
+            Set(ByVal value As Object)
+                Combo.SelectedItem = value
+            End Set
+        End Property
+
+        ''' <summary>The selected entry's text; the item's own text while nothing is selected.</summary>
+        Public Overrides Property Text As String
+            Get
+                Return If(Combo.SelectedIndex >= 0, Combo.Text, MyBase.Text)
+            End Get
+            Set(ByVal value As String)
+                MyBase.Text = value
+            End Set
+        End Property
+
         Public Property ComboWidth As Integer
-        Public Property DropDownHeight As Integer
-        Public Property DropDownWidth As Integer
-        Public Property ItemHeight As Integer
-        Public Property KeyTips As String = ""
-        Public Property Stretch As Boolean
+            Get
+                Return Combo.Width
+            End Get
+            Set(ByVal value As Integer)
+                Combo.Width = value
+            End Set
+        End Property
+
+        Private _expanded As Boolean
+
+        ''' <summary>True while the list is dropped down; a change raises ExpandChange.</summary>
+        Public Property Expanded As Boolean
+            Get
+                Return _expanded
+            End Get
+            Set(ByVal value As Boolean)
+                Combo.DroppedDown = value
+                SetExpanded(value)
+            End Set
+        End Property
+
+        Private Sub SetExpanded(ByVal value As Boolean)
+            If _expanded = value Then Return
+            _expanded = value
+            RaiseEvent ExpandChange(Me, EventArgs.Empty)
+        End Sub
     End Class
 End Namespace

@@ -1,10 +1,10 @@
-' Stand-in for DevComponents.DotNetBar.eButtonColor.
+' Stand-in for DevComponents.DotNetBar.eButtonColor: the values the designers set.
 Namespace DevComponents.DotNetBar
     Public Enum eButtonColor
         Flat
         BlueWithBackground
+        OrangeWithBackground
         MagentaWithBackground
         Office2007WithBackground
-        OrangeWithBackground
     End Enum
 End Namespace

@@ -1,4 +1,4 @@
-' Stand-in for DevComponents.DotNetBar.eDockSide: the sides a window docks to.
+' Stand-in for DevComponents.DotNetBar.eDockSide: the values the designers set.
 Namespace DevComponents.DotNetBar
     Public Enum eDockSide
         None

@@ -6,6 +6,7 @@ Imports System.Windows.Forms
 Namespace QuavoFen.IQL.Application
 
     Public Class McApplication
+        Inherits McEngineWrapper
         Implements Interop.McApplication
         Private Shared _this As McApplication
 
@@ -44,14 +45,18 @@ Namespace QuavoFen.IQL.Application
         ''' <summary>The messages ShowError was given, last last.</summary>
         Public ReadOnly Property Errors As New List(Of String)
 
-        ''' <summary>A program folder, ending with a separator: the program's own, or where current settings are kept.</summary>
+        ''' <summary>
+        ''' A program folder, ending with a separator: the program's own, or the user's settings folder (made when
+        ''' missing), where current settings, user information and calibrations are kept.
+        ''' </summary>
         Public ReadOnly Property Path(Optional ByVal type As mcPathType = mcPathType.mcPathApp) As String
             Get
-                If type = mcPathType.mcPathCurrSettings Then
-                    Dim dir As String = System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "QuavoFen", "Settings")
-                    System.IO.Directory.CreateDirectory(dir)
-                    Return dir & System.IO.Path.DirectorySeparatorChar
-                End If
+                Select Case type
+                    Case mcPathType.mcPathCurrSettings, mcPathType.mcUserInfoPath, mcPathType.mcUserConfigPath, mcPathType.mcPathTypeCalibrations, mcPathType.Settings
+                        Dim dir As String = System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "QuavoFen", "Settings")
+                        System.IO.Directory.CreateDirectory(dir)
+                        Return dir & System.IO.Path.DirectorySeparatorChar
+                End Select
                 Return AppDomain.CurrentDomain.BaseDirectory
             End Get
         End Property
@@ -134,7 +139,7 @@ Namespace QuavoFen.IQL.Application
         End Property
 
         ''' <summary>The application-wide operator of that name (none registered in the stand-in: Nothing).</summary>
-        Public Function GetOperator(ByVal name As String) As Object Implements Interop.McApplication.GetOperator
+        Public Overloads Function GetOperator(ByVal name As String) As Object Implements Interop.McApplication.GetOperator
             Return GetOperator(name, Nothing)
         End Function
 
@@ -170,7 +175,7 @@ Namespace QuavoFen.IQL.Application
             End Get
         End Property
 
-        Public ReadOnly Property SpatialCalibs As Calibrations.McSpatialCalibs Implements Interop.McApplication.SpatialCalibs
+        Private ReadOnly Property InteropSpatialCalibs As Calibrations.McSpatialCalibs Implements Interop.McApplication.SpatialCalibs
             Get
                 Return Engine.SpatialCalibs
             End Get
@@ -183,22 +188,86 @@ Namespace QuavoFen.IQL.Application
             RaiseEvent SettingChanged([Module], Section, Key, Value)
         End Sub
 
-        Private ReadOnly _operators As New Dictionary(Of Tuple(Of Object, String), Object)
 
-        ''' <summary>The operator of that name made for the object (an image's overlay), or Nothing.</summary>
-        Public Function GetOperator(ByVal name As String, ByVal target As Object) As Object
-            Dim o As Object = Nothing
-            _operators.TryGetValue(Tuple.Create(target, name), o)
-            Return o
+        Public Property Title As String = "QuavoFen"
+
+        ''' <summary>Raised before the application shuts down; a handler may cancel.</summary>
+        Public Event BeforeShutdown(ByRef Cancel As Boolean)
+
+        Public Function OnBeforeShutdown() As Boolean
+            Dim cancel As Boolean = False
+            RaiseEvent BeforeShutdown(cancel)
+            Return cancel
         End Function
 
-        ''' <summary>Makes an operator of the class (McGraphOverlay) for the object under a name.</summary>
-        Public Function CreateOperator(ByVal className As String, ByVal target As Object, ByVal name As String) As Object
-            Dim o As Object = Nothing
-            If className = "McGraphOverlay" Then o = New Display.Overlays.McGraphOverlay(name)
-            If o IsNot Nothing Then _operators(Tuple.Create(target, name)) = o
-            Return o
+        Public Event AfterInitialize(ByVal Starting As Boolean)
+        Public Event SelectedDataChanged(ByVal Flags As IMcData.DataTypes)
+        Public Event BeforeImportSettings(ByVal sender As Object, ByVal args As ImportSettingsArgs)
+        Public Event ImportSettings(ByVal sender As Object, ByVal args As ImportSettingsArgs)
+
+        Public ReadOnly Property Info As New McInformation()
+        Public ReadOnly Property Log As New McLog()
+        Public ReadOnly Property ColorScheme As New McColorScheme()
+        Public ReadOnly Property SelectedData As New McSelectedData(Me)
+
+        ''' <summary>The script that runs now; the stand-in has no script engine, so there is none.</summary>
+        Public ReadOnly Property ActiveScript As McScript
+
+        ''' <summary>The script code that McCommandExtended.Record wrote (the host's macro recorder).</summary>
+        Public ReadOnly Property RecordedCode As New System.Text.StringBuilder()
+
+        Public ReadOnly Property LensLibrary As QuavoFen.IQL.Microscopy.Info.McLenses
+            Get
+                Return Engine.LensLibrary
+            End Get
+        End Property
+
+        Protected Overrides Sub OnActiveDocumentChanged()
+            RaiseEvent SelectedDataChanged(IMcData.DataTypes.Image)
+        End Sub
+
+        ''' <summary>Tells the add-ins that the program has started (or is ending).</summary>
+        Public Sub OnAfterInitialize(ByVal starting As Boolean)
+            RaiseEvent AfterInitialize(starting)
+        End Sub
+
+        ''' <summary>
+        ''' Imports the settings of an older version from its settings folder: the add-ins offer their categories,
+        ''' then copy the files of each category. Returns the categories imported.
+        ''' </summary>
+        Public Function ImportSettingsFrom(ByVal oldSettingsFolder As String) As List(Of String)
+            Dim args As New ImportSettingsArgs(oldSettingsFolder, Path(mcPathType.Settings))
+            RaiseEvent BeforeImportSettings(Me, args)
+            RaiseEvent ImportSettings(Me, args)
+            Return args.Categories
         End Function
+
+        ''' <summary>The old and new settings folders of a settings import, and the categories to import.</summary>
+        Public Class ImportSettingsArgs
+            Inherits EventArgs
+
+            Private ReadOnly _old As String
+            Private ReadOnly _new As String
+
+            Public Sub New(ByVal oldFolder As String, ByVal newFolder As String)
+                _old = If(oldFolder.EndsWith(System.IO.Path.DirectorySeparatorChar.ToString()), oldFolder, oldFolder & System.IO.Path.DirectorySeparatorChar)
+                _new = If(newFolder.EndsWith(System.IO.Path.DirectorySeparatorChar.ToString()), newFolder, newFolder & System.IO.Path.DirectorySeparatorChar)
+            End Sub
+
+            Public ReadOnly Property Categories As New List(Of String)
+
+            Public ReadOnly Property OldPath(ByVal type As mcPathType) As String
+                Get
+                    Return _old
+                End Get
+            End Property
+
+            Public ReadOnly Property NewPath(ByVal type As mcPathType) As String
+                Get
+                    Return _new
+                End Get
+            End Property
+        End Class
     End Class
 
     ''' <summary>The add-ins that the application has connected, by ProgId or full class name.</summary>

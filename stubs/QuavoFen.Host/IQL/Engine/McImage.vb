@@ -119,14 +119,34 @@ Namespace QuavoFen.IQL.Engine
         Public ReadOnly Property LookupTable As New McLookupTable()
         Public Property RangeMin As Double
         Public Property RangeMax As Double = 255
-        Public Property SpatialCalibration As Calibrations.McSpatialCalib
+        Private _spatial As Calibrations.McSpatialCalib
 
-        ''' <summary>The display lookup tables (one for the stand-in): the same object as LookupTable.</summary>
-        Public ReadOnly Property LookupTables As McLookupTable
+        ''' <summary>The image's spatial calibration; a change is announced through McImages.PropertyChanged (9000).</summary>
+        Public Property SpatialCalibration As Calibrations.McSpatialCalib
             Get
-                Return LookupTable
+                Return _spatial
+            End Get
+            Set(ByVal value As Calibrations.McSpatialCalib)
+                _spatial = value
+                McEngine.Instance.Images.OnPropertyChanged(Me, McImages.PropertySpatialCalibration)
+            End Set
+        End Property
+
+        ''' <summary>The pixels of the active frame.</summary>
+        Public ReadOnly Property Bitmap As Bitmap
+            Get
+                Return If(_frames.Count = 0, Nothing, _frames(Math.Min(ActiveFrameIndex, _frames.Count - 1)))
             End Get
         End Property
+
+        ''' <summary>The display lookup tables (one for the stand-in: LookupTable).</summary>
+        Public ReadOnly Property LookupTables As McLookupTables
+            Get
+                If _luts Is Nothing Then _luts = New McLookupTables(LookupTable)
+                Return _luts
+            End Get
+        End Property
+        Private _luts As McLookupTables
 
         ''' <summary>Sets the range and the display levels to the full 8-bit range of the pixels.</summary>
         Public Sub ResetRange()
@@ -174,6 +194,23 @@ Namespace QuavoFen.IQL.Engine
                 Return 1
             End Get
         End Property
+
+        ''' <summary>Every frame, in order.</summary>
+        Public Function Frames() As List(Of McFrame)
+            Return Enumerable.Range(0, FrameCount).Select(Function(i) Frame(i)).ToList()
+        End Function
+
+        ''' <summary>A new image of the given frames (all when Nothing) cropped to {left, top, width, height}.</summary>
+        Public Function CopyToNewImage(ByVal rect As Integer(), ByVal name As String, Optional ByVal flags As mcImageCreateFlags = 0, Optional ByVal dummy As Object = Nothing, Optional ByVal frameIndex As Integer = -1, Optional ByVal copyCalibrations As Boolean = True, Optional ByVal visible As Boolean = True, Optional ByVal frameList As Integer() = Nothing, Optional ByVal importFlags As mcImportPropertiesFlags = 0) As McImage
+            Dim r As New Rectangle(rect(0), rect(1), rect(2), rect(3))
+            Dim list As IEnumerable(Of Integer) = If(frameList, Enumerable.Range(0, FrameCount).ToArray())
+            Dim img As New McImage(name, list.Select(Function(i) _frames(i).Clone(r, _frames(i).PixelFormat)).ToArray())
+            If copyCalibrations Then
+                img.SpatialCalibration = SpatialCalibration
+                img.IntensityCalibration = IntensityCalibration
+            End If
+            Return img
+        End Function
 
         ''' <summary>A copy converted to the type (the stand-in keeps 8-bit pixels, so the copy has the same pixels).</summary>
         Public Function ConvertEx(ByVal type As McImageType, Optional ByVal flags As mcImageConversionFlags = 0, Optional ByVal a As Object = Nothing, Optional ByVal b As Object = Nothing, Optional ByVal createFlags As mcImageCreateFlags = 0) As McImage

@@ -1,0 +1,14 @@
+' Stand-in for the host's mcImageSetDimensions: the dimensions of an image set.
+Namespace QuavoFen.IQL.Sets
+    Public Enum mcImageSetDimensions
+        Channel
+        ZPosition
+        Time
+        Site
+        mcisdChannel = Channel
+        mcisdLuminaires = Channel
+        mcisdFocalPlanes = ZPosition
+        mcisdTimes = Time
+        mcisdPositions = Site
+    End Enum
+End Namespace
