@@ -190,6 +190,7 @@ Namespace QuavoFen.IQL.Application
 
 
         Public Property Title As String = "QuavoFen"
+        Public ReadOnly Property StatusBar As New McStatusBar()
 
         ''' <summary>Raised before the application shuts down; a handler may cancel.</summary>
         Public Event BeforeShutdown(ByRef Cancel As Boolean)

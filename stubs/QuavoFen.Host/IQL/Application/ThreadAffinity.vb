@@ -3,5 +3,7 @@ Namespace QuavoFen.IQL.Application
     Public Enum ThreadAffinity
         Any = 0
         STA = 1
+        None = Any
+        UserInterface = STA
     End Enum
 End Namespace
