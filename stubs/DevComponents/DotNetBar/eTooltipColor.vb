@@ -2,6 +2,7 @@
 Namespace DevComponents.DotNetBar
     Public Enum eTooltipColor
         Office2003
+        [Default]
         System
         Yellow
     End Enum

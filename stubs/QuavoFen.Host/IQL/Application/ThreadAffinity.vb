@@ -3,6 +3,7 @@ Namespace QuavoFen.IQL.Application
     Public Enum ThreadAffinity
         Any = 0
         STA = 1
+        Background = 2
         None = Any
         UserInterface = STA
     End Enum

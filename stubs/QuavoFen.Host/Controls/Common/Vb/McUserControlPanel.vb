@@ -6,6 +6,7 @@ Namespace QuavoFen.Controls.Common.Vb
     Public Class McUserControlPanel
         Inherits McUserControl
         Implements IMcPanelControl
+        Implements System.ComponentModel.ISupportInitialize
 
         Public Event ApplicationWillChange(ByVal mcApplication As Interop.McApplication, ByVal mcNewApplication As Interop.McApplication)
         Public Event PanelInitialized(ByVal mcApp As Interop.McApplication)
@@ -20,6 +21,12 @@ Namespace QuavoFen.Controls.Common.Vb
             RaiseEvent ApplicationWillChange(m_mcApplication, app)
             Application = TryCast(app, McApplication)
             If app IsNot Nothing Then LoadSettings(app)
+        End Sub
+
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
         End Sub
 
         Public Sub Activate()
