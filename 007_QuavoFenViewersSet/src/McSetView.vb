@@ -103,7 +103,7 @@ Public Class McSetView
 
     ' Begin region for IMcDocumentView
 
-    Public Sub OnActivate(ByVal oldActive As IMcDocumentView, ByVal newActive As IMcDocumentView)
+    Public Sub OnActivate(ByVal oldActive As IMcDocumentView, ByVal newActive As IMcDocumentView) Implements IMcDocumentView.OnActivate
 
         ' The active image is cleared first. With no document it stays Nothing.
         _application.Engine.ActiveImage = Nothing

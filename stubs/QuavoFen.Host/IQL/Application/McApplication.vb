@@ -31,6 +31,58 @@ Namespace QuavoFen.IQL.Application
             If Not _settings.ContainsKey(key) Then _settings(key) = New Interop.McSettings()
             Return _settings(key)
         End Function
+
+        Public ReadOnly Property Engine As New QuavoFen.IQL.Engine.McEngine()
+        Public ReadOnly Property Documents As New McDocuments()
+        Public ReadOnly Property Windows As New McWindows()
+        Public ReadOnly Property Controllers As New McControllers(Me)
+        Public ReadOnly Property McObjects As New McObjects()
+        Public ReadOnly Property Ribbon As New McRibbon()
+        Public ReadOnly Property FileDialogs As New McFileDialogs()
+        Public ReadOnly Property AuditTrail As New McAuditTrail()
+        Public ReadOnly Property Info As New McApplicationInfo()
+        Public ReadOnly Property SelectedData As New McSelectedData()
+        Public Property ActiveWindow As McWindow
+        Public Event SettingChanged(ByVal [Module] As String, ByVal Section As String, ByVal Key As String, ByVal Value As Object)
+
+        Public Property ActiveImage As QuavoFen.IQL.Engine.McImage
+            Get
+                Return Engine.ActiveImage
+            End Get
+            Set(ByVal value As QuavoFen.IQL.Engine.McImage)
+                Engine.ActiveImage = value
+            End Set
+        End Property
+
+        ''' <summary>The entry that stands for some data in the object manager (McObjects).</summary>
+        Public Function McObject(ByVal data As Object) As IMcObject
+            Return McObjects.Find(data)
+        End Function
+
+        ''' <summary>A folder of the program (documents folder, user documents).</summary>
+        Public Function Path(ByVal type As mcPathType) As String
+            Return Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & IO.Path.DirectorySeparatorChar
+        End Function
+
+        ''' <summary>The text in the user's language: the stand-in has only the one.</summary>
+        Public Function Localized(ByVal text As String, ByVal context As String) As String
+            Return text
+        End Function
+
+        ''' <summary>Notices of the program's state (a command waiting for a file, failed), kept for the session.</summary>
+        Public ReadOnly Property SpecialNotifies As New List(Of mcSpecialNotifyCodes)
+
+        Public Sub SendSpecialNotify(ByVal code As mcSpecialNotifyCodes, ByVal data As Object)
+            SpecialNotifies.Add(code)
+        End Sub
+
+        ''' <summary>Errors shown to the user: kept, and written to the error output.</summary>
+        Public ReadOnly Property Errors As New List(Of String)
+
+        Public Sub ShowError(ByVal message As String, ByVal ex As Exception, ByVal title As String, ByVal flags As Integer, ByVal helpId As Integer)
+            Errors.Add(message)
+            Console.Error.WriteLine(message & If(ex Is Nothing, "", ": " & ex.Message))
+        End Sub
     End Class
 
     ''' <summary>The add-ins that the application has connected, by ProgId or full class name.</summary>
@@ -127,14 +179,15 @@ Namespace QuavoFen.IQL.Application.Interop
 
     ''' <summary>One section of settings: values by key.</summary>
     Public Class McSettings
+        Implements IMcSettings
         Private ReadOnly _values As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
 
-        Public Function [Get](ByVal key As String, Optional ByVal defaultValue As Object = Nothing) As Object
+        Public Function [Get](ByVal key As String, Optional ByVal defaultValue As Object = Nothing) As Object Implements IMcSettings.Get
             Dim v As Object = Nothing
             Return If(_values.TryGetValue(key, v), v, defaultValue)
         End Function
 
-        Public Sub [Set](ByVal key As String, ByVal value As Object)
+        Public Sub [Set](ByVal key As String, ByVal value As Object) Implements IMcSettings.Set
             _values(key) = value
         End Sub
     End Class

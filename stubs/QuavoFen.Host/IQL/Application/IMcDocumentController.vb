@@ -1,0 +1,24 @@
+' Stand-in for the host's document controller: an add-in that opens, creates and shows documents.
+Imports System.Collections.Generic
+
+Namespace QuavoFen.IQL.Application
+    Public Interface IMcDocumentController
+        Enum mcDocumentControllerMode
+            mcOpen = 1
+            mcSave = 2
+        End Enum
+
+        Enum mcDocumentControllerPriority
+            mcLowPriority = 0
+            mcNormalPriority = 1
+            mcHighPriority = 2
+        End Enum
+
+        Function CreateDocument(ByVal data As Object) As IMcDocument
+        Function CreateDocumentView(ByVal Document As IMcDocument, Optional ByVal view As String = "") As IMcDocumentView
+        Sub GetDocumentFormats(ByVal typeOrObject As Object, ByVal mode As mcDocumentControllerMode, ByRef formats As Dictionary(Of String, String), ByRef controls As Dictionary(Of String, Object))
+        Function LoadDocument(ByVal source As Object, Optional ByVal type As String = "") As IMcDocument
+        ReadOnly Property Priority As mcDocumentControllerPriority
+        Sub OnActivate(ByVal Window As Interop.IMcWindow, ByRef bHandled As Boolean)
+    End Interface
+End Namespace

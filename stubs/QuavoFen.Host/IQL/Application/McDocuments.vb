@@ -1,0 +1,35 @@
+' Stand-in for the host's open documents, by their data.
+Namespace QuavoFen.IQL.Application
+    Public Class McDocuments
+        Private ReadOnly _items As New Dictionary(Of Object, IMcDocument)
+
+        Default Public ReadOnly Property Item(ByVal data As Object) As IMcDocument
+            Get
+                Return _items(data)
+            End Get
+        End Property
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Return _items.Count
+            End Get
+        End Property
+
+        Public Function ContainsKey(ByVal data As Object) As Boolean
+            Return data IsNot Nothing AndAlso _items.ContainsKey(data)
+        End Function
+
+        Public Sub Add(ByVal document As IMcDocument)
+            If document.Data IsNot Nothing Then _items(document.Data) = document
+        End Sub
+
+        Public Sub Remove(ByVal data As Object)
+            If data IsNot Nothing Then _items.Remove(data)
+        End Sub
+
+        ''' <summary>A document can close unless it is modified (the stand-in asks nobody).</summary>
+        Public Function CanClose(ByVal document As IMcDocument) As Boolean
+            Return True
+        End Function
+    End Class
+End Namespace

@@ -1,0 +1,7 @@
+' Stand-in for the host engine's image interface.
+Namespace QuavoFen.IQL.Engine
+    Public Interface IMcImage
+        Property ActiveFrameIndex As Integer
+        ReadOnly Property Properties As McProperties
+    End Interface
+End Namespace

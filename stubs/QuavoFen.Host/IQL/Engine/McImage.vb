@@ -1,0 +1,183 @@
+' Stand-in for the engine's image: it holds a bitmap's pixels per frame, opened from and saved to
+' ordinary image files (PNG, TIFF, BMP, JPEG; a multi-page TIFF or GIF gives several frames).
+Imports System.Drawing
+Imports System.Drawing.Imaging
+
+Namespace QuavoFen.IQL.Engine
+
+    Public Class McImage
+        Implements IMcImage2
+
+        Private ReadOnly _frames As New List(Of Bitmap)
+
+        Public Sub New()
+        End Sub
+
+        ''' <summary>An image of the given frames (each copied as 32-bit ARGB).</summary>
+        Public Sub New(ByVal name As String, ByVal ParamArray frames As Bitmap())
+            Me.Name = name
+            For Each f As Bitmap In frames
+                _frames.Add(New Bitmap(f))
+            Next
+            ResetRange()
+        End Sub
+
+        ''' <summary>Opens an image file: every page of a multi-page file is a frame.</summary>
+        Public Shared Function Open(ByVal fileName As String) As McImage
+            Dim img As New McImage()
+            Using src As Image = Image.FromFile(fileName)
+                Dim pages As Integer = 1
+                Dim dim0 As FrameDimension = Nothing
+                If src.FrameDimensionsList.Length > 0 Then
+                    dim0 = New FrameDimension(src.FrameDimensionsList(0))
+                    pages = Math.Max(1, src.GetFrameCount(dim0))
+                End If
+                For i As Integer = 0 To pages - 1
+                    If pages > 1 Then src.SelectActiveFrame(dim0, i)
+                    img._frames.Add(New Bitmap(src))
+                Next
+            End Using
+            img.FileName = fileName
+            img.Name = IO.Path.GetFileName(fileName)
+            img.ResetRange()
+            Return img
+        End Function
+
+        ''' <summary>Writes the image to a file; the extension picks the format (a multi-frame TIFF keeps every frame).</summary>
+        Public Sub SaveAs(ByVal fileName As String)
+            Dim ext As String = IO.Path.GetExtension(fileName).ToLowerInvariant()
+            If (ext = ".tif" OrElse ext = ".tiff") AndAlso _frames.Count > 1 Then
+                Dim codec As ImageCodecInfo = ImageCodecInfo.GetImageEncoders().First(Function(c) c.FormatID = ImageFormat.Tiff.Guid)
+                Using ps As New EncoderParameters(1)
+                    ps.Param(0) = New EncoderParameter(Encoder.SaveFlag, CLng(EncoderValue.MultiFrame))
+                    _frames(0).Save(fileName, codec, ps)
+                    ps.Param(0) = New EncoderParameter(Encoder.SaveFlag, CLng(EncoderValue.FrameDimensionPage))
+                    For i As Integer = 1 To _frames.Count - 1
+                        _frames(0).SaveAdd(_frames(i), ps)
+                    Next
+                    ps.Param(0) = New EncoderParameter(Encoder.SaveFlag, CLng(EncoderValue.Flush))
+                    _frames(0).SaveAdd(ps)
+                End Using
+            Else
+                _frames(ActiveFrameIndex).Save(fileName, FormatOf(ext))
+            End If
+            FileName = fileName
+            Name = IO.Path.GetFileName(fileName)
+            Modified = False
+        End Sub
+
+        Public Shared Function FormatOf(ByVal ext As String) As ImageFormat
+            Select Case ext.TrimStart("*"c, "."c).ToLowerInvariant()
+                Case "tif", "tiff" : Return ImageFormat.Tiff
+                Case "bmp" : Return ImageFormat.Bmp
+                Case "jpg", "jpeg" : Return ImageFormat.Jpeg
+                Case "gif" : Return ImageFormat.Gif
+                Case Else : Return ImageFormat.Png
+            End Select
+        End Function
+
+        ''' <summary>The pixels of each frame.</summary>
+        Public ReadOnly Property Bitmaps As List(Of Bitmap)
+            Get
+                Return _frames
+            End Get
+        End Property
+
+        Public Property Name As String = ""
+        Public Property FileName As String = ""
+        Public Property Modified As Boolean
+        Public Property ActiveFrameIndex As Integer
+
+        Public ReadOnly Property DisplayName As String
+            Get
+                Return Name
+            End Get
+        End Property
+
+        Public ReadOnly Property FrameCount As Integer
+            Get
+                Return _frames.Count
+            End Get
+        End Property
+
+        Public ReadOnly Property Width As Integer
+            Get
+                Return If(_frames.Count = 0, 0, _frames(0).Width)
+            End Get
+        End Property
+
+        Public ReadOnly Property Height As Integer
+            Get
+                Return If(_frames.Count = 0, 0, _frames(0).Height)
+            End Get
+        End Property
+
+        Public ReadOnly Property Properties As New McProperties()
+        Public ReadOnly Property LookupTable As New McLookupTable()
+        Public Property RangeMin As Double
+        Public Property RangeMax As Double = 255
+        Public Property SpatialCalibration As Calibrations.McSpatialCalib
+
+        ''' <summary>The display lookup tables (one for the stand-in): the same object as LookupTable.</summary>
+        Public ReadOnly Property LookupTables As McLookupTable
+            Get
+                Return LookupTable
+            End Get
+        End Property
+
+        ''' <summary>Sets the range and the display levels to the full 8-bit range of the pixels.</summary>
+        Public Sub ResetRange()
+            LookupTable.BlackLevel = 0
+            LookupTable.WhiteLevel = 255
+            RangeMin = 0
+            RangeMax = 255
+        End Sub
+        Public ReadOnly Property UndoStack As New McUndoStack()
+        Public Property UseActiveFrameRange As Boolean
+        Public Property ActiveFrameRange As Object
+        ''' <summary>Counts the changes of the pixels of all frames.</summary>
+        Public Property AllFramesUpdateCount As Integer
+        Private _type As McImageType
+
+        ''' <summary>The pixel type: RGB where the first frame has colour, else monochrome.</summary>
+        Public ReadOnly Property Type As McImageType
+            Get
+                If _type Is Nothing Then
+                    _type = New McImageType()
+                    If FrameCount > 0 AndAlso Not IsGray(_frames(0)) Then _type.Interpretation = mcInterpretation.mcRGB
+                End If
+                Return _type
+            End Get
+        End Property
+
+        Private Shared Function IsGray(ByVal b As Bitmap) As Boolean
+            For y As Integer = 0 To b.Height - 1 Step Math.Max(1, b.Height \ 16)
+                For x As Integer = 0 To b.Width - 1 Step Math.Max(1, b.Width \ 16)
+                    Dim c As Color = b.GetPixel(x, y)
+                    If c.R <> c.G OrElse c.G <> c.B Then Return False
+                Next
+            Next
+            Return True
+        End Function
+
+        Private Property IMcImage_ActiveFrameIndex As Integer Implements IMcImage.ActiveFrameIndex
+            Get
+                Return ActiveFrameIndex
+            End Get
+            Set(ByVal value As Integer)
+                ActiveFrameIndex = value
+            End Set
+        End Property
+
+        Private ReadOnly Property IMcImage_Properties As McProperties Implements IMcImage.Properties
+            Get
+                Return Properties
+            End Get
+        End Property
+
+        Public Function ImageState(ByVal frame As Integer) As mcImageStateFlags Implements IMcImage2.ImageState
+            Return mcImageStateFlags.None
+        End Function
+    End Class
+
+End Namespace

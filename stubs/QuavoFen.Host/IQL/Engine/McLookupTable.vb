@@ -1,0 +1,58 @@
+' Stand-in for the engine's display lookup table: brightness, contrast, gamma, black and white
+' levels and a display tint; Realize maps a grey value through them.
+Namespace QuavoFen.IQL.Engine
+
+    Public Class McLookupTable
+        Implements IMcLookupTablesEx
+
+        Public Property Brightness As Integer = 50
+        Public Property Contrast As Integer = 50
+        Public Property Gamma As Double = 1.0
+        Public Property BlackLevel As Double = 0
+        Public Property WhiteLevel As Double = 255
+        Public Property DisplayTint As Integer = -1 Implements IMcLookupTablesEx.DisplayTint
+
+        Private _map As Byte()
+
+        ''' <summary>Builds the 256-entry map from the current settings.</summary>
+        Public Sub Realize()
+            Dim m(255) As Byte
+            Dim span As Double = Math.Max(1, WhiteLevel - BlackLevel)
+            For v As Integer = 0 To 255
+                Dim t As Double = Math.Min(1, Math.Max(0, (v - BlackLevel) / span))
+                t = Math.Pow(t, 1 / Math.Max(0.01, Gamma))
+                t = (t - 0.5) * Math.Tan((Contrast / 100.0) * Math.PI / 2) + 0.5 + (Brightness - 50) / 100.0
+                m(v) = CByte(Math.Min(255, Math.Max(0, Math.Round(t * 255))))
+            Next
+            _map = m
+        End Sub
+
+        ''' <summary>The display value of a grey value.</summary>
+        Public Function Map(ByVal value As Integer) As Byte
+            If _map Is Nothing Then Realize()
+            Return _map(Math.Min(255, Math.Max(0, value)))
+        End Function
+        ''' <summary>The count of the tables: the stand-in has the one.</summary>
+        Public ReadOnly Property Count As Integer
+            Get
+                Return 1
+            End Get
+        End Property
+
+        Default Public ReadOnly Property Item(ByVal index As Integer) As McLookupTable
+            Get
+                Return Me
+            End Get
+        End Property
+
+        ''' <summary>How often the levels were reset (best fit).</summary>
+        Public Property Resets As Integer
+
+        ''' <summary>Best fit: the levels are reset and the map rebuilt.</summary>
+        Public Sub Reset(ByVal mode As mcLutResetMode)
+            Resets += 1
+            Realize()
+        End Sub
+    End Class
+
+End Namespace

@@ -1,0 +1,27 @@
+' Stand-in for the engine's named properties of an image (name and optional section).
+Namespace QuavoFen.IQL.Engine
+
+    Public Class McProperties
+        Private ReadOnly _values As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
+
+        Private Shared Function Key(ByVal name As String, ByVal section As String) As String
+            Return If(String.IsNullOrEmpty(section), name, section & "/" & name)
+        End Function
+
+        Public Function Exists(ByVal name As String, Optional ByVal section As String = "") As Boolean
+            Return _values.ContainsKey(Key(name, section))
+        End Function
+
+        Default Public Property Item(ByVal name As String, Optional ByVal section As String = "") As Object
+            Get
+                Dim v As Object = Nothing
+                _values.TryGetValue(Key(name, section), v)
+                Return v
+            End Get
+            Set(ByVal value As Object)
+                _values(Key(name, section)) = value
+            End Set
+        End Property
+    End Class
+
+End Namespace

@@ -1,0 +1,8 @@
+' Stand-in for the host engine's image state flags.
+Namespace QuavoFen.IQL.Engine
+    <Flags>
+    Public Enum mcImageStateFlags
+        None = 0
+        MC_IMAGESTATE_HAS_ASSOCIATED_LOCATION_IMAGES = 1
+    End Enum
+End Namespace

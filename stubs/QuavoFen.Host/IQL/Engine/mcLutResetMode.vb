@@ -1,0 +1,6 @@
+' Stand-in for the host engine's lookup-table reset modes.
+Namespace QuavoFen.IQL.Engine
+    Public Enum mcLutResetMode
+        mcLutResetAllLuts = 4
+    End Enum
+End Namespace

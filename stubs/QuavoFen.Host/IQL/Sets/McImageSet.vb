@@ -1,0 +1,177 @@
+' Stand-in for the host's image set: source images placed at locations along the dimensions
+' (frames, channels, time, Z, site, scan, user 1 and 2), a current location, an active region.
+Imports QuavoFen.IQL.Engine
+
+Namespace QuavoFen.IQL.Sets
+    Public Class McImageSet
+        Implements IMcImageSet
+
+        Public Const DimensionCount As Integer = 8
+
+        Private ReadOnly _sources As New McImageSetSources()
+        Private ReadOnly _current As New McImageSetLocationsClass()
+        Private _name As String = ""
+        Private _modified As Boolean
+
+        Public Event SetChanged(ByVal ImageSet As McImageSet, ByVal ImageSetPropertyChanged As mcImageSetPropertyIDs)
+
+        Public Property FileName As String = ""
+        Public Property Description As String = ""
+        Public Property Experimenter As String = ""
+        Public Property MetadataModified As Boolean
+        Public Property Visible As Boolean
+        Public Property ParentCollection As McImageSets
+        Public Property ActiveDimension As mcImageSetDimensions = mcImageSetDimensions.McTimePoints
+        Public Property UseActiveRegion As mcImageSetActivePortionTypes = mcImageSetActivePortionTypes.mcImageSetPortion
+        Public Property ActiveRegion As New McImageSetRegion()
+        Public Property ActiveDisplayRegion As New McImageSetRegion()
+        Public ReadOnly Property UndoStack As New McUndoStack()
+        ' Overlays of the set's features: the stand-in keeps none.
+        Public ReadOnly Property Aoi As Object = Nothing
+        Public ReadOnly Property RegionFeatures As Object = Nothing
+        Public ReadOnly Property LineFeatures As Object = Nothing
+        Public ReadOnly Property PointFeatures As Object = Nothing
+        Public ReadOnly Property AnnotationOverlay As Object = Nothing
+        Public ReadOnly Property ImageToolsOverlay As Object = Nothing
+
+        Public Property Name As String
+            Get
+                Return _name
+            End Get
+            Set(ByVal value As String)
+                If _name = value Then Return
+                _name = value
+                _modified = True
+                RaiseEvent SetChanged(Me, mcImageSetPropertyIDs.MC_SETPROP_SET_NAME)
+            End Set
+        End Property
+
+        Public Property Modified As Boolean
+            Get
+                Return _modified
+            End Get
+            Set(ByVal value As Boolean)
+                If _modified = value Then Return
+                _modified = value
+                RaiseEvent SetChanged(Me, mcImageSetPropertyIDs.MC_SETPROP_MODIFIED)
+            End Set
+        End Property
+
+        ''' <summary>Places an image at a position (one entry per dimension; frames are the image's own).</summary>
+        Public Sub AddSource(ByVal image As McImage, ByVal position As Integer())
+            Dim p(DimensionCount - 1) As Integer
+            Array.Copy(position, p, Math.Min(position.Length, DimensionCount))
+            p(mcImageSetDimensions.McImageSetFrames) = 0
+            _sources.Add(New McImageSetSource With {.Image = image, .Position = p})
+            _modified = True
+        End Sub
+
+        Public Function GetSources() As McImageSetSources
+            Dim s As New McImageSetSources()
+            s.AddRange(_sources)
+            Return s
+        End Function
+
+        ''' <summary>The sources are opened on load; the stand-in holds them open already.</summary>
+        Public Sub LoadSources(ByVal flags As mcImageCreateFlags)
+        End Sub
+
+        Public Function GetDimensionLength(ByVal dimension As mcImageSetDimensions, ByVal location As McImageSetLocations) As Integer Implements IMcImageSet.GetDimensionLength
+            If _sources.Count = 0 Then Return 0
+            If dimension = mcImageSetDimensions.McImageSetFrames Then
+                Dim s As McImageSetSource = GetSourceAtLocation(location)
+                Return If(s Is Nothing OrElse s.Image Is Nothing, 0, s.Image.FrameCount)
+            End If
+            Return _sources.Max(Function(x) x.Position(dimension)) + 1
+        End Function
+
+        ''' <summary>
+        ''' The source at a location, with the frame the location names. The exact match types give
+        ''' Nothing where no source is; the others take the nearest source in bounds.
+        ''' </summary>
+        Public Function GetSourceAtLocation(ByVal location As McImageSetLocations, Optional ByVal match As mcImageSetLocationMatchTypes = mcImageSetLocationMatchTypes.mcMatchInBounds) As McImageSetSource Implements IMcImageSet.GetSourceAtLocation
+            If location Is Nothing Then location = _current
+            Dim want(DimensionCount - 1) As Integer
+            For Each l As McImageSetLocation In location
+                If l.Dimension < DimensionCount Then want(l.Dimension) = l.Location
+            Next
+            Dim best As McImageSetSource = Nothing
+            Dim bestDistance As Integer = Integer.MaxValue
+            For Each s As McImageSetSource In _sources
+                Dim d As Integer = 0
+                For i As Integer = 1 To DimensionCount - 1
+                    d += Math.Abs(s.Position(i) - want(i))
+                Next
+                If d < bestDistance Then
+                    best = s
+                    bestDistance = d
+                End If
+            Next
+            If best Is Nothing OrElse (bestDistance > 0 AndAlso match = mcImageSetLocationMatchTypes.mcImageSetMatchSingle) Then Return Nothing
+            Dim frame As Integer = want(mcImageSetDimensions.McImageSetFrames)
+            If best.Image IsNot Nothing Then frame = Math.Max(0, Math.Min(frame, best.Image.FrameCount - 1))
+            Return New McImageSetSource With {.Image = best.Image, .Position = best.Position, .FrameIndex = frame}
+        End Function
+
+        Public Function GetCurrentLocation() As McImageSetLocations
+            Dim l As New McImageSetLocationsClass()
+            For d As Integer = 0 To DimensionCount - 1
+                l.Add(CType(d, mcImageSetDimensions), _current(CType(d, mcImageSetDimensions)).Location)
+            Next
+            Return l
+        End Function
+
+        Public Sub SetCurrentLocation(ByVal location As McImageSetLocations)
+            For Each l As McImageSetLocation In location
+                _current.Add(l.Dimension, l.Location)
+            Next
+        End Sub
+
+        Private Function Counted(ByVal dimension As mcImageSetDimensions) As McImageSetCount
+            Dim n As Integer = GetDimensionLength(dimension, _current)
+            Return New McImageSetCount With {.Count = n, .NumberOfPlanes = n, .NumberX = n}
+        End Function
+
+        Public ReadOnly Property Channels As McImageSetCount
+            Get
+                Return Counted(mcImageSetDimensions.McImageSetChannels)
+            End Get
+        End Property
+
+        Public ReadOnly Property ZPositions As McImageSetCount
+            Get
+                Return Counted(mcImageSetDimensions.McZSlice)
+            End Get
+        End Property
+
+        Public ReadOnly Property ScanPositions As McImageSetCount
+            Get
+                Return Counted(mcImageSetDimensions.McScan)
+            End Get
+        End Property
+
+        Public ReadOnly Property Sites As McImageSetCount
+            Get
+                Return Counted(mcImageSetDimensions.McSites)
+            End Get
+        End Property
+
+        Public ReadOnly Property TimePoints As McImageSetCount
+            Get
+                Return Counted(mcImageSetDimensions.McTimePoints)
+            End Get
+        End Property
+
+        Public ReadOnly Property UserDimension1 As McImageSetCount
+            Get
+                Return Counted(mcImageSetDimensions.McDimensionUser1)
+            End Get
+        End Property
+
+        Public ReadOnly Property UserDimension2 As McImageSetCount
+            Get
+                Return Counted(mcImageSetDimensions.McDimensionUser2)
+            End Get
+        End Property
+    End Class
+End Namespace

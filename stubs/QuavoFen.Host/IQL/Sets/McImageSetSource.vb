@@ -1,0 +1,15 @@
+' Stand-in for the host's source of an image set: an image and the frame of it at a location.
+Namespace QuavoFen.IQL.Sets
+    Public Class McImageSetSource
+        Public Property Image As QuavoFen.IQL.Engine.McImage
+        Public Property FrameIndex As Integer
+        ''' <summary>The position of the source in the set, one entry per dimension (frames aside).</summary>
+        Public Property Position As Integer()
+
+        Public ReadOnly Property Frame As Object
+            Get
+                Return FrameIndex
+            End Get
+        End Property
+    End Class
+End Namespace

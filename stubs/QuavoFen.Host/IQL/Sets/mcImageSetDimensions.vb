@@ -1,0 +1,24 @@
+' Stand-in for the host's image-set dimensions. The parts name them under several spellings;
+' each spelling here is the same dimension.
+Namespace QuavoFen.IQL.Sets
+    Public Enum mcImageSetDimensions
+        McImageSetFrames = 0
+        McImageSetChannels = 1
+        McChannels = 1
+        msdChannel = 1
+        mcSetX = 1
+        McTimePoints = 2
+        msdDate = 2
+        mcImageSetDimensionTime = 2
+        McZSlice = 3
+        msdPositionZ = 3
+        McSites = 4
+        msdSite = 4
+        McScan = 5
+        msdPositionXY = 5
+        McDimensionUser1 = 6
+        msdUser1 = 6
+        McDimensionUser2 = 7
+        msdUser2 = 7
+    End Enum
+End Namespace
