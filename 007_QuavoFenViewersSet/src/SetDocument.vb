@@ -81,6 +81,7 @@ Public Class SetDocument
 
         Dim theSetCount = ImageSets.Count
         Dim theSourcesCount = _application.Engine.Images.Count
+        SetupAuditTrail()
 
     End Sub
 
@@ -574,6 +575,15 @@ Public Class SetDocument
     End Property
 #End Region
 
+
+    ''' <summary>
+    ''' The default member: whether the set holds a very large image at the location.
+    ''' </summary>
+    Default Public ReadOnly Property Item(ByVal location As IQL.Sets.McImageSetLocations) As Object
+        Get
+            Return IsVeryLargeImageSetAtLocation(location)
+        End Get
+    End Property
 
 #Region "IMcMovableDocument"
     Public Function Move(ByVal destination As String, ByVal overwrite As Boolean) As Boolean Implements IMcMovableDocument.Move

@@ -38,14 +38,14 @@ Namespace QuavoFen.IQL.Engine
                 Next
             End Using
             img.FileName = fileName
-            img.Name = IO.Path.GetFileName(fileName)
+            img.Name = System.IO.Path.GetFileName(fileName)
             img.ResetRange()
             Return img
         End Function
 
         ''' <summary>Writes the image to a file; the extension picks the format (a multi-frame TIFF keeps every frame).</summary>
         Public Sub SaveAs(ByVal fileName As String)
-            Dim ext As String = IO.Path.GetExtension(fileName).ToLowerInvariant()
+            Dim ext As String = System.IO.Path.GetExtension(fileName).ToLowerInvariant()
             If (ext = ".tif" OrElse ext = ".tiff") AndAlso _frames.Count > 1 Then
                 Dim codec As ImageCodecInfo = ImageCodecInfo.GetImageEncoders().First(Function(c) c.FormatID = ImageFormat.Tiff.Guid)
                 Using ps As New EncoderParameters(1)
@@ -62,7 +62,7 @@ Namespace QuavoFen.IQL.Engine
                 _frames(ActiveFrameIndex).Save(fileName, FormatOf(ext))
             End If
             FileName = fileName
-            Name = IO.Path.GetFileName(fileName)
+            Name = System.IO.Path.GetFileName(fileName)
             Modified = False
         End Sub
 
@@ -132,6 +132,23 @@ Namespace QuavoFen.IQL.Engine
             RangeMin = 0
             RangeMax = 255
         End Sub
+
+        Private ReadOnly _frameObjects As New Dictionary(Of Integer, McFrame)
+
+        ''' <summary>The date of each frame (the file's time when opened, else the creation time).</summary>
+        Public ReadOnly Property FrameDates As New List(Of DateTime)
+
+        ''' <summary>A frame by index; a negative index is the active frame.</summary>
+        Public ReadOnly Property Frame(ByVal index As Integer) As McFrame
+            Get
+                If index < 0 Then index = ActiveFrameIndex
+                While FrameDates.Count < _frames.Count
+                    FrameDates.Add(If(String.IsNullOrEmpty(FileName), DateTime.UtcNow, System.IO.File.GetLastWriteTimeUtc(FileName)))
+                End While
+                If Not _frameObjects.ContainsKey(index) Then _frameObjects(index) = New McFrame(Me, index)
+                Return _frameObjects(index)
+            End Get
+        End Property
         Public ReadOnly Property UndoStack As New McUndoStack()
         Public Property UseActiveFrameRange As Boolean
         Public Property ActiveFrameRange As Object

@@ -129,7 +129,12 @@ Namespace QuavoFen.IQL.Sets
 
         Private Function Counted(ByVal dimension As mcImageSetDimensions) As McImageSetCount
             Dim n As Integer = GetDimensionLength(dimension, _current)
-            Return New McImageSetCount With {.Count = n, .NumberOfPlanes = n, .NumberX = n}
+            Dim c As New McImageSetCount With {.Count = n, .NumberOfPlanes = n, .NumberX = n}
+            For i As Integer = 0 To n - 1
+                Dim s As McImageSetSource = _sources.FirstOrDefault(Function(x) x.Position(dimension) = i)
+                c.Names.Add(If(s Is Nothing OrElse s.Image Is Nothing, CStr(i + 1), s.Image.Name))
+            Next
+            Return c
         End Function
 
         Public ReadOnly Property Channels As McImageSetCount

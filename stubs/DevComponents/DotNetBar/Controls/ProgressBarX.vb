@@ -1,0 +1,7 @@
+' Stand-in for DevComponents.DotNetBar.Controls.ProgressBarX: a progress bar.
+Namespace DevComponents.DotNetBar.Controls
+    Public Class ProgressBarX
+        Inherits System.Windows.Forms.ProgressBar
+        Public ReadOnly Property BackgroundStyle As New ElementStyle()
+    End Class
+End Namespace

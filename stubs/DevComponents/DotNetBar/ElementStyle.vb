@@ -1,0 +1,31 @@
+' Stand-in for DevComponents.DotNetBar.ElementStyle: the look of a control's background (kept, not drawn).
+Namespace DevComponents.DotNetBar
+    Public Class ElementStyle
+        Public Property [Class] As String = ""
+        Public Property CornerType As eCornerType
+        Public Property BackColor As System.Drawing.Color
+        Public Property BorderColor As System.Drawing.Color
+        Public Property BorderBottom As eStyleBorderType
+        Public Property BorderLeft As eStyleBorderType
+        Public Property BorderRight As eStyleBorderType
+        Public Property BorderTop As eStyleBorderType
+        Public Property BorderBottomWidth As Integer
+        Public Property BorderLeftWidth As Integer
+        Public Property BorderRightWidth As Integer
+        Public Property BorderTopWidth As Integer
+        Public Property PaddingBottom As Integer
+        Public Property PaddingLeft As Integer
+        Public Property PaddingRight As Integer
+        Public Property PaddingTop As Integer
+
+        Public Property BackColor2 As System.Drawing.Color
+        Public Property BackColorGradientAngle As Integer
+
+        ''' <summary>Back to the default look.</summary>
+        Public Sub Reset()
+            BackColor = System.Drawing.Color.Empty
+            BackColor2 = System.Drawing.Color.Empty
+            BackColorGradientAngle = 0
+        End Sub
+    End Class
+End Namespace

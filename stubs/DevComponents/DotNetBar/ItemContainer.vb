@@ -1,0 +1,13 @@
+' Stand-in for DevComponents.DotNetBar.ItemContainer: an item that groups items.
+Namespace DevComponents.DotNetBar
+    Public Class ItemContainer
+        Inherits BaseItem
+        Public ReadOnly Property BackgroundStyle As New ElementStyle()
+        Public Property HorizontalItemAlignment As eHorizontalItemsAlignment
+        Public Property ItemSpacing As Integer
+        Public Property LayoutOrientation As eOrientation
+        Public Property Style As eDotNetBarStyle
+
+        Public ReadOnly Property TitleStyle As New ElementStyle()
+    End Class
+End Namespace

@@ -1,0 +1,21 @@
+' Stand-in for DevComponents.DotNetBar.LabelX: a label.
+Namespace DevComponents.DotNetBar
+    Public Class LabelX
+        Inherits System.Windows.Forms.Label
+        Public ReadOnly Property BackgroundStyle As New ElementStyle()
+        Public Property Style As eDotNetBarStyle
+        Public Property TextAlignment As System.Drawing.StringAlignment
+        Public Property WordWrap As Boolean
+
+        Public ReadOnly Property ColorScheme As New ColorScheme()
+
+        Public Sub BeginUpdate()
+            SuspendLayout()
+        End Sub
+
+        Public Sub EndUpdate()
+            ResumeLayout()
+            Invalidate()
+        End Sub
+    End Class
+End Namespace

@@ -1,0 +1,19 @@
+' Stand-in for DevComponents.DotNetBar.SuperTooltipInfo: a tooltip's title, body and image.
+Namespace DevComponents.DotNetBar
+    Public Class SuperTooltipInfo
+        Public Sub New()
+        End Sub
+
+        Public Sub New(ByVal headerText As String, ByVal footerText As String, ByVal bodyText As String, ByVal bodyImage As System.Drawing.Image, ByVal footerImage As System.Drawing.Image, ByVal color As Object)
+            Me.HeaderText = headerText
+            Me.FooterText = footerText
+            Me.BodyText = bodyText
+            Me.BodyImage = bodyImage
+        End Sub
+
+        Public Property HeaderText As String
+        Public Property FooterText As String
+        Public Property BodyText As String
+        Public Property BodyImage As System.Drawing.Image
+    End Class
+End Namespace

@@ -1,0 +1,6 @@
+' Stand-in for DevComponents.DotNetBar.eTooltipColor.
+Namespace DevComponents.DotNetBar
+    Public Enum eTooltipColor
+        Office2003
+    End Enum
+End Namespace

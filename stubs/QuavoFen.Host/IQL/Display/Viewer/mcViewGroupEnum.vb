@@ -1,0 +1,7 @@
+' Stand-in for the display's viewer groups.
+Namespace QuavoFen.IQL.Display.Viewer
+    Public Enum mcViewGroupEnum
+        vgNone = 0
+        vgOverview = 1
+    End Enum
+End Namespace
