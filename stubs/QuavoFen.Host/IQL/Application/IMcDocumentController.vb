@@ -4,8 +4,11 @@ Imports System.Collections.Generic
 Namespace QuavoFen.IQL.Application
     Public Interface IMcDocumentController
         Enum mcDocumentControllerMode
-            mcOpen = 1
-            mcSave = 2
+            Load = 0
+            mcDocumentControllerModeRead = 0
+            mcDocumentControllerModeWrite = 1
+            mcOpen = 0
+            mcSave = 1
         End Enum
 
         Enum mcDocumentControllerPriority

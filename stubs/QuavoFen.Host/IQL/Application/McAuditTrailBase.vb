@@ -15,7 +15,7 @@ Namespace QuavoFen.IQL.Application
         Public Sub Open(ByVal file As String, ByVal access As FileAccess)
             _Filename = file
             Entries.Clear()
-            If access <> FileAccess.Write AndAlso IO.File.Exists(file) AndAlso New FileInfo(file).Length > 0 Then
+            If access <> FileAccess.Write AndAlso System.IO.File.Exists(file) AndAlso New FileInfo(file).Length > 0 Then
                 For Each e As XElement In XElement.Load(file).Elements("Entry")
                     Entries.Add(e.Value)
                 Next

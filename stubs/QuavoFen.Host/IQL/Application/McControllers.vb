@@ -1,18 +1,36 @@
 ' Stand-in for the host's document controllers: the connected add-ins that implement
-' IMcDocumentController, asked in order of priority.
-Imports System.Collections.Generic
-
+' IMcDocumentController, asked in order of priority, for documents and their views; makes
+' document views by view name (a part may register its view's maker; otherwise the host's plain
+' McView), and lists the image file formats.
 Namespace QuavoFen.IQL.Application
     Public Class McControllers
-        Private ReadOnly _app As McApplication
+        Private ReadOnly _makers As New Dictionary(Of String, Func(Of Object, IMcDocumentView))(StringComparer.OrdinalIgnoreCase)
 
-        Public Sub New(ByVal app As McApplication)
-            _app = app
+        Public Sub RegisterView(ByVal viewName As String, ByVal maker As Func(Of Object, IMcDocumentView))
+            _makers(viewName) = maker
+        End Sub
+
+        Public Function CreateDocumentView(ByVal document As Object, ByVal viewName As String) As IMcDocumentView
+            Dim maker As Func(Of Object, IMcDocumentView) = Nothing
+            If _makers.TryGetValue(viewName, maker) Then Return maker(document)
+            Dim view As New QuavoFen.IQL.Display.Viewer.McView()
+            Dim img As QuavoFen.IQL.Engine.McImage = TryCast(document, QuavoFen.IQL.Engine.McImage)
+            If img IsNot Nothing Then view.SetImageToDisplay(img)
+            Return New McDocumentView(view)
+        End Function
+
+        ''' <summary>The image file formats (extension and description) that can be written or read.</summary>
+        Public Sub GetDocumentFormats(ByVal docType As String, ByVal mode As IMcDocumentController.mcDocumentControllerMode, ByRef formats As Object, ByRef formatControls As Object)
+            Dim col As New Collection()
+            For Each f As String() In {New String() {"tif", "TIFF"}, New String() {"png", "PNG"}, New String() {"bmp", "Bitmap"}, New String() {"jpg", "JPEG"}}
+                col.Add(f(1) & " (*." & f(0) & ")|*." & f(0), f(0))
+            Next
+            formats = col
         End Sub
 
         Public ReadOnly Property Items As IEnumerable(Of IMcDocumentController)
             Get
-                Return _app.AddIns.Connected.Select(Function(a) TryCast(a.Object, IMcDocumentController)).Where(Function(c) c IsNot Nothing).OrderByDescending(Function(c) c.Priority).ToList()
+                Return McApplication.ThisApplication.AddIns.Connected.Select(Function(a) TryCast(a.Object, IMcDocumentController)).Where(Function(c) c IsNot Nothing).OrderByDescending(Function(c) c.Priority).ToList()
             End Get
         End Property
 
@@ -21,7 +39,7 @@ Namespace QuavoFen.IQL.Application
             For Each c As IMcDocumentController In Items
                 Dim d As IMcDocument = c.CreateDocument(data)
                 If d IsNot Nothing Then
-                    _app.Documents.Add(d)
+                    McApplication.ThisApplication.Documents.Add(d)
                     Return d
                 End If
             Next
@@ -34,7 +52,7 @@ Namespace QuavoFen.IQL.Application
                 Dim v As IMcDocumentView = c.CreateDocumentView(document, view)
                 If v IsNot Nothing Then Return v
             Next
-            Return Nothing
+            Return CreateDocumentView(CObj(document), view)
         End Function
 
         ''' <summary>The document the first controller that opens the source (a file, a folder, several files) makes.</summary>
@@ -42,7 +60,7 @@ Namespace QuavoFen.IQL.Application
             For Each c As IMcDocumentController In Items
                 Dim d As IMcDocument = c.LoadDocument(source)
                 If d IsNot Nothing Then
-                    _app.Documents.Add(d)
+                    McApplication.ThisApplication.Documents.Add(d)
                     Return d
                 End If
             Next
@@ -51,7 +69,7 @@ Namespace QuavoFen.IQL.Application
 
         ''' <summary>The experiment the first experiment controller that opens the file makes.</summary>
         Public Function LoadExperiment(ByVal source As Object) As IMcExperiment
-            For Each c As IMcExperimentController In _app.AddIns.Connected.Select(Function(a) TryCast(a.Object, IMcExperimentController)).Where(Function(x) x IsNot Nothing)
+            For Each c As IMcExperimentController In McApplication.ThisApplication.AddIns.Connected.Select(Function(a) TryCast(a.Object, IMcExperimentController)).Where(Function(x) x IsNot Nothing)
                 Dim e As IMcExperiment = c.LoadExperiment(source)
                 If e IsNot Nothing Then Return e
             Next

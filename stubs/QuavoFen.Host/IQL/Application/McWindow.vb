@@ -1,16 +1,35 @@
-' Stand-in for the host's document window: a document and the view that shows it, in an MDI child form.
+' Stand-in for a host document window: a form (an MDI child of the main window) showing a document view.
+Imports System.Windows.Forms
+
 Namespace QuavoFen.IQL.Application
     Public Class McWindow
+        Inherits Form
         Implements Interop.IMcWindow
 
-        Public Sub New(ByVal document As IMcDocument, ByVal view As IMcDocumentView)
-            Me.Document = document
-            Me.View = view
+        Public Sub New(ByVal view As IMcDocumentView, ByVal title As String)
+            DocumentView = view
+            Text = title
+            DocumentViews(view.GetType().Name) = view
+            Dim c As Control = If(TryCast(view, Control), TryCast(view.Control, Control))
+            If c IsNot Nothing Then
+                c.Dock = DockStyle.Fill
+                Controls.Add(c)
+            End If
         End Sub
 
-        Public ReadOnly Property Document As IMcDocument Implements Interop.IMcWindow.Document
-        Public Property View As IMcDocumentView Implements Interop.IMcWindow.View
-        ''' <summary>The form that holds the view.</summary>
-        Public Property Form As System.Windows.Forms.Form
+        Public ReadOnly Property DocumentView As IMcDocumentView
+        Public ReadOnly Property DocumentViews As New Dictionary(Of String, IMcDocumentView)
+
+        Public Shadows ReadOnly Property Name As String Implements Interop.IMcWindow.Name
+            Get
+                Return Text
+            End Get
+        End Property
+        ''' <summary>The document of the window's view.</summary>
+        Public ReadOnly Property Document As IMcDocument
+            Get
+                Return If(DocumentView Is Nothing, Nothing, DocumentView.Document)
+            End Get
+        End Property
     End Class
 End Namespace

@@ -2,9 +2,12 @@
 Namespace QuavoFen.IQL.Engine
     <Flags>
     Public Enum mcImageCreateFlags
-        mcImageCreateStack = 1
-        mcImageCreateInterleaved = 2
-        MC_IMAGE_CREATE_DO_NOT_CREATE_ROIS = 4
-        MC_IMAGE_CREATE_FOLD_ROIS_IN_DISPLAY_BITMAP_FLAGS = 8
+        mcImageCreateStack = 16
+        mcImageCreateInterleaved = 32
+        MC_IMAGE_CREATE_DO_NOT_CREATE_ROIS = 64
+        MC_IMAGE_CREATE_FOLD_ROIS_IN_DISPLAY_BITMAP_FLAGS = 128
+        mcicfDefault = 0
+        mcicfNotVisible = 1
+        mcImageCreateAlloc = 2
     End Enum
 End Namespace

@@ -2,5 +2,7 @@
 Namespace QuavoFen.IQL.Engine
     Public Enum mcLutResetMode
         mcLutResetAllLuts = 4
+        mcLutResetSegments = 0
+        mcLutResetMode_Image = 1
     End Enum
 End Namespace

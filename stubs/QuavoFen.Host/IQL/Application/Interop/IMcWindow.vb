@@ -1,7 +1,6 @@
-' Stand-in for the host's window interface: a document window.
+' Stand-in for the host's document-window interface.
 Namespace QuavoFen.IQL.Application.Interop
     Public Interface IMcWindow
-        ReadOnly Property Document As IMcDocument
-        ReadOnly Property View As IMcDocumentView
+        ReadOnly Property Name As String
     End Interface
 End Namespace

@@ -34,5 +34,6 @@ Namespace QuavoFen.IQL.Display.Viewer
             End Using
             Return b
         End Function
+        Public Property DisplayWhat As mcDisplayWhat
     End Class
 End Namespace
