@@ -50,7 +50,7 @@ Public Class McSetDocumentDataProvider
         Return ""
     End Function
 
-    Public Function GetDataColumnImage(col As DataColumn, Optional bBigElseSmall As Boolean = False) As Image Implements IMcDataProvider.GetDataColumnImage
+    Public Function GetDataColumnImage(col As DataColumn, Optional bBigElseSmall As Boolean = False) As System.Drawing.Image Implements IMcDataProvider.GetDataColumnImage
         Return Nothing
     End Function
 

@@ -11,7 +11,7 @@ Imports QuavoFen.IQL.Sets
 Imports QuavoFen.IQL.ObjectManager
 Imports QuavoFen.Controls.Common.Vb
 
-Partial Class McSetLocationViewBase
+Partial Public Class McSetLocationViewBase
     Inherits UserControl
     Implements IMcDocumentView
     Implements IMcDocumentViewData
@@ -260,7 +260,7 @@ Partial Class McSetLocationViewBase
 
                 Case "McSeqView"
                     If _mcImageViewBase Is Nothing Then
-                        _mcImageViewBase = New McSeqView(_application, document, McSeqView.SeqViewerType.mcSeqViewEngineWindow, 1.0, Nothing, Nothing)
+                        _mcImageViewBase = New McSeqView(_application, document, McSeqView.SeqViewerType.SingleView, 1.0, Nothing, Nothing)
                         CType(_mcImageViewBase, McSeqView).ToolbarType = -1
                         CType(_mcImageViewBase, McSeqView).RecordViewChanges = False
                     End If

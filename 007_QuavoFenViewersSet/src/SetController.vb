@@ -31,6 +31,14 @@ Public Class SetController
     Private _multiDocFiles As McMultipleDocumentFiles
 
 
+    Public Sub OnConnection(ByVal Application As Object, ByVal ConnectMode As Extensibility.ext_ConnectMode, ByVal AddInInst As Object, ByRef custom As System.Array) Implements IDTExtensibility2.OnConnection
+        ' keep the application and the file managers; the multiple document file manager is
+        ' registered in McObjects, from where OnDisconnection removes it
+        _application = CType(Application, McApplication)
+        _setFiles = ApplicationOperators.ImageSetFiles(_application)
+        _multiDocFiles = New McMultipleDocumentFiles()
+        _application.McObjects.Add(_multiDocFiles)
+    End Sub
     Public Sub OnAddInsUpdate(ByRef custom As System.Array) Implements IDTExtensibility2.OnAddInsUpdate
 
     End Sub

@@ -43,5 +43,31 @@ Namespace DevComponents.DotNetBar
         End Sub
 
         Public Property ThemeAware As Boolean
+        Public Property PressedImage As System.Drawing.Image
+
+        ''' <summary>Shows the button's sub-items (their controls) in a drop-down at a screen point.</summary>
+        Public Sub Popup(ByVal screenPoint As System.Drawing.Point)
+            Dim menu As New System.Windows.Forms.ToolStripDropDown()
+            For Each i As BaseItem In SubItems
+                AddPopupItem(menu, i)
+            Next
+            If menu.Items.Count > 0 Then menu.Show(screenPoint)
+        End Sub
+
+        Private Shared Sub AddPopupItem(ByVal menu As System.Windows.Forms.ToolStripDropDown, ByVal item As BaseItem)
+            If Not item.Visible Then Return
+            If TypeOf item Is ControlContainerItem Then
+                Dim c As System.Windows.Forms.Control = CType(item, ControlContainerItem).Control
+                If c IsNot Nothing Then menu.Items.Add(New System.Windows.Forms.ToolStripControlHost(c))
+            ElseIf TypeOf item Is ItemContainer AndAlso item.SubItems.Count > 0 Then
+                For Each i As BaseItem In item.SubItems
+                    AddPopupItem(menu, i)
+                Next
+            Else
+                Dim t As New System.Windows.Forms.ToolStripMenuItem(item.Text)
+                AddHandler t.Click, Sub() item.RaiseClick()
+                menu.Items.Add(t)
+            End If
+        End Sub
     End Class
 End Namespace

@@ -30,5 +30,6 @@ Namespace DevComponents.DotNetBar
         Public Property ItemHeight As Integer
         Public Property KeyTips As String = ""
         Public Property Stretch As Boolean
+        Public Property AlwaysShowCaption As Boolean
     End Class
 End Namespace

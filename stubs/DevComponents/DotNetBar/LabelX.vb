@@ -17,5 +17,6 @@ Namespace DevComponents.DotNetBar
             ResumeLayout()
             Invalidate()
         End Sub
+        Public Property PaddingLeft As Integer
     End Class
 End Namespace

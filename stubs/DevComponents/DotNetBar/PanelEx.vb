@@ -5,5 +5,6 @@ Namespace DevComponents.DotNetBar
         Public Property CanvasColor As System.Drawing.Color
         Public Property ColorSchemeStyle As eDotNetBarStyle
         Public ReadOnly Property Style As New ItemStyle()
+        Public Property DisabledBackColor As System.Drawing.Color
     End Class
 End Namespace

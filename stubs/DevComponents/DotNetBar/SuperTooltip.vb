@@ -15,5 +15,15 @@ Namespace DevComponents.DotNetBar
             _tips.TryGetValue(control, info)
             Return info
         End Function
+
+        Public Event BeforeTooltipDisplay(ByVal sender As Object, ByVal e As SuperTooltipEventArgs)
+
+        ''' <summary>The tooltip of a control as it is about to show (BeforeTooltipDisplay may change it).</summary>
+        Public Function ShowTooltip(ByVal control As Object) As SuperTooltipInfo
+            Dim info As SuperTooltipInfo = GetSuperTooltip(control)
+            If info Is Nothing Then Return Nothing
+            RaiseEvent BeforeTooltipDisplay(Me, New SuperTooltipEventArgs(control, info))
+            Return info
+        End Function
     End Class
 End Namespace

@@ -6,5 +6,6 @@ Namespace DevComponents.DotNetBar
         MagentaWithBackground
         Office2007WithBackground
         OrangeWithBackground
+        BlueOrb
     End Enum
 End Namespace

@@ -5,7 +5,7 @@ Namespace QuavoFen.Commands
 
         Public Shared Property Depth As Integer
 
-        Public Sub New()
+        Public Sub New(Optional ByVal command As Object = Nothing)
             Depth += 1
         End Sub
 

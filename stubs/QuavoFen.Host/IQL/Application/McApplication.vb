@@ -12,6 +12,9 @@ Namespace QuavoFen.IQL.Application
         Public Sub New()
             _this = Me
             AddIns = New McAddIns(Me)
+            ' the host's own commands that the parts run by name
+            Commands.Register("Adjust.ImageSet.ExtractDimension", New QuavoFen.Commands.ImageSet.ExtractDimension())
+            Commands.Register("View.Configure", New QuavoFen.Commands.Window.Configure())
         End Sub
 
         Public Shared ReadOnly Property ThisApplication As McApplication

@@ -31,5 +31,21 @@ Namespace QuavoFen.IQL.Application
                 Return If(DocumentView Is Nothing, Nothing, DocumentView.Document)
             End Get
         End Property
+
+        ''' <summary>Shows another view of the window's document in place of the current one.</summary>
+        Public Sub SetDocumentView(ByVal view As IMcDocumentView)
+            If _DocumentView IsNot Nothing Then
+                Dim old As Control = If(TryCast(_DocumentView, Control), TryCast(_DocumentView.Control, Control))
+                If old IsNot Nothing Then Controls.Remove(old)
+                _DocumentView.OnClose()
+            End If
+            _DocumentView = view
+            DocumentViews(view.GetType().Name) = view
+            Dim c As Control = If(TryCast(view, Control), TryCast(view.Control, Control))
+            If c IsNot Nothing Then
+                c.Dock = DockStyle.Fill
+                Controls.Add(c)
+            End If
+        End Sub
     End Class
 End Namespace

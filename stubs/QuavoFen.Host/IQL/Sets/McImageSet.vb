@@ -22,9 +22,25 @@ Namespace QuavoFen.IQL.Sets
         Public Property Visible As Boolean
         Public Property ParentCollection As McImageSets
         Public Property ActiveDimension As mcImageSetDimensions = mcImageSetDimensions.McTimePoints
-        Public Property UseActiveRegion As mcImageSetActivePortionTypes = mcImageSetActivePortionTypes.mcImageSetPortion
-        Public Property ActiveRegion As New McImageSetRegion()
-        Public Property ActiveDisplayRegion As New McImageSetRegion()
+        Public Property ActiveRegion As McImageSetRegion
+        Public Property ActiveDisplayRegion As McImageSetRegion
+        Private _useActiveRegion As mcImageSetActivePortionTypes = mcImageSetActivePortionTypes.mcImageSetPortion
+
+        Public Sub New()
+            ActiveRegion = New McImageSetRegion(Me)
+            ActiveDisplayRegion = New McImageSetRegion(Me)
+        End Sub
+
+        Public Property UseActiveRegion As mcImageSetActivePortionTypes
+            Get
+                Return _useActiveRegion
+            End Get
+            Set(ByVal value As mcImageSetActivePortionTypes)
+                If _useActiveRegion = value Then Return
+                _useActiveRegion = value
+                RaiseEvent SetChanged(Me, mcImageSetPropertyIDs.mcImageSetPropUseActiveRegion)
+            End Set
+        End Property
         Public ReadOnly Property UndoStack As New McUndoStack()
         ' Overlays of the set's features: the stand-in keeps none.
         Public ReadOnly Property Aoi As Object = Nothing
@@ -130,11 +146,31 @@ Namespace QuavoFen.IQL.Sets
         Private Function Counted(ByVal dimension As mcImageSetDimensions) As McImageSetCount
             Dim n As Integer = GetDimensionLength(dimension, _current)
             Dim c As New McImageSetCount With {.Count = n, .NumberOfPlanes = n, .NumberX = n}
+            Dim first As Date = Date.MinValue
             For i As Integer = 0 To n - 1
                 Dim s As McImageSetSource = _sources.FirstOrDefault(Function(x) x.Position(dimension) = i)
                 c.Names.Add(If(s Is Nothing OrElse s.Image Is Nothing, CStr(i + 1), s.Image.Name))
+                Dim d As Date = If(s Is Nothing OrElse s.Image Is Nothing, first, s.Image.Frame(0).Date)
+                If i = 0 Then first = d
+                c.Dates.Add(Date.FromOADate(Math.Max(0, (d - first).TotalDays)))
             Next
             Return c
+        End Function
+
+        ''' <summary>Whether every location of the set holds a source.</summary>
+        Public ReadOnly Property IsComplete As Boolean
+            Get
+                Dim n As Integer = 1
+                For d As Integer = 1 To DimensionCount - 1
+                    n *= Math.Max(1, GetDimensionLength(CType(d, mcImageSetDimensions), _current))
+                Next
+                Return _sources.Count >= n
+            End Get
+        End Property
+
+        Public Function GetMaximumDimensionLength(ByVal dimension As mcImageSetDimensions) As Integer
+            If dimension <> mcImageSetDimensions.McImageSetFrames Then Return GetDimensionLength(dimension, _current)
+            Return If(_sources.Count = 0, 0, _sources.Max(Function(x) If(x.Image Is Nothing, 0, x.Image.FrameCount)))
         End Function
 
         Public ReadOnly Property Channels As McImageSetCount

@@ -6,9 +6,10 @@ Namespace QuavoFen.IQL.Sets
         ''' <summary>The position of the source in the set, one entry per dimension (frames aside).</summary>
         Public Property Position As Integer()
 
-        Public ReadOnly Property Frame As Object
+        ''' <summary>The frame of the image at the location (its date and stage position).</summary>
+        Public ReadOnly Property Frame As QuavoFen.IQL.Engine.McFrame
             Get
-                Return FrameIndex
+                Return Image.Frame(FrameIndex)
             End Get
         End Property
     End Class

@@ -2,6 +2,13 @@
 Namespace QuavoFen.IQL.Sets
     Public Class McImageSets
         Inherits List(Of McImageSet)
+        Implements IMcImageSets
+
+        Private ReadOnly Property IMcImageSets_Count As Integer Implements IMcImageSets.Count
+            Get
+                Return Count
+            End Get
+        End Property
 
         Public Overloads Sub Add(ByVal imageSet As McImageSet)
             MyBase.Add(imageSet)

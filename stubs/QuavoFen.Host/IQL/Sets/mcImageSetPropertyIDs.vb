@@ -3,6 +3,7 @@ Namespace QuavoFen.IQL.Sets
     Public Enum mcImageSetPropertyIDs
         MC_SETPROP_MODIFIED = 1
         MC_SETPROP_SET_NAME = 2
-        MC_SETPROP_LOCATION = 3
+        mcImageSetPropSelection = 3
+        mcImageSetPropUseActiveRegion = 4
     End Enum
 End Namespace

@@ -28,7 +28,7 @@ Namespace QuavoFen.IQL.Display.AxViewer3D
             e.Graphics.Clear(BackgroundColor)
             If SourceImage Is Nothing OrElse SourceImage.FrameCount = 0 Then Return
             Dim frames As IEnumerable(Of Integer) = Enumerable.Range(0, SourceImage.FrameCount)
-            If TypeOf SourceImage.ActiveFrameRange Is Object() Then frames = CType(SourceImage.ActiveFrameRange, Object()).Select(Function(f) CInt(f))
+            If TypeOf SourceImage.ActiveFrameRange Is Object() Then frames = CType(SourceImage.ActiveFrameRange, Object()).Select(Function(f) If(TypeOf f Is QuavoFen.IQL.Engine.McFrame, CType(f, QuavoFen.IQL.Engine.McFrame).FrameIndex, CInt(f)))
             Dim first As Bitmap = SourceImage.Bitmaps(0)
             Using b As New Bitmap(first.Width, first.Height)
                 For y As Integer = 0 To b.Height - 1

@@ -97,6 +97,10 @@ Namespace QuavoFen.IQL.Display.Overlays
                 Return _views.Count
             End Get
         End Property
+
+        Public Sub Remove(ByVal view As Object)
+            _views.Remove(view)
+        End Sub
     End Class
 
 End Namespace

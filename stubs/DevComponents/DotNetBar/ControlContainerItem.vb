@@ -1,0 +1,11 @@
+' Stand-in for DevComponents.DotNetBar.ControlContainerItem: an item that hosts a control.
+Namespace DevComponents.DotNetBar
+    Public Class ControlContainerItem
+        Inherits BaseItem
+
+        Public Property Control As System.Windows.Forms.Control
+        Public Property AllowItemResize As Boolean = True
+        Public Property GlobalItem As Boolean
+        Public Property MenuVisibility As eMenuVisibility
+    End Class
+End Namespace

@@ -1,0 +1,14 @@
+' Stand-in for DevComponents.DotNetBar.SuperTooltipEventArgs: the control a tooltip is about to show for, and its tooltip.
+Namespace DevComponents.DotNetBar
+    Public Class SuperTooltipEventArgs
+        Inherits System.EventArgs
+
+        Public Sub New(ByVal source As Object, ByVal info As SuperTooltipInfo)
+            Me.Source = source
+            TooltipInfo = info
+        End Sub
+
+        Public ReadOnly Property Source As Object
+        Public ReadOnly Property TooltipInfo As SuperTooltipInfo
+    End Class
+End Namespace

@@ -1,0 +1,28 @@
+' Stand-in for the host's "View.Configure" command: shows the window's document in a view of
+' another class (a class of that name made with the application and the document, else the
+' view that the document's controller makes under that name).
+Imports QuavoFen.IQL.Application
+
+Namespace QuavoFen.Commands.Window
+    Public Class Configure
+        Inherits McCommand
+
+        Public ReadOnly Property Input As New McCommandInputArgument(Of Object)
+        Public Property DocumentViewClass As String = ""
+
+        Protected Overrides Sub OnExecuted(ByVal commandSource As DevComponents.DotNetBar.ICommandSource, ByVal e As EventArgs)
+            Dim app As McApplication = McApplication.ThisApplication
+            Dim window As McWindow = TryCast(Input.Value, McWindow)
+            If window Is Nothing OrElse window.Document Is Nothing Then Return
+            Dim doc As IMcDocument = window.Document
+            Dim view As IMcDocumentView = Nothing
+            Dim t As Type = AppDomain.CurrentDomain.GetAssemblies().SelectMany(Function(a) a.GetTypes()).FirstOrDefault(Function(x) x.Name = DocumentViewClass AndAlso GetType(IMcDocumentView).IsAssignableFrom(x))
+            If t IsNot Nothing Then
+                Dim ctor As Reflection.ConstructorInfo = t.GetConstructors().FirstOrDefault(Function(c) c.GetParameters().Length = 2 AndAlso c.GetParameters()(1).ParameterType.IsInstanceOfType(doc))
+                If ctor IsNot Nothing Then view = CType(ctor.Invoke(New Object() {app, doc}), IMcDocumentView)
+            End If
+            If view Is Nothing Then view = app.Controllers.CreateDocumentView(doc, DocumentViewClass)
+            If view IsNot Nothing Then window.SetDocumentView(view)
+        End Sub
+    End Class
+End Namespace
