@@ -1,16 +1,18 @@
-' Stand-in for the host's ribbon: its tabs by name (visibility), and the recent documents list.
+' Stand-in for the host's ribbon service: its tabs by name (visibility) and the recent documents list.
 Namespace QuavoFen.IQL.Application
     Public Class McRibbon
-        Public ReadOnly Property Items As New McRibbonItems()
-        Public Property TabGroupsVisible As Boolean
         Public ReadOnly Property RecentDocuments As New List(Of String)
 
-        Public Sub RecalcLayout()
+        Public Sub AddToRecentDocuments(ByVal path As String, Optional ByVal pinned As Boolean = False)
+            RecentDocuments.Remove(path)
+            RecentDocuments.Insert(0, path)
         End Sub
 
-        Public Sub AddToRecentDocuments(ByVal file As String)
-            RecentDocuments.Remove(file)
-            RecentDocuments.Insert(0, file)
+        ''' <summary>The ribbon's tabs by name (their visibility).</summary>
+        Public ReadOnly Property Items As New McRibbonItems()
+        Public Property TabGroupsVisible As Boolean
+
+        Public Sub RecalcLayout()
         End Sub
     End Class
 End Namespace

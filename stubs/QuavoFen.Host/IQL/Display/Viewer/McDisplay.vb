@@ -1,8 +1,16 @@
-' Stand-in for the display of a viewer: the image shown, its magnification and the background fill.
-Imports System.Drawing
-
+' Stand-in for the host display behind a view: what it shows, and the engine it belongs to.
 Namespace QuavoFen.IQL.Display.Viewer
     Public Class McDisplay
+        Implements QuavoFen.IQL.Engine.IMcHasObject
+
+        Public Property DisplayWhat As mcDisplayWhat
+
+        Public ReadOnly Property McEngineMcObject As QuavoFen.IQL.Engine.McObject Implements QuavoFen.IQL.Engine.IMcHasObject.McEngineMcObject
+            Get
+                Return New QuavoFen.IQL.Engine.McObject(QuavoFen.IQL.Engine.McEngine.Instance, "Engine", Nothing)
+            End Get
+        End Property
+
         Private ReadOnly _fill As New Dictionary(Of mcWhichFillColors, Integer)
 
         Public Property FillPattern As Integer
@@ -22,18 +30,17 @@ Namespace QuavoFen.IQL.Display.Viewer
         End Property
 
         ''' <summary>What the display shows: the background and the active frame of the image, magnified.</summary>
-        Public Function Render() As Bitmap
-            Dim frame As Bitmap = If(Image Is Nothing OrElse Image.FrameCount = 0, Nothing, Image.Bitmaps(Math.Min(Image.ActiveFrameIndex, Image.FrameCount - 1)))
+        Public Function Render() As System.Drawing.Bitmap
+            Dim frame As System.Drawing.Bitmap = If(Image Is Nothing OrElse Image.FrameCount = 0, Nothing, Image.Bitmaps(Math.Min(Image.ActiveFrameIndex, Image.FrameCount - 1)))
             Dim w As Integer = If(frame Is Nothing, 1, Math.Max(1, CInt(frame.Width * Magnification)))
             Dim h As Integer = If(frame Is Nothing, 1, Math.Max(1, CInt(frame.Height * Magnification)))
-            Dim b As New Bitmap(w, h)
-            Using g As Graphics = Graphics.FromImage(b)
+            Dim b As New System.Drawing.Bitmap(w, h)
+            Using g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(b)
                 Dim c As Integer = FillColors(mcWhichFillColors.mcFillColorBackGround)
-                g.Clear(Color.FromArgb(c And 255, (c >> 8) And 255, (c >> 16) And 255))
+                g.Clear(System.Drawing.Color.FromArgb(c And 255, (c >> 8) And 255, (c >> 16) And 255))
                 If frame IsNot Nothing Then g.DrawImage(frame, 0, 0, w, h)
             End Using
             Return b
         End Function
-        Public Property DisplayWhat As mcDisplayWhat
     End Class
 End Namespace
