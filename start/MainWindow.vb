@@ -21,6 +21,10 @@ Public Class MainWindow
         Dim menu As New MenuStrip()
         Dim file As New ToolStripMenuItem("&File")
         file.DropDownItems.Add("&Open...", Nothing, AddressOf OpenClick)
+        file.DropDownItems.Add("Open Image Set &Folder...", Nothing, AddressOf OpenFolderClick)
+        file.DropDownItems.Add("Open Files as &Set...", Nothing, AddressOf OpenFilesClick)
+        file.DropDownItems.Add("&Save", Nothing, Sub() If _app.ActiveWindow IsNot Nothing Then _app.ActiveWindow.Document.Save())
+        file.DropDownItems.Add("Save &As...", Nothing, Sub() If _app.ActiveWindow IsNot Nothing Then _app.ActiveWindow.Document.SaveAs())
         file.DropDownItems.Add("E&xit", Nothing, Sub() Close())
         menu.Items.Add(file)
         Controls.Add(SideDock)
@@ -53,6 +57,7 @@ Public Class MainWindow
             Dim page As TabPage = Tabs.TabPages.Cast(Of TabPage).FirstOrDefault(Function(x) x.Text = t.@label)
             If page Is Nothing Then
                 page = New TabPage(t.@label)
+                _app.Ribbon.Items(t.@label).Visible = True
                 page.Controls.Add(New FlowLayoutPanel With {.Dock = DockStyle.Fill, .WrapContents = False})
                 Tabs.TabPages.Add(page)
             End If
@@ -64,8 +69,9 @@ Public Class MainWindow
                     Select Case i.Name.LocalName
                         Case "button"
                             Dim name As String = i.@command
+                            Dim parameter As String = i.@parameter
                             Dim b As New Button With {.Text = i.@label, .AutoSize = True, .Name = name}
-                            AddHandler b.Click, Sub() _app.Commands(name).Execute()
+                            AddHandler b.Click, Sub() _app.Commands(name).Execute(If(parameter Is Nothing, Nothing, New DevComponents.DotNetBar.ButtonItem(name) With {.CommandParameter = parameter}))
                             items.Controls.Add(b)
                         Case "control"
                             items.Controls.Add(CType(Activator.CreateInstance(McAddIn.FindType(i.@type)), Control))
@@ -118,4 +124,28 @@ Public Class MainWindow
             _window.ShowPanel(_panel)
         End Sub
     End Class
+
+    Private Sub OpenFolderClick(ByVal sender As Object, ByVal e As EventArgs)
+        Using dlg As New FolderBrowserDialog()
+            If dlg.ShowDialog(Me) = DialogResult.OK Then OpenSet(New String() {dlg.SelectedPath})
+        End Using
+    End Sub
+
+    Private Sub OpenFilesClick(ByVal sender As Object, ByVal e As EventArgs)
+        Using dlg As New OpenFileDialog With {.Multiselect = True, .Filter = "Image sets and images|*.mcs;*.png;*.tif;*.tiff;*.bmp;*.jpg;*.jpeg|All files|*.*"}
+            If dlg.ShowDialog(Me) = DialogResult.OK Then OpenSet(If(dlg.FileNames.Length = 1, CObj(dlg.FileName), dlg.FileNames))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Opens a set file, a folder or several files (an array) through the document controllers,
+    ''' in a window with the view that the document's controller makes.
+    ''' </summary>
+    Public Function OpenSet(ByVal source As Object) As McWindow
+        Dim doc As IMcDocument = _app.Controllers.LoadDocument(source)
+        If doc Is Nothing Then Return Nothing
+        Dim window As McWindow = _app.Windows.Add(_app.Controllers.CreateDocumentView(doc))
+        window.Text = doc.DisplayName
+        Return window
+    End Function
 End Class

@@ -29,7 +29,9 @@ Namespace QuavoFen.IQL.Application
             AddHandler w.FormClosed, Sub() _items.Remove(w)
             Dim main As Form = _app.MainForm
             If main IsNot Nothing AndAlso main.IsMdiContainer Then w.MdiParent = main
+            AddHandler w.Activated, Sub() Activate(w)
             w.Show()
+            Activate(w)
             Return w
         End Function
 
@@ -56,5 +58,19 @@ Namespace QuavoFen.IQL.Application
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return _items.GetEnumerator()
         End Function
+
+        ''' <summary>Makes the window the active one: the view and every document controller are told.</summary>
+        Public Sub Activate(ByVal window As McWindow)
+            If _app.ActiveWindow Is window Then Return
+            Dim old As IMcDocumentView = If(_app.ActiveWindow Is Nothing, Nothing, _app.ActiveWindow.DocumentView)
+            _app.ActiveWindow = window
+            If old IsNot Nothing Then old.OnDeactivate(old, window.DocumentView)
+            If window.DocumentView IsNot Nothing Then window.DocumentView.OnActivate(old, window.DocumentView)
+            For Each c As IMcDocumentController In _app.Controllers.Items
+                Dim handled As Boolean = False
+                c.OnActivate(window, handled)
+                If handled Then Exit For
+            Next
+        End Sub
     End Class
 End Namespace
