@@ -84,4 +84,27 @@ Public Class ViewersSetTests
         Assert.Equal("Image set", doc.DataProvider.DisplayName)
         Assert.Null(doc.DataProvider.DataAdapter)
     End Sub
+
+    <Fact>
+    Public Sub SingleSetViewSlidersMoveThroughTheSet()
+        Dim doc As New SetDocument(_app, MakeFolder())
+        Dim view As New McSetView(_app, doc)
+        Dim sliders As List(Of DimensionArr) = view.Controls.Find("PanelNav", True)(0).Controls.OfType(Of DimensionArr)().ToList()
+        Assert.Equal(2, sliders.Count)
+        sliders.First(Function(s) s.DimensionType = mcImageSetDimensions.McTimePoints).TrackValue = 1
+        Dim display As QuavoFen.IQL.Display.AxViewer.AxMcView = CType(view.Controls.Find("AxMcView1", True)(0), QuavoFen.IQL.Display.AxViewer.AxMcView)
+        Assert.Equal("cells_w1_t2.png", display.ImageToDisplay.Name)
+    End Sub
+
+    <Fact>
+    Public Sub StackViewShowsEveryTimePointOfTheLocation()
+        Dim doc As New SetDocument(_app, MakeFolder())
+        Dim view As New McSetView3D(_app, doc)
+        Dim loc As McImageSetLocations = doc.SetDocLocation
+        loc(mcImageSetDimensions.McChannels).Location = 1
+        view.SetLocation = loc
+        Dim display As QuavoFen.IQL.Display.AxViewer3D.AxMcView3D = CType(view.Controls.Find("AxMcView3D1", True)(0), QuavoFen.IQL.Display.AxViewer3D.AxMcView3D)
+        Assert.Equal("cells_w2_t1.png", display.SourceImage.Name)
+        Assert.Equal(2, CType(_app.Engine.ActiveImage.ActiveFrameRange, Object()).Length)
+    End Sub
 End Class

@@ -254,6 +254,9 @@ Public Class McSetView
                     ' of 63.
                     newLeft += dimArr.Height + 1
                     dimArr.Show()
+                    AddHandler dimArr.ValueChanged, AddressOf HandleChangeSlider
+                    AddHandler dimArr.SelectNotify, AddressOf HandleSelect
+                    AddHandler dimArr.SelectRangeNotify, AddressOf HandleSelectRange
                     listSliders.Add(dimArr)
                     dimArr = Nothing
                 End If
