@@ -1,21 +1,34 @@
-' Stand-in for DevComponents.DotNetBar.ColorPickerButton: a button that holds a chosen colour.
+' Stand-in for DevComponents.DotNetBar.ColorPickerButton: a button that picks a colour (a colour dialog) and shows it.
+Imports System.Drawing
+
 Namespace DevComponents.DotNetBar
     Public Class ColorPickerButton
         Inherits ButtonX
 
-        Public Event SelectedColorChanged As System.EventHandler
+        Public Event SelectedColorChanged As EventHandler
 
-        Private _color As System.Drawing.Color
-        Public Property SelectedColor As System.Drawing.Color
+        Public Property AutoExpandOnClick As Boolean
+        Public Property SelectedColorImageRectangle As Rectangle
+
+        Private _color As Color = Color.Empty
+        Public Property SelectedColor As Color
             Get
                 Return _color
             End Get
-            Set(ByVal value As System.Drawing.Color)
+            Set(ByVal value As Color)
                 If _color = value Then Return
                 _color = value
-                RaiseEvent SelectedColorChanged(Me, System.EventArgs.Empty)
+                BackColor = If(value.A = 0, SystemColors.Control, value)
+                RaiseEvent SelectedColorChanged(Me, EventArgs.Empty)
             End Set
         End Property
-        Public Property SelectedColorImageRectangle As System.Drawing.Rectangle
+
+        Protected Overrides Sub OnClick(ByVal e As EventArgs)
+            MyBase.OnClick(e)
+            If Not AutoExpandOnClick Then Return
+            Using dlg As New Windows.Forms.ColorDialog With {.Color = SelectedColor}
+                If dlg.ShowDialog(FindForm()) = Windows.Forms.DialogResult.OK Then SelectedColor = dlg.Color
+            End Using
+        End Sub
     End Class
 End Namespace

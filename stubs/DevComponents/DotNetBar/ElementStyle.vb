@@ -1,8 +1,8 @@
-' Stand-in for DevComponents.DotNetBar.ElementStyle: the look of a control's background (kept, not drawn).
+' Stand-in for DevComponents.DotNetBar.ElementStyle: the look of an item or label (kept, not drawn).
 Namespace DevComponents.DotNetBar
     Public Class ElementStyle
-        Public Property [Class] As String = ""
         Public Property CornerType As eCornerType
+        Public Property [Class] As String = ""
         Public Property BackColor As System.Drawing.Color
         Public Property BorderColor As System.Drawing.Color
         Public Property BorderBottom As eStyleBorderType

@@ -1,13 +1,30 @@
-' Stand-in for DevComponents.DotNetBar.LabelItem: a text item of a bar.
+' Stand-in for DevComponents.DotNetBar.LabelItem: a label in a bar.
+Imports System.Drawing
+Imports System.Windows.Forms
+
 Namespace DevComponents.DotNetBar
     Public Class LabelItem
         Inherits BaseItem
-        Public Property Font As System.Drawing.Font
+
         Public Property PaddingBottom As Integer
         Public Property PaddingLeft As Integer
         Public Property PaddingRight As Integer
         Public Property PaddingTop As Integer
-        Public Property TextAlignment As System.Drawing.StringAlignment
-        Public Property TextLineAlignment As System.Drawing.StringAlignment
+        Public Property TextAlignment As StringAlignment
+        Public Property TextLineAlignment As StringAlignment
+
+        Protected Overrides Function CreateItemControl() As Control
+            Return New Label With {.AutoSize = False, .Height = 22, .TextAlign = ContentAlignment.MiddleLeft, .ImageAlign = ContentAlignment.MiddleLeft}
+        End Function
+
+        Public Overrides Property Image As Image
+            Get
+                Return MyBase.Image
+            End Get
+            Set(ByVal value As Image)
+                MyBase.Image = value
+                CType(ItemControl, Label).Image = value
+            End Set
+        End Property
     End Class
 End Namespace

@@ -1,4 +1,4 @@
-' Stand-in for DevComponents.DotNetBar.SuperTooltipEventArgs: the control a tooltip is about to show for, and its tooltip.
+' Stand-in for DevComponents.DotNetBar.SuperTooltipEventArgs: the item a tooltip is about to show for, and its texts.
 Namespace DevComponents.DotNetBar
     Public Class SuperTooltipEventArgs
         Inherits System.EventArgs

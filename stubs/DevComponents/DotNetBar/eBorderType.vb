@@ -1,7 +1,8 @@
-' Stand-in for DevComponents.DotNetBar.eBorderType.
+' Stand-in for DevComponents.DotNetBar.eBorderType: the values the designers set.
 Namespace DevComponents.DotNetBar
     Public Enum eBorderType
-        None = 0
-        SingleLine = 1
+        None
+        SingleLine
+        DoubleLine
     End Enum
 End Namespace

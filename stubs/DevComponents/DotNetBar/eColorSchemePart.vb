@@ -1,4 +1,4 @@
-' Stand-in for DevComponents.DotNetBar.eColorSchemePart.
+' Stand-in for DevComponents.DotNetBar.eColorSchemePart: the values the designers set.
 Namespace DevComponents.DotNetBar
     Public Enum eColorSchemePart
         None
@@ -6,5 +6,9 @@ Namespace DevComponents.DotNetBar
         PanelBackground2
         PanelBorder
         PanelText
+        ItemText
+        BarBackground
+        ItemPressedBackground
+        ItemPressedBackground2
     End Enum
 End Namespace

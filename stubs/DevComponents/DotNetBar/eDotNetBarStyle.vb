@@ -1,8 +1,12 @@
-' Stand-in for DevComponents.DotNetBar.eDotNetBarStyle.
+' Stand-in for DevComponents.DotNetBar.eDotNetBarStyle: the values the designers set.
 Namespace DevComponents.DotNetBar
     Public Enum eDotNetBarStyle
+        OfficeXP
+        Office2003
+        VS2005
         Office2007
-        Office2010
         StyleManagerControlled
+        Metro
+        Office2010
     End Enum
 End Namespace

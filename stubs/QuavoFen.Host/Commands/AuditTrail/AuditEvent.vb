@@ -6,7 +6,11 @@ Namespace QuavoFen.Commands.AuditTrail
     Public Class AuditEvent
         Inherits McCommand
 
-        Public ReadOnly Property Input As New McCommandInputArgument(Of Object)
+        Public ReadOnly Property Input As McCommandInputArgument(Of Object)
+
+        Public Sub New()
+            Input = New McCommandInputArgument(Of Object)(Me, True)
+        End Sub
         Public Property Comment As String = ""
 
         Protected Overrides Sub OnExecuted(ByVal commandSource As DevComponents.DotNetBar.ICommandSource, ByVal e As EventArgs)

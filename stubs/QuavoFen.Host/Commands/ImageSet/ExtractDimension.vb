@@ -8,7 +8,11 @@ Namespace QuavoFen.Commands.ImageSet
     Public Class ExtractDimension
         Inherits McCommand
 
-        Public ReadOnly Property Input As New McCommandInputArgument(Of Object)
+        Public ReadOnly Property Input As McCommandInputArgument(Of Object)
+
+        Public Sub New()
+            Input = New McCommandInputArgument(Of Object)(Me, True)
+        End Sub
         ''' <summary>Whether the command shows its dialog (the stand-in has none).</summary>
         Public Property Visible As Boolean
         ''' <summary>The set made by the last run.</summary>

@@ -8,6 +8,7 @@ Namespace QuavoFen.IQL.Application
 
         Public Sub New(ByVal view As IMcDocumentView, ByVal title As String)
             DocumentView = view
+            Document = If(TryCast(view, IMcDocument), view.Document)
             Text = title
             DocumentViews(view.GetType().Name) = view
             Dim c As Control = If(TryCast(view, Control), TryCast(view.Control, Control))
@@ -18,17 +19,14 @@ Namespace QuavoFen.IQL.Application
         End Sub
 
         Public ReadOnly Property DocumentView As IMcDocumentView
+
+        ''' <summary>The document shown (the view itself when it is its own document).</summary>
+        Public Property Document As IMcDocument Implements Interop.IMcWindow.Document
         Public ReadOnly Property DocumentViews As New Dictionary(Of String, IMcDocumentView)
 
         Public Shadows ReadOnly Property Name As String Implements Interop.IMcWindow.Name
             Get
                 Return Text
-            End Get
-        End Property
-        ''' <summary>The document of the window's view.</summary>
-        Public ReadOnly Property Document As IMcDocument
-            Get
-                Return If(DocumentView Is Nothing, Nothing, DocumentView.Document)
             End Get
         End Property
 

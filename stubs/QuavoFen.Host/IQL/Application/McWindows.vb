@@ -8,6 +8,8 @@ Namespace QuavoFen.IQL.Application
 
         Public Delegate Sub BeforeCloseEventHandler(ByVal Window As Interop.IMcWindow, ByRef bCancel As Boolean)
         Public Event BeforeClose As BeforeCloseEventHandler
+        Public Event Activating(ByVal Window As Interop.IMcWindow, ByRef bHandled As Boolean)
+        Public Event Deactivating(ByVal Window As Interop.IMcWindow, ByRef bHandled As Boolean)
 
         Private ReadOnly _app As McApplication
         Private ReadOnly _items As New List(Of McWindow)
@@ -26,21 +28,56 @@ Namespace QuavoFen.IQL.Application
                                           RaiseEvent BeforeClose(w, cancel)
                                           e.Cancel = cancel
                                       End Sub
-            AddHandler w.FormClosed, Sub() _items.Remove(w)
+            AddHandler w.FormClosed, Sub()
+                                         _items.Remove(w)
+                                         If ActiveWindow Is w Then Activate(Nothing)
+                                     End Sub
+            AddHandler w.Activated, Sub() Activate(w)
             Dim main As Form = _app.MainForm
             If main IsNot Nothing AndAlso main.IsMdiContainer Then w.MdiParent = main
-            AddHandler w.Activated, Sub() Activate(w)
             w.Show()
             Activate(w)
             Return w
         End Function
 
+        Public ReadOnly Property ActiveWindow As McWindow
+
+        ''' <summary>Makes a window the active one (Nothing: none is): its document becomes the application's active document.</summary>
+        Public Sub Activate(ByVal window As McWindow)
+            If window Is _ActiveWindow Then Return
+            Dim handled As Boolean
+            If _ActiveWindow IsNot Nothing Then RaiseEvent Deactivating(_ActiveWindow, handled)
+            _ActiveWindow = window
+            _app.ActiveDocument = If(window Is Nothing, Nothing, window.Document)
+            If window IsNot Nothing Then RaiseEvent Activating(window, handled)
+            ' the views and the document controllers are told too
+            Dim old As IMcDocumentView = If(_previous Is Nothing, Nothing, _previous.DocumentView)
+            Dim [new] As IMcDocumentView = If(window Is Nothing, Nothing, window.DocumentView)
+            If old IsNot Nothing Then old.OnDeactivate(old, [new])
+            _previous = window
+            If window Is Nothing Then Return
+            If [new] IsNot Nothing Then [new].OnActivate(old, [new])
+            For Each c As IMcDocumentController In _app.Controllers.Items
+                Dim done As Boolean = False
+                c.OnActivate(window, done)
+                If done Then Exit For
+            Next
+        End Sub
+
+        Private _previous As McWindow
+
         ''' <summary>The window whose title is this name (Nothing when there is none).</summary>
         Default Public ReadOnly Property Item(ByVal name As String, Optional ByVal index As Integer = -1) As McWindow
             Get
-                Return _items.FirstOrDefault(Function(w) w.Text = name)
+                Return _items.FirstOrDefault(Function(w) w.Text = name OrElse ImageName(w) = name)
             End Get
         End Property
+
+        ''' <summary>The name of the image a window shows (Nothing when it shows none).</summary>
+        Private Shared Function ImageName(ByVal w As McWindow) As String
+            Dim v As QuavoFen.IQL.Display.Viewer.McView = TryCast(w.DocumentView.Control, QuavoFen.IQL.Display.Viewer.McView)
+            Return If(v IsNot Nothing AndAlso v.ImageToDisplay IsNot Nothing, v.ImageToDisplay.Name, Nothing)
+        End Function
 
         Public ReadOnly Property Count As Integer
             Get
@@ -58,19 +95,5 @@ Namespace QuavoFen.IQL.Application
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return _items.GetEnumerator()
         End Function
-
-        ''' <summary>Makes the window the active one: the view and every document controller are told.</summary>
-        Public Sub Activate(ByVal window As McWindow)
-            If _app.ActiveWindow Is window Then Return
-            Dim old As IMcDocumentView = If(_app.ActiveWindow Is Nothing, Nothing, _app.ActiveWindow.DocumentView)
-            _app.ActiveWindow = window
-            If old IsNot Nothing Then old.OnDeactivate(old, window.DocumentView)
-            If window.DocumentView IsNot Nothing Then window.DocumentView.OnActivate(old, window.DocumentView)
-            For Each c As IMcDocumentController In _app.Controllers.Items
-                Dim handled As Boolean = False
-                c.OnActivate(window, handled)
-                If handled Then Exit For
-            Next
-        End Sub
     End Class
 End Namespace

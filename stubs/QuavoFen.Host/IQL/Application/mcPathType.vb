@@ -1,11 +1,17 @@
-' Stand-in for the host's folders.
+' Stand-in for the host's mcPathType: the folders that McApplication.Path gives (several names for one folder).
 Namespace QuavoFen.IQL.Application
     Public Enum mcPathType
-        mcPathCurrentDocumentsDirectory = 10
-        MC_PATH_USERDOCS = 11
+        mcAppPath = 0
+        mcPathApplication = 10
+        mcUserInfoPath = 11
+        mcUserConfigPath = 12
+        mcPathTypeCalibrations = 13
+        Settings = 14
         mcPathApp = 0
         mcPathCurrSettings = 1
         mcPathInitialization = 2
         mcSetPath = 3
+        mcPathCurrentDocumentsDirectory = 20
+        MC_PATH_USERDOCS = 21
     End Enum
 End Namespace

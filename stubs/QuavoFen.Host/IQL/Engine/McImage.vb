@@ -119,7 +119,25 @@ Namespace QuavoFen.IQL.Engine
         Public ReadOnly Property LookupTable As New McLookupTable()
         Public Property RangeMin As Double
         Public Property RangeMax As Double = 255
+        Private _spatial As Calibrations.McSpatialCalib
+
+        ''' <summary>The image's spatial calibration; a change is announced through McImages.PropertyChanged (9000).</summary>
         Public Property SpatialCalibration As Calibrations.McSpatialCalib
+            Get
+                Return _spatial
+            End Get
+            Set(ByVal value As Calibrations.McSpatialCalib)
+                _spatial = value
+                McEngine.Instance.Images.OnPropertyChanged(Me, McImages.PropertySpatialCalibration)
+            End Set
+        End Property
+
+        ''' <summary>The pixels of the active frame.</summary>
+        Public ReadOnly Property Bitmap As Bitmap
+            Get
+                Return If(_frames.Count = 0, Nothing, _frames(Math.Min(ActiveFrameIndex, _frames.Count - 1)))
+            End Get
+        End Property
 
         ''' <summary>The display lookup tables (one for the stand-in): the same object as LookupTable.</summary>
         Public ReadOnly Property LookupTables As McLookupTable

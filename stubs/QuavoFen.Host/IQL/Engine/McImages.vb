@@ -10,11 +10,7 @@ Namespace QuavoFen.IQL.Engine
 
         ''' <summary>Opens an image file (PNG, TIFF, BMP, JPEG) as a new image.</summary>
         Public Function Open(ByVal fileName As String) As McImage
-            Dim bmp As System.Drawing.Bitmap
-            Using src As New System.Drawing.Bitmap(fileName)
-                bmp = New System.Drawing.Bitmap(src)
-            End Using
-            Dim im As New McImage(bmp) With {.Name = System.IO.Path.GetFileName(fileName)}
+            Dim im As McImage = McImage.Open(fileName)
             Add(im)
             Return im
         End Function

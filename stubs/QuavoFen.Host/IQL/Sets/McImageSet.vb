@@ -145,7 +145,7 @@ Namespace QuavoFen.IQL.Sets
 
         Private Function Counted(ByVal dimension As mcImageSetDimensions) As McImageSetCount
             Dim n As Integer = GetDimensionLength(dimension, _current)
-            Dim c As New McImageSetCount With {.Count = n, .NumberOfPlanes = n, .NumberX = n}
+            Dim c As New McImageSetCount With {.Count = n, .NumberOfPlanes = n, .NumberX = n, .ChannelOf = AddressOf ChannelAt}
             Dim first As Date = Date.MinValue
             For i As Integer = 0 To n - 1
                 Dim s As McImageSetSource = _sources.FirstOrDefault(Function(x) x.Position(dimension) = i)
@@ -214,5 +214,25 @@ Namespace QuavoFen.IQL.Sets
                 Return Counted(mcImageSetDimensions.McDimensionUser2)
             End Get
         End Property
+
+        ''' <summary>The sources at the location along one dimension, in order (all of them when count is negative).</summary>
+        Public Function GetSourcesAlongDimension(ByVal location As McImageSetLocations, ByVal dimension As mcImageSetDimensions, ByVal count As Integer) As List(Of McImageSetSource)
+            Dim found As New List(Of McImageSetSource)
+            Dim loc As McImageSetLocations = location.Copy()
+            For i As Integer = 0 To GetDimensionLength(dimension, location) - 1
+                loc(dimension).Location = i
+                Dim s As McImageSetSource = GetSourceAtLocation(loc, mcImageSetLocationMatchTypes.Exact)
+                If s IsNot Nothing Then found.Add(s)
+            Next
+            Return If(count < 0, found, found.Take(count).ToList())
+        End Function
+
+        Private ReadOnly _channels As New Dictionary(Of Integer, McImageSetImageChannel)
+
+        ''' <summary>The channel (its dye, tint, offsets) at a channel index, kept with the set.</summary>
+        Public Function ChannelAt(ByVal index As Integer) As McImageSetImageChannel
+            If Not _channels.ContainsKey(index) Then _channels(index) = New McImageSetImageChannel()
+            Return _channels(index)
+        End Function
     End Class
 End Namespace

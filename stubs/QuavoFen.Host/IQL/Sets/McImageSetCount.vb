@@ -18,5 +18,14 @@ Namespace QuavoFen.IQL.Sets
                 Return New McImageSetCount With {.Count = 1, .Name = If(ok, Names(index), CStr(index + 1)), .Date = If(ok, Dates(index), Date.FromOADate(0))}
             End Get
         End Property
+
+        ''' <summary>The channel of the set at a location's index (for the set's channels).</summary>
+        Public Property ChannelOf As Func(Of Integer, McImageSetImageChannel)
+
+        Default Public ReadOnly Property Item(ByVal location As McImageSetLocation) As McImageSetImageChannel
+            Get
+                Return ChannelOf.Invoke(location.Location)
+            End Get
+        End Property
     End Class
 End Namespace

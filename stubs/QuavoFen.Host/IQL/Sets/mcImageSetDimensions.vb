@@ -5,14 +5,18 @@ Namespace QuavoFen.IQL.Sets
         McImageSetFrames = 0
         McImageSetChannels = 1
         McChannels = 1
+        Channel = 1
         msdChannel = 1
         mcSetX = 1
         McTimePoints = 2
+        Time = 2
         msdDate = 2
         mcImageSetDimensionTime = 2
         McZSlice = 3
+        ZPosition = 3
         msdPositionZ = 3
         McSites = 4
+        Site = 4
         msdSite = 4
         McScan = 5
         msdPositionXY = 5
@@ -20,5 +24,6 @@ Namespace QuavoFen.IQL.Sets
         msdUser1 = 6
         McDimensionUser2 = 7
         msdUser2 = 7
+        DimImagePage = 7
     End Enum
 End Namespace

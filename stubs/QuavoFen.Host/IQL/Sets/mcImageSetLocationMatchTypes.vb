@@ -8,5 +8,6 @@ Namespace QuavoFen.IQL.Sets
         msmAll = 0
         mcImageSetMatchSingle = 1
         mcImageSetLocationMatchSame = 1
+        Exact = 1
     End Enum
 End Namespace

@@ -1,7 +1,6 @@
-' Stand-in for the host's program information. The product tier is the licence: the stand-in
-' grants no optional tier.
+' Stand-in for the host's product information. ProductTier is the licence: the stand-in grants no optional tier.
 Namespace QuavoFen.IQL.Application
-    Public Class McApplicationInfo
+    Public Class McProductInfo
         Public ReadOnly Property ProductTier As Integer
             Get
                 Return 0
