@@ -44,8 +44,21 @@ Namespace QuavoFen.Commands
             FindProperty(toObj.GetType(), prop.ToString()).SetValue(toObj, FindProperty(Me.GetType(), prop.ToString()).GetValue(Me, Nothing), Nothing)
         End Sub
 
+        ''' <summary>
+        ''' Takes a property's value from the object (one the object lacks is left as it is); a read-only
+        ''' property of the command keeps it in its field (_name).
+        ''' </summary>
         Public Overridable Sub ReadProperty(ByVal fromObj As Object, ByVal prop As P)
-            FindProperty(Me.GetType(), prop.ToString()).SetValue(Me, FindProperty(fromObj.GetType(), prop.ToString()).GetValue(fromObj, Nothing), Nothing)
+            Dim source As PropertyInfo = fromObj.GetType().GetProperty(prop.ToString(), BindingFlags.Public Or BindingFlags.Instance)
+            If source Is Nothing Then Return
+            Dim target As PropertyInfo = FindProperty(Me.GetType(), prop.ToString())
+            If target.CanWrite Then
+                target.SetValue(Me, source.GetValue(fromObj, Nothing), Nothing)
+            Else
+                Dim n As String = prop.ToString()
+                Dim f As FieldInfo = Me.GetType().GetField("_" & Char.ToLowerInvariant(n(0)) & n.Substring(1), BindingFlags.NonPublic Or BindingFlags.Instance)
+                If f IsNot Nothing Then f.SetValue(Me, source.GetValue(fromObj, Nothing))
+            End If
         End Sub
 
         Protected Overrides Function IsParameterRecorded(ByVal p As PropertyDescriptor) As Boolean
@@ -61,5 +74,26 @@ Namespace QuavoFen.Commands
             End While
             Throw New MissingMemberException(name)
         End Function
+
+        Public Sub New(ByVal parent As McCommand, ByVal obj As Object)
+            Me.New(parent, obj, "")
+        End Sub
+
+        ''' <summary>The object (a view) the command's properties are applied to when it runs.</summary>
+        Public Property BaseObject As Object
+
+        ''' <summary>Records the command with only this property set (nothing while recording is paused).</summary>
+        Public Sub RecordProperty(ByVal prop As P)
+            If PauseRecording.Depth > 0 Then Return
+            _propertiesToSet.Clear()
+            AddProp(prop)
+            Record()
+        End Sub
+
+        ''' <summary>Running the command applies the properties set on it to its object.</summary>
+        Protected Overrides Sub OnExecuted(ByVal commandSource As DevComponents.DotNetBar.ICommandSource, ByVal e As EventArgs)
+            MyBase.OnExecuted(commandSource, e)
+            If BaseObject IsNot Nothing Then ApplyProperties(BaseObject)
+        End Sub
     End Class
 End Namespace

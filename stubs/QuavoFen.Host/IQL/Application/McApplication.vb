@@ -213,6 +213,13 @@ Namespace QuavoFen.IQL.Application
         Public ReadOnly Property McObjects As New McObjects()
         Public ReadOnly Property FileDialogs As New McFileDialogs()
         Public ReadOnly Property AuditTrail As New McAuditTrail()
+        ''' <summary>The active document window (as the scripting interface names it).</summary>
+        Public ReadOnly Property ActiveWindowEx As McWindow
+            Get
+                Return Windows.ActiveWindow
+            End Get
+        End Property
+
         ''' <summary>The active document window.</summary>
         Public ReadOnly Property ActiveWindow As McWindow
             Get

@@ -119,6 +119,24 @@ Namespace QuavoFen.IQL.Application
             If TypeOf value Is IConvertible Then Return Convert.ToString(value, Globalization.CultureInfo.InvariantCulture)
             Return "Nothing"
         End Function
+
+        ''' <summary>The namespaces that recorded script code of the command imports.</summary>
+        Public Overridable ReadOnly Property [Imports] As String()
+            Get
+                Return New String() {}
+            End Get
+        End Property
+
+        ''' <summary>A copy of the command, with the same parameters, under another parent.</summary>
+        Public Overridable Overloads Function Clone(ByVal newParent As McCommand) As McCommand
+            Dim c As McCommand = CType(MemberwiseClone(), McCommand)
+            Return c
+        End Function
+
+        ''' <summary>A value as script code.</summary>
+        Protected Function ValueToCodeString(ByVal value As Object, Optional ByVal flags As McCommand.RecordingFlags = 0) As String
+            Return CodeLiteral(value)
+        End Function
     End Class
 
 End Namespace

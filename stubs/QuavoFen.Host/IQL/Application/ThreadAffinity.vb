@@ -3,5 +3,6 @@ Namespace QuavoFen.IQL.Application
     Public Enum ThreadAffinity
         Any = 0
         STA = 1
+        AMC = 2
     End Enum
 End Namespace

@@ -1,7 +1,7 @@
 ' Stand-in for the host's location vector of an image set: one position per dimension.
 Namespace QuavoFen.IQL.Sets
     Public Class McImageSetLocations
-        Implements IEnumerable
+        Implements IMcImageSetLocations
 
         Private ReadOnly _items As New List(Of McImageSetLocation)
 
@@ -42,5 +42,12 @@ Namespace QuavoFen.IQL.Sets
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return _items.ToList().GetEnumerator()
         End Function
+
+        ''' <summary>Takes every position of another location vector.</summary>
+        Public Sub CopyFrom(ByVal other As IMcImageSetLocations)
+            For Each l As McImageSetLocation In other
+                Add(l.Dimension, l.Location)
+            Next
+        End Sub
     End Class
 End Namespace
