@@ -64,6 +64,8 @@ Partial Public Class SetNavPanel
 
     Private Sub CommonInit()
 
+        ' the options drop-down of the options button hosts the playback options control
+        ControlContainerItemSetOption.Control = New SetOptions()
         Me.Height = 30
         If _application IsNot Nothing Then m_NavDisplayPos = _application.Settings("Application", "Images").Get("SetNavPosition", setNavPosition.displayWindow)
 

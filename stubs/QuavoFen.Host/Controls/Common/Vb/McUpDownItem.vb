@@ -1,8 +1,10 @@
 ' Stand-in for QuavoFen.Controls.Common.Vb.McUpDownItem: a bar item holding a number within a
-' range (its caption and text box); setting Value keeps it in range and raises ValueChanged.
+' range (its caption and text box); setting Value keeps it in range and raises ValueChanged
+' (not while the designer sets it up).
 Namespace QuavoFen.Controls.Common.Vb
     Public Class McUpDownItem
         Inherits DevComponents.DotNetBar.ItemContainer
+        Implements System.ComponentModel.ISupportInitialize
 
         Public Event ValueChanged As EventHandler
 
@@ -43,8 +45,19 @@ Namespace QuavoFen.Controls.Common.Vb
                 v = Math.Round(v, Math.Max(0, Math.Min(15, DigitsAfterDecimal)))
                 If v = _value Then Return
                 _value = v
-                RaiseEvent ValueChanged(Me, EventArgs.Empty)
+                If Not _initializing Then RaiseEvent ValueChanged(Me, EventArgs.Empty)
             End Set
         End Property
+
+        ' While the designer sets it up (BeginInit to EndInit) a value change tells nobody.
+        Private _initializing As Boolean
+
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+            _initializing = True
+        End Sub
+
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+            _initializing = False
+        End Sub
     End Class
 End Namespace

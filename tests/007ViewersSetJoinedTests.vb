@@ -1,0 +1,141 @@
+Imports System.IO
+Imports QuavoFen.IQL.Application
+Imports QuavoFen.IQL.Engine
+Imports QuavoFen.IQL.Sets
+Imports QuavoFen.Viewers.Set
+
+''' <summary>Part 007 as the start joins it: sets opened from the main window, navigated, played, extracted, saved.</summary>
+<Collection("Program")>
+Public Class ViewersSetJoinedTests
+    Implements IDisposable
+
+    Private ReadOnly _app As McApplication = QuavoFen.Start.Program.Start()
+    Private ReadOnly _window As QuavoFen.Start.MainWindow = CType(_app.MainForm, QuavoFen.Start.MainWindow)
+    Private ReadOnly _dir As String = Path.Combine(Path.GetTempPath(), "p007j-" & Guid.NewGuid().ToString("N"))
+
+    Public Sub New()
+        Directory.CreateDirectory(_dir)
+        _window.Show()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each w As McWindow In _app.Windows.Cast(Of McWindow)().ToList()
+            w.Close()
+        Next
+        QuavoFen.Start.Program.Shutdown(_app)
+        Directory.Delete(_dir, True)
+    End Sub
+
+    Private Function MakeImages() As String()
+        Dim files As New List(Of String)
+        For Each w As Integer In {1, 2}
+            For Each t As Integer In {1, 2, 3}
+                Dim f As String = Path.Combine(_dir, "cells_w" & w & "_t" & t & ".png")
+                Using b As New Bitmap(4, 3)
+                    Using g As Graphics = Graphics.FromImage(b)
+                        g.Clear(Color.FromArgb(w * 100 + t * 10, w * 100 + t * 10, w * 100 + t * 10))
+                    End Using
+                    b.Save(f)
+                End Using
+                files.Add(f)
+            Next
+        Next
+        Return files.ToArray()
+    End Function
+
+    Private Shared Function Panel(ByVal window As McWindow) As SetNavPanel
+        Return CType(window.DocumentView, Control).Controls.OfType(Of SetNavPanel)().Single()
+    End Function
+
+    Private Shared Function Sliders(ByVal window As McWindow) As List(Of DimensionArr)
+        Return Panel(window).Controls.Find("PanelSubSliders", True)(0).Controls.OfType(Of DimensionArr)().ToList()
+    End Function
+
+    Private Shared Function Shown(ByVal window As McWindow) As McImage
+        Return CType(window.Document.GetData(GetType(McImage), New Dictionary(Of String, Object) From {{"DocumentView", CType(window.DocumentView, IMcHasBaseDocumentView).BaseDocumentView}}), McImage)
+    End Function
+
+    <Fact>
+    Public Sub FilesOpenAsOneSetInASetWindowWithItsSliders()
+        Dim window As McWindow = _window.OpenSet(MakeImages())
+        Assert.IsType(Of SetDocument)(window.Document)
+        Assert.Equal(2, Sliders(window).Count)
+        Assert.True(_app.Ribbon.Items("Image").Visible)
+    End Sub
+
+    <Fact>
+    Public Sub SliderMovesTheWindowThroughTheSet()
+        Dim window As McWindow = _window.OpenSet(MakeImages())
+        Sliders(window).First(Function(s) s.DimensionType = mcImageSetDimensions.McTimePoints).TrackValue = 2
+        Assert.Equal("cells_w1_t3.png", Shown(window).Name)
+    End Sub
+
+    <Fact>
+    Public Sub PlayStepsThroughTheActiveDimension()
+        Dim window As McWindow = _window.OpenSet(MakeImages())
+        Dim play As Control = Panel(window).Controls.Find("VCRNext", True)(0)
+        CType(play, Button).PerformClick()
+        Assert.Equal("cells_w1_t2.png", Shown(window).Name)
+    End Sub
+
+    <Fact>
+    Public Sub ExtractMakesANewSetOfTheActiveDimension()
+        Dim window As McWindow = _window.OpenSet(MakeImages())
+        CType(Panel(window).Controls.Find("ButtonExtract", True)(0), Button).PerformClick()
+        Dim extracted As McImageSet = CType(_app.ActiveWindow.Document.Data, McImageSet)
+        Assert.NotSame(window.Document.Data, extracted)
+        Assert.Equal(3, extracted.GetDimensionLength(mcImageSetDimensions.McTimePoints, extracted.GetCurrentLocation()))
+    End Sub
+
+    <Fact>
+    Public Sub SavedSetOpensAgainFromItsFile()
+        Dim window As McWindow = _window.OpenSet(MakeImages())
+        Dim file As String = Path.Combine(_dir, "saved.mcs")
+        window.Document.SaveAs(file)
+        Dim again As McWindow = _window.OpenSet(file)
+        Assert.Equal(2, Sliders(again).Count)
+    End Sub
+
+    <Fact>
+    Public Sub RibbonButtonSwitchesTheWindowToAnotherSetView()
+        Dim window As McWindow = _window.OpenSet(MakeImages())
+        _app.Commands("ImageSet.ConfigureView").Execute(New DevComponents.DotNetBar.ButtonItem("x") With {.CommandParameter = "McSetView"})
+        Assert.IsType(Of McSetView)(window.DocumentView)
+    End Sub
+
+    <Fact>
+    Public Sub OpeningFitsTheDisplayLevelsOfEachChannel()
+        Dim window As McWindow = _window.OpenSet(MakeImages())
+        Assert.Contains("Best fit", Shown(window).UndoStack.Descriptions)
+    End Sub
+
+    <Fact>
+    Public Sub OptionsDropDownHoldsThePlaybackOptions()
+        Dim window As McWindow = _window.OpenSet(MakeImages())
+        Dim options As DevComponents.DotNetBar.ButtonX = CType(Panel(window).Controls.Find("ButtonOptions", True)(0), DevComponents.DotNetBar.ButtonX)
+        Assert.IsType(Of SetOptions)(CType(options.SubItems(0), DevComponents.DotNetBar.ControlContainerItem).Control)
+    End Sub
+
+    <Fact>
+    Public Sub ViewOptionsCommandMovesTheActiveSetWindow()
+        Dim window As McWindow = _window.OpenSet(MakeImages())
+        Dim cmd As ImageSetViewOptionsCommand = CType(_app.Commands("ImageSet.ViewOptions").Instantiate(), ImageSetViewOptionsCommand)
+        Dim loc As New McImageSetLocationsClass()
+        loc.Add(mcImageSetDimensions.McTimePoints, 1)
+        cmd.ViewLocation = loc
+        cmd.Execute()
+        Assert.Equal("cells_w1_t2.png", Shown(window).Name)
+    End Sub
+
+    <Fact>
+    Public Sub ExperimentOpensOneDocumentPerStream()
+        Dim first As McWindow = _window.OpenSet(MakeImages())
+        first.Document.SaveAs(Path.Combine(_dir, "a.mcs"))
+        first.Document.SaveAs(Path.Combine(_dir, "b.mcs"))
+        Dim file As String = Path.Combine(_dir, "run.mce")
+        System.IO.File.WriteAllText(file, "<Experiment><Stream file=""a.mcs""/><Stream file=""b.mcs""/></Experiment>")
+        Dim experiment As IMcExperiment = _app.Controllers.LoadExperiment(file)
+        Assert.Equal(2, experiment.Documents.Length)
+        Assert.All(experiment.Documents, Sub(d) Assert.IsType(Of SetDocument)(d))
+    End Sub
+End Class
