@@ -10,7 +10,7 @@ Public Class MainWindow
 
     Private ReadOnly _app As McApplication
     Public ReadOnly Tabs As New TabControl With {.Dock = DockStyle.Top, .Height = 180}
-    Public ReadOnly SideDock As New Panel With {.Dock = DockStyle.Right, .Width = 320, .Visible = False}
+    Public ReadOnly SideDock As New Panel With {.Dock = DockStyle.Right, .Width = 440, .Visible = False}
 
     Public Sub New(ByVal app As McApplication)
         _app = app
@@ -45,7 +45,9 @@ Public Class MainWindow
             If c.@onAction IsNot Nothing Then
                 _app.Commands.Register(c.@name, New McCallbackCommand(addIn, c.@onAction))
             Else
-                _app.Commands.Register(c.@name, CType(Activator.CreateInstance(McAddIn.FindType(c.@type)), McCommand))
+                Dim cmd As McCommand = CType(Activator.CreateInstance(McAddIn.FindType(c.@type)), McCommand)
+                SetProperties(cmd, c)
+                _app.Commands.Register(c.@name, cmd)
             End If
         Next
         For Each d As XElement In root.Elements("dialog")
@@ -80,6 +82,20 @@ Public Class MainWindow
                 Next
                 page.Controls(0).Controls.Add(box)
             Next
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Sets the command's properties named by the markup's other attributes (Tool="Line"): enums
+    ''' by member name, other values converted from the text.
+    ''' </summary>
+    Private Shared Sub SetProperties(ByVal cmd As McCommand, ByVal markup As XElement)
+        For Each a As XAttribute In markup.Attributes()
+            If a.Name.LocalName = "name" OrElse a.Name.LocalName = "type" Then Continue For
+            Dim p As Reflection.PropertyInfo = cmd.GetType().GetProperty(a.Name.LocalName)
+            If p Is Nothing Then Throw New MissingMemberException(cmd.GetType().FullName, a.Name.LocalName)
+            Dim value As Object = If(p.PropertyType.IsEnum, [Enum].Parse(p.PropertyType, a.Value), Convert.ChangeType(a.Value, p.PropertyType, Globalization.CultureInfo.InvariantCulture))
+            p.SetValue(cmd, value)
         Next
     End Sub
 
@@ -162,6 +178,47 @@ Public Class MainWindow
             End Get
         End Property
 
+        ' The rest of the document: an image file window, named after its image, saved by its image.
+        Public Event PropertyChanged(ByVal sender As Object, ByVal e As DocumentPropertyChangedEventArgs) Implements IMcDocument.PropertyChanged
+        Public ReadOnly Property DataType As mcDocumentType = mcDocumentType.MC_DOC_IMAGE Implements IMcDocument.DataType
+        Public ReadOnly Property Description As String = "" Implements IMcDocument.Description
+        Public ReadOnly Property DataProvider As IMcDataProvider Implements IMcDocument.DataProvider
+        Public ReadOnly Property Flags As mcDocumentFlags = mcDocumentFlags.MC_DOCFLAG_SAVEAS Implements IMcDocument.Flags
+        Public ReadOnly Property UndoStack As New QuavoFen.IQL.Engine.McUndoStack() Implements IMcDocument.UndoStack
+        Public ReadOnly Property DocumentName As String Implements IMcDocument.Name, IMcDocument.DisplayName
+            Get
+                Return _image.Name
+            End Get
+        End Property
+        Public ReadOnly Property FileName As String Implements IMcDocument.FileName
+            Get
+                Return _image.FileName
+            End Get
+        End Property
+        Public Property Modified As Boolean Implements IMcDocument.Modified
+            Get
+                Return _image.Modified
+            End Get
+            Set(ByVal value As Boolean)
+                _image.Modified = value
+            End Set
+        End Property
+        Public Function GetData(ByVal type As Type, ByVal parms As Dictionary(Of String, Object)) As Object Implements IMcDocument.GetData
+            Return If(type.IsInstanceOfType(_image), _image, Nothing)
+        End Function
+        Public Sub OnBeforeClose(ByRef Cancel As Boolean) Implements IMcDocument.OnBeforeClose
+        End Sub
+        Public Sub OnClose() Implements IMcDocument.OnClose
+        End Sub
+        Public Sub Reload() Implements IMcDocument.Reload
+        End Sub
+        Public Sub Save() Implements IMcDocument.Save
+            _image.SaveAs(_image.FileName)
+        End Sub
+        Public Sub SaveAs(Optional ByVal filename As String = "") Implements IMcDocument.SaveAs
+            _image.SaveAs(filename)
+        End Sub
+
         Public Sub OnViewSettingsChanged()
             Dim b As Bitmap = _image.Bitmap
             Dim zoom As Double = If(b.Width = 0 OrElse b.Height = 0, 100, 100 * Math.Min(Width / b.Width, Height / b.Height))
@@ -173,78 +230,29 @@ Public Class MainWindow
             If _image IsNot Nothing Then OnViewSettingsChanged()
         End Sub
 
-        ' The rest of the document and view interfaces: a plain image document of its own file.
-
-        Public ReadOnly Property DataType As mcDocumentType Implements IMcDocument.DataType
-            Get
-                Return mcDocumentType.MC_DOC_IMAGE
-            End Get
-        End Property
-
-        Public Function GetData(ByVal type As Type, ByVal parms As Dictionary(Of String, Object)) As Object Implements IMcDocument.GetData
-            Return If(type.IsInstanceOfType(_image), _image, Nothing)
-        End Function
-
-        Public ReadOnly Property Description As String Implements IMcDocument.Description
-            Get
-                Return _image.Name
-            End Get
-        End Property
-
-        Public ReadOnly Property DisplayName As String Implements IMcDocument.DisplayName, IMcDocumentView.DisplayName, IMcDocument.Name
-            Get
-                Return _image.Name
-            End Get
-        End Property
-
-        Public ReadOnly Property FileName As String Implements IMcDocument.FileName
-            Get
-                Return _image.FileName
-            End Get
-        End Property
-
-        Public Property Modified As Boolean Implements IMcDocument.Modified
-
-        Public ReadOnly Property UndoStack As QuavoFen.IQL.Engine.McUndoStack Implements IMcDocument.UndoStack, IMcDocumentView.UndoStack
-            Get
-                Return _image.UndoStack
-            End Get
-        End Property
-
-        Public Sub OnBeforeClose(ByRef Cancel As Boolean) Implements IMcDocument.OnBeforeClose
-        End Sub
-
-        Public Sub OnClose() Implements IMcDocument.OnClose, IMcDocumentView.OnClose
-        End Sub
-
-        Public Event PropertyChanged(ByVal sender As Object, ByVal e As DocumentPropertyChangedEventArgs) Implements IMcDocument.PropertyChanged
-
-        Public Sub Reload() Implements IMcDocument.Reload
-        End Sub
-
-        Public Sub Save() Implements IMcDocument.Save
-            _image.SaveAs(_image.FileName)
-        End Sub
-
-        Public Sub SaveAs(Optional ByVal filename As String = "") Implements IMcDocument.SaveAs
-            If filename <> "" Then _image.SaveAs(filename)
-        End Sub
-
-        Public ReadOnly Property DataProvider As IMcDataProvider Implements IMcDocument.DataProvider, IMcDocumentView.DataProvider
-            Get
-                Return Nothing
-            End Get
-        End Property
-
-        Public ReadOnly Property Flags As mcDocumentFlags Implements IMcDocument.Flags
-            Get
-                Return mcDocumentFlags.MC_DOCFLAG_SAVE Or mcDocumentFlags.MC_DOCFLAG_SAVEAS
-            End Get
-        End Property
+        ' The rest of the view: the window's own document, told of activation and closing.
 
         Public ReadOnly Property Document As IMcDocument Implements IMcDocumentView.Document
             Get
                 Return Me
+            End Get
+        End Property
+
+        Public ReadOnly Property ViewDisplayName As String Implements IMcDocumentView.DisplayName
+            Get
+                Return _image.Name
+            End Get
+        End Property
+
+        Public ReadOnly Property ViewUndoStack As QuavoFen.IQL.Engine.McUndoStack Implements IMcDocumentView.UndoStack
+            Get
+                Return UndoStack
+            End Get
+        End Property
+
+        Public ReadOnly Property ViewDataProvider As IMcDataProvider Implements IMcDocumentView.DataProvider
+            Get
+                Return Nothing
             End Get
         End Property
 
@@ -256,6 +264,9 @@ Public Class MainWindow
         End Sub
 
         Public Sub OnDeactivate(ByVal oldActive As IMcDocumentView, ByVal newActive As IMcDocumentView) Implements IMcDocumentView.OnDeactivate
+        End Sub
+
+        Public Sub ViewOnClose() Implements IMcDocumentView.OnClose
         End Sub
 
         Public Sub OnViewSettingsChanged(ByVal sender As Object, ByVal e As ViewSettingsChangedEventArgs) Implements IMcDocumentView.OnViewSettingsChanged

@@ -1,11 +1,11 @@
-' Stand-in for DevComponents.DotNetBar.ControlContainerItem: an item that hosts a control.
+' Stand-in for DevComponents.DotNetBar.ControlContainerItem: an item that holds a control.
 Namespace DevComponents.DotNetBar
     Public Class ControlContainerItem
         Inherits BaseItem
 
         Public Property Control As System.Windows.Forms.Control
-        Public Property AllowItemResize As Boolean = True
-        Public Property GlobalItem As Boolean
+        Public Property AllowItemResize As Boolean
         Public Property MenuVisibility As eMenuVisibility
+        Public Property GlobalItem As Boolean
     End Class
 End Namespace

@@ -1,7 +1,7 @@
 ' Stand-in for DevComponents.DotNetBar.eMenuVisibility.
 Namespace DevComponents.DotNetBar
     Public Enum eMenuVisibility
-        VisibleAlways = 0
-        VisibleIfRecentlyUsed = 1
+        VisibleAlways
+        VisibleIfRecentlyUsed
     End Enum
 End Namespace

@@ -2,5 +2,8 @@
 Namespace DevComponents.DotNetBar
     Public Enum eTooltipColor
         Office2003
+        [Default]
+        System
+        Yellow
     End Enum
 End Namespace

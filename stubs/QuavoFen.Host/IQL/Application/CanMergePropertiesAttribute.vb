@@ -1,6 +1,6 @@
-' Stand-in for the host's CanMergeProperties attribute of a command class (what the recorder and the selection display may do with it).
+' Stand-in for the host's CanMergeProperties attribute: a command class flag read by the script recorder.
 Namespace QuavoFen.IQL.Application
-    <AttributeUsage(AttributeTargets.Class, Inherited:=True)>
+    <AttributeUsage(AttributeTargets.Class)>
     Public Class CanMergePropertiesAttribute
         Inherits Attribute
     End Class

@@ -1,4 +1,4 @@
-' Stand-in for the host's IMcDocument: a document and the data it shows (an image, an image set, ...), its file and its state.
+' Stand-in for the host's document interface: the data a document window shows, its file and its state.
 Imports System.Collections.Generic
 
 Namespace QuavoFen.IQL.Application

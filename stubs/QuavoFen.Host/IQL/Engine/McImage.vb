@@ -45,6 +45,8 @@ Namespace QuavoFen.IQL.Engine
 
         ''' <summary>Writes the image to a file; the extension picks the format (a multi-frame TIFF keeps every frame).</summary>
         Public Sub SaveAs(ByVal fileName As String)
+            ' Paths written for Windows ("\") name the same file here (the image writer does not map them).
+            If System.IO.Path.DirectorySeparatorChar <> "\"c Then fileName = fileName.Replace("\"c, System.IO.Path.DirectorySeparatorChar)
             Dim ext As String = System.IO.Path.GetExtension(fileName).ToLowerInvariant()
             If (ext = ".tif" OrElse ext = ".tiff") AndAlso _frames.Count > 1 Then
                 Dim codec As ImageCodecInfo = ImageCodecInfo.GetImageEncoders().First(Function(c) c.FormatID = ImageFormat.Tiff.Guid)
@@ -139,12 +141,14 @@ Namespace QuavoFen.IQL.Engine
             End Get
         End Property
 
-        ''' <summary>The display lookup tables (one for the stand-in): the same object as LookupTable.</summary>
-        Public ReadOnly Property LookupTables As McLookupTable
+        ''' <summary>The display lookup tables (one for the stand-in: LookupTable).</summary>
+        Public ReadOnly Property LookupTables As McLookupTables
             Get
-                Return LookupTable
+                If _luts Is Nothing Then _luts = New McLookupTables(LookupTable)
+                Return _luts
             End Get
         End Property
+        Private _luts As McLookupTables
 
         ''' <summary>Sets the range and the display levels to the full 8-bit range of the pixels.</summary>
         Public Sub ResetRange()
@@ -239,6 +243,23 @@ Namespace QuavoFen.IQL.Engine
             End Get
         End Property
 
+        ''' <summary>Every frame, in order.</summary>
+        Public Function Frames() As List(Of McFrame)
+            Return Enumerable.Range(0, FrameCount).Select(Function(i) Frame(i)).ToList()
+        End Function
+
+        ''' <summary>A new image of the given frames (all when Nothing) cropped to {left, top, width, height}.</summary>
+        Public Function CopyToNewImage(ByVal rect As Integer(), ByVal name As String, Optional ByVal flags As mcImageCreateFlags = 0, Optional ByVal dummy As Object = Nothing, Optional ByVal frameIndex As Integer = -1, Optional ByVal copyCalibrations As Boolean = True, Optional ByVal visible As Boolean = True, Optional ByVal frameList As Integer() = Nothing, Optional ByVal importFlags As mcImportPropertiesFlags = 0) As McImage
+            Dim r As New Rectangle(rect(0), rect(1), rect(2), rect(3))
+            Dim list As IEnumerable(Of Integer) = If(frameList, Enumerable.Range(0, FrameCount).ToArray())
+            Dim img As New McImage(name, list.Select(Function(i) _frames(i).Clone(r, _frames(i).PixelFormat)).ToArray())
+            If copyCalibrations Then
+                img.SpatialCalibration = SpatialCalibration
+                img.IntensityCalibration = IntensityCalibration
+            End If
+            Return img
+        End Function
+
         ''' <summary>A copy converted to the type (the stand-in keeps 8-bit pixels, so the copy has the same pixels).</summary>
         Public Function ConvertEx(ByVal type As McImageType, Optional ByVal flags As mcImageConversionFlags = 0, Optional ByVal a As Object = Nothing, Optional ByVal b As Object = Nothing, Optional ByVal createFlags As mcImageCreateFlags = 0) As McImage
             Return New McImage(Name, _frames.ToArray())
@@ -262,6 +283,32 @@ Namespace QuavoFen.IQL.Engine
         Public Sub New(ByVal bitmap As Bitmap)
             Me.New("", bitmap)
         End Sub
+
+        Private _regions As QuavoFen.IQL.Features.McRegions
+        Private _lines As QuavoFen.IQL.Features.McLines
+        Private _points As QuavoFen.IQL.Features.McPoints
+
+        ''' <summary>The image's own region features (what its threshold segments).</summary>
+        Public ReadOnly Property RegionFeatures As QuavoFen.IQL.Features.McRegions
+            Get
+                If _regions Is Nothing Then _regions = New QuavoFen.IQL.Features.McRegions With {.Image = Me}
+                Return _regions
+            End Get
+        End Property
+
+        Public ReadOnly Property LineFeatures As QuavoFen.IQL.Features.McLines
+            Get
+                If _lines Is Nothing Then _lines = New QuavoFen.IQL.Features.McLines With {.Image = Me}
+                Return _lines
+            End Get
+        End Property
+
+        Public ReadOnly Property PointFeatures As QuavoFen.IQL.Features.McPoints
+            Get
+                If _points Is Nothing Then _points = New QuavoFen.IQL.Features.McPoints With {.Image = Me}
+                Return _points
+            End Get
+        End Property
     End Class
 
 End Namespace

@@ -4,5 +4,10 @@ Namespace QuavoFen.IQL.Engine
         mcInterleaved = 0
         mcOrgPlanar = 1
         mcOrganizationPlanar = 1
+        mcChunky = 2
+        mcOrganizationCMYK = 3
+        mcOrganizationLab = 4
+        mcOrganizationPacked = 5
+        mcOrganizationYUV = 6
     End Enum
 End Namespace

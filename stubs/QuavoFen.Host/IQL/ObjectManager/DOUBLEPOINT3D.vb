@@ -1,4 +1,4 @@
-' Stand-in for the host's real 3D point.
+' Stand-in for the host's DOUBLEPOINT3D value type: a point (x, y, z) of doubles.
 Namespace QuavoFen.IQL.ObjectManager
     Public Structure DOUBLEPOINT3D
         Public x As Double

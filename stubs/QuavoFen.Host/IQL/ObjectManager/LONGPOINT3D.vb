@@ -1,4 +1,4 @@
-' Stand-in for the host's integer 3D point.
+' Stand-in for the host's LONGPOINT3D value type: a point (x, y, z) of integers.
 Namespace QuavoFen.IQL.ObjectManager
     Public Structure LONGPOINT3D
         Public x As Integer

@@ -145,7 +145,7 @@ Namespace QuavoFen.IQL.Sets
 
         Private Function Counted(ByVal dimension As mcImageSetDimensions) As McImageSetCount
             Dim n As Integer = GetDimensionLength(dimension, _current)
-            Dim c As New McImageSetCount With {.Count = n, .NumberOfPlanes = n, .NumberX = n, .ChannelOf = AddressOf ChannelAt}
+            Dim c As New McImageSetCount With {.Count = n, .NumberOfPlanes = n, .NumberX = n}
             Dim first As Date = Date.MinValue
             For i As Integer = 0 To n - 1
                 Dim s As McImageSetSource = _sources.FirstOrDefault(Function(x) x.Position(dimension) = i)
@@ -173,9 +173,20 @@ Namespace QuavoFen.IQL.Sets
             Return If(_sources.Count = 0, 0, _sources.Max(Function(x) If(x.Image Is Nothing, 0, x.Image.FrameCount)))
         End Function
 
-        Public ReadOnly Property Channels As McImageSetCount
+        ''' <summary>The channels in order, one for each channel index (named by its first image unless named).</summary>
+        Public ReadOnly Property Channels As McImageSetChannels
             Get
-                Return Counted(mcImageSetDimensions.McImageSetChannels)
+                Dim c As New McImageSetChannels()
+                Dim n As Integer = Math.Max(GetDimensionLength(mcImageSetDimensions.McImageSetChannels, _current), _channels.Count)
+                For i As Integer = 0 To n - 1
+                    Dim ch As McImageSetImageChannel = ChannelAt(i)
+                    If ch.Name = "" Then
+                        Dim s As McImageSetSource = _sources.FirstOrDefault(Function(x) x.Position(mcImageSetDimensions.McImageSetChannels) = i)
+                        If s IsNot Nothing AndAlso s.Image IsNot Nothing Then ch.Name = s.Image.Name
+                    End If
+                    c.Add(ch)
+                Next
+                Return c
             End Get
         End Property
 
@@ -234,5 +245,26 @@ Namespace QuavoFen.IQL.Sets
             If Not _channels.ContainsKey(index) Then _channels(index) = New McImageSetImageChannel()
             Return _channels(index)
         End Function
+
+        ''' <summary>Adds an image at a location (the extents of its frames are the image's own).</summary>
+        Public Sub AddImage(ByVal image As QuavoFen.IQL.Engine.McImage, ByVal extents As McImageSetExtents, ByVal location As McImageSetLocations)
+            Dim p(DimensionCount - 1) As Integer
+            For Each l As McImageSetLocation In location
+                If l.Dimension < DimensionCount Then p(l.Dimension) = l.Location
+            Next
+            AddSource(image, p)
+        End Sub
+
+        ''' <summary>True when the image is one of the set's sources.</summary>
+        Public Function IsImageASetMember(ByVal image As QuavoFen.IQL.Engine.McImage) As Boolean
+            Return _sources.Any(Function(s) s.Image Is image)
+        End Function
+
+        ''' <summary>The sources of the set (adding one places it at its position).</summary>
+        Public ReadOnly Property Sources As McImageSetSources
+            Get
+                Return _sources
+            End Get
+        End Property
     End Class
 End Namespace

@@ -12,5 +12,18 @@ Namespace QuavoFen.IQL.Sets
                 Return Image.Frame(FrameIndex)
             End Get
         End Property
+
+        Public Sub New()
+        End Sub
+
+        ''' <summary>A source of an image at a location given whole.</summary>
+        Public Sub New(ByVal location As McImageSetLocation, ByVal image As QuavoFen.IQL.Engine.McImage)
+            Me.Image = image
+            Dim p(McImageSet.DimensionCount - 1) As Integer
+            For d As Integer = 1 To McImageSet.DimensionCount - 1
+                p(d) = location.Value(CType(d, mcImageSetDimensions))
+            Next
+            Position = p
+        End Sub
     End Class
 End Namespace

@@ -14,5 +14,12 @@ Namespace QuavoFen.IQL.Sets
             MyBase.Add(imageSet)
             imageSet.ParentCollection = Me
         End Sub
+
+        ''' <summary>Adds a new, empty set of that name.</summary>
+        Public Overloads Function Add(ByVal name As String) As McImageSet
+            Dim s As New McImageSet With {.Name = name}
+            Add(s)
+            Return s
+        End Function
     End Class
 End Namespace

@@ -25,5 +25,11 @@ Namespace QuavoFen.IQL.Sets
         McDimensionUser2 = 7
         msdUser2 = 7
         DimImagePage = 7
+        mcisdChannel = 1
+        mcisdLuminaires = 1
+        mcImageSetDimensionColor = 1
+        mcisdTimes = 2
+        mcisdFocalPlanes = 3
+        mcisdPositions = 4
     End Enum
 End Namespace

@@ -5,5 +5,11 @@ Namespace QuavoFen.IQL.Display.Viewer
         vgOverview = 1
         mcPrimaryViewer = 0
         mcSecondaryViewer = 1
+        McViewGroup_VG_TILE = 2
+        mcCreateViewerGroup = 3
+        mcVGSelSubWindowGroup = 4
+        mcViewGroupFirst = 5
+        mcViewGroupSeq = 6
+        mcViewGroupSynchronize = 7
     End Enum
 End Namespace

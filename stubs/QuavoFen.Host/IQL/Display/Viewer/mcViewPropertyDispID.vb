@@ -5,5 +5,17 @@ Namespace QuavoFen.IQL.Display.Viewer
         mcViewPropFrameToDisplay = 2
         mcViewPropZoom = 3
         mcViewPropPan = 4
+        McView_IMAGETODISPLAY = 5
+        McView_SCROLL = 6
+        McView_ZOOMMAGNIFICATION = 7
+        VIEW_PROP_SEQUENCE_ACTIVE_FRAME_TIME = 8
+        VIEW_PROP_SEQUENCE_FRAME_RANGE = 9
+        mcViewPropertyDispIDFrameToDisplay = 10
+        mcViewPropertyDispIDSequenceFrameTo = 11
+        mcViewPropertyImage = 12
+        mcViewPropertyMagnification = 13
+        mcviewProps_AutoZoomMode = 14
+        mcviewProps_FrameToDisplay = 15
+        mcviewProps_MagnificationValue = 16
     End Enum
 End Namespace

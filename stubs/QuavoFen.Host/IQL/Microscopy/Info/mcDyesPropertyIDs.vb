@@ -4,5 +4,6 @@ Namespace QuavoFen.IQL.Microscopy.Info
         mcDyeAdded
         mcDyeClearCalibrations
         mcDyeNewActive
+        mcDyesPropCount = mcDyeAdded
     End Enum
 End Namespace
