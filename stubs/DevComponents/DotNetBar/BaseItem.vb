@@ -152,5 +152,7 @@ Namespace DevComponents.DotNetBar
             RaiseEvent Click(Me, EventArgs.Empty)
             If _command IsNot Nothing AndAlso _command.Enabled Then _command.Execute(Me)
         End Sub
+
+        Public Property ThemeAware As Boolean
     End Class
 End Namespace

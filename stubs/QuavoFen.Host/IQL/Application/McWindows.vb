@@ -50,7 +50,21 @@ Namespace QuavoFen.IQL.Application
             _ActiveWindow = window
             _app.ActiveDocument = If(window Is Nothing, Nothing, window.Document)
             If window IsNot Nothing Then RaiseEvent Activating(window, handled)
+            ' the views and the document controllers are told too
+            Dim old As IMcDocumentView = If(_previous Is Nothing, Nothing, _previous.DocumentView)
+            Dim [new] As IMcDocumentView = If(window Is Nothing, Nothing, window.DocumentView)
+            If old IsNot Nothing Then old.OnDeactivate(old, [new])
+            _previous = window
+            If window Is Nothing Then Return
+            If [new] IsNot Nothing Then [new].OnActivate(old, [new])
+            For Each c As IMcDocumentController In _app.Controllers.Items
+                Dim done As Boolean = False
+                c.OnActivate(window, done)
+                If done Then Exit For
+            Next
         End Sub
+
+        Private _previous As McWindow
 
         ''' <summary>The window whose title is this name (Nothing when there is none).</summary>
         Default Public ReadOnly Property Item(ByVal name As String, Optional ByVal index As Integer = -1) As McWindow

@@ -6,5 +6,6 @@ Namespace QuavoFen.IQL.Application
         Background = 2
         None = Any
         UserInterface = STA
+        AMC = 2
     End Enum
 End Namespace

@@ -19,6 +19,8 @@ Namespace QuavoFen.IQL.Engine
                     Return c
                 Case "McImage"
                     Return New McImage(New System.Drawing.Bitmap(1, 1))
+                Case "McImageSetRegion"
+                    Return New QuavoFen.IQL.Sets.McImageSetRegion()
             End Select
             Throw New ArgumentException("No engine class " & className)
         End Function
@@ -44,5 +46,7 @@ Namespace QuavoFen.IQL.Engine
             Dim v As Object = If(parent Is Nothing, Nothing, parent.Value)
             Return _operators.FirstOrDefault(Function(o) o.Name = name AndAlso (o.Target Is Nothing OrElse o.Target Is v))
         End Function
+
+        Public Property ActiveImage As McImage
     End Class
 End Namespace

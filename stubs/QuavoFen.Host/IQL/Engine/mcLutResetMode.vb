@@ -1,6 +1,7 @@
-' Stand-in for the host's lookup-table reset modes.
+' Stand-in for the host engine's lookup-table reset modes.
 Namespace QuavoFen.IQL.Engine
     Public Enum mcLutResetMode
+        mcLutResetAllLuts = 4
         mcLutResetSegments = 0
         mcLutResetMode_Image = 1
     End Enum

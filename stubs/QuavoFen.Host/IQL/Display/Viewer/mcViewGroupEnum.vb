@@ -1,6 +1,8 @@
-' Stand-in for the host's viewer groups.
+' Stand-in for the display's viewer groups.
 Namespace QuavoFen.IQL.Display.Viewer
     Public Enum mcViewGroupEnum
+        vgNone = 0
+        vgOverview = 1
         mcPrimaryViewer = 0
         mcSecondaryViewer = 1
         McViewGroup_VG_TILE = 2
@@ -9,6 +11,5 @@ Namespace QuavoFen.IQL.Display.Viewer
         mcViewGroupFirst = 5
         mcViewGroupSeq = 6
         mcViewGroupSynchronize = 7
-        vgOverview = 8
     End Enum
 End Namespace
