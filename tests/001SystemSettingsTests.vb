@@ -161,8 +161,8 @@ Public Class SystemSettingsTests
 
         im.Properties("Magnification", "") = 10.0
         Dim w As McWindow = _app.Windows.ActiveWindow
-        _app.Windows.Activate(Nothing)
-        _app.Windows.Activate(w)
+        _app.Windows.ActivateWindow(Nothing)
+        _app.Windows.ActivateWindow(w)
         Dim label As String = RibbonItem("ItemContainerZoom", "m_lblEffMagnification").Text
         Assert.NotEqual("?", label)
 

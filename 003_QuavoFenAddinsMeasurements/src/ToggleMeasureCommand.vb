@@ -23,14 +23,14 @@ Public Class ToggleMeasureCommand
     ''' <summary>
     ''' Given images, the state is shown by swapping the command image instead of a checkmark.
     ''' </summary>
-    Sub New(ByVal parent As McCommand, ByVal im1 As Image, ByVal im2 As Image)
+    Sub New(ByVal parent As McCommand, ByVal im1 As System.Drawing.Image, ByVal im2 As System.Drawing.Image)
         MyBase.New(parent)
         _onImage = im1
         _offImage = im2
         SetState()
     End Sub
-    Private _onImage As Image = Nothing
-    Private _offImage As Image = Nothing
+    Private _onImage As System.Drawing.Image = Nothing
+    Private _offImage As System.Drawing.Image = Nothing
     Private _checked As Boolean = True
     Private Sub SetState()
         If Me._onImage IsNot Nothing Then

@@ -563,7 +563,7 @@ Partial Public Class McColorCompositeDocument
         BackupTo = al
     End Sub
 
-    Public Sub Apply(ByVal RestoreFrom As Object) Implements IQL.Engine.IMcUndoable.Apply
+    Public Sub Apply(ByVal RestoreFrom As Object)
         Dim al As ArrayList = CType(RestoreFrom, ArrayList)
         Dim dcImages As Dictionary(Of McImage, McColorCompositeInfo) = CType(al(0), Dictionary(Of McImage, McColorCompositeInfo))
         Dim ctr As Integer = 0

@@ -244,6 +244,7 @@ Namespace QuavoFen.IQL.Application
             SpecialNotifies.Add(code)
         End Sub
         Public Event AfterInitialize(ByVal Starting As Boolean)
+        Public Event Initialize(ByVal Starting As Boolean)
         Public Event SelectedDataChanged(ByVal Flags As IMcData.DataTypes)
         Public Event BeforeImportSettings(ByVal sender As Object, ByVal args As ImportSettingsArgs)
         Public Event ImportSettings(ByVal sender As Object, ByVal args As ImportSettingsArgs)
@@ -271,6 +272,7 @@ Namespace QuavoFen.IQL.Application
 
         ''' <summary>Tells the add-ins that the program has started (or is ending).</summary>
         Public Sub OnAfterInitialize(ByVal starting As Boolean)
+            RaiseEvent Initialize(starting)
             RaiseEvent AfterInitialize(starting)
         End Sub
 

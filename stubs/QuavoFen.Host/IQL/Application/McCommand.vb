@@ -39,9 +39,11 @@ Namespace QuavoFen.IQL.Application
             Dim ce As New CancelEventArgs()
             OnPreviewExecuted(commandSource, ce)
             RaiseEvent PreviewExecuted(If(commandSource, CObj(Me)), ce)
-            If ce.Cancel OrElse Not ValidateInput() Then Return
+            If ce.Cancel OrElse Not ValidateInput() Then Status = TaskStatus.Canceled : Return
+            Status = TaskStatus.Running
             OnExecuted(commandSource, EventArgs.Empty)
             MyBase.Execute(commandSource)
+            If Status = TaskStatus.Running Then Status = TaskStatus.Succeeded
         End Sub
 
         Protected Overridable Sub OnPreviewExecuted(ByVal commandSource As DevComponents.DotNetBar.ICommandSource, ByVal e As CancelEventArgs)
@@ -80,6 +82,7 @@ Namespace QuavoFen.IQL.Application
         <Flags()> Public Enum RecordingFlags
             None = 0
             AllParameters = 1
+            eNormal = None
         End Enum
 
         ''' <summary>Options of McCommandExtended.Record.</summary>
@@ -94,6 +97,51 @@ Namespace QuavoFen.IQL.Application
         Public Shared Function FromCommand(ByVal command As DevComponents.DotNetBar.Command) As McCommand
             Return TryCast(command, McCommand)
         End Function
+
+        ''' <summary>The state of a run: set by Execute (a command may set it itself while it runs).</summary>
+        Public Enum TaskStatus
+            NotStarted = 0
+            Running = 1
+            Succeeded = 2
+            Canceled = 3
+            Faulted = 4
+            mcTaskDone = Succeeded
+            mcTaskAborted = Canceled
+        End Enum
+
+        Public Event StatusChanged(ByVal sender As McCommand, ByVal e As EventArgs)
+
+        Private _status As TaskStatus
+        Public Property Status As TaskStatus
+            Get
+                Return _status
+            End Get
+            Set(ByVal value As TaskStatus)
+                If value = _status Then Return
+                _status = value
+                OnStatusChanged(Me, EventArgs.Empty)
+            End Set
+        End Property
+
+        Public Overridable Sub OnStatusChanged(ByVal sender As McCommand, ByVal e As EventArgs)
+            RaiseEvent StatusChanged(sender, e)
+        End Sub
+
+        Public Enum mcCheckState
+            mcUnchecked = 0
+            mcChecked = 1
+            mcIndeterminate = 2
+        End Enum
+
+        ''' <summary>The check state of the command's ribbon items (Checked).</summary>
+        Public Property CheckState As mcCheckState
+            Get
+                Return If(Checked, mcCheckState.mcChecked, mcCheckState.mcUnchecked)
+            End Get
+            Set(ByVal value As mcCheckState)
+                Checked = (value = mcCheckState.mcChecked)
+            End Set
+        End Property
     End Class
 
     ''' <summary>The commands of the application, by name.</summary>

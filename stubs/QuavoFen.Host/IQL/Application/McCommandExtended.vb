@@ -148,6 +148,13 @@ Namespace QuavoFen.IQL.Application
         Protected Function ValueToCodeString(ByVal value As Object, Optional ByVal flags As McCommand.RecordingFlags = 0) As String
             Return CodeLiteral(value)
         End Function
+
+        ''' <summary>The assemblies a recorded script of this command needs.</summary>
+        Public Overridable ReadOnly Property References As String()
+            Get
+                Return New String() {}
+            End Get
+        End Property
     End Class
 
 End Namespace

@@ -13,7 +13,7 @@ Namespace QuavoFen.IQL.Application
             End Get
         End Property
 
-        Public ReadOnly Property Images As McImages
+        Public ReadOnly Property Images As McImagesClass
             Get
                 Return McEngine.Instance.Images
             End Get

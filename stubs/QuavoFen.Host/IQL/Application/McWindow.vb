@@ -45,5 +45,21 @@ Namespace QuavoFen.IQL.Application
                 Controls.Add(c)
             End If
         End Sub
+
+        ' The host window's own events (in place of the form's): deactivation and the mouse on its image view.
+        Public Shadows Event Deactivate(ByVal tWindow As McWindow, ByRef bHandled As Boolean)
+        Public Shadows Event MouseDown(ByVal tWindow As McWindow, ByVal lMouseButton As Integer, ByVal lShift As Integer, ByVal lMouseX As Integer, ByVal lMouseY As Integer, ByRef bHandled As Boolean)
+        Public Shadows Event MouseMove(ByVal tWindow As McWindow, ByVal lMouseButton As Integer, ByVal lShift As Integer, ByVal lMouseX As Integer, ByVal lMouseY As Integer, ByRef bHandled As Boolean)
+        Public Shadows Event MouseUp(ByVal tWindow As McWindow, ByVal lMouseButton As Integer, ByVal lShift As Integer, ByVal lMouseX As Integer, ByVal lMouseY As Integer, ByRef bHandled As Boolean)
+
+        ''' <summary>The viewer of the image the window shows (Nothing when it shows none).</summary>
+        Public ReadOnly Property ImageView As QuavoFen.IQL.Display.Viewer.McView
+            Get
+                Return If(DocumentView Is Nothing, Nothing, TryCast(DocumentView.Control, QuavoFen.IQL.Display.Viewer.McView))
+            End Get
+        End Property
+
+        ''' <summary>The window's right-click menu over the image.</summary>
+        Public ReadOnly Property WorkspaceMenu As New Interop.McCommandBarPopup()
     End Class
 End Namespace

@@ -10,6 +10,8 @@ Namespace QuavoFen.IQL.Application
         Public Event BeforeClose As BeforeCloseEventHandler
         Public Event Activating(ByVal Window As Interop.IMcWindow, ByRef bHandled As Boolean)
         Public Event Deactivating(ByVal Window As Interop.IMcWindow, ByRef bHandled As Boolean)
+        Public Event Activate(ByVal Window As McWindow, ByRef bHandled As Boolean)
+        Public Event Deactivate(ByVal Window As McWindow, ByRef bHandled As Boolean)
 
         Private ReadOnly _app As McApplication
         Private ReadOnly _items As New List(Of McWindow)
@@ -30,26 +32,26 @@ Namespace QuavoFen.IQL.Application
                                       End Sub
             AddHandler w.FormClosed, Sub()
                                          _items.Remove(w)
-                                         If ActiveWindow Is w Then Activate(Nothing)
+                                         If ActiveWindow Is w Then ActivateWindow(Nothing)
                                      End Sub
-            AddHandler w.Activated, Sub() Activate(w)
+            AddHandler w.Activated, Sub() ActivateWindow(w)
             Dim main As Form = _app.MainForm
             If main IsNot Nothing AndAlso main.IsMdiContainer Then w.MdiParent = main
             w.Show()
-            Activate(w)
+            ActivateWindow(w)
             Return w
         End Function
 
         Public ReadOnly Property ActiveWindow As McWindow
 
         ''' <summary>Makes a window the active one (Nothing: none is): its document becomes the application's active document.</summary>
-        Public Sub Activate(ByVal window As McWindow)
+        Public Sub ActivateWindow(ByVal window As McWindow)
             If window Is _ActiveWindow Then Return
             Dim handled As Boolean
-            If _ActiveWindow IsNot Nothing Then RaiseEvent Deactivating(_ActiveWindow, handled)
+            If _ActiveWindow IsNot Nothing Then RaiseEvent Deactivating(_ActiveWindow, handled) : RaiseEvent Deactivate(_ActiveWindow, handled)
             _ActiveWindow = window
             _app.ActiveDocument = If(window Is Nothing, Nothing, window.Document)
-            If window IsNot Nothing Then RaiseEvent Activating(window, handled)
+            If window IsNot Nothing Then RaiseEvent Activating(window, handled) : RaiseEvent Activate(window, handled)
             ' the views and the document controllers are told too
             Dim old As IMcDocumentView = If(_previous Is Nothing, Nothing, _previous.DocumentView)
             Dim [new] As IMcDocumentView = If(window Is Nothing, Nothing, window.DocumentView)

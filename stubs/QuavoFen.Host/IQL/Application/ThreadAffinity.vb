@@ -7,5 +7,6 @@ Namespace QuavoFen.IQL.Application
         None = Any
         UserInterface = STA
         AMC = 2
+        UI = STA
     End Enum
 End Namespace

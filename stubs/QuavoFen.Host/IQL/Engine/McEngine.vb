@@ -3,7 +3,7 @@ Namespace QuavoFen.IQL.Engine
     Public Class McEngine
         Public Shared ReadOnly Property Instance As New McEngine()
 
-        Public ReadOnly Property Images As New McImages()
+        Public ReadOnly Property Images As New McImagesClass()
         Public ReadOnly Property ImageSets As New QuavoFen.IQL.Sets.McImageSets()
         Public ReadOnly Property SpatialCalibs As New QuavoFen.IQL.Calibrations.McSpatialCalibs()
         Public ReadOnly Property Lenses As QuavoFen.IQL.Microscopy.Info.McLenses = New QuavoFen.IQL.Microscopy.Info.McLensesClass()

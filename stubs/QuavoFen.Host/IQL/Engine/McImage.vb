@@ -309,6 +309,9 @@ Namespace QuavoFen.IQL.Engine
                 Return _points
             End Get
         End Property
+
+        ''' <summary>Tells of a change of the image's pixels or features (Frame: the frame changed, Nothing: all).</summary>
+        Public Event ImageChanged(ByVal Image As McImage, ByVal Frame As McFrame)
     End Class
 
 End Namespace

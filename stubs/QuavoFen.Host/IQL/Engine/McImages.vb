@@ -11,12 +11,18 @@ Namespace QuavoFen.IQL.Engine
         ''' <summary>The shared file stream: its format and attributes apply to the next Open.</summary>
         Public ReadOnly Property File As New IO.McStream()
 
-        ''' <summary>Opens an image file (PNG, TIFF, BMP, JPEG; every page a frame; raw through the "flf" format) as a new image.</summary>
-        Public Function Open(ByVal fileName As String, Optional ByVal flags As mcImageCreateFlags = 0) As McImage
-            Dim im As McImage = File.Read(fileName)
-            Add(im)
-            Return im
-        End Function
+
+        Public Event Activate(ByVal Image As McImage)
+        Public Event Deactivate(ByVal Image As McImage)
+        Public Event Close(ByVal Image As McImage)
+        Public Event Open(ByVal Image As McImage, ByVal Stream As Object, ByVal CreationFlags As Integer)
+        Public Event Save(ByVal Image As McImage, ByVal Stream As Object)
+        Public Event ImageChanged(ByVal Image As McImage, ByVal Frame As IMcFrame)
+
+        ''' <summary>Tells that an image was opened from a stream (its file).</summary>
+        Public Sub OnOpen(ByVal image As McImage, ByVal stream As Object, ByVal flags As Integer)
+            RaiseEvent Open(image, stream, flags)
+        End Sub
 
         Public Sub OnPropertyChanged(ByVal image As McImage, ByVal iProperty As Integer)
             RaiseEvent PropertyChanged(image, iProperty)

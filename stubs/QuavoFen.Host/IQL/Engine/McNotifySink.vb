@@ -2,7 +2,7 @@
 ' of the object it is attached to.
 Namespace QuavoFen.IQL.Engine
     Public Interface McNotifySink
-        Event SpecialNotify(ByVal pmcobjSource As Object, ByVal NotifyCode As Integer, ByVal Param As Object, ByRef pbCancel As Boolean)
+        Event SpecialNotify(ByVal pmcobjSource As Object, ByVal NotifyCode As Integer, ByRef Param As Object, ByRef pbCancel As Boolean)
         Sub AttachToObject(ByVal source As Object)
         Sub DetachFromObject(ByVal source As Object)
     End Interface

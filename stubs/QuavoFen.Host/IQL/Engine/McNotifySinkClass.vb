@@ -4,7 +4,7 @@ Namespace QuavoFen.IQL.Engine
     Public Class McNotifySinkClass
         Implements McNotifySink
 
-        Public Event SpecialNotify(ByVal pmcobjSource As Object, ByVal NotifyCode As Integer, ByVal Param As Object, ByRef pbCancel As Boolean) Implements McNotifySink.SpecialNotify
+        Public Event SpecialNotify(ByVal pmcobjSource As Object, ByVal NotifyCode As Integer, ByRef Param As Object, ByRef pbCancel As Boolean) Implements McNotifySink.SpecialNotify
 
         Private ReadOnly _sources As New List(Of Object)
 

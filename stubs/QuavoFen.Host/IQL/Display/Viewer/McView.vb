@@ -43,6 +43,13 @@ Namespace QuavoFen.IQL.Display.Viewer
         ''' <summary>The display behind the view (what it shows).</summary>
         Public ReadOnly Property Display As New McDisplay()
         Public Property ViewerGroup As mcViewGroupEnum
+
+        ' The display's mouse events: button, shift state, position in image pixels; a handler sets bHandled.
+        Public Event Deactivate(ByRef bHandled As Boolean)
+        Public Event MouseDown(ByVal lMouseButton As Integer, ByVal lShift As Integer, ByVal lMouseX As Integer, ByVal lMouseY As Integer, ByRef bHandled As Boolean)
+        Public Event MouseMove(ByVal lMouseButton As Integer, ByVal lShift As Integer, ByVal lMouseX As Integer, ByVal lMouseY As Integer, ByRef bHandled As Boolean)
+        Public Event MouseUp(ByVal lMouseButton As Integer, ByVal lShift As Integer, ByVal lMouseX As Integer, ByVal lMouseY As Integer, ByRef bHandled As Boolean)
+        Public Event DblClick(ByVal lMouseButton As Integer, ByVal lShift As Integer, ByVal lMouseX As Integer, ByVal lMouseY As Integer, ByRef bHandled As Boolean)
     End Class
 
 End Namespace
