@@ -70,5 +70,12 @@ Namespace DevComponents.DotNetBar
                 CType(ItemControl, Button).Image = shown
             End Set
         End Property
+
+        ''' <summary>Raised when the item's popup (its sub-items' menu) closes.</summary>
+        Public Event PopupClose As EventHandler
+
+        Public Sub OnPopupClose()
+            RaiseEvent PopupClose(Me, EventArgs.Empty)
+        End Sub
     End Class
 End Namespace

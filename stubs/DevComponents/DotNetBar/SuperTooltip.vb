@@ -38,5 +38,12 @@ Namespace DevComponents.DotNetBar
         End Sub
         Public Property IgnoreFormActiveState As Boolean
         Public Property MinimumTooltipSize As System.Drawing.Size
+
+        ''' <summary>Raised when a tooltip shown has closed.</summary>
+        Public Event TooltipClosed As EventHandler
+
+        Public Sub HideTooltip()
+            RaiseEvent TooltipClosed(Me, EventArgs.Empty)
+        End Sub
     End Class
 End Namespace

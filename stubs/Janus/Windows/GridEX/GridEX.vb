@@ -12,6 +12,12 @@ Namespace Janus.Windows.GridEX
         Public Event FormattingRow As EventHandler(Of RowLoadEventArgs)
         Public Event SizingColumn As EventHandler(Of SizingColumnEventArgs)
         Public Event SortKeysChanged As EventHandler
+        Public Event CellUpdated As EventHandler(Of ColumnActionEventArgs)
+        Public Event ColumnHeaderClick As EventHandler(Of ColumnActionEventArgs)
+        Public Event ColumnMoved As EventHandler(Of ColumnActionEventArgs)
+        Public Event MovingColumn As EventHandler(Of MovingColumnEventArgs)
+        Public Event GroupsChanging As EventHandler(Of GroupsChangingEventArgs)
+        Public Event GroupsChanged As EventHandler(Of GroupsChangedEventArgs)
 
         Public Sub New()
             RootTable = New GridEXTable(Me)
@@ -88,6 +94,7 @@ Namespace Janus.Windows.GridEX
         Protected Overrides Sub OnCellValueChanged(ByVal e As DataGridViewCellEventArgs)
             MyBase.OnCellValueChanged(e)
             If e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 Then RaiseEvent CellValueChanged(Me, New ColumnActionEventArgs(New GridEXColumn(Columns(e.ColumnIndex))))
+            If e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 Then RaiseEvent CellUpdated(Me, New ColumnActionEventArgs(New GridEXColumn(Columns(e.ColumnIndex))))
         End Sub
 
         Protected Overrides Sub OnRowPrePaint(ByVal e As DataGridViewRowPrePaintEventArgs)

@@ -313,6 +313,9 @@ Namespace QuavoFen.IQL.Application
                 End Get
             End Property
         End Class
+
+        ''' <summary>Raised when another user identity has been made the active one.</summary>
+        Public Event AfterActivateIdentity(ByVal NewIdentity As McIdentity)
     End Class
 
     ''' <summary>The add-ins that the application has connected, by ProgId or full class name.</summary>

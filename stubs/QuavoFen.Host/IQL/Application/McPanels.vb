@@ -7,6 +7,7 @@ Namespace QuavoFen.IQL.Application
         Public Delegate Sub BeforeAddControlEventHandler(ByVal control As Control, ByVal key As String, ByRef cancel As Boolean)
         Public Event BeforeAddControl As BeforeAddControlEventHandler
         Public Event ControlAdded(ByVal control As Control, ByVal key As String)
+        Public Event BeforeRemoveControl As BeforeAddControlEventHandler
         Public Event ControlRemoved(ByVal control As Control, ByVal key As String)
 
         Private ReadOnly _app As McApplication
@@ -55,6 +56,9 @@ Namespace QuavoFen.IQL.Application
         Public Function Remove(ByVal key As String) As Boolean
             Dim c As Control = Control(key)
             If c Is Nothing Then Return False
+            Dim cancel As Boolean = False
+            RaiseEvent BeforeRemoveControl(c, key, cancel)
+            If cancel Then Return False
             _items.Remove(key)
             If c.Parent IsNot Nothing Then c.Parent.Controls.Remove(c)
             If _active Is c Then _active = Nothing

@@ -43,5 +43,17 @@ Namespace QuavoFen.Controls.Common.Vb
 
         Public Overridable Sub SaveSettings(ByVal mcApplication As Interop.McApplication)
         End Sub
+
+        ''' <summary>Raised when the host closes the panel for good (PanelTerminated) and when it is expanded.</summary>
+        Public Event PanelTerminated(ByVal mcApplication As McApplication)
+        Public Event PanelExpanded()
+
+        Public Sub Terminate()
+            RaiseEvent PanelTerminated(TryCast(m_mcApplication, McApplication))
+        End Sub
+
+        Public Sub Expand()
+            RaiseEvent PanelExpanded()
+        End Sub
     End Class
 End Namespace

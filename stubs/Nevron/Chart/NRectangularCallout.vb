@@ -1,0 +1,5 @@
+' Stand-in for Nevron.Chart.NRectangularCallout.
+Namespace Nevron.Chart
+    Public Class NRectangularCallout
+    End Class
+End Namespace
