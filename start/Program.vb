@@ -9,7 +9,8 @@ Public Module Program
     ''' <summary>The add-ins of the program, in the order they are connected.</summary>
     Public ReadOnly AddInNames As String() = {
         "QuavoFen.Addins.SystemSettings.McSystemSettings",
-        "QuavoFen.Addins.Capture.McAddInCaptureControls"
+        "QuavoFen.Addins.Capture.McAddInCaptureControls",
+        "QuavoFen.AddIns.Microscopy.AutomationConfiguration.McAddInAutomationConfiguration"
     }
 
     Public Sub Main()

@@ -70,5 +70,7 @@ Namespace DevComponents.DotNetBar
                 CType(ItemControl, Button).Image = shown
             End Set
         End Property
+
+        Public Property SubItemsExpandWidth As Integer
     End Class
 End Namespace

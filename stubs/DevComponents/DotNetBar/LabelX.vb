@@ -6,5 +6,6 @@ Namespace DevComponents.DotNetBar
         Public Property Style As eDotNetBarStyle
         Public Property TextAlignment As System.Drawing.StringAlignment
         Public Property WordWrap As Boolean
+        Public Property TextLineAlignment As System.Drawing.StringAlignment
     End Class
 End Namespace

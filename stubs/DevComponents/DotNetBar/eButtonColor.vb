@@ -6,5 +6,6 @@ Namespace DevComponents.DotNetBar
         OrangeWithBackground
         MagentaWithBackground
         Office2007WithBackground
+        BlueOrb
     End Enum
 End Namespace

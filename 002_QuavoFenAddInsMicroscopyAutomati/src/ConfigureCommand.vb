@@ -1,0 +1,17 @@
+Imports QuavoFen.IQL.Application
+
+''' <summary>
+''' "Microscopy.Automation.Configure": opens the configuration wizard (the Configure button of the
+''' hardware configuration ribbon group runs it).
+''' </summary>
+Public Class ConfigureCommand
+    Inherits McCommand
+
+    Protected Overrides Sub OnExecuted(ByVal commandSource As DevComponents.DotNetBar.ICommandSource, ByVal e As EventArgs)
+        MyBase.OnExecuted(commandSource, e)
+        Using wizard As New ConfigurationWizard()
+            wizard.ShowDialog(McApplication.ThisApplication.MainForm)
+        End Using
+    End Sub
+
+End Class
