@@ -144,7 +144,7 @@ Partial Public Class ConfigurationWizard
         UpdateControllerNode(controller, node)
     End Sub
 
-    Private Sub btnShowAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnShowAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnShowAll.Click
         atControllers.BeginUpdate()
         For Each node As DevComponents.AdvTree.Node In atControllers.Nodes
             node.Visible = True
@@ -152,7 +152,7 @@ Partial Public Class ConfigurationWizard
         atControllers.EndUpdate()
     End Sub
 
-    Private Sub btnHideController_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnHideController_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHideController.Click
         Dim node As DevComponents.AdvTree.Node = atControllers.SelectedNode
         node.Visible = False
     End Sub

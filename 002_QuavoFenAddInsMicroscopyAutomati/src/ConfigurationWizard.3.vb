@@ -131,7 +131,7 @@ Partial Public Class ConfigurationWizard
 
     Private Sub rbMicrometer_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbMicrometer.CheckedChanged
         If rbMicrometer.Checked Then
-            m_CalibrationMethod = CalibrationMethods.cCalMethodMicrometer
+            m_CalibrationMethod = CalibrationMethods.cCalMicrometer
         End If
 
         ' This runs on both check and uncheck, so tab 6 is enabled again whenever the selection
@@ -141,7 +141,7 @@ Partial Public Class ConfigurationWizard
 
     Private Sub rbPredictive_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbPredictive.CheckedChanged
         If rbPredictive.Checked Then
-            m_CalibrationMethod = CalibrationMethods.cCalMethodPredictive
+            m_CalibrationMethod = CalibrationMethods.cCalPredictive
         End If
 
         EnableDisableTab(6, True)
@@ -149,7 +149,7 @@ Partial Public Class ConfigurationWizard
 
     Private Sub rbMeasure_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbMeasure.CheckedChanged
         If rbMeasure.Checked Then
-            m_CalibrationMethod = CalibrationMethods.cCalMethodMeasure
+            m_CalibrationMethod = CalibrationMethods.cCalMeasure
         End If
 
         EnableDisableTab(6, True)
@@ -157,7 +157,7 @@ Partial Public Class ConfigurationWizard
 
     Private Sub rbStageCalibration_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbStageCalibration.CheckedChanged
         If rbStageCalibration.Checked Then
-            m_CalibrationMethod = CalibrationMethods.cCalMethodStage
+            m_CalibrationMethod = CalibrationMethods.cCalStageMovement
         End If
 
         EnableDisableTab(6, True)
@@ -181,7 +181,7 @@ Partial Public Class ConfigurationWizard
 
         'First count the number of Lens-Calibrations available.
         Dim numAvailCal As Integer = 0
-        If m_CalibrationMethod = CalibrationMethods.cCalMethodPredictive Then
+        If m_CalibrationMethod = CalibrationMethods.cCalPredictive Then
 
             Me.ipLensesList.Items.Clear()
             Dim l As McLens
@@ -338,7 +338,7 @@ Partial Public Class ConfigurationWizard
             Select Case (nStep)
                 Case CalTabIndices.cCalTabIntro
 
-                    If m_CalibrationMethod = CalibrationMethods.cCalMethodPredictive Then
+                    If m_CalibrationMethod = CalibrationMethods.cCalPredictive Then
 
 
                         Dim items As DotNetBar.CheckBoxItemCollection = Me.ipLensesList.Items
@@ -402,7 +402,7 @@ Partial Public Class ConfigurationWizard
 
                     End If
                 Case CalTabIndices.cCalTabData
-                    If m_CalibrationMethod = CalibrationMethods.cCalMethodPredictive Then
+                    If m_CalibrationMethod = CalibrationMethods.cCalPredictive Then
                         '' Save selected data from the Predictive control
                         m_dfPixelSize = ctlPredictive.CameraPixelSize
                         m_dfCouplerMagnification = ctlPredictive.CouplerMagnification
@@ -421,11 +421,11 @@ Partial Public Class ConfigurationWizard
                         ' Only the micrometer method stores anything from this step. The other
                         ' methods take their values elsewhere.
                         Select Case m_CalibrationMethod
-                            Case CalibrationMethods.cCalMethodMicrometer
+                            Case CalibrationMethods.cCalMicrometer
                                 m_dfLineSpacing = mcnSize.Value
-                            Case CalibrationMethods.cCalMethodPredictive
-                            Case CalibrationMethods.cCalMethodMeasure
-                            Case CalibrationMethods.cCalMethodStage
+                            Case CalibrationMethods.cCalPredictive
+                            Case CalibrationMethods.cCalMeasure
+                            Case CalibrationMethods.cCalStageMovement
 
 
                         End Select

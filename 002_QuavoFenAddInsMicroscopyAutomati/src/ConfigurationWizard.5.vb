@@ -72,14 +72,14 @@ Partial Public Class ConfigurationWizard
                 m_aCalEnabled(4) = True
                 lblCalIntroSelLenses.Text = My.Resources.sCalIntroSelectLens
                 Select Case m_CalibrationMethod
-                    Case mcCalibrationMethods.cmMicrometer
+                    Case CalibrationMethods.cCalMicrometer
                         lblCalTitle.Text = My.Resources.sCalTitleMicrometer
                         lblCalIntro.Text = My.Resources.sCalIntroMicrometer
 
                         m_aCalEnabled(2) = False
                         m_Units = mcSpatialUnit.msuMicrometer
 
-                    Case mcCalibrationMethods.cmPredictive
+                    Case CalibrationMethods.cCalPredictive
                         lblCalTitle.Text = My.Resources.sCalTitlePredictive
                         lblCalIntro.Text = My.Resources.sCalIntroPredictive
                         lblCalIntroSelLenses.Text = My.Resources.sCalIntroSelectLenses
@@ -87,13 +87,13 @@ Partial Public Class ConfigurationWizard
                         m_aCalEnabled(2) = False
                         bHasLenseTab = False
 
-                    Case mcCalibrationMethods.cmMeasure
+                    Case CalibrationMethods.cCalMeasure
                         lblCalTitle.Text = My.Resources.sCalTitleMeasure
                         lblCalIntro.Text = My.Resources.sCalIntroMeasure
 
                         m_aCalEnabled(3) = False
 
-                    Case mcCalibrationMethods.cmStageMovement
+                    Case CalibrationMethods.cCalStageMovement
                         lblCalTitle.Text = My.Resources.sCalTitleStageMovement
                         lblCalIntro.Text = My.Resources.sCalIntroStageMovement
 
@@ -127,15 +127,15 @@ Partial Public Class ConfigurationWizard
                 FillLenses()
             Case 1 ' Capture
                 Select Case m_CalibrationMethod
-                    Case mcCalibrationMethods.cmMicrometer
+                    Case CalibrationMethods.cCalMicrometer
                         lblCalCaptureTitle.Text = My.Resources.sCalCaptTitleMicro
                         lblCalCaptPrevPrompt.Text = My.Resources.sCalCaptMicrometerPrompt
 
-                    Case mcCalibrationMethods.cmMeasure
+                    Case CalibrationMethods.cCalMeasure
                         lblCalCaptureTitle.Text = My.Resources.sCalTitleMeasure
                         lblCalCaptPrevPrompt.Text = My.Resources.sCalCaptMeasurePrompt
 
-                    Case mcCalibrationMethods.cmStageMovement
+                    Case CalibrationMethods.cCalStageMovement
                         lblCalCaptureTitle.Text = My.Resources.sCalTitleStageMovement
                         lblCalCaptPrevPrompt.Text = My.Resources.sCalCaptStageMovementPrompt
 
@@ -173,7 +173,7 @@ Partial Public Class ConfigurationWizard
             Case 3 'Enter Known Data
                 Dim bOkay As Boolean = True
                 lblCalDataTitle.Text = My.Resources.sCalDataTitle
-                If m_CalibrationMethod = mcCalibrationMethods.cmPredictive Then
+                If m_CalibrationMethod = CalibrationMethods.cCalPredictive Then
                     bOkay = False
                 End If
 
@@ -186,24 +186,24 @@ Partial Public Class ConfigurationWizard
                 ctlPredictive.Visible = Not bOkay
 
                 Select Case m_CalibrationMethod
-                    Case mcCalibrationMethods.cmMicrometer
+                    Case CalibrationMethods.cCalMicrometer
                         lblCalData.Text = My.Resources.sCalDataMicrometer
                         lblCalDataSize.Text = My.Resources.sLineSpacing
                         mcnSize.Value = m_dfLineSpacing
 
-                    Case mcCalibrationMethods.cmPredictive
+                    Case CalibrationMethods.cCalPredictive
                         lblCalDataTitle.Text = My.Resources.sCalDataPredictiveTitle
                         ctlPredictive.InitForm()
                         ctlPredictive.CameraPixelSize = m_dfPixelSize
                         ctlPredictive.CouplerMagnification = m_dfCouplerMagnification
                         ctlPredictive.Zoom = m_dfZoom
                         ctlPredictive.Units = m_Units
-                    Case mcCalibrationMethods.cmMeasure
+                    Case CalibrationMethods.cCalMeasure
                         lblCalData.Text = My.Resources.sCalDataMeasure
                         lblCalDataSize.Text = My.Resources.sFeatureSize
                         mcnSize.Value = m_dfFeatureSize
 
-                    Case mcCalibrationMethods.cmStageMovement
+                    Case CalibrationMethods.cCalStageMovement
                         ' nothing here
                 End Select
 
@@ -584,9 +584,9 @@ Partial Public Class ConfigurationWizard
             Dim eCaptureStatus As InquireStatus.CaptureStatus = cmdInq.Output.Value
             ' Any active capture is cancelled before configuration. Only a running recording asks
             ' first, and declining leaves it running while the page still validates.
-            If eCaptureStatus <> InquireStatus.CaptureStatus.csInactive Then
+            If eCaptureStatus <> InquireStatus.CaptureStatus.Idle Then
                 Dim bOkay As Boolean = True
-                If eCaptureStatus = InquireStatus.CaptureStatus.csPlaying Then
+                If eCaptureStatus = InquireStatus.CaptureStatus.RecordingMovie Then
                     bOkay = (Globals.MsgBox(My.Resources.sCancelRecording, vbYesNo, My.Resources.sAcquisitionConfiguration) = vbYes)
                 End If
                 If bOkay Then

@@ -79,6 +79,27 @@ Partial Public Class ConfigurationWizard
     End Function
 
     ''' <summary>
+    ''' Stops a running acquisition or recording (a live preview goes on); True when nothing is
+    ''' being acquired afterwards.
+    ''' </summary>
+    Private Function CaptureStop() As Boolean
+        Dim app As McApplication = McApplication.ThisApplication
+        Dim cmdInq As QuavoFen.Commands.Capture.InquireStatus = CType(app.Commands("Capture.InquireStatus").Instantiate(), QuavoFen.Commands.Capture.InquireStatus)
+        cmdInq.Execute()
+        Select Case cmdInq.Output.Value
+            Case QuavoFen.Commands.Capture.InquireStatus.CaptureStatus.Acquiring, QuavoFen.Commands.Capture.InquireStatus.CaptureStatus.PreviewingAndAcquiring, QuavoFen.Commands.Capture.InquireStatus.CaptureStatus.RecordingMovie
+                CType(app.Commands("Capture.CancelAcquire").Instantiate(), QuavoFen.Commands.Capture.CancelAcquire).Execute()
+                cmdInq = CType(app.Commands("Capture.InquireStatus").Instantiate(), QuavoFen.Commands.Capture.InquireStatus)
+                cmdInq.Execute()
+                Return cmdInq.Output.Value = QuavoFen.Commands.Capture.InquireStatus.CaptureStatus.Idle OrElse cmdInq.Output.Value = QuavoFen.Commands.Capture.InquireStatus.CaptureStatus.Previewing
+        End Select
+        Return True
+    End Function
+
+    ''' <summary>A handler run later in the message loop (Globals.InvokeInMessageLoop).</summary>
+    Private Delegate Sub VoidCallback()
+
+    ''' <summary>
     ''' Shows unknown only when CreateCount fails; on success the text box is left as it is here.
     ''' </summary>
     Private Sub UpdateCountDisplay()

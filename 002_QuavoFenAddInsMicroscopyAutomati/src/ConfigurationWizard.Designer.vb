@@ -97,7 +97,7 @@
     Private m_CaptDevList As QuavoFen.Addins.Capture.CaptDeviceSetupList
     Private m_AutoConfiguration As Object
     Private m_COMOption As QuavoFen.IQL.Microscopy.Automation.IMcAutoDevAttribute
-    Private m_aCalEnabled() As Boolean
+    Private m_aCalEnabled(4) As Boolean
     Private m_bIgnoreCalChange As Boolean
     Private m_bDisplayCalibratedLenses As Boolean
     Private m_Lenses As QuavoFen.IQL.Microscopy.Info.McLenses
@@ -107,14 +107,14 @@
     Private m_dfFeatureSize As Double
     Private m_dfLineSpacing As Double
     Private m_Units As QuavoFen.IQL.Calibrations.mcSpatialUnit
-    Private m_NewCals As ArrayList
+    Private m_NewCals As New ArrayList
     Private m_CameraList As QuavoFen.Addins.SCalibration.CameraManufacturers
     Private m_CaptureManager As QuavoFen.IQL.Capture.Manager.McCaptureManager
     Private m_CurrentCaptDevice As QuavoFen.IQL.Capture.McCaptDevice
     Private m_strCurrentManufacturer As String
     Private m_strCurrentCamera As String
     Private m_dfPixelSize As Double
-    Private m_aLensNames As Collection
+    Private m_aLensNames As New Collection
     Private m_strCalibrationError As String
     Private m_bFromDerivedCal As Boolean
     Private m_strSourceLens As String

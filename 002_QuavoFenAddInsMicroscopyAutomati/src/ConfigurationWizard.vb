@@ -21,7 +21,7 @@ Partial Public Class ConfigurationWizard
 	Private m_bHardwareOptionsInitialized As Boolean = False
 	Private m_lCOMMPort As Integer = 0		'Current column in the hardware options list
 	Private m_bIgnoreChange As Boolean = False	'true to ignore a selected tab change
-	Private m_CalibrationMethod As CalibMethodConstants = 0		'The active calibration method
+	Private m_CalibrationMethod As CalibrationMethods = 0		'The active calibration method
 	Private m_bInCalibrations As Boolean = False			'Running manual calibrations
 
 #Region "CONSTRUCTOR"
@@ -97,6 +97,7 @@ Partial Public Class ConfigurationWizard
 		' until we leave this wizard.
 		If McApplication.ThisApplication.Info.ProductTier.HasFlag(McApplication.McInformation.ProductTiers.Microscopy) = True Then
 			m_AutoConfiguration = New McAutoConfigurationClass
+			m_bSupportsMicroscopy = True
 		Else
 			'Disable the microscopy interface and set levels to basic
 			tabsWizard.Tabs.Item(2).Visible = False

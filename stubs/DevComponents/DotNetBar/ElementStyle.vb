@@ -17,5 +17,15 @@ Namespace DevComponents.DotNetBar
         Public Property PaddingLeft As Integer
         Public Property PaddingRight As Integer
         Public Property PaddingTop As Integer
+        Public Property Name As String = ""
+        Public Property TextColor As System.Drawing.Color
+        Public Property BackColorSchemePart As eColorSchemePart
+        Public Property BackColor2SchemePart As eColorSchemePart
+        Public Property BackColorGradientAngle As Integer
+        Public Property BorderColorSchemePart As eColorSchemePart
+        Public Property TextColorSchemePart As eColorSchemePart
+        Public Property CornerDiameter As Integer
+        Public Property TextAlignment As eStyleTextAlignment
+        Public Property TextLineAlignment As eStyleTextAlignment
     End Class
 End Namespace

@@ -10,5 +10,7 @@ Namespace DevComponents.DotNetBar
         BarBackground
         ItemPressedBackground
         ItemPressedBackground2
+        ItemDesignTimeBorder
+        BarDockedBorder
     End Enum
 End Namespace
