@@ -31,5 +31,8 @@ Namespace QuavoFen.IQL.Calibrations
         mcUnitYard = mcSpatialUnityard
         mcUnitMile = mcSpatialUnitmile
         mcUnitMil = mcSpatialUnitmil
+        eCalibPixelUnit = mcSpatialUnitPixel
+        muPixel = mcSpatialUnitPixel
+        um = mcSpatialUnitMicron
     End Enum
 End Namespace

@@ -5,5 +5,7 @@ Namespace QuavoFen.IQL.Engine
         mcTypeUInt = 0
         mcuint = 0
         mcPixelUnsigned16 = 1
+        mcInteger = 2
+        mc_Image_Data_Real = 3
     End Enum
 End Namespace
