@@ -8,5 +8,6 @@ Namespace DevComponents.AdvTree
         Public Property SortingEnabled As Boolean = True
         Public Property StretchToFill As Boolean
         Public ReadOnly Property Width As New ColumnWidth()
+        Public Property MinimumWidth As Integer
     End Class
 End Namespace

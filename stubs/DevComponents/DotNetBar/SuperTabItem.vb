@@ -16,5 +16,7 @@ Namespace DevComponents.DotNetBar
             Dim owner As SuperTabControl = TryCast(If(AttachedControl Is Nothing, Nothing, AttachedControl.Parent), SuperTabControl)
             If owner IsNot Nothing AndAlso Enabled Then owner.SelectedTab = Me
         End Sub
+
+        Public Property AccessibleDescription As String
     End Class
 End Namespace

@@ -8,5 +8,16 @@ Namespace DevComponents.DotNetBar
             Me.OldValue = oldValue
             Me.NewValue = newValue
         End Sub
+
+        Public ReadOnly Property OldTab As SuperTabItem
+            Get
+                Return TryCast(OldValue, SuperTabItem)
+            End Get
+        End Property
+        Public ReadOnly Property NewTab As SuperTabItem
+            Get
+                Return TryCast(NewValue, SuperTabItem)
+            End Get
+        End Property
     End Class
 End Namespace

@@ -15,5 +15,9 @@ Namespace DevComponents.DotNetBar
         Public Property BodyText As String = ""
         Public Property FooterText As String = ""
         Public Property BodyImage As System.Drawing.Image
+
+        Public Sub New(ByVal headerText As String, ByVal footerText As String, ByVal bodyText As String, ByVal bodyImage As System.Drawing.Image, ByVal footerImage As System.Drawing.Image, ByVal color As Object, ByVal bodyImageVisible As Boolean, ByVal footerVisible As Boolean, ByVal customSize As System.Drawing.Size)
+            Me.New(headerText, footerText, bodyText, bodyImage, footerImage, color)
+        End Sub
     End Class
 End Namespace

@@ -8,5 +8,6 @@ Namespace DevComponents.DotNetBar
         StyleManagerControlled
         Metro
         Office2010
+        Windows7
     End Enum
 End Namespace

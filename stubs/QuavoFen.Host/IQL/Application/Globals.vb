@@ -14,5 +14,15 @@ Namespace QuavoFen.IQL.Application
             Console.Error.WriteLine(CStr(prompt))
             Return MsgBoxResult.Ok
         End Function
+
+        ''' <summary>Runs the method later, from the message loop of the main window (at once when there is none).</summary>
+        Public Shared Sub InvokeInMessageLoop(ByVal method As [Delegate], ByVal args As Object())
+            Dim form As System.Windows.Forms.Form = If(McApplication.ThisApplication Is Nothing, Nothing, McApplication.ThisApplication.MainForm)
+            If form IsNot Nothing AndAlso form.IsHandleCreated Then
+                form.BeginInvoke(method, args)
+            Else
+                method.DynamicInvoke(args)
+            End If
+        End Sub
     End Class
 End Namespace

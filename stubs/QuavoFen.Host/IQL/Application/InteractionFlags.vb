@@ -4,5 +4,6 @@ Namespace QuavoFen.IQL.Application
     Public Enum InteractionFlags
         None = 0
         MouseResponsiveDrag = 1
+        mcInteractionNo = None
     End Enum
 End Namespace
