@@ -38,4 +38,32 @@ Public Class MicroscopyAutomationTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Job 9b (predictive calibration data): the units run from nanometer to mil, millimeter chosen
+    ''' first; a coupler magnification that is not listed falls back to 1, a listed one is read back.
+    ''' </summary>
+    <Fact>
+    Public Sub PredictiveDataListsUnitsAndCouplers()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Try
+            Using est As New ctlEstCalibration()
+                est.InitForm()
+                Dim units As ComboBox = CType(est.Controls("cbUnits"), ComboBox)
+                Assert.Equal(11, units.Items.Count)
+                Assert.Equal("nm", units.Items(0).ToString())
+                Assert.Equal("mil", units.Items(10).ToString())
+                Assert.Equal("mm", units.Text)
+                est.CouplerMagnification = 0.8
+                Assert.Equal(1.0, est.CouplerMagnification)
+                est.CouplerMagnification = 2.5
+                Assert.Equal(2.5, est.CouplerMagnification)
+                Assert.Equal("2.50", CType(est.Controls("cbCouplers"), ComboBox).Text)
+                est.Zoom = 0
+                Assert.Equal(0.0, est.Zoom)
+            End Using
+        Finally
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
 End Class
