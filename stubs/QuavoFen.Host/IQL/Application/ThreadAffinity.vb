@@ -4,5 +4,7 @@ Namespace QuavoFen.IQL.Application
         Any = 0
         STA = 1
         Background = 2
+        None = Any
+        UserInterface = STA
     End Enum
 End Namespace

@@ -2,26 +2,29 @@
 Namespace QuavoFen.IQL.Calibrations
     ''' <summary>
     ''' The units nanometer to mil run in this order without gaps (part 002 lists them by a loop);
-    ''' the host's other spellings of the same units are aliases.
+    ''' the host's other spellings of the same units are aliases. Part 003 passes 4 as muPixel.
     ''' </summary>
     Public Enum mcSpatialUnit
         mcSpatialUnitPixel = 0
-        mcSpatialUnitnanometer = 1
-        mcSpatialUnitMicron = 2
-        mcSpatialUnitMillimeter = 3
-        mcSpatialUnitcentimeter = 4
-        mcSpatialUnitmeter = 5
-        mcSpatialUnitkilometer = 6
-        mcSpatialUnitinch = 7
-        mcSpatialUnitfoot = 8
-        mcSpatialUnityard = 9
-        mcSpatialUnitmile = 10
-        mcSpatialUnitmil = 11
+        mcSpatialUnitMicron = 1
         mcSpatialUnitUserDefined = 99
-        mcSpatialUnitmicrometer = mcSpatialUnitMicron
-        msuMicrometer = mcSpatialUnitMicron
+        eCalibPixelUnit = 3
+        muPixel = 4
+        um = 27
+        mcSpatialUnitnanometer = 5
+        mcSpatialUnitmicrometer = 6
+        mcSpatialUnitMillimeter = 7
+        mcSpatialUnitcentimeter = 8
+        mcSpatialUnitmeter = 9
+        mcSpatialUnitkilometer = 10
+        mcSpatialUnitinch = 11
+        mcSpatialUnitfoot = 12
+        mcSpatialUnityard = 13
+        mcSpatialUnitmile = 14
+        mcSpatialUnitmil = 15
+        msuMicrometer = mcSpatialUnitmicrometer
         mcUnitNanometer = mcSpatialUnitnanometer
-        mcUnitMicrometer = mcSpatialUnitMicron
+        mcUnitMicrometer = mcSpatialUnitmicrometer
         mcUnitMillimeter = mcSpatialUnitMillimeter
         mcUnitCentimeter = mcSpatialUnitcentimeter
         mcUnitMeter = mcSpatialUnitmeter
@@ -31,8 +34,5 @@ Namespace QuavoFen.IQL.Calibrations
         mcUnitYard = mcSpatialUnityard
         mcUnitMile = mcSpatialUnitmile
         mcUnitMil = mcSpatialUnitmil
-        eCalibPixelUnit = mcSpatialUnitPixel
-        muPixel = mcSpatialUnitPixel
-        um = mcSpatialUnitMicron
     End Enum
 End Namespace
