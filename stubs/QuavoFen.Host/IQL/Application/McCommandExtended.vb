@@ -130,6 +130,9 @@ Namespace QuavoFen.IQL.Application
         Protected Overridable Sub OnSaveUndoState(ByVal commandSource As DevComponents.DotNetBar.ICommandSource, ByVal e As EventArgs)
             RaiseEvent SaveUndoState(commandSource, e)
         End Sub
+
+        ''' <summary>Whether the command may ask the user (dialogs, drawing on the image) while it runs.</summary>
+        Public Property Interactive As Boolean = True
     End Class
 
 End Namespace

@@ -43,5 +43,11 @@ Namespace QuavoFen.Controls.Common.Vb
 
         Public Overridable Sub SaveSettings(ByVal mcApplication As Interop.McApplication)
         End Sub
+
+        ''' <summary>Panel options the host keeps for the panel (set by the forms that hold one).</summary>
+        Public Property ActivePanelControl As Boolean
+        Public Property Expanded As Boolean
+        Public Property LoadSaveSettings As Boolean
+        Public Property UseActiveDocument As Boolean
     End Class
 End Namespace
