@@ -21,6 +21,10 @@ Public Class MainWindow
         Dim menu As New MenuStrip()
         Dim file As New ToolStripMenuItem("&File")
         file.DropDownItems.Add("&Open...", Nothing, AddressOf OpenClick)
+        file.DropDownItems.Add("Open Image Set &Folder...", Nothing, AddressOf OpenFolderClick)
+        file.DropDownItems.Add("Open Files as &Set...", Nothing, AddressOf OpenFilesClick)
+        file.DropDownItems.Add("&Save", Nothing, Sub() If _app.ActiveWindow IsNot Nothing Then _app.ActiveWindow.Document.Save())
+        file.DropDownItems.Add("Save &As...", Nothing, Sub() If _app.ActiveWindow IsNot Nothing Then _app.ActiveWindow.Document.SaveAs())
         file.DropDownItems.Add("&Import Settings...", Nothing, AddressOf ImportSettingsClick)
         file.DropDownItems.Add("E&xit", Nothing, Sub() Close())
         menu.Items.Add(file)
@@ -56,6 +60,7 @@ Public Class MainWindow
             Dim page As TabPage = Tabs.TabPages.Cast(Of TabPage).FirstOrDefault(Function(x) x.Text = t.@label)
             If page Is Nothing Then
                 page = New TabPage(t.@label)
+                _app.Ribbon.Items(t.@label).Visible = True
                 page.Controls.Add(New FlowLayoutPanel With {.Dock = DockStyle.Fill, .WrapContents = False})
                 Tabs.TabPages.Add(page)
             End If
@@ -67,8 +72,9 @@ Public Class MainWindow
                     Select Case i.Name.LocalName
                         Case "button"
                             Dim name As String = i.@command
+                            Dim parameter As String = i.@parameter
                             Dim b As New Button With {.Text = i.@label, .AutoSize = True, .Name = name}
-                            AddHandler b.Click, Sub() _app.Commands(name).Execute()
+                            AddHandler b.Click, Sub() _app.Commands(name).Execute(If(parameter Is Nothing, Nothing, New DevComponents.DotNetBar.ButtonItem(name) With {.CommandParameter = parameter}))
                             items.Controls.Add(b)
                         Case "control"
                             items.Controls.Add(GiveApplication(CType(Activator.CreateInstance(McAddIn.FindType(i.@type)), Control)))
@@ -223,6 +229,48 @@ Public Class MainWindow
             MyBase.OnResize(e)
             If _image IsNot Nothing Then OnViewSettingsChanged()
         End Sub
+
+        ' The rest of the view: the window's own document, told of activation and closing.
+
+        Public ReadOnly Property Document As IMcDocument Implements IMcDocumentView.Document
+            Get
+                Return Me
+            End Get
+        End Property
+
+        Public ReadOnly Property ViewDisplayName As String Implements IMcDocumentView.DisplayName
+            Get
+                Return _image.Name
+            End Get
+        End Property
+
+        Public ReadOnly Property ViewUndoStack As QuavoFen.IQL.Engine.McUndoStack Implements IMcDocumentView.UndoStack
+            Get
+                Return UndoStack
+            End Get
+        End Property
+
+        Public ReadOnly Property ViewDataProvider As IMcDataProvider Implements IMcDocumentView.DataProvider
+            Get
+                Return Nothing
+            End Get
+        End Property
+
+        Public Function GetImage(ByVal parms As Dictionary(Of String, Object)) As Image Implements IMcDocumentView.GetImage
+            Return Image
+        End Function
+
+        Public Sub OnActivate(ByVal oldActive As IMcDocumentView, ByVal newActive As IMcDocumentView) Implements IMcDocumentView.OnActivate
+        End Sub
+
+        Public Sub OnDeactivate(ByVal oldActive As IMcDocumentView, ByVal newActive As IMcDocumentView) Implements IMcDocumentView.OnDeactivate
+        End Sub
+
+        Public Sub ViewOnClose() Implements IMcDocumentView.OnClose
+        End Sub
+
+        Public Sub OnViewSettingsChanged(ByVal sender As Object, ByVal e As ViewSettingsChangedEventArgs) Implements IMcDocumentView.OnViewSettingsChanged
+        End Sub
     End Class
 
     ''' <summary>The command behind a markup panel: shows the panel's control, made once.</summary>
@@ -245,4 +293,28 @@ Public Class MainWindow
             If made Then _window.GiveApplication(_panel)
         End Sub
     End Class
+
+    Private Sub OpenFolderClick(ByVal sender As Object, ByVal e As EventArgs)
+        Using dlg As New FolderBrowserDialog()
+            If dlg.ShowDialog(Me) = DialogResult.OK Then OpenSet(New String() {dlg.SelectedPath})
+        End Using
+    End Sub
+
+    Private Sub OpenFilesClick(ByVal sender As Object, ByVal e As EventArgs)
+        Using dlg As New OpenFileDialog With {.Multiselect = True, .Filter = "Image sets and images|*.mcs;*.png;*.tif;*.tiff;*.bmp;*.jpg;*.jpeg|All files|*.*"}
+            If dlg.ShowDialog(Me) = DialogResult.OK Then OpenSet(If(dlg.FileNames.Length = 1, CObj(dlg.FileName), dlg.FileNames))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Opens a set file, a folder or several files (an array) through the document controllers,
+    ''' in a window with the view that the document's controller makes.
+    ''' </summary>
+    Public Function OpenSet(ByVal source As Object) As McWindow
+        Dim doc As IMcDocument = _app.Controllers.LoadDocument(source)
+        If doc Is Nothing Then Return Nothing
+        Dim window As McWindow = _app.Windows.Add(_app.Controllers.CreateDocumentView(doc))
+        window.Text = doc.DisplayName
+        Return window
+    End Function
 End Class

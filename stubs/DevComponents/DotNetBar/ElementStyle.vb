@@ -21,11 +21,20 @@ Namespace DevComponents.DotNetBar
         Public Property TextColor As System.Drawing.Color
         Public Property BackColorSchemePart As eColorSchemePart
         Public Property BackColor2SchemePart As eColorSchemePart
-        Public Property BackColorGradientAngle As Integer
         Public Property BorderColorSchemePart As eColorSchemePart
         Public Property TextColorSchemePart As eColorSchemePart
         Public Property CornerDiameter As Integer
         Public Property TextAlignment As eStyleTextAlignment
         Public Property TextLineAlignment As eStyleTextAlignment
+
+        Public Property BackColor2 As System.Drawing.Color
+        Public Property BackColorGradientAngle As Integer
+
+        ''' <summary>Back to the default look.</summary>
+        Public Sub Reset()
+            BackColor = System.Drawing.Color.Empty
+            BackColor2 = System.Drawing.Color.Empty
+            BackColorGradientAngle = 0
+        End Sub
     End Class
 End Namespace

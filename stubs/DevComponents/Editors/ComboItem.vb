@@ -21,5 +21,6 @@ Namespace DevComponents.Editors
         Public Overrides Function ToString() As String
             Return Text
         End Function
+
     End Class
 End Namespace

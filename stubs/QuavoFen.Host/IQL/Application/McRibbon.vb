@@ -39,5 +39,12 @@ Namespace QuavoFen.IQL.Application
                 BindItems(app, i.SubItems)
             Next
         End Sub
+
+        ''' <summary>The ribbon's tabs by name (their visibility).</summary>
+        Public ReadOnly Property Items As New McRibbonItems()
+        Public Property TabGroupsVisible As Boolean
+
+        Public Sub RecalcLayout()
+        End Sub
     End Class
 End Namespace

@@ -64,6 +64,19 @@ Namespace QuavoFen.IQL.Engine
                 BlackLevel = value
             End Set
         End Property
+
+        ''' <summary>The count of the tables: the stand-in has the one.</summary>
+        Public ReadOnly Property Count As Integer
+            Get
+                Return 1
+            End Get
+        End Property
+
+        Default Public ReadOnly Property Item(ByVal index As Integer) As McLookupTable
+            Get
+                Return Me
+            End Get
+        End Property
     End Class
 
 End Namespace

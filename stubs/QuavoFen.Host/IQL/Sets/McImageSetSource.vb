@@ -1,12 +1,29 @@
-' Stand-in for the host's McImageSetSource: one image of an image set and its location.
+' Stand-in for the host's source of an image set: an image and the frame of it at a location.
 Namespace QuavoFen.IQL.Sets
     Public Class McImageSetSource
-        Public Sub New(ByVal location As McImageSetLocation, ByVal image As QuavoFen.IQL.Engine.McImage)
-            Me.Location = location
-            Me.Image = image
+        Public Property Image As QuavoFen.IQL.Engine.McImage
+        Public Property FrameIndex As Integer
+        ''' <summary>The position of the source in the set, one entry per dimension (frames aside).</summary>
+        Public Property Position As Integer()
+
+        ''' <summary>The frame of the image at the location (its date and stage position).</summary>
+        Public ReadOnly Property Frame As QuavoFen.IQL.Engine.McFrame
+            Get
+                Return Image.Frame(FrameIndex)
+            End Get
+        End Property
+
+        Public Sub New()
         End Sub
 
-        Public ReadOnly Property Location As McImageSetLocation
-        Public ReadOnly Property Image As QuavoFen.IQL.Engine.McImage
+        ''' <summary>A source of an image at a location given whole.</summary>
+        Public Sub New(ByVal location As McImageSetLocation, ByVal image As QuavoFen.IQL.Engine.McImage)
+            Me.Image = image
+            Dim p(McImageSet.DimensionCount - 1) As Integer
+            For d As Integer = 1 To McImageSet.DimensionCount - 1
+                p(d) = location.Value(CType(d, mcImageSetDimensions))
+            Next
+            Position = p
+        End Sub
     End Class
 End Namespace

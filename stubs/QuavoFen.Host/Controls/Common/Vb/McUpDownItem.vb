@@ -66,5 +66,10 @@ Namespace QuavoFen.Controls.Common.Vb
             p.Controls.Add(t)
             Return p
         End Function
+        Public Property AutoCollapseOnClick As Boolean
+        Public Property GlobalItem As Boolean
+        Public Property Image As System.Drawing.Image
+        Public Property ImageFixedSize As System.Drawing.Size
+        Private _initializing As Boolean
     End Class
 End Namespace
