@@ -94,6 +94,14 @@ Namespace QuavoFen.IQL.Application
         Public Shared Function FromCommand(ByVal command As DevComponents.DotNetBar.Command) As McCommand
             Return TryCast(command, McCommand)
         End Function
+
+        ''' <summary>The check state a toggling command is set to (both spellings the callers use).</summary>
+        Public Enum mcCheckState
+            mcUnchecked = 0
+            mcChecked = 1
+            cUnchecked = mcUnchecked
+            cChecked = mcChecked
+        End Enum
     End Class
 
     ''' <summary>The commands of the application, by name.</summary>
