@@ -225,6 +225,11 @@ Public Class MainWindow
         Protected Overrides Sub OnExecuted(ByVal commandSource As DevComponents.DotNetBar.ICommandSource, ByVal e As EventArgs)
             Dim made As Boolean = _panel Is Nothing
             If made Then _panel = CType(Activator.CreateInstance(McAddIn.FindType(_type)), Control)
+            If made AndAlso TypeOf _panel Is QuavoFen.Controls.Common.Vb.McUserControlPanel Then
+                ' A host panel joins the application's panels under the command's name, which attaches it.
+                _window._app.Panels.Add(_panel, Name, Text)
+                Return
+            End If
             _window.ShowPanel(_panel)
             If made Then _window.GiveApplication(_panel)
         End Sub

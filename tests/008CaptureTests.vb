@@ -210,8 +210,8 @@ Public Class CaptureTests
         Try
             Dim addin As McAddInCaptureControls = CType(app.AddIns.ItemObject(ProgId), McAddInCaptureControls)
             Assert.Equal(0, addin.CurrentDevicesInfo.Count)
-            Dim panel As New McCapturePanel()
-            app.Panels.Add(panel, "Simulation", "Simulation")
+            app.Commands("Simulation").Execute()
+            Dim panel As McCapturePanel = CType(app.Panels.Control("Simulation"), McCapturePanel)
             Dim form As New Form()
             form.Controls.Add(panel)
             form.Show()
@@ -242,6 +242,22 @@ Public Class CaptureTests
             Assert.Equal("Bench camera", addin.CaptDeviceSetup.GetDeviceInfo(0).Name)
         Finally
             form.Close()
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+    <Fact>
+    Public Sub LongExposureShowsItsStatusWindowUntilTheSnapCompletes()
+        Dim addin As McAddInCaptureControls = Nothing
+        Dim app As McApplication = StartWithCamera(addin)
+        Try
+            Assert.True(addin.OpenDevice(-1, True))
+            addin.GetDevice(-1).Attributes(mcCaptAttrIDs.mcCaptAttrExposure).Value = 1200.0
+            Assert.True(addin.Acquire(-1, False))
+            Assert.Single(Application.OpenForms.OfType(Of frmExposureStatus)())
+            Assert.True(WaitFor(Function() Not addin.IsAcquiring(-1)))
+            Assert.Empty(Application.OpenForms.OfType(Of frmExposureStatus)())
+        Finally
+            addin.GetDevice(-1).Attributes(mcCaptAttrIDs.mcCaptAttrExposure).Value = 20.0
             QuavoFen.Start.Program.Shutdown(app)
         End Try
     End Sub
