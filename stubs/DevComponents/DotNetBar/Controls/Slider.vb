@@ -11,7 +11,6 @@ Namespace DevComponents.DotNetBar.Controls
             End Get
         End Property
 
-        Public Overrides Property Text As String
 
         Public Shadows Property Value As Integer
             Get
