@@ -52,6 +52,11 @@ Public Class CaptureTests
         Return CType(parent.Controls.Find(name, True).First(), T)
     End Function
 
+    ''' <summary>The mean green level of a frame's first row (whole periods of the moving pattern).</summary>
+    Private Shared Function RowLevel(ByVal b As Drawing.Bitmap) As Double
+        Return Enumerable.Range(0, b.Width).Average(Function(x) CDbl(b.GetPixel(x, 0).G))
+    End Function
+
     Private Shared Function LastWindowImage(ByVal app As McApplication) As QuavoFen.IQL.Engine.McImage
         Return CType(app.Windows.Cast(Of McWindow).Last().DocumentView.Control, QuavoFen.IQL.Display.Viewer.McView).ImageToDisplay
     End Function
@@ -194,11 +199,12 @@ Public Class CaptureTests
             Assert.True(addin.OpenDevice(-1, True))
             app.Commands("CameraSettings").Execute()
             Dim panel As McCapturePanel = app.Panels.Keys.Select(Function(k) app.Panels.Control(k)).OfType(Of McCapturePanel)().Single()
-            Dim before As Integer = addin.GetDevice(-1).MakeFrame(False).Bitmaps(0).GetPixel(10, 10).G
-            Dim nud As QuavoFen.Controls.Common.Vb.McNumericUpDownForm = Find(Of QuavoFen.Controls.Common.Vb.McNumericUpDownForm)(panel, "nudExpTime")
-            nud.Value = 10
-            Assert.True(WaitFor(Function() Exposure(addin) = 10.0), nud.Value & "|" & nud.Minimum & "|" & nud.Maximum & "|" & Exposure(addin) & "|" & nud.Visible & String.Join(";", app.Errors))
-            Assert.True(addin.GetDevice(-1).MakeFrame(False).Bitmaps(0).GetPixel(10, 10).G < before)
+            Dim target As Double = If(Exposure(addin) > 15.0, 10.0, 30.0)
+            Dim before As Double = RowLevel(addin.GetDevice(-1).MakeFrame(False).Bitmaps(0))
+            Find(Of QuavoFen.Controls.Common.Vb.McNumericUpDownForm)(panel, "nudExpTime").Value = CDec(target)
+            Assert.True(WaitFor(Function() Exposure(addin) = target))
+            Dim after As Double = RowLevel(addin.GetDevice(-1).MakeFrame(False).Bitmaps(0))
+            Assert.Equal(target > 15.0, after > before)
         Finally
             QuavoFen.Start.Program.Shutdown(app)
         End Try
