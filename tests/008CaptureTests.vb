@@ -18,11 +18,16 @@ Public Class CaptureTests
         Return condition()
     End Function
 
-    ''' <summary>Starts the program and turns simulation on (as the capture panel's button does).</summary>
-    Private Shared Function StartWithCamera(ByRef addin As McAddInCaptureControls) As McApplication
+    ''' <summary>
+    ''' Starts the program and turns simulation on (as the capture panel's button does).
+    ''' Unless told to keep them, the capture settings start from their defaults (Reset), whatever
+    ''' an earlier run saved.
+    ''' </summary>
+    Private Shared Function StartWithCamera(ByRef addin As McAddInCaptureControls, Optional ByVal keepSettings As Boolean = False) As McApplication
         Dim app As McApplication = QuavoFen.Start.Program.Start()
         app.Settings("QuavoFen.Addins.Capture", "Global").Set("EnableSimulation", True)
         addin = CType(app.AddIns.ItemObject(ProgId), McAddInCaptureControls)
+        If Not keepSettings Then app.Commands("CameraReset").Execute()
         Return app
     End Function
 
@@ -129,6 +134,7 @@ Public Class CaptureTests
             Assert.True(WaitFor(Function() app.Windows.Count = windows + 1))
             Assert.Equal(3, LastWindowImage(app).FrameCount)
         Finally
+            If addin.CaptOption("Movie") Then app.Commands("CameraMovie").Execute()
             QuavoFen.Start.Program.Shutdown(app)
         End Try
     End Sub
@@ -158,7 +164,7 @@ Public Class CaptureTests
     End Sub
 
     <Fact>
-    Public Sub QuickCommandsStepExposureAndGain()
+    Public Sub QuickCommandsStepExposureAndGainAndRunAutoExposureAndWhiteBalance()
         Dim addin As McAddInCaptureControls = Nothing
         Dim app As McApplication = StartWithCamera(addin)
         Try
@@ -169,6 +175,11 @@ Public Class CaptureTests
             app.Commands("CameraGainUp").Execute()
             Assert.Equal(exp + 1, Exposure(addin))
             Assert.Equal(gain + 1, CDbl(addin.GetDevice(-1).Attributes(mcCaptAttrIDs.mcCaptAttrGain).Value))
+            app.Commands("CameraAutoExp").Execute()
+            Assert.InRange(RowLevel(addin.GetDevice(-1).MakeFrame(False).Bitmaps(0)), 108.0, 148.0)
+            addin.GetDevice(-1).Attributes(mcCaptAttrIDs.mcCaptAttrWhiteBalance).Value = New Double() {0.5, 1.0, 1.0}
+            app.Commands("CameraWhiteBalance").Execute()
+            Assert.InRange(CType(addin.GetDevice(-1).Attributes(mcCaptAttrIDs.mcCaptAttrWhiteBalance).Value, Double())(0), 0.9, 1.1)
         Finally
             QuavoFen.Start.Program.Shutdown(app)
         End Try
@@ -181,7 +192,7 @@ Public Class CaptureTests
         Assert.True(addin.OpenDevice(-1, True))
         addin.GetDevice(-1).Attributes(mcCaptAttrIDs.mcCaptAttrExposure).Value = 77.0
         QuavoFen.Start.Program.Shutdown(app)
-        app = StartWithCamera(addin)
+        app = StartWithCamera(addin, keepSettings:=True)
         Try
             Assert.Equal(77.0, Exposure(addin))
             app.Commands("CameraReset").Execute()

@@ -52,7 +52,7 @@ Namespace QuavoFen.IQL.Application
         Public ReadOnly Property Path(Optional ByVal type As mcPathType = mcPathType.mcPathApp) As String
             Get
                 Select Case type
-                    Case mcPathType.mcPathCurrSettings, mcPathType.mcUserInfoPath, mcPathType.mcUserConfigPath, mcPathType.mcPathTypeCalibrations, mcPathType.Settings
+                    Case mcPathType.mcPathCurrSettings, mcPathType.mcPathInitialization, mcPathType.mcUserInfoPath, mcPathType.mcUserConfigPath, mcPathType.mcPathTypeCalibrations, mcPathType.Settings
                         Dim dir As String = System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "QuavoFen", "Settings")
                         System.IO.Directory.CreateDirectory(dir)
                         Return dir & System.IO.Path.DirectorySeparatorChar
@@ -84,9 +84,9 @@ Namespace QuavoFen.IQL.Application
             Return Settings(moduleName, section)
         End Function
 
-        Private ReadOnly Property InteropPath As String Implements Interop.McApplication.Path
+        Private ReadOnly Property InteropPath(Optional ByVal type As mcPathType = mcPathType.mcPathApp) As String Implements Interop.McApplication.Path
             Get
-                Return Path(mcPathType.mcPathApp)
+                Return Path(type)
             End Get
         End Property
 

@@ -46,6 +46,8 @@ Namespace QuavoFen.IQL.Capture
         Public ReadOnly Property Max As Object Implements IMcCaptDevAttribute2.Max
         Public ReadOnly Property [Step] As Object Implements IMcCaptDevAttribute2.Step
         Public Property Lock As Boolean Implements IMcCaptDevAttribute2.Lock
+        ''' <summary>A command or a reading of the device (not a setting): settings files leave it out.</summary>
+        Public Property IsCommand As Boolean
         Public ReadOnly Property SupportPvw As Boolean Implements IMcCaptDevAttribute2.SupportPvw
 
         Public ReadOnly Property PvwDefault As Object Implements IMcCaptDevAttribute2.PvwDefault

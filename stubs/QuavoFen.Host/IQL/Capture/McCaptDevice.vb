@@ -42,9 +42,9 @@ Namespace QuavoFen.IQL.Capture
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrBitsPerPixel, "BitDepth", 0, 0, 0, 1, New Object() {8}, New String() {"8 bit"}, False, 12))
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrFrameRegion, "Region", New Integer() {0, 0, FullWidth - 1, FullHeight - 1}, New Integer() {0, 0, 0, 0}, New Integer() {FullWidth - 1, FullHeight - 1, FullWidth - 1, FullHeight - 1}, 1, supportPvw:=False))
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrWhiteBalance, "WhiteBalance", New Double() {1.0, 1.0, 1.0}, New Double() {0.1, 0.1, 0.1}, New Double() {4.0, 4.0, 4.0}, 0.01, supportPvw:=False))
-                .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrAutoExpCmd, "AutoExposure", 0, supportPvw:=False))
-                .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrWhiteBalCmd, "WhiteBalanceCmd", 0, supportPvw:=False))
-                .Add(New McCaptDevAttribute(Me, CType(200, mcCaptAttrIDs), "Preview FPS", 0.0, supportPvw:=False))
+                .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrAutoExpCmd, "AutoExposure", 0, supportPvw:=False) With {.IsCommand = True})
+                .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrWhiteBalCmd, "WhiteBalanceCmd", 0, supportPvw:=False) With {.IsCommand = True})
+                .Add(New McCaptDevAttribute(Me, CType(200, mcCaptAttrIDs), "Preview FPS", 0.0, supportPvw:=False) With {.IsCommand = True})
             End With
         End Sub
 
@@ -106,6 +106,10 @@ Namespace QuavoFen.IQL.Capture
 
         Friend Sub OnAttributeChanged(ByVal attr As McCaptDevAttribute, ByVal prop As mcCaptDevAttributeProp)
             If _capture IsNot Nothing Then _capture.OnAttributeChanged(Me, attr, CInt(prop))
+            ' The command attributes run when they are set to a command (not 0).
+            If prop <> mcCaptDevAttributeProp.mcCaptDevAttributePropValue Then Return
+            If attr.AttrID = mcCaptAttrIDs.mcCaptAttrAutoExpCmd AndAlso CInt(attr.Value) <> 0 Then AutoExpose()
+            If attr.AttrID = mcCaptAttrIDs.mcCaptAttrWhiteBalCmd AndAlso CInt(attr.Value) <> 0 Then WhiteBalance()
         End Sub
 
         Private Function Num(ByVal id As mcCaptAttrIDs, ByVal preview As Boolean) As Double
@@ -151,6 +155,35 @@ Namespace QuavoFen.IQL.Capture
             bmp.Dispose()
             Return img
         End Function
+
+        ''' <summary>The mean red, green and blue levels of a frame.</summary>
+        Private Function MeanLevels(ByVal img As McImage) As Double()
+            Dim b As Bitmap = img.Bitmaps(0)
+            Dim sum(2) As Double, n As Integer = 0
+            For y As Integer = 0 To b.Height - 1 Step Math.Max(1, b.Height \ 32)
+                For x As Integer = 0 To b.Width - 1
+                    Dim c As Color = b.GetPixel(x, y)
+                    sum(0) += c.R : sum(1) += c.G : sum(2) += c.B
+                    n += 1
+                Next
+            Next
+            Return New Double() {sum(0) / n, sum(1) / n, sum(2) / n}
+        End Function
+
+        ''' <summary>Auto exposure: the exposure that brings the mean level of a frame to mid grey (128).</summary>
+        Private Sub AutoExpose()
+            Dim level As Double = MeanLevels(MakeFrame(False))(1)
+            Dim exposure As McCaptDevAttribute = Attributes(mcCaptAttrIDs.mcCaptAttrExposure)
+            exposure.Value = CDbl(exposure.Value) * 128.0 / Math.Max(1.0, level)
+        End Sub
+
+        ''' <summary>White balance: gains that make the mean red and blue levels of a frame equal the green one.</summary>
+        Private Sub WhiteBalance()
+            Dim m As Double() = MeanLevels(MakeFrame(False))
+            Dim wbAttr As McCaptDevAttribute = Attributes(mcCaptAttrIDs.mcCaptAttrWhiteBalance)
+            Dim wb As Double() = CType(wbAttr.Value, Double())
+            wbAttr.Value = New Double() {wb(0) * m(1) / Math.Max(1.0, m(0)), wb(1), wb(2) * m(1) / Math.Max(1.0, m(2))}
+        End Sub
 
         Private Shared Function ToByte(ByVal v As Double) As Byte
             Return CByte(Math.Max(0.0, Math.Min(255.0, v)))

@@ -53,7 +53,7 @@ Namespace QuavoFen.IQL.Capture
         Public Sub Save(ByVal path As String)
             Dim root As New XElement("CaptureSettings", New XAttribute("device", _device.DevName))
             For Each a As McCaptDevAttribute In _device.Attributes
-                If a.Value Is Nothing Then Continue For
+                If a.Value Is Nothing OrElse a.IsCommand Then Continue For
                 root.Add(New XElement("Attribute", New XAttribute("id", CInt(a.AttrID)), New XAttribute("type", a.Value.GetType().AssemblyQualifiedName),
                                       New XAttribute("value", Text(a.Value)), New XAttribute("pvw", Text(a.PvwValue))))
             Next

@@ -38,9 +38,9 @@ Namespace QuavoFen.IQL.Capture
         cmInputGammaRed = 54
         mcCaptAttrExpBinningAdjust = 56
         mcCaptAttrWhiteBalance = 72
-        mcCaptAttrWhiteBal = 72
         mcCaptAttrIDIWhiteBalance = 72
         mcCaptAttrWhiteBalCmd = 73
+        mcCaptAttrWhiteBal = 73
         mcCaptAttrClsauto_wb_cmd = 73
         mcCaptAttrDynARCmd = 74
         mcCaptAttrDynAECmd = 75

@@ -9,7 +9,7 @@ Namespace QuavoFen.IQL.Application.Interop
         ReadOnly Property AddIns As McAddIns
         ReadOnly Property Commands As McCommands
         Function Settings(ByVal moduleName As String, ByVal section As String) As McSettings
-        ReadOnly Property Path As String
+        ReadOnly Property Path(Optional ByVal type As mcPathType = mcPathType.mcPathApp) As String
         ReadOnly Property Windows As McWindows
         ReadOnly Property Engines As McEngines
         ReadOnly Property Controllers As McControllers
