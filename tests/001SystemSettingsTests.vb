@@ -400,7 +400,7 @@ Public Class SystemSettingsTests
         Dim first As McSpatialCalib = NewCalib("Test first", 1)
         Dim second As McSpatialCalib = NewCalib("Test second", 1)
         Dim file As String = Path.Combine(_temp, "cals.txt")
-        IO.File.WriteAllLines(file, {"Test load lens,Test first", "Test load lens,Test second", "", "Test load lens,ActiveCameraLensName"})
+        System.IO.File.WriteAllLines(file, {"Test load lens,Test first", "Test load lens,Test second", "", "Test load lens,ActiveCameraLensName"})
         Dim read As New LensCalibrations()
         read.Load(file, False)
         Assert.Same(first, read.GetCal(lens))

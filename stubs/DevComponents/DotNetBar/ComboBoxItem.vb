@@ -96,5 +96,8 @@ Namespace DevComponents.DotNetBar
             _expanded = value
             RaiseEvent ExpandChange(Me, EventArgs.Empty)
         End Sub
+        Public Property CanCustomize As Boolean = True
+        Public Property KeyTips As String = ""
+        Public Property AlwaysShowCaption As Boolean
     End Class
 End Namespace

@@ -6,5 +6,6 @@ Namespace DevComponents.DotNetBar
         Public Property Control As System.Windows.Forms.Control
         Public Property AllowItemResize As Boolean
         Public Property MenuVisibility As eMenuVisibility
+        Public Property GlobalItem As Boolean
     End Class
 End Namespace

@@ -13,6 +13,9 @@ Namespace QuavoFen.IQL.Application
         Public Sub New()
             _this = Me
             AddIns = New McAddIns(Me)
+            ' the host's own commands that the parts run by name
+            Commands.Register("Adjust.ImageSet.ExtractDimension", New QuavoFen.Commands.ImageSet.ExtractDimension())
+            Commands.Register("View.Configure", New QuavoFen.Commands.Window.Configure())
         End Sub
 
         Public Shared ReadOnly Property ThisApplication As McApplication
@@ -190,6 +193,7 @@ Namespace QuavoFen.IQL.Application
 
 
         Public Property Title As String = "QuavoFen"
+        Public ReadOnly Property StatusBar As New McStatusBar()
 
         ''' <summary>Raised before the application shuts down; a handler may cancel.</summary>
         Public Event BeforeShutdown(ByRef Cancel As Boolean)
@@ -200,6 +204,45 @@ Namespace QuavoFen.IQL.Application
             Return cancel
         End Function
 
+        Public ReadOnly Property Documents As New McDocuments()
+        Public ReadOnly Property McObjects As New McObjects()
+        Public ReadOnly Property FileDialogs As New McFileDialogs()
+        Public ReadOnly Property AuditTrail As New McAuditTrail()
+        ''' <summary>The active document window (as the scripting interface names it).</summary>
+        Public ReadOnly Property ActiveWindowEx As McWindow
+            Get
+                Return Windows.ActiveWindow
+            End Get
+        End Property
+
+        ''' <summary>The active document window.</summary>
+        Public ReadOnly Property ActiveWindow As McWindow
+            Get
+                Return Windows.ActiveWindow
+            End Get
+        End Property
+
+        ''' <summary>The image of the active document, else the one the engine was given (a set view's image).</summary>
+        Public Shadows Property ActiveImage As QuavoFen.IQL.Engine.McImage
+            Get
+                Return If(MyBase.ActiveImage, Engine.ActiveImage)
+            End Get
+            Set(ByVal value As QuavoFen.IQL.Engine.McImage)
+                Engine.ActiveImage = value
+            End Set
+        End Property
+
+        ''' <summary>The entry that stands for some data in the object manager (McObjects).</summary>
+        Public Function McObject(ByVal data As Object) As IMcObject
+            Return McObjects.Find(data)
+        End Function
+
+        ''' <summary>Notices of the program's state (a command waiting for a file, failed), kept for the session.</summary>
+        Public ReadOnly Property SpecialNotifies As New List(Of mcSpecialNotifyCodes)
+
+        Public Sub SendSpecialNotify(ByVal code As mcSpecialNotifyCodes, ByVal data As Object)
+            SpecialNotifies.Add(code)
+        End Sub
         Public Event AfterInitialize(ByVal Starting As Boolean)
         Public Event SelectedDataChanged(ByVal Flags As IMcData.DataTypes)
         Public Event BeforeImportSettings(ByVal sender As Object, ByVal args As ImportSettingsArgs)

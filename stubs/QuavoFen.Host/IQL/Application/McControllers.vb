@@ -1,5 +1,7 @@
-' Stand-in for the host's document controllers: makes document views by view name (a part may
-' register its view's maker; otherwise the host's plain McView), and lists the image file formats.
+' Stand-in for the host's document controllers: the connected add-ins that implement
+' IMcDocumentController, asked in order of priority, for documents and their views; makes
+' document views by view name (a part may register its view's maker; otherwise the host's plain
+' McView), and lists the image file formats.
 Namespace QuavoFen.IQL.Application
     Public Class McControllers
         Private ReadOnly _makers As New Dictionary(Of String, Func(Of Object, IMcDocumentView))(StringComparer.OrdinalIgnoreCase)
@@ -31,5 +33,53 @@ Namespace QuavoFen.IQL.Application
                 d(f(0)) = f(1)
             Next
         End Sub
+
+        Public ReadOnly Property Items As IEnumerable(Of IMcDocumentController)
+            Get
+                Return McApplication.ThisApplication.AddIns.Connected.Select(Function(a) TryCast(a.Object, IMcDocumentController)).Where(Function(c) c IsNot Nothing).OrderByDescending(Function(c) c.Priority).ToList()
+            End Get
+        End Property
+
+        ''' <summary>The document the first controller that takes the data makes of it (kept in Documents).</summary>
+        Public Function CreateDocument(ByVal data As Object) As IMcDocument
+            For Each c As IMcDocumentController In Items
+                Dim d As IMcDocument = c.CreateDocument(data)
+                If d IsNot Nothing Then
+                    McApplication.ThisApplication.Documents.Add(d)
+                    Return d
+                End If
+            Next
+            Return Nothing
+        End Function
+
+        ''' <summary>A view of the document from the first controller that makes one.</summary>
+        Public Function CreateDocumentView(ByVal document As IMcDocument, Optional ByVal view As String = "") As IMcDocumentView
+            For Each c As IMcDocumentController In Items
+                Dim v As IMcDocumentView = c.CreateDocumentView(document, view)
+                If v IsNot Nothing Then Return v
+            Next
+            Return CreateDocumentView(CObj(document), view)
+        End Function
+
+        ''' <summary>The document the first controller that opens the source (a file, a folder, several files) makes.</summary>
+        Public Function LoadDocument(ByVal source As Object) As IMcDocument
+            For Each c As IMcDocumentController In Items
+                Dim d As IMcDocument = c.LoadDocument(source)
+                If d IsNot Nothing Then
+                    McApplication.ThisApplication.Documents.Add(d)
+                    Return d
+                End If
+            Next
+            Return Nothing
+        End Function
+
+        ''' <summary>The experiment the first experiment controller that opens the file makes.</summary>
+        Public Function LoadExperiment(ByVal source As Object) As IMcExperiment
+            For Each c As IMcExperimentController In McApplication.ThisApplication.AddIns.Connected.Select(Function(a) TryCast(a.Object, IMcExperimentController)).Where(Function(x) x IsNot Nothing)
+                Dim e As IMcExperiment = c.LoadExperiment(source)
+                If e IsNot Nothing Then Return e
+            Next
+            Return Nothing
+        End Function
     End Class
 End Namespace

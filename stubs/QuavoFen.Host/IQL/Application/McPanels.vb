@@ -79,5 +79,12 @@ Namespace QuavoFen.IQL.Application
             Dim c As Control = Control(key)
             If c IsNot Nothing Then c.Tag = image
         End Sub
+
+        ''' <summary>The control under this key, or Nothing when it is not open.</summary>
+        Default Public ReadOnly Property Item(ByVal key As String) As Control
+            Get
+                Return Control(key)
+            End Get
+        End Property
     End Class
 End Namespace

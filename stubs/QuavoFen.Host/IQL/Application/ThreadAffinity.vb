@@ -3,5 +3,9 @@ Namespace QuavoFen.IQL.Application
     Public Enum ThreadAffinity
         Any = 0
         STA = 1
+        Background = 2
+        None = Any
+        UserInterface = STA
+        AMC = 2
     End Enum
 End Namespace
