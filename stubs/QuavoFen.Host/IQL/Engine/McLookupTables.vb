@@ -30,5 +30,12 @@ Namespace QuavoFen.IQL.Engine
                 _tables(0).DisplayTint = value
             End Set
         End Property
+
+        ''' <summary>Best fit: every table back to its levels (the mode's reset).</summary>
+        Public Sub Reset(ByVal mode As mcLutResetMode)
+            For Each t As McLookupTable In _tables
+                t.Reset(mode)
+            Next
+        End Sub
     End Class
 End Namespace

@@ -257,6 +257,9 @@ Namespace QuavoFen.IQL.Features
             Next
             Return New McDisplayedObjects(objs)
         End Function
+
+        ''' <summary>The overlay that shows the features on the views added to it.</summary>
+        Public ReadOnly Property AutoDisplayOverlay As New QuavoFen.IQL.Display.Overlays.McGraphOverlay("AutoDisplay")
     End Class
 
 End Namespace

@@ -14,6 +14,7 @@ Namespace QuavoFen.IQL.Operations
     Public Enum mcCompositeHostSourceStatusFlags
         mcchssfNone = 0
         mcchssfMissing = 1
+        mcCompositeHostSourceUnavailable = 1
         mcchssfShowAsDisabled = 2
     End Enum
 

@@ -42,14 +42,17 @@ Namespace QuavoFen.Controls.Common.Vb
                 If _value.Equals(v) Then Return
                 _value = v
                 If _box IsNot Nothing Then _box.Text = If(Single.IsNaN(v), "", v.ToString())
-                RaiseEvent ValueChanged(Me, EventArgs.Empty)
+                If Not _initializing Then RaiseEvent ValueChanged(Me, EventArgs.Empty)
             End Set
         End Property
 
+        ' While the designer sets it up (BeginInit to EndInit) a value change tells nobody.
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+            _initializing = True
         End Sub
 
         Public Sub EndInit() Implements ISupportInitialize.EndInit
+            _initializing = False
         End Sub
 
         Private _box As TextBox
@@ -71,5 +74,9 @@ Namespace QuavoFen.Controls.Common.Vb
         Public Property Image As System.Drawing.Image
         Public Property ImageFixedSize As System.Drawing.Size
         Private _initializing As Boolean
+
+        Public ReadOnly Property BackgroundStyle As New DevComponents.DotNetBar.ElementStyle()
+        Public ReadOnly Property TitleStyle As New DevComponents.DotNetBar.ElementStyle()
+        Public Property ItemSpacing As Integer
     End Class
 End Namespace
