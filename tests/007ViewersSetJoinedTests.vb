@@ -22,6 +22,7 @@ Public Class ViewersSetJoinedTests
         For Each w As McWindow In _app.Windows.Cast(Of McWindow)().ToList()
             w.Close()
         Next
+        _window.Close()
         QuavoFen.Start.Program.Shutdown(_app)
         Directory.Delete(_dir, True)
     End Sub
