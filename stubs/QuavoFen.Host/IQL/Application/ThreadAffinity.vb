@@ -4,6 +4,8 @@ Namespace QuavoFen.IQL.Application
         Any = 0
         STA = 1
         Background = 2
+        None = Any
+        UserInterface = STA
         AMC = 2
     End Enum
 End Namespace
