@@ -8,13 +8,13 @@ Namespace QuavoFen.IQL.Application
         ''' <summary>The dimensions of a set a view can show itself (same numbers as the set's dimensions).</summary>
         Public Enum mcViewDimension
             None = -1
-            Frames = 0
-            C = 1
-            McChannels = 1
-            T = 2
-            Z = 3
-            Site = 4
-            XY = 5
+            C = 0
+            McChannels = 0
+            Z = 1
+            XY = 2
+            Site = 3
+            T = 4
+            Frames = 7
         End Enum
 
         Public Event StartPlaying As EventHandler

@@ -115,7 +115,7 @@ Namespace QuavoFen.IQL.Sets
             Dim bestDistance As Integer = Integer.MaxValue
             For Each s As McImageSetSource In _sources
                 Dim d As Integer = 0
-                For i As Integer = 1 To DimensionCount - 1
+                For i As Integer = 0 To DimensionCount - 2
                     d += Math.Abs(s.Position(i) - want(i))
                 Next
                 If d < bestDistance Then
@@ -161,7 +161,7 @@ Namespace QuavoFen.IQL.Sets
         Public ReadOnly Property IsComplete As Boolean
             Get
                 Dim n As Integer = 1
-                For d As Integer = 1 To DimensionCount - 1
+                For d As Integer = 0 To DimensionCount - 2
                     n *= Math.Max(1, GetDimensionLength(CType(d, mcImageSetDimensions), _current))
                 Next
                 Return _sources.Count >= n

@@ -20,7 +20,7 @@ Namespace QuavoFen.IQL.Sets
         Public Sub New(ByVal location As McImageSetLocation, ByVal image As QuavoFen.IQL.Engine.McImage)
             Me.Image = image
             Dim p(McImageSet.DimensionCount - 1) As Integer
-            For d As Integer = 1 To McImageSet.DimensionCount - 1
+            For d As Integer = 0 To McImageSet.DimensionCount - 2
                 p(d) = location.Value(CType(d, mcImageSetDimensions))
             Next
             Position = p

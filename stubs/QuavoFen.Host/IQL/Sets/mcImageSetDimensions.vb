@@ -1,35 +1,36 @@
-' Stand-in for the host's image-set dimensions. The parts name them under several spellings;
-' each spelling here is the same dimension.
+' Stand-in for the host's image-set dimensions, numbered as the parts' code reads them (channel 0,
+' Z 1, scan 2, site 3, time 4, user 5 and 6; the frames of a source image last). The parts name
+' them under several spellings; each spelling here is the same dimension.
 Namespace QuavoFen.IQL.Sets
     Public Enum mcImageSetDimensions
-        McImageSetFrames = 0
-        McImageSetChannels = 1
-        McChannels = 1
-        Channel = 1
-        msdChannel = 1
-        mcSetX = 1
-        McTimePoints = 2
-        Time = 2
-        msdDate = 2
-        mcImageSetDimensionTime = 2
-        McZSlice = 3
-        ZPosition = 3
-        msdPositionZ = 3
-        McSites = 4
-        Site = 4
-        msdSite = 4
-        McScan = 5
-        msdPositionXY = 5
-        McDimensionUser1 = 6
-        msdUser1 = 6
-        McDimensionUser2 = 7
-        msdUser2 = 7
+        McImageSetChannels = 0
+        McChannels = 0
+        msdChannel = 0
+        mcSetX = 0
+        Channel = 0
+        mcisdChannel = 0
+        mcisdLuminaires = 0
+        mcImageSetDimensionColor = 0
+        McZSlice = 1
+        msdPositionZ = 1
+        ZPosition = 1
+        mcisdFocalPlanes = 1
+        McScan = 2
+        msdPositionXY = 2
+        McSites = 3
+        msdSite = 3
+        Site = 3
+        mcisdPositions = 3
+        McTimePoints = 4
+        msdDate = 4
+        mcImageSetDimensionTime = 4
+        Time = 4
+        mcisdTimes = 4
+        McDimensionUser1 = 5
+        msdUser1 = 5
+        McDimensionUser2 = 6
+        msdUser2 = 6
+        McImageSetFrames = 7
         DimImagePage = 7
-        mcisdChannel = 1
-        mcisdLuminaires = 1
-        mcImageSetDimensionColor = 1
-        mcisdTimes = 2
-        mcisdFocalPlanes = 3
-        mcisdPositions = 4
     End Enum
 End Namespace

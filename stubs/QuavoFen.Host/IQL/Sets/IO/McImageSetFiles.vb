@@ -7,7 +7,7 @@ Imports QuavoFen.IQL.Engine
 Namespace QuavoFen.IQL.Sets.IO
     Public Class McImageSetFiles
         Public Shared ReadOnly ImageExtensions As String() = {".png", ".tif", ".tiff", ".bmp", ".jpg", ".jpeg", ".gif"}
-        Private Shared ReadOnly AttributeNames As String() = {"frame", "channel", "time", "z", "site", "scan", "user1", "user2"}
+        Private Shared ReadOnly AttributeNames As String() = {"channel", "z", "scan", "site", "time", "user1", "user2", "frame"}
 
         Public Function GetAllFileFormats(ByVal mode As mcsfmSetFileMode, ByRef extensions As Object, ByRef descriptions As Object) As Integer
             extensions = New String() {"*.mcs"}
@@ -40,7 +40,7 @@ Namespace QuavoFen.IQL.Sets.IO
                 Dim folder As String = System.IO.Path.GetDirectoryName(System.IO.Path.GetFullPath(file))
                 For Each e As XElement In root.Elements("Source")
                     Dim p(McImageSet.DimensionCount - 1) As Integer
-                    For d As Integer = 1 To McImageSet.DimensionCount - 1
+                    For d As Integer = 0 To McImageSet.DimensionCount - 2
                         p(d) = CInt(If(e.Attribute(AttributeNames(d))?.Value, "0"))
                     Next
                     s.AddSource(McImage.Open(System.IO.Path.Combine(folder, e.@file)), p)
@@ -53,27 +53,26 @@ Namespace QuavoFen.IQL.Sets.IO
 
         ''' <summary>A set of image files, placed by the tags of their names.</summary>
         Public Shared Function FromFiles(ByVal files As IEnumerable(Of String)) As McImageSet
-            Dim tags As String() = {"", "wc", "t", "z", "s"}
+            ' the dimension each tag of a file name gives
+            Dim tags As New Dictionary(Of mcImageSetDimensions, String) From {{mcImageSetDimensions.McChannels, "wc"}, {mcImageSetDimensions.McTimePoints, "t"}, {mcImageSetDimensions.McZSlice, "z"}, {mcImageSetDimensions.McSites, "s"}}
             Dim list As List(Of String) = files.OrderBy(Function(f) f, StringComparer.OrdinalIgnoreCase).ToList()
-            Dim found(list.Count - 1)() As Integer
+            Dim found As New List(Of Dictionary(Of mcImageSetDimensions, Integer))
             For i As Integer = 0 To list.Count - 1
-                found(i) = New Integer(tags.Length - 1) {}
                 Dim name As String = System.IO.Path.GetFileNameWithoutExtension(list(i))
-                Dim any As Boolean = False
-                For d As Integer = 1 To tags.Length - 1
-                    Dim m As Match = Regex.Match(name, "_[" & tags(d) & "](\d+)", RegexOptions.IgnoreCase)
-                    found(i)(d) = If(m.Success, CInt(m.Groups(1).Value), -1)
-                    any = any OrElse m.Success
+                Dim f As New Dictionary(Of mcImageSetDimensions, Integer)
+                For Each t As KeyValuePair(Of mcImageSetDimensions, String) In tags
+                    Dim m As Match = Regex.Match(name, "_[" & t.Value & "](\d+)", RegexOptions.IgnoreCase)
+                    If m.Success Then f(t.Key) = CInt(m.Groups(1).Value)
                 Next
-                If Not any Then found(i)(mcImageSetDimensions.McTimePoints) = i
+                If f.Count = 0 Then f(mcImageSetDimensions.McTimePoints) = i
+                found.Add(f)
             Next
             Dim s As New McImageSet With {.Name = "ImageSet"}
             For i As Integer = 0 To list.Count - 1
                 Dim p(McImageSet.DimensionCount - 1) As Integer
-                For d As Integer = 1 To tags.Length - 1
-                    Dim dd As Integer = d
-                    Dim values As List(Of Integer) = found.Select(Function(f) f(dd)).Where(Function(v) v >= 0).Distinct().OrderBy(Function(v) v).ToList()
-                    p(d) = Math.Max(0, values.IndexOf(found(i)(d)))
+                For Each d As mcImageSetDimensions In tags.Keys
+                    Dim values As List(Of Integer) = found.Where(Function(x) x.ContainsKey(d)).Select(Function(x) x(d)).Distinct().OrderBy(Function(v) v).ToList()
+                    If found(i).ContainsKey(d) Then p(d) = values.IndexOf(found(i)(d))
                 Next
                 s.AddSource(McImage.Open(list(i)), p)
             Next
@@ -93,7 +92,7 @@ Namespace QuavoFen.IQL.Sets.IO
                 Dim target As String = System.IO.Path.Combine(folder, name)
                 If Not String.Equals(System.IO.Path.GetFullPath(target), System.IO.Path.GetFullPath(If(src.Image.FileName, "")), StringComparison.OrdinalIgnoreCase) OrElse Not System.IO.File.Exists(target) Then src.Image.SaveAs(target)
                 Dim e As New XElement("Source", New XAttribute("file", name))
-                For d As Integer = 1 To McImageSet.DimensionCount - 1
+                For d As Integer = 0 To McImageSet.DimensionCount - 2
                     e.SetAttributeValue(AttributeNames(d), src.Position(d))
                 Next
                 root.Add(e)
