@@ -18,11 +18,16 @@ Public Class CaptureTests
         Return condition()
     End Function
 
-    ''' <summary>Starts the program and turns simulation on (as the capture panel's button does).</summary>
-    Private Shared Function StartWithCamera(ByRef addin As McAddInCaptureControls) As McApplication
+    ''' <summary>
+    ''' Starts the program and turns simulation on (as the capture panel's button does).
+    ''' Unless told to keep them, the capture settings start from their defaults (Reset), whatever
+    ''' an earlier run saved.
+    ''' </summary>
+    Private Shared Function StartWithCamera(ByRef addin As McAddInCaptureControls, Optional ByVal keepSettings As Boolean = False) As McApplication
         Dim app As McApplication = QuavoFen.Start.Program.Start()
         app.Settings("QuavoFen.Addins.Capture", "Global").Set("EnableSimulation", True)
         addin = CType(app.AddIns.ItemObject(ProgId), McAddInCaptureControls)
+        If Not keepSettings Then app.Commands("CameraReset").Execute()
         Return app
     End Function
 
@@ -50,6 +55,11 @@ Public Class CaptureTests
 
     Private Shared Function Find(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
         Return CType(parent.Controls.Find(name, True).First(), T)
+    End Function
+
+    ''' <summary>The mean green level of a frame's first row (whole periods of the moving pattern).</summary>
+    Private Shared Function RowLevel(ByVal b As Drawing.Bitmap) As Double
+        Return Enumerable.Range(0, b.Width).Average(Function(x) CDbl(b.GetPixel(x, 0).G))
     End Function
 
     Private Shared Function LastWindowImage(ByVal app As McApplication) As QuavoFen.IQL.Engine.McImage
@@ -124,6 +134,7 @@ Public Class CaptureTests
             Assert.True(WaitFor(Function() app.Windows.Count = windows + 1))
             Assert.Equal(3, LastWindowImage(app).FrameCount)
         Finally
+            If addin.CaptOption("Movie") Then app.Commands("CameraMovie").Execute()
             QuavoFen.Start.Program.Shutdown(app)
         End Try
     End Sub
@@ -153,7 +164,7 @@ Public Class CaptureTests
     End Sub
 
     <Fact>
-    Public Sub QuickCommandsStepExposureAndGain()
+    Public Sub QuickCommandsStepExposureAndGainAndRunAutoExposureAndWhiteBalance()
         Dim addin As McAddInCaptureControls = Nothing
         Dim app As McApplication = StartWithCamera(addin)
         Try
@@ -164,6 +175,11 @@ Public Class CaptureTests
             app.Commands("CameraGainUp").Execute()
             Assert.Equal(exp + 1, Exposure(addin))
             Assert.Equal(gain + 1, CDbl(addin.GetDevice(-1).Attributes(mcCaptAttrIDs.mcCaptAttrGain).Value))
+            app.Commands("CameraAutoExp").Execute()
+            Assert.InRange(RowLevel(addin.GetDevice(-1).MakeFrame(False).Bitmaps(0)), 108.0, 148.0)
+            addin.GetDevice(-1).Attributes(mcCaptAttrIDs.mcCaptAttrWhiteBalance).Value = New Double() {0.5, 1.0, 1.0}
+            app.Commands("CameraWhiteBalance").Execute()
+            Assert.InRange(CType(addin.GetDevice(-1).Attributes(mcCaptAttrIDs.mcCaptAttrWhiteBalance).Value, Double())(0), 0.9, 1.1)
         Finally
             QuavoFen.Start.Program.Shutdown(app)
         End Try
@@ -176,7 +192,7 @@ Public Class CaptureTests
         Assert.True(addin.OpenDevice(-1, True))
         addin.GetDevice(-1).Attributes(mcCaptAttrIDs.mcCaptAttrExposure).Value = 77.0
         QuavoFen.Start.Program.Shutdown(app)
-        app = StartWithCamera(addin)
+        app = StartWithCamera(addin, keepSettings:=True)
         Try
             Assert.Equal(77.0, Exposure(addin))
             app.Commands("CameraReset").Execute()
@@ -194,11 +210,12 @@ Public Class CaptureTests
             Assert.True(addin.OpenDevice(-1, True))
             app.Commands("CameraSettings").Execute()
             Dim panel As McCapturePanel = app.Panels.Keys.Select(Function(k) app.Panels.Control(k)).OfType(Of McCapturePanel)().Single()
-            Dim before As Integer = addin.GetDevice(-1).MakeFrame(False).Bitmaps(0).GetPixel(10, 10).G
-            Dim nud As QuavoFen.Controls.Common.Vb.McNumericUpDownForm = Find(Of QuavoFen.Controls.Common.Vb.McNumericUpDownForm)(panel, "nudExpTime")
-            nud.Value = 10
-            Assert.True(WaitFor(Function() Exposure(addin) = 10.0), nud.Value & "|" & nud.Minimum & "|" & nud.Maximum & "|" & Exposure(addin) & "|" & nud.Visible & String.Join(";", app.Errors))
-            Assert.True(addin.GetDevice(-1).MakeFrame(False).Bitmaps(0).GetPixel(10, 10).G < before)
+            Dim target As Double = If(Exposure(addin) > 15.0, 10.0, 30.0)
+            Dim before As Double = RowLevel(addin.GetDevice(-1).MakeFrame(False).Bitmaps(0))
+            Find(Of QuavoFen.Controls.Common.Vb.McNumericUpDownForm)(panel, "nudExpTime").Value = CDec(target)
+            Assert.True(WaitFor(Function() Exposure(addin) = target))
+            Dim after As Double = RowLevel(addin.GetDevice(-1).MakeFrame(False).Bitmaps(0))
+            Assert.Equal(target > 15.0, after > before)
         Finally
             QuavoFen.Start.Program.Shutdown(app)
         End Try
@@ -210,11 +227,9 @@ Public Class CaptureTests
         Try
             Dim addin As McAddInCaptureControls = CType(app.AddIns.ItemObject(ProgId), McAddInCaptureControls)
             Assert.Equal(0, addin.CurrentDevicesInfo.Count)
-            Dim panel As New McCapturePanel()
-            app.Panels.Add(panel, "Simulation", "Simulation")
-            Dim form As New Form()
-            form.Controls.Add(panel)
-            form.Show()
+            app.Commands("Simulation").Execute()
+            Dim panel As McCapturePanel = CType(app.Panels.Control("Simulation"), McCapturePanel)
+            app.MainForm.Show()
             Assert.Equal("No Camera Found", Find(Of Label)(panel, "lxMessage").Text)
             Find(Of Button)(panel, "bxEnableSimulation").PerformClick()
             Assert.Equal(1, addin.CurrentDevicesInfo.Count)
@@ -242,6 +257,22 @@ Public Class CaptureTests
             Assert.Equal("Bench camera", addin.CaptDeviceSetup.GetDeviceInfo(0).Name)
         Finally
             form.Close()
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+    <Fact>
+    Public Sub LongExposureShowsItsStatusWindowUntilTheSnapCompletes()
+        Dim addin As McAddInCaptureControls = Nothing
+        Dim app As McApplication = StartWithCamera(addin)
+        Try
+            Assert.True(addin.OpenDevice(-1, True))
+            addin.GetDevice(-1).Attributes(mcCaptAttrIDs.mcCaptAttrExposure).Value = 1200.0
+            Assert.True(addin.Acquire(-1, False))
+            Assert.Single(Application.OpenForms.OfType(Of frmExposureStatus)())
+            Assert.True(WaitFor(Function() Not addin.IsAcquiring(-1)))
+            Assert.Empty(Application.OpenForms.OfType(Of frmExposureStatus)())
+        Finally
+            addin.GetDevice(-1).Attributes(mcCaptAttrIDs.mcCaptAttrExposure).Value = 20.0
             QuavoFen.Start.Program.Shutdown(app)
         End Try
     End Sub

@@ -77,5 +77,6 @@ Namespace DevComponents.DotNetBar
         Public Sub OnPopupClose()
             RaiseEvent PopupClose(Me, EventArgs.Empty)
         End Sub
+        Public Property SubItemsExpandWidth As Integer
     End Class
 End Namespace

@@ -131,6 +131,8 @@ Namespace QuavoFen.IQL.Application
             mcUnchecked = 0
             mcChecked = 1
             mcIndeterminate = 2
+            cUnchecked = mcUnchecked
+            cChecked = mcChecked
         End Enum
 
         ''' <summary>The check state of the command's ribbon items (Checked).</summary>
