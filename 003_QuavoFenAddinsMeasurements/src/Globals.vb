@@ -74,6 +74,9 @@ Public Module Globals
         View = 1 << 3
         ToolButtons = 1 << 4
         PanelControls = 1 << 5
+        TabChanged = 1 << 6
+        ViewerSelChange = 1 << 7
+        DataGridSelChange = 1 << 8
     End Enum
 
 

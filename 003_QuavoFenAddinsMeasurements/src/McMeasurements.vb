@@ -125,6 +125,7 @@ Public Class McMeasurements
    End Enum
 
    Public Enum enumMMTypes
+      mmttNone = 0
       mmttLine = 2
       mmttPointToPoint
       mmttPolygonalLine
@@ -139,6 +140,14 @@ Public Class McMeasurements
       mmttEllipse = 32
       mmttRectangle
       mmttIncrementalDistance = 39
+      ' The derived measurements, at the values of their buttons in enumMMTypesButtons.
+      mmttBestFitArc = 25
+      mmttCenterDistance = 26
+      mmttMinimumDistance = 27
+      mmttMaximumDistance = 28
+      mmttFirstPoint = 29
+      mmttLastPoint = 30
+      mmttCentroidPoint = 31
    End Enum
 
    Public Enum enumMMSTypes
