@@ -52,7 +52,7 @@ Namespace QuavoFen.IQL.Application
         End Function
 
         ''' <summary>Makes an operator of the class (McGraphOverlay) for the object under a name.</summary>
-        Public Function CreateOperator(ByVal className As String, ByVal target As Object, ByVal name As String) As Object
+        Public Function CreateOperator(ByVal className As String, ByVal target As Object, Optional ByVal name As String = "") As Object
             Dim o As Object = Nothing
             Select Case className
                 Case "McGraphOverlay" : o = New Display.Overlays.McGraphOverlay(name)

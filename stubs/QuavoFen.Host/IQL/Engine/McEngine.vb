@@ -28,7 +28,7 @@ Namespace QuavoFen.IQL.Engine
         Private ReadOnly _operators As New List(Of McObject)
 
         ''' <summary>Makes an operator of the class (McGraphOverlay) under a name, for a target object (Type.Missing: none).</summary>
-        Public Function CreateOperator(ByVal className As String, ByVal target As Object, ByVal name As String) As Object
+        Public Function CreateOperator(ByVal className As String, ByVal target As Object, Optional ByVal name As String = "") As Object
             Dim o As Object = Nothing
             If className = "McGraphOverlay" Then o = New QuavoFen.IQL.Display.Overlays.McGraphOverlay(name)
             If o Is Nothing Then Throw New ArgumentException("No engine operator class " & className)
