@@ -3,5 +3,12 @@
 Namespace QuavoFen.IQL.Application
     Public Class McSettings
         Inherits Interop.McSettings
+
+        Public Sub New()
+        End Sub
+
+        ''' <summary>A new settings section of the application (values set on it stay in it).</summary>
+        Public Sub New(ByVal application As Object)
+        End Sub
     End Class
 End Namespace

@@ -69,6 +69,23 @@ Namespace QuavoFen.IQL.Display.Overlays
             If Overlay IsNot Nothing Then Overlay.Remove(Me)
             Overlay = Nothing
         End Sub
+
+        Private ReadOnly _lineEndings As New Dictionary(Of mcGraphObjWhichEnd, mcGraphObjLineEnding)
+
+        ''' <summary>The line ending drawn at an end of the object (setting both ends sets each).</summary>
+        Public Property LineEnding(ByVal which As mcGraphObjWhichEnd) As mcGraphObjLineEnding
+            Get
+                Dim e As mcGraphObjLineEnding
+                Return If(_lineEndings.TryGetValue(which, e), e, mcGraphObjLineEnding.mcGraphObjLineEnding_None)
+            End Get
+            Set(ByVal value As mcGraphObjLineEnding)
+                _lineEndings(which) = value
+                If which = mcGraphObjWhichEnd.mcGraphObjWhichEnd_Both OrElse which = mcGraphObjWhichEnd.mcGraphObjWhichEndBoth Then
+                    _lineEndings(mcGraphObjWhichEnd.mcgoweStartEnd) = value
+                    _lineEndings(mcGraphObjWhichEnd.mcgoweEndEnd) = value
+                End If
+            End Set
+        End Property
     End Class
 
     Public Class McGraphObjText
