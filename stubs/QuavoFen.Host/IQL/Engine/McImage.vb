@@ -312,6 +312,16 @@ Namespace QuavoFen.IQL.Engine
 
         ''' <summary>Tells of a change of the image's pixels or features (Frame: the frame changed, Nothing: all).</summary>
         Public Event ImageChanged(ByVal Image As McImage, ByVal Frame As McFrame)
+
+        Private _aoi As QuavoFen.IQL.Features.McRegions
+
+        ''' <summary>The image's area of interest: regions that limit counting and measuring (empty: the whole image).</summary>
+        Public ReadOnly Property Aoi As QuavoFen.IQL.Features.McRegions
+            Get
+                If _aoi Is Nothing Then _aoi = New QuavoFen.IQL.Features.McRegions With {.Image = Me}
+                Return _aoi
+            End Get
+        End Property
     End Class
 
 End Namespace
