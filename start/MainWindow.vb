@@ -56,8 +56,13 @@ Public Class MainWindow
                     Select Case i.Name.LocalName
                         Case "button"
                             Dim name As String = i.@command
+                            Dim toggle As String = i.@toggle
                             Dim b As New Button With {.Text = i.@label, .AutoSize = True, .Name = name}
-                            AddHandler b.Click, Sub() _app.Commands(name).Execute()
+                            AddHandler b.Click, Sub()
+                                                    Dim cmd As McCommand = _app.Commands(name)
+                                                    If toggle IsNot Nothing Then CallByName(cmd, toggle, CallType.Let, Not CBool(CallByName(cmd, toggle, CallType.Get)))
+                                                    cmd.Execute()
+                                                End Sub
                             items.Controls.Add(b)
                         Case "control"
                             items.Controls.Add(CType(Activator.CreateInstance(McAddIn.FindType(i.@type)), Control))

@@ -8,7 +8,7 @@ Imports QuavoFen.IQL.Operations
 ''' The snap completes later through SetAcquireComplete, not when Executed returns.
 ''' </summary>
 <AsynchronousAttribute(), _
-ThreadingBehaviorAttribute(Behavior:=ThreadAffinity.UI)> _
+ThreadingBehaviorAttribute(Behavior:=ThreadAffinity.UIThread)> _
 Public Class Acquire
     Inherits CaptureCommand
 
@@ -84,7 +84,7 @@ Public Class Acquire
                                       ByVal e As System.EventArgs) Handles Me.StatusChanged
         ' The image is shown only once the command is done, has an image and is Visible, and no
         ' window already holds that image. This avoids opening a second window.
-        If (Me.Status = McCommand.TaskStatus.Done AndAlso _
+        If (Me.Status = McCommand.TaskStatus.Completed AndAlso _
             Not Output.Value Is Nothing AndAlso _
             Visible AndAlso Me.Application.Windows.Item(Output.Value, -1) Is Nothing) Then
             Common.MakeCapturedImageVisible(CaptureDevice, Output.Value, Application, Nothing)
@@ -103,7 +103,7 @@ Public Class Acquire
         End If
         ' Output must be set before Status turns Done, because that change raises StatusChanged,
         ' which displays Output.Value.
-        Me.Status = McCommand.TaskStatus.Done
+        Me.Status = McCommand.TaskStatus.Completed
         FireCaptureAcquiring(IIf(bIsCompleted, CaptureEvents.CaptureDone, CaptureEvents.CaptureCancelled))
 
         ' The alert is cleared whether the snap completed or was cancelled.

@@ -275,7 +275,7 @@ Asynchronous()> Public Class Record
         m_bSuccess = bIsCompleted
         _streamDevice = Nothing
         If bIsCompleted Then
-            Dim eError As mcCaptureErrorCodes = mcCaptureErrorCodes.mcErrCaptureNone
+            Dim eError As mcCaptureErrorCodes = mcCaptureErrorCodes.mcCaptErrorNone
             If Not CaptDevice Is Nothing Then
                 eError = CaptDevice.CaptureErrorCode
             End If
@@ -285,7 +285,7 @@ Asynchronous()> Public Class Record
             End If
             Output.Value = Result
             ' Assumes Output holds the recorded image so its window receives the capture icon.
-            SetWindowIcon(Application.Windows.Item(Output.Value), McWindow.mcIconFlags.mcIconCapture)
+            SetWindowIcon(Application.Windows.Item(Output.Value), McWindow.mcIconFlags.miImage)
         Else
             m_strLastError = My.Resources.sRecordingCancelled
         End If

@@ -44,13 +44,21 @@ Public Class HDRCapture
 
 #Region "Constructors"
   Public Sub New()
-    MyBase.New()
-    Visible = True
+    Me.New(Nothing)
   End Sub
 
   Public Sub New(ByVal parent As McCommand)
     MyBase.New(parent)
+    ' The parameters start at the values their DefaultValue attributes name.
     Visible = True
+    NumImages = 4
+    UseLivePreview = True
+    ExpTimeFactor = 2.0
+    HDRMethod = mceHDRMethod.mceHDRLocal
+    HDRKeyValue = 1.0
+    HDRFilterSize = 9
+    HDRStrength = 10.0
+    HDRSaturation = 1.0
   End Sub
 
 #End Region
@@ -565,7 +573,7 @@ Public Class HDRCapture
   ''' The result is shown only when the command finished and Visible is set.
   ''' </summary>
   Private Sub OperationsApplyCommand_StatusChanged(ByVal sender As QuavoFen.IQL.Application.McCommand, ByVal e As EventArgs) Handles MyBase.StatusChanged
-    If Status = McCommand.TaskStatus.mcStatusFinished Then
+    If Status = McCommand.TaskStatus.Completed Then
       If (Output.Value IsNot Nothing) AndAlso (Me.Visible) Then
         Output.Value.Visible = True
       End If

@@ -1,7 +1,7 @@
 Imports QuavoFen.IQL.Application
 Imports QuavoFen.IQL.Capture.Manager
 
-<ThreadingBehaviorAttribute(Behavior:=ThreadAffinity.UI)> _
+<ThreadingBehaviorAttribute(Behavior:=ThreadAffinity.UIThread)> _
 Public Class InquireStatus
     Inherits OneOutputCommand(Of InquireStatus.CaptureStatus)
 

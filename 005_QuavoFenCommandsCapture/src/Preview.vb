@@ -4,7 +4,7 @@ Imports QuavoFen.IQL.Capture.Manager
 Imports QuavoFen.IQL.Engine
 Imports QuavoFen.IQL.Application.Interop
 
-<ThreadingBehaviorAttribute(Behavior:=ThreadAffinity.UI)> _
+<ThreadingBehaviorAttribute(Behavior:=ThreadAffinity.UIThread)> _
 Public Class Preview
     Inherits CaptureCommand
 

@@ -152,7 +152,7 @@ Public Class PreviewRegionSelection
                     FireCaptureAcquiring(CaptureEvents.CaptureRegionSelection)
 
                     'update the preview cursor 
-                    RegionPvwUpdate(bShow:=True, bRedrawImage:=False)
+                    RegionPvwUpdate(True, False)
 
                     ' Switches to the rectangle tool unless that tool is already active on this
                     ' overlay.
@@ -173,7 +173,7 @@ Public Class PreviewRegionSelection
                             ActiveWindow.ShowBalloon(My.Resources.sRegionSelection, _
                                              strMessageBody, _
                                              Nothing, _
-                                             McWindow.NotificationImages.mcNotificationWarning, _
+                                             McWindow.NotificationImages.miWarningMessage, _
                                                 20, _
                                                 "Capture.PreviewRegionSelectionWarning", _
                                                 Nothing)
@@ -197,7 +197,7 @@ Public Class PreviewRegionSelection
                 m_bRegionSetComplete = False
             Else
                 'update the preview cursor
-                RegionPvwUpdate(bShow:=False, bRedrawImage:=False)
+                RegionPvwUpdate(False, False)
 
                 ' Get the current region from preview attributes
                 Dim CurrentRegionValue(3) As Integer

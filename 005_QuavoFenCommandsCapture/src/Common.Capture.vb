@@ -1,0 +1,63 @@
+Imports QuavoFen.IQL.Application
+Imports QuavoFen.IQL.Capture
+Imports QuavoFen.IQL.Capture.Manager
+Imports QuavoFen.IQL.Engine
+
+Partial Public Module Common
+
+    Friend Declare Function GetAsyncKeyState Lib "user32" (ByVal vKey As Integer) As Short
+
+    ''' <summary>
+    ''' The frame grabbers that capture commands can be pointed at.
+    ''' </summary>
+    Friend Enum Frame_Grabber As Integer
+        FORMATCONVERTER_RGB = 0
+    End Enum
+
+    ''' <summary>
+    ''' The device selector of each frame grabber: the RGB format converter captures from the
+    ''' active device.
+    ''' </summary>
+    Friend ReadOnly FrameGrabberGUIDList() As Object = {CInt(McCaptDevIDs.mcCaptDevIDActiveDevice)}
+
+    ''' <summary>
+    ''' Creates the capture manager, takes the application and its panels, and joins the manager's
+    ''' completion events to the handlers of this module. Runs once for each application.
+    ''' </summary>
+    Friend Sub InitializeCapture()
+        If m_CaptureMgr IsNot Nothing AndAlso m_Application Is McApplication.ThisApplication Then Exit Sub
+        m_Application = McApplication.ThisApplication
+        If m_Application Is Nothing Then Exit Sub
+        m_mcPanels = m_Application.Panels
+        m_CaptureMgr = New McCaptureManager()
+        AddHandler m_CaptureMgr.BeforeSnapComplete, AddressOf OnBeforeSnapComplete
+        AddHandler m_CaptureMgr.SnapComplete, AddressOf OnSnapComplete
+        AddHandler m_CaptureMgr.BeforeStreamComplete, AddressOf OnBeforeStreamComplete
+        AddHandler m_CaptureMgr.StreamComplete, AddressOf OnStreamComplete
+        AddHandler m_CaptureMgr.CaptureProgress, AddressOf OnCaptureProgress
+        AddHandler m_CaptureMgr.TimedAcquireComplete, AddressOf OnTimedAcquireComplete
+    End Sub
+
+    ''' <summary>
+    ''' Marks a window as showing an image, a live preview or a stream.
+    ''' </summary>
+    Friend Sub SetWindowIcon(ByVal win As McWindow, ByVal IconFlags As McWindow.mcIconFlags)
+        If win Is Nothing Then Exit Sub
+        win.IconFlags = IconFlags
+    End Sub
+
+    Partial Friend Class PreviewBackup
+        ''' <summary>
+        ''' Keeps the size and the capture geometry properties of the image the measurements were
+        ''' backed up from, so Match can tell whether another image has the same geometry.
+        ''' </summary>
+        Public Sub ReadImageParameters(ByVal im As McImage)
+            ImageSize = New System.Drawing.Size(im.Width, im.Height)
+            vals = New Dictionary(Of String, Object)
+            For Each prop As String In props
+                If im.Properties.Exists(prop, "") Then vals(prop) = im.Properties(prop, "")
+            Next
+        End Sub
+    End Class
+
+End Module

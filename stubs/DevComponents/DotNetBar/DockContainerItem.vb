@@ -1,0 +1,7 @@
+' Stand-in for DevComponents.DotNetBar.DockContainerItem: a docked item and the bar that contains it.
+Namespace DevComponents.DotNetBar
+    Public Class DockContainerItem
+        Public Property ContainerControl As Object
+        Public Property Control As System.Windows.Forms.Control
+    End Class
+End Namespace

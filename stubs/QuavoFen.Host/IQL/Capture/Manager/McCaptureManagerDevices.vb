@@ -1,0 +1,28 @@
+' Stand-in for the host capture manager's device list.
+Namespace QuavoFen.IQL.Capture.Manager
+    Public Class McCaptureManagerDevices
+        Implements IEnumerable
+
+        Private ReadOnly _items As New List(Of IMcCaptureManagerDevice2)
+
+        Friend Sub Add(ByVal device As IMcCaptureManagerDevice2)
+            _items.Add(device)
+        End Sub
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Return _items.Count
+            End Get
+        End Property
+
+        Default Public ReadOnly Property Item(ByVal index As Integer) As IMcCaptureManagerDevice2
+            Get
+                Return _items(index)
+            End Get
+        End Property
+
+        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return _items.GetEnumerator()
+        End Function
+    End Class
+End Namespace

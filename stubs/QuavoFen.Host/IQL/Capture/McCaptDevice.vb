@@ -1,0 +1,218 @@
+' Stand-in for a capture device of the host capture manager. The one device here is the simulated
+' camera "Capture Simulation": it makes frames of a moving pattern whose brightness follows the
+' exposure (ms) and gain, sized by binning and the frame region, tinted by the white balance.
+Imports System.Drawing
+Imports System.Drawing.Imaging
+Imports System.Windows.Forms
+Imports QuavoFen.IQL.Engine
+
+Namespace QuavoFen.IQL.Capture
+    Public Class McCaptDevice
+        Implements IMcCaptDevice2
+
+        Public Const FullWidth As Integer = 640
+        Public Const FullHeight As Integer = 480
+
+        Private ReadOnly _capture As McCapture
+        Private _frameNumber As Integer
+        Private _previewTimer As Timer
+        Private _snapTimer As Timer
+        Private _snapImage As McImage
+        Private _streamTimer As Timer
+        Private _streamFrames As McCaptFrames
+
+        Friend Sub New(ByVal capture As McCapture, ByVal name As String, ByVal source As Integer)
+            _capture = capture
+            DevName = name
+            Me.Source = source
+            Settings = New McCaptSettings(Me)
+            Attributes = New McCaptDevAttributes()
+            With Attributes
+                .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrDevPortName, "PortName", name, supportPvw:=False))
+                .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrCamName, "CameraName", name, supportPvw:=False))
+                .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrExposure, "Exposure", 20.0, 0.1, 10000.0, 0.1))
+                .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrGain, "Gain", 1.0, 1.0, 10.0, 0.1))
+                .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrBinning, "Binning", 1, 1, 4, 1, New Object() {1, 2, 4}, New String() {"1x1", "2x2", "4x4"}))
+                .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrBitsPerPixel, "BitDepth", 8, 8, 8, 1, New Object() {8}, New String() {"8 bit"}, False))
+                .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrFrameRegion, "Region", New Integer() {0, 0, FullWidth, FullHeight}, supportPvw:=False))
+                .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrWhiteBalance, "WhiteBalance", New Double() {1.0, 1.0, 1.0}, 0.1, 4.0, 0.01, supportPvw:=False))
+                .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrAutoExpCmd, "AutoExposure", 0, supportPvw:=False))
+                .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrWhiteBalCmd, "WhiteBalanceCmd", 0, supportPvw:=False))
+            End With
+        End Sub
+
+        Public ReadOnly Property DevName As String Implements IMcCaptDevice2.DevName
+        Public ReadOnly Property Source As Integer Implements IMcCaptDevice2.Source
+        Public ReadOnly Property Attributes As McCaptDevAttributes Implements IMcCaptDevice2.Attributes
+        Public ReadOnly Property Settings As McCaptSettings Implements IMcCaptDevice2.Settings
+        Public ReadOnly Property IsOpen As Boolean Implements IMcCaptDevice2.IsOpen
+        Public ReadOnly Property IsPreviewOn As Boolean Implements IMcCaptDevice2.IsPreviewOn
+        Public Property SuspendPreview As mcCaptPvwSuspendCmd Implements IMcCaptDevice2.SuspendPreview
+        Public Property PreviewMode As mcCaptPreviewMode Implements IMcCaptDevice2.PreviewMode
+        ''' <summary>The image the live preview draws into (Nothing until a preview starts).</summary>
+        Public ReadOnly Property PreviewImage As McImage
+        ''' <summary>Frames made so far by this device.</summary>
+        Public ReadOnly Property FrameCount As Integer
+            Get
+                Return _frameNumber
+            End Get
+        End Property
+
+        Public Function SupportedPreviewModes() As Integer Implements IMcCaptDevice2.SupportedPreviewModes
+            Return 1
+        End Function
+
+        Public Sub Open() Implements IMcCaptDevice2.Open
+            _IsOpen = True
+        End Sub
+
+        Public Sub Close() Implements IMcCaptDevice2.Close
+            EndPreview()
+            StopTimer(_snapTimer)
+            StopTimer(_streamTimer)
+            _IsOpen = False
+        End Sub
+
+        Friend Sub OnAttributeChanged(ByVal attr As McCaptDevAttribute, ByVal prop As mcCaptDevAttributeProp)
+            _capture.OnAttributeChanged(Me, attr, CInt(prop))
+        End Sub
+
+        Private Function Num(ByVal id As mcCaptAttrIDs, ByVal preview As Boolean) As Double
+            Dim a As McCaptDevAttribute = Attributes(id)
+            Return CDbl(If(preview, a.PvwValue, a.Value))
+        End Function
+
+        ''' <summary>Exposure in ms of the preview or acquisition values.</summary>
+        Private Function ExposureMs(ByVal preview As Boolean) As Integer
+            Return Math.Max(1, CInt(Num(mcCaptAttrIDs.mcCaptAttrExposure, preview)))
+        End Function
+
+        ''' <summary>One frame: a diagonal wave pattern moving one step per frame, level = pattern x exposure/20 ms x gain.</summary>
+        Public Function MakeFrame(ByVal preview As Boolean) As McImage
+            Dim bin As Integer = Math.Max(1, CInt(Num(mcCaptAttrIDs.mcCaptAttrBinning, preview)))
+            Dim region As Integer() = CType(Attributes(mcCaptAttrIDs.mcCaptAttrFrameRegion).Value, Integer())
+            Dim wb As Double() = CType(Attributes(mcCaptAttrIDs.mcCaptAttrWhiteBalance).Value, Double())
+            Dim scale As Double = Num(mcCaptAttrIDs.mcCaptAttrExposure, preview) / 20.0 * Num(mcCaptAttrIDs.mcCaptAttrGain, preview)
+            Dim w As Integer = Math.Max(1, region(2) \ bin), h As Integer = Math.Max(1, region(3) \ bin)
+            Dim phase As Integer = _frameNumber * 8
+            _frameNumber += 1
+            Dim bmp As New Bitmap(w, h, PixelFormat.Format24bppRgb)
+            Dim data As BitmapData = bmp.LockBits(New Rectangle(0, 0, w, h), ImageLockMode.WriteOnly, bmp.PixelFormat)
+            Dim row(data.Stride - 1) As Byte
+            For y As Integer = 0 To h - 1
+                For x As Integer = 0 To w - 1
+                    Dim fx As Integer = region(0) + x * bin, fy As Integer = region(1) + y * bin
+                    Dim p As Double = 0.5 + 0.4 * Math.Sin((fx + fy + phase) / 24.0)
+                    Dim v As Double = p * 200.0 * scale
+                    row(x * 3) = ToByte(v * wb(2))
+                    row(x * 3 + 1) = ToByte(v * wb(1))
+                    row(x * 3 + 2) = ToByte(v * wb(0))
+                Next
+                Runtime.InteropServices.Marshal.Copy(row, 0, data.Scan0 + y * data.Stride, data.Stride)
+            Next
+            bmp.UnlockBits(data)
+            Return New McImage(bmp) With {.Name = DevName}
+        End Function
+
+        Private Shared Function ToByte(ByVal v As Double) As Byte
+            Return CByte(Math.Max(0.0, Math.Min(255.0, v)))
+        End Function
+
+        Private Shared Sub StopTimer(ByRef t As Timer)
+            If t Is Nothing Then Return
+            t.Stop()
+            t.Dispose()
+            t = Nothing
+        End Sub
+
+        Private Function StartTimer(ByVal interval As Integer, ByVal tick As Action) As Timer
+            Dim t As New Timer With {.Interval = Math.Max(1, interval)}
+            AddHandler t.Tick, Sub() tick()
+            t.Start()
+            Return t
+        End Function
+
+        ''' <summary>Starts the live preview: a frame at the preview values every exposure time (at least 30 ms), into PreviewImage.</summary>
+        Public Sub BeginPreview(ByVal PreviewWindow As Object, ByVal PreviewType As Object) Implements IMcCaptDevice2.BeginPreview
+            If Not IsOpen Then Throw New InvalidOperationException(DevName & " is not open")
+            _capture.OnBeforePreview(Me, PreviewWindow, CType(CInt(If(PreviewType, 0)), mcCaptPreviewWinType))
+            _PreviewImage = MakeFrame(True)
+            _IsPreviewOn = True
+            _previewTimer = StartTimer(Math.Max(30, ExposureMs(True)), AddressOf PreviewTick)
+            _capture.OnAfterPreview(Me, PreviewWindow, CType(CInt(If(PreviewType, 0)), mcCaptPreviewWinType))
+        End Sub
+
+        Private Sub PreviewTick()
+            If SuspendPreview = mcCaptPvwSuspendCmd.mcCaptPvwSuspendCmdDraw OrElse SuspendPreview = mcCaptPvwSuspendCmd.mcCaptPvwSnapShot Then Return
+            _PreviewImage.SetFrame(MakeFrame(True))
+            _previewTimer.Interval = Math.Max(30, ExposureMs(True))
+        End Sub
+
+        Public Sub EndPreview() Implements IMcCaptDevice2.EndPreview
+            StopTimer(_previewTimer)
+            _IsPreviewOn = False
+        End Sub
+
+        ''' <summary>Starts a snap: after the exposure time the frame is made and SnapComplete is raised; EndSnap hands the image over.</summary>
+        Public Sub BeginSnap(Optional ByVal ImageFlags As Object = Nothing, Optional ByVal Param As Object = Nothing) Implements IMcCaptDevice2.BeginSnap
+            If Not IsOpen Then Throw New InvalidOperationException(DevName & " is not open")
+            StopTimer(_snapTimer)
+            _snapImage = Nothing
+            _snapTimer = StartTimer(ExposureMs(False), Sub()
+                                                           StopTimer(_snapTimer)
+                                                           _snapImage = MakeFrame(False)
+                                                           _capture.OnSnapComplete(Me)
+                                                       End Sub)
+        End Sub
+
+        Public Function EndSnap(ByVal bAbort As Boolean, Optional ByRef bTurnPreviewBack As Boolean = False) As McImage Implements IMcCaptDevice2.EndSnap
+            StopTimer(_snapTimer)
+            bTurnPreviewBack = IsPreviewOn
+            Dim img As McImage = If(bAbort, Nothing, _snapImage)
+            _snapImage = Nothing
+            Return img
+        End Function
+
+        Public Function CreateFrames(ByVal FrameType As mcCaptFrameType, ByVal Flags As Integer, ByVal NumFrames As Integer, Optional ByVal Param As Object = Nothing) As McCaptFrames Implements IMcCaptDevice2.CreateFrames
+            Return New McCaptFrames(FrameType, NumFrames)
+        End Function
+
+        ''' <summary>Starts a stream: one frame per exposure time into the buffer (StreamFrame each), StreamComplete when it is full.</summary>
+        Public Sub BeginStream(ByVal Frames As McCaptFrames, Optional ByVal ImageFlags As Object = Nothing, Optional ByVal Param As Object = Nothing) Implements IMcCaptDevice2.BeginStream
+            If Not IsOpen Then Throw New InvalidOperationException(DevName & " is not open")
+            StopTimer(_streamTimer)
+            _streamFrames = Frames
+            _streamTimer = StartTimer(ExposureMs(False), AddressOf StreamTick)
+        End Sub
+
+        Private Sub StreamTick()
+            Dim frames As McCaptFrames = _streamFrames
+            If frames Is Nothing Then Return
+            Dim f As New McCaptFrame(frames.Count, MakeFrame(False))
+            frames.Add(f)
+            _capture.OnStreamFrame(Me, f)
+            If frames.Count >= frames.Requested Then
+                StopTimer(_streamTimer)
+                _capture.OnStreamComplete(Me, frames)
+            End If
+        End Sub
+
+        ''' <summary>Ends a stream: the captured frames as one image of several frames (Nothing when aborted or empty).</summary>
+        Public Function EndStream(ByVal Frames As McCaptFrames, ByVal bAbort As Boolean, Optional ByRef bTurnPreviewBack As Boolean = False) As McImage Implements IMcCaptDevice2.EndStream
+            StopTimer(_streamTimer)
+            _streamFrames = Nothing
+            bTurnPreviewBack = IsPreviewOn
+            If bAbort OrElse Frames Is Nothing OrElse Frames.Count = 0 Then Return Nothing
+            Dim img As McImage = Frames(0).Image
+            For i As Integer = 1 To Frames.Count - 1
+                img.AddFrame(Frames(i).Image.Bitmap)
+            Next
+            Return img
+        End Function
+
+        ''' <summary>1 when the device has the attribute (an mcCaptAttrIDs value or name), else 0.</summary>
+        Public Function IsSupported(ByVal AttrID As Object) As Integer Implements IMcCaptDevice2.IsSupported
+            Return CInt(Attributes.IsSupported(AttrID))
+        End Function
+    End Class
+End Namespace

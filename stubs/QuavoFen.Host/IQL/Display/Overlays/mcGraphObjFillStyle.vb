@@ -1,0 +1,8 @@
+' Stand-in for the host overlay's fill styles.
+Namespace QuavoFen.IQL.Display.Overlays
+    Public Enum mcGraphObjFillStyle
+        mcFillStyleNone = 0
+        mcFillStyleSolid = 1
+        mcGraphObjFillPatStripes = 2
+    End Enum
+End Namespace

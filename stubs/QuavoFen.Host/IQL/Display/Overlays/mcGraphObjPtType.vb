@@ -1,0 +1,7 @@
+' Stand-in for the host overlay's handle identifiers of a graphic object.
+Namespace QuavoFen.IQL.Display.Overlays
+    Public Enum mcGraphObjPtType
+        mcPtHandle_HitCornerMin = 1
+        mcPtHandle_HitCornerMax = 2
+    End Enum
+End Namespace
