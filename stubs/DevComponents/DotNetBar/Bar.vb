@@ -1,9 +1,10 @@
-' Stand-in for DevComponents.DotNetBar.Bar: a bar (here a dock bar) holding items and its tab strip.
+' Stand-in for DevComponents.DotNetBar.Bar: a tool bar holding items.
 Namespace DevComponents.DotNetBar
     Public Class Bar
-        Inherits System.Windows.Forms.Control
+        Inherits System.Windows.Forms.Panel
 
-        Public ReadOnly Property Items As New List(Of Object)
+        Public ReadOnly Property Items As New SubItemsCollection(Nothing)
+        ''' <summary>The tab strip of a dock bar's documents.</summary>
         Public Property DockTabControl As TabStrip
     End Class
 End Namespace

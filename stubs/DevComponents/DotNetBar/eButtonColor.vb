@@ -1,8 +1,10 @@
 ' Stand-in for DevComponents.DotNetBar.eButtonColor.
 Namespace DevComponents.DotNetBar
     Public Enum eButtonColor
-        None
-        OrangeWithBackground
+        Flat
+        BlueWithBackground
         MagentaWithBackground
+        Office2007WithBackground
+        OrangeWithBackground
     End Enum
 End Namespace

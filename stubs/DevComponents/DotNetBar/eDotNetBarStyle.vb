@@ -1,8 +1,8 @@
 ' Stand-in for DevComponents.DotNetBar.eDotNetBarStyle.
 Namespace DevComponents.DotNetBar
     Public Enum eDotNetBarStyle
-        OfficeXP
         Office2007
+        Office2010
         StyleManagerControlled
     End Enum
 End Namespace

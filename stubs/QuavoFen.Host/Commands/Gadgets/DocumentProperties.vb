@@ -8,7 +8,7 @@ Namespace QuavoFen.Commands.Gadgets
         Protected Overrides Sub OnExecuted(ByVal commandSource As DevComponents.DotNetBar.ICommandSource, ByVal e As EventArgs)
             Dim panels As McPanels = McApplication.ThisApplication.Panels
             If CheckState = mcCheckState.mcCommandChecked Then
-                If panels.Control("DocumentProperties") Is Nothing Then panels.Add("DocumentProperties", New System.Windows.Forms.PropertyGrid())
+                If panels.Control("DocumentProperties") Is Nothing Then panels.Add(New System.Windows.Forms.PropertyGrid(), "DocumentProperties", "Document Properties")
             Else
                 panels.Remove("DocumentProperties")
             End If

@@ -6,14 +6,14 @@ Imports System.Windows.Forms
 Namespace QuavoFen.IQL.Application
 
     Public Class McApplication
-        Inherits QuavoFen.IQL.Engine.McEngineWrapper
-
+        Inherits McEngineWrapper
+        Implements Interop.McApplication
         Private Shared _this As McApplication
 
         Public Sub New()
             _this = Me
             AddIns = New McAddIns(Me)
-            Windows = New McWindows(Me)
+            Engine.Images = Images
             Documents = New McDocuments(Me)
             Commands.Register("Process.HDR", New QuavoFen.IQL.Operations.HDRCommand())
         End Sub
@@ -33,13 +33,114 @@ Namespace QuavoFen.IQL.Application
         ''' <summary>The settings of one section of one module, kept for the session.</summary>
         Public Function Settings(ByVal moduleName As String, ByVal section As String) As Interop.McSettings
             Dim key As String = moduleName & "/" & section
-            If Not _settings.ContainsKey(key) Then _settings(key) = New Interop.McSettings()
+            If Not _settings.ContainsKey(key) Then _settings(key) = New Interop.McSettings() With {.Changed = Sub(k, v) OnSettingChanged(moduleName, section, k, v)}
             Return _settings(key)
         End Function
 
-        ' ---- Windows, panels, documents, folders and settings import (members the parts call). ----
+        Public ReadOnly Property Panels As New McPanels(Me)
+        Public ReadOnly Property Windows As New McWindows(Me)
+        Public ReadOnly Property Engines As New McEngines()
+        Public ReadOnly Property Controllers As New McControllers()
+        Public ReadOnly Property Dialogs As New McCommandDialogs(Me)
+        ''' <summary>The capture manager of the application (one, shared by the add-ins).</summary>
+        Public ReadOnly Property Capture As New QuavoFen.IQL.Capture.McCapture()
+        Public ReadOnly Property Engine As New QuavoFen.IQL.Engine.McEngine()
+        ''' <summary>The messages ShowError was given, last last.</summary>
+        Public ReadOnly Property Errors As New List(Of String)
 
-        Public ReadOnly Property Windows As McWindows
+        ''' <summary>A program folder, ending with a separator: the program's own, or where current settings are kept.</summary>
+        Public ReadOnly Property Path(ByVal type As mcPathType) As String
+            Get
+                If type = mcPathType.mcPathCurrSettings Then
+                    Dim dir As String = System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "QuavoFen", "Settings")
+                    System.IO.Directory.CreateDirectory(dir)
+                    Return dir & System.IO.Path.DirectorySeparatorChar
+                End If
+                Return AppDomain.CurrentDomain.BaseDirectory
+            End Get
+        End Property
+
+        ''' <summary>Reports an error: kept in Errors and written to the trace (no dialog in the stand-in).</summary>
+        Public Sub ShowError(ByVal message As String, Optional ByVal err As Object = Nothing, Optional ByVal source As String = Nothing, Optional ByVal helpId As Integer = 0, Optional ByVal number As Integer = 0) Implements Interop.McApplication.ShowError
+            Dim detail As String = If(TypeOf err Is Exception, CType(err, Exception).Message, If(TypeOf err Is ErrObject, CType(err, ErrObject).Description, Nothing))
+            Errors.Add(message & If(String.IsNullOrEmpty(detail), "", ": " & detail))
+            Diagnostics.Trace.WriteLine(Errors.Last())
+        End Sub
+
+        Private ReadOnly Property InteropAddIns As McAddIns Implements Interop.McApplication.AddIns
+            Get
+                Return AddIns
+            End Get
+        End Property
+
+        Private ReadOnly Property InteropCommands As McCommands Implements Interop.McApplication.Commands
+            Get
+                Return Commands
+            End Get
+        End Property
+
+        Private Function InteropSettings(ByVal moduleName As String, ByVal section As String) As Interop.McSettings Implements Interop.McApplication.Settings
+            Return Settings(moduleName, section)
+        End Function
+
+        Private ReadOnly Property InteropPath As String Implements Interop.McApplication.Path
+            Get
+                Return Path(mcPathType.mcPathApp)
+            End Get
+        End Property
+
+        Private ReadOnly Property InteropWindows As McWindows Implements Interop.McApplication.Windows
+            Get
+                Return Windows
+            End Get
+        End Property
+
+        Private ReadOnly Property InteropEngines As McEngines Implements Interop.McApplication.Engines
+            Get
+                Return Engines
+            End Get
+        End Property
+
+        Private ReadOnly Property InteropControllers As McControllers Implements Interop.McApplication.Controllers
+            Get
+                Return Controllers
+            End Get
+        End Property
+
+        Private ReadOnly Property InteropMainForm As Form Implements Interop.McApplication.MainForm
+            Get
+                Return MainForm
+            End Get
+        End Property
+
+        Public ReadOnly Property SpatialCalibs As New Calibrations.McSpatialCalibs()
+
+        ''' <summary>Raised when a setting of any module changes (McSettings.Set).</summary>
+        Public Event SettingChanged(ByVal [Module] As String, ByVal Section As String, ByVal Key As String, ByVal Value As Object)
+
+        Friend Sub OnSettingChanged(ByVal [Module] As String, ByVal Section As String, ByVal Key As String, ByVal Value As Object)
+            RaiseEvent SettingChanged([Module], Section, Key, Value)
+        End Sub
+
+        Private ReadOnly _operators As New Dictionary(Of Tuple(Of Object, String), Object)
+
+        ''' <summary>The operator of that name made for the object (an image's overlay), or Nothing.</summary>
+        Public Function GetOperator(ByVal name As String, ByVal target As Object) As Object
+            Dim o As Object = Nothing
+            _operators.TryGetValue(Tuple.Create(target, name), o)
+            Return o
+        End Function
+
+        ''' <summary>Makes an operator of the class (McGraphOverlay) for the object under a name.</summary>
+        Public Function CreateOperator(ByVal className As String, ByVal target As Object, ByVal name As String) As Object
+            Dim o As Object = Nothing
+            If className = "McGraphOverlay" Then o = New Display.Overlays.McGraphOverlay(name)
+            If o IsNot Nothing Then _operators(Tuple.Create(target, name)) = o
+            Return o
+        End Function
+
+        ' ---- Windows, documents, folders, help and settings import (members the capture commands call). ----
+
         ''' <summary>The window list with its extended members (the same list).</summary>
         Public ReadOnly Property WindowsEx As McWindows
             Get
@@ -47,20 +148,11 @@ Namespace QuavoFen.IQL.Application
             End Get
         End Property
         Public Property ActiveWindow As McWindow
-        Public ReadOnly Property Panels As New McPanels()
-        Public ReadOnly Property Controllers As New McControllers()
         Public ReadOnly Property Documents As McDocuments
         Public ReadOnly Property Measurements As New McMeasurements()
         Public ReadOnly Property McObjects As New McObjects()
         Public Property Title As String = "QuavoFen"
         Public Property MDISupport As Boolean = True
-
-        ''' <summary>The engine: the application's image list.</summary>
-        Public ReadOnly Property Engine As QuavoFen.IQL.Engine.McEngineWrapper
-            Get
-                Return Me
-            End Get
-        End Property
 
         ''' <summary>The object the object manager attaches data to for a host object (the object itself).</summary>
         Public Function McObject(ByVal item As Object) As Object
@@ -74,30 +166,11 @@ Namespace QuavoFen.IQL.Application
             End Get
         End Property
 
-        ''' <summary>The folder of the kind, ending in a separator.</summary>
-        Public Function Path(ByVal pathType As mcPathType) As String
-            If pathType = mcPathType.mcPTPrivateSettings Then
-                Dim p As String = System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "QuavoFen") & System.IO.Path.DirectorySeparatorChar
-                System.IO.Directory.CreateDirectory(p)
-                Return p
-            End If
-            Return ExePath
-        End Function
-
-        ''' <summary>The help topics shown (the stand-in has no help viewer).</summary>
+        ''' <summary>The help topics asked for (the stand-in has no help viewer).</summary>
         Public ReadOnly Property HelpShown As New List(Of Object)
 
         Public Sub ShowHelp(ByVal helpFile As String, ByVal command As Interop.mcHelpCommand, ByVal data As Object)
             HelpShown.Add(data)
-        End Sub
-
-        Public Event BeforeImportSettings(ByVal sender As Object, ByVal args As ImportSettingsArgs)
-        Public Event ImportSettings(ByVal sender As Object, ByVal args As ImportSettingsArgs)
-
-        ''' <summary>Imports the settings of an older version: first the categories are gathered, then the kept ones imported.</summary>
-        Public Sub ImportSettingsFrom(ByVal args As ImportSettingsArgs)
-            RaiseEvent BeforeImportSettings(Me, args)
-            RaiseEvent ImportSettings(Me, args)
         End Sub
 
         ''' <summary>Lets the application handle the waiting window messages.</summary>
@@ -111,6 +184,15 @@ Namespace QuavoFen.IQL.Application
 
         Public Sub RemoveMessageFilter(ByVal filter As IMessageFilter)
             System.Windows.Forms.Application.RemoveMessageFilter(filter)
+        End Sub
+
+        Public Event BeforeImportSettings(ByVal sender As Object, ByVal args As ImportSettingsArgs)
+        Public Event ImportSettings(ByVal sender As Object, ByVal args As ImportSettingsArgs)
+
+        ''' <summary>Imports the settings of an older version: first the categories are gathered, then the kept ones imported.</summary>
+        Public Sub ImportSettingsFrom(ByVal args As ImportSettingsArgs)
+            RaiseEvent BeforeImportSettings(Me, args)
+            RaiseEvent ImportSettings(Me, args)
         End Sub
 
         ''' <summary>The folders of the old and new version and the categories to import.</summary>
@@ -169,6 +251,7 @@ Namespace QuavoFen.IQL.Application
     End Class
 
     Public Class McAddIn
+        Implements VBIDE.AddIn
         Private ReadOnly _app As McApplication
         Private _object As Object
 
@@ -227,6 +310,16 @@ Namespace QuavoFen.IQL.Application
             Next
             Return Nothing
         End Function
+
+        ''' <summary>The add-in's object as the add-in sets it (VBIDE.AddIn.Object).</summary>
+        Private Property AddInObject As Object Implements VBIDE.AddIn.Object
+            Get
+                Return _object
+            End Get
+            Set(ByVal value As Object)
+                _object = value
+            End Set
+        End Property
     End Class
 
 End Namespace
@@ -234,19 +327,8 @@ End Namespace
 Namespace QuavoFen.IQL.Application.Interop
 
     ''' <summary>One section of settings: values by key.</summary>
-    Public Interface IMcSettings
-        Function [Get](ByVal key As String, Optional ByVal defaultValue As Object = Nothing) As Object
-        Sub [Set](ByVal key As String, ByVal value As Object)
-    End Interface
-
-    Public Enum mcHelpCommand
-        mcHelpContents = 0
-        mcHelpContextId = 1
-    End Enum
-
     Public Class McSettings
         Implements IMcSettings
-
         Private ReadOnly _values As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
 
         Public Function [Get](ByVal key As String, Optional ByVal defaultValue As Object = Nothing) As Object Implements IMcSettings.Get
@@ -256,7 +338,11 @@ Namespace QuavoFen.IQL.Application.Interop
 
         Public Sub [Set](ByVal key As String, ByVal value As Object) Implements IMcSettings.Set
             _values(key) = value
+            If Changed IsNot Nothing Then Changed.Invoke(key, value)
         End Sub
+
+        ''' <summary>Told of each Set (the application raises SettingChanged from it).</summary>
+        Friend Property Changed As Action(Of String, Object)
     End Class
 
 End Namespace

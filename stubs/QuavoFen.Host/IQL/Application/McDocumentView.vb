@@ -1,26 +1,48 @@
-' Stand-in for the host's document view of a view class (such as "McImageView"): an McView.
-Imports QuavoFen.IQL.Display.Viewer
+' Stand-in for the host's default document view: a control showing the image of an McView (its
+' active frame), refreshed as the view's image changes and while its pixels change (a live preview).
+Imports System.Windows.Forms
 
 Namespace QuavoFen.IQL.Application
-    ''' <summary>A view of a document class (such as "McImageView"): an McView.</summary>
     Public Class McDocumentView
+        Inherits UserControl
         Implements IMcDocumentView
 
-        Public Sub New(ByVal viewClass As String, ByVal view As McView)
-            Me.ViewClass = viewClass
+        Private ReadOnly _box As New PictureBox With {.Dock = DockStyle.Fill, .SizeMode = PictureBoxSizeMode.Zoom}
+        Private ReadOnly _timer As New Timer With {.Interval = 100}
+
+        Public Sub New(ByVal view As QuavoFen.IQL.Display.Viewer.McView)
             Me.View = view
+            Controls.Add(_box)
+            AddHandler view.PropertyChanged, Sub(id) RefreshImage()
+            AddHandler _timer.Tick, Sub() RefreshImage()
+            _timer.Start()
+            RefreshImage()
         End Sub
 
-        Public ReadOnly Property ViewClass As String
-        Public ReadOnly Property View As McView
+        Public ReadOnly Property View As QuavoFen.IQL.Display.Viewer.McView
 
-        Public ReadOnly Property Control As System.Windows.Forms.Control Implements IMcDocumentView.Control
+        Public ReadOnly Property Control As Object Implements IMcDocumentView.Control
             Get
                 Return View
             End Get
         End Property
 
+        ''' <summary>Shows the view's image as it is now.</summary>
+        Public Sub RefreshImage()
+            Dim img As QuavoFen.IQL.Engine.McImage = View.ImageToDisplay
+            Dim bmp As Drawing.Image = Nothing
+            If img IsNot Nothing AndAlso img.FrameCount > 0 Then bmp = img.Bitmaps(Math.Max(0, Math.Min(img.FrameCount - 1, img.ActiveFrameIndex)))
+            If _box.Image IsNot bmp Then _box.Image = bmp Else _box.Invalidate()
+        End Sub
+
+        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+            If disposing Then _timer.Dispose()
+            MyBase.Dispose(disposing)
+        End Sub
+
+        ''' <summary>The window closes: the view stops refreshing.</summary>
         Public Sub OnClose() Implements IMcDocumentView.OnClose
+            _timer.Stop()
         End Sub
     End Class
 End Namespace

@@ -17,7 +17,7 @@ Namespace QuavoFen.IQL.Application
                 image = McRawStream.Read(fileName)
             Else
                 Using loaded As System.Drawing.Image = System.Drawing.Image.FromFile(fileName)
-                    image = New McImage(New Bitmap(loaded))
+                    image = New McImage("", New Bitmap(loaded))
                 End Using
             End If
             image.Name = System.IO.Path.GetFileNameWithoutExtension(fileName)

@@ -37,7 +37,7 @@ Namespace QuavoFen.IQL.Application
                             bmp.SetPixel(x, y, Color.FromArgb(rr, g, b))
                         Next
                     Next
-                    If image Is Nothing Then image = New McImage(bmp) Else image.AddFrame(bmp)
+                    If image Is Nothing Then image = New McImage("", bmp) Else image.Bitmaps.Add(bmp)
                 Next
                 Return image
             End Using

@@ -1,25 +1,44 @@
-' Stand-in for the host's document windows: adds windows for images and views to the main window,
-' finds them by image, image name or view, and arranges them.
+' Stand-in for the host's document windows: adds a window for a view, finds windows by title
+' (the image's name), docks one to a side, and asks before a window closes.
 Imports System.Windows.Forms
-Imports QuavoFen.IQL.Display.Viewer
-Imports QuavoFen.IQL.Engine
 
 Namespace QuavoFen.IQL.Application
     Public Class McWindows
         Implements IEnumerable
 
-        Public Enum mcTabLocation
-            mcTabLocationLast = 0
-            mcTabLocationAfterCurrent = 1
-        End Enum
+        Public Delegate Sub BeforeCloseEventHandler(ByVal Window As Interop.IMcWindow, ByRef bCancel As Boolean)
+        Public Event BeforeClose As BeforeCloseEventHandler
 
         Private ReadOnly _app As McApplication
         Private ReadOnly _items As New List(Of McWindow)
-        Private _preferredSite As McWindow
 
         Friend Sub New(ByVal app As McApplication)
             _app = app
         End Sub
+
+        Public Function Add(ByVal view As IMcDocumentView) As McWindow
+            Dim v As QuavoFen.IQL.Display.Viewer.McView = TryCast(view.Control, QuavoFen.IQL.Display.Viewer.McView)
+            Dim title As String = If(v IsNot Nothing AndAlso v.ImageToDisplay IsNot Nothing, v.ImageToDisplay.Name, "")
+            Dim w As New McWindow(view, title)
+            _items.Add(w)
+            AddHandler w.FormClosing, Sub(s, e)
+                                          Dim cancel As Boolean = False
+                                          RaiseEvent BeforeClose(w, cancel)
+                                          e.Cancel = cancel
+                                      End Sub
+            AddHandler w.FormClosed, Sub() _items.Remove(w)
+            Dim main As Form = _app.MainForm
+            If main IsNot Nothing AndAlso main.IsMdiContainer Then w.MdiParent = main
+            w.Show()
+            Return w
+        End Function
+
+        ''' <summary>The window whose title is this name (Nothing when there is none).</summary>
+        Default Public ReadOnly Property Item(ByVal name As String, Optional ByVal index As Integer = -1) As McWindow
+            Get
+                Return _items.FirstOrDefault(Function(w) w.Text = name)
+            End Get
+        End Property
 
         Public ReadOnly Property Count As Integer
             Get
@@ -27,43 +46,56 @@ Namespace QuavoFen.IQL.Application
             End Get
         End Property
 
+        ''' <summary>Docks a window to a side of the main window; the bar stands for the dock site.</summary>
+        Public Function DockWindow(ByVal window As McWindow, ByVal side As DevComponents.DotNetBar.eDockSide, ByVal bar As DevComponents.DotNetBar.Bar) As DevComponents.DotNetBar.Bar
+            If bar Is Nothing Then bar = New DevComponents.DotNetBar.Bar()
+            window.Tag = side
+            Return bar
+        End Function
+
+        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return _items.GetEnumerator()
+        End Function
+
+        ' ---- Windows of images and views, placement (members the capture commands call). ----
+
+        Public Enum mcTabLocation
+            mcTabLocationLast = 0
+            mcTabLocationAfterCurrent = 1
+        End Enum
+
+        Private _preferredSite As McWindow
+
         ''' <summary>The window of an image, an image name, a view or a window index; Nothing when none.</summary>
         Default Public ReadOnly Property Item(ByVal key As Object, Optional ByVal index As Integer = -1) As McWindow
             Get
-                _items.RemoveAll(Function(w) w.IsDisposed)
                 If key Is Nothing Then Return Nothing
+                If TypeOf key Is String Then Return Item(CStr(key), index)
                 If TypeOf key Is Integer Then Return If(CInt(key) >= 0 AndAlso CInt(key) < _items.Count, _items(CInt(key)), Nothing)
                 For Each w As McWindow In _items
-                    If TypeOf key Is McImage AndAlso w.Image Is key Then Return w
-                    If TypeOf key Is String AndAlso w.Image IsNot Nothing AndAlso w.Image.Name = CStr(key) Then Return w
-                    If TypeOf key Is McView AndAlso w.DocumentViews.Values.Any(Function(v) v.Control Is key) Then Return w
+                    If TypeOf key Is QuavoFen.IQL.Engine.McImage AndAlso w.Image Is key Then Return w
+                    If TypeOf key Is QuavoFen.IQL.Display.Viewer.McView AndAlso w.ImageView Is key Then Return w
                 Next
                 Return Nothing
             End Get
         End Property
 
-        ''' <summary>A window showing the image (or the view), added after the last one or after the active one.</summary>
+        ''' <summary>A window showing the image or view, added last or after the active window (or after the preferred site).</summary>
         Public Function Add(ByVal item As Object, Optional ByVal name As String = "", Optional ByVal activate As Boolean = True, Optional ByVal location As mcTabLocation = mcTabLocation.mcTabLocationLast) As McWindow
             Dim view As IMcDocumentView = TryCast(item, IMcDocumentView)
-            Dim image As McImage = TryCast(item, McImage)
-            If view Is Nothing Then view = _app.Controllers.CreateDocumentView(image, "McImageView")
-            If image Is Nothing AndAlso TypeOf view.Control Is McView Then image = CType(view.Control, McView).ImageToDisplay
-            Dim w As New McWindow(New McImageDocument(image), view, If(TryCast(view, McDocumentView)?.ViewClass, "McImageView"))
-            If image IsNot Nothing Then image.Visible = True
-            Dim main As Form = _app.MainForm
-            If main IsNot Nothing AndAlso main.IsMdiContainer Then w.MdiParent = main
+            If view Is Nothing Then view = _app.Controllers.CreateDocumentView(item, "McImageView")
             Dim at As Integer = If(location = mcTabLocation.mcTabLocationAfterCurrent AndAlso _app.ActiveWindow IsNot Nothing, _items.IndexOf(_app.ActiveWindow) + 1, _items.Count)
-            If _preferredSite IsNot Nothing Then
-                at = _items.IndexOf(_preferredSite) + 1
-                _preferredSite = Nothing
-            End If
+            If _preferredSite IsNot Nothing Then at = _items.IndexOf(_preferredSite) + 1
+            _preferredSite = Nothing
+            Dim w As McWindow = Add(view)
+            w.DocumentViewClass = "McImageView"
+            If w.Image IsNot Nothing Then w.Image.Visible = True
+            _items.Remove(w)
             _items.Insert(Math.Max(0, Math.Min(at, _items.Count)), w)
             AddHandler w.Activated, Sub() _app.ActiveWindow = w
             AddHandler w.FormClosed, Sub()
-                                         _items.Remove(w)
                                          If _app.ActiveWindow Is w Then _app.ActiveWindow = Nothing
                                      End Sub
-            w.Show()
             If activate OrElse _app.ActiveWindow Is Nothing Then _app.ActiveWindow = w
             Return w
         End Function
@@ -80,10 +112,6 @@ Namespace QuavoFen.IQL.Application
             If window Is Nothing OrElse Not _items.Contains(window) Then Return False
             _preferredSite = window
             Return True
-        End Function
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return _items.ToList().GetEnumerator()
         End Function
     End Class
 End Namespace

@@ -1,7 +1,11 @@
-' Stand-in for the host's kinds of folders (McApplication.Path).
+' Stand-in for the host's kinds of program folders.
 Namespace QuavoFen.IQL.Application
     Public Enum mcPathType
+        mcPathApp = 0
+        mcPathCurrSettings = 1
+        mcPathInitialization = 2
+        mcSetPath = 3
         mcPathApplication = 0
-        mcPTPrivateSettings = 1
+        mcPTPrivateSettings = 4
     End Enum
 End Namespace

@@ -1,55 +1,90 @@
-' Stand-in for the host engine's image: the pixels of one or more frames, held as bitmaps.
+' Stand-in for the engine's image: it holds a bitmap's pixels per frame, opened from and saved to
+' ordinary image files (PNG, TIFF, BMP, JPEG; a multi-page TIFF or GIF gives several frames).
 Imports System.Drawing
+Imports System.Drawing.Imaging
 
 Namespace QuavoFen.IQL.Engine
+
     Public Class McImage
         Private ReadOnly _frames As New List(Of Bitmap)
 
-        Public Sub New(ByVal bitmap As Bitmap)
-            _frames.Add(bitmap)
+        Public Sub New()
         End Sub
 
-        Public Property Name As String
+        ''' <summary>An image of the given frames (each copied as 32-bit ARGB).</summary>
+        Public Sub New(ByVal name As String, ByVal ParamArray frames As Bitmap())
+            Me.Name = name
+            For Each f As Bitmap In frames
+                _frames.Add(New Bitmap(f))
+            Next
+            ResetRange()
+        End Sub
 
-        ''' <summary>The first frame's pixels.</summary>
-        Public ReadOnly Property Bitmap As Bitmap
-            Get
-                Return _frames(0)
-            End Get
-        End Property
-
-        Public ReadOnly Property Width As Integer
-            Get
-                Return _frames(0).Width
-            End Get
-        End Property
-
-        Public ReadOnly Property Height As Integer
-            Get
-                Return _frames(0).Height
-            End Get
-        End Property
-
-        Public ReadOnly Property FrameCount As Integer
-            Get
-                Return _frames.Count
-            End Get
-        End Property
-
-        Public Function FrameBitmap(ByVal index As Integer) As Bitmap
-            Return _frames(index)
+        ''' <summary>Opens an image file: every page of a multi-page file is a frame.</summary>
+        Public Shared Function Open(ByVal fileName As String) As McImage
+            Dim img As New McImage()
+            Using src As Image = Image.FromFile(fileName)
+                Dim pages As Integer = 1
+                Dim dim0 As FrameDimension = Nothing
+                If src.FrameDimensionsList.Length > 0 Then
+                    dim0 = New FrameDimension(src.FrameDimensionsList(0))
+                    pages = Math.Max(1, src.GetFrameCount(dim0))
+                End If
+                For i As Integer = 0 To pages - 1
+                    If pages > 1 Then src.SelectActiveFrame(dim0, i)
+                    img._frames.Add(New Bitmap(src))
+                Next
+            End Using
+            img.FileName = fileName
+            img.Name = System.IO.Path.GetFileName(fileName)
+            img.ResetRange()
+            Return img
         End Function
 
-        Public Sub AddFrame(ByVal bitmap As Bitmap)
-            _frames.Add(bitmap)
+        ''' <summary>Writes the image to a file; the extension picks the format (a multi-frame TIFF keeps every frame).</summary>
+        Public Sub SaveAs(ByVal fileName As String)
+            Dim ext As String = System.IO.Path.GetExtension(fileName).ToLowerInvariant()
+            If (ext = ".tif" OrElse ext = ".tiff") AndAlso _frames.Count > 1 Then
+                Dim codec As ImageCodecInfo = ImageCodecInfo.GetImageEncoders().First(Function(c) c.FormatID = ImageFormat.Tiff.Guid)
+                Using ps As New EncoderParameters(1)
+                    ps.Param(0) = New EncoderParameter(Encoder.SaveFlag, CLng(EncoderValue.MultiFrame))
+                    _frames(0).Save(fileName, codec, ps)
+                    ps.Param(0) = New EncoderParameter(Encoder.SaveFlag, CLng(EncoderValue.FrameDimensionPage))
+                    For i As Integer = 1 To _frames.Count - 1
+                        _frames(0).SaveAdd(_frames(i), ps)
+                    Next
+                    ps.Param(0) = New EncoderParameter(Encoder.SaveFlag, CLng(EncoderValue.Flush))
+                    _frames(0).SaveAdd(ps)
+                End Using
+            Else
+                _frames(ActiveFrameIndex).Save(fileName, FormatOf(ext))
+            End If
+            FileName = fileName
+            Name = System.IO.Path.GetFileName(fileName)
+            Modified = False
         End Sub
 
-        ''' <summary>Replaces the pixels of the first frame with those of another image (a live preview's new frame).</summary>
-        Public Sub SetFrame(ByVal image As McImage)
-            _frames(0) = image.Bitmap
-        End Sub
+        Public Shared Function FormatOf(ByVal ext As String) As ImageFormat
+            Select Case ext.TrimStart("*"c, "."c).ToLowerInvariant()
+                Case "tif", "tiff" : Return ImageFormat.Tiff
+                Case "bmp" : Return ImageFormat.Bmp
+                Case "jpg", "jpeg" : Return ImageFormat.Jpeg
+                Case "gif" : Return ImageFormat.Gif
+                Case Else : Return ImageFormat.Png
+            End Select
+        End Function
 
-        ' ---- Title, properties, display table and state (members the capture commands call). ----
+        ''' <summary>The pixels of each frame.</summary>
+        Public ReadOnly Property Bitmaps As List(Of Bitmap)
+            Get
+                Return _frames
+            End Get
+        End Property
+
+        Public Property Name As String = ""
+        Public Property FileName As String = ""
+        Public Property Modified As Boolean
+        Public Property ActiveFrameIndex As Integer
 
         ''' <summary>The title shown for the image (its Name until set).</summary>
         Public Property DisplayName As String
@@ -62,16 +97,64 @@ Namespace QuavoFen.IQL.Engine
         End Property
         Private _displayName As String
 
-        Public ReadOnly Property Properties As New McImageProperties()
-        Private _lookupTable As McLookupTable
-        Public ReadOnly Property LookupTable As McLookupTable
+        Public ReadOnly Property FrameCount As Integer
             Get
-                If _lookupTable Is Nothing Then _lookupTable = New McLookupTable(Me)
-                Return _lookupTable
+                Return _frames.Count
             End Get
         End Property
-        ''' <summary>The measurements attached to the image by the measurements add-in (Nothing when none).</summary>
-        Public Property MeasurementsData As Object
+
+        Public ReadOnly Property Width As Integer
+            Get
+                Return If(_frames.Count = 0, 0, _frames(0).Width)
+            End Get
+        End Property
+
+        Public ReadOnly Property Height As Integer
+            Get
+                Return If(_frames.Count = 0, 0, _frames(0).Height)
+            End Get
+        End Property
+
+        Public ReadOnly Property Properties As New McProperties()
+        Public ReadOnly Property LookupTable As New McLookupTable()
+        Public Property RangeMin As Double
+        Public Property RangeMax As Double = 255
+        Public Property SpatialCalibration As Calibrations.McSpatialCalib
+
+        ''' <summary>The display lookup tables (one for the stand-in): the same object as LookupTable.</summary>
+        Public ReadOnly Property LookupTables As McLookupTable
+            Get
+                Return LookupTable
+            End Get
+        End Property
+
+        ''' <summary>Sets the range and the display levels to the full 8-bit range of the pixels.</summary>
+        Public Sub ResetRange()
+            LookupTable.BlackLevel = 0
+            LookupTable.WhiteLevel = 255
+            RangeMin = 0
+            RangeMax = 255
+        End Sub
+
+        Private ReadOnly _frameObjects As New Dictionary(Of Integer, McFrame)
+
+        ''' <summary>The date of each frame (the file's time when opened, else the creation time).</summary>
+        Public ReadOnly Property FrameDates As New List(Of DateTime)
+
+        ''' <summary>A frame by index; a negative index is the active frame.</summary>
+        Public ReadOnly Property Frame(ByVal index As Integer) As McFrame
+            Get
+                If index < 0 Then index = ActiveFrameIndex
+                While FrameDates.Count < _frames.Count
+                    FrameDates.Add(If(String.IsNullOrEmpty(FileName), DateTime.UtcNow, System.IO.File.GetLastWriteTimeUtc(FileName)))
+                End While
+                If Not _frameObjects.ContainsKey(index) Then _frameObjects(index) = New McFrame(Me, index)
+                Return _frameObjects(index)
+            End Get
+        End Property
+
+        ' ---- The engine list, attached data and state (members the capture commands call). ----
+
         ''' <summary>The engine's image list that holds this image.</summary>
         Public Property Collection As McImages
             Get
@@ -85,7 +168,11 @@ Namespace QuavoFen.IQL.Engine
             End Set
         End Property
         Private _collection As McImages
-        Public Property Modified As Boolean
+
+        ''' <summary>The measurements attached to the image by the measurements add-in (Nothing when none).</summary>
+        Public Property MeasurementsData As Object
+        ''' <summary>The overlay of annotations drawn over the image.</summary>
+        Public Property AnnotationOverlay As QuavoFen.IQL.Display.Overlays.McGraphOverlay
         Public Property Visible As Boolean
         Public ReadOnly Property IsClosed As Boolean
 
@@ -94,7 +181,6 @@ Namespace QuavoFen.IQL.Engine
             Collection = Nothing
             _IsClosed = True
         End Sub
-        ''' <summary>The overlay of annotations drawn over the image.</summary>
-        Public Property AnnotationOverlay As QuavoFen.IQL.Display.Overlays.McGraphOverlay
     End Class
+
 End Namespace

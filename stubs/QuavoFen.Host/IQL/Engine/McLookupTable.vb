@@ -1,41 +1,47 @@
-' Stand-in for the host engine's display table of an image: the black and white levels it shows between.
-Imports System.Drawing
-
+' Stand-in for the engine's display lookup table: brightness, contrast, gamma, black and white
+' levels and a display tint; Realize maps a grey value through them.
 Namespace QuavoFen.IQL.Engine
+
     Public Class McLookupTable
-        Private ReadOnly _image As McImage
+        Implements IMcLookupTablesEx
 
-        Public Sub New(ByVal image As McImage)
-            _image = image
-        End Sub
-
+        Public Property Brightness As Integer = 50
+        Public Property Contrast As Integer = 50
+        Public Property Gamma As Double = 1.0
         Public Property BlackLevel As Double = 0
         Public Property WhiteLevel As Double = 255
+        Public Property DisplayTint As Integer = -1 Implements IMcLookupTablesEx.DisplayTint
+
+        Private _map As Byte()
+
+        ''' <summary>Builds the 256-entry map from the current settings.</summary>
+        Public Sub Realize()
+            Dim m(255) As Byte
+            Dim span As Double = Math.Max(1, WhiteLevel - BlackLevel)
+            For v As Integer = 0 To 255
+                Dim t As Double = Math.Min(1, Math.Max(0, (v - BlackLevel) / span))
+                t = Math.Pow(t, 1 / Math.Max(0.01, Gamma))
+                t = (t - 0.5) * Math.Tan((Contrast / 100.0) * Math.PI / 2) + 0.5 + (Brightness - 50) / 100.0
+                m(v) = CByte(Math.Min(255, Math.Max(0, Math.Round(t * 255))))
+            Next
+            _map = m
+        End Sub
+
+        ''' <summary>The display value of a grey value.</summary>
+        Public Function Map(ByVal value As Integer) As Byte
+            If _map Is Nothing Then Realize()
+            Return _map(Math.Min(255, Math.Max(0, value)))
+        End Function
+
         ''' <summary>Set by a reset with mclutUpdateEveryImage: the levels follow each new frame.</summary>
         Public Property UpdateEveryImage As Boolean
-        ''' <summary>How often Realize has applied the levels.</summary>
-        Public ReadOnly Property Realized As Integer
 
-        ''' <summary>Sets the levels to the darkest and brightest pixel of the image.</summary>
+        ''' <summary>Resets the levels to the full range; with mclutUpdateEveryImage they then follow each new frame.</summary>
         Public Sub Reset(Optional ByVal mode As mcLutResetMode = mcLutResetMode.mcLutResetMinMax)
             UpdateEveryImage = (mode = mcLutResetMode.mclutUpdateEveryImage)
-            Dim bmp As Bitmap = _image.Bitmap
-            Dim lo As Integer = 255, hi As Integer = 0
-            For y As Integer = 0 To bmp.Height - 1 Step Math.Max(1, bmp.Height \ 64)
-                For x As Integer = 0 To bmp.Width - 1 Step Math.Max(1, bmp.Width \ 64)
-                    Dim c As Color = bmp.GetPixel(x, y)
-                    Dim v As Integer = Math.Max(c.R, Math.Max(c.G, c.B))
-                    lo = Math.Min(lo, v)
-                    hi = Math.Max(hi, v)
-                Next
-            Next
-            BlackLevel = Math.Min(lo, hi)
-            WhiteLevel = hi
-        End Sub
-
-        ''' <summary>Applies the levels to the display.</summary>
-        Public Sub Realize()
-            _Realized += 1
+            BlackLevel = 0
+            WhiteLevel = 255
         End Sub
     End Class
+
 End Namespace

@@ -1,11 +1,13 @@
-' Stand-in for the host engine's image creation flags.
+' Stand-in for the engine's image-creation flags.
 Namespace QuavoFen.IQL.Engine
     <Flags>
     Public Enum mcImageCreateFlags
         mcicfDefault = 0
-        mcicfHoldPixelData = 1
-        mcicfHoldSeparators = 2
-        mcImageCreateVisible = 4
-        mcImageCreateVisibleSet = 8
+        mcicfNotVisible = 1
+        mcImageCreateAlloc = 2
+        mcicfHoldPixelData = 4
+        mcicfHoldSeparators = 8
+        mcImageCreateVisible = 16
+        mcImageCreateVisibleSet = 32
     End Enum
 End Namespace

@@ -1,7 +1,9 @@
-' Stand-in for the host engine's ways of resetting a display table.
+' Stand-in for the host's lookup-table reset modes.
 Namespace QuavoFen.IQL.Engine
     Public Enum mcLutResetMode
-        mcLutResetMinMax = 0
-        mclutUpdateEveryImage = 1
+        mcLutResetSegments = 0
+        mcLutResetMode_Image = 1
+        mcLutResetMinMax = 2
+        mclutUpdateEveryImage = 3
     End Enum
 End Namespace

@@ -1,6 +1,9 @@
-' Stand-in for the host engine's image file input and output: the formats it reads and writes.
+' Stand-in for the host engine's image file input and output: the formats it writes.
 Namespace QuavoFen.IQL.IO
     Public Class McStream
+        Public Property Format As String = "tif"
+        Public Property Compression As mcscCompression = mcscCompression.mcscCompressNone
+
         Private Shared ReadOnly _extensions As String() = {"*.tif;*.tiff", "*.png", "*.bmp", "*.jpg;*.jpeg"}
         Private Shared ReadOnly _descriptions As String() = {"TIFF (*.tif)", "PNG (*.png)", "Bitmap (*.bmp)", "JPEG (*.jpg)"}
 

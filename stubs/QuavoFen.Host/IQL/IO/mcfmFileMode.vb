@@ -1,7 +1,8 @@
-' Stand-in for the host's file access modes.
+' Stand-in for the host's file modes of a stream.
 Namespace QuavoFen.IQL.IO
     Public Enum mcfmFileMode
-        mcfmRead = 1
-        mcfmWrite = 2
+        mcfmRead = 0
+        mcfmWrite = 1
+        mcfmModeWrite = 1
     End Enum
 End Namespace

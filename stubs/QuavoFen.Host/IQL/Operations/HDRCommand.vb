@@ -37,7 +37,7 @@ Namespace QuavoFen.IQL.Operations
                 For x As Integer = 0 To w - 1
                     Dim sum(2) As Double, wsum As Double = 0
                     For Each img As McImage In images
-                        Dim c As Color = img.Bitmap.GetPixel(x, y)
+                        Dim c As Color = img.Bitmaps(0).GetPixel(x, y)
                         Dim lum As Double = (c.R + c.G + c.B) / 765.0
                         Dim weight As Double = Math.Max(0.01, 1.0 - Math.Abs(2.0 * lum - 1.0))
                         sum(0) += weight * c.R : sum(1) += weight * c.G : sum(2) += weight * c.B
@@ -52,7 +52,7 @@ Namespace QuavoFen.IQL.Operations
                     result.SetPixel(x, y, Color.FromArgb(v(0), v(1), v(2)))
                 Next
             Next
-            Output.Value = New McImage(result) With {.Name = "HDR " & images(0).Name}
+            Output.Value = New McImage("HDR " & images(0).Name, result)
         End Sub
     End Class
 End Namespace

@@ -9,9 +9,11 @@ Namespace QuavoFen.IQL.Capture.Manager
         Public Event TimedAcquireComplete(ByVal CaptDevice As IMcCaptureManagerDevice2)
         Public Event CaptureProgress(ByVal CaptDevice As IMcCaptureManagerDevice2, ByVal Progress As mcCaptureProgress, ByVal TimeValue As Double, ByVal FrameValue As Integer, ByVal Param As Object)
 
-        Private WithEvents _capture As New McCapture()
+        Private WithEvents _capture As McCapture
 
+        ''' <summary>Over the application's capture devices (its own when there is no application).</summary>
         Public Sub New()
+            _capture = If(QuavoFen.IQL.Application.McApplication.ThisApplication?.Capture, New McCapture())
             For Each d As McCaptDevice In _capture.Devices
                 CaptureDevices.Add(New McCaptureManagerDevice(Me, d))
             Next

@@ -83,7 +83,6 @@ Namespace QuavoFen.IQL.Capture.Manager
             If View IsNot Nothing Then
                 CaptureDevice.PreviewImage.Name = "Preview " & CaptureDevice.DevName
                 If View.ImageToDisplay IsNot CaptureDevice.PreviewImage Then View.ImageToDisplay = CaptureDevice.PreviewImage
-                If _overlay IsNot Nothing AndAlso Not View.Overlays.Contains(_overlay) Then View.Overlays.Add(_overlay)
             End If
         End Sub
 
@@ -94,7 +93,6 @@ Namespace QuavoFen.IQL.Capture.Manager
         End Property
 
         Public Sub ReleasePreviewView() Implements IMcCaptureManagerDevice2.ReleasePreviewView
-            If _previewView IsNot Nothing AndAlso _overlay IsNot Nothing Then _previewView.Overlays.Remove(_overlay)
             _previewView = Nothing
         End Sub
 
@@ -176,7 +174,7 @@ Namespace QuavoFen.IQL.Capture.Manager
                 Case Work.Disk
                     Dim bitmaps As New List(Of Bitmap)
                     For Each f As McCaptFrame In frames
-                        bitmaps.Add(f.Image.Bitmap)
+                        bitmaps.Add(f.Image.Bitmaps(0))
                     Next
                     Try
                         System.IO.Directory.CreateDirectory(System.IO.Path.GetDirectoryName(_diskFile))
@@ -207,7 +205,7 @@ Namespace QuavoFen.IQL.Capture.Manager
             If Not CaptureToFile Then Return
             Dim file As String = If(PromptForFilename AndAlso Not String.IsNullOrEmpty(PromptFilename), PromptFilename, FilePath & img.Name & "." & FileFormat)
             System.IO.Directory.CreateDirectory(System.IO.Path.GetDirectoryName(file))
-            img.Bitmap.Save(file, If(FileFormat.StartsWith("tif"), Imaging.ImageFormat.Tiff, Imaging.ImageFormat.Png))
+            img.Bitmaps(0).Save(file, If(FileFormat.StartsWith("tif"), Imaging.ImageFormat.Tiff, Imaging.ImageFormat.Png))
         End Sub
 
         ''' <summary>Stops a running snap, movie or stream; nothing completes.</summary>
@@ -260,16 +258,13 @@ Namespace QuavoFen.IQL.Capture.Manager
         ''' <summary>The graphic overlay drawn over the preview (made once, until destroyed).</summary>
         Public Function CreatePreviewOverlay() As Object Implements IMcCaptureManagerDevice2.CreatePreviewOverlay
             If _overlay Is Nothing Then _overlay = New McGraphOverlayEx()
-            If _previewView IsNot Nothing AndAlso Not _previewView.Overlays.Contains(_overlay) Then
-                _previewView.Overlays.Add(_overlay)
-                _overlay.Views.Add(_previewView)
-            End If
+            If _previewView IsNot Nothing AndAlso _overlay.Views.Count = 0 Then _overlay.Views.Add(_previewView)
             Return _overlay
         End Function
 
         Public Sub DestroyPreviewOverlay() Implements IMcCaptureManagerDevice2.DestroyPreviewOverlay
             If _overlay Is Nothing Then Return
-            If _previewView IsNot Nothing Then _previewView.Overlays.Remove(_overlay)
+            _overlay.Views.RemoveAll()
             _overlay = Nothing
         End Sub
 
@@ -321,7 +316,7 @@ Namespace QuavoFen.IQL.Capture.Manager
 
         ''' <summary>Measures a frame and scales the exposure so that its mean level comes to mid-grey (128).</summary>
         Private Sub AutoExpose()
-            Dim m As Double() = Means(CaptureDevice.MakeFrame(False).Bitmap)
+            Dim m As Double() = Means(CaptureDevice.MakeFrame(False).Bitmaps(0))
             Dim mean As Double = m.Average()
             If mean <= 0 Then Return
             Dim exposure As McCaptDevAttribute = CaptureDevice.Attributes(mcCaptAttrIDs.mcCaptAttrExposure)
@@ -334,7 +329,7 @@ Namespace QuavoFen.IQL.Capture.Manager
         Private Sub BalanceWhite()
             Dim wb As McCaptDevAttribute = CaptureDevice.Attributes(mcCaptAttrIDs.mcCaptAttrWhiteBalance)
             Dim factors As Double() = CType(wb.Value, Double())
-            Dim m As Double() = Means(CaptureDevice.MakeFrame(False).Bitmap)
+            Dim m As Double() = Means(CaptureDevice.MakeFrame(False).Bitmaps(0))
             Dim grey As Double = m.Average()
             For i As Integer = 0 To 2
                 If m(i) > 0 Then factors(i) = factors(i) * grey / m(i)

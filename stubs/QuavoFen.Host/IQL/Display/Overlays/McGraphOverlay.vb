@@ -1,92 +1,142 @@
-' Stand-in for the host's graphic overlay of a view: its objects, templates, active drawing tool and
-' the events raised as objects are drawn, moved and resized.
+' Stand-in for the display's graphic overlay of an image: a named list of graphic objects that
+' the display draws over the image.
 Namespace QuavoFen.IQL.Display.Overlays
+
     Public Class McGraphOverlay
-        Public Event ObjectCreated(ByVal Overlay As McGraphOverlay, ByVal GraphObject As McGraphObj)
+        Implements IEnumerable(Of McGraphObj)
+
+        Public Event ObjectAboutToBeDeleted(ByVal Overlay As McGraphOverlay, ByVal [Object] As McGraphObj)
+
+        Private ReadOnly _items As New List(Of McGraphObj)
+
+        Public Sub New(ByVal name As String)
+            Me.Name = name
+        End Sub
+
+        Public ReadOnly Property Name As String
+        Public ReadOnly Property Views As New McOverlayViews()
+
+        ''' <summary>Adds an object of the given class name ("McGraphObjText", else a plain object).</summary>
+        Public Function Add(ByVal typeName As String, Optional ByVal flags As Integer = 0, Optional ByVal visible As Boolean = True) As McGraphObj
+            Dim o As McGraphObj = If(typeName = "McGraphObjText", New McGraphObjText(), New McGraphObj())
+            If typeName = "McGraphObjRect" Then o = New McGraphObjRect()
+            o.Overlay = Me
+            o.Style(mcGraphObjStyle.mcGraphObjStyleVisible) = If(visible, mcGraphObjStyle.mcGraphObjStyleVisible, 0)
+            _items.Add(o)
+            Return o
+        End Function
+
+        Public Sub Remove(ByVal o As McGraphObj)
+            RaiseEvent ObjectAboutToBeDeleted(Me, o)
+            _items.Remove(o)
+        End Sub
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Return _items.Count
+            End Get
+        End Property
+
+        Public Function GetEnumerator() As IEnumerator(Of McGraphObj) Implements IEnumerable(Of McGraphObj).GetEnumerator
+            Return _items.GetEnumerator()
+        End Function
+
+        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return _items.GetEnumerator()
+        End Function
+
         Public Event ObjectMoved(ByVal Overlay As McGraphOverlay, ByVal GraphObject As McGraphObj)
-        Public Event ObjectDragged(ByVal Overlay As McGraphOverlay, ByVal GraphObject As McGraphObj)
         Public Event ObjectHandleMoved(ByVal Overlay As McGraphOverlay, ByVal GraphObject As McGraphObj, ByVal Handle As Integer)
+        Public Event ToolDeselected(ByVal Overlay As McGraphOverlay, ByVal Tool As Object, ByVal GraphObjClassName As String, ByVal TemplateID As Integer)
+
+        Public Property Visible As Boolean = True
+        ''' <summary>The tool in use (McGraphToolSelect selects and moves objects).</summary>
+        Public Property Tool As String = ""
+
+        ''' <summary>The object at a position counted from 1.</summary>
+        Default Public ReadOnly Property Item(ByVal index As Integer) As McGraphObj
+            Get
+                Return If(index >= 1 AndAlso index <= _items.Count, _items(index - 1), Nothing)
+            End Get
+        End Property
+
+        ''' <summary>Moves an object (as a user drags it) and tells of it.</summary>
+        Public Sub MoveObject(ByVal o As McGraphObj, ByVal x As Single, ByVal y As Single)
+            o.SetPosition(x, y, True, False)
+            RaiseEvent ObjectMoved(Me, o)
+        End Sub
+
+        ''' <summary>Moves a handle of an object (as a user drags it) and tells of it.</summary>
+        Public Sub MoveHandle(ByVal o As McGraphObj, ByVal handle As Integer, ByVal x As Single, ByVal y As Single)
+            o.SetHandle(CType(handle, mcHandleNumber), x, y, True, False)
+            RaiseEvent ObjectHandleMoved(Me, o, handle)
+        End Sub
+
+        ' ---- Templates, drawing tool and the events of drawing (members the capture region selection calls). ----
+
+        Public Sub New()
+            Me.New("")
+        End Sub
+
+        Public Event ObjectCreated(ByVal Overlay As McGraphOverlay, ByVal GraphObject As McGraphObj)
+        Public Event ObjectDragged(ByVal Overlay As McGraphOverlay, ByVal GraphObject As McGraphObj)
         Public Event ObjectHandleDragged(ByVal Overlay As McGraphOverlay, ByVal GraphObject As McGraphObj, ByVal Handle As Integer)
 
         Private ReadOnly _templates As New Dictionary(Of String, McGraphObj)
-        Private _tool As Tool
+        Private _toolObjectClass As String
+        Private _toolTemplate As Integer
 
-        Public ReadOnly Property Objects As New List(Of McGraphObj)
-        Public ReadOnly Property Views As New List(Of QuavoFen.IQL.Display.Viewer.McView)
         Public Property NotifyContext As Integer
 
         ''' <summary>The template that new objects of the class take their look from.</summary>
         Public Function Template(ByVal className As String, ByVal index As Integer) As McGraphObj
             Dim key As String = className & "/" & index
-            If Not _templates.ContainsKey(key) Then _templates(key) = NewObject(className)
+            If Not _templates.ContainsKey(key) Then
+                _templates(key) = If(className = "McGraphObjRect", New McGraphObjRect(), If(className = "McGraphObjText", New McGraphObjText(), New McGraphObj()))
+            End If
             Return _templates(key)
         End Function
 
-        Private Shared Function NewObject(ByVal className As String) As McGraphObj
-            If className = "McGraphObjRect" Then Return New McGraphObjRect()
-            If className = "McGraphObjText" Then Return New McGraphObjText()
-            Return New McGraphObj(className)
-        End Function
-
         Public Sub RemoveAll(ByVal notify As Boolean)
-            Objects.Clear()
+            For Each o As McGraphObj In _items.ToList()
+                Remove(o)
+            Next
         End Sub
 
+        ''' <summary>The drawing tool in use (Nothing when none).</summary>
         Public ReadOnly Property ActiveTool As IMcGraphToolServer
             Get
-                Return _tool
+                If String.IsNullOrEmpty(Tool) AndAlso String.IsNullOrEmpty(_toolObjectClass) Then Return Nothing
+                Return New ToolServer(Me, If(String.IsNullOrEmpty(Tool), _toolObjectClass.Replace("McGraphObj", "McGraphTool"), Tool))
             End Get
         End Property
 
-        ''' <summary>Selects the drawing tool: a tool class, or an object class to draw with template n ("" and "" for none).</summary>
-        Public Sub SelectTool(ByVal toolClass As String, ByVal objectClass As Object, ByVal template As Integer)
-            If String.IsNullOrEmpty(toolClass) AndAlso String.IsNullOrEmpty(CStr(objectClass)) Then
-                _tool = Nothing
-            ElseIf Not String.IsNullOrEmpty(toolClass) Then
-                _tool = New Tool(Me, toolClass, Nothing, template)
-            Else
-                _tool = New Tool(Me, CStr(objectClass).Replace("McGraphObj", "McGraphTool"), CStr(objectClass), template)
-            End If
-        End Sub
+        ''' <summary>Selects a tool and the object class and template it draws ("" and "" for none).</summary>
+        Public Function SelectTool(ByVal toolName As String, ByVal className As Object, ByVal templateId As Integer) As Boolean
+            Tool = toolName
+            _toolObjectClass = CStr(className)
+            _toolTemplate = templateId
+            Return True
+        End Function
 
-        ''' <summary>What the active tool does when the user drags from one corner to the other: makes the object and raises ObjectCreated.</summary>
+        ''' <summary>What the drawing tool does when the user drags from one corner to the other: adds the object and raises ObjectCreated.</summary>
         Public Function DrawWithTool(ByVal x0 As Single, ByVal y0 As Single, ByVal x1 As Single, ByVal y1 As Single) As McGraphObj
-            If _tool Is Nothing OrElse _tool.ObjectClass Is Nothing Then Return Nothing
-            Dim o As McGraphObj = NewObject(_tool.ObjectClass)
-            o.CopyFrom(Template(_tool.ObjectClass, _tool.TemplateIndex))
-            Dim r As McGraphObjRect = TryCast(o, McGraphObjRect)
-            If r IsNot Nothing Then
-                r.SetHandle(mcGraphObjPtType.mcPtHandle_HitCornerMin, Math.Min(x0, x1), Math.Min(y0, y1), False, False)
-                r.SetHandle(mcGraphObjPtType.mcPtHandle_HitCornerMax, Math.Max(x0, x1), Math.Max(y0, y1), False, False)
-            End If
-            Objects.Add(o)
+            If String.IsNullOrEmpty(_toolObjectClass) Then Return Nothing
+            Dim o As McGraphObj = Add(_toolObjectClass)
+            o.CopyLookFrom(Template(_toolObjectClass, _toolTemplate))
+            o.SetHandle(mcHandleNumber.mcHandleNearCorner, Math.Min(x0, x1), Math.Min(y0, y1), False, False)
+            o.SetHandle(mcHandleNumber.mcHandleFarCorner, Math.Max(x0, x1), Math.Max(y0, y1), False, False)
             RaiseEvent ObjectCreated(Me, o)
             Return o
         End Function
 
-        ''' <summary>Moves an object's corner handle as the user drags it, raising ObjectHandleMoved.</summary>
-        Public Sub MoveHandle(ByVal o As McGraphObjRect, ByVal handle As mcGraphObjPtType, ByVal x As Single, ByVal y As Single)
-            o.SetHandle(handle, x, y, True, False)
-            RaiseEvent ObjectHandleMoved(Me, o, CInt(handle))
-        End Sub
-
-        Friend Sub Draw(ByVal g As System.Drawing.Graphics, ByVal mag As Double)
-            For Each o As McGraphObj In Objects
-                o.Draw(g, mag)
-            Next
-        End Sub
-
-        Private Class Tool
+        Private Class ToolServer
             Implements IMcGraphToolServer
             Private ReadOnly _overlay As McGraphOverlay
-            Public ReadOnly ObjectClass As String
-            Public ReadOnly TemplateIndex As Integer
 
-            Public Sub New(ByVal overlay As McGraphOverlay, ByVal toolClass As String, ByVal objectClass As String, ByVal template As Integer)
+            Public Sub New(ByVal overlay As McGraphOverlay, ByVal toolClass As String)
                 _overlay = overlay
                 ToolClassName = toolClass
-                Me.ObjectClass = objectClass
-                TemplateIndex = template
             End Sub
 
             Public ReadOnly Property ActiveOverlay As McGraphOverlay Implements IMcGraphToolServer.ActiveOverlay
@@ -98,4 +148,26 @@ Namespace QuavoFen.IQL.Display.Overlays
             Public ReadOnly Property ToolClassName As String Implements IMcGraphToolServer.ToolClassName
         End Class
     End Class
+
+    ''' <summary>Which viewer groups draw the overlay.</summary>
+    Public Class McOverlayViews
+        Public Property ViewerGroupsToTrack As Integer
+
+        Private ReadOnly _views As New List(Of Object)
+
+        Public Sub RemoveAll()
+            _views.Clear()
+        End Sub
+
+        Public Sub Add(ByVal view As Object)
+            _views.Add(view)
+        End Sub
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Return _views.Count
+            End Get
+        End Property
+    End Class
+
 End Namespace

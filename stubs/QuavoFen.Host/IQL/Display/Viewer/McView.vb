@@ -1,23 +1,14 @@
-' Stand-in for the host's image viewer: shows an image (its first frame) at a magnification and
-' repaints while the image changes (a live preview).
-Imports System.Drawing
-Imports System.Windows.Forms
+' Stand-in for the display's viewer object (the logic behind AxMcView): the image and frame it
+' shows, zoom and pan; it tells of each change by PropertyChanged.
 Imports QuavoFen.IQL.Engine
 
 Namespace QuavoFen.IQL.Display.Viewer
-    Public Class McView
-        Inherits Control
 
+    Public Class McView
         Public Event PropertyChanged(ByVal lPropertyDispID As mcViewPropertyDispID)
 
         Private _image As McImage
-        Private _magnification As Double = 1.0
-        Private WithEvents _refresh As New Timer With {.Interval = 100}
-
-        Public Sub New()
-            DoubleBuffered = True
-            BackColor = Color.Black
-        End Sub
+        Private _frame As Integer = -1
 
         Public Property ImageToDisplay As McImage
             Get
@@ -25,46 +16,49 @@ Namespace QuavoFen.IQL.Display.Viewer
             End Get
             Set(ByVal value As McImage)
                 _image = value
-                _refresh.Enabled = value IsNot Nothing
-                Invalidate()
-                RaiseEvent PropertyChanged(mcViewPropertyDispID.mcViewPropertyImage)
+                RaiseEvent PropertyChanged(mcViewPropertyDispID.mcViewPropImageToDisplay)
             End Set
         End Property
 
+        ''' <summary>The frame shown; -1 shows the image's active frame.</summary>
+        Public Property FrameToDisplay As Integer
+            Get
+                Return _frame
+            End Get
+            Set(ByVal value As Integer)
+                _frame = value
+                RaiseEvent PropertyChanged(mcViewPropertyDispID.mcViewPropFrameToDisplay)
+            End Set
+        End Property
+
+        Protected Sub OnPropertyChanged(ByVal id As mcViewPropertyDispID)
+            RaiseEvent PropertyChanged(id)
+        End Sub
+
+        Public Sub SetImageToDisplay(ByVal image As McImage, Optional ByVal frame As Integer = -1)
+            ImageToDisplay = image
+            FrameToDisplay = frame
+        End Sub
+
+        ''' <summary>The display behind the view (what it shows).</summary>
+        Public ReadOnly Property Display As New McDisplay()
+        Public Property ViewerGroup As mcViewGroupEnum
+
+        Private _magnification As Double = 1.0
+
+        ''' <summary>The zoom factor of the view.</summary>
         Public Property Magnification As Double
             Get
                 Return _magnification
             End Get
             Set(ByVal value As Double)
                 _magnification = value
-                Invalidate()
-                RaiseEvent PropertyChanged(mcViewPropertyDispID.mcViewPropertyMagnification)
+                RaiseEvent PropertyChanged(mcViewPropertyDispID.mcViewPropZoom)
             End Set
         End Property
 
         ''' <summary>Zoom mode flags of the view (bits 0-1: 1 = fit to the window).</summary>
         Public Property AutoZoomMode As Integer
-
-        ''' <summary>The overlays drawn over the image.</summary>
-        Public ReadOnly Property Overlays As New List(Of QuavoFen.IQL.Display.Overlays.McGraphOverlay)
-
-        Private Sub RefreshTick(ByVal sender As Object, ByVal e As EventArgs) Handles _refresh.Tick
-            If Visible Then Invalidate()
-        End Sub
-
-        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
-            MyBase.OnPaint(e)
-            If _image Is Nothing OrElse _image.IsClosed Then Return
-            Dim bmp As Bitmap = _image.Bitmap
-            e.Graphics.DrawImage(bmp, New RectangleF(0, 0, CSng(bmp.Width * _magnification), CSng(bmp.Height * _magnification)))
-            For Each o As QuavoFen.IQL.Display.Overlays.McGraphOverlay In Overlays
-                o.Draw(e.Graphics, _magnification)
-            Next
-        End Sub
-
-        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-            If disposing Then _refresh.Dispose()
-            MyBase.Dispose(disposing)
-        End Sub
     End Class
+
 End Namespace

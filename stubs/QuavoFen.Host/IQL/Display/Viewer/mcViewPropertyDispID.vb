@@ -1,7 +1,11 @@
-' Stand-in for the host viewer's property identifiers (McView.PropertyChanged).
+' Stand-in for the display's property identifiers, raised by McView.PropertyChanged.
 Namespace QuavoFen.IQL.Display.Viewer
     Public Enum mcViewPropertyDispID
+        mcViewPropImageToDisplay = 1
+        mcViewPropFrameToDisplay = 2
+        mcViewPropZoom = 3
+        mcViewPropPan = 4
         mcViewPropertyImage = 1
-        mcViewPropertyMagnification = 2
+        mcViewPropertyMagnification = 3
     End Enum
 End Namespace
