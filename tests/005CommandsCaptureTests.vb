@@ -2,22 +2,38 @@ Imports QuavoFen.Commands.Capture
 Imports QuavoFen.IQL.Application
 Imports QuavoFen.IQL.Capture
 Imports QuavoFen.IQL.Capture.Manager
+Imports QuavoFen.IQL.Display.Overlays
 Imports QuavoFen.IQL.Engine
 
 ''' <summary>Part 005: the capture commands run by name on the simulated camera, as the start joins them.</summary>
 <Collection("Program")>
 Public Class CommandsCaptureTests
 
+    ''' <summary>Records the images that "Capture.SystemSettings.Apply" (part 001's command) is run on.</summary>
+    Private Class ApplyProbe
+        Inherits McCommand
+        Public ReadOnly Images As New List(Of Object)
+        Protected Overrides Sub OnExecuted(ByVal commandSource As DevComponents.DotNetBar.ICommandSource, ByVal e As EventArgs)
+            Images.Add(commandSource.CommandParameter)
+        End Sub
+    End Class
+
     ''' <summary>The program started with simulation on and the simulated camera opened.</summary>
     Private Shared Function StartWithSimulation() As McApplication
         Dim app As McApplication = QuavoFen.Start.Program.Start()
         app.Settings("QuavoFen.Addins.Capture", "Global").Set("EnableSimulation", True)
+        ' Part 008's live preview command, whose check mark the preview sets.
+        If Not app.Commands.Exists("CameraPreview") Then app.Commands.Register("CameraPreview", New McCommand())
         app.Commands("Capture.OpenDevice").Execute()
         Return app
     End Function
 
     Private Shared Function Device() As IMcCaptureManagerDevice2
         Return Common.GetCaptureManager().CaptureDevices(0)
+    End Function
+
+    Private Shared Function Attr(ByVal id As mcCaptAttrIDs) As McCaptDevAttribute
+        Return Device().CaptureDevice.Attributes(id)
     End Function
 
     Private Shared Sub WaitFor(ByVal done As Func(Of Boolean))
@@ -35,6 +51,26 @@ Public Class CommandsCaptureTests
         Return cmd.Output.Value
     End Function
 
+    Private Shared Function MeanLevel(ByVal image As McImage) As Double
+        Dim bmp As Drawing.Bitmap = image.Bitmaps(0), sum As Double = 0, n As Integer = 0
+        For y As Integer = 0 To bmp.Height - 1 Step 8
+            For x As Integer = 0 To bmp.Width - 1 Step 8
+                sum += bmp.GetPixel(x, y).G
+                n += 1
+            Next
+        Next
+        Return sum / n
+    End Function
+
+    Private Shared Sub Finish(ByVal app As McApplication)
+        Device().CancelAcquire()
+        Device().Preview(False, Nothing, mcCaptPreviewWinType.mcCaptPreviewWinPreview, Nothing)
+        Device().Reset()
+        Device().StreamToDisk = False
+        Device().FastMovieCapture = False
+        QuavoFen.Start.Program.Shutdown(app)
+    End Sub
+
     <Fact>
     Public Sub ConnectCreatesTheCaptureManagerAndSimulationGatesTheDevice()
         Dim app As McApplication = QuavoFen.Start.Program.Start()
@@ -43,6 +79,216 @@ Public Class CommandsCaptureTests
         app.Settings("QuavoFen.Addins.Capture", "Global").Set("EnableSimulation", True)
         Assert.Equal(InquireStatus.CaptureStatus.Idle, Status(app))
         QuavoFen.Start.Program.Shutdown(app)
+    End Sub
+
+    <Fact>
+    Public Sub LivePreviewOpensAndCloses()
+        Dim app As McApplication = StartWithSimulation()
+        Dim preview As Preview = CType(app.Commands("Capture.Preview"), Preview)
+        preview.PreviewOn = True
+        preview.Execute()
+        Assert.True(Device().CaptureDevice.IsPreviewOn)
+        Assert.Equal(InquireStatus.CaptureStatus.Previewing, Status(app))
+        Dim win As McWindow = app.Windows.Item(CObj(Device().PreviewView))
+        Assert.Equal("Live Preview", win.Image.DisplayName)
+        preview.PreviewOn = False
+        preview.Execute()
+        Assert.False(Device().CaptureDevice.IsPreviewOn)
+        Assert.Equal(InquireStatus.CaptureStatus.Idle, Status(app))
+        Finish(app)
+    End Sub
+
+    <Fact>
+    Public Sub SnapGivesAnImageWindowWithSystemSettingsApplied()
+        Dim app As McApplication = StartWithSimulation()
+        Dim probe As New ApplyProbe()
+        app.Commands.Register("Capture.SystemSettings.Apply", probe)
+        Dim acquire As Acquire = CType(app.Commands("Capture.Acquire"), Acquire)
+        acquire.Execute()
+        WaitFor(Function() acquire.Status = McCommand.TaskStatus.Completed)
+        Assert.True(acquire.Success, acquire.ErrorString)
+        Dim image As McImage = acquire.Output.Value
+        Assert.NotNull(app.Windows.Item(CObj(image)))
+        Assert.Contains(image, probe.Images)
+        Finish(app)
+    End Sub
+
+    <Fact>
+    Public Sub RecordMakesAMovieAndStreamsToDisk()
+        Dim app As McApplication = StartWithSimulation()
+        Dim record As Record = CType(app.Commands("Capture.Record"), Record)
+        Device().FastMovieCapture = True
+        record.FastMovieFrames = 3
+        record.Execute()
+        WaitFor(Function() record.Status = McCommand.TaskStatus.Completed)
+        Assert.Equal(3, record.Output.Value.FrameCount)
+        Assert.NotNull(app.Windows.Item(CObj(record.Output.Value)))
+
+        Device().StreamToDisk = True
+        Device().FilePath = IO.Path.Combine(IO.Path.GetTempPath(), "p005-" & Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
+        record.Execute()
+        WaitFor(Function() record.Status = McCommand.TaskStatus.Completed)
+        Assert.True(record.Success, record.ErrorString)
+        Assert.Equal(3, record.Output.Value.FrameCount)
+        Assert.Single(IO.Directory.GetFiles(Device().FilePath, "*.ipraw"))
+        Finish(app)
+    End Sub
+
+    <Fact>
+    Public Sub CancelStopsARunningSnap()
+        Dim app As McApplication = StartWithSimulation()
+        Dim settings As Settings = CType(app.Commands("Capture.Settings").Instantiate(), Settings)
+        settings.Exposure = 5000
+        settings.Execute()
+        Dim acquire As Acquire = CType(app.Commands("Capture.Acquire"), Acquire)
+        acquire.Execute()
+        Assert.Equal(InquireStatus.CaptureStatus.Acquiring, Status(app))
+        app.Commands("Capture.CancelAcquire").Execute()
+        Assert.Equal(McCommand.TaskStatus.Completed, acquire.Status)
+        Assert.False(acquire.Success)
+        Assert.Equal(InquireStatus.CaptureStatus.Idle, Status(app))
+        Finish(app)
+    End Sub
+
+    <Fact>
+    Public Sub HdrCaptureMergesABracketIntoOneImage()
+        Dim app As McApplication = StartWithSimulation()
+        Dim hdr As HDRCapture = CType(app.Commands("Capture.HDRCapture").Instantiate(), HDRCapture)
+        hdr.Execute()
+        Assert.NotNull(hdr.Output.Value)
+        Assert.StartsWith("HDR Acquire", hdr.Output.Value.DisplayName)
+        Finish(app)
+    End Sub
+
+    <Fact>
+    Public Sub RegionDrawnOnThePreviewLandsInTheDeviceAttribute()
+        Dim app As McApplication = StartWithSimulation()
+        Dim region As PreviewRegionSelection = CType(app.Commands("Capture.PreviewRegionSelection").Instantiate(), PreviewRegionSelection)
+        region.RegionAttrID = mcCaptAttrIDs.mcCaptAttrFrameRegion
+        region.DoneAfterCreation = True
+        region.Execute()
+        Assert.True(Device().CaptureDevice.IsPreviewOn)
+        Dim overlay As McGraphOverlay = CType(Device().CreatePreviewOverlay(), McGraphOverlay)
+        overlay.DrawWithTool(100, 50, 299, 149)
+        Assert.Equal(New Drawing.Rectangle(100, 50, 200, 100), region.Output.Value)
+        Assert.Equal(New Integer() {100, 50, 299, 149}, CType(Attr(mcCaptAttrIDs.mcCaptAttrFrameRegion).Value, Integer()))
+        Finish(app)
+    End Sub
+
+    <Fact>
+    Public Sub ExposureGainAndAutoExposureChangeTheFrames()
+        Dim app As McApplication = StartWithSimulation()
+        Dim before As Double = MeanLevel(Device().CaptureDevice.MakeFrame(False))
+        app.Commands("Capture.ExposureIncrement").Execute()
+        Assert.Equal(21.0, CDbl(Attr(mcCaptAttrIDs.mcCaptAttrExposure).Value), 3)
+        app.Commands("Capture.GainIncrement").Execute()
+        Assert.Equal(2.0, CDbl(Attr(mcCaptAttrIDs.mcCaptAttrGain).Value), 3)
+        Assert.True(MeanLevel(Device().CaptureDevice.MakeFrame(False)) > before * 1.5)
+        app.Commands("Capture.AutoExposure").Execute()
+        Assert.InRange(MeanLevel(Device().CaptureDevice.MakeFrame(False)), 100.0, 160.0)
+        Finish(app)
+    End Sub
+
+    <Fact>
+    Public Sub DevicesCloseOpenAndReset()
+        Dim app As McApplication = StartWithSimulation()
+        Dim count As GetDeviceCount = CType(app.Commands("Capture.GetDeviceCount").Instantiate(), GetDeviceCount)
+        count.Execute()
+        Dim opened As Integer = count.Output.Value
+        app.Commands("Capture.CloseDevice").Execute()
+        Assert.False(Device().CaptureDevice.IsOpen)
+        count.Execute()
+        Assert.Equal(opened - 1, count.Output.Value)
+        app.Commands("Capture.OpenDevice").Execute()
+        Assert.True(Device().CaptureDevice.IsOpen)
+        Attr(mcCaptAttrIDs.mcCaptAttrGain).Value = 3.0
+        app.Commands("Capture.ResetDevice").Execute()
+        Assert.Equal(1.0, CDbl(Attr(mcCaptAttrIDs.mcCaptAttrGain).Value), 3)
+        Finish(app)
+    End Sub
+
+    <Fact>
+    Public Sub CaptureSettingsFilesSaveAndLoad()
+        Dim app As McApplication = StartWithSimulation()
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "p005-" & Guid.NewGuid().ToString("N") & ".icq")
+        Attr(mcCaptAttrIDs.mcCaptAttrExposure).Value = 33.0
+        Dim save As SaveSettingsFile = CType(app.Commands("Capture.SaveSettingsFile").Instantiate(), SaveSettingsFile)
+        save.FilePath = file
+        save.Execute()
+        Attr(mcCaptAttrIDs.mcCaptAttrExposure).Value = 10.0
+        Dim open As OpenSettingsFile = CType(app.Commands("Capture.OpenSettingsFile").Instantiate(), OpenSettingsFile)
+        open.FilePath = file
+        open.Execute()
+        Assert.True(open.Success, open.ErrorString)
+        Assert.Equal(33.0, CDbl(Attr(mcCaptAttrIDs.mcCaptAttrExposure).Value), 3)
+        Assert.Equal(IO.Path.GetFileName(file), Device().SettingsFilename)
+        Finish(app)
+    End Sub
+
+    <Fact>
+    Public Sub ScriptQueriesAnswerFromTheDevice()
+        Dim app As McApplication = StartWithSimulation()
+        Dim getAttr As GetAttribute = CType(app.Commands("Capture.GetAttribute").Instantiate(), GetAttribute)
+        getAttr.AttrID = mcCaptAttrIDs.mcCaptAttrGain
+        getAttr.Execute()
+        Assert.Same(Attr(mcCaptAttrIDs.mcCaptAttrGain), getAttr.Attribute)
+        Dim name As FormattedImageName = CType(app.Commands("Capture.FormattedImageName").Instantiate(), FormattedImageName)
+        name.FileFormat = True
+        name.Execute()
+        Assert.StartsWith("Acquire ", name.Output.Value)
+        Dim table As AutoNameFormatTable = CType(app.Commands("Capture.AutoNameFormatTable").Instantiate(), AutoNameFormatTable)
+        table.GetLabels = True
+        table.Execute()
+        Assert.Equal(New String() {"Prefix", "Counter"}, CType(table.Value, String()))
+        Dim overlay As CreatePreviewOverlay = CType(app.Commands("Capture.CreatePreviewOverlay").Instantiate(), CreatePreviewOverlay)
+        overlay.Execute()
+        Assert.NotNull(overlay.PreviewOverlay)
+        Finish(app)
+    End Sub
+
+    <Fact>
+    Public Sub SettingsImportCopiesTheCaptureFiles()
+        Dim app As McApplication = StartWithSimulation()
+        Dim root As String = IO.Path.Combine(IO.Path.GetTempPath(), "p005-" & Guid.NewGuid().ToString("N"))
+        Dim oldDir As String = IO.Path.Combine(root, "old") & IO.Path.DirectorySeparatorChar
+        Dim newDir As String = IO.Path.Combine(root, "new") & IO.Path.DirectorySeparatorChar
+        IO.Directory.CreateDirectory(oldDir)
+        IO.Directory.CreateDirectory(newDir)
+        IO.File.WriteAllText(oldDir & "LastCapture.icqs", "<CaptureSettings/>")
+        IO.File.WriteAllText(oldDir & "CaptureDevices.xml", "<Devices/>")
+        Dim args As New McApplication.ImportSettingsArgs(New Dictionary(Of mcPathType, String) From {{mcPathType.mcPTPrivateSettings, oldDir}},
+                                                         New Dictionary(Of mcPathType, String) From {{mcPathType.mcPTPrivateSettings, newDir}})
+        ' The question that follows the copy is answered by closing it.
+        Dim closer As New Windows.Forms.Timer With {.Interval = 200}
+        AddHandler closer.Tick, Sub()
+                                    For Each f As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToList()
+                                        If f.Modal Then f.Close()
+                                    Next
+                                End Sub
+        closer.Start()
+        app.ImportSettingsFrom(args)
+        closer.Stop()
+        Assert.Contains("Capture", args.Categories)
+        Assert.True(IO.File.Exists(newDir & "LastCapture.icqs"))
+        Assert.True(IO.File.Exists(newDir & "CaptureDevices.xml"))
+        Finish(app)
+    End Sub
+
+    <Fact>
+    Public Sub SettingsCommandWritesAcquisitionOrPreviewValues()
+        Dim app As McApplication = StartWithSimulation()
+        Dim settings As Settings = CType(app.Commands("Capture.Settings").Instantiate(), Settings)
+        settings.PreviewSettings = True
+        settings.Exposure = 40
+        settings.Execute()
+        Assert.Equal(40.0, CDbl(Attr(mcCaptAttrIDs.mcCaptAttrExposure).PvwValue), 3)
+        Assert.Equal(20.0, CDbl(Attr(mcCaptAttrIDs.mcCaptAttrExposure).Value), 3)
+        settings = CType(app.Commands("Capture.Settings").Instantiate(), Settings)
+        settings.Exposure = 50
+        settings.Execute()
+        Assert.Equal(50.0, CDbl(Attr(mcCaptAttrIDs.mcCaptAttrExposure).Value), 3)
+        Assert.Equal(50.0, CType(app.Commands("Capture.Settings").Instantiate(), Settings).Exposure, 3)
+        Finish(app)
     End Sub
 
 End Class

@@ -28,6 +28,10 @@ Partial Public Module Common
         If m_CaptureMgr IsNot Nothing AndAlso m_Application Is McApplication.ThisApplication Then Exit Sub
         m_Application = McApplication.ThisApplication
         If m_Application Is Nothing Then Exit Sub
+        ' The views and selections of an earlier application are gone with its windows.
+        m_PreviewView = Nothing
+        m_RegionSelectionCommand = Nothing
+        m_bSettingRegion = False
         m_mcPanels = m_Application.Panels
         m_CaptureMgr = New McCaptureManager()
         AddHandler m_CaptureMgr.BeforeSnapComplete, AddressOf OnBeforeSnapComplete
@@ -45,6 +49,19 @@ Partial Public Module Common
         If win Is Nothing Then Exit Sub
         win.IconFlags = IconFlags
     End Sub
+
+    ''' <summary>
+    ''' Asks Windows to keep the system and display awake (SetThreadExecutionState). Where that
+    ''' Windows call does not exist (under Mono), there is nothing to ask.
+    ''' </summary>
+    Private Sub RequestExecutionState(ByVal esFlags As Integer)
+        Try
+            SetThreadExecutionState(esFlags)
+        Catch ex As DllNotFoundException
+        Catch ex As EntryPointNotFoundException
+        End Try
+    End Sub
+
 
     Partial Friend Class PreviewBackup
         ''' <summary>

@@ -2741,7 +2741,7 @@ Partial Public Module Common
         If (CurrentCount >= 1) Then
             ' ES_CONTINUOUS keeps the system and display requirements in force for the calling
             ' thread until it calls again with ES_CONTINUOUS alone.
-            SetThreadExecutionState(ES_SYSTEM_REQUIRED Or ES_DISPLAY_REQUIRED Or ES_CONTINUOUS)
+            RequestExecutionState(ES_SYSTEM_REQUIRED Or ES_DISPLAY_REQUIRED Or ES_CONTINUOUS)
         End If
     End Sub
 
@@ -2754,7 +2754,7 @@ Partial Public Module Common
         ' to allow the system to return to the default state once control is returned
         ' to the message loop (ie. forms)
         If (CurrentCount <= 0) Then
-            SetThreadExecutionState(ES_CONTINUOUS)
+            RequestExecutionState(ES_CONTINUOUS)
             ' A count of -1 is incremented back to 0.
             If (CurrentCount < 0) Then
                 ' Happens if DecrementDeviceCount() is executed but no devices have been initialized

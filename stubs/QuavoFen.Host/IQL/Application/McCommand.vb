@@ -148,7 +148,8 @@ Namespace QuavoFen.IQL.Application
         Default Public ReadOnly Property Item(ByVal name As String) As McCommand
             Get
                 Dim c As McCommand = Nothing
-                If Not _items.TryGetValue(name, c) Then Throw New KeyNotFoundException("No command " & name)
+                ' Nothing when no command has the name: callers check for it before running one.
+                _items.TryGetValue(name, c)
                 Return c
             End Get
         End Property

@@ -38,7 +38,7 @@ Namespace QuavoFen.IQL.Operations
                     Dim sum(2) As Double, wsum As Double = 0
                     For Each img As McImage In images
                         Dim c As Color = img.Bitmaps(0).GetPixel(x, y)
-                        Dim lum As Double = (c.R + c.G + c.B) / 765.0
+                        Dim lum As Double = (CInt(c.R) + c.G + c.B) / 765.0
                         Dim weight As Double = Math.Max(0.01, 1.0 - Math.Abs(2.0 * lum - 1.0))
                         sum(0) += weight * c.R : sum(1) += weight * c.G : sum(2) += weight * c.B
                         wsum += weight
