@@ -139,6 +139,12 @@ Namespace QuavoFen.IQL.Application
             If Flags = RecordingFlags.None AndAlso Not descriptor.ShouldSerializeValue(Me) AndAlso descriptor.Attributes(GetType(DefaultValueAttribute)) IsNot Nothing Then Return
             writer.WriteLine(tabs & "." & descriptor.Name & " = " & Convert.ToString(descriptor.GetValue(Me), Globalization.CultureInfo.InvariantCulture))
         End Sub
+        Public Property ImageSmall As System.Drawing.Image
+
+        ''' <summary>The McCommand behind an item's command (Nothing when it is not one).</summary>
+        Public Shared Function FromCommand(ByVal command As DevComponents.DotNetBar.Command) As McCommand
+            Return TryCast(command, McCommand)
+        End Function
     End Class
 
     ''' <summary>The commands of the application, by name.</summary>

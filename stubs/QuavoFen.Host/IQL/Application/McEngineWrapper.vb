@@ -3,7 +3,13 @@ Imports QuavoFen.IQL.Engine
 
 Namespace QuavoFen.IQL.Application
     Public Class McEngineWrapper
-        Public ReadOnly Property Images As New McImages()
+        ''' <summary>The engine's open images.</summary>
+        Public ReadOnly Property Images As McImages
+            Get
+                Return McEngine.Instance.Images
+            End Get
+        End Property
+
         Public Property ActiveImage As McImage
     End Class
 End Namespace

@@ -1,32 +1,39 @@
-' Stand-in for the host engine's list of open images, with its file input and output.
+' Stand-in for the host's McImages: the open images; it announces changes of their properties.
 Namespace QuavoFen.IQL.Engine
     Public Class McImages
-        Implements IEnumerable
+        Inherits System.Collections.ObjectModel.Collection(Of McImage)
 
-        Private ReadOnly _items As New List(Of McImage)
+        ''' <summary>The property code of a change of an image's spatial calibration.</summary>
+        Public Const PropertySpatialCalibration As Integer = 9000
 
+        Public Event PropertyChanged(ByVal Image As McImage, ByVal iProperty As Integer)
+
+        ''' <summary>Opens an image file (PNG, TIFF, BMP, JPEG) as a new image.</summary>
+        Public Function Open(ByVal fileName As String) As McImage
+            Dim bmp As System.Drawing.Bitmap
+            Using src As New System.Drawing.Bitmap(fileName)
+                bmp = New System.Drawing.Bitmap(src)
+            End Using
+            Dim im As New McImage(bmp) With {.Name = System.IO.Path.GetFileName(fileName)}
+            Add(im)
+            Return im
+        End Function
+
+        Public Sub OnPropertyChanged(ByVal image As McImage, ByVal iProperty As Integer)
+            RaiseEvent PropertyChanged(image, iProperty)
+        End Sub
+
+        ''' <summary>Adds a new black image of the size, frames and quick type (grey or colour).</summary>
+        Public Overloads Function Add(ByVal name As String, ByVal width As Integer, ByVal height As Integer, ByVal frames As Integer, ByVal quickType As mcImageQuickTypes, Optional ByVal flags As mcImageCreateFlags = 0) As McImage
+            Dim im As New McImage() With {.Name = name}
+            For i As Integer = 1 To Math.Max(1, frames)
+                im.Bitmaps.Add(New System.Drawing.Bitmap(Math.Max(1, width), Math.Max(1, height)))
+            Next
+            Add(im)
+            Return im
+        End Function
+
+        ''' <summary>The file input and output of the engine.</summary>
         Public ReadOnly Property File As New QuavoFen.IQL.IO.McStream()
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _items.Count
-            End Get
-        End Property
-
-        Friend Sub Add(ByVal image As McImage)
-            If Not _items.Contains(image) Then _items.Add(image)
-        End Sub
-
-        Friend Sub Remove(ByVal image As McImage)
-            _items.Remove(image)
-        End Sub
-
-        Public Function Contains(ByVal image As McImage) As Boolean
-            Return _items.Contains(image)
-        End Function
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return _items.GetEnumerator()
-        End Function
     End Class
 End Namespace
