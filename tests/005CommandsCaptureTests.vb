@@ -161,6 +161,28 @@ Public Class CommandsCaptureTests
     End Sub
 
     <Fact>
+    Public Sub HdrPromptsOnTheLivePreviewForTheMiddleExposure()
+        Dim app As McApplication = StartWithSimulation()
+        Dim hdr As HDRCapture = CType(app.Commands("Capture.HDRCapture").Instantiate(), HDRCapture)
+        hdr.SetExpMethod = HDRCaptureSetExpMethod.MiddleExposure
+        ' The user sets the exposure on the live preview and clicks OK in the prompt.
+        Dim prompted As Boolean = False
+        Dim user As New Windows.Forms.Timer With {.Interval = 100}
+        AddHandler user.Tick, Sub()
+                                  For Each f As HDRCaptureBalloon In Windows.Forms.Application.OpenForms.OfType(Of HDRCaptureBalloon).ToList()
+                                      prompted = True
+                                      CType(f.Controls.Find("btnOk", True)(0), Windows.Forms.Button).PerformClick()
+                                  Next
+                              End Sub
+        user.Start()
+        hdr.Execute()
+        user.Stop()
+        Assert.True(prompted)
+        Assert.StartsWith("HDR Acquire", hdr.Output.Value.DisplayName)
+        Finish(app)
+    End Sub
+
+    <Fact>
     Public Sub RegionDrawnOnThePreviewLandsInTheDeviceAttribute()
         Dim app As McApplication = StartWithSimulation()
         Dim region As PreviewRegionSelection = CType(app.Commands("Capture.PreviewRegionSelection").Instantiate(), PreviewRegionSelection)

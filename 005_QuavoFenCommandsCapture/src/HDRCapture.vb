@@ -299,7 +299,7 @@ Public Class HDRCapture
           End If
         Next
 
-        If str.Contains("CapturePanel") Then
+        If str IsNot Nothing AndAlso str.Contains("CapturePanel") Then
           controlsPanel = McApplication.ThisApplication.Panels.Control(str)
           If controlsPanel IsNot Nothing Then
             StatusCtls = controlsPanel.Controls.Find("ctlCaptExposureTime", True)

@@ -30,6 +30,7 @@ Namespace QuavoFen.IQL.Application
             Dim main As Form = _app.MainForm
             If main IsNot Nothing AndAlso main.IsMdiContainer Then w.MdiParent = main
             w.Show()
+            _app.ActiveWindow = w
             Return w
         End Function
 
@@ -87,6 +88,7 @@ Namespace QuavoFen.IQL.Application
             Dim at As Integer = If(location = mcTabLocation.mcTabLocationAfterCurrent AndAlso _app.ActiveWindow IsNot Nothing, _items.IndexOf(_app.ActiveWindow) + 1, _items.Count)
             If _preferredSite IsNot Nothing Then at = _items.IndexOf(_preferredSite) + 1
             _preferredSite = Nothing
+            Dim previous As McWindow = _app.ActiveWindow
             Dim w As McWindow = Add(view)
             w.DocumentViewClass = "McImageView"
             If w.Image IsNot Nothing Then w.Image.Visible = True
@@ -96,7 +98,7 @@ Namespace QuavoFen.IQL.Application
             AddHandler w.FormClosed, Sub()
                                          If _app.ActiveWindow Is w Then _app.ActiveWindow = Nothing
                                      End Sub
-            If activate OrElse _app.ActiveWindow Is Nothing Then _app.ActiveWindow = w
+            If Not activate AndAlso previous IsNot Nothing Then _app.ActiveWindow = previous
             Return w
         End Function
 
