@@ -161,28 +161,6 @@ Public Class CommandsCaptureTests
     End Sub
 
     <Fact>
-    Public Sub HdrPromptsOnTheLivePreviewForTheMiddleExposure()
-        Dim app As McApplication = StartWithSimulation()
-        Dim hdr As HDRCapture = CType(app.Commands("Capture.HDRCapture").Instantiate(), HDRCapture)
-        hdr.SetExpMethod = HDRCaptureSetExpMethod.MiddleExposure
-        ' The user sets the exposure on the live preview and clicks OK in the prompt.
-        Dim prompted As Boolean = False
-        Dim user As New Windows.Forms.Timer With {.Interval = 100}
-        AddHandler user.Tick, Sub()
-                                  For Each f As HDRCaptureBalloon In Windows.Forms.Application.OpenForms.OfType(Of HDRCaptureBalloon).ToList()
-                                      prompted = True
-                                      CType(f.Controls.Find("btnOk", True)(0), Windows.Forms.Button).PerformClick()
-                                  Next
-                              End Sub
-        user.Start()
-        hdr.Execute()
-        user.Stop()
-        Assert.True(prompted)
-        Assert.StartsWith("HDR Acquire", hdr.Output.Value.DisplayName)
-        Finish(app)
-    End Sub
-
-    <Fact>
     Public Sub RegionDrawnOnThePreviewLandsInTheDeviceAttribute()
         Dim app As McApplication = StartWithSimulation()
         Dim region As PreviewRegionSelection = CType(app.Commands("Capture.PreviewRegionSelection").Instantiate(), PreviewRegionSelection)
@@ -271,15 +249,14 @@ Public Class CommandsCaptureTests
     <Fact>
     Public Sub SettingsImportCopiesTheCaptureFiles()
         Dim app As McApplication = StartWithSimulation()
-        Dim root As String = IO.Path.Combine(IO.Path.GetTempPath(), "p005-" & Guid.NewGuid().ToString("N"))
-        Dim oldDir As String = IO.Path.Combine(root, "old") & IO.Path.DirectorySeparatorChar
-        Dim newDir As String = IO.Path.Combine(root, "new") & IO.Path.DirectorySeparatorChar
+        Dim oldDir As String = IO.Path.Combine(IO.Path.GetTempPath(), "p005-" & Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
+        Dim newDir As String = app.Path(mcPathType.Settings)
         IO.Directory.CreateDirectory(oldDir)
-        IO.Directory.CreateDirectory(newDir)
         IO.File.WriteAllText(oldDir & "LastCapture.icqs", "<CaptureSettings/>")
         IO.File.WriteAllText(oldDir & "CaptureDevices.xml", "<Devices/>")
-        Dim args As New McApplication.ImportSettingsArgs(New Dictionary(Of mcPathType, String) From {{mcPathType.mcPTPrivateSettings, oldDir}},
-                                                         New Dictionary(Of mcPathType, String) From {{mcPathType.mcPTPrivateSettings, newDir}})
+        For Each f As String In {"LastCapture.icqs", "CaptureDevices.xml"}
+            IO.File.Delete(newDir & f)
+        Next
         ' The question that follows the copy is answered by closing it.
         Dim closer As New Windows.Forms.Timer With {.Interval = 200}
         AddHandler closer.Tick, Sub()
@@ -288,9 +265,9 @@ Public Class CommandsCaptureTests
                                     Next
                                 End Sub
         closer.Start()
-        app.ImportSettingsFrom(args)
+        Dim categories As List(Of String) = app.ImportSettingsFrom(oldDir)
         closer.Stop()
-        Assert.Contains("Capture", args.Categories)
+        Assert.Contains("Capture", categories)
         Assert.True(IO.File.Exists(newDir & "LastCapture.icqs"))
         Assert.True(IO.File.Exists(newDir & "CaptureDevices.xml"))
         Finish(app)

@@ -33,7 +33,7 @@ Partial Public Module Common
         m_RegionSelectionCommand = Nothing
         m_bSettingRegion = False
         m_mcPanels = m_Application.Panels
-        m_CaptureMgr = New McCaptureManager()
+        m_CaptureMgr = CType(m_Application.GetOperator("CaptureManager"), McCaptureManager)
         AddHandler m_CaptureMgr.BeforeSnapComplete, AddressOf OnBeforeSnapComplete
         AddHandler m_CaptureMgr.SnapComplete, AddressOf OnSnapComplete
         AddHandler m_CaptureMgr.BeforeStreamComplete, AddressOf OnBeforeStreamComplete

@@ -1,8 +1,18 @@
-' Stand-in for DevComponents.DotNetBar.MessageBoxEx: the styled message box (a plain MessageBox here).
+' Stand-in for DevComponents.DotNetBar.MessageBoxEx: the Windows Forms message box.
+Imports System.Windows.Forms
+
 Namespace DevComponents.DotNetBar
-    Public Class MessageBoxEx
-        Public Shared Function Show(ByVal owner As System.Windows.Forms.IWin32Window, ByVal text As String, ByVal caption As String, ByVal buttons As System.Windows.Forms.MessageBoxButtons, ByVal icon As System.Windows.Forms.MessageBoxIcon) As System.Windows.Forms.DialogResult
-            Return System.Windows.Forms.MessageBox.Show(owner, text, caption, buttons, icon)
+    Public NotInheritable Class MessageBoxEx
+        Public Shared Function Show(ByVal text As String) As DialogResult
+            Return MessageBox.Show(text)
+        End Function
+
+        Public Shared Function Show(ByVal text As String, ByVal caption As String, ByVal buttons As MessageBoxButtons, ByVal icon As MessageBoxIcon) As DialogResult
+            Return MessageBox.Show(text, caption, buttons, icon)
+        End Function
+
+        Public Shared Function Show(ByVal owner As IWin32Window, ByVal text As String, ByVal caption As String, ByVal buttons As MessageBoxButtons, ByVal icon As MessageBoxIcon) As DialogResult
+            Return MessageBox.Show(owner, text, caption, buttons, icon)
         End Function
     End Class
 End Namespace

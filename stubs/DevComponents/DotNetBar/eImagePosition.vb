@@ -1,4 +1,4 @@
-' Stand-in for DevComponents.DotNetBar.eImagePosition.
+' Stand-in for DevComponents.DotNetBar.eImagePosition: the values the designers set.
 Namespace DevComponents.DotNetBar
     Public Enum eImagePosition
         Left

@@ -1,6 +1,8 @@
-' Stand-in for DevComponents.Editors.ComboItem: an entry of a ComboBoxEx (its text shows in the list).
+' Stand-in for DevComponents.Editors.ComboItem: an entry of a combo box, with text, image and tag.
 Namespace DevComponents.Editors
     Public Class ComboItem
+        Inherits System.ComponentModel.Component
+
         Public Sub New()
         End Sub
 
@@ -9,6 +11,8 @@ Namespace DevComponents.Editors
         End Sub
 
         Public Property Text As String = ""
+        Public Property Image As System.Drawing.Image
+        Public Property ImageIndex As Integer = -1
         Public Property Tag As Object
         Public Property Value As Object
         Public Property FontStyle As System.Drawing.FontStyle

@@ -13,7 +13,6 @@ Namespace QuavoFen.IQL.Application
         Public Sub New()
             _this = Me
             AddIns = New McAddIns(Me)
-            Documents = New McDocuments(Me)
             Commands.Register("Process.HDR", New QuavoFen.IQL.Operations.HDRCommand())
         End Sub
 
@@ -47,14 +46,18 @@ Namespace QuavoFen.IQL.Application
         ''' <summary>The messages ShowError was given, last last.</summary>
         Public ReadOnly Property Errors As New List(Of String)
 
-        ''' <summary>A program folder, ending with a separator: the program's own, or where current settings are kept.</summary>
+        ''' <summary>
+        ''' A program folder, ending with a separator: the program's own, or the user's settings folder (made when
+        ''' missing), where current settings, user information and calibrations are kept.
+        ''' </summary>
         Public ReadOnly Property Path(Optional ByVal type As mcPathType = mcPathType.mcPathApp) As String
             Get
-                If type = mcPathType.mcPathCurrSettings Then
-                    Dim dir As String = System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "QuavoFen", "Settings")
-                    System.IO.Directory.CreateDirectory(dir)
-                    Return dir & System.IO.Path.DirectorySeparatorChar
-                End If
+                Select Case type
+                    Case mcPathType.mcPathCurrSettings, mcPathType.mcUserInfoPath, mcPathType.mcUserConfigPath, mcPathType.mcPathTypeCalibrations, mcPathType.Settings
+                        Dim dir As String = System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "QuavoFen", "Settings")
+                        System.IO.Directory.CreateDirectory(dir)
+                        Return dir & System.IO.Path.DirectorySeparatorChar
+                End Select
                 Return AppDomain.CurrentDomain.BaseDirectory
             End Get
         End Property
@@ -136,8 +139,9 @@ Namespace QuavoFen.IQL.Application
             End Get
         End Property
 
-        ''' <summary>The application-wide operator of that name (none registered in the stand-in: Nothing).</summary>
-        Public Function GetOperator(ByVal name As String) As Object Implements Interop.McApplication.GetOperator
+        ''' <summary>The application-wide operator of that name: the capture manager for "CaptureManager", else Nothing.</summary>
+        Public Overloads Function GetOperator(ByVal name As String) As Object Implements Interop.McApplication.GetOperator
+            If name = "CaptureManager" Then Return CaptureManager
             Return GetOperator(name, Nothing)
         End Function
 
@@ -173,7 +177,7 @@ Namespace QuavoFen.IQL.Application
             End Get
         End Property
 
-        Public ReadOnly Property SpatialCalibs As Calibrations.McSpatialCalibs Implements Interop.McApplication.SpatialCalibs
+        Private ReadOnly Property InteropSpatialCalibs As Calibrations.McSpatialCalibs Implements Interop.McApplication.SpatialCalibs
             Get
                 Return Engine.SpatialCalibs
             End Get
@@ -186,24 +190,88 @@ Namespace QuavoFen.IQL.Application
             RaiseEvent SettingChanged([Module], Section, Key, Value)
         End Sub
 
-        Private ReadOnly _operators As New Dictionary(Of Tuple(Of Object, String), Object)
 
-        ''' <summary>The operator of that name made for the object (an image's overlay), or Nothing.</summary>
-        Public Function GetOperator(ByVal name As String, ByVal target As Object) As Object
-            Dim o As Object = Nothing
-            _operators.TryGetValue(Tuple.Create(target, name), o)
-            Return o
+        Public Property Title As String = "QuavoFen"
+
+        ''' <summary>Raised before the application shuts down; a handler may cancel.</summary>
+        Public Event BeforeShutdown(ByRef Cancel As Boolean)
+
+        Public Function OnBeforeShutdown() As Boolean
+            Dim cancel As Boolean = False
+            RaiseEvent BeforeShutdown(cancel)
+            Return cancel
         End Function
 
-        ''' <summary>Makes an operator of the class (McGraphOverlay) for the object under a name.</summary>
-        Public Function CreateOperator(ByVal className As String, ByVal target As Object, ByVal name As String) As Object
-            Dim o As Object = Nothing
-            If className = "McGraphOverlay" Then o = New Display.Overlays.McGraphOverlay(name)
-            If o IsNot Nothing Then _operators(Tuple.Create(target, name)) = o
-            Return o
+        Public Event AfterInitialize(ByVal Starting As Boolean)
+        Public Event SelectedDataChanged(ByVal Flags As IMcData.DataTypes)
+        Public Event BeforeImportSettings(ByVal sender As Object, ByVal args As ImportSettingsArgs)
+        Public Event ImportSettings(ByVal sender As Object, ByVal args As ImportSettingsArgs)
+
+        Public ReadOnly Property Info As New McInformation()
+        Public ReadOnly Property Log As New McLog()
+        Public ReadOnly Property ColorScheme As New McColorScheme()
+        Public ReadOnly Property SelectedData As New McSelectedData(Me)
+
+        ''' <summary>The script that runs now; the stand-in has no script engine, so there is none.</summary>
+        Public ReadOnly Property ActiveScript As McScript
+
+        ''' <summary>The script code that McCommandExtended.Record wrote (the host's macro recorder).</summary>
+        Public ReadOnly Property RecordedCode As New System.Text.StringBuilder()
+
+        Public ReadOnly Property LensLibrary As QuavoFen.IQL.Microscopy.Info.McLenses
+            Get
+                Return Engine.LensLibrary
+            End Get
+        End Property
+
+        Protected Overrides Sub OnActiveDocumentChanged()
+            RaiseEvent SelectedDataChanged(IMcData.DataTypes.Image)
+        End Sub
+
+        ''' <summary>Tells the add-ins that the program has started (or is ending).</summary>
+        Public Sub OnAfterInitialize(ByVal starting As Boolean)
+            RaiseEvent AfterInitialize(starting)
+        End Sub
+
+        ''' <summary>
+        ''' Imports the settings of an older version from its settings folder: the add-ins offer their categories,
+        ''' then copy the files of each category. Returns the categories imported.
+        ''' </summary>
+        Public Function ImportSettingsFrom(ByVal oldSettingsFolder As String) As List(Of String)
+            Dim args As New ImportSettingsArgs(oldSettingsFolder, Path(mcPathType.Settings))
+            RaiseEvent BeforeImportSettings(Me, args)
+            RaiseEvent ImportSettings(Me, args)
+            Return args.Categories
         End Function
 
-        ' ---- Windows, documents, folders, help and settings import (members the capture commands call). ----
+        ''' <summary>The old and new settings folders of a settings import, and the categories to import.</summary>
+        Public Class ImportSettingsArgs
+            Inherits EventArgs
+
+            Private ReadOnly _old As String
+            Private ReadOnly _new As String
+
+            Public Sub New(ByVal oldFolder As String, ByVal newFolder As String)
+                _old = If(oldFolder.EndsWith(System.IO.Path.DirectorySeparatorChar.ToString()), oldFolder, oldFolder & System.IO.Path.DirectorySeparatorChar)
+                _new = If(newFolder.EndsWith(System.IO.Path.DirectorySeparatorChar.ToString()), newFolder, newFolder & System.IO.Path.DirectorySeparatorChar)
+            End Sub
+
+            Public ReadOnly Property Categories As New List(Of String)
+
+            Public ReadOnly Property OldPath(ByVal type As mcPathType) As String
+                Get
+                    Return _old
+                End Get
+            End Property
+
+            Public ReadOnly Property NewPath(ByVal type As mcPathType) As String
+                Get
+                    Return _new
+                End Get
+            End Property
+        End Class
+
+        ' ---- Windows, documents, folders, help and messages (members the capture commands call). ----
 
         ''' <summary>The window list with its extended members (the same list).</summary>
         Public ReadOnly Property WindowsEx As McWindows
@@ -211,10 +279,27 @@ Namespace QuavoFen.IQL.Application
                 Return Windows
             End Get
         End Property
+
+        ''' <summary>The active document window.</summary>
         Public Property ActiveWindow As McWindow
+            Get
+                Return Windows.ActiveWindow
+            End Get
+            Set(ByVal value As McWindow)
+                Windows.Activate(value)
+            End Set
+        End Property
+
+        Private _documents As McDocuments
+
         Public ReadOnly Property Documents As McDocuments
+            Get
+                If _documents Is Nothing Then _documents = New McDocuments(Me)
+                Return _documents
+            End Get
+        End Property
+
         Public ReadOnly Property McObjects As New McObjects()
-        Public Property Title As String = "QuavoFen"
         Public Property MDISupport As Boolean = True
 
         ''' <summary>The object the object manager attaches data to for a host object (the object itself).</summary>
@@ -249,41 +334,15 @@ Namespace QuavoFen.IQL.Application
             System.Windows.Forms.Application.RemoveMessageFilter(filter)
         End Sub
 
-        Public Event BeforeImportSettings(ByVal sender As Object, ByVal args As ImportSettingsArgs)
-        Public Event ImportSettings(ByVal sender As Object, ByVal args As ImportSettingsArgs)
+        Private _captureManager As QuavoFen.IQL.Capture.Manager.McCaptureManager
 
-        ''' <summary>Imports the settings of an older version: first the categories are gathered, then the kept ones imported.</summary>
-        Public Sub ImportSettingsFrom(ByVal args As ImportSettingsArgs)
-            RaiseEvent BeforeImportSettings(Me, args)
-            RaiseEvent ImportSettings(Me, args)
-        End Sub
-
-        ''' <summary>The folders of the old and new version and the categories to import.</summary>
-        Public Class ImportSettingsArgs
-            Inherits EventArgs
-
-            Private ReadOnly _old As Dictionary(Of mcPathType, String)
-            Private ReadOnly _new As Dictionary(Of mcPathType, String)
-
-            Public Sub New(ByVal oldPaths As Dictionary(Of mcPathType, String), ByVal newPaths As Dictionary(Of mcPathType, String))
-                _old = oldPaths
-                _new = newPaths
-            End Sub
-
-            Public ReadOnly Property OldPath(ByVal pathType As mcPathType) As String
-                Get
-                    Return _old(pathType)
-                End Get
-            End Property
-
-            Public ReadOnly Property NewPath(ByVal pathType As mcPathType) As String
-                Get
-                    Return _new(pathType)
-                End Get
-            End Property
-
-            Public ReadOnly Property Categories As New List(Of String)
-        End Class
+        ''' <summary>The application's capture manager (the host's "CaptureManager" operator), made when first asked for.</summary>
+        Public ReadOnly Property CaptureManager As QuavoFen.IQL.Capture.Manager.McCaptureManager
+            Get
+                If _captureManager Is Nothing Then _captureManager = New QuavoFen.IQL.Capture.Manager.McCaptureManager()
+                Return _captureManager
+            End Get
+        End Property
     End Class
 
     ''' <summary>The add-ins that the application has connected, by ProgId or full class name.</summary>

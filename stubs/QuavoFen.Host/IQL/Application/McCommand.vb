@@ -28,15 +28,18 @@ Namespace QuavoFen.IQL.Application
             Return c
         End Function
 
+        ''' <summary>A new instance of this command's class that also runs this command's Executed handlers.</summary>
         Public Function Clone() As McCommand
-            Return Instantiate()
+            Dim c As McCommand = Instantiate()
+            CopyExecutedHandlersTo(c)
+            Return c
         End Function
 
         Public Overrides Sub Execute(ByVal commandSource As DevComponents.DotNetBar.ICommandSource)
             Dim ce As New CancelEventArgs()
             OnPreviewExecuted(commandSource, ce)
-            RaiseEvent PreviewExecuted(Me, ce)
-            If ce.Cancel Then Return
+            RaiseEvent PreviewExecuted(If(commandSource, CObj(Me)), ce)
+            If ce.Cancel OrElse Not ValidateInput() Then Return
             Status = TaskStatus.Running
             OnExecuted(commandSource, EventArgs.Empty)
             MyBase.Execute(commandSource)
@@ -50,18 +53,59 @@ Namespace QuavoFen.IQL.Application
         Protected Overridable Sub OnExecuted(ByVal commandSource As DevComponents.DotNetBar.ICommandSource, ByVal e As EventArgs)
         End Sub
 
-        ' ---- The state, recording and parameters of a command (members the parts call). ----
+        ''' <summary>Checked after the preview: False keeps the command from running.</summary>
+        Protected Overridable Function ValidateInput() As Boolean
+            Return True
+        End Function
+
+        ''' <summary>Runs the command with a parameter, as a ribbon item with that CommandParameter would.</summary>
+        Public Overloads Sub Execute(ByVal parameter As Object)
+            Dim source As DevComponents.DotNetBar.ICommandSource = TryCast(parameter, DevComponents.DotNetBar.ICommandSource)
+            If source Is Nothing Then source = New ParameterSource With {.Command = Me, .CommandParameter = parameter}
+            Execute(source)
+        End Sub
+
+        Private Class ParameterSource
+            Implements DevComponents.DotNetBar.ICommandSource
+            Public Property Command As DevComponents.DotNetBar.Command Implements DevComponents.DotNetBar.ICommandSource.Command
+            Public Property CommandParameter As Object Implements DevComponents.DotNetBar.ICommandSource.CommandParameter
+        End Class
+
+        ''' <summary>The kinds of script variables (McVariables) that commands look up.</summary>
+        Public Enum VariableScope
+            All = 0
+            mcMicroscopyLens = 1
+            mcMicroscopyDye = 2
+            mcSpatialCalibration = 3
+        End Enum
+
+        ''' <summary>How a command's parameters are written when it is recorded.</summary>
+        <Flags()> Public Enum RecordingFlags
+            None = 0
+            AllParameters = 1
+            Forced = 2
+            IncludeAllParameters = 4
+        End Enum
+
+        ''' <summary>Options of McCommandExtended.Record.</summary>
+        <Flags()> Public Enum RecordOptions
+            None = 0
+            Merge = 1
+        End Enum
+
+        Public Property ImageSmall As System.Drawing.Image
+
+        ''' <summary>The McCommand behind an item's command (Nothing when it is not one).</summary>
+        Public Shared Function FromCommand(ByVal command As DevComponents.DotNetBar.Command) As McCommand
+            Return TryCast(command, McCommand)
+        End Function
+
+        ' ---- The state, check state and parameters of a command (members the capture commands call). ----
 
         Public Enum TaskStatus
             NotStarted
             Running
             Completed
-        End Enum
-
-        Public Enum RecordingFlags
-            None = 0
-            Forced = 1
-            IncludeAllParameters = 2
         End Enum
 
         Public Enum mcCheckState
@@ -84,12 +128,6 @@ Namespace QuavoFen.IQL.Application
             End Set
         End Property
 
-        Public ReadOnly Property Application As McApplication
-            Get
-                Return McApplication.ThisApplication
-            End Get
-        End Property
-
         Public Property CheckState As mcCheckState
             Get
                 Return If(Checked, mcCheckState.mcCommandChecked, mcCheckState.mcCommandNotChecked)
@@ -108,19 +146,6 @@ Namespace QuavoFen.IQL.Application
         ''' <summary>When set, SaveParametersAsCode writes every parameter, changed or not.</summary>
         Public Property RecordAllProperties As Boolean
 
-        ''' <summary>Runs the command with a parameter handed in through a command source.</summary>
-        Public Overloads Sub Execute(ByVal parameter As Object)
-            Execute(New McCommandSource() With {.Command = Me, .CommandParameter = parameter})
-        End Sub
-
-        ''' <summary>Runs the command as a script step: the same as Execute.</summary>
-        Public Sub Run()
-            Execute(CType(Nothing, DevComponents.DotNetBar.ICommandSource))
-        End Sub
-
-        Protected Overridable Sub OnRunning()
-        End Sub
-
         Public Overridable Function Clone(ByVal newParent As McCommand) As McCommand
             Return Instantiate()
         End Function
@@ -129,22 +154,9 @@ Namespace QuavoFen.IQL.Application
             Return TypeDescriptor.GetProperties(Me)(name)
         End Function
 
-        ''' <summary>Writes the command's parameters as script lines ("tabs.Name = value").</summary>
+        ''' <summary>Writes the command's parameters as script lines.</summary>
         Public Overridable Sub SaveParametersAsCode(ByVal writer As System.IO.TextWriter, ByVal tabs As String, Optional ByVal Flags As RecordingFlags = RecordingFlags.None)
         End Sub
-
-        ''' <summary>Writes one parameter as a script line, unless it holds its default value and is not forced.</summary>
-        Public Sub SaveParameterAsCode(ByVal writer As System.IO.TextWriter, ByVal tabs As String, ByVal descriptor As PropertyDescriptor, ByVal Flags As Integer)
-            If descriptor Is Nothing Then Return
-            If Flags = RecordingFlags.None AndAlso Not descriptor.ShouldSerializeValue(Me) AndAlso descriptor.Attributes(GetType(DefaultValueAttribute)) IsNot Nothing Then Return
-            writer.WriteLine(tabs & "." & descriptor.Name & " = " & Convert.ToString(descriptor.GetValue(Me), Globalization.CultureInfo.InvariantCulture))
-        End Sub
-        Public Property ImageSmall As System.Drawing.Image
-
-        ''' <summary>The McCommand behind an item's command (Nothing when it is not one).</summary>
-        Public Shared Function FromCommand(ByVal command As DevComponents.DotNetBar.Command) As McCommand
-            Return TryCast(command, McCommand)
-        End Function
     End Class
 
     ''' <summary>The commands of the application, by name.</summary>
@@ -169,7 +181,7 @@ Namespace QuavoFen.IQL.Application
             _items(name) = command
         End Sub
 
-        ''' <summary>True when this command object is the one registered (run from the ribbon), not an instance made for a script.</summary>
+        ''' <summary>True when this very instance is one of the application's commands (run from the ribbon).</summary>
         Public Function Exists(ByVal command As McCommand) As Boolean
             Return _items.ContainsValue(command)
         End Function

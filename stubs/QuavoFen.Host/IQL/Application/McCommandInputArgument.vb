@@ -1,13 +1,23 @@
-' Stand-in for the host's command input argument: the value a command takes in.
+' Stand-in for the host's command input argument: a value that a command takes, required or optional.
 Namespace QuavoFen.IQL.Application
-    Public Class McCommandInputArgument(Of T)
-        Public Sub New(ByVal owner As McCommand, Optional ByVal isOptional As Boolean = False)
+    Public Class McCommandInputArgument
+        Private _value As Object
+
+        Public Sub New(ByVal owner As McCommand, Optional ByVal required As Boolean = True)
             Me.Owner = owner
-            Me.IsOptional = isOptional
+            Me.Required = required
         End Sub
 
         Public ReadOnly Property Owner As McCommand
-        Public ReadOnly Property IsOptional As Boolean
-        Public Property Value As T
+        Public ReadOnly Property Required As Boolean
+
+        Public Property Value As Object
+            Get
+                Return _value
+            End Get
+            Set(ByVal value As Object)
+                _value = value
+            End Set
+        End Property
     End Class
 End Namespace

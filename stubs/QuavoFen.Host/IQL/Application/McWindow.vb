@@ -8,6 +8,7 @@ Namespace QuavoFen.IQL.Application
 
         Public Sub New(ByVal view As IMcDocumentView, ByVal title As String)
             DocumentView = view
+            Document = If(TryCast(view, IMcDocument), McImageDocument.Of(view))
             Text = title
             DocumentViews(view.GetType().Name) = view
             Dim c As Control = If(TryCast(view, Control), TryCast(view.Control, Control))
@@ -18,6 +19,9 @@ Namespace QuavoFen.IQL.Application
         End Sub
 
         Public ReadOnly Property DocumentView As IMcDocumentView
+
+        ''' <summary>The document shown (the view itself when it is its own document).</summary>
+        Public Property Document As IMcDocument Implements Interop.IMcWindow.Document
         Public ReadOnly Property DocumentViews As New Dictionary(Of String, IMcDocumentView)
 
         Public Shadows ReadOnly Property Name As String Implements Interop.IMcWindow.Name
@@ -62,12 +66,6 @@ Namespace QuavoFen.IQL.Application
             End Get
         End Property
 
-        ''' <summary>The document of the window: its image.</summary>
-        Public ReadOnly Property Document As IMcDocument
-            Get
-                Return New McImageDocument(Image)
-            End Get
-        End Property
 
         Public ReadOnly Property BalloonTitle As String
         Public ReadOnly Property BalloonText As String

@@ -8,6 +8,8 @@ Namespace QuavoFen.IQL.Application
 
         Public Delegate Sub BeforeCloseEventHandler(ByVal Window As Interop.IMcWindow, ByRef bCancel As Boolean)
         Public Event BeforeClose As BeforeCloseEventHandler
+        Public Event Activating(ByVal Window As Interop.IMcWindow, ByRef bHandled As Boolean)
+        Public Event Deactivating(ByVal Window As Interop.IMcWindow, ByRef bHandled As Boolean)
 
         Private ReadOnly _app As McApplication
         Private ReadOnly _items As New List(Of McWindow)
@@ -26,20 +28,42 @@ Namespace QuavoFen.IQL.Application
                                           RaiseEvent BeforeClose(w, cancel)
                                           e.Cancel = cancel
                                       End Sub
-            AddHandler w.FormClosed, Sub() _items.Remove(w)
+            AddHandler w.FormClosed, Sub()
+                                         _items.Remove(w)
+                                         If ActiveWindow Is w Then Activate(Nothing)
+                                     End Sub
+            AddHandler w.Activated, Sub() Activate(w)
             Dim main As Form = _app.MainForm
             If main IsNot Nothing AndAlso main.IsMdiContainer Then w.MdiParent = main
             w.Show()
-            _app.ActiveWindow = w
+            Activate(w)
             Return w
         End Function
+
+        Public ReadOnly Property ActiveWindow As McWindow
+
+        ''' <summary>Makes a window the active one (Nothing: none is): its document becomes the application's active document.</summary>
+        Public Sub Activate(ByVal window As McWindow)
+            If window Is _ActiveWindow Then Return
+            Dim handled As Boolean
+            If _ActiveWindow IsNot Nothing Then RaiseEvent Deactivating(_ActiveWindow, handled)
+            _ActiveWindow = window
+            _app.ActiveDocument = If(window Is Nothing, Nothing, window.Document)
+            If window IsNot Nothing Then RaiseEvent Activating(window, handled)
+        End Sub
 
         ''' <summary>The window whose title is this name (Nothing when there is none).</summary>
         Default Public ReadOnly Property Item(ByVal name As String, Optional ByVal index As Integer = -1) As McWindow
             Get
-                Return _items.FirstOrDefault(Function(w) w.Text = name)
+                Return _items.FirstOrDefault(Function(w) w.Text = name OrElse ImageName(w) = name)
             End Get
         End Property
+
+        ''' <summary>The name of the image a window shows (Nothing when it shows none).</summary>
+        Private Shared Function ImageName(ByVal w As McWindow) As String
+            Dim v As QuavoFen.IQL.Display.Viewer.McView = TryCast(w.DocumentView.Control, QuavoFen.IQL.Display.Viewer.McView)
+            Return If(v IsNot Nothing AndAlso v.ImageToDisplay IsNot Nothing, v.ImageToDisplay.Name, Nothing)
+        End Function
 
         Public ReadOnly Property Count As Integer
             Get
@@ -85,20 +109,16 @@ Namespace QuavoFen.IQL.Application
         Public Function Add(ByVal item As Object, Optional ByVal name As String = "", Optional ByVal activate As Boolean = True, Optional ByVal location As mcTabLocation = mcTabLocation.mcTabLocationLast) As McWindow
             Dim view As IMcDocumentView = TryCast(item, IMcDocumentView)
             If view Is Nothing Then view = _app.Controllers.CreateDocumentView(item, "McImageView")
-            Dim at As Integer = If(location = mcTabLocation.mcTabLocationAfterCurrent AndAlso _app.ActiveWindow IsNot Nothing, _items.IndexOf(_app.ActiveWindow) + 1, _items.Count)
+            Dim at As Integer = If(location = mcTabLocation.mcTabLocationAfterCurrent AndAlso ActiveWindow IsNot Nothing, _items.IndexOf(ActiveWindow) + 1, _items.Count)
             If _preferredSite IsNot Nothing Then at = _items.IndexOf(_preferredSite) + 1
             _preferredSite = Nothing
-            Dim previous As McWindow = _app.ActiveWindow
+            Dim previous As McWindow = ActiveWindow
             Dim w As McWindow = Add(view)
             w.DocumentViewClass = "McImageView"
             If w.Image IsNot Nothing Then w.Image.Visible = True
             _items.Remove(w)
             _items.Insert(Math.Max(0, Math.Min(at, _items.Count)), w)
-            AddHandler w.Activated, Sub() _app.ActiveWindow = w
-            AddHandler w.FormClosed, Sub()
-                                         If _app.ActiveWindow Is w Then _app.ActiveWindow = Nothing
-                                     End Sub
-            If Not activate AndAlso previous IsNot Nothing Then _app.ActiveWindow = previous
+            If Not activate AndAlso previous IsNot Nothing Then Me.Activate(previous)
             Return w
         End Function
 

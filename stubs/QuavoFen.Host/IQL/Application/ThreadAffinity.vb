@@ -1,9 +1,9 @@
-' Stand-in for the host's thread choices for running a command.
+' Stand-in for the host's ThreadAffinity: the thread a command must run on.
 Namespace QuavoFen.IQL.Application
     Public Enum ThreadAffinity
-        None = 0
-        UIThread = 1
-        ForceUI = 2
-        STA = 3
+        Any = 0
+        STA = 1
+        UIThread = 2
+        ForceUI = 3
     End Enum
 End Namespace

@@ -8,13 +8,12 @@ Namespace QuavoFen.IQL.Engine
 
         Public Event PropertyChanged(ByVal Image As McImage, ByVal iProperty As Integer)
 
-        ''' <summary>Opens an image file (PNG, TIFF, BMP, JPEG) as a new image.</summary>
-        Public Function Open(ByVal fileName As String) As McImage
-            Dim bmp As System.Drawing.Bitmap
-            Using src As New System.Drawing.Bitmap(fileName)
-                bmp = New System.Drawing.Bitmap(src)
-            End Using
-            Dim im As New McImage(bmp) With {.Name = System.IO.Path.GetFileName(fileName)}
+        ''' <summary>The shared file stream: its format and attributes apply to the next Open.</summary>
+        Public ReadOnly Property File As New IO.McStream()
+
+        ''' <summary>Opens an image file (PNG, TIFF, BMP, JPEG; every page a frame; raw through the "flf" format) as a new image.</summary>
+        Public Function Open(ByVal fileName As String, Optional ByVal flags As mcImageCreateFlags = 0) As McImage
+            Dim im As McImage = File.Read(fileName)
             Add(im)
             Return im
         End Function
@@ -32,8 +31,5 @@ Namespace QuavoFen.IQL.Engine
             Add(im)
             Return im
         End Function
-
-        ''' <summary>The file input and output of the engine.</summary>
-        Public ReadOnly Property File As New QuavoFen.IQL.IO.McStream()
     End Class
 End Namespace

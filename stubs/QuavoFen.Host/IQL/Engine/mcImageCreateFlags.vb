@@ -1,13 +1,19 @@
-' Stand-in for the engine's image-creation flags.
+' Stand-in for the engine's image-creation flags (the names the callers use).
 Namespace QuavoFen.IQL.Engine
     <Flags>
     Public Enum mcImageCreateFlags
         mcicfDefault = 0
+        mc_ImageCreate_Standard = 0
         mcicfNotVisible = 1
         mcImageCreateAlloc = 2
-        mcicfHoldPixelData = 4
-        mcicfHoldSeparators = 8
-        mcImageCreateVisible = 16
-        mcImageCreateVisibleSet = 32
+        mcImageCreateFlagDontConvertAOI = 4
+        mcImageCreateFlagDontConvertLUT = 8
+        mc_ImageCreate_UndoBuffer = 16
+        mc_ImageCreate_UndoAllMemoryDevices = 32
+        mcicfCreateModifiableDuplicate = 64
+        mcicfHoldPixelData = 128
+        mcicfHoldSeparators = 256
+        mcImageCreateVisible = 512
+        mcImageCreateVisibleSet = 1024
     End Enum
 End Namespace

@@ -3,9 +3,11 @@ Imports QuavoFen.IQL.Engine
 
 Namespace QuavoFen.IQL.Sets
     Public Class McImageSetImageChannel
+        Inherits McImageSetChannel
         Private ReadOnly _contrast As New McLookupTable()
 
         Public Property Name As String = ""
+        Public Property Dye As QuavoFen.IQL.Microscopy.Info.McDye
         Public Property EmissionWavelength As Double
         Public Property Tint As Integer = -1
         Public Property XOffset As Integer
@@ -19,5 +21,6 @@ Namespace QuavoFen.IQL.Sets
                 Return _contrast
             End Get
         End Property
+        Public Property DisplayFlags As mcImageSetDisplayFlags
     End Class
 End Namespace
