@@ -1,7 +1,7 @@
 ' Stand-in for the host capture manager's device list.
 Namespace QuavoFen.IQL.Capture.Manager
     Public Class McCaptureManagerDevices
-        Implements IEnumerable
+        Implements IMcCaptureManagerDevices
 
         Private ReadOnly _items As New List(Of IMcCaptureManagerDevice2)
 
