@@ -114,6 +114,20 @@ Public Class CommandsCaptureTests
     End Sub
 
     <Fact>
+    Public Sub SnapWaitingForTheTriggerShowsThePromptWhoseCancelStopsIt()
+        Dim app As McApplication = StartWithSimulation()
+        Attr(mcCaptAttrIDs.mccafThresholdEnabled).Value = 1
+        Dim acquire As Acquire = CType(app.Commands("Capture.Acquire"), Acquire)
+        acquire.Execute()
+        Dim prompt As frmInputTrigger = Windows.Forms.Application.OpenForms.OfType(Of frmInputTrigger).Single()
+        CType(prompt.Controls.Find("btnCancel", True)(0), Windows.Forms.Button).PerformClick()
+        Assert.False(acquire.Success)
+        Assert.Equal(McCommand.TaskStatus.Completed, acquire.Status)
+        Assert.Empty(Windows.Forms.Application.OpenForms.OfType(Of frmInputTrigger))
+        Finish(app)
+    End Sub
+
+    <Fact>
     Public Sub RecordMakesAMovieAndStreamsToDisk()
         Dim app As McApplication = StartWithSimulation()
         Dim record As Record = CType(app.Commands("Capture.Record"), Record)

@@ -1,5 +1,6 @@
 ' Stand-in for one device of the host capture manager: it drives the capture device (the simulated
-' camera) for preview, snaps, movies (timed or fast, into memory) and streams to disk (a raw file),
+' camera) for preview, snaps (waiting for the hardware trigger when it is enabled), movies (timed
+' or fast, into memory) and streams to disk (a raw file),
 ' keeps the capture options, the automatic image names and the settings files, and carries out the
 ' auto-exposure and white-balance commands written to the device's attributes.
 Imports System.Drawing
@@ -34,6 +35,7 @@ Namespace QuavoFen.IQL.Capture.Manager
             Information = New McCaptureManagerDeviceInfo(Me)
             device.Attributes.Add(New McCaptDevAttribute(device, mcCaptAttrIDs.mcCaptAttrImageDirCtl, "StreamFilePath", "", supportPvw:=False))
             device.Attributes.Add(New McCaptDevAttribute(device, mcCaptAttrIDs.mcCaptAttrDeviceS2DFilename, "StreamFileName", "", supportPvw:=False))
+            device.Attributes.Add(New McCaptDevAttribute(device, mcCaptAttrIDs.mccafThresholdEnabled, "TriggerEnabled", 0, supportPvw:=False))
             FilePath = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "QuavoFenCapture") & System.IO.Path.DirectorySeparatorChar
             SettingsPath = FilePath
         End Sub
@@ -107,7 +109,11 @@ Namespace QuavoFen.IQL.Capture.Manager
                 CaptureDevice.BeginStream(_frames)
             Else
                 _work = Work.Snap
-                CaptureDevice.BeginSnap(Flags, Param)
+                If CInt(CaptureDevice.Attributes(mcCaptAttrIDs.mccafThresholdEnabled).Value) <> 0 Then
+                    _waitingSnap = Tuple.Create(Flags, Param)
+                Else
+                    CaptureDevice.BeginSnap(Flags, Param)
+                End If
             End If
             If bWait Then WaitIdle()
             Return _error
@@ -211,7 +217,9 @@ Namespace QuavoFen.IQL.Capture.Manager
         ''' <summary>Stops a running snap, movie or stream; nothing completes.</summary>
         Public Function CancelAcquire() As Boolean Implements IMcCaptureManagerDevice2.CancelAcquire
             Select Case _work
-                Case Work.Snap : CaptureDevice.EndSnap(True)
+                Case Work.Snap
+                    If _waitingSnap Is Nothing Then CaptureDevice.EndSnap(True)
+                    _waitingSnap = Nothing
                 Case Work.Movie, Work.TimedMovie, Work.Disk : CaptureDevice.EndStream(_frames, True)
                 Case Else : Return True
             End Select
@@ -335,6 +343,17 @@ Namespace QuavoFen.IQL.Capture.Manager
                 If m(i) > 0 Then factors(i) = factors(i) * grey / m(i)
             Next
             wb.Value = factors
+        End Sub
+
+        ''' <summary>A snap that waits for the hardware trigger (its flags and parameter).</summary>
+        Private _waitingSnap As Tuple(Of mcImageCreateFlags, Object)
+
+        ''' <summary>The hardware trigger: a snap that waits for it (trigger enabled) starts now.</summary>
+        Public Sub Trigger()
+            If _waitingSnap Is Nothing Then Return
+            Dim w As Tuple(Of mcImageCreateFlags, Object) = _waitingSnap
+            _waitingSnap = Nothing
+            CaptureDevice.BeginSnap(w.Item1, w.Item2)
         End Sub
     End Class
 End Namespace
