@@ -41,7 +41,9 @@ Public Class MainWindow
             If c.@onAction IsNot Nothing Then
                 _app.Commands.Register(c.@name, New McCallbackCommand(addIn, c.@onAction))
             Else
-                _app.Commands.Register(c.@name, CType(Activator.CreateInstance(McAddIn.FindType(c.@type)), McCommand))
+                Dim cmd As McCommand = CType(Activator.CreateInstance(McAddIn.FindType(c.@type)), McCommand)
+                SetProperties(cmd, c)
+                _app.Commands.Register(c.@name, cmd)
             End If
         Next
         For Each d As XElement In root.Elements("dialog")
@@ -79,6 +81,20 @@ Public Class MainWindow
                 Next
                 page.Controls(0).Controls.Add(box)
             Next
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Sets the command's properties named by the markup's other attributes (Tool="Line"): enums
+    ''' by member name, other values converted from the text.
+    ''' </summary>
+    Private Shared Sub SetProperties(ByVal cmd As McCommand, ByVal markup As XElement)
+        For Each a As XAttribute In markup.Attributes()
+            If a.Name.LocalName = "name" OrElse a.Name.LocalName = "type" Then Continue For
+            Dim p As Reflection.PropertyInfo = cmd.GetType().GetProperty(a.Name.LocalName)
+            If p Is Nothing Then Throw New MissingMemberException(cmd.GetType().FullName, a.Name.LocalName)
+            Dim value As Object = If(p.PropertyType.IsEnum, [Enum].Parse(p.PropertyType, a.Value), Convert.ChangeType(a.Value, p.PropertyType, Globalization.CultureInfo.InvariantCulture))
+            p.SetValue(cmd, value)
         Next
     End Sub
 

@@ -268,7 +268,10 @@ Public Class CommandsCaptureTests
         IO.Directory.CreateDirectory(oldDir)
         IO.File.WriteAllText(oldDir & "LastCapture.icqs", "<CaptureSettings/>")
         IO.File.WriteAllText(oldDir & "CaptureDevices.xml", "<Devices/>")
+        ' The program's own files of these names are put back afterwards.
+        Dim kept As New Dictionary(Of String, Byte())
         For Each f As String In {"LastCapture.icqs", "CaptureDevices.xml"}
+            If IO.File.Exists(newDir & f) Then kept(f) = IO.File.ReadAllBytes(newDir & f)
             IO.File.Delete(newDir & f)
         Next
         ' The question that follows the copy is answered by closing it.
@@ -284,6 +287,10 @@ Public Class CommandsCaptureTests
         Assert.Contains("Capture", categories)
         Assert.True(IO.File.Exists(newDir & "LastCapture.icqs"))
         Assert.True(IO.File.Exists(newDir & "CaptureDevices.xml"))
+        For Each f As String In {"LastCapture.icqs", "CaptureDevices.xml"}
+            IO.File.Delete(newDir & f)
+            If kept.ContainsKey(f) Then IO.File.WriteAllBytes(newDir & f, kept(f))
+        Next
         Finish(app)
     End Sub
 

@@ -21,8 +21,9 @@ Partial Public Module Common
     Friend ReadOnly FrameGrabberGUIDList() As Object = {CInt(McCaptDevIDs.mcCaptDevIDActiveDevice)}
 
     ''' <summary>
-    ''' Creates the capture manager, takes the application and its panels, and joins the manager's
-    ''' completion events to the handlers of this module. Runs once for each application.
+    ''' Takes the application's capture manager and joins its completion events to the handlers of
+    ''' this module. Runs once for each application. The panel veto (m_mcPanels) is not joined: it
+    ''' would refuse part 008's "Simulation" capture panel.
     ''' </summary>
     Friend Sub InitializeCapture()
         If m_CaptureMgr IsNot Nothing AndAlso m_Application Is McApplication.ThisApplication Then Exit Sub
@@ -32,7 +33,6 @@ Partial Public Module Common
         m_PreviewView = Nothing
         m_RegionSelectionCommand = Nothing
         m_bSettingRegion = False
-        m_mcPanels = m_Application.Panels
         m_CaptureMgr = CType(m_Application.GetOperator("CaptureManager"), McCaptureManager)
         AddHandler m_CaptureMgr.BeforeSnapComplete, AddressOf OnBeforeSnapComplete
         AddHandler m_CaptureMgr.SnapComplete, AddressOf OnSnapComplete

@@ -5,5 +5,6 @@ Namespace QuavoFen.IQL.Application
         STA = 1
         UIThread = 2
         ForceUI = 3
+        Background = 4
     End Enum
 End Namespace

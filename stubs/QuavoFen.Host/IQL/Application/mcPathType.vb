@@ -11,6 +11,16 @@ Namespace QuavoFen.IQL.Application
         mcPathCurrSettings = 1
         mcPathInitialization = 2
         mcSetPath = 3
-        mcPTPrivateSettings = 15
+        MC_PATH_USERDOCS = 4
+        MeasurementsPath = 5
+        OptionsPath = 6
+        mcData = 7
+        mcMicroscopyConfigPath = 8
+        mcPTImages = 9
+        mcPTMacros = 15
+        mcPTPath = 16
+        mcPTPrivateSettings = 17
+        mcPathCapture = 18
+        mcPathCurrentDocumentsDirectory = 19
     End Enum
 End Namespace

@@ -5,5 +5,30 @@ Namespace QuavoFen.IQL.Calibrations
         mcSpatialUnitMicron = 1
         mcSpatialUnitMillimeter = 2
         mcSpatialUnitUserDefined = 99
+        eCalibPixelUnit = 3
+        mcSpatialUnitcentimeter = 4
+        mcSpatialUnitfoot = 5
+        mcSpatialUnitinch = 6
+        mcSpatialUnitkilometer = 7
+        mcSpatialUnitmeter = 8
+        mcSpatialUnitmicrometer = 9
+        mcSpatialUnitmil = 10
+        mcSpatialUnitmile = 11
+        mcSpatialUnitnanometer = 12
+        mcSpatialUnityard = 13
+        mcUnitCentimeter = 14
+        mcUnitFoot = 15
+        mcUnitInch = 16
+        mcUnitKilometer = 17
+        mcUnitMeter = 18
+        mcUnitMicrometer = 19
+        mcUnitMil = 20
+        mcUnitMile = 21
+        mcUnitMillimeter = 22
+        mcUnitNanometer = 23
+        mcUnitYard = 24
+        msuMicrometer = 25
+        muPixel = 26
+        um = 27
     End Enum
 End Namespace
