@@ -17,5 +17,15 @@ Namespace DevComponents.DotNetBar
         Public Property PaddingLeft As Integer
         Public Property PaddingRight As Integer
         Public Property PaddingTop As Integer
+
+        Public Property BackColor2 As System.Drawing.Color
+        Public Property BackColorGradientAngle As Integer
+
+        ''' <summary>Back to the default look.</summary>
+        Public Sub Reset()
+            BackColor = System.Drawing.Color.Empty
+            BackColor2 = System.Drawing.Color.Empty
+            BackColorGradientAngle = 0
+        End Sub
     End Class
 End Namespace

@@ -6,5 +6,17 @@ Namespace DevComponents.DotNetBar
         Public Property Style As eDotNetBarStyle
         Public Property TextAlignment As System.Drawing.StringAlignment
         Public Property WordWrap As Boolean
+
+        Public ReadOnly Property ColorScheme As New ColorScheme()
+
+        Public Sub BeginUpdate()
+            SuspendLayout()
+        End Sub
+
+        Public Sub EndUpdate()
+            ResumeLayout()
+            Invalidate()
+        End Sub
+        Public Property PaddingLeft As Integer
     End Class
 End Namespace

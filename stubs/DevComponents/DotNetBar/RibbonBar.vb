@@ -49,5 +49,10 @@ Namespace DevComponents.DotNetBar
 
         Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
         End Sub
+        Public Property DragDropSupport As Boolean
+        Public Property ThemeAware As Boolean
+
+
+
     End Class
 End Namespace

@@ -1,29 +1,51 @@
-' Stand-in for the host's document list: opens image files (and the capture's raw stream files) as documents.
-Imports System.Drawing
-Imports QuavoFen.IQL.Engine
-
+' Stand-in for the host's open documents, by their data.
 Namespace QuavoFen.IQL.Application
     Public Class McDocuments
-        Private ReadOnly _app As McApplication
+        Private ReadOnly _items As New Dictionary(Of Object, IMcDocument)
 
-        Friend Sub New(ByVal app As McApplication)
-            _app = app
+        Default Public ReadOnly Property Item(ByVal data As Object) As IMcDocument
+            Get
+                Return _items(data)
+            End Get
+        End Property
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Return _items.Count
+            End Get
+        End Property
+
+        Public Function ContainsKey(ByVal data As Object) As Boolean
+            Return data IsNot Nothing AndAlso _items.ContainsKey(data)
+        End Function
+
+        Public Sub Add(ByVal document As IMcDocument)
+            If document.Data IsNot Nothing Then _items(document.Data) = document
         End Sub
+
+        Public Sub Remove(ByVal data As Object)
+            If data IsNot Nothing Then _items.Remove(data)
+        End Sub
+
+        ''' <summary>A document can close unless it is modified (the stand-in asks nobody).</summary>
+        Public Function CanClose(ByVal document As IMcDocument) As Boolean
+            Return True
+        End Function
 
         ''' <summary>Opens a file as an image document: an image file, or a raw stream file (.ipraw) of several frames.</summary>
         Public Function OpenFile(ByVal fileName As String, Optional ByVal showWindow As Boolean = True, Optional ByVal format As String = "", Optional ByVal readOnlyFile As Boolean = False, Optional ByVal addToRecent As Boolean = False) As IMcDocument
-            Dim image As McImage
+            Dim image As QuavoFen.IQL.Engine.McImage
             If System.IO.Path.GetExtension(fileName).ToLowerInvariant() = ".ipraw" Then
                 image = McRawStream.Read(fileName)
             Else
-                Using loaded As System.Drawing.Image = System.Drawing.Image.FromFile(fileName)
-                    image = New McImage("", New Bitmap(loaded))
-                End Using
+                image = QuavoFen.IQL.Engine.McImage.Open(fileName)
             End If
             image.Name = System.IO.Path.GetFileNameWithoutExtension(fileName)
-            image.Collection = _app.Images
-            If showWindow Then _app.Windows.Add(image)
-            Return New McImageDocument(image)
+            image.Collection = McApplication.ThisApplication.Images
+            If showWindow Then McApplication.ThisApplication.Windows.Add(image)
+            Dim document As New McImageDocument(image)
+            Add(document)
+            Return document
         End Function
     End Class
 End Namespace

@@ -8,7 +8,7 @@ Namespace QuavoFen.IQL.Application
 
         Public Sub New(ByVal view As IMcDocumentView, ByVal title As String)
             DocumentView = view
-            Document = If(TryCast(view, IMcDocument), McImageDocument.Of(view))
+            Document = If(TryCast(view, IMcDocument), If(view.Document, McImageDocument.Of(view)))
             Text = title
             DocumentViews(view.GetType().Name) = view
             Dim c As Control = If(TryCast(view, Control), TryCast(view.Control, Control))
@@ -86,6 +86,22 @@ Namespace QuavoFen.IQL.Application
 
         Public Sub HideWarningBox()
             _BalloonVisible = False
+        End Sub
+
+        ''' <summary>Shows another view of the window's document in place of the current one.</summary>
+        Public Sub SetDocumentView(ByVal view As IMcDocumentView)
+            If _DocumentView IsNot Nothing Then
+                Dim old As Control = If(TryCast(_DocumentView, Control), TryCast(_DocumentView.Control, Control))
+                If old IsNot Nothing Then Controls.Remove(old)
+                _DocumentView.OnClose()
+            End If
+            _DocumentView = view
+            DocumentViews(view.GetType().Name) = view
+            Dim c As Control = If(TryCast(view, Control), TryCast(view.Control, Control))
+            If c IsNot Nothing Then
+                c.Dock = DockStyle.Fill
+                Controls.Add(c)
+            End If
         End Sub
     End Class
 End Namespace

@@ -6,5 +6,8 @@ Namespace QuavoFen.IQL.Application
         UIThread = 2
         ForceUI = 3
         Background = 4
+        None = Any
+        UserInterface = STA
+        AMC = 2
     End Enum
 End Namespace

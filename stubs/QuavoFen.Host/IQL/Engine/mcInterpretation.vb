@@ -1,6 +1,7 @@
-' Stand-in for the host's colour interpretations of image pixels.
+' Stand-in for the host engine's pixel interpretations.
 Namespace QuavoFen.IQL.Engine
     Public Enum mcInterpretation
+        mcMonochrome = 0
         mcInterpMono = 0
         mcInterpRGB = 1
         McRGB = 1
