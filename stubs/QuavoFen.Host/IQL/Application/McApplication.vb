@@ -13,6 +13,7 @@ Namespace QuavoFen.IQL.Application
         Public Sub New()
             _this = Me
             AddIns = New McAddIns(Me)
+            Commands.Register("Process.HDR", New QuavoFen.IQL.Operations.HDRCommand())
             ' the host's own commands that the parts run by name
             Commands.Register("Adjust.ImageSet.ExtractDimension", New QuavoFen.Commands.ImageSet.ExtractDimension())
             Commands.Register("View.Configure", New QuavoFen.Commands.Window.Configure())
@@ -141,8 +142,9 @@ Namespace QuavoFen.IQL.Application
             End Get
         End Property
 
-        ''' <summary>The application-wide operator of that name (none registered in the stand-in: Nothing).</summary>
+        ''' <summary>The application-wide operator of that name: the capture manager for "CaptureManager", else Nothing.</summary>
         Public Overloads Function GetOperator(ByVal name As String) As Object Implements Interop.McApplication.GetOperator
+            If name = "CaptureManager" Then Return CaptureManager
             Return GetOperator(name, Nothing)
         End Function
 
@@ -210,13 +212,6 @@ Namespace QuavoFen.IQL.Application
         Public ReadOnly Property AuditTrail As New McAuditTrail()
         ''' <summary>The active document window (as the scripting interface names it).</summary>
         Public ReadOnly Property ActiveWindowEx As McWindow
-            Get
-                Return Windows.ActiveWindow
-            End Get
-        End Property
-
-        ''' <summary>The active document window.</summary>
-        Public ReadOnly Property ActiveWindow As McWindow
             Get
                 Return Windows.ActiveWindow
             End Get
@@ -311,6 +306,65 @@ Namespace QuavoFen.IQL.Application
                 End Get
             End Property
         End Class
+
+        ' ---- Windows, documents, folders, help and messages (members the capture commands call). ----
+
+        ''' <summary>The window list with its extended members (the same list).</summary>
+        Public ReadOnly Property WindowsEx As McWindows
+            Get
+                Return Windows
+            End Get
+        End Property
+
+        ''' <summary>The active document window.</summary>
+        Public Property ActiveWindow As McWindow
+            Get
+                Return Windows.ActiveWindow
+            End Get
+            Set(ByVal value As McWindow)
+                Windows.Activate(value)
+            End Set
+        End Property
+
+        Public Property MDISupport As Boolean = True
+
+
+        ''' <summary>The program's folder, ending in a separator.</summary>
+        Public ReadOnly Property ExePath As String
+            Get
+                Return AppDomain.CurrentDomain.BaseDirectory
+            End Get
+        End Property
+
+        ''' <summary>The help topics asked for (the stand-in has no help viewer).</summary>
+        Public ReadOnly Property HelpShown As New List(Of Object)
+
+        Public Sub ShowHelp(ByVal helpFile As String, ByVal command As Interop.mcHelpCommand, ByVal data As Object)
+            HelpShown.Add(data)
+        End Sub
+
+        ''' <summary>Lets the application handle the waiting window messages.</summary>
+        Public Sub DoEvents()
+            System.Windows.Forms.Application.DoEvents()
+        End Sub
+
+        Public Sub AddMessageFilter(ByVal filter As IMessageFilter)
+            System.Windows.Forms.Application.AddMessageFilter(filter)
+        End Sub
+
+        Public Sub RemoveMessageFilter(ByVal filter As IMessageFilter)
+            System.Windows.Forms.Application.RemoveMessageFilter(filter)
+        End Sub
+
+        Private _captureManager As QuavoFen.IQL.Capture.Manager.McCaptureManager
+
+        ''' <summary>The application's capture manager (the host's "CaptureManager" operator), made when first asked for.</summary>
+        Public ReadOnly Property CaptureManager As QuavoFen.IQL.Capture.Manager.McCaptureManager
+            Get
+                If _captureManager Is Nothing Then _captureManager = New QuavoFen.IQL.Capture.Manager.McCaptureManager()
+                Return _captureManager
+            End Get
+        End Property
     End Class
 
     ''' <summary>The add-ins that the application has connected, by ProgId or full class name.</summary>

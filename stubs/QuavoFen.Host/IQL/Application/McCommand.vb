@@ -40,8 +40,11 @@ Namespace QuavoFen.IQL.Application
             OnPreviewExecuted(commandSource, ce)
             RaiseEvent PreviewExecuted(If(commandSource, CObj(Me)), ce)
             If ce.Cancel OrElse Not ValidateInput() Then Return
+            Status = TaskStatus.Running
             OnExecuted(commandSource, EventArgs.Empty)
             MyBase.Execute(commandSource)
+            ' An asynchronous command completes later, when its work ends.
+            If Not Attribute.IsDefined(Me.GetType(), GetType(AsynchronousAttribute)) AndAlso Status = TaskStatus.Running Then Status = TaskStatus.Completed
         End Sub
 
         Protected Overridable Sub OnPreviewExecuted(ByVal commandSource As DevComponents.DotNetBar.ICommandSource, ByVal e As CancelEventArgs)
@@ -80,6 +83,8 @@ Namespace QuavoFen.IQL.Application
         <Flags()> Public Enum RecordingFlags
             None = 0
             AllParameters = 1
+            Forced = 2
+            IncludeAllParameters = 4
         End Enum
 
         ''' <summary>Options of McCommandExtended.Record.</summary>
@@ -101,7 +106,62 @@ Namespace QuavoFen.IQL.Application
             mcChecked = 1
             cUnchecked = mcUnchecked
             cChecked = mcChecked
+            mcCommandNotChecked = mcUnchecked
+            mcCommandChecked = mcChecked
         End Enum
+        ' ---- The state, check state and parameters of a command (members the capture commands call). ----
+
+        Public Enum TaskStatus
+            NotStarted
+            Running
+            Completed
+        End Enum
+
+
+        Public Event StatusChanged(ByVal sender As McCommand, ByVal e As EventArgs)
+
+        Private _status As TaskStatus
+
+        ''' <summary>Running while the command executes; Completed when it is done (an asynchronous command sets it when its work ends).</summary>
+        Public Property Status As TaskStatus
+            Get
+                Return _status
+            End Get
+            Set(ByVal value As TaskStatus)
+                _status = value
+                RaiseEvent StatusChanged(Me, EventArgs.Empty)
+            End Set
+        End Property
+
+        Public Property CheckState As mcCheckState
+            Get
+                Return If(Checked, mcCheckState.mcCommandChecked, mcCheckState.mcCommandNotChecked)
+            End Get
+            Set(ByVal value As mcCheckState)
+                Checked = (value = mcCheckState.mcCommandChecked)
+            End Set
+        End Property
+
+        Public Overridable ReadOnly Property IsReady As Boolean
+            Get
+                Return Enabled
+            End Get
+        End Property
+
+        ''' <summary>When set, SaveParametersAsCode writes every parameter, changed or not.</summary>
+        Public Property RecordAllProperties As Boolean
+
+        Public Overridable Function Clone(ByVal newParent As McCommand) As McCommand
+            Return Instantiate()
+        End Function
+
+        Public Function GetPropertyDescriptor(ByVal name As String) As PropertyDescriptor
+            Return TypeDescriptor.GetProperties(Me)(name)
+        End Function
+
+        ''' <summary>Writes the command's parameters as script lines.</summary>
+        Public Overridable Sub SaveParametersAsCode(ByVal writer As System.IO.TextWriter, ByVal tabs As String, Optional ByVal Flags As RecordingFlags = RecordingFlags.None)
+        End Sub
     End Class
 
     ''' <summary>The commands of the application, by name.</summary>
@@ -111,7 +171,8 @@ Namespace QuavoFen.IQL.Application
         Default Public ReadOnly Property Item(ByVal name As String) As McCommand
             Get
                 Dim c As McCommand = Nothing
-                If Not _items.TryGetValue(name, c) Then Throw New KeyNotFoundException("No command " & name)
+                ' Nothing when no command has the name: callers check for it before running one.
+                _items.TryGetValue(name, c)
                 Return c
             End Get
         End Property

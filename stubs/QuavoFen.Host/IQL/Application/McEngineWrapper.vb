@@ -31,11 +31,14 @@ Namespace QuavoFen.IQL.Application
             End Set
         End Property
 
-        Public ReadOnly Property ActiveImage As McImage
+        Public Property ActiveImage As McImage
             Get
                 If _activeDocument Is Nothing Then Return Nothing
                 Return TryCast(_activeDocument.Data, McImage)
             End Get
+            Set(ByVal value As McImage)
+                ActiveDocument = If(value Is Nothing, Nothing, New McImageDocument(value))
+            End Set
         End Property
 
         Protected Overridable Sub OnActiveDocumentChanged()

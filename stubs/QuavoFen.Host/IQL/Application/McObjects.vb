@@ -28,5 +28,21 @@ Namespace QuavoFen.IQL.Application
         Public Sub Remove(ByVal entry As IMcObject, ByVal force As Boolean)
             _items.Remove(entry)
         End Sub
+
+        Private ReadOnly _attached As New Dictionary(Of Tuple(Of String, Object), Object)
+
+        ''' <summary>The data of this name attached to an object's entry; Nothing when none is.</summary>
+        Default Public ReadOnly Property Item(ByVal name As String, ByVal owner As Object) As Object
+            Get
+                Dim v As Object = Nothing
+                If owner IsNot Nothing Then _attached.TryGetValue(Tuple.Create(name, owner), v)
+                Return v
+            End Get
+        End Property
+
+        ''' <summary>Attaches data of a name to an object's entry.</summary>
+        Public Sub Attach(ByVal name As String, ByVal owner As Object, ByVal data As Object)
+            _attached(Tuple.Create(name, owner)) = data
+        End Sub
     End Class
 End Namespace

@@ -27,9 +27,9 @@ Namespace QuavoFen.IQL.Application
             End Get
         End Property
 
-        Public ReadOnly Property Keys As IEnumerable(Of String)
+        Public ReadOnly Property Keys As String()
             Get
-                Return _items.Keys.ToList()
+                Return _items.Keys.ToArray()
             End Get
         End Property
 

@@ -19,5 +19,6 @@ Namespace QuavoFen.IQL.Capture
         Function CreateFrames(ByVal FrameType As mcCaptFrameType, ByVal Flags As Integer, ByVal NumFrames As Integer, Optional ByVal Param As Object = Nothing) As McCaptFrames
         Sub BeginStream(ByVal Frames As McCaptFrames, Optional ByVal ImageFlags As Object = Nothing, Optional ByVal Param As Object = Nothing)
         Function EndStream(ByVal Frames As McCaptFrames, ByVal bAbort As Boolean, Optional ByRef bTurnPreviewBack As Boolean = False) As QuavoFen.IQL.Engine.McImage
+        Function IsSupported(ByVal id As Object) As McTriState
     End Interface
 End Namespace

@@ -134,5 +134,17 @@ Namespace QuavoFen.IQL.Capture
             _value = CopyOf([Default])
             _pvwValue = CopyOf([Default])
         End Sub
+
+        Public ReadOnly Property PvwMin As Object
+            Get
+                Return Min
+            End Get
+        End Property
+
+        Public ReadOnly Property PvwMax As Object
+            Get
+                Return Max
+            End Get
+        End Property
     End Class
 End Namespace

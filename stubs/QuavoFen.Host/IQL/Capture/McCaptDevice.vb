@@ -100,7 +100,7 @@ Namespace QuavoFen.IQL.Capture
             Me.New(Nothing, "", 0)
         End Sub
 
-        Public Function IsSupported(ByVal id As Object) As McTriState
+        Public Function IsSupported(ByVal id As Object) As McTriState Implements IMcCaptDevice2.IsSupported
             Return Attributes.IsSupported(id)
         End Function
 

@@ -90,14 +90,16 @@ Namespace QuavoFen.IQL.Engine
         Public Property Modified As Boolean
         Public Property ActiveFrameIndex As Integer
 
+        ''' <summary>The title shown for the image (its Name until set).</summary>
         Public Property DisplayName As String
             Get
-                Return Name
+                Return If(_displayName, Name)
             End Get
             Set(ByVal value As String)
-                Name = value
+                _displayName = value
             End Set
         End Property
+        Private _displayName As String
 
         Public ReadOnly Property FrameCount As Integer
             Get
@@ -267,6 +269,7 @@ Namespace QuavoFen.IQL.Engine
 
         Public Sub Close()
             Closed = True
+            Collection = Nothing
         End Sub
 
         ''' <summary>Moves frames of this image (count, or all with a negative count) to another image at a position (the end when negative).</summary>
@@ -283,6 +286,26 @@ Namespace QuavoFen.IQL.Engine
         Public Sub New(ByVal bitmap As Bitmap)
             Me.New("", bitmap)
         End Sub
+
+        ' ---- The engine list, attached data and state (members the capture commands call). ----
+
+        ''' <summary>The engine's image list that holds this image.</summary>
+        Public Property Collection As McImages
+            Get
+                Return _collection
+            End Get
+            Set(ByVal value As McImages)
+                If _collection Is value Then Return
+                If _collection IsNot Nothing Then _collection.Remove(Me)
+                _collection = value
+                If value IsNot Nothing Then value.Add(Me)
+            End Set
+        End Property
+        Private _collection As McImages
+
+        ''' <summary>The overlay of annotations drawn over the image.</summary>
+        Public Property AnnotationOverlay As QuavoFen.IQL.Display.Overlays.McGraphOverlay
+        Public Property Visible As Boolean
 
         Private _regions As QuavoFen.IQL.Features.McRegions
         Private _lines As QuavoFen.IQL.Features.McLines

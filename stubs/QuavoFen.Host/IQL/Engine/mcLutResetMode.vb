@@ -4,5 +4,7 @@ Namespace QuavoFen.IQL.Engine
         mcLutResetAllLuts = 4
         mcLutResetSegments = 0
         mcLutResetMode_Image = 1
+        mcLutResetMinMax = 2
+        mclutUpdateEveryImage = 3
     End Enum
 End Namespace

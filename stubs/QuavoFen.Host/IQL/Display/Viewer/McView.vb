@@ -43,6 +43,22 @@ Namespace QuavoFen.IQL.Display.Viewer
         ''' <summary>The display behind the view (what it shows).</summary>
         Public ReadOnly Property Display As New McDisplay()
         Public Property ViewerGroup As mcViewGroupEnum
+
+        Private _magnification As Double = 1.0
+
+        ''' <summary>The zoom factor of the view.</summary>
+        Public Property Magnification As Double
+            Get
+                Return _magnification
+            End Get
+            Set(ByVal value As Double)
+                _magnification = value
+                RaiseEvent PropertyChanged(mcViewPropertyDispID.mcViewPropZoom)
+            End Set
+        End Property
+
+        ''' <summary>Zoom mode flags of the view (bits 0-1: 1 = fit to the window).</summary>
+        Public Property AutoZoomMode As Integer
     End Class
 
 End Namespace
