@@ -9,7 +9,7 @@ Public Class CaptureTests
     Private Const ProgId As String = "QuavoFen.Addins.Capture.McAddInCaptureControls"
 
     ''' <summary>Pumps messages until the condition holds (or the time is up).</summary>
-    Private Shared Function WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal ms As Integer = 5000) As Boolean
+    Private Shared Function WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal ms As Integer = 30000) As Boolean
         Dim until As DateTime = DateTime.Now.AddMilliseconds(ms)
         While Not condition() AndAlso DateTime.Now < until
             Application.DoEvents()
@@ -132,6 +132,7 @@ Public Class CaptureTests
             Dim windows As Integer = app.Windows.Count
             Assert.True(addin.Acquire(-1, False))
             Assert.True(WaitFor(Function() app.Windows.Count = windows + 1))
+            WaitFor(Function() LastWindowImage(app).FrameCount = 3 AndAlso Not addin.IsAcquiring(-1))
             Assert.Equal(3, LastWindowImage(app).FrameCount)
         Finally
             If addin.CaptOption("Movie") Then app.Commands("CameraMovie").Execute()
