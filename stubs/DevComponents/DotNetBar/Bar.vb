@@ -19,5 +19,7 @@ Namespace DevComponents.DotNetBar
 
         Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
         End Sub
+        ''' <summary>The tab strip of a dock bar's documents.</summary>
+        Public Property DockTabControl As TabStrip
     End Class
 End Namespace

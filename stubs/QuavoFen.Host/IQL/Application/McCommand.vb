@@ -43,7 +43,8 @@ Namespace QuavoFen.IQL.Application
             Status = TaskStatus.Running
             OnExecuted(commandSource, EventArgs.Empty)
             MyBase.Execute(commandSource)
-            If Status = TaskStatus.Running Then Status = TaskStatus.Succeeded
+            ' An asynchronous command completes later, when its work ends.
+            If Not Attribute.IsDefined(Me.GetType(), GetType(AsynchronousAttribute)) AndAlso Status = TaskStatus.Running Then Status = TaskStatus.Completed
         End Sub
 
         Protected Overridable Sub OnPreviewExecuted(ByVal commandSource As DevComponents.DotNetBar.ICommandSource, ByVal e As CancelEventArgs)
@@ -83,6 +84,8 @@ Namespace QuavoFen.IQL.Application
             None = 0
             AllParameters = 1
             eNormal = None
+            Forced = 2
+            IncludeAllParameters = 4
         End Enum
 
         ''' <summary>Options of McCommandExtended.Record.</summary>
@@ -102,10 +105,11 @@ Namespace QuavoFen.IQL.Application
         Public Enum TaskStatus
             NotStarted = 0
             Running = 1
-            Succeeded = 2
+            Completed = 2
             Canceled = 3
             Faulted = 4
-            mcTaskDone = Succeeded
+            Succeeded = Completed
+            mcTaskDone = Completed
             mcTaskAborted = Canceled
         End Enum
 
@@ -117,7 +121,6 @@ Namespace QuavoFen.IQL.Application
                 Return _status
             End Get
             Set(ByVal value As TaskStatus)
-                If value = _status Then Return
                 _status = value
                 OnStatusChanged(Me, EventArgs.Empty)
             End Set
@@ -133,17 +136,40 @@ Namespace QuavoFen.IQL.Application
             mcIndeterminate = 2
             cUnchecked = mcUnchecked
             cChecked = mcChecked
+            mcCommandNotChecked = mcUnchecked
+            mcCommandChecked = mcChecked
         End Enum
+        ' ---- The state, check state and parameters of a command (members the capture commands call). ----
 
-        ''' <summary>The check state of the command's ribbon items (Checked).</summary>
         Public Property CheckState As mcCheckState
             Get
-                Return If(Checked, mcCheckState.mcChecked, mcCheckState.mcUnchecked)
+                Return If(Checked, mcCheckState.mcCommandChecked, mcCheckState.mcCommandNotChecked)
             End Get
             Set(ByVal value As mcCheckState)
-                Checked = (value = mcCheckState.mcChecked)
+                Checked = (value = mcCheckState.mcCommandChecked)
             End Set
         End Property
+
+        Public Overridable ReadOnly Property IsReady As Boolean
+            Get
+                Return Enabled
+            End Get
+        End Property
+
+        ''' <summary>When set, SaveParametersAsCode writes every parameter, changed or not.</summary>
+        Public Property RecordAllProperties As Boolean
+
+        Public Overridable Function Clone(ByVal newParent As McCommand) As McCommand
+            Return Instantiate()
+        End Function
+
+        Public Function GetPropertyDescriptor(ByVal name As String) As PropertyDescriptor
+            Return TypeDescriptor.GetProperties(Me)(name)
+        End Function
+
+        ''' <summary>Writes the command's parameters as script lines.</summary>
+        Public Overridable Sub SaveParametersAsCode(ByVal writer As System.IO.TextWriter, ByVal tabs As String, Optional ByVal Flags As RecordingFlags = RecordingFlags.None)
+        End Sub
     End Class
 
     ''' <summary>The commands of the application, by name.</summary>
@@ -153,7 +179,8 @@ Namespace QuavoFen.IQL.Application
         Default Public ReadOnly Property Item(ByVal name As String) As McCommand
             Get
                 Dim c As McCommand = Nothing
-                If Not _items.TryGetValue(name, c) Then Throw New KeyNotFoundException("No command " & name)
+                ' Nothing when no command has the name: callers check for it before running one.
+                _items.TryGetValue(name, c)
                 Return c
             End Get
         End Property

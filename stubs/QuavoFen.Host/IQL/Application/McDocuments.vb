@@ -31,5 +31,21 @@ Namespace QuavoFen.IQL.Application
         Public Function CanClose(ByVal document As IMcDocument) As Boolean
             Return True
         End Function
+
+        ''' <summary>Opens a file as an image document: an image file, or a raw stream file (.ipraw) of several frames.</summary>
+        Public Function OpenFile(ByVal fileName As String, Optional ByVal showWindow As Boolean = True, Optional ByVal format As String = "", Optional ByVal readOnlyFile As Boolean = False, Optional ByVal addToRecent As Boolean = False) As IMcDocument
+            Dim image As QuavoFen.IQL.Engine.McImage
+            If System.IO.Path.GetExtension(fileName).ToLowerInvariant() = ".ipraw" Then
+                image = McRawStream.Read(fileName)
+            Else
+                image = QuavoFen.IQL.Engine.McImage.Open(fileName)
+            End If
+            image.Name = System.IO.Path.GetFileNameWithoutExtension(fileName)
+            image.Collection = McApplication.ThisApplication.Images
+            If showWindow Then McApplication.ThisApplication.Windows.Add(image)
+            Dim document As New McImageDocument(image)
+            Add(document)
+            Return document
+        End Function
     End Class
 End Namespace

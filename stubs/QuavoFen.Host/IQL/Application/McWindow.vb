@@ -3,12 +3,12 @@ Imports System.Windows.Forms
 
 Namespace QuavoFen.IQL.Application
     Public Class McWindow
-        Inherits Form
+        Inherits DevComponents.DotNetBar.RibbonForm
         Implements Interop.IMcWindow
 
         Public Sub New(ByVal view As IMcDocumentView, ByVal title As String)
             DocumentView = view
-            Document = If(TryCast(view, IMcDocument), view.Document)
+            Document = If(TryCast(view, IMcDocument), If(view.Document, McImageDocument.Of(view)))
             Text = title
             DocumentViews(view.GetType().Name) = view
             Dim c As Control = If(TryCast(view, Control), TryCast(view.Control, Control))
@@ -29,6 +29,64 @@ Namespace QuavoFen.IQL.Application
                 Return Text
             End Get
         End Property
+
+        ' ---- Kind, document, views and the notification balloon (members the capture commands call). ----
+
+        Public Enum mcIconFlags
+            miImage = 0
+            miPreviewImage = 1
+            miStream = 2
+        End Enum
+
+        Public Enum NotificationImages
+            miNone = 0
+            miWarningMessage = 1
+        End Enum
+
+        ''' <summary>The icon kind the window shows (image, live preview, stream).</summary>
+        Public Property IconFlags As mcIconFlags
+
+        ''' <summary>The class of the view shown (its key in DocumentViews).</summary>
+        Public Property DocumentViewClass As String
+
+        ''' <summary>The image viewer of the window.</summary>
+        Public ReadOnly Property ImageView As QuavoFen.IQL.Display.Viewer.McView
+            Get
+                For Each v As IMcDocumentView In DocumentViews.Values
+                    If TypeOf v.Control Is QuavoFen.IQL.Display.Viewer.McView Then Return CType(v.Control, QuavoFen.IQL.Display.Viewer.McView)
+                Next
+                Return Nothing
+            End Get
+        End Property
+
+        ''' <summary>The image shown.</summary>
+        Public ReadOnly Property Image As QuavoFen.IQL.Engine.McImage
+            Get
+                Return ImageView?.ImageToDisplay
+            End Get
+        End Property
+
+
+        Public ReadOnly Property BalloonTitle As String
+        Public ReadOnly Property BalloonText As String
+        Public ReadOnly Property BalloonCommand As String
+        Public ReadOnly Property BalloonVisible As Boolean
+
+        ''' <summary>Shows a notification over the window; its link runs the command.</summary>
+        Public Sub ShowBalloon(ByVal title As String, ByVal text As String, ByVal image As Object, ByVal icon As NotificationImages, ByVal timeout As Integer, ByVal command As String, ByVal parameter As Object)
+            _BalloonTitle = title
+            _BalloonText = text
+            _BalloonCommand = command
+            _BalloonVisible = True
+        End Sub
+
+        Public Sub HideBalloon()
+            _BalloonVisible = False
+        End Sub
+
+        Public Sub HideWarningBox()
+            _BalloonVisible = False
+        End Sub
 
         ''' <summary>Shows another view of the window's document in place of the current one.</summary>
         Public Sub SetDocumentView(ByVal view As IMcDocumentView)
@@ -51,13 +109,6 @@ Namespace QuavoFen.IQL.Application
         Public Shadows Event MouseDown(ByVal tWindow As McWindow, ByVal lMouseButton As Integer, ByVal lShift As Integer, ByVal lMouseX As Integer, ByVal lMouseY As Integer, ByRef bHandled As Boolean)
         Public Shadows Event MouseMove(ByVal tWindow As McWindow, ByVal lMouseButton As Integer, ByVal lShift As Integer, ByVal lMouseX As Integer, ByVal lMouseY As Integer, ByRef bHandled As Boolean)
         Public Shadows Event MouseUp(ByVal tWindow As McWindow, ByVal lMouseButton As Integer, ByVal lShift As Integer, ByVal lMouseX As Integer, ByVal lMouseY As Integer, ByRef bHandled As Boolean)
-
-        ''' <summary>The viewer of the image the window shows (Nothing when it shows none).</summary>
-        Public ReadOnly Property ImageView As QuavoFen.IQL.Display.Viewer.McView
-            Get
-                Return If(DocumentView Is Nothing, Nothing, TryCast(DocumentView.Control, QuavoFen.IQL.Display.Viewer.McView))
-            End Get
-        End Property
 
         ''' <summary>The window's right-click menu over the image.</summary>
         Public ReadOnly Property WorkspaceMenu As New Interop.McCommandBarPopup()

@@ -60,11 +60,6 @@ Namespace QuavoFen.IQL.Display.Overlays
             End Get
         End Property
 
-        Public Function SelectTool(ByVal toolName As String, ByVal className As String, ByVal templateId As Integer) As Boolean
-            Tool = toolName
-            Return True
-        End Function
-
         ''' <summary>Moves an object (as a user drags it) and tells of it.</summary>
         Public Sub MoveObject(ByVal o As McGraphObj, ByVal x As Single, ByVal y As Single)
             o.SetPosition(x, y, True, False)
@@ -76,6 +71,63 @@ Namespace QuavoFen.IQL.Display.Overlays
             o.SetHandle(CType(handle, mcHandleNumber), x, y, True, False)
             RaiseEvent ObjectHandleMoved(Me, o, handle)
         End Sub
+
+        ' ---- Templates, drawing tool and the events of drawing (members the capture region selection calls). ----
+
+        Public Sub New()
+            Me.New("")
+        End Sub
+
+        Public Event ObjectDragged(ByVal Overlay As McGraphOverlay, ByVal GraphObject As McGraphObj)
+        Public Event ObjectHandleDragged(ByVal Overlay As McGraphOverlay, ByVal GraphObject As McGraphObj, ByVal Handle As Integer)
+
+        Private ReadOnly _templates As New Dictionary(Of String, McGraphObj)
+        Private _toolObjectClass As String
+        Private _toolTemplate As Integer
+
+        Public Property NotifyContext As Integer
+
+        ''' <summary>The template that new objects of the class take their look from.</summary>
+        Public Function Template(ByVal className As String, ByVal index As Integer) As McGraphObj
+            Dim key As String = className & "/" & index
+            If Not _templates.ContainsKey(key) Then
+                _templates(key) = If(className = "McGraphObjRect", New McGraphObjRect(), If(className = "McGraphObjText", New McGraphObjText(), New McGraphObj()))
+            End If
+            Return _templates(key)
+        End Function
+
+        Public Sub RemoveAll(ByVal notify As Boolean)
+            For Each o As McGraphObj In _items.ToList()
+                Remove(o)
+            Next
+        End Sub
+
+        ''' <summary>The drawing tool in use (Nothing when none).</summary>
+        Public ReadOnly Property ActiveTool As IMcGraphToolServer
+            Get
+                If String.IsNullOrEmpty(Tool) AndAlso String.IsNullOrEmpty(_toolObjectClass) Then Return Nothing
+                Return New ToolServer(Me, If(String.IsNullOrEmpty(Tool), _toolObjectClass.Replace("McGraphObj", "McGraphTool"), Tool))
+            End Get
+        End Property
+
+        ''' <summary>Selects a tool and the object class and template it draws ("" and "" for none).</summary>
+        Public Function SelectTool(ByVal toolName As String, ByVal className As Object, ByVal templateId As Integer) As Boolean
+            Tool = toolName
+            _toolObjectClass = CStr(className)
+            _toolTemplate = templateId
+            Return True
+        End Function
+
+        ''' <summary>What the drawing tool does when the user drags from one corner to the other: adds the object and raises ObjectCreated.</summary>
+        Public Function DrawWithTool(ByVal x0 As Single, ByVal y0 As Single, ByVal x1 As Single, ByVal y1 As Single) As McGraphObj
+            If String.IsNullOrEmpty(_toolObjectClass) Then Return Nothing
+            Dim o As McGraphObj = Add(_toolObjectClass)
+            o.CopyLookFrom(Template(_toolObjectClass, _toolTemplate))
+            o.SetHandle(mcHandleNumber.mcHandleNearCorner, Math.Min(x0, x1), Math.Min(y0, y1), False, False)
+            o.SetHandle(mcHandleNumber.mcHandleFarCorner, Math.Max(x0, x1), Math.Max(y0, y1), False, False)
+            RaiseEvent ObjectCreated(Me, o)
+            Return o
+        End Function
 
         Public Event ObjectCreated(ByVal Overlay As McGraphOverlay, ByVal [Object] As McGraphObj)
         Public Event ObjectSelected(ByVal Overlay As McGraphOverlay, ByVal [Object] As McGraphObj)
@@ -92,6 +144,24 @@ Namespace QuavoFen.IQL.Display.Overlays
             RaiseEvent ObjectCreated(Me, o)
             Return o
         End Function
+
+        Private Class ToolServer
+            Implements IMcGraphToolServer
+            Private ReadOnly _overlay As McGraphOverlay
+
+            Public Sub New(ByVal overlay As McGraphOverlay, ByVal toolClass As String)
+                _overlay = overlay
+                ToolClassName = toolClass
+            End Sub
+
+            Public ReadOnly Property ActiveOverlay As McGraphOverlay Implements IMcGraphToolServer.ActiveOverlay
+                Get
+                    Return _overlay
+                End Get
+            End Property
+
+            Public ReadOnly Property ToolClassName As String Implements IMcGraphToolServer.ToolClassName
+        End Class
 
         ''' <summary>A user selected an object (a click with the selection tool).</summary>
         Public Sub SelectObject(ByVal o As McGraphObj)

@@ -50,6 +50,22 @@ Namespace QuavoFen.IQL.Display.Viewer
         Public Event MouseMove(ByVal lMouseButton As Integer, ByVal lShift As Integer, ByVal lMouseX As Integer, ByVal lMouseY As Integer, ByRef bHandled As Boolean)
         Public Event MouseUp(ByVal lMouseButton As Integer, ByVal lShift As Integer, ByVal lMouseX As Integer, ByVal lMouseY As Integer, ByRef bHandled As Boolean)
         Public Event DblClick(ByVal lMouseButton As Integer, ByVal lShift As Integer, ByVal lMouseX As Integer, ByVal lMouseY As Integer, ByRef bHandled As Boolean)
+
+        Private _magnification As Double = 1.0
+
+        ''' <summary>The zoom factor of the view.</summary>
+        Public Property Magnification As Double
+            Get
+                Return _magnification
+            End Get
+            Set(ByVal value As Double)
+                _magnification = value
+                RaiseEvent PropertyChanged(mcViewPropertyDispID.mcViewPropZoom)
+            End Set
+        End Property
+
+        ''' <summary>Zoom mode flags of the view (bits 0-1: 1 = fit to the window).</summary>
+        Public Property AutoZoomMode As Integer
     End Class
 
 End Namespace
