@@ -24,6 +24,11 @@ Namespace DevComponents.DotNetBar
         Public Overridable Sub Execute(ByVal commandSource As ICommandSource)
             RaiseEvent Executed(If(commandSource, CObj(Me)), System.EventArgs.Empty)
         End Sub
+
+        ''' <summary>Raises Executed for a derived command that runs its own cycle.</summary>
+        Protected Sub RaiseExecuted(ByVal sender As Object)
+            RaiseEvent Executed(sender, System.EventArgs.Empty)
+        End Sub
     End Class
 
 End Namespace

@@ -31,6 +31,71 @@ Namespace QuavoFen.IQL.Application
             If Not _settings.ContainsKey(key) Then _settings(key) = New Interop.McSettings()
             Return _settings(key)
         End Function
+
+        Public ReadOnly Property Images As New QuavoFen.IQL.Engine.McImages()
+        Public ReadOnly Property Documents As New McDocuments()
+        Public ReadOnly Property Windows As New McWindows(Me)
+
+        ''' <summary>Opens document windows (the same list as Windows).</summary>
+        Public ReadOnly Property WindowsEx As McWindows
+            Get
+                Return Windows
+            End Get
+        End Property
+
+        Public Property ActiveDocument As IMcDocument
+        Public Property ActiveImage As QuavoFen.IQL.Engine.McImage
+
+        ''' <summary>The ribbon that views merge their tabs into.</summary>
+        Public ReadOnly Property Ribbon As New DevComponents.DotNetBar.RibbonControl()
+        Public ReadOnly Property ColorScheme As New McColorScheme()
+
+        ''' <summary>The engine: operators by class name.</summary>
+        Public ReadOnly Property Engine As McApplication
+            Get
+                Return Me
+            End Get
+        End Property
+
+        ''' <summary>Creates an engine operator or overlay of the given class name, attached to an image.</summary>
+        Public Function CreateOperator(ByVal className As String, Optional ByVal target As Object = Nothing, Optional ByVal name As String = "") As Object
+            Select Case className
+                Case "McGraphOverlay"
+                    Return New QuavoFen.IQL.Display.Overlays.McGraphOverlay(CType(target, QuavoFen.IQL.Engine.McImage))
+                Case "McTiling"
+                    Return New QuavoFen.IQL.Align.McTiling()
+                Case "McPatternMatching"
+                    Return New QuavoFen.IQL.Align.McPatternMatching()
+                Case "McHistogram"
+                    Return New QuavoFen.IQL.Features.McHistogram(CType(target, QuavoFen.IQL.Engine.McImage))
+            End Select
+            Throw New ArgumentException("No operator " & className)
+        End Function
+
+        Public Function SetBusyState(Optional ByVal cursor As mcApplicationCursor = mcApplicationCursor.mcAppCursorWait) As McBusyState
+            Return New McBusyState()
+        End Function
+
+        ''' <summary>The errors shown to the user, last last.</summary>
+        Public ReadOnly Property Errors As New List(Of String)
+
+        Public Sub ShowError(ByVal message As String, Optional ByVal ex As Exception = Nothing)
+            Errors.Add(message & If(ex Is Nothing, "", ": " & ex.Message))
+        End Sub
+
+        Public Event SelectedDataChanged(ByVal Flags As IMcData.DataTypes)
+        Private _selected As IMcData
+
+        ''' <summary>The data the user has selected; setting it raises SelectedDataChanged.</summary>
+        Public Property SelectedData As IMcData
+            Get
+                Return _selected
+            End Get
+            Set(ByVal value As IMcData)
+                _selected = value
+                RaiseEvent SelectedDataChanged(IMcData.DataTypes.Image)
+            End Set
+        End Property
     End Class
 
     ''' <summary>The add-ins that the application has connected, by ProgId or full class name.</summary>

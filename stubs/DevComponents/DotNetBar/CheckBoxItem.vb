@@ -1,0 +1,54 @@
+' Stand-in for DevComponents.DotNetBar.CheckBoxItem: a check box or radio button item.
+Imports System.Windows.Forms
+
+Namespace DevComponents.DotNetBar
+    Public Class CheckBoxItem
+        Inherits BaseItem
+
+        Public Property CheckBoxStyle As eCheckBoxStyle
+
+        Private _checked As Boolean
+        Public Property Checked As Boolean
+            Get
+                Return _checked
+            End Get
+            Set(ByVal value As Boolean)
+                If _checked = value Then Return
+                _checked = value
+                ' A radio button clears the other radio buttons of its container.
+                If value AndAlso CheckBoxStyle = eCheckBoxStyle.RadioButton AndAlso Parent IsNot Nothing Then
+                    For Each o As CheckBoxItem In Parent.SubItems.OfType(Of CheckBoxItem)().Where(Function(x) x IsNot Me AndAlso x.CheckBoxStyle = eCheckBoxStyle.RadioButton)
+                        o.Checked = False
+                    Next
+                End If
+                If _control IsNot Nothing Then CType(_control, CheckBox).Checked = value
+                RaiseEvent CheckedChanged(Me, New CheckBoxChangeEventArgs())
+            End Set
+        End Property
+
+        Public Event CheckedChanged As CheckBoxChangeEventHandler
+
+        Public Overrides Sub PerformClick()
+            If Not Enabled Then Return
+            Checked = If(CheckBoxStyle = eCheckBoxStyle.RadioButton, True, Not Checked)
+            MyBase.PerformClick()
+        End Sub
+
+        Protected Overrides Function CreateControl() As Control
+            Dim c As New CheckBox With {.Text = Text, .AutoSize = True, .Checked = Checked, .AutoCheck = False}
+            AddHandler c.Click, Sub() PerformClick()
+            Return c
+        End Function
+    End Class
+
+    Public Delegate Sub CheckBoxChangeEventHandler(ByVal sender As Object, ByVal e As CheckBoxChangeEventArgs)
+
+    Public Class CheckBoxChangeEventArgs
+        Inherits EventArgs
+    End Class
+
+    Public Enum eCheckBoxStyle
+        CheckBox
+        RadioButton
+    End Enum
+End Namespace

@@ -1,0 +1,50 @@
+' Stand-in for DevComponents.DotNetBar.ComboBoxItem: a drop-down list of items.
+Imports System.Windows.Forms
+
+Namespace DevComponents.DotNetBar
+    Public Class ComboBoxItem
+        Inherits BaseItem
+
+        Public Property Caption As String = ""
+        Public Property AlwaysShowCaption As Boolean
+        Public Property ComboWidth As Integer
+        Public Property DropDownHeight As Integer
+        Public Property ItemHeight As Integer
+        Public Property FontCombo As Boolean
+        Public ReadOnly Property Items As New System.Collections.ArrayList()
+
+        Public Event SelectedIndexChanged As EventHandler
+
+        Private _index As Integer = -1
+        Public Property SelectedIndex As Integer
+            Get
+                Return _index
+            End Get
+            Set(ByVal value As Integer)
+                If _index = value Then Return
+                _index = value
+                If _control IsNot Nothing Then CType(_control, ComboBox).SelectedIndex = value
+                RaiseEvent SelectedIndexChanged(Me, EventArgs.Empty)
+            End Set
+        End Property
+
+        Public Property SelectedItem As Object
+            Get
+                Return If(_index >= 0 AndAlso _index < Items.Count, Items(_index), Nothing)
+            End Get
+            Set(ByVal value As Object)
+                SelectedIndex = Items.IndexOf(value)
+            End Set
+        End Property
+
+        Protected Overrides Function CreateControl() As Control
+            Dim c As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .Width = Math.Max(80, ComboWidth)}
+            For Each i As Object In Items
+                c.Items.Add(i.ToString())
+            Next
+            If _index < c.Items.Count Then c.SelectedIndex = _index
+            AddHandler c.SelectedIndexChanged, Sub() SelectedIndex = c.SelectedIndex
+            Return c
+        End Function
+    End Class
+End Namespace

@@ -1,0 +1,35 @@
+' Stand-in for DevComponents.DotNetBar.RibbonBarMergeContainer: ribbon bars that a view merges
+' into the application ribbon as a tab of their own while it is active.
+Imports System.Windows.Forms
+
+Namespace DevComponents.DotNetBar
+    Public Class RibbonBarMergeContainer
+        Inherits Panel
+
+        Public Property ColorSchemeStyle As eDotNetBarStyle
+        Public Property RibbonTabText As String = ""
+        Public ReadOnly Property RibbonTabItem As New RibbonTabItem()
+        Public Property Style As New ElementStyle()
+        Public Property StyleMouseDown As New ElementStyle()
+        Public Property StyleMouseOver As New ElementStyle()
+
+        ''' <summary>Moves the ribbon bars into a new tab of the ribbon and selects it.</summary>
+        Public Sub MergeRibbonBars(ByVal ribbon As RibbonControl)
+            RibbonTabItem.Text = RibbonTabText
+            For Each bar As Control In Controls.OfType(Of RibbonBar)().Reverse().ToList()
+                RibbonTabItem.Panel.Controls.Add(bar)
+            Next
+            ribbon.Items.Add(RibbonTabItem)
+            ribbon.SelectedRibbonTabItem = RibbonTabItem
+        End Sub
+
+        ''' <summary>Takes the tab out of the ribbon and the bars back.</summary>
+        Public Sub RemoveMergedRibbonBars(ByVal ribbon As RibbonControl)
+            If ribbon.SelectedRibbonTabItem Is RibbonTabItem Then ribbon.SelectedRibbonTabItem = Nothing
+            ribbon.Items.Remove(RibbonTabItem)
+            For Each bar As Control In RibbonTabItem.Panel.Controls.OfType(Of Control)().ToList()
+                Controls.Add(bar)
+            Next
+        End Sub
+    End Class
+End Namespace

@@ -1,0 +1,53 @@
+' Stand-in for DevComponents.DotNetBar.RibbonControl: the ribbon of tabs; the selected tab's bars are shown.
+Imports System.Windows.Forms
+
+Namespace DevComponents.DotNetBar
+    Public Class RibbonControl
+        Inherits Panel
+
+        Public Sub New()
+            Dock = DockStyle.Top
+            Height = 110
+            Dim home As New RibbonTabItem With {.Name = "Home", .Text = "Home"}
+            Items.Add(home)
+            SelectedRibbonTabItem = home
+        End Sub
+
+        Public ReadOnly Property Items As New RibbonItems()
+
+        Public Event SelectedRibbonTabChanged As EventHandler
+
+        Private _selected As RibbonTabItem
+        Public Property SelectedRibbonTabItem As RibbonTabItem
+            Get
+                Return _selected
+            End Get
+            Set(ByVal value As RibbonTabItem)
+                If _selected Is value Then Return
+                _selected = value
+                Controls.Clear()
+                If value IsNot Nothing Then Controls.Add(value.Panel)
+                RaiseEvent SelectedRibbonTabChanged(Me, EventArgs.Empty)
+            End Set
+        End Property
+
+        Public Sub SelectFirstVisibleRibbonTab()
+            SelectedRibbonTabItem = Items.OfType(Of RibbonTabItem)().FirstOrDefault(Function(t) t.Visible)
+        End Sub
+    End Class
+
+    ''' <summary>The tabs of a ribbon, also found by name.</summary>
+    Public Class RibbonItems
+        Inherits System.Collections.ObjectModel.Collection(Of BaseItem)
+
+        Public Overloads Function Contains(ByVal name As String) As Boolean
+            Return Me.Any(Function(i) i.Name = name)
+        End Function
+
+        Default Public Overloads ReadOnly Property Item(ByVal name As String) As BaseItem
+            Get
+                Return Me.FirstOrDefault(Function(i) i.Name = name)
+            End Get
+        End Property
+    End Class
+End Namespace

@@ -1,0 +1,10 @@
+' Stand-in for DevComponents.DotNetBar.RibbonTabItem: a ribbon tab, with the panel of ribbon bars it shows.
+Imports System.Windows.Forms
+
+Namespace DevComponents.DotNetBar
+    Public Class RibbonTabItem
+        Inherits ButtonItem
+
+        Public ReadOnly Property Panel As New FlowLayoutPanel With {.Dock = DockStyle.Fill, .WrapContents = False}
+    End Class
+End Namespace

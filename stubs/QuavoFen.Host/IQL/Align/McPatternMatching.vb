@@ -1,0 +1,37 @@
+' Stand-in for the engine's pattern matching: finds where a pattern region lies in a target
+' region by correlation.
+Imports QuavoFen.IQL.Engine
+
+Namespace QuavoFen.IQL.Align
+    Public Class McPatternMatching
+        Public ReadOnly Property CorrelationMethodFFT As New McCorrelationFFT()
+        Public Property DoApodization As Boolean
+
+        ''' <summary>
+        ''' The best place of the pattern in the target: an array of one transform whose dx, dy is
+        ''' the pattern's centre in target frame coordinates; Nothing when the pattern does not fit.
+        ''' </summary>
+        Public Function FindPattern(ByVal pattern As McRegionAccess, ByVal method As mcMAtchTemplateMethod, ByVal flags As Integer, ByVal target As McRegionAccess, ByRef state As Object) As Object
+            Dim pw As Integer = pattern.Bounds.Width, ph As Integer = pattern.Bounds.Height
+            Dim tw As Integer = target.Bounds.Width, th As Integer = target.Bounds.Height
+            If pw < 2 OrElse ph < 2 OrElse pw > tw OrElse ph > th Then Return Nothing
+            Dim best As Double = -2, bx, by As Integer
+            For y As Integer = 0 To th - ph
+                For x As Integer = 0 To tw - pw
+                    Dim c As Double = Ncc(AddressOf target.Gray, tw, th, AddressOf pattern.Gray, pw, ph, x, y, pw * ph)
+                    If c > best Then best = c : bx = x : by = y
+                Next
+            Next
+            If best <= 0 Then Return Nothing
+            Return New AFFINE_TRANSFORM() {New AFFINE_TRANSFORM With {.dx = target.Bounds.Left + bx + pw / 2, .dy = target.Bounds.Top + by + ph / 2, .scale = 1}}
+        End Function
+    End Class
+
+    ''' <summary>Which transforms the correlation looks for.</summary>
+    Public Class McCorrelationFFT
+        Public Property DoRotation As Boolean
+        Public Property DoScaling As Boolean
+        Public Property DoTranslation As Boolean = True
+        Public Property CorrelationMethod As mcCorrelationFFTMethod
+    End Class
+End Namespace

@@ -1,0 +1,20 @@
+' Stand-in for the host's document controller: an add-in that makes views for documents.
+Namespace QuavoFen.IQL.Application
+    Public Interface IMcDocumentController
+        Enum mcDocumentControllerMode
+            mcdcModeOpen = 0
+            mcdcModeSave = 1
+        End Enum
+        Enum mcDocumentControllerPriority
+            mcdcLow = 0
+            mcdcNormal = 1
+            mcdcHigh = 2
+            mcdcVeryHigh = 3
+        End Enum
+        Function CreateDocument(ByVal data As Object) As IMcDocument
+        Function CreateDocumentView(ByVal Document As IMcDocument, Optional ByVal view As String = "") As IMcDocumentView
+        Sub GetDocumentFormats(ByVal typeOrObject As Object, ByVal mode As mcDocumentControllerMode, ByRef formats As Dictionary(Of String, String), ByRef controls As Dictionary(Of String, Object))
+        Function LoadDocument(ByVal source As Object, Optional ByVal type As String = "") As IMcDocument
+        ReadOnly Property Priority As mcDocumentControllerPriority
+    End Interface
+End Namespace

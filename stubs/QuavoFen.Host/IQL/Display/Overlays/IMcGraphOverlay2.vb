@@ -1,0 +1,7 @@
+' Stand-in for the display's overlay interface.
+Namespace QuavoFen.IQL.Display.Overlays
+    Public Interface IMcGraphOverlay2
+        Function Add(ByVal className As String, Optional ByVal layer As Integer = 0, Optional ByVal delayCreation As Object = False) As McGraphObj
+        Sub MoveToFront(ByVal obj As McGraphObj)
+    End Interface
+End Namespace

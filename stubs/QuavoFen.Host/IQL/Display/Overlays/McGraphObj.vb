@@ -1,0 +1,179 @@
+' Stand-in for the display's graphic object: a rectangle of geometry on an overlay, with style
+' flags, selection, user data and a text label.
+Imports System.Drawing
+Imports QuavoFen.IQL.Engine
+
+Namespace QuavoFen.IQL.Display.Overlays
+    Public Class McGraphObj
+        Implements IMcGraphObjRect2
+
+        Friend _overlay As McGraphOverlay
+        Private _style As mcGraphObjStyle = mcGraphObjStyle.mcGOCanBeSelected Or mcGraphObjStyle.mcGOCanBeMoved Or mcGraphObjStyle.mcGOCanBeResized Or mcGraphObjStyle.mcObjVisible
+        Protected L, T, R, B As Single
+
+        Public ReadOnly Property Overlay As McGraphOverlay Implements IMcGraphObj2.Overlay
+            Get
+                Return _overlay
+            End Get
+        End Property
+
+        Public Property UserData As Object Implements IMcGraphObj2.UserData
+        Public Property Layer As Integer
+        Public Property Square As Boolean
+        Public Property FillStyle As mcGraphObjFillStyle Implements IMcGraphObjRect2.FillStyle
+        Public Property BorderColor As Integer = &HFFFF Implements IMcGraphObjRect2.BorderColor
+        Public Property FillColor As Integer Implements IMcGraphObjRect2.FillColor
+        Public Property Opacity As Integer = 100 Implements IMcGraphObjRect2.Opacity
+        Public Property BorderWidth As Integer = 1
+        Public Property ZoomWithImage As Boolean = True
+        Public Property ZoomWithImageLimit As Double
+
+        Public ReadOnly Property ClassName As String
+            Get
+                Return Me.GetType().Name
+            End Get
+        End Property
+
+        Public Property Style(ByVal mask As mcGraphObjStyle) As mcGraphObjStyle Implements IMcGraphObj2.Style
+            Get
+                Return _style And mask
+            End Get
+            Set(ByVal value As mcGraphObjStyle)
+                _style = (_style And Not mask) Or (value And mask)
+                _overlay?.Changed()
+            End Set
+        End Property
+
+        Private _selected As Boolean
+        ''' <summary>Selecting or deselecting raises the overlay's ObjectSelected or ObjectDeselected.</summary>
+        Public Property Selected As Boolean
+            Get
+                Return _selected
+            End Get
+            Set(ByVal value As Boolean)
+                If _selected = value Then Return
+                _selected = value
+                If _overlay Is Nothing Then Return
+                If value Then _overlay.OnSelected(Me) Else _overlay.OnDeselected(Me)
+                _overlay.Changed()
+            End Set
+        End Property
+
+        Public ReadOnly Property DrawingOrder As Integer
+            Get
+                Return If(_overlay Is Nothing, -1, _overlay.Objects.IndexOf(Me))
+            End Get
+        End Property
+
+        Private _label As McGraphObjText
+        Public ReadOnly Property LabelObject As McGraphObjText
+            Get
+                If _label Is Nothing Then _label = New McGraphObjText()
+                Return _label
+            End Get
+        End Property
+
+        Public ReadOnly Property Bounds As RectangleF
+            Get
+                Return RectangleF.FromLTRB(Math.Min(L, R), Math.Min(T, B), Math.Max(L, R), Math.Max(T, B))
+            End Get
+        End Property
+
+        ''' <summary>Handle 1 is the top-left corner, then clockwise: 3 top-right, 5 bottom-right, 7 bottom-left; even handles are edges.</summary>
+        Public Sub GetHandle(ByVal handle As Integer, ByRef x As Single, ByRef y As Single)
+            Select Case handle
+                Case 1 : x = L : y = T
+                Case 2 : x = (L + R) / 2 : y = T
+                Case 3 : x = R : y = T
+                Case 4 : x = R : y = (T + B) / 2
+                Case 5 : x = R : y = B
+                Case 6 : x = (L + R) / 2 : y = B
+                Case 7 : x = L : y = B
+                Case Else : x = L : y = (T + B) / 2
+            End Select
+        End Sub
+
+        Public Sub SetHandle(ByVal handle As Integer, ByVal x As Single, ByVal y As Single, Optional ByVal snap As Boolean = False, Optional ByVal notify As Boolean = False) Implements IMcGraphObj2.SetHandle
+            Select Case handle
+                Case 1 : L = x : T = y
+                Case 2 : T = y
+                Case 3 : R = x : T = y
+                Case 4 : R = x
+                Case 5 : R = x : B = y
+                Case 6 : B = y
+                Case 7 : L = x : B = y
+                Case Else : L = x
+            End Select
+            _overlay?.Changed()
+        End Sub
+
+        ''' <summary>Moves the object so that its top-left corner is at x, y.</summary>
+        Public Sub SetPosition(ByVal x As Single, ByVal y As Single, Optional ByVal snap As Boolean = False, Optional ByVal notify As Boolean = False)
+            Dim w As Single = R - L, h As Single = B - T
+            L = x : T = y : R = x + w : B = y + h
+            _overlay?.Changed()
+        End Sub
+
+        Public Sub GetBounds(ByRef left As Single, ByRef top As Single, ByRef right As Single, ByRef bottom As Single) Implements IMcGraphObj2.GetBounds
+            Dim r As RectangleF = Bounds
+            left = r.Left : top = r.Top : right = r.Right : bottom = r.Bottom
+        End Sub
+
+        Public Sub GetCenter(ByRef x As Single, ByRef y As Single) Implements IMcGraphObj2.GetCenter
+            x = (L + R) / 2 : y = (T + B) / 2
+        End Sub
+
+        ''' <summary>The four corners: 0 top-left, 1 top-right, 2 bottom-right, 3 bottom-left.</summary>
+        Public Sub GetPoints(ByVal which As Integer, ByRef points() As LONGPOINT) Implements IMcGraphObj2.GetPoints
+            Dim r As RectangleF = Bounds
+            ReDim points(3)
+            points(0) = New LONGPOINT With {.x = CInt(r.Left), .y = CInt(r.Top)}
+            points(1) = New LONGPOINT With {.x = CInt(r.Right), .y = CInt(r.Top)}
+            points(2) = New LONGPOINT With {.x = CInt(r.Right), .y = CInt(r.Bottom)}
+            points(3) = New LONGPOINT With {.x = CInt(r.Left), .y = CInt(r.Bottom)}
+        End Sub
+
+        ''' <summary>The group that holds the object, or Nothing.</summary>
+        Public Function MemberOfGroup(ByVal type As McGraphObjGroupType) As McGraphObjGroup
+            If _overlay Is Nothing Then Return Nothing
+            Return _overlay.Objects.OfType(Of McGraphObjGroup)().FirstOrDefault(Function(g) g.Members.Contains(Me))
+        End Function
+
+        Public Sub NotifyCreationComplete() Implements IMcGraphObjRect2.NotifyCreationComplete
+            _overlay?.Changed()
+        End Sub
+
+        ''' <summary>Takes the object off its overlay; ObjectAboutToBeDeleted is raised first.</summary>
+        Public Sub Remove(Optional ByVal notify As Boolean = True) Implements IMcGraphObjRect2.Remove
+            If _overlay Is Nothing Then Return
+            Style(mcGraphObjStyle.mcGraphObjStyleBeingDestroyed) = mcGraphObjStyle.mcGraphObjStyleBeingDestroyed
+            Dim ov As McGraphOverlay = _overlay
+            ov.OnAboutToBeDeleted(Me)
+            For Each g As McGraphObjGroup In ov.Objects.OfType(Of McGraphObjGroup)()
+                g.Members.Remove(Me)
+            Next
+            ov.Objects.Remove(Me)
+            _overlay = Nothing
+            ov.Changed()
+        End Sub
+
+        Friend Overridable Sub Draw(ByVal g As Graphics)
+            Dim r As RectangleF = Bounds
+            If FillStyle = mcGraphObjFillStyle.mcGraphObjFillStyleSolidColor Then
+                Using br As New SolidBrush(Color.FromArgb(CInt(255 * Opacity / 100), ColorTranslator.FromOle(FillColor)))
+                    g.FillRectangle(br, r)
+                End Using
+            End If
+            Using p As New Pen(ColorTranslator.FromOle(BorderColor), BorderWidth)
+                g.DrawRectangle(p, r.X, r.Y, r.Width, r.Height)
+            End Using
+        End Sub
+
+        Friend Sub DrawLabel(ByVal g As Graphics)
+            If _label Is Nothing OrElse String.IsNullOrEmpty(_label.Text) OrElse Style(mcGraphObjStyle.mcObjInvisible) <> 0 Then Return
+            Using f As Font = If(QuavoFen.Utilities.Interop.McCOMFontSupport.GetFont(_label.Font), New Font("Arial", 10)), br As New SolidBrush(ColorTranslator.FromOle(_label.TextColor))
+                g.DrawString(_label.Text, f, br, Bounds.Location)
+            End Using
+        End Sub
+    End Class
+End Namespace

@@ -1,0 +1,244 @@
+' Stand-in for the display's graphic overlay: the graphic objects drawn over an image in its
+' views, with the select tool (click selects, drag moves, handle drag resizes, Delete removes)
+' and drawing tools (drag draws a new object); each step raises the overlay's events.
+Imports System.Drawing
+Imports QuavoFen.IQL.Engine
+
+Namespace QuavoFen.IQL.Display.Overlays
+    Public Class McGraphOverlay
+        Implements IMcGraphOverlay2, IMcGraphOverlayEx, IEnumerable
+
+        Public Event ObjectAboutToBeDeleted(ByVal Overlay As McGraphOverlay, ByVal [Object] As McGraphObj)
+        Public Event ObjectCreated(ByVal Overlay As McGraphOverlay, ByVal [Object] As McGraphObj)
+        Public Event ObjectDeselected(ByVal Overlay As McGraphOverlay, ByVal [Object] As McGraphObj, ByVal SelectedIndex As Integer)
+        Public Event ObjectDragged(ByVal Overlay As McGraphOverlay, ByVal [Object] As McGraphObj)
+        Public Event ObjectHandleDragged(ByVal Overlay As McGraphOverlay, ByVal [Object] As McGraphObj, ByVal Handle As Integer)
+        Public Event ObjectHandleMoved(ByVal Overlay As McGraphOverlay, ByVal [Object] As McGraphObj, ByVal Handle As Integer)
+        Public Event ObjectMoved(ByVal Overlay As McGraphOverlay, ByVal [Object] As McGraphObj)
+        Public Event ObjectSelected(ByVal Overlay As McGraphOverlay, ByVal [Object] As McGraphObj)
+
+        Friend ReadOnly Objects As New List(Of McGraphObj)
+        Private ReadOnly _templates As New Dictionary(Of String, McGraphObj)
+        Private _filter As McGraphOverlayEnumWhat = McGraphOverlayEnumWhat.mcGraphOverlayEnumWhatGraphObjs
+        Private _options As McGraphOverlayOptionFlags
+
+        Public Sub New(ByVal image As McImage)
+            Me.Image = image
+        End Sub
+
+        Public ReadOnly Property Image As McImage
+        ''' <summary>The views (viewer controls) that show the overlay.</summary>
+        Public ReadOnly Property Views As New List(Of Object)
+        Public Property SnapToGrid As Integer
+        Public Property ActiveTool As String = "McGraphToolSelect"
+        Public Property ToolClass As String = ""
+
+        Public Property OptionFlags(ByVal mask As McGraphOverlayOptionFlags) As McGraphOverlayOptionFlags Implements IMcGraphOverlayEx.OptionFlags
+            Get
+                Return _options And mask
+            End Get
+            Set(ByVal value As McGraphOverlayOptionFlags)
+                _options = (_options And Not mask) Or (value And mask)
+            End Set
+        End Property
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Return Objects.Count
+            End Get
+        End Property
+
+        Public ReadOnly Property SelectedCount As Integer
+            Get
+                Return Objects.Where(Function(o) o.Selected).Count()
+            End Get
+        End Property
+
+        ''' <summary>The template whose settings new objects of the class take.</summary>
+        Public ReadOnly Property Template(ByVal className As String) As McGraphObj
+            Get
+                If Not _templates.ContainsKey(className) Then _templates(className) = Create(className)
+                Return _templates(className)
+            End Get
+        End Property
+
+        Private Shared Function Create(ByVal className As String) As McGraphObj
+            Select Case className
+                Case "McGraphObjRect" : Return New McGraphObjRect()
+                Case "McGraphObjBitmap" : Return New McGraphObjBitmap()
+                Case "McGraphObjGroup" : Return New McGraphObjGroup()
+                Case "McGraphObjPoly" : Return New McGraphObjPoly()
+                Case "McGraphObjText" : Return New McGraphObjText()
+            End Select
+            Throw New ArgumentException("No graphic object class " & className)
+        End Function
+
+        ''' <summary>Adds a new object of the class, on top, with the class template's look.</summary>
+        Public Function Add(ByVal className As String, Optional ByVal layer As Integer = 0, Optional ByVal delayCreation As Object = False) As McGraphObj Implements IMcGraphOverlay2.Add
+            Dim o As McGraphObj = Create(className)
+            If _templates.ContainsKey(className) Then
+                Dim t As McGraphObj = _templates(className)
+                o.Style(CType(-1, mcGraphObjStyle)) = t.Style(CType(-1, mcGraphObjStyle))
+                o.FillStyle = t.FillStyle
+                o.BorderColor = t.BorderColor
+            End If
+            o.Layer = layer
+            o._overlay = Me
+            Objects.Add(o)
+            Changed()
+            Return o
+        End Function
+
+        Public Sub MoveToFront(ByVal obj As McGraphObj) Implements IMcGraphOverlay2.MoveToFront
+            If Objects.Remove(obj) Then Objects.Add(obj)
+            Changed()
+        End Sub
+
+        Public Sub RemoveAll(Optional ByVal notify As Boolean = True)
+            For Each o As McGraphObj In Objects.ToList()
+                o.Remove(notify)
+            Next
+        End Sub
+
+        Public Sub Deselect()
+            For Each o As McGraphObj In Objects.Where(Function(x) x.Selected).ToList()
+                o.Selected = False
+            Next
+        End Sub
+
+        ''' <summary>Chooses the tool: "McGraphToolSelect", or a drawing tool for a class of object.</summary>
+        Public Sub SelectTool(ByVal tool As String, Optional ByVal className As String = "", Optional ByVal flags As Integer = 0)
+            ActiveTool = tool
+            ToolClass = className
+        End Sub
+
+        ''' <summary>Sets which objects the next enumeration gives (the selected ones, or all).</summary>
+        Public Sub SetEnumFilter(ByVal what As McGraphOverlayEnumWhat, ByVal className As String, ByVal layer As Integer)
+            _filter = what
+        End Sub
+
+        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+            Dim sel As Boolean = (_filter And McGraphOverlayEnumWhat.mcGOEnumFilterSelected) <> 0
+            Return Objects.Where(Function(o) Not sel OrElse o.Selected).ToList().GetEnumerator()
+        End Function
+
+        Friend Sub OnSelected(ByVal o As McGraphObj)
+            RaiseEvent ObjectSelected(Me, o)
+        End Sub
+
+        Friend Sub OnDeselected(ByVal o As McGraphObj)
+            RaiseEvent ObjectDeselected(Me, o, 0)
+        End Sub
+
+        Friend Sub OnAboutToBeDeleted(ByVal o As McGraphObj)
+            RaiseEvent ObjectAboutToBeDeleted(Me, o)
+        End Sub
+
+        ''' <summary>Redraws the views.</summary>
+        Friend Sub Changed()
+            For Each v As Object In Views
+                TryCast(v, System.Windows.Forms.Control)?.Invalidate()
+            Next
+        End Sub
+
+        ''' <summary>Draws the objects, bottom first, then their labels.</summary>
+        Public Sub Draw(ByVal g As Graphics)
+            For Each o As McGraphObj In Objects.ToList()
+                If o.Style(mcGraphObjStyle.mcObjVisible) <> 0 Then o.Draw(g)
+            Next
+            For Each o As McGraphObj In Objects.ToList()
+                o.DrawLabel(g)
+            Next
+        End Sub
+
+#Region "User interaction (image coordinates)"
+        Private _dragObj As McGraphObj
+        Private _dragHandle As Integer
+        Private _dragFrom As PointF
+        Private _dragged As Boolean
+
+        ''' <summary>The top object at a point.</summary>
+        Public Function HitTest(ByVal x As Single, ByVal y As Single) As McGraphObj
+            For i As Integer = Objects.Count - 1 To 0 Step -1
+                Dim o As McGraphObj = Objects(i)
+                If Not TypeOf o Is McGraphObjGroup AndAlso o.Style(mcGraphObjStyle.mcObjVisible) <> 0 AndAlso o.Bounds.Contains(x, y) Then Return o
+            Next
+            Return Nothing
+        End Function
+
+        Public Sub MouseDown(ByVal x As Single, ByVal y As Single)
+            _dragged = False
+            _dragFrom = New PointF(x, y)
+            If ActiveTool <> "McGraphToolSelect" AndAlso ToolClass <> "" Then
+                _dragObj = Add(ToolClass)
+                _dragObj.SetHandle(1, x, y)
+                _dragObj.SetHandle(5, x, y)
+                _dragHandle = -1
+                Return
+            End If
+            ' A handle of a selected resizable object starts a resize.
+            For Each o As McGraphObj In Objects.Where(Function(s) s.Selected AndAlso s.Style(mcGraphObjStyle.mcGOCanBeResized) <> 0)
+                For h As Integer = 1 To 8
+                    Dim hx, hy As Single
+                    o.GetHandle(h, hx, hy)
+                    If Math.Abs(hx - x) <= 3 AndAlso Math.Abs(hy - y) <= 3 Then
+                        _dragObj = o
+                        _dragHandle = h
+                        Return
+                    End If
+                Next
+            Next
+            Dim hit As McGraphObj = HitTest(x, y)
+            If hit Is Nothing OrElse Not hit.Selected Then
+                For Each o As McGraphObj In Objects.Where(Function(s) s.Selected AndAlso s IsNot hit).ToList()
+                    o.Selected = False
+                Next
+            End If
+            If hit IsNot Nothing Then hit.Selected = True
+            _dragObj = If(hit IsNot Nothing AndAlso hit.Style(mcGraphObjStyle.mcGOCanBeMoved) <> 0, hit, Nothing)
+            _dragHandle = 0
+        End Sub
+
+        Public Sub MouseMove(ByVal x As Single, ByVal y As Single)
+            If _dragObj Is Nothing Then Return
+            _dragged = True
+            Select Case _dragHandle
+                Case -1
+                    _dragObj.SetHandle(5, x, y)
+                Case 0
+                    Dim l, t, r, b As Single
+                    _dragObj.GetBounds(l, t, r, b)
+                    _dragObj.SetPosition(l + x - _dragFrom.X, t + y - _dragFrom.Y)
+                    _dragFrom = New PointF(x, y)
+                    RaiseEvent ObjectDragged(Me, _dragObj)
+                Case Else
+                    _dragObj.SetHandle(_dragHandle, x, y)
+                    RaiseEvent ObjectHandleDragged(Me, _dragObj, _dragHandle)
+            End Select
+        End Sub
+
+        Public Sub MouseUp(ByVal x As Single, ByVal y As Single)
+            Dim o As McGraphObj = _dragObj
+            _dragObj = Nothing
+            If o Is Nothing Then Return
+            Select Case _dragHandle
+                Case -1
+                    o.SetHandle(5, x, y)
+                    o.NotifyCreationComplete()
+                    RaiseEvent ObjectCreated(Me, o)
+                Case 0
+                    If _dragged Then RaiseEvent ObjectMoved(Me, o)
+                Case Else
+                    If _dragged Then RaiseEvent ObjectHandleMoved(Me, o, _dragHandle)
+            End Select
+        End Sub
+
+        ''' <summary>The Delete key: removes the selected objects.</summary>
+        Public Sub DeleteSelected()
+            For Each o As McGraphObj In Objects.Where(Function(s) s.Selected).ToList()
+                o.Remove(True)
+            Next
+        End Sub
+#End Region
+    End Class
+End Namespace

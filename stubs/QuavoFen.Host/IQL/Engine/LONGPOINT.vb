@@ -1,0 +1,7 @@
+' Stand-in for the engine's integer point.
+Namespace QuavoFen.IQL.Engine
+    Public Structure LONGPOINT
+        Public x As Integer
+        Public y As Integer
+    End Structure
+End Namespace

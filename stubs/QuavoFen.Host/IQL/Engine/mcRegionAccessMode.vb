@@ -1,0 +1,7 @@
+' Stand-in for the engine's region access modes.
+Namespace QuavoFen.IQL.Engine
+    Public Enum mcRegionAccessMode
+        mcRegionAccessMode_R = 1
+        mcRegionAccessMode_RW = 3
+    End Enum
+End Namespace

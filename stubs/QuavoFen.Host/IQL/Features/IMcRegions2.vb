@@ -1,0 +1,10 @@
+' Stand-in for the engine's area of interest of an image: boxes that measurements are limited to.
+Imports System.Drawing
+
+Namespace QuavoFen.IQL.Features
+    Public Interface IMcRegions2
+        Sub Reset()
+        Sub SetBox(ByVal index As Integer, ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer)
+        ReadOnly Property Boxes As List(Of Rectangle)
+    End Interface
+End Namespace

@@ -1,0 +1,20 @@
+' Stand-in for the engine's per-image operators: the area of interest, histogram and large filter of an image.
+Imports QuavoFen.IQL.Engine
+
+Namespace QuavoFen.IQL.Operators
+    Public NotInheritable Class ImageOperators
+        Private Shared ReadOnly _aois As New Runtime.CompilerServices.ConditionalWeakTable(Of McImage, QuavoFen.IQL.Features.McRegions)
+
+        Public Shared Function Aoi(ByVal image As McImage) As QuavoFen.IQL.Features.IMcRegions2
+            Return _aois.GetValue(image, Function(i) New QuavoFen.IQL.Features.McRegions())
+        End Function
+
+        Public Shared Function Histogram(ByVal image As McImage) As QuavoFen.IQL.Features.McHistogram
+            Return New QuavoFen.IQL.Features.McHistogram(image)
+        End Function
+
+        Public Shared Function LargeFilter(ByVal image As McImage) As QuavoFen.IQL.Filters.LargeScale.McLargeFilter
+            Return New QuavoFen.IQL.Filters.LargeScale.McLargeFilter(image)
+        End Function
+    End Class
+End Namespace
