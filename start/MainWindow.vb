@@ -24,6 +24,7 @@ Public Class MainWindow
         file.DropDownItems.Add("E&xit", Nothing, Sub() Close())
         menu.Items.Add(file)
         Controls.Add(SideDock)
+        Controls.Add(app.Ribbon)
         Controls.Add(Tabs)
         Controls.Add(menu)
         MainMenuStrip = menu
@@ -84,12 +85,9 @@ Public Class MainWindow
         End Using
     End Sub
 
-    ''' <summary>Opens an image file in a document window.</summary>
+    ''' <summary>Opens an image file as an image of the application, in a document window.</summary>
     Public Function OpenDocument(ByVal fileName As String) As Form
-        Dim doc As New Form With {.Text = IO.Path.GetFileName(fileName), .MdiParent = Me}
-        doc.Controls.Add(New PictureBox With {.Dock = DockStyle.Fill, .SizeMode = PictureBoxSizeMode.Zoom, .Image = Image.FromFile(fileName)})
-        doc.Show()
-        Return doc
+        Return _app.WindowsEx.Add(_app.Images.OpenFile(fileName)).Form
     End Function
 
     ''' <summary>The command behind a markup panel: shows the panel's control, made once.</summary>

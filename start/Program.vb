@@ -8,6 +8,7 @@ Public Module Program
 
     ''' <summary>The add-ins of the program, in the order they are connected.</summary>
     Public ReadOnly AddInNames As String() = {
+        "QuavoFen.Addins.TilingView.McAddInTilingView"
     }
 
     Public Sub Main()

@@ -41,7 +41,7 @@ Public Class Create
             ' Opens a window only if the document has none, so a repeated status change adds
             ' no second window or Documents entry.
             If Application.Windows(Output.Value) Is Nothing Then
-                Application.WindowsEx.Add(Output.Value, GetType(UI.McTilingView).Name, True, IQL.Application.McWindows.mcTabLocation.mcDefault)
+                Application.WindowsEx.Add(Output.Value, GetType(McTilingView).Name, True, IQL.Application.McWindows.mcTabLocation.mcDefault)
                 Application.Documents.Add(Output.Value.Data, Output.Value)
             End If
         End If

@@ -100,6 +100,13 @@ Public Class McOffsetCalculator
         m_matchRect = matchRect
     End Sub
 
+    ''' <summary>
+    ''' The thread start of a calculation started by the document: the result comes through Done.
+    ''' </summary>
+    Public Sub FindOffset()
+        Calculate()
+    End Sub
+
     Public Function Calculate() As Boolean
         ' An empty first rectangle selects overlap correlation. Otherwise m_matchRect needs at
         ' least two entries: the search region and then the target region.

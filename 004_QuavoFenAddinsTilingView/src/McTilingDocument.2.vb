@@ -355,7 +355,7 @@ Partial Public Class McTilingDocument
         RaiseEvent ImagesChanged(Me, True)
     End Sub
 
-    Private Sub m_mcGraphOverlay_ObjectAboutToBeDeleted(ByVal Overlay As McGraphOverlay, ByVal [Object] As McGraphObj)
+    Private Sub m_mcGraphOverlay_ObjectAboutToBeDeleted(ByVal Overlay As McGraphOverlay, ByVal [Object] As McGraphObj) Handles m_mcGraphOverlay.ObjectAboutToBeDeleted
         If Not m_bInit Then
             If IsFrameObject([Object], True) Then
                 ' Only tile frames produce a Delete command and undo state. The tile's user
@@ -384,7 +384,7 @@ Partial Public Class McTilingDocument
         End If
     End Sub
 
-    Private Sub m_mcGraphOverlay_ObjectCreated(ByVal Overlay As McGraphOverlay, ByVal [Object] As McGraphObj)
+    Private Sub m_mcGraphOverlay_ObjectCreated(ByVal Overlay As McGraphOverlay, ByVal [Object] As McGraphObj) Handles m_mcGraphOverlay.ObjectCreated
 
         If Not m_bInit AndAlso Not IsFrameObject([Object], False) Then
             ' A rectangle drawn while ROI mode is on becomes the ROI and goes on layer 5.
@@ -396,7 +396,7 @@ Partial Public Class McTilingDocument
         End If
     End Sub
 
-    Private Sub m_mcGraphOverlay_ObjectDeselected(ByVal Overlay As McGraphOverlay, ByVal [Object] As McGraphObj, ByVal SelectedIndex As Integer)
+    Private Sub m_mcGraphOverlay_ObjectDeselected(ByVal Overlay As McGraphOverlay, ByVal [Object] As McGraphObj, ByVal SelectedIndex As Integer) Handles m_mcGraphOverlay.ObjectDeselected
         If Not m_bInit Then
             If IsFrameObject([Object], False) Then
                 ' Deselections made while picking the stitching order are not recorded and
@@ -416,7 +416,7 @@ Partial Public Class McTilingDocument
         End If
     End Sub
 
-    Private Sub m_mcGraphOverlay_ObjectDragged(ByVal Overlay As McGraphOverlay, ByVal [Object] As McGraphObj)
+    Private Sub m_mcGraphOverlay_ObjectDragged(ByVal Overlay As McGraphOverlay, ByVal [Object] As McGraphObj) Handles m_mcGraphOverlay.ObjectDragged
         Dim iNearRefPoint, iSelectedRefPoint As Integer
 
         If Not m_bInit Then
@@ -447,7 +447,7 @@ Partial Public Class McTilingDocument
         End If
     End Sub
 
-    Private Sub m_mcGraphOverlay_ObjectHandleDragged(ByVal Overlay As McGraphOverlay, ByVal [Object] As McGraphObj, ByVal Handle As Integer)
+    Private Sub m_mcGraphOverlay_ObjectHandleDragged(ByVal Overlay As McGraphOverlay, ByVal [Object] As McGraphObj, ByVal Handle As Integer) Handles m_mcGraphOverlay.ObjectHandleDragged
         Dim iDeltaX, iDeltaY, iWidth, iHeight As Integer
         Dim imageSize As LONGPOINT
         Dim points(3) As LONGPOINT
@@ -502,7 +502,7 @@ Partial Public Class McTilingDocument
         End If
     End Sub
 
-    Private Sub m_mcGraphOverlay_ObjectHandleMoved(ByVal Overlay As McGraphOverlay, ByVal [Object] As McGraphObj, ByVal Handle As Integer)
+    Private Sub m_mcGraphOverlay_ObjectHandleMoved(ByVal Overlay As McGraphOverlay, ByVal [Object] As McGraphObj, ByVal Handle As Integer) Handles m_mcGraphOverlay.ObjectHandleMoved
         Dim x, y As Long
 
         If Not m_bInit Then
@@ -532,7 +532,7 @@ Partial Public Class McTilingDocument
         End If
     End Sub
 
-    Private Sub m_mcGraphOverlay_ObjectMoved(ByVal Overlay As McGraphOverlay, ByVal [Object] As McGraphObj)
+    Private Sub m_mcGraphOverlay_ObjectMoved(ByVal Overlay As McGraphOverlay, ByVal [Object] As McGraphObj) Handles m_mcGraphOverlay.ObjectMoved
         ' The delayed free-stitching timer is stopped on every move, even during
         ' initialisation, so a stale stitch never fires after the tile has been dropped.
         If m_StitchingTimer IsNot Nothing Then
@@ -577,7 +577,7 @@ Partial Public Class McTilingDocument
         End If
     End Sub
 
-    Private Sub m_mcGraphOverlay_ObjectSelected(ByVal Overlay As McGraphOverlay, ByVal [Object] As McGraphObj)
+    Private Sub m_mcGraphOverlay_ObjectSelected(ByVal Overlay As McGraphOverlay, ByVal [Object] As McGraphObj) Handles m_mcGraphOverlay.ObjectSelected
         Dim obj As McGraphObj
 
         If Not m_bInit Then

@@ -196,7 +196,7 @@ Partial Class McTilingDocument
             Next
             ' The bitmap update is scheduled once, after every rectangle exists, rather than once
             ' per frame.
-            Call SetBitmap.CreateAndSchedule(Me, ThreadAffinity.mcHighThread)
+            Call Global.QuavoFen.Addins.TilingView.SetBitmap.CreateAndSchedule(Me, ThreadAffinity.mcHighThread)
 
             ' Callers pass False to fold this addition into an undo step of their own.
             If bBackup Then

@@ -744,15 +744,15 @@ End Sub
    ''' Controls are refreshed whenever an image is closed, created or opened, so the ribbon
    ''' follows the set of images.
    ''' </summary>
-   Private Sub m_mcImages_Close(ByVal Image As McImage)
+   Private Sub m_mcImages_Close(ByVal Image As McImage) Handles m_mcImages.Close
       UpdateControls()
    End Sub
 
-   Private Sub m_mcImages_New(ByVal Image As McImage, ByVal CreationFlags As Integer)
+   Private Sub m_mcImages_New(ByVal Image As McImage, ByVal CreationFlags As Integer) Handles m_mcImages.New
       UpdateControls()
    End Sub
 
-   Private Sub m_mcImages_Open(ByVal Image As McImage, ByVal Stream As Object, ByVal CreationFlags As Integer)
+   Private Sub m_mcImages_Open(ByVal Image As McImage, ByVal Stream As Object, ByVal CreationFlags As Integer) Handles m_mcImages.Open
       UpdateControls()
    End Sub
 

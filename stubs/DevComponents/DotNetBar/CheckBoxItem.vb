@@ -22,7 +22,7 @@ Namespace DevComponents.DotNetBar
                     Next
                 End If
                 If _control IsNot Nothing Then CType(_control, CheckBox).Checked = value
-                RaiseEvent CheckedChanged(Me, New CheckBoxChangeEventArgs())
+                RaiseEvent CheckedChanged(Me, New CheckBoxChangeEventArgs With {.NewChecked = Me})
             End Set
         End Property
 
@@ -45,6 +45,7 @@ Namespace DevComponents.DotNetBar
 
     Public Class CheckBoxChangeEventArgs
         Inherits EventArgs
+        Public Property NewChecked As CheckBoxItem
     End Class
 
     Public Enum eCheckBoxStyle

@@ -10,7 +10,21 @@ Namespace DevComponents.DotNetBar
         Public Property ComboWidth As Integer
         Public Property DropDownHeight As Integer
         Public Property ItemHeight As Integer
+        Private _fontCombo As Boolean
+        ''' <summary>A font combo lists the installed font families.</summary>
         Public Property FontCombo As Boolean
+            Get
+                Return _fontCombo
+            End Get
+            Set(ByVal value As Boolean)
+                _fontCombo = value
+                If value Then
+                    For Each f As System.Drawing.FontFamily In System.Drawing.FontFamily.Families
+                        Items.Add(New DevComponents.Editors.ComboItem With {.Text = f.Name})
+                    Next
+                End If
+            End Set
+        End Property
         Public ReadOnly Property Items As New System.Collections.ArrayList()
 
         Public Event SelectedIndexChanged As EventHandler
@@ -28,11 +42,11 @@ Namespace DevComponents.DotNetBar
             End Set
         End Property
 
-        Public Property SelectedItem As Object
+        Public Property SelectedItem As DevComponents.Editors.ComboItem
             Get
-                Return If(_index >= 0 AndAlso _index < Items.Count, Items(_index), Nothing)
+                Return If(_index >= 0 AndAlso _index < Items.Count, TryCast(Items(_index), DevComponents.Editors.ComboItem), Nothing)
             End Get
-            Set(ByVal value As Object)
+            Set(ByVal value As DevComponents.Editors.ComboItem)
                 SelectedIndex = Items.IndexOf(value)
             End Set
         End Property

@@ -4,11 +4,13 @@ Imports System.Windows.Forms
 
 Namespace DevComponents.DotNetBar
     Public Class RibbonBar
-        Inherits FlowLayoutPanel
+        Inherits UserControl
+
+        Private ReadOnly _flow As New FlowLayoutPanel With {.Dock = DockStyle.Fill, .AutoSize = True, .WrapContents = False}
 
         Public Sub New()
             AutoSize = True
-            WrapContents = False
+            Controls.Add(_flow)
             Items = New SubItemsCollection(New ItemContainer())
         End Sub
 
@@ -29,15 +31,15 @@ Namespace DevComponents.DotNetBar
 
         ''' <summary>Shows the items: a control for each.</summary>
         Public Sub RecalcLayout()
-            Controls.Clear()
+            _flow.Controls.Clear()
             For Each i As BaseItem In Items
-                Controls.Add(i.GetControl())
+                _flow.Controls.Add(i.GetControl())
             Next
         End Sub
 
         Protected Overrides Sub OnCreateControl()
             MyBase.OnCreateControl()
-            If Controls.Count = 0 Then RecalcLayout()
+            If _flow.Controls.Count = 0 Then RecalcLayout()
         End Sub
     End Class
 End Namespace

@@ -4,7 +4,7 @@ Imports System.Windows.Forms
 
 Namespace DevComponents.DotNetBar
     Public Class RibbonBarMergeContainer
-        Inherits Panel
+        Inherits RibbonPanel
 
         Public Property ColorSchemeStyle As eDotNetBarStyle
         Public Property RibbonTabText As String = ""
@@ -25,8 +25,8 @@ Namespace DevComponents.DotNetBar
 
         ''' <summary>Takes the tab out of the ribbon and the bars back.</summary>
         Public Sub RemoveMergedRibbonBars(ByVal ribbon As RibbonControl)
-            If ribbon.SelectedRibbonTabItem Is RibbonTabItem Then ribbon.SelectedRibbonTabItem = Nothing
             ribbon.Items.Remove(RibbonTabItem)
+            If ribbon.SelectedRibbonTabItem Is RibbonTabItem Then ribbon.SelectFirstVisibleRibbonTab()
             For Each bar As Control In RibbonTabItem.Panel.Controls.OfType(Of Control)().ToList()
                 Controls.Add(bar)
             Next

@@ -5,6 +5,6 @@ Namespace DevComponents.DotNetBar
     Public Class RibbonTabItem
         Inherits ButtonItem
 
-        Public ReadOnly Property Panel As New FlowLayoutPanel With {.Dock = DockStyle.Fill, .WrapContents = False}
+        Public ReadOnly Property Panel As New RibbonPanel()
     End Class
 End Namespace

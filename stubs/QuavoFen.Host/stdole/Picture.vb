@@ -2,5 +2,12 @@
 Namespace stdole
     Public Class Picture
         Public Property Image As System.Drawing.Image
+
+        ''' <summary>A GDI bitmap handle of the image.</summary>
+        Public ReadOnly Property Handle As Long
+            Get
+                Return CType(Image, System.Drawing.Bitmap).GetHbitmap().ToInt64()
+            End Get
+        End Property
     End Class
 End Namespace

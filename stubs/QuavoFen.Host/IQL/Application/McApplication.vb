@@ -192,14 +192,15 @@ Namespace QuavoFen.IQL.Application.Interop
 
     ''' <summary>One section of settings: values by key.</summary>
     Public Class McSettings
+        Implements IMcSettings
         Private ReadOnly _values As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
 
-        Public Function [Get](ByVal key As String, Optional ByVal defaultValue As Object = Nothing) As Object
+        Public Function [Get](ByVal key As String, Optional ByVal defaultValue As Object = Nothing) As Object Implements IMcSettings.Get
             Dim v As Object = Nothing
             Return If(_values.TryGetValue(key, v), v, defaultValue)
         End Function
 
-        Public Sub [Set](ByVal key As String, ByVal value As Object)
+        Public Sub [Set](ByVal key As String, ByVal value As Object) Implements IMcSettings.Set
             _values(key) = value
         End Sub
     End Class

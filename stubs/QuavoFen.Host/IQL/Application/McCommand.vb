@@ -142,6 +142,32 @@ Namespace QuavoFen.IQL.Application
 
         Public Event Recording(ByVal source As McScript, ByVal e As CancelEventArgs)
 
+        ''' <summary>A copy of the command with the same parameter values, under a new parent.</summary>
+        Public Overridable Function Clone(ByVal newParent As McCommand) As McCommand
+            Dim c As McCommand = Instantiate()
+            For Each p As PropertyDescriptor In ParameterDescriptors()
+                p.SetValue(c, p.GetValue(Me))
+            Next
+            c.Parent = newParent
+            Return c
+        End Function
+
+        ''' <summary>The properties marked as command parameters.</summary>
+        Public Function ParameterDescriptors() As IEnumerable(Of PropertyDescriptor)
+            Return TypeDescriptor.GetProperties(Me).Cast(Of PropertyDescriptor)().Where(Function(p) p.Attributes.OfType(Of CommandParameterAttribute)().Any() AndAlso Not p.IsReadOnly)
+        End Function
+
+        Public Function GetPropertyDescriptor(ByVal name As String) As PropertyDescriptor
+            Return TypeDescriptor.GetProperties(Me)(name)
+        End Function
+
+        ''' <summary>Writes the active parameters as lines of script code.</summary>
+        Public Overridable Sub SaveParametersAsCode(ByVal writer As IO.TextWriter, ByVal tabs As String, Optional ByVal Flags As RecordingFlags = 0)
+            For Each p As PropertyDescriptor In ParameterDescriptors()
+                If IsPropertyActive(p.Name) Then SaveParameterAsCode(writer, tabs, p, Flags)
+            Next
+        End Sub
+
         ''' <summary>Writes one parameter as a line of script code.</summary>
         Public Overridable Sub SaveParameterAsCode(ByVal writer As IO.TextWriter, ByVal tabs As String, ByVal p As PropertyDescriptor, Optional ByVal Flags As RecordingFlags = 0)
             writer.WriteLine(tabs + "{0}.{1} = {2}", InstanceName, p.Name, p.GetValue(Me))

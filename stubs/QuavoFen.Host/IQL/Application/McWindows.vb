@@ -48,7 +48,6 @@ Namespace QuavoFen.IQL.Application
             Dim ctl As Control = If(TryCast(v, Control), New PictureBox With {.SizeMode = PictureBoxSizeMode.Zoom, .Image = TryCast(document.Data, QuavoFen.IQL.Engine.McImage)?.ToBitmap()})
             Dim w As New Interop.McWindow(document, v, ctl)
             _items.Add(w)
-            If Not _app.Documents.Values.Contains(document) Then _app.Documents.Add(document.Data, document)
             If _app.MainForm IsNot Nothing Then
                 w.Form.MdiParent = _app.MainForm
                 AddHandler w.Form.Activated, Sub() ActivateWindow(w)

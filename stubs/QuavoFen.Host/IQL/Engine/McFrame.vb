@@ -3,6 +3,7 @@ Imports System.Drawing
 
 Namespace QuavoFen.IQL.Engine
     Public Class McFrame
+        Implements IMcFrame
         Friend Pixels As Integer()
 
         Friend Sub New(ByVal parent As McImage, ByVal pixels As Integer())
@@ -10,9 +11,9 @@ Namespace QuavoFen.IQL.Engine
             Me.Pixels = pixels
         End Sub
 
-        Public ReadOnly Property ParentImage As McImage
+        Public ReadOnly Property ParentImage As McImage Implements IMcFrame.ParentImage
 
-        Public ReadOnly Property FrameIndex As Integer
+        Public ReadOnly Property FrameIndex As Integer Implements IMcFrame.FrameIndex
             Get
                 Return ParentImage.FrameList.IndexOf(Me)
             End Get
@@ -28,6 +29,21 @@ Namespace QuavoFen.IQL.Engine
         Public Function GetPixel(ByVal x As Integer, ByVal y As Integer) As Color
             Return Color.FromArgb(Pixels(y * ParentImage.Width + x))
         End Function
+
+        ''' <summary>Draws a one-pixel rectangle outline (clipped to the frame).</summary>
+        Public Sub DrawRectangle(ByVal r As Rectangle, ByVal c As Color)
+            Dim w As Integer = ParentImage.Width, h As Integer = ParentImage.Height
+            For x As Integer = r.Left To r.Right - 1
+                For Each y As Integer In {r.Top, r.Bottom - 1}
+                    If x >= 0 AndAlso x < w AndAlso y >= 0 AndAlso y < h Then Pixels(y * w + x) = c.ToArgb()
+                Next
+            Next
+            For y As Integer = r.Top To r.Bottom - 1
+                For Each x As Integer In {r.Left, r.Right - 1}
+                    If x >= 0 AndAlso x < w AndAlso y >= 0 AndAlso y < h Then Pixels(y * w + x) = c.ToArgb()
+                Next
+            Next
+        End Sub
 
         ''' <summary>The grey value (mean of R, G and B) of a pixel.</summary>
         Public Function Gray(ByVal x As Integer, ByVal y As Integer) As Single

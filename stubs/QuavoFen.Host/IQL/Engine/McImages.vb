@@ -21,18 +21,20 @@ Namespace QuavoFen.IQL.Engine
             Return img
         End Function
 
-        ''' <summary>Adds an image made elsewhere (an operation's result).</summary>
+        ''' <summary>Adds an image made elsewhere (an operation's result); it is a document of the application.</summary>
         Public Function Add(ByVal image As McImage) As McImage
             _items.Add(image)
+            QuavoFen.IQL.Application.McApplication.ThisApplication.Documents(image) = image
             RaiseEvent [New](image, 0)
             Return image
         End Function
 
-        ''' <summary>Opens an image file.</summary>
+        ''' <summary>Opens an image file; it is a document of the application.</summary>
         Public Function OpenFile(ByVal fileName As String) As McImage
             Dim img As McImage = McImage.FromFile(fileName)
             img.FileName = fileName
             _items.Add(img)
+            QuavoFen.IQL.Application.McApplication.ThisApplication.Documents(img) = img
             RaiseEvent Open(img, Nothing, 0)
             Return img
         End Function

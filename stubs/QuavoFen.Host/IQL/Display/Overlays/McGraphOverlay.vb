@@ -24,11 +24,12 @@ Namespace QuavoFen.IQL.Display.Overlays
 
         Public Sub New(ByVal image As McImage)
             Me.Image = image
+            Views = New McOverlayViews(Me)
         End Sub
 
         Public ReadOnly Property Image As McImage
         ''' <summary>The views (viewer controls) that show the overlay.</summary>
-        Public ReadOnly Property Views As New List(Of Object)
+        Public ReadOnly Property Views As McOverlayViews
         Public Property SnapToGrid As Integer
         Public Property ActiveTool As String = "McGraphToolSelect"
         Public Property ToolClass As String = ""

@@ -1,0 +1,11 @@
+' Stand-in for the host's display helpers.
+Imports System.Drawing
+
+Namespace QuavoFen.Controls.Common.Vb
+    Public NotInheritable Class McImageUtils
+        ''' <summary>What a display shows, as a bitmap.</summary>
+        Public Shared Function McDisplayToBitmap(ByVal display As QuavoFen.IQL.Display.Viewer.McDisplay, ByVal withOverlays As Boolean) As Bitmap
+            Return display.ToBitmap()
+        End Function
+    End Class
+End Namespace

@@ -1,0 +1,67 @@
+' Stand-in for the host's up-down ribbon item: a captioned number with a range and a step.
+Imports System.ComponentModel
+Imports System.Windows.Forms
+
+Namespace QuavoFen.Controls.Common.Vb
+    Public Class McUpDownItem
+        Inherits DevComponents.DotNetBar.ButtonItem
+        Implements ISupportInitialize
+
+        Public Property Caption As String
+        Public Property AlwaysShowCaption As Boolean
+        Public Property AlwaysShowImage As Boolean
+        Public Property CenterValue As Double
+        Public Property MarkCenterValue As Boolean
+        Public Property DigitsAfterDecimal As Integer
+        Public Property Font As System.Drawing.Font
+        Public Property Minimum As Double
+        Public Property Maximum As Double = 100
+        Public Property MenuVisibility As DevComponents.DotNetBar.eMenuVisibility
+        Public Property RecentlyUsed As Boolean
+        Public Property RoundByValueStep As Boolean
+        Public Property SliderLog As Boolean
+        Public Property SliderLogBase As Double
+        Public Property TextAlignment As System.Drawing.StringAlignment
+        Public Property TextBoxWidth As Integer
+        Public Property TextWidth As Integer
+        Public Property UseSlider As Boolean
+        Public Property ValueAlignment As HorizontalAlignment
+        Public Property ValueInRange As Boolean
+        Public Property ValueStep As Double = 1
+        Public Property Warning As Boolean
+
+        Public Event ValueChanged As EventHandler
+
+        Private _value As Single
+        ''' <summary>The number (NaN shows empty); a change raises ValueChanged.</summary>
+        Public Property Value As Single
+            Get
+                Return _value
+            End Get
+            Set(ByVal v As Single)
+                If _value.Equals(v) Then Return
+                _value = v
+                If _control IsNot Nothing Then CType(_control.Controls(1), TextBox).Text = If(Single.IsNaN(v), "", v.ToString())
+                RaiseEvent ValueChanged(Me, EventArgs.Empty)
+            End Set
+        End Property
+
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+        End Sub
+
+        Protected Overrides Function CreateControl() As Control
+            Dim p As New FlowLayoutPanel With {.AutoSize = True, .WrapContents = False}
+            p.Controls.Add(New Label With {.Text = Text, .AutoSize = True})
+            Dim t As New TextBox With {.Width = Math.Max(40, TextBoxWidth), .Text = If(Double.IsNaN(Value), "", Value.ToString())}
+            AddHandler t.Validated, Sub()
+                                        Dim d As Double
+                                        If Double.TryParse(t.Text, d) Then Value = CSng(Math.Max(Minimum, Math.Min(Maximum, d)))
+                                    End Sub
+            p.Controls.Add(t)
+            Return p
+        End Function
+    End Class
+End Namespace

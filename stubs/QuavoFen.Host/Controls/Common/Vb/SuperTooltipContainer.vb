@@ -1,0 +1,63 @@
+' Stand-in for the host's super tooltip container: the title and body of each item's tooltip.
+Imports DevComponents.DotNetBar
+
+Namespace QuavoFen.Controls.Common.Vb
+    Public Class SuperTooltipContainer
+        Private ReadOnly _items As New Dictionary(Of Object, SuperTooltipInfo)
+
+        Public ReadOnly Property SuperTooltip As New SuperTooltip()
+
+        Public Sub AddSuperTooltip(ByVal item As Object, ByVal title As String, ByVal image As System.Drawing.Image, ByVal body As String, ByVal footer As String)
+            _items(item) = New SuperTooltipInfo(title, footer, body, image, Nothing, eTooltipColor.Default)
+        End Sub
+
+        ''' <summary>Gives every item of the tree that has none a tooltip from its text and plain tooltip.</summary>
+        Public Sub AddSuperTooltipToTree(ByVal root As Object, ByVal recursive As Boolean, ByVal moduleName As String)
+            Dim items As IEnumerable(Of BaseItem)
+            If TypeOf root Is System.Windows.Forms.Control Then
+                items = CType(root, System.Windows.Forms.Control).Controls.OfType(Of RibbonBar)().SelectMany(Function(b) b.Items)
+            Else
+                items = CType(root, BaseItem).SubItems
+            End If
+            For Each i As BaseItem In items.ToList()
+                If Not _items.ContainsKey(i) AndAlso Not String.IsNullOrEmpty(i.Tooltip) Then AddSuperTooltip(i, i.Text, Nothing, i.Tooltip, "")
+                If recursive Then AddSuperTooltipToTree(i, True, moduleName)
+            Next
+        End Sub
+
+        Public Sub RemoveSuperTooltip(ByVal item As Object)
+            _items.Remove(item)
+        End Sub
+
+        Private Function Info(ByVal item As Object) As SuperTooltipInfo
+            If Not _items.ContainsKey(item) Then _items(item) = New SuperTooltipInfo()
+            Return _items(item)
+        End Function
+
+        Public Property Title(ByVal item As Object) As String
+            Get
+                Return Info(item).HeaderText
+            End Get
+            Set(ByVal value As String)
+                Info(item).HeaderText = value
+            End Set
+        End Property
+
+        Public Property Body(ByVal item As Object) As String
+            Get
+                Return Info(item).BodyText
+            End Get
+            Set(ByVal value As String)
+                Info(item).BodyText = value
+            End Set
+        End Property
+    End Class
+
+    ''' <summary>The tooltip window of a container.</summary>
+    Public Class SuperTooltip
+        Public Property Shown As Boolean
+        Public Sub HideTooltip()
+            Shown = False
+        End Sub
+    End Class
+End Namespace

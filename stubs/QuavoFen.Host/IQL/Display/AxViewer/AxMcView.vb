@@ -1,0 +1,155 @@
+' Stand-in for the display's viewer control: shows the graphic overlays attached to it, zoomed
+' and scrolled, and passes the mouse and the Delete key to their tools in image coordinates.
+Imports System.Drawing
+Imports System.Windows.Forms
+Imports QuavoFen.IQL.Display.Overlays
+Imports QuavoFen.IQL.Display.Viewer
+Imports QuavoFen.IQL.Engine
+
+Namespace QuavoFen.IQL.Display.AxViewer
+    Public Class AxMcView
+        Inherits UserControl
+        Implements System.ComponentModel.ISupportInitialize
+
+        Public Event MouseMoveEvent(ByVal sender As Object, ByVal e As _IMcViewEvents_MouseMoveEvent)
+        Public Event MouseDownEvent(ByVal sender As Object, ByVal e As _IMcViewEvents_MouseDownEvent)
+        Public Event PropertyChanged(ByVal sender As Object, ByVal e As _IMcViewEvents_PropertyChangedEvent)
+        Public Event Deactivate(ByVal sender As Object, ByVal e As _IMcViewEvents_DeactivateEvent)
+
+        ''' <summary>The overlays that show in this view (an overlay adds itself when the view joins its Views).</summary>
+        Public ReadOnly Property Overlays As New List(Of McGraphOverlay)
+        Public ReadOnly Property Display As McDisplay
+        Public Property ViewerGroup As mcViewGroupEnum
+        Public Property AutoScrollMethod As mcAutoScrollMethods
+        Private _pan As Point, _scroll As Point
+
+        Public Sub New()
+            Display = New McDisplay(Me)
+            DoubleBuffered = True
+        End Sub
+
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
+
+        ''' <summary>The viewer object that overlays attach to: this control.</summary>
+        Public Function GetOcx() As Object
+            Return Me
+        End Function
+
+        Private _mag As Double = 1
+        Public Property Magnification As Double
+            Get
+                Return _mag
+            End Get
+            Set(ByVal value As Double)
+                If value <= 0 OrElse value = _mag Then Return
+                _mag = value
+                Invalidate()
+                Changed(McViewPropertyDispID.mcViewDispIDMagnification)
+            End Set
+        End Property
+
+        Private _zoomMode As mcAutoZoomMode
+        Public Property AutoZoomMode As mcAutoZoomMode
+            Get
+                Return _zoomMode
+            End Get
+            Set(ByVal value As mcAutoZoomMode)
+                If value = _zoomMode Then Return
+                _zoomMode = value
+                Changed(McViewPropertyDispID.mcViewDispIDAutoZoomMode)
+            End Set
+        End Property
+
+        Public Sub SetPanScroll(ByVal pan As Point, ByVal scroll As Point)
+            _pan = pan
+            _scroll = scroll
+            Invalidate()
+            Changed(McViewPropertyDispID.mcViewDispIDScroll)
+        End Sub
+
+        Public Sub GetPanScroll(ByRef pan As Point, ByRef scroll As Point)
+            pan = _pan
+            scroll = _scroll
+        End Sub
+
+        Private Sub Changed(ByVal id As McViewPropertyDispID)
+            RaiseEvent PropertyChanged(Me, New _IMcViewEvents_PropertyChangedEvent With {.lPropertyDispID = id})
+        End Sub
+
+        ''' <summary>A point of the control in image coordinates.</summary>
+        Public Sub MapZoomedToImage(ByVal zoomed As LONGPOINT, ByRef image As SINGLEPOINT)
+            image.x = CSng((zoomed.x + _scroll.X) / _mag)
+            image.y = CSng((zoomed.y + _scroll.Y) / _mag)
+        End Sub
+
+        ''' <summary>Image coordinates (x, y pairs) in control coordinates.</summary>
+        Public Sub MapImageToZoomed(ByVal image As Integer(), ByRef zoomed As Object, ByVal round As Boolean, ByVal mode As mcViewZoomMappingMode)
+            Dim z(image.Length - 1) As Integer
+            For i As Integer = 0 To image.Length - 1
+                z(i) = CInt(image(i) * _mag - If(i Mod 2 = 0, _scroll.X, _scroll.Y))
+            Next
+            zoomed = z
+        End Sub
+
+        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+            e.Graphics.Clear(ColorTranslator.FromOle(Display.FillColors(mcWhichFillColors.mcFillColorBackground)))
+            e.Graphics.TranslateTransform(-_scroll.X, -_scroll.Y)
+            e.Graphics.ScaleTransform(CSng(_mag), CSng(_mag))
+            For Each ov As McGraphOverlay In Overlays
+                ov.Draw(e.Graphics)
+            Next
+        End Sub
+
+        Private Function ToImage(ByVal e As MouseEventArgs) As SINGLEPOINT
+            Dim p As SINGLEPOINT
+            MapZoomedToImage(New LONGPOINT With {.x = e.X, .y = e.Y}, p)
+            Return p
+        End Function
+
+        Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
+            MyBase.OnMouseDown(e)
+            Focus()
+            RaiseEvent MouseDownEvent(Me, New _IMcViewEvents_MouseDownEvent With {.lButton = e.Button, .lMouseX = e.X, .lMouseY = e.Y})
+            Dim p As SINGLEPOINT = ToImage(e)
+            For Each ov As McGraphOverlay In Overlays
+                ov.MouseDown(p.x, p.y)
+            Next
+        End Sub
+
+        Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
+            MyBase.OnMouseMove(e)
+            RaiseEvent MouseMoveEvent(Me, New _IMcViewEvents_MouseMoveEvent With {.lButton = e.Button, .lMouseX = e.X, .lMouseY = e.Y})
+            If e.Button = MouseButtons.None Then Return
+            Dim p As SINGLEPOINT = ToImage(e)
+            For Each ov As McGraphOverlay In Overlays
+                ov.MouseMove(p.x, p.y)
+            Next
+        End Sub
+
+        Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
+            MyBase.OnMouseUp(e)
+            Dim p As SINGLEPOINT = ToImage(e)
+            For Each ov As McGraphOverlay In Overlays
+                ov.MouseUp(p.x, p.y)
+            Next
+        End Sub
+
+        Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
+            MyBase.OnKeyDown(e)
+            If e.KeyCode = Keys.Delete Then
+                For Each ov As McGraphOverlay In Overlays
+                    ov.DeleteSelected()
+                Next
+            End If
+        End Sub
+
+        Protected Overrides Sub OnLeave(ByVal e As EventArgs)
+            MyBase.OnLeave(e)
+            RaiseEvent Deactivate(Me, New _IMcViewEvents_DeactivateEvent())
+        End Sub
+    End Class
+End Namespace
