@@ -26,6 +26,7 @@ Public Class MainWindow
         Controls.Add(SideDock)
         Controls.Add(app.Ribbon)
         Controls.Add(Tabs)
+        app.Panels.Container = SideDock
         Controls.Add(menu)
         MainMenuStrip = menu
     End Sub
@@ -34,10 +35,17 @@ Public Class MainWindow
     ''' Adds an add-in's ribbon markup: its commands and panels are registered by name, its tabs,
     ''' groups, buttons and controls are shown (the README describes the markup).
     ''' </summary>
-    Public Sub AddRibbon(ByVal markup As String)
+    Public Sub AddRibbon(ByVal markup As String, Optional ByVal addIn As Object = Nothing)
         Dim root As XElement = XElement.Parse(markup)
         For Each c As XElement In root.Elements("command")
-            _app.Commands.Register(c.@name, CType(Activator.CreateInstance(McAddIn.FindType(c.@type)), McCommand))
+            If c.@onAction IsNot Nothing Then
+                _app.Commands.Register(c.@name, New McCallbackCommand(addIn, c.@onAction))
+            Else
+                _app.Commands.Register(c.@name, CType(Activator.CreateInstance(McAddIn.FindType(c.@type)), McCommand))
+            End If
+        Next
+        For Each d As XElement In root.Elements("dialog")
+            _app.Dialogs.Register(d.@name, McAddIn.FindType(d.@type), d.@label)
         Next
         For Each p As XElement In root.Elements("panel")
             _app.Commands.Register(p.@name, New ShowPanelCommand(Me, p.@type, p.@label))
@@ -87,7 +95,7 @@ Public Class MainWindow
 
     ''' <summary>Opens an image file as an image of the application, in a document window.</summary>
     Public Function OpenDocument(ByVal fileName As String) As Form
-        Return _app.WindowsEx.Add(_app.Images.OpenFile(fileName)).Form
+        Return _app.WindowsEx.Add(_app.Images.Open(fileName))
     End Function
 
     ''' <summary>The command behind a markup panel: shows the panel's control, made once.</summary>

@@ -88,7 +88,7 @@ Public Class TilingViewTests
         Dim before As Integer = _app.Windows.Count
         Item(Of ButtonItem)("biResult").PerformClick()
         Assert.Equal(before + 1, _app.Windows.Count)
-        Dim result As McImage = CType(_app.Windows.Last().Document, McImage)
+        Dim result As McImage = CType(_app.Windows.ToList().Last().Document, McImage)
         Assert.Equal(New Size(160, 100), New Size(result.Width, result.Height))
         Assert.Equal(_scene.GetPixel(130, 50).ToArgb(), result.Frame(0).GetPixel(130, 50).ToArgb())
     End Sub

@@ -21,7 +21,6 @@ Imports QuavoFen.IQL.Display.Overlays
 
 Imports DC = DevComponents.DotNetBar
 Imports MIC = QuavoFen.IQL.Calibrations
-Imports MY = QuavoFen.Addins.TilingView.My.Resources
 
 #End Region
 
@@ -752,7 +751,7 @@ End Sub
       UpdateControls()
    End Sub
 
-   Private Sub m_mcImages_Open(ByVal Image As McImage, ByVal Stream As Object, ByVal CreationFlags As Integer) Handles m_mcImages.Open
+   Private Sub m_mcImages_Open(ByVal Image As McImage, ByVal Stream As Object, ByVal CreationFlags As Integer)
       UpdateControls()
    End Sub
 

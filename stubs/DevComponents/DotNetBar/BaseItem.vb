@@ -1,5 +1,5 @@
-' Stand-in for DevComponents.DotNetBar.BaseItem: a ribbon item with text, image, state, sub-items
-' and a Click; it makes a Windows Forms control to show itself.
+' Stand-in for DevComponents.DotNetBar.BaseItem: an item of a bar (text, image, state, sub-items,
+' click, drop-down); it makes a Windows Forms control to show itself.
 Imports System.Drawing
 Imports System.Windows.Forms
 
@@ -7,15 +7,27 @@ Namespace DevComponents.DotNetBar
     Public Class BaseItem
         Inherits System.ComponentModel.Component
 
+        Public Event Click As System.EventHandler
+        Public Event TextChanged As System.EventHandler
+        Public Event EnabledChanged As System.EventHandler
+        Public Event PopupOpen(ByVal sender As Object, ByVal e As PopupOpenEventArgs)
+
+        Private _text As String = ""
+        Private _enabled As Boolean = True
+        Private _visible As Boolean = True
+
         Public Sub New()
             SubItems = New SubItemsCollection(Me)
         End Sub
 
         Public Property Name As String = ""
-        Public Overridable Property Text As String = ""
         Public Property Tooltip As String = ""
-        Public Property KeyTips As String = ""
         Public Property Tag As Object
+        Public ReadOnly Property SubItems As SubItemsCollection
+        Public Property Parent As BaseItem
+        Public Property MinimumSize As System.Drawing.Size
+        Public Property Size As System.Drawing.Size
+        Public Property KeyTips As String = ""
         Public Property Image As Image
         Public Property BeginGroup As Boolean
         Public Property CanCustomize As Boolean = True
@@ -25,23 +37,32 @@ Namespace DevComponents.DotNetBar
         Public Property Width As Integer
         Public Property ItemSpacing As Integer
         Public Property LayoutOrientation As eOrientation
-        Public Property BackgroundStyle As New ElementStyle()
-        Public Property TitleStyle As New ElementStyle()
-        Public Property Parent As BaseItem
-        Public ReadOnly Property SubItems As SubItemsCollection
+        Public ReadOnly Property BackgroundStyle As New ElementStyle()
+        Public ReadOnly Property TitleStyle As New ElementStyle()
 
-        Private _enabled As Boolean = True
+        Public Property Text As String
+            Get
+                Return _text
+            End Get
+            Set(ByVal value As String)
+                If _text = value Then Return
+                _text = value
+                RaiseEvent TextChanged(Me, System.EventArgs.Empty)
+            End Set
+        End Property
+
         Public Property Enabled As Boolean
             Get
                 Return _enabled
             End Get
             Set(ByVal value As Boolean)
-                _enabled = value
                 If _control IsNot Nothing Then _control.Enabled = value
+                If _enabled = value Then Return
+                _enabled = value
+                RaiseEvent EnabledChanged(Me, System.EventArgs.Empty)
             End Set
         End Property
 
-        Private _visible As Boolean = True
         Public Property Visible As Boolean
             Get
                 Return _visible
@@ -52,14 +73,28 @@ Namespace DevComponents.DotNetBar
             End Set
         End Property
 
-        Public Event Click As EventHandler
-
-        ''' <summary>Clicks the item as the user does.</summary>
-        Public Overridable Sub PerformClick()
-            If Enabled Then RaiseEvent Click(Me, EventArgs.Empty)
+        Public Sub RecalcSize()
         End Sub
 
-        Public Sub RecalcSize()
+        Public Sub RaiseClick()
+            OnClick()
+        End Sub
+
+        ''' <summary>Clicks the item as the user does (nothing when disabled).</summary>
+        Public Sub PerformClick()
+            If Enabled Then OnClick()
+        End Sub
+
+        ''' <summary>Opens the item's drop-down (raises PopupOpen first).</summary>
+        Public Sub RaisePopupOpen()
+            RaiseEvent PopupOpen(Me, New PopupOpenEventArgs())
+        End Sub
+
+        Protected Overridable Sub OnClick()
+            RaiseEvent Click(Me, System.EventArgs.Empty)
+        End Sub
+
+        Public Sub Refresh()
         End Sub
 
         Protected _control As Control
@@ -68,6 +103,7 @@ Namespace DevComponents.DotNetBar
         Public Function GetControl() As Control
             If _control Is Nothing Then
                 _control = CreateControl()
+                _control.Name = Name
                 _control.Enabled = Enabled
                 _control.Visible = Visible
             End If
@@ -75,43 +111,16 @@ Namespace DevComponents.DotNetBar
         End Function
 
         Protected Overridable Function CreateControl() As Control
+            If SubItems.Count = 0 AndAlso Not TypeOf Me Is ItemContainer Then
+                Dim b As New Button With {.Text = Text, .AutoSize = True}
+                AddHandler b.Click, Sub() PerformClick()
+                Return b
+            End If
             Dim p As New FlowLayoutPanel With {.AutoSize = True, .WrapContents = False, .FlowDirection = If(LayoutOrientation = eOrientation.Vertical, FlowDirection.TopDown, FlowDirection.LeftToRight)}
             For Each i As BaseItem In SubItems
                 p.Controls.Add(i.GetControl())
             Next
             Return p
         End Function
-    End Class
-
-    Public Enum eOrientation
-        Horizontal
-        Vertical
-    End Enum
-
-    ''' <summary>The sub-items of an item; each knows its parent.</summary>
-    Public Class SubItemsCollection
-        Inherits System.Collections.ObjectModel.Collection(Of BaseItem)
-
-        Private ReadOnly _owner As BaseItem
-
-        Friend Sub New(ByVal owner As BaseItem)
-            _owner = owner
-        End Sub
-
-        Public Sub AddRange(ByVal items As BaseItem())
-            For Each i As BaseItem In items
-                Add(i)
-            Next
-        End Sub
-
-        Protected Overrides Sub InsertItem(ByVal index As Integer, ByVal item As BaseItem)
-            item.Parent = _owner
-            MyBase.InsertItem(index, item)
-        End Sub
-
-        Protected Overrides Sub RemoveItem(ByVal index As Integer)
-            Me(index).Parent = Nothing
-            MyBase.RemoveItem(index)
-        End Sub
     End Class
 End Namespace

@@ -1,20 +1,23 @@
-' Stand-in for DevComponents.DotNetBar.ButtonItem: a button, optionally checkable, with a popup of sub-items.
-Imports System.Drawing
+' Stand-in for DevComponents.DotNetBar.ButtonItem: a bar button item, checkable, bound to a
+' command, with a popup of sub-items.
 Imports System.Windows.Forms
 
 Namespace DevComponents.DotNetBar
     Public Class ButtonItem
         Inherits BaseItem
+        Implements ICommandSource
 
-        Public Property ButtonStyle As eButtonStyle
-        Public Property ImageFixedSize As Size
-        Public Property ImagePosition As eImagePosition
-        Public Property FixedSize As Size
-        Public Property SplitButton As Boolean
-        Public Property SubItemsExpandWidth As Integer
-        Public Property RibbonWordWrap As Boolean
-        Public Property AutoCheckOnClick As Boolean
-        Public Property Expanded As Boolean
+        Public Event CheckedChanged As System.EventHandler
+        Public Event PopupShowing As EventHandler
+        Public Event PopupClose As EventHandler
+
+        Public Sub New()
+        End Sub
+
+        Public Sub New(ByVal name As String, Optional ByVal text As String = "")
+            Me.Name = name
+            Me.Text = text
+        End Sub
 
         Private _checked As Boolean
         Public Property Checked As Boolean
@@ -24,24 +27,35 @@ Namespace DevComponents.DotNetBar
             Set(ByVal value As Boolean)
                 If _checked = value Then Return
                 _checked = value
-                RaiseEvent CheckedChanged(Me, EventArgs.Empty)
+                RaiseEvent CheckedChanged(Me, System.EventArgs.Empty)
             End Set
         End Property
 
-        Public Event CheckedChanged As EventHandler
-        Public Event PopupOpen As EventHandler(Of PopupOpenEventArgs)
-        Public Event PopupShowing As EventHandler
-        Public Event PopupClose As EventHandler
+        Public Property Command As Command Implements ICommandSource.Command
+        Public Property CommandParameter As Object Implements ICommandSource.CommandParameter
 
-        Public Overrides Sub PerformClick()
-            If Not Enabled Then Return
+        Protected Overrides Sub OnClick()
             If AutoCheckOnClick Then Checked = Not Checked
-            MyBase.PerformClick()
+            MyBase.OnClick()
+            If Command IsNot Nothing Then Command.Execute(Me)
         End Sub
+        Public Property ButtonStyle As eButtonStyle
+        Public Property ImageFixedSize As System.Drawing.Size
+        Public Property ImagePosition As eImagePosition
+        Public Property ImageSmall As System.Drawing.Image
+        Public Property OptionGroup As String = ""
+        Public ReadOnly Property Shortcuts As New ShortcutsCollection()
+        Public Property SplitButton As Boolean
+        Public Property UseSmallImage As Boolean
+        Public Property FixedSize As System.Drawing.Size
+        Public Property SubItemsExpandWidth As Integer
+        Public Property RibbonWordWrap As Boolean
+        Public Property AutoCheckOnClick As Boolean
+        Public Property Expanded As Boolean
 
         ''' <summary>Opens the popup of sub-items as the user does.</summary>
         Public Sub Popup()
-            RaiseEvent PopupOpen(Me, New PopupOpenEventArgs())
+            RaisePopupOpen()
             RaiseEvent PopupShowing(Me, EventArgs.Empty)
             Expanded = True
         End Sub
@@ -53,27 +67,11 @@ Namespace DevComponents.DotNetBar
         End Sub
 
         Protected Overrides Function CreateControl() As Control
-            Dim b As New Button With {.Text = Text, .AutoSize = True, .Name = Name}
+            Dim b As New Button With {.Text = Text, .AutoSize = True}
             AddHandler b.Click, Sub()
                                     If SubItems.Count > 0 AndAlso Not SplitButton Then Popup() Else PerformClick()
                                 End Sub
             Return b
         End Function
     End Class
-
-    Public Class PopupOpenEventArgs
-        Inherits EventArgs
-        Public Property Cancel As Boolean
-    End Class
-
-    Public Enum eButtonStyle
-        [Default]
-        ImageAndText
-        TextOnlyAlways
-    End Enum
-
-    Public Enum eImagePosition
-        Left
-        Top
-    End Enum
 End Namespace

@@ -1,11 +1,11 @@
-' Stand-in for DevComponents.DotNetBar.CheckBoxItem: a check box or radio button item.
+' Stand-in for DevComponents.DotNetBar.CheckBoxItem: a check box (or option button) item.
 Imports System.Windows.Forms
 
 Namespace DevComponents.DotNetBar
     Public Class CheckBoxItem
         Inherits BaseItem
 
-        Public Property CheckBoxStyle As eCheckBoxStyle
+        Public Event CheckedChanged As CheckBoxChangeEventHandler
 
         Private _checked As Boolean
         Public Property Checked As Boolean
@@ -25,13 +25,12 @@ Namespace DevComponents.DotNetBar
                 RaiseEvent CheckedChanged(Me, New CheckBoxChangeEventArgs With {.NewChecked = Me})
             End Set
         End Property
+        Public Property CheckBoxStyle As eCheckBoxStyle
+        Public Property Command As Command
 
-        Public Event CheckedChanged As CheckBoxChangeEventHandler
-
-        Public Overrides Sub PerformClick()
-            If Not Enabled Then Return
+        Protected Overrides Sub OnClick()
             Checked = If(CheckBoxStyle = eCheckBoxStyle.RadioButton, True, Not Checked)
-            MyBase.PerformClick()
+            MyBase.OnClick()
         End Sub
 
         Protected Overrides Function CreateControl() As Control
@@ -47,9 +46,4 @@ Namespace DevComponents.DotNetBar
         Inherits EventArgs
         Public Property NewChecked As CheckBoxItem
     End Class
-
-    Public Enum eCheckBoxStyle
-        CheckBox
-        RadioButton
-    End Enum
 End Namespace

@@ -1,4 +1,4 @@
-' Stand-in for DevComponents.DotNetBar.ComboBoxItem: a drop-down list of items.
+' Stand-in for DevComponents.DotNetBar.ComboBoxItem: a combo box item of a bar (items, selected index).
 Imports System.Windows.Forms
 
 Namespace DevComponents.DotNetBar
@@ -60,5 +60,7 @@ Namespace DevComponents.DotNetBar
             AddHandler c.SelectedIndexChanged, Sub() SelectedIndex = c.SelectedIndex
             Return c
         End Function
+        Public Property DropDownWidth As Integer
+        Public Property Stretch As Boolean
     End Class
 End Namespace

@@ -1,38 +1,22 @@
-' Stand-in for DevComponents.DotNetBar.ElementStyle: the look of an item's background or title.
+' Stand-in for DevComponents.DotNetBar.ElementStyle: the look of a control's background (kept, not drawn).
 Namespace DevComponents.DotNetBar
     Public Class ElementStyle
+        Public Property [Class] As String = ""
         Public Property CornerType As eCornerType
-        Public Property MarginLeft As Integer
+        Public Property BackColor As System.Drawing.Color
+        Public Property BorderColor As System.Drawing.Color
+        Public Property BorderBottom As eStyleBorderType
+        Public Property BorderLeft As eStyleBorderType
+        Public Property BorderRight As eStyleBorderType
+        Public Property BorderTop As eStyleBorderType
+        Public Property BorderBottomWidth As Integer
+        Public Property BorderLeftWidth As Integer
+        Public Property BorderRightWidth As Integer
+        Public Property BorderTopWidth As Integer
         Public Property PaddingBottom As Integer
         Public Property PaddingLeft As Integer
         Public Property PaddingRight As Integer
         Public Property PaddingTop As Integer
-        Public Property Alignment As System.Drawing.StringAlignment
-        Public Property GradientAngle As Integer
-        Public Property BackColor1 As New ElementColor()
-        Public Property BackColor2 As New ElementColor()
-        Public Property BorderColor As New ElementColor()
-        Public Property ForeColor As New ElementColor()
+        Public Property MarginLeft As Integer
     End Class
-
-    Public Class ElementColor
-        Public Property Color As System.Drawing.Color
-        Public Property ColorSchemePart As eColorSchemePart
-    End Class
-
-    Public Enum eCornerType
-        Square
-        Rounded
-    End Enum
-
-    Public Enum eColorSchemePart
-        None
-        PanelBackground
-        PanelBorder
-        PanelText
-    End Enum
-
-    Public Enum eDotNetBarStyle
-        StyleManagerControlled
-    End Enum
 End Namespace

@@ -1,6 +1,8 @@
-' Stand-in for DevComponents.DotNetBar.ItemContainer: a group of items laid out in a row or column.
+' Stand-in for DevComponents.DotNetBar.ItemContainer: an item that groups items.
 Namespace DevComponents.DotNetBar
     Public Class ItemContainer
         Inherits BaseItem
+        Public Property HorizontalItemAlignment As eHorizontalItemsAlignment
+        Public Property Style As eDotNetBarStyle
     End Class
 End Namespace

@@ -1,13 +1,10 @@
-' Stand-in for DevComponents.DotNetBar.PanelEx: a styled panel.
-Imports System.Drawing
-
+' Stand-in for DevComponents.DotNetBar.PanelEx: a panel.
 Namespace DevComponents.DotNetBar
     Public Class PanelEx
         Inherits System.Windows.Forms.Panel
-
+        Public Property CanvasColor As System.Drawing.Color
+        Public Property DisabledBackColor As System.Drawing.Color
         Public Property ColorSchemeStyle As eDotNetBarStyle
-        Public Property CanvasColor As Color
-        Public Property DisabledBackColor As Color
-        Public Property Style As New ElementStyle()
+        Public ReadOnly Property Style As New ItemStyle()
     End Class
 End Namespace

@@ -1,30 +1,19 @@
-' Stand-in for DevComponents.DotNetBar.SuperTooltipInfo: the header, body and image of a tooltip.
-Imports System.Drawing
-
+' Stand-in for DevComponents.DotNetBar.SuperTooltipInfo: a tooltip's title, body and image.
 Namespace DevComponents.DotNetBar
     Public Class SuperTooltipInfo
-        Public Property HeaderText As String
-        Public Property FooterText As String
-        Public Property BodyText As String
-        Public Property BodyImage As Image
-        Public Property FooterImage As Image
-        Public Property Color As eTooltipColor
-
         Public Sub New()
         End Sub
 
-        Public Sub New(ByVal header As String, ByVal footer As String, ByVal body As String, ByVal bodyImage As Image, ByVal footerImage As Image, ByVal color As eTooltipColor)
-            HeaderText = header
-            FooterText = footer
-            BodyText = body
-            BodyImage = bodyImage
-            FooterImage = footerImage
-            Me.Color = color
+        Public Sub New(ByVal headerText As String, ByVal footerText As String, ByVal bodyText As String, ByVal bodyImage As System.Drawing.Image, ByVal footerImage As System.Drawing.Image, ByVal color As Object)
+            Me.HeaderText = headerText
+            Me.FooterText = footerText
+            Me.BodyText = bodyText
+            Me.BodyImage = bodyImage
         End Sub
-    End Class
 
-    Public Enum eTooltipColor
-        [Default]
-        Gray
-    End Enum
+        Public Property HeaderText As String
+        Public Property FooterText As String
+        Public Property BodyText As String
+        Public Property BodyImage As System.Drawing.Image
+    End Class
 End Namespace

@@ -25,10 +25,14 @@ Namespace QuavoFen.IQL.Align
         ''' <summary>The shift within the radius around (dx0, dy0) with the best correlation, and that correlation.</summary>
         Friend Function BestShift(ByVal a As McFrame, ByVal b As McFrame, ByVal dx0 As Integer, ByVal dy0 As Integer, ByVal rx As Integer, ByVal ry As Integer, ByVal minArea As Integer, ByRef rank As Double) As LONGPOINT
             Dim best As New LONGPOINT With {.x = dx0, .y = dy0}
+            Dim ga As Single() = a.GrayValues(), gb As Single() = b.GrayValues()
+            Dim wa As Integer = a.ParentImage.Width, wb As Integer = b.ParentImage.Width
+            Dim fa As Func(Of Integer, Integer, Single) = Function(x, y) ga(y * wa + x)
+            Dim fb As Func(Of Integer, Integer, Single) = Function(x, y) gb(y * wb + x)
             rank = -2
             For dy As Integer = dy0 - ry To dy0 + ry
                 For dx As Integer = dx0 - rx To dx0 + rx
-                    Dim c As Double = Ncc(AddressOf a.Gray, a.ParentImage.Width, a.ParentImage.Height, AddressOf b.Gray, b.ParentImage.Width, b.ParentImage.Height, dx, dy, minArea)
+                    Dim c As Double = Ncc(fa, wa, a.ParentImage.Height, fb, wb, b.ParentImage.Height, dx, dy, minArea)
                     If c > rank Then
                         rank = c
                         best = New LONGPOINT With {.x = dx, .y = dy}

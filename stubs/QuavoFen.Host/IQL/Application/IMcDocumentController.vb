@@ -4,6 +4,9 @@ Namespace QuavoFen.IQL.Application
         Enum mcDocumentControllerMode
             mcdcModeOpen = 0
             mcdcModeSave = 1
+            Load = 0
+            mcDocumentControllerModeRead = 0
+            mcDocumentControllerModeWrite = 1
         End Enum
         Enum mcDocumentControllerPriority
             mcdcLow = 0

@@ -162,16 +162,23 @@ Namespace QuavoFen.IQL.Application
         End Function
 
         ''' <summary>Writes the active parameters as lines of script code.</summary>
-        Public Overridable Sub SaveParametersAsCode(ByVal writer As IO.TextWriter, ByVal tabs As String, Optional ByVal Flags As RecordingFlags = 0)
+        Public Overridable Sub SaveParametersAsCode(ByVal writer As System.IO.TextWriter, ByVal tabs As String, Optional ByVal Flags As RecordingFlags = 0)
             For Each p As PropertyDescriptor In ParameterDescriptors()
                 If IsPropertyActive(p.Name) Then SaveParameterAsCode(writer, tabs, p, Flags)
             Next
         End Sub
 
         ''' <summary>Writes one parameter as a line of script code.</summary>
-        Public Overridable Sub SaveParameterAsCode(ByVal writer As IO.TextWriter, ByVal tabs As String, ByVal p As PropertyDescriptor, Optional ByVal Flags As RecordingFlags = 0)
+        Public Overridable Sub SaveParameterAsCode(ByVal writer As System.IO.TextWriter, ByVal tabs As String, ByVal p As PropertyDescriptor, Optional ByVal Flags As RecordingFlags = 0)
             writer.WriteLine(tabs + "{0}.{1} = {2}", InstanceName, p.Name, p.GetValue(Me))
         End Sub
+
+        Public Property ImageSmall As System.Drawing.Image
+
+        ''' <summary>The McCommand behind an item's command (Nothing when it is not one).</summary>
+        Public Shared Function FromCommand(ByVal command As DevComponents.DotNetBar.Command) As McCommand
+            Return TryCast(command, McCommand)
+        End Function
     End Class
 
     ''' <summary>The commands of the application, by name.</summary>

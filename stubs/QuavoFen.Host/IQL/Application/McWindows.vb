@@ -1,34 +1,44 @@
-' Stand-in for the host's document windows: each shows a document through the view that a
-' connected document controller makes for it, in a child window of the main form.
+' Stand-in for the host's document windows: adds a window for a view, finds windows by title
+' (the image's name), docks one to a side, and asks before a window closes. A document's window
+' shows the view a connected document controller makes for it; the active window's document is
+' the application's active document.
 Imports System.Windows.Forms
 
 Namespace QuavoFen.IQL.Application
     Public Class McWindows
-        Implements IEnumerable(Of Interop.McWindow)
+        Implements IEnumerable
 
-        Public Enum mcTabLocation
-            mcDefault = 0
-        End Enum
+        Public Delegate Sub BeforeCloseEventHandler(ByVal Window As Interop.IMcWindow, ByRef bCancel As Boolean)
+        Public Event BeforeClose As BeforeCloseEventHandler
 
         Private ReadOnly _app As McApplication
-        Private ReadOnly _items As New List(Of Interop.McWindow)
-        Private _active As Interop.McWindow
+        Private ReadOnly _items As New List(Of McWindow)
 
         Friend Sub New(ByVal app As McApplication)
             _app = app
         End Sub
 
-        ''' <summary>The window that shows the document (or image), or Nothing.</summary>
-        Default Public ReadOnly Property Item(ByVal document As Object) As Interop.McWindow
-            Get
-                Return _items.FirstOrDefault(Function(w) w.Document Is document OrElse w.Document.Data Is document)
-            End Get
-        End Property
+        Public Function Add(ByVal view As IMcDocumentView) As McWindow
+            Dim v As QuavoFen.IQL.Display.Viewer.McView = TryCast(view.Control, QuavoFen.IQL.Display.Viewer.McView)
+            Dim title As String = If(v IsNot Nothing AndAlso v.ImageToDisplay IsNot Nothing, v.ImageToDisplay.Name, "")
+            Dim w As New McWindow(view, title)
+            _items.Add(w)
+            AddHandler w.FormClosing, Sub(s, e)
+                                          Dim cancel As Boolean = False
+                                          RaiseEvent BeforeClose(w, cancel)
+                                          e.Cancel = cancel
+                                      End Sub
+            AddHandler w.FormClosed, Sub() _items.Remove(w)
+            Dim main As Form = _app.MainForm
+            If main IsNot Nothing AndAlso main.IsMdiContainer Then w.MdiParent = main
+            w.Show()
+            Return w
+        End Function
 
-        ''' <summary>The window by its name.</summary>
-        Default Public ReadOnly Property Item(ByVal name As String, ByVal index As Integer) As Interop.McWindow
+        ''' <summary>The window whose title is this name (Nothing when there is none).</summary>
+        Default Public ReadOnly Property Item(ByVal name As String, Optional ByVal index As Integer = -1) As McWindow
             Get
-                Return _items.FirstOrDefault(Function(w) w.Name = name)
+                Return _items.FirstOrDefault(Function(w) w.Text = name)
             End Get
         End Property
 
@@ -38,55 +48,71 @@ Namespace QuavoFen.IQL.Application
             End Get
         End Property
 
+        ''' <summary>Docks a window to a side of the main window; the bar stands for the dock site.</summary>
+        Public Function DockWindow(ByVal window As McWindow, ByVal side As DevComponents.DotNetBar.eDockSide, ByVal bar As DevComponents.DotNetBar.Bar) As DevComponents.DotNetBar.Bar
+            If bar Is Nothing Then bar = New DevComponents.DotNetBar.Bar()
+            window.Tag = side
+            Return bar
+        End Function
+
+        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return _items.GetEnumerator()
+        End Function
+
+        Public Enum mcTabLocation
+            mcDefault = 0
+        End Enum
+
+        Private _active As McWindow
+
+        ''' <summary>The window that shows the document (or image), or Nothing.</summary>
+        Default Public ReadOnly Property Item(ByVal document As Object) As McWindow
+            Get
+                Return _items.FirstOrDefault(Function(w) w.Document IsNot Nothing AndAlso (w.Document Is document OrElse w.Document.Data Is document))
+            End Get
+        End Property
+
         ''' <summary>Opens a window on the document with the named view (or the best the controllers give) and activates it.</summary>
-        Public Function Add(ByVal document As IMcDocument, Optional ByVal view As String = "", Optional ByVal activate As Boolean = True, Optional ByVal location As mcTabLocation = mcTabLocation.mcDefault) As Interop.McWindow
+        Public Function Add(ByVal document As IMcDocument, Optional ByVal view As String = "", Optional ByVal activate As Boolean = True, Optional ByVal location As mcTabLocation = mcTabLocation.mcDefault) As McWindow
             Dim v As IMcDocumentView = Nothing
             For Each c As IMcDocumentController In _app.AddIns.Connected.Select(Function(a) TryCast(a.Object, IMcDocumentController)).Where(Function(x) x IsNot Nothing).OrderByDescending(Function(x) x.Priority)
                 v = c.CreateDocumentView(document, view)
                 If v IsNot Nothing Then Exit For
             Next
-            Dim ctl As Control = If(TryCast(v, Control), New PictureBox With {.SizeMode = PictureBoxSizeMode.Zoom, .Image = TryCast(document.Data, QuavoFen.IQL.Engine.McImage)?.ToBitmap()})
-            Dim w As New Interop.McWindow(document, v, ctl)
-            _items.Add(w)
-            If _app.MainForm IsNot Nothing Then
-                w.Form.MdiParent = _app.MainForm
-                AddHandler w.Form.Activated, Sub() ActivateWindow(w)
-                w.Form.Show()
-            End If
-            AddHandler w.Form.FormClosed, Sub() Remove(w)
+            If v Is Nothing Then v = _app.Controllers.CreateDocumentView(document.Data, view)
+            Dim w As McWindow = Add(v)
+            w.Text = document.DisplayName
+            w.Document = document
+            AddHandler w.Activated, Sub() ActivateWindow(w)
+            AddHandler w.FormClosed, Sub() Closed(w)
             If activate Then ActivateWindow(w)
             Return w
         End Function
 
         ''' <summary>Makes the window the active one: its document is the active document.</summary>
-        Public Sub ActivateWindow(ByVal w As Interop.McWindow)
+        Public Sub ActivateWindow(ByVal w As McWindow)
             If w Is _active Then Return
-            Dim old As Interop.McWindow = _active
+            Dim old As McWindow = _active
             _active = w
-            If old IsNot Nothing AndAlso old.View IsNot Nothing Then old.View.OnDeactivate(old.View, w.View)
+            If old IsNot Nothing Then old.DocumentView.OnDeactivate(old.DocumentView, w.DocumentView)
             _app.ActiveDocument = w.Document
-            If w.View IsNot Nothing Then w.View.OnActivate(If(old Is Nothing, Nothing, old.View), w.View)
+            w.DocumentView.OnActivate(If(old Is Nothing, Nothing, old.DocumentView), w.DocumentView)
         End Sub
 
-        Private Sub Remove(ByVal w As Interop.McWindow)
-            If Not _items.Remove(w) Then Return
+        Private Sub Closed(ByVal w As McWindow)
             If w Is _active Then
                 _active = Nothing
                 _app.ActiveDocument = Nothing
             End If
-            If w.View IsNot Nothing Then w.View.OnClose()
+            w.DocumentView.OnClose()
             If _items.All(Function(x) x.Document IsNot w.Document) Then
                 _app.Documents.Remove(w.Document.Data)
                 w.Document.OnClose()
             End If
         End Sub
 
-        Public Function GetEnumerator() As IEnumerator(Of Interop.McWindow) Implements IEnumerable(Of Interop.McWindow).GetEnumerator
-            Return _items.GetEnumerator()
-        End Function
-
-        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return GetEnumerator()
+        Public Function ToList() As List(Of McWindow)
+            Return _items.ToList()
         End Function
     End Class
 End Namespace

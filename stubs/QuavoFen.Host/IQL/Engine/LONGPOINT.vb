@@ -1,4 +1,4 @@
-' Stand-in for the engine's integer point.
+' Stand-in for the engine's point of two integers.
 Namespace QuavoFen.IQL.Engine
     Public Structure LONGPOINT
         Public x As Integer

@@ -1,108 +1,237 @@
-' Stand-in for the engine's image: frames of ARGB pixels, opened from ordinary image files.
-' It is also the document an image window shows.
+' Stand-in for the engine's image: it holds a bitmap's pixels per frame, opened from and saved to
+' ordinary image files (PNG, TIFF, BMP, JPEG; a multi-page TIFF or GIF gives several frames).
+' It is also the document an image window shows, and undoable (its pixels).
 Imports System.Drawing
 Imports System.Drawing.Imaging
 Imports QuavoFen.IQL.Application
 
 Namespace QuavoFen.IQL.Engine
+
     Public Class McImage
         Implements IMcDocument, IMcUndoable
 
-        Friend ReadOnly FrameList As New List(Of McFrame)
+        Private ReadOnly _frames As New List(Of Bitmap)
 
-        Public Sub New(ByVal name As String, ByVal width As Integer, ByVal height As Integer, ByVal frames As IEnumerable(Of Integer()))
-            Me.Name = name
-            Me.Width = width
-            Me.Height = height
-            For Each px As Integer() In frames
-                FrameList.Add(New McFrame(Me, px))
-            Next
+        Public Sub New()
         End Sub
 
-        ''' <summary>An image from the pages of an image file (a multi-page TIFF gives several frames).</summary>
-        Public Shared Function FromFile(ByVal fileName As String) As McImage
-            Using img As Image = Image.FromFile(fileName)
-                Dim pages As Integer = 1
-                Try
-                    pages = img.GetFrameCount(FrameDimension.Page)
-                Catch ex As Exception
-                End Try
-                Dim frames As New List(Of Integer())
-                For p As Integer = 0 To pages - 1
-                    If pages > 1 Then img.SelectActiveFrame(FrameDimension.Page, p)
-                    frames.Add(ReadPixels(New Bitmap(img)))
-                Next
-                Return New McImage(IO.Path.GetFileName(fileName), img.Width, img.Height, frames)
-            End Using
-        End Function
-
-        ''' <summary>An image of one frame from a bitmap.</summary>
-        Public Shared Function FromBitmap(ByVal name As String, ByVal bmp As Bitmap) As McImage
-            Return New McImage(name, bmp.Width, bmp.Height, New List(Of Integer()) From {ReadPixels(bmp)})
-        End Function
-
-        Private Shared Function ReadPixels(ByVal bmp As Bitmap) As Integer()
-            Dim px(bmp.Width * bmp.Height - 1) As Integer
-            Dim d As BitmapData = bmp.LockBits(New Rectangle(0, 0, bmp.Width, bmp.Height), ImageLockMode.ReadOnly, PixelFormat.Format32bppArgb)
-            For y As Integer = 0 To bmp.Height - 1
-                Runtime.InteropServices.Marshal.Copy(d.Scan0 + y * d.Stride, px, y * bmp.Width, bmp.Width)
+        ''' <summary>An image of the given frames (each copied as 32-bit ARGB).</summary>
+        Public Sub New(ByVal name As String, ByVal ParamArray frames As Bitmap())
+            Me.Name = name
+            For Each f As Bitmap In frames
+                _frames.Add(New Bitmap(f))
             Next
-            bmp.UnlockBits(d)
-            Return px
+            ResetRange()
+        End Sub
+
+        ''' <summary>Opens an image file: every page of a multi-page file is a frame.</summary>
+        Public Shared Function Open(ByVal fileName As String) As McImage
+            Dim img As New McImage()
+            Using src As Image = Image.FromFile(fileName)
+                Dim pages As Integer = 1
+                Dim dim0 As FrameDimension = Nothing
+                If src.FrameDimensionsList.Length > 0 Then
+                    dim0 = New FrameDimension(src.FrameDimensionsList(0))
+                    pages = Math.Max(1, src.GetFrameCount(dim0))
+                End If
+                For i As Integer = 0 To pages - 1
+                    If pages > 1 Then src.SelectActiveFrame(dim0, i)
+                    img._frames.Add(New Bitmap(src))
+                Next
+            End Using
+            img.FileName = fileName
+            img.Name = System.IO.Path.GetFileName(fileName)
+            img.ResetRange()
+            Return img
         End Function
+
+        ''' <summary>Writes the image to a file; the extension picks the format (a multi-frame TIFF keeps every frame).</summary>
+        Public Sub SaveAs(ByVal fileName As String)
+            Dim ext As String = System.IO.Path.GetExtension(fileName).ToLowerInvariant()
+            If (ext = ".tif" OrElse ext = ".tiff") AndAlso _frames.Count > 1 Then
+                Dim codec As ImageCodecInfo = ImageCodecInfo.GetImageEncoders().First(Function(c) c.FormatID = ImageFormat.Tiff.Guid)
+                Using ps As New EncoderParameters(1)
+                    ps.Param(0) = New EncoderParameter(Encoder.SaveFlag, CLng(EncoderValue.MultiFrame))
+                    _frames(0).Save(fileName, codec, ps)
+                    ps.Param(0) = New EncoderParameter(Encoder.SaveFlag, CLng(EncoderValue.FrameDimensionPage))
+                    For i As Integer = 1 To _frames.Count - 1
+                        _frames(0).SaveAdd(_frames(i), ps)
+                    Next
+                    ps.Param(0) = New EncoderParameter(Encoder.SaveFlag, CLng(EncoderValue.Flush))
+                    _frames(0).SaveAdd(ps)
+                End Using
+            Else
+                _frames(ActiveFrameIndex).Save(fileName, FormatOf(ext))
+            End If
+            FileName = fileName
+            Name = System.IO.Path.GetFileName(fileName)
+            Modified = False
+        End Sub
+
+        Public Shared Function FormatOf(ByVal ext As String) As ImageFormat
+            Select Case ext.TrimStart("*"c, "."c).ToLowerInvariant()
+                Case "tif", "tiff" : Return ImageFormat.Tiff
+                Case "bmp" : Return ImageFormat.Bmp
+                Case "jpg", "jpeg" : Return ImageFormat.Jpeg
+                Case "gif" : Return ImageFormat.Gif
+                Case Else : Return ImageFormat.Png
+            End Select
+        End Function
+
+        ''' <summary>The pixels of each frame.</summary>
+        Public ReadOnly Property Bitmaps As List(Of Bitmap)
+            Get
+                Return _frames
+            End Get
+        End Property
+
+        Public Property Name As String = ""
+        Public Property FileName As String = ""
+        Public Property Modified As Boolean
+        Public Property ActiveFrameIndex As Integer
+
+        Public Property DisplayName As String
+            Get
+                Return Name
+            End Get
+            Set(ByVal value As String)
+                Name = value
+            End Set
+        End Property
+
+        Public ReadOnly Property FrameCount As Integer
+            Get
+                Return _frames.Count
+            End Get
+        End Property
+
+        Public ReadOnly Property Width As Integer
+            Get
+                Return If(_frames.Count = 0, 0, _frames(0).Width)
+            End Get
+        End Property
+
+        Public ReadOnly Property Height As Integer
+            Get
+                Return If(_frames.Count = 0, 0, _frames(0).Height)
+            End Get
+        End Property
+
+        Public ReadOnly Property Properties As New McProperties()
+        Public ReadOnly Property LookupTable As New McLookupTable()
+        Public Property RangeMin As Double
+        Public Property RangeMax As Double = 255
+        Public Property SpatialCalibration As Calibrations.McSpatialCalib
+
+        ''' <summary>The display lookup tables (one for the stand-in): the same object as LookupTable.</summary>
+        Public ReadOnly Property LookupTables As McLookupTable
+            Get
+                Return LookupTable
+            End Get
+        End Property
+
+        ''' <summary>Sets the range and the display levels to the full 8-bit range of the pixels.</summary>
+        Public Sub ResetRange()
+            LookupTable.BlackLevel = 0
+            LookupTable.WhiteLevel = 255
+            RangeMin = 0
+            RangeMax = 255
+        End Sub
+
+        Private ReadOnly _frameObjects As New Dictionary(Of Integer, McFrame)
+
+        ''' <summary>The date of each frame (the file's time when opened, else the creation time).</summary>
+        Public ReadOnly Property FrameDates As New List(Of DateTime)
+
+        ''' <summary>A frame by index; a negative index is the active frame.</summary>
+        Public ReadOnly Property Frame(ByVal index As Integer) As McFrame
+            Get
+                If index < 0 Then index = ActiveFrameIndex
+                While FrameDates.Count < _frames.Count
+                    FrameDates.Add(If(String.IsNullOrEmpty(FileName), DateTime.UtcNow, System.IO.File.GetLastWriteTimeUtc(FileName)))
+                End While
+                If Not _frameObjects.ContainsKey(index) Then _frameObjects(index) = New McFrame(Me, index)
+                Return _frameObjects(index)
+            End Get
+        End Property
+
+        ''' <summary>The measurements on the image, as the measurement add-in writes and reads them.</summary>
+        Public ReadOnly Property MeasurementsData As New McImageMeasurementsData()
+        Public Property IntensityCalibration As Object
+        ''' <summary>The file stream that saves the image (its format and compression).</summary>
+        Public ReadOnly Property File As New QuavoFen.IQL.IO.McStream()
+        Public Property Closed As Boolean
+
+        ''' <summary>1 for grey pixels (all three colour values equal in every frame), else 3.</summary>
+        Public ReadOnly Property NumberOfChannels As Integer
+            Get
+                For Each b As Bitmap In _frames
+                    For y As Integer = 0 To b.Height - 1 Step Math.Max(1, b.Height \ 16)
+                        For x As Integer = 0 To b.Width - 1 Step Math.Max(1, b.Width \ 16)
+                            Dim c As Color = b.GetPixel(x, y)
+                            If c.R <> c.G OrElse c.G <> c.B Then Return 3
+                        Next
+                    Next
+                Next
+                Return 1
+            End Get
+        End Property
+
+        ''' <summary>A copy converted to the type (the stand-in keeps 8-bit pixels, so the copy has the same pixels).</summary>
+        Public Function ConvertEx(ByVal type As McImageType, Optional ByVal flags As mcImageConversionFlags = 0, Optional ByVal a As Object = Nothing, Optional ByVal b As Object = Nothing, Optional ByVal createFlags As mcImageCreateFlags = 0) As McImage
+            Return New McImage(Name, _frames.ToArray())
+        End Function
+
+        Public Sub Close()
+            Closed = True
+        End Sub
+
+        ''' <summary>Moves frames of this image (count, or all with a negative count) to another image at a position (the end when negative).</summary>
+        Public Sub MoveFrames(ByVal start As Integer, ByVal count As Integer, ByVal target As McImage, ByVal position As Integer)
+            If start < 0 Then start = 0
+            Dim n As Integer = If(count < 0, _frames.Count - start, Math.Min(count, _frames.Count - start))
+            Dim moved As List(Of Bitmap) = _frames.GetRange(start, n)
+            _frames.RemoveRange(start, n)
+            If position < 0 OrElse position > target._frames.Count Then position = target._frames.Count
+            target._frames.InsertRange(position, moved)
+        End Sub
+
+        ''' <summary>An image of one frame, a copy of the bitmap.</summary>
+        Public Sub New(ByVal bitmap As Bitmap)
+            Me.New("", bitmap)
+        End Sub
+
+        ''' <summary>An image from frames of ARGB pixels, row by row.</summary>
+        Public Sub New(ByVal name As String, ByVal width As Integer, ByVal height As Integer, ByVal frames As IEnumerable(Of Integer()))
+            Me.Name = name
+            For Each px As Integer() In frames
+                _frames.Add(New Bitmap(width, height, PixelFormat.Format32bppArgb))
+                Frame(_frames.Count - 1).Pixels = px
+            Next
+            ResetRange()
+        End Sub
 
         ''' <summary>The frame as a bitmap, shown through the image's lookup table.</summary>
         Public Function ToBitmap(Optional ByVal frame As Integer = 0) As Bitmap
             Dim lut As McLookupTable = LookupTables(0)
-            Dim src As Integer() = FrameList(frame).Pixels
-            Dim px(src.Length - 1) As Integer
-            For i As Integer = 0 To src.Length - 1
-                Dim c As Integer = src(i)
-                px(i) = (c And &HFF000000) Or (lut.Map((c >> 16) And 255) << 16) Or (lut.Map((c >> 8) And 255) << 8) Or lut.Map(c And 255)
+            Dim px As Integer() = Me.Frame(frame).Pixels
+            For i As Integer = 0 To px.Length - 1
+                Dim c As Integer = px(i)
+                px(i) = (c And &HFF000000) Or (CInt(lut.Map((c >> 16) And 255)) << 16) Or (CInt(lut.Map((c >> 8) And 255)) << 8) Or lut.Map(c And 255)
             Next
-            Dim bmp As New Bitmap(Width, Height, PixelFormat.Format32bppArgb)
-            Dim d As BitmapData = bmp.LockBits(New Rectangle(0, 0, Width, Height), ImageLockMode.WriteOnly, PixelFormat.Format32bppArgb)
-            For y As Integer = 0 To Height - 1
-                Runtime.InteropServices.Marshal.Copy(px, y * Width, d.Scan0 + y * d.Stride, Width)
-            Next
-            bmp.UnlockBits(d)
-            Return bmp
+            Dim b As New McImage(Name, Width, Height, New List(Of Integer()) From {px})
+            Return b.Bitmaps(0)
         End Function
 
-        Public Property Name As String
-        Public ReadOnly Property Width As Integer
-        Public ReadOnly Property Height As Integer
-        Public ReadOnly Property Properties As New McProperties()
         Public ReadOnly Property Type As New McImageType()
-        Public ReadOnly Property LookupTables As New IMcLookupTables2() From {New McLookupTable()}
-        Public Property SpatialCalibration As QuavoFen.IQL.Calibrations.McSpatialCalib
-        Public Property ActiveFrameIndex As Integer
         Public Property UseActiveFrameRange As Boolean
         Public Property ActiveFrameRange As Object
 
-        Public ReadOnly Property FrameCount As Integer
-            Get
-                Return FrameList.Count
-            End Get
-        End Property
-
-        Public ReadOnly Property Frame(ByVal index As Integer) As McFrame
-            Get
-                Return FrameList(index)
-            End Get
-        End Property
-
         ''' <summary>All frames, or those whose indices the selection holds.</summary>
         Public Function Frames(Optional ByVal selection As Object = Nothing) As McFrames
-            If selection Is Nothing Then Return New McFrames(FrameList)
-            Return New McFrames(CType(selection, IEnumerable).Cast(Of Object)().Select(Function(i) FrameList(CInt(i))))
+            If selection Is Nothing Then Return New McFrames(Enumerable.Range(0, FrameCount).Select(Function(i) Frame(i)))
+            Return New McFrames(CType(selection, IEnumerable).Cast(Of Object)().Select(Function(i) Frame(CInt(i))))
         End Function
-
-        ReadOnly Property DisplayName As String Implements IMcDocument.DisplayName
-            Get
-                Return Name
-            End Get
-        End Property
 
 #Region "IMcDocument"
         Public Event PropertyChanged As IMcDocument.PropertyChangedEventHandler Implements IMcDocument.PropertyChanged
@@ -125,10 +254,28 @@ Namespace QuavoFen.IQL.Engine
             End Get
         End Property
 
-        Public Property FileName As String Implements IMcDocument.FileName
-        Public Property Modified As Boolean Implements IMcDocument.Modified
+        Private ReadOnly Property DocDisplayName As String Implements IMcDocument.DisplayName
+            Get
+                Return Name
+            End Get
+        End Property
 
-        Private ReadOnly Property DocumentName As String Implements IMcDocument.Name
+        Private ReadOnly Property DocFileName As String Implements IMcDocument.FileName
+            Get
+                Return FileName
+            End Get
+        End Property
+
+        Private Property DocModified As Boolean Implements IMcDocument.Modified
+            Get
+                Return Modified
+            End Get
+            Set(ByVal value As Boolean)
+                Modified = value
+            End Set
+        End Property
+
+        Private ReadOnly Property DocName As String Implements IMcDocument.Name
             Get
                 Return Name
             End Get
@@ -144,9 +291,11 @@ Namespace QuavoFen.IQL.Engine
         End Sub
 
         Private Sub Save() Implements IMcDocument.Save
+            If FileName <> "" Then SaveAs(FileName)
         End Sub
 
-        Private Sub SaveAs(Optional ByVal filename As String = "") Implements IMcDocument.SaveAs
+        Private Sub DocSaveAs(Optional ByVal filename As String = "") Implements IMcDocument.SaveAs
+            SaveAs(If(filename = "", Me.FileName, filename))
         End Sub
 
         Public ReadOnly Property UndoStack As New McUndoStack() Implements IMcDocument.UndoStack
@@ -171,21 +320,22 @@ Namespace QuavoFen.IQL.Engine
             Return False
         End Function
 
-        Private Sub Add(ByVal document As IMcDocument, Optional ByVal selection As Integer() = Nothing, Optional ByVal backup As Boolean = True) Implements IMcDocument.Add
+        Private Sub AddDocument(ByVal document As IMcDocument, Optional ByVal selection As Integer() = Nothing, Optional ByVal backup As Boolean = True) Implements IMcDocument.Add
         End Sub
 #End Region
 
 #Region "IMcUndoable: the pixels of every frame"
         Private Sub Backup(ByRef BackupTo As Object, ByRef Context As Object, ByVal StateID As Integer, ByRef Operation As Integer, ByVal IsUndoState As Integer) Implements IMcUndoable.Backup
-            BackupTo = FrameList.Select(Function(f) CType(f.Pixels.Clone(), Integer())).ToList()
+            BackupTo = _frames.Select(Function(b) New Bitmap(b)).ToList()
         End Sub
 
         Private Sub Restore(ByVal RestoreFrom As Object, ByVal Context As Object, ByVal StateID As Integer, ByVal Operation As Integer, ByVal IsUndoState As Integer) Implements IMcUndoable.Restore
-            Dim px As List(Of Integer()) = CType(RestoreFrom, List(Of Integer()))
-            For i As Integer = 0 To Math.Min(px.Count, FrameList.Count) - 1
-                FrameList(i).Pixels = CType(px(i).Clone(), Integer())
+            Dim saved As List(Of Bitmap) = CType(RestoreFrom, List(Of Bitmap))
+            For i As Integer = 0 To Math.Min(saved.Count, _frames.Count) - 1
+                _frames(i) = New Bitmap(saved(i))
             Next
         End Sub
 #End Region
     End Class
+
 End Namespace

@@ -1,9 +1,30 @@
-' Stand-in for the engine's image type: pixel layout of an image (ARGB, 8 bits a channel, here).
+' Stand-in for the host engine's pixel type of an image: organisation, data type, colour
+' interpretation, bits per channel and channels. The stand-in keeps 8 or 16 bits per channel.
 Namespace QuavoFen.IQL.Engine
     Public Class McImageType
-        Public ReadOnly Property BitsPerChannel As Integer = 8
+        Public Property Organization As mcOrganization
+        Public Property DataType As mcPixelDataType
+        Public Property Interpretation As mcInterpretation
+        Public Property BitsPerChannel As Integer = 8
+        Public Property NumberOfChannels As Integer = 1
+
+        Public Sub Initialize(ByVal organization As mcOrganization, ByVal dataType As mcPixelDataType, ByVal interpretation As mcInterpretation, ByVal bits As Integer, ByVal channels As Integer)
+            Me.Organization = organization
+            Me.DataType = dataType
+            Me.Interpretation = interpretation
+            BitsPerChannel = bits
+            NumberOfChannels = channels
+        End Sub
+
+        ''' <summary>True when the other type has the same pixel layout.</summary>
         Public Function IsEquivalent(ByVal other As McImageType) As Boolean
-            Return other IsNot Nothing AndAlso other.BitsPerChannel = BitsPerChannel
+            Return other IsNot Nothing AndAlso other.BitsPerChannel = BitsPerChannel AndAlso other.NumberOfChannels = NumberOfChannels
         End Function
+
+        Public ReadOnly Property IsValid As Boolean
+            Get
+                Return (BitsPerChannel = 8 OrElse BitsPerChannel = 16) AndAlso (NumberOfChannels = 1 OrElse NumberOfChannels = 3)
+            End Get
+        End Property
     End Class
 End Namespace

@@ -1,66 +1,51 @@
-' Stand-in for the engine's open images.
+' Stand-in for the host's McImages: the open images; it announces changes of their properties.
 Namespace QuavoFen.IQL.Engine
     Public Class McImages
-        Implements IEnumerable(Of McImage)
+        Inherits System.Collections.ObjectModel.Collection(Of McImage)
 
-        Private ReadOnly _items As New List(Of McImage)
+        ''' <summary>The property code of a change of an image's spatial calibration.</summary>
+        Public Const PropertySpatialCalibration As Integer = 9000
 
+        Public Event PropertyChanged(ByVal Image As McImage, ByVal iProperty As Integer)
         Public Event [New](ByVal Image As McImage, ByVal CreationFlags As Integer)
-        Public Event Open(ByVal Image As McImage, ByVal Stream As Object, ByVal CreationFlags As Integer)
         Public Event Close(ByVal Image As McImage)
 
-        ''' <summary>A new black image of the given size and frame count.</summary>
-        Public Function Add(ByVal name As String, ByVal width As Integer, ByVal height As Integer, Optional ByVal frames As Integer = 1, Optional ByVal type As Object = Nothing, Optional ByVal flags As McImageCreateFlags = McImageCreateFlags.mciTypeDefault) As McImage
-            Dim px As New List(Of Integer())
-            For i As Integer = 1 To frames
-                px.Add(Enumerable.Repeat(CInt(&HFF000000), width * height).ToArray())
-            Next
-            Dim img As New McImage(name, width, height, px)
-            _items.Add(img)
-            RaiseEvent [New](img, flags)
-            Return img
+        ''' <summary>Opens an image file (PNG, TIFF, BMP, JPEG) as a new image.</summary>
+        Public Function Open(ByVal fileName As String) As McImage
+            Dim bmp As System.Drawing.Bitmap
+            Using src As New System.Drawing.Bitmap(fileName)
+                bmp = New System.Drawing.Bitmap(src)
+            End Using
+            Dim im As New McImage(bmp) With {.Name = System.IO.Path.GetFileName(fileName), .FileName = fileName}
+            Add(im)
+            ' An opened image is a document of the application.
+            If QuavoFen.IQL.Application.McApplication.ThisApplication IsNot Nothing Then QuavoFen.IQL.Application.McApplication.ThisApplication.Documents(im) = im
+            Return im
         End Function
 
-        ''' <summary>Adds an image made elsewhere (an operation's result); it is a document of the application.</summary>
-        Public Function Add(ByVal image As McImage) As McImage
-            _items.Add(image)
-            QuavoFen.IQL.Application.McApplication.ThisApplication.Documents(image) = image
-            RaiseEvent [New](image, 0)
-            Return image
-        End Function
-
-        ''' <summary>Opens an image file; it is a document of the application.</summary>
-        Public Function OpenFile(ByVal fileName As String) As McImage
-            Dim img As McImage = McImage.FromFile(fileName)
-            img.FileName = fileName
-            _items.Add(img)
-            QuavoFen.IQL.Application.McApplication.ThisApplication.Documents(img) = img
-            RaiseEvent Open(img, Nothing, 0)
-            Return img
-        End Function
-
-        Public Sub Remove(ByVal image As McImage)
-            If _items.Remove(image) Then RaiseEvent Close(image)
+        Public Sub OnPropertyChanged(ByVal image As McImage, ByVal iProperty As Integer)
+            RaiseEvent PropertyChanged(image, iProperty)
         End Sub
 
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _items.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(ByVal index As Integer) As McImage
-            Get
-                Return _items(index)
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator(Of McImage) Implements IEnumerable(Of McImage).GetEnumerator
-            Return _items.GetEnumerator()
+        ''' <summary>Adds a new black image of the size, frames and quick type (grey or colour).</summary>
+        Public Overloads Function Add(ByVal name As String, ByVal width As Integer, ByVal height As Integer, ByVal frames As Integer, ByVal quickType As mcImageQuickTypes, Optional ByVal flags As mcImageCreateFlags = 0) As McImage
+            Dim im As New McImage() With {.Name = name}
+            For i As Integer = 1 To Math.Max(1, frames)
+                im.Bitmaps.Add(New System.Drawing.Bitmap(Math.Max(1, width), Math.Max(1, height)))
+            Next
+            Add(im)
+            Return im
         End Function
 
-        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return GetEnumerator()
-        End Function
+        Protected Overrides Sub InsertItem(ByVal index As Integer, ByVal item As McImage)
+            MyBase.InsertItem(index, item)
+            RaiseEvent [New](item, 0)
+        End Sub
+
+        Protected Overrides Sub RemoveItem(ByVal index As Integer)
+            Dim im As McImage = Me(index)
+            MyBase.RemoveItem(index)
+            RaiseEvent Close(im)
+        End Sub
     End Class
 End Namespace

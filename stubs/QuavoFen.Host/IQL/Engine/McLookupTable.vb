@@ -1,28 +1,77 @@
-' Stand-in for the engine's display lookup table: black and white levels and gamma of one image.
+' Stand-in for the engine's display lookup table: brightness, contrast, gamma, black and white
+' levels and a display tint; Realize maps a grey value through them.
 Namespace QuavoFen.IQL.Engine
+
     Public Class McLookupTable
+        Implements IMcLookupTablesEx
+        Implements IMcLookupTable2
+        Implements IMcLookupTables2
+
+        Public Property Brightness As Integer = 50
+        Public Property Contrast As Integer = 50
+        Public Property Gamma As Double = 1.0
         Public Property BlackLevel As Double = 0
         Public Property WhiteLevel As Double = 255
-        Public Property Gamma As Double = 1
+        Public Property DisplayTint As Integer = -1 Implements IMcLookupTablesEx.DisplayTint
 
-        ''' <summary>Back to the linear table of the full range.</summary>
-        Public Sub Reset(Optional ByVal mode As McLutResetMode = McLutResetMode.mcLutResetModeLinearBoth)
-            BlackLevel = 0
-            WhiteLevel = 255
-            Gamma = 1
+        Private _map As Byte()
+
+        ''' <summary>Builds the 256-entry map from the current settings.</summary>
+        Public Sub Realize()
+            Dim m(255) As Byte
+            Dim span As Double = Math.Max(1, WhiteLevel - BlackLevel)
+            For v As Integer = 0 To 255
+                Dim t As Double = Math.Min(1, Math.Max(0, (v - BlackLevel) / span))
+                t = Math.Pow(t, 1 / Math.Max(0.01, Gamma))
+                t = (t - 0.5) * Math.Tan((Contrast / 100.0) * Math.PI / 2) + 0.5 + (Brightness - 50) / 100.0
+                m(v) = CByte(Math.Min(255, Math.Max(0, Math.Round(t * 255))))
+            Next
+            _map = m
         End Sub
 
-        ''' <summary>The display value of a pixel value.</summary>
-        Public Function Map(ByVal v As Integer) As Integer
-            Dim t As Double = (v - BlackLevel) / Math.Max(1, WhiteLevel - BlackLevel)
-            t = Math.Min(1, Math.Max(0, t))
-            Return CInt(255 * Math.Pow(t, 1 / Gamma))
+        ''' <summary>The display value of a grey value.</summary>
+        Public Function Map(ByVal value As Integer) As Byte
+            If _map Is Nothing Then Realize()
+            Return _map(Math.Min(255, Math.Max(0, value)))
         End Function
 
-        Public Property Realized As Boolean
+        ''' <summary>Whether the black and white levels are used.</summary>
+        Public Property EnableBWLevels As Boolean = True
 
-        Public Sub Realize()
-            Realized = True
+        ''' <summary>Back to the full range: black 0, white 255, neutral brightness, contrast and gamma.</summary>
+        Public Sub Reset(Optional ByVal mode As mcLutResetMode = mcLutResetMode.mcLutResetSegments)
+            BlackLevel = 0
+            WhiteLevel = 255
+            Brightness = 50
+            Contrast = 50
+            Gamma = 1.0
+            _map = Nothing
         End Sub
+
+        ''' <summary>The table of a channel group: the image has one, this one.</summary>
+        Default Public ReadOnly Property Item(ByVal index As Integer) As McLookupTable Implements IMcLookupTables2.Item
+            Get
+                Return Me
+            End Get
+        End Property
+
+        Private Property Lut2WhiteLevel As Double Implements IMcLookupTable2.WhiteLevel
+            Get
+                Return WhiteLevel
+            End Get
+            Set(ByVal value As Double)
+                WhiteLevel = value
+            End Set
+        End Property
+
+        Private Property Lut2BlackLevel As Double Implements IMcLookupTable2.BlackLevel
+            Get
+                Return BlackLevel
+            End Get
+            Set(ByVal value As Double)
+                BlackLevel = value
+            End Set
+        End Property
     End Class
+
 End Namespace

@@ -1,4 +1,4 @@
-' Stand-in for the engine's floating point.
+' Stand-in for the engine's point of two singles.
 Namespace QuavoFen.IQL.Engine
     Public Structure SINGLEPOINT
         Public x As Single

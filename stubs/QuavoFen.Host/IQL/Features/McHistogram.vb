@@ -25,13 +25,14 @@ Namespace QuavoFen.IQL.Features
             Dim stp As Integer = Math.Max(1, CInt(Math.Sqrt(100 / Math.Max(1, SamplingCoverage))))
             For Each f As McFrame In frames
                 Dim im As McImage = f.ParentImage
+                Dim g As Single() = f.GrayValues()
                 Dim boxes As List(Of Rectangle) = QuavoFen.IQL.Operators.ImageOperators.Aoi(im).Boxes.Where(Function(b) Not b.IsEmpty).ToList()
                 If boxes.Count = 0 OrElse frames.Length > 1 Then boxes = New List(Of Rectangle) From {New Rectangle(0, 0, im.Width, im.Height)}
                 For Each b As Rectangle In boxes
                     b.Intersect(New Rectangle(0, 0, im.Width, im.Height))
                     For y As Integer = b.Top To b.Bottom - 1 Step stp
                         For x As Integer = b.Left To b.Right - 1 Step stp
-                            _values.Add(f.Gray(x, y))
+                            _values.Add(g(y * im.Width + x))
                         Next
                     Next
                 Next

@@ -18,13 +18,14 @@ Namespace QuavoFen.IQL.Operations
         Public Sub Div(ByVal background As McImage, ByVal frames As IEnumerable)
             Dim b As McFrame = background.Frame(0), w As Integer = background.Width, h As Integer = background.Height
             Dim black As Double = BlackLevel(0)
+            Dim bg As Single() = b.GrayValues()
             Dim mean As Double = 0
             For i As Integer = 0 To w * h - 1
-                mean += b.Gray(i Mod w, i \ w)
+                mean += bg(i)
             Next
             mean /= w * h
             For Each f As McFrame In frames
-                f.Scale(Function(i) (mean - black) / Math.Max(1, b.Gray(i Mod w, i \ w) - black))
+                f.Scale(Function(i) (mean - black) / Math.Max(1, bg(i) - black))
             Next
         End Sub
     End Class

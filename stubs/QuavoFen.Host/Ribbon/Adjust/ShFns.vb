@@ -1,15 +1,43 @@
-' Stand-in for the Adjust add-in's shared functions: colours stored as an index of the known colours.
+' Stand-in for the Adjust ribbon's shared functions: channel tints, the gamma scale, colours
+' stored as an index (an OLE colour) and the least of several numbers.
 Imports System.Drawing
+Imports QuavoFen.IQL.Engine
 
 Namespace QuavoFen.Ribbon.Adjust
     Public Module ShFns
-        ''' <summary>The colour as a storable index (its ARGB value).</summary>
-        Public Function IndexFrom(ByVal c As Color) As Integer
-            Return c.ToArgb()
+        Private ReadOnly Tints As New Dictionary(Of String, Color)(StringComparer.OrdinalIgnoreCase) From {
+            {"DAPI", Color.Blue}, {"Hoechst", Color.Blue}, {"Blue", Color.Blue},
+            {"FITC", Color.Lime}, {"GFP", Color.Lime}, {"Green", Color.Lime},
+            {"TRITC", Color.Red}, {"Cy3", Color.Red}, {"Texas Red", Color.Red}, {"Red", Color.Red},
+            {"Cy5", Color.Magenta}, {"YFP", Color.Yellow}, {"CFP", Color.Cyan}}
+
+        Public Function GetTintColor(ByVal channelName As String, ByRef color As Color) As Color
+            If channelName Is Nothing OrElse Not Tints.TryGetValue(channelName, color) Then color = Color.Empty
+            Return color
         End Function
 
-        Public Function ColorFrom(ByVal index As Object) As Color
-            Return Color.FromArgb(CInt(index))
+        Public Function GetTintColor(ByVal image As McImage, ByVal defaultColor As Color) As Color
+            If image.LookupTable.DisplayTint >= 0 Then Return ColorFrom(image.LookupTable.DisplayTint)
+            Dim c As Color
+            If image.Properties.Exists("ChannelName") AndAlso Not GetTintColor(CStr(image.Properties("ChannelName")), c).IsEmpty Then Return c
+            Return If(defaultColor.IsEmpty, Color.White, defaultColor)
+        End Function
+
+        Public Function ColorFrom(ByVal tint As Integer) As Color
+            Return ColorTranslator.FromOle(tint)
+        End Function
+
+        ''' <summary>The colour as a storable index (its OLE colour), the inverse of ColorFrom.</summary>
+        Public Function IndexFrom(ByVal c As Color) As Integer
+            Return ColorTranslator.ToOle(c)
+        End Function
+
+        Public Function NormalisedGamma(ByVal gamma As Double) As Integer
+            Return CInt(Math.Round(50 + 50 * Math.Log10(Math.Max(0.1, Math.Min(10, gamma)))))
+        End Function
+
+        Public Function RealGamma(ByVal normalised As Integer) As Double
+            Return Math.Pow(10, (normalised - 50) / 50.0)
         End Function
 
         Public Function Min(ByVal ParamArray values As Integer()) As Integer

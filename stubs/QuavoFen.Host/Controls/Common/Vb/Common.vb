@@ -1,11 +1,16 @@
-' Stand-in for the host's shared control helpers: thumbnails, tooltip images, the image of a window.
+' Stand-in for the shared controls library's helper module: formats a frame time; thumbnails,
+' tooltip images and the image of a window.
 Imports System.Drawing
 Imports QuavoFen.IQL.Engine
 
 Namespace QuavoFen.Controls.Common.Vb
-    Public NotInheritable Class Common
+    Public Module Common
+        Public Function FormatTime(ByVal time As DateTime) As String
+            Return time.ToString("yyyy-MM-dd HH:mm:ss.fff")
+        End Function
+
         ''' <summary>A thumbnail (at most 64 pixels a side) of a frame of the image (-1: the active frame).</summary>
-        Public Shared Function GetImageThumbnail(ByVal image As McImage, ByVal frame As Integer, ByVal keepRatio As Boolean) As Image
+        Public Function GetImageThumbnail(ByVal image As McImage, ByVal frame As Integer, ByVal keepRatio As Boolean) As Image
             If image Is Nothing Then Return Nothing
             Dim f As Integer = If(frame < 0, image.ActiveFrameIndex, frame)
             Dim s As Double = 64.0 / Math.Max(image.Width, image.Height)
@@ -14,14 +19,14 @@ Namespace QuavoFen.Controls.Common.Vb
             End Using
         End Function
 
-        Public Shared Function CreateTooltipImage(ByVal thumbnail As Image) As Image
+        Public Function CreateTooltipImage(ByVal thumbnail As Image) As Image
             Return thumbnail
         End Function
 
         ''' <summary>The image that a window shows, or Nothing.</summary>
-        Public Shared Function GetImageFromWindow(ByVal window As QuavoFen.IQL.Application.Interop.McWindow) As McImage
+        Public Function GetImageFromWindow(ByVal window As QuavoFen.IQL.Application.Interop.McWindow) As McImage
             If window Is Nothing Then Return Nothing
-            Return TryCast(window.Document.Data, McImage)
+            Return TryCast(window.Document?.Data, McImage)
         End Function
-    End Class
+    End Module
 End Namespace

@@ -5,7 +5,7 @@ Namespace QuavoFen.Controls.Common.Vb
     Public Class SuperTooltipContainer
         Private ReadOnly _items As New Dictionary(Of Object, SuperTooltipInfo)
 
-        Public ReadOnly Property SuperTooltip As New SuperTooltip()
+        Public ReadOnly Property SuperTooltip As New DevComponents.DotNetBar.SuperTooltip()
 
         Public Sub AddSuperTooltip(ByVal item As Object, ByVal title As String, ByVal image As System.Drawing.Image, ByVal body As String, ByVal footer As String)
             _items(item) = New SuperTooltipInfo(title, footer, body, image, Nothing, eTooltipColor.Default)
@@ -53,11 +53,4 @@ Namespace QuavoFen.Controls.Common.Vb
         End Property
     End Class
 
-    ''' <summary>The tooltip window of a container.</summary>
-    Public Class SuperTooltip
-        Public Property Shown As Boolean
-        Public Sub HideTooltip()
-            Shown = False
-        End Sub
-    End Class
 End Namespace

@@ -1,4 +1,4 @@
-' Stand-in for the host's settings interface: values of one section by key.
+' Stand-in for the host's settings-section interface.
 Namespace QuavoFen.IQL.Application.Interop
     Public Interface IMcSettings
         Function [Get](ByVal key As String, Optional ByVal defaultValue As Object = Nothing) As Object

@@ -1,28 +1,12 @@
-' Stand-in for the host's document window: a child form that shows a document's view.
-Imports System.Windows.Forms
-
+' Stand-in for the host's document-window interop interface: a window and its document. It is
+' held in a module so that a file importing both QuavoFen.IQL.Application and its Interop
+' namespace still means the window class by the plain name McWindow.
 Namespace QuavoFen.IQL.Application.Interop
-    Public Class McWindow
-        Public ReadOnly Property Document As IMcDocument
-        Public ReadOnly Property View As IMcDocumentView
-        Public ReadOnly Property Form As Form
-
-        Public Sub New(ByVal document As IMcDocument, ByVal view As IMcDocumentView, ByVal control As Control)
-            Me.Document = document
-            Me.View = view
-            Form = New Form With {.Text = document.DisplayName, .Size = New System.Drawing.Size(800, 600)}
-            control.Dock = DockStyle.Fill
-            Form.Controls.Add(control)
-        End Sub
-
-        Public ReadOnly Property Name As String
-            Get
-                Return Document.DisplayName
-            End Get
-        End Property
-
-        Public Sub Close()
-            Form.Close()
-        End Sub
-    End Class
+    <HideModuleName>
+    Public Module InteropWindow
+    Public Interface McWindow
+        Inherits IMcWindow
+        ReadOnly Property Document As IMcDocument
+    End Interface
+    End Module
 End Namespace

@@ -1,5 +1,6 @@
-' Stand-in for the display's graphic object: a rectangle of geometry on an overlay, with style
-' flags, selection, user data and a text label.
+' Stand-in for the display's graphic object: a rectangle of geometry on an overlay (its near
+' and far corner handles), with style flags, selection, colours, text and font, user data and a
+' text label.
 Imports System.Drawing
 Imports QuavoFen.IQL.Engine
 
@@ -11,10 +12,14 @@ Namespace QuavoFen.IQL.Display.Overlays
         Private _style As mcGraphObjStyle = mcGraphObjStyle.mcGOCanBeSelected Or mcGraphObjStyle.mcGOCanBeMoved Or mcGraphObjStyle.mcGOCanBeResized Or mcGraphObjStyle.mcObjVisible
         Protected L, T, R, B As Single
 
-        Public ReadOnly Property Overlay As McGraphOverlay Implements IMcGraphObj2.Overlay
+        ''' <summary>The overlay the object belongs to.</summary>
+        Public Property Overlay As McGraphOverlay Implements IMcGraphObj2.Overlay
             Get
                 Return _overlay
             End Get
+            Friend Set(ByVal value As McGraphOverlay)
+                _overlay = value
+            End Set
         End Property
 
         Public Property UserData As Object Implements IMcGraphObj2.UserData
@@ -140,6 +145,7 @@ Namespace QuavoFen.IQL.Display.Overlays
         End Function
 
         Public Sub NotifyCreationComplete() Implements IMcGraphObjRect2.NotifyCreationComplete
+            _complete = True
             _overlay?.Changed()
         End Sub
 
@@ -171,9 +177,48 @@ Namespace QuavoFen.IQL.Display.Overlays
 
         Friend Sub DrawLabel(ByVal g As Graphics)
             If _label Is Nothing OrElse String.IsNullOrEmpty(_label.Text) OrElse Style(mcGraphObjStyle.mcObjInvisible) <> 0 Then Return
-            Using f As Font = If(QuavoFen.Utilities.Interop.McCOMFontSupport.GetFont(_label.Font), New Font("Arial", 10)), br As New SolidBrush(ColorTranslator.FromOle(_label.TextColor))
+            Using f As Font = If(QuavoFen.Utilities.Interop.McCOMFontSupport.GetFont(TryCast(_label.Font, stdole.IFontDisp)), New Font("Arial", 10)), br As New SolidBrush(ColorTranslator.FromOle(_label.TextColor))
                 g.DrawString(_label.Text, f, br, Bounds.Location)
             End Using
+        End Sub
+
+        Public Property TextColor As Integer
+        Public Property AutoSize As Boolean
+        Public Property WordBreak As Boolean
+        Public Overridable Property Text As String = ""
+        Public Property Font As Object = New McStdFont()
+        ''' <summary>True once the object is complete (NotifyCreationComplete).</summary>
+        Public ReadOnly Property IsComplete As Boolean
+            Get
+                Return _complete
+            End Get
+        End Property
+        Private _complete As Boolean
+
+        ''' <summary>The near corner (handle 1).</summary>
+        Public Property Near As PointF
+            Get
+                Return New PointF(L, T)
+            End Get
+            Set(ByVal value As PointF)
+                L = value.X : T = value.Y
+            End Set
+        End Property
+
+        ''' <summary>The far corner (handle 5).</summary>
+        Public Property Far As PointF
+            Get
+                Return New PointF(R, B)
+            End Get
+            Set(ByVal value As PointF)
+                R = value.X : B = value.Y
+            End Set
+        End Property
+
+        ''' <summary>The size: of the text in its font for an auto-sized text, else between the handles.</summary>
+        Public Overridable Sub GetSize(ByRef width As Single, ByRef height As Single)
+            width = Math.Abs(R - L)
+            height = Math.Abs(B - T)
         End Sub
     End Class
 End Namespace

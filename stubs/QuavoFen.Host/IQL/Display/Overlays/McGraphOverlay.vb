@@ -1,12 +1,12 @@
-' Stand-in for the display's graphic overlay: the graphic objects drawn over an image in its
-' views, with the select tool (click selects, drag moves, handle drag resizes, Delete removes)
+' Stand-in for the display's graphic overlay of an image: a named list of the graphic objects
+' drawn over the image in its views, with the select tool (click selects, drag moves, handle drag resizes, Delete removes)
 ' and drawing tools (drag draws a new object); each step raises the overlay's events.
 Imports System.Drawing
 Imports QuavoFen.IQL.Engine
 
 Namespace QuavoFen.IQL.Display.Overlays
     Public Class McGraphOverlay
-        Implements IMcGraphOverlay2, IMcGraphOverlayEx, IEnumerable
+        Implements IMcGraphOverlay2, IMcGraphOverlayEx, IEnumerable(Of McGraphObj)
 
         Public Event ObjectAboutToBeDeleted(ByVal Overlay As McGraphOverlay, ByVal [Object] As McGraphObj)
         Public Event ObjectCreated(ByVal Overlay As McGraphOverlay, ByVal [Object] As McGraphObj)
@@ -22,16 +22,20 @@ Namespace QuavoFen.IQL.Display.Overlays
         Private _filter As McGraphOverlayEnumWhat = McGraphOverlayEnumWhat.mcGraphOverlayEnumWhatGraphObjs
         Private _options As McGraphOverlayOptionFlags
 
-        Public Sub New(ByVal image As McImage)
+        Public Sub New(ByVal name As String, Optional ByVal image As McImage = Nothing)
+            Me.Name = name
             Me.Image = image
             Views = New McOverlayViews(Me)
         End Sub
 
+        Public ReadOnly Property Name As String
+        Public Property Visible As Boolean = True
         Public ReadOnly Property Image As McImage
         ''' <summary>The views (viewer controls) that show the overlay.</summary>
         Public ReadOnly Property Views As McOverlayViews
         Public Property SnapToGrid As Integer
-        Public Property ActiveTool As String = "McGraphToolSelect"
+        ''' <summary>The tool in use (McGraphToolSelect selects and moves objects).</summary>
+        Public Property Tool As String = "McGraphToolSelect"
         Public Property ToolClass As String = ""
 
         Public Property OptionFlags(ByVal mask As McGraphOverlayOptionFlags) As McGraphOverlayOptionFlags Implements IMcGraphOverlayEx.OptionFlags
@@ -108,20 +112,50 @@ Namespace QuavoFen.IQL.Display.Overlays
         End Sub
 
         ''' <summary>Chooses the tool: "McGraphToolSelect", or a drawing tool for a class of object.</summary>
-        Public Sub SelectTool(ByVal tool As String, Optional ByVal className As String = "", Optional ByVal flags As Integer = 0)
-            ActiveTool = tool
+        Public Function SelectTool(ByVal toolName As String, Optional ByVal className As String = "", Optional ByVal templateId As Integer = 0) As Boolean
+            Tool = toolName
             ToolClass = className
-        End Sub
+            Return True
+        End Function
 
         ''' <summary>Sets which objects the next enumeration gives (the selected ones, or all).</summary>
         Public Sub SetEnumFilter(ByVal what As McGraphOverlayEnumWhat, ByVal className As String, ByVal layer As Integer)
             _filter = what
         End Sub
 
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+        Public Function GetEnumerator() As IEnumerator(Of McGraphObj) Implements IEnumerable(Of McGraphObj).GetEnumerator
             Dim sel As Boolean = (_filter And McGraphOverlayEnumWhat.mcGOEnumFilterSelected) <> 0
             Return Objects.Where(Function(o) Not sel OrElse o.Selected).ToList().GetEnumerator()
         End Function
+
+        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return GetEnumerator()
+        End Function
+
+        ''' <summary>The object at a position counted from 1.</summary>
+        Default Public ReadOnly Property Item(ByVal index As Integer) As McGraphObj
+            Get
+                Return If(index >= 1 AndAlso index <= Objects.Count, Objects(index - 1), Nothing)
+            End Get
+        End Property
+
+        Public Sub Remove(ByVal o As McGraphObj)
+            o.Remove(True)
+        End Sub
+
+        Public Event ToolDeselected(ByVal Overlay As McGraphOverlay, ByVal Tool As Object, ByVal GraphObjClassName As String, ByVal TemplateID As Integer)
+
+        ''' <summary>Moves an object (as a user drags it) and tells of it.</summary>
+        Public Sub MoveObject(ByVal o As McGraphObj, ByVal x As Single, ByVal y As Single)
+            o.SetPosition(x, y, True, False)
+            RaiseEvent ObjectMoved(Me, o)
+        End Sub
+
+        ''' <summary>Moves a handle of an object (as a user drags it) and tells of it.</summary>
+        Public Sub MoveHandle(ByVal o As McGraphObj, ByVal handle As Integer, ByVal x As Single, ByVal y As Single)
+            o.SetHandle(handle, x, y, True, False)
+            RaiseEvent ObjectHandleMoved(Me, o, handle)
+        End Sub
 
         Friend Sub OnSelected(ByVal o As McGraphObj)
             RaiseEvent ObjectSelected(Me, o)
@@ -170,7 +204,7 @@ Namespace QuavoFen.IQL.Display.Overlays
         Public Sub MouseDown(ByVal x As Single, ByVal y As Single)
             _dragged = False
             _dragFrom = New PointF(x, y)
-            If ActiveTool <> "McGraphToolSelect" AndAlso ToolClass <> "" Then
+            If Tool <> "McGraphToolSelect" AndAlso ToolClass <> "" Then
                 _dragObj = Add(ToolClass)
                 _dragObj.SetHandle(1, x, y)
                 _dragObj.SetHandle(5, x, y)

@@ -18,5 +18,19 @@ Namespace QuavoFen.IQL.Display.Overlays
             TryCast(Me(index), QuavoFen.IQL.Display.AxViewer.AxMcView)?.Overlays.Remove(_overlay)
             MyBase.RemoveItem(index)
         End Sub
+
+        ''' <summary>Which viewer groups draw the overlay.</summary>
+        Public Property ViewerGroupsToTrack As Integer
+
+        Public Sub RemoveAll()
+            Clear()
+        End Sub
+
+        Protected Overrides Sub ClearItems()
+            For Each v As Object In Me
+                TryCast(v, QuavoFen.IQL.Display.AxViewer.AxMcView)?.Overlays.Remove(_overlay)
+            Next
+            MyBase.ClearItems()
+        End Sub
     End Class
 End Namespace

@@ -1,51 +1,80 @@
-' Stand-in for the display's graphic object style flags (several names stand for one flag).
+' Stand-in for the display's graphic-object enums: style bits (several names stand for one bit),
+' fill style and handle numbers.
 Namespace QuavoFen.IQL.Display.Overlays
     <Flags>
     Public Enum mcGraphObjStyle As Long
         mcGraphObjStyleNone = 0
-        mcGOCanBeSelected = &H1
-        mcGraphObjStyleSelectable = &H1
-        cGBS_SELECTABLE = &H1
-        mcGOCanBeMoved = &H2
-        mcGraphObjStyleMovable = &H2
-        mcGOCanBeResized = &H4
-        mcGraphObjStyleResizable = &H4
-        mcObjIsResizable = &H4
-        cGBS_RESIZABLE = &H4
-        mcGraphObjStyleSquare = &H8
-        mcObjCanHorizontalSize = &H10
-        mcObjCanVerticalSize = &H20
-        mcGraphObjStyleText = &H40
-        mcGraphObjStyleAnchored = &H100
-        mcObjSnapToGrid = &H200
-        mcObjSnapTo = &H600
+        mcGraphObjStyleVisible = 1
+        mcObjVisible = 1
+        mcGraphObjStyleClippedText = 2
+        mcGraphObjStyleWordWrap = 4
+        mcGraphObjStyleSelectable = 8
+        mcGOCanBeSelected = 8
+        cGBS_SELECTABLE = 8
+        mcGraphObjStyleMovable = 16
+        mcGOCanBeMoved = 16
+        mcGraphObjStyleResizeable = 32
+        mcGraphObjStyleResizable = 32
+        mcGOCanBeResized = 32
+        mcObjIsResizable = 32
+        cGBS_RESIZABLE = 32
+        mcGraphObjStyleEditable = 64
+        mcGraphObjStyleHandles = 128
+        mcGraphObjStyleCorners = 256
+        mcGraphObjStyleFill = 512
+        mcGraphObjStyleDashDot = 1024
+        mcGraphObjStyleAll = 2047
+        mcGraphObjStyleSquare = &H800
+        mcObjCanHorizontalSize = &H1000
+        mcObjCanVerticalSize = &H2000
+        mcGraphObjStyleText = &H4000
+        mcGraphObjStyleAnchored = &H8000
+        mcObjSnapToGrid = &H10000
+        mcObjSnapTo = &H30000
         mcObjSnapToNone = 0
-        mcObjFillBorder = &H800
-        mcObjVisible = &H2000
-        mcObjInvisible = &H4000
-        mcGOHideShadow = &H8000
-        mcGraphObjStyleMinHandles = &H10000
-        mcGraphObjStyleHandleInterior = &H20000
-        mcGraphObjStyleShowLockIcon = &H40000
-        mcGraphObjStyleLockSize = &H80000
-        mcGraphObjStyleLockMove = &H100000
-        mcGraphObjStyleLockRatio = &H200000
-        mcGraphObjStyleFixedSizeWhenZoomed = &H400000
-        mcGraphObjStyleFixedSizeWhileZooming = &H800000
-        mcGraphObjStyleDataSources = &H1000000
-        mcGOAlwaysShowHandles = &H2000000
-        mcGraphObjStyleAllHandles = &H2000000
-        mcGOCreateLabelObject = &H4000000
-        mcGOCanBeRotated = &H8000000
-        mcGOCanBeSkewed = &H10000000
-        mcGOCanBeReshaped = &H20000000
-        mcGraphObjStyleBeingDestroyed = &H40000000
-        mcGraphObjStyleSelectedInvisible = &H80000000L
-        mcGraphObjStyleDontDispose = &H100000000L
-        mcGraphObjStyleDisposeOnDeleteWithoutSharedMemory = &H200000000L
-        mcGraphObjStyleDontDeleteGroupOnDelete = &H400000000L
-        mcGraphObjStyleForceQueueAsUserInteractionQueue = &H800000000L
-        mcGraphObjStyleForceSharedMemory = &H1000000000L
-        mcGraphObjStyleFollowUserDataBitmapFile = &H2000000000L
+        mcObjFillBorder = &H40000
+        mcObjInvisible = &H80000
+        mcGOHideShadow = &H100000
+        mcGraphObjStyleMinHandles = &H200000
+        mcGraphObjStyleHandleInterior = &H400000
+        mcGraphObjStyleShowLockIcon = &H800000
+        mcGraphObjStyleLockSize = &H1000000
+        mcGraphObjStyleLockMove = &H2000000
+        mcGraphObjStyleLockRatio = &H4000000
+        mcGraphObjStyleFixedSizeWhenZoomed = &H8000000
+        mcGraphObjStyleFixedSizeWhileZooming = &H10000000
+        mcGraphObjStyleDataSources = &H20000000
+        mcGOAlwaysShowHandles = &H40000000
+        mcGraphObjStyleAllHandles = &H40000000
+        mcGOCreateLabelObject = &H80000000L
+        mcGOCanBeRotated = &H100000000L
+        mcGOCanBeSkewed = &H200000000L
+        mcGOCanBeReshaped = &H400000000L
+        mcGraphObjStyleBeingDestroyed = &H800000000L
+        mcGraphObjStyleSelectedInvisible = &H1000000000L
+        mcGraphObjStyleDontDispose = &H2000000000L
+        mcGraphObjStyleDisposeOnDeleteWithoutSharedMemory = &H4000000000L
+        mcGraphObjStyleDontDeleteGroupOnDelete = &H8000000000L
+        mcGraphObjStyleForceQueueAsUserInteractionQueue = &H10000000000L
+        mcGraphObjStyleForceSharedMemory = &H20000000000L
+        mcGraphObjStyleFollowUserDataBitmapFile = &H40000000000L
+    End Enum
+
+    <Flags>
+    Public Enum mcGraphObjFillStyle
+        mcGraphObjFillStyleTransparent = 0
+        mcFillStyleNone = 0
+        cGBS_NO_FILL = 0
+        mcFillTransparent = 0
+        mcGraphObjFillStyleSolid = 1
+        mcGraphObjFillSolid = 1
+        mcGraphObjFillStyleSolidColor = 1
+        mcGraphObjFillStyleBoundaryAndFill = 2
+        mcFillMaskObjectDisp = 4
+    End Enum
+
+    Public Enum mcHandleNumber
+        mcHandleNearCorner = 1
+        mcHandleFarCorner = 5
     End Enum
 End Namespace

@@ -1,7 +1,8 @@
-' Stand-in for the display's view groups.
+' Stand-in for the host's viewer groups.
 Namespace QuavoFen.IQL.Display.Viewer
     Public Enum mcViewGroupEnum
-        mcViewGroupNone = 0
-        mcViewGroupSynchronize = 1
+        mcPrimaryViewer = 0
+        mcSecondaryViewer = 1
+        mcViewGroupSynchronize = 2
     End Enum
 End Namespace

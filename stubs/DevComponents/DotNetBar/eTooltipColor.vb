@@ -1,0 +1,8 @@
+' Stand-in for DevComponents.DotNetBar.eTooltipColor.
+Namespace DevComponents.DotNetBar
+    Public Enum eTooltipColor
+        Office2003
+        [Default]
+        Gray
+    End Enum
+End Namespace

@@ -1,0 +1,85 @@
+' Stand-in for the host's default document view: a control showing the image of an McView (its
+' active frame), refreshed as the view's image changes and while its pixels change (a live preview).
+Imports System.Windows.Forms
+
+Namespace QuavoFen.IQL.Application
+    Public Class McDocumentView
+        Inherits UserControl
+        Implements IMcDocumentView
+
+        Private ReadOnly _box As New PictureBox With {.Dock = DockStyle.Fill, .SizeMode = PictureBoxSizeMode.Zoom}
+        Private ReadOnly _timer As New Timer With {.Interval = 100}
+
+        Public Sub New(ByVal view As QuavoFen.IQL.Display.Viewer.McView)
+            Me.View = view
+            Controls.Add(_box)
+            AddHandler view.PropertyChanged, Sub(id) RefreshImage()
+            AddHandler _timer.Tick, Sub() RefreshImage()
+            _timer.Start()
+            RefreshImage()
+        End Sub
+
+        Public ReadOnly Property View As QuavoFen.IQL.Display.Viewer.McView
+
+        Public ReadOnly Property Control As Object Implements IMcDocumentView.Control
+            Get
+                Return View
+            End Get
+        End Property
+
+        ''' <summary>Shows the view's image as it is now.</summary>
+        Public Sub RefreshImage()
+            Dim img As QuavoFen.IQL.Engine.McImage = View.ImageToDisplay
+            Dim bmp As Drawing.Image = Nothing
+            If img IsNot Nothing AndAlso img.FrameCount > 0 Then bmp = img.Bitmaps(Math.Max(0, Math.Min(img.FrameCount - 1, img.ActiveFrameIndex)))
+            If _box.Image IsNot bmp Then _box.Image = bmp Else _box.Invalidate()
+        End Sub
+
+        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+            If disposing Then _timer.Dispose()
+            MyBase.Dispose(disposing)
+        End Sub
+
+#Region "IMcDocumentView: a plain image view"
+        Public Event ViewSettingsChanged As IMcDocumentView.ViewSettingsChangedEventHandler Implements IMcDocumentView.ViewSettingsChanged
+
+        ''' <summary>The document shown (the image when the view shows one).</summary>
+        Public Property Document As IMcDocument Implements IMcDocumentView.Document
+
+        Private Sub OnActivate(ByVal oldActive As IMcDocumentView, ByVal newActive As IMcDocumentView) Implements IMcDocumentView.OnActivate
+        End Sub
+
+        Private Sub OnClose() Implements IMcDocumentView.OnClose
+            _timer.Stop()
+        End Sub
+
+        Private Sub OnDeactivate(ByVal oldActive As IMcDocumentView, ByVal newActive As IMcDocumentView) Implements IMcDocumentView.OnDeactivate
+        End Sub
+
+        Private Function GetImage(ByVal parms As Dictionary(Of String, Object)) As System.Drawing.Image Implements IMcDocumentView.GetImage
+            Return _box.Image
+        End Function
+
+        Private ReadOnly Property DisplayName As String Implements IMcDocumentView.DisplayName
+            Get
+                Return If(View.ImageToDisplay?.Name, "")
+            End Get
+        End Property
+
+        Private Sub OnViewSettingsChanged(ByVal sender As Object, ByVal e As ViewSettingsChangedEventArgs) Implements IMcDocumentView.OnViewSettingsChanged
+        End Sub
+
+        Private ReadOnly Property UndoStack As McUndoStack Implements IMcDocumentView.UndoStack
+            Get
+                Return Document?.UndoStack
+            End Get
+        End Property
+
+        Private ReadOnly Property DataProvider As IMcDataProvider Implements IMcDocumentView.DataProvider
+            Get
+                Return Nothing
+            End Get
+        End Property
+#End Region
+    End Class
+End Namespace
