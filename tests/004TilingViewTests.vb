@@ -92,4 +92,158 @@ Public Class TilingViewTests
         Assert.Equal(New Size(160, 100), New Size(result.Width, result.Height))
         Assert.Equal(_scene.GetPixel(130, 50).ToArgb(), result.Frame(0).GetPixel(130, 50).ToArgb())
     End Sub
+
+    ''' <summary>Two scene tiles (x 0-99 and 60-159) added and put in a row at (25, 25) and (125, 25).</summary>
+    Private Function TwoTilesInARow() As McTilingDocument
+        OpenTile(New Rectangle(0, 0, 100, 100), "left")
+        OpenTile(New Rectangle(60, 0, 100, 100), "right")
+        Dim doc As McTilingDocument = NewTiling()
+        Item(Of ButtonItem)("biAddAll").PerformClick()
+        Item(Of ButtonItem)("biRow").PerformClick()
+        Item(Of QuavoFen.Controls.Common.Vb.McUpDownItem)("udColumns").Value = 2
+        Return doc
+    End Function
+
+    Private Shared Function Tile(ByVal doc As McTilingDocument, ByVal name As String) As McGraphObj
+        Return doc.GetGraphObjBitmaps().Cast(Of McGraphObj)().First(Function(o) CType(o.UserData, McUserData).Image.Name = name & ".png")
+    End Function
+
+    Private Shared Function At(ByVal o As McGraphObj) As PointF
+        Dim x, y As Single
+        o.GetHandle(1, x, y)
+        Return New PointF(x, y)
+    End Function
+
+    Private Shared Sub Drag(ByVal doc As McTilingDocument, ByVal from As PointF, ByVal [to] As PointF)
+        doc.Overlay.MouseDown(from.X, from.Y)
+        doc.Overlay.MouseMove([to].X, [to].Y)
+        doc.Overlay.MouseUp([to].X, [to].Y)
+    End Sub
+
+    <Fact>
+    Public Sub TheViewRecordsZoomAndTakesDroppedImageWindowsAsTiles()
+        OpenTile(New Rectangle(0, 0, 100, 100), "left")
+        OpenTile(New Rectangle(60, 0, 100, 100), "right")
+        Dim doc As McTilingDocument = NewTiling()
+        Dim view As McTilingView = CType(_app.Windows(doc).DocumentView, McTilingView)
+        CType(view.Control, QuavoFen.IQL.Display.AxViewer.AxMcView).Magnification = 2
+        Assert.IsType(Of QuavoFen.Commands.Window.ZoomPanScroll)(_app.Commands.Recorded.Last())
+
+        Dim data As New DataObject(DataFormats.CommaSeparatedValue, "left.png,right.png")
+        GetType(McTilingView).GetMethod("OnDragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(view, {New DragEventArgs(data, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)})
+        Assert.Equal(2, doc.BitmapCount)
+    End Sub
+
+    <Fact>
+    Public Sub AnImageChosenInTheAddMenuBecomesATile()
+        Dim img As McImage = OpenTile(New Rectangle(0, 0, 100, 100), "left")
+        Dim doc As McTilingDocument = NewTiling()
+        Dim add As ButtonItem = Item(Of ButtonItem)("biAdd")
+        add.Popup()
+        add.SubItems.OfType(Of ButtonItem)().First(Function(b) b.Text = "left.png").PerformClick()
+        Assert.Equal(1, doc.BitmapCount)
+        Assert.Same(img, CType(CType(doc.GetGraphObjBitmaps()(0), McGraphObj).UserData, McUserData).Image)
+    End Sub
+
+    <Fact>
+    Public Sub TilesWithStagePositionsAreArrangedByThem()
+        Dim a As McImage = OpenTile(New Rectangle(0, 0, 100, 100), "left")
+        Dim b As McImage = OpenTile(New Rectangle(60, 0, 100, 100), "right")
+        For Each f As McFrame In {a.Frame(0), b.Frame(0)}
+            f.IsXYPositionValid = True
+            f.YPosition = 500
+        Next
+        a.Frame(0).XPosition = 1000
+        b.Frame(0).XPosition = 1060
+        Dim doc As McTilingDocument = NewTiling()
+        Item(Of ButtonItem)("biAddAll").PerformClick()
+        Assert.Equal(McAlignMode.mcaiXYZ, doc.AlignMode)
+        Assert.Equal(New PointF(85, 25), At(Tile(doc, "right")))
+        Assert.Equal(New PointF(25, 25), At(Tile(doc, "left")))
+    End Sub
+
+    <Fact>
+    Public Sub ADraggedTileSnapsToTheEdgeOfItsNeighbour()
+        Dim doc As McTilingDocument = TwoTilesInARow()
+        Assert.Equal(McStitchingMode.mcstSnapToEdge, doc.StitchingMode)
+        Drag(doc, New PointF(150, 50), New PointF(160, 56))
+        Assert.Equal(New PointF(125, 25), At(Tile(doc, "right")))
+        Assert.IsType(Of MoveImage)(_app.Commands.Recorded.Last())
+    End Sub
+
+    <Fact>
+    Public Sub AutoStitchingInAPickedOrderMovesTheLaterTile()
+        Dim doc As McTilingDocument = TwoTilesInARow()
+        Item(Of ButtonItem)("biAuto").Popup()
+        Item(Of CheckBoxItem)("cbStitchingOrder").PerformClick()
+        Item(Of ButtonItem)("biAuto").PerformClick()
+        Assert.True(doc.WaitingStitchingOrder)
+        Drag(doc, New PointF(150, 50), New PointF(150, 50))
+        Drag(doc, New PointF(50, 50), New PointF(50, 50))
+        Item(Of ButtonItem)("biAuto").PerformClick()
+        Assert.False(doc.WaitingStitchingOrder)
+        Assert.Equal(New PointF(125, 25), At(Tile(doc, "right")))
+        Assert.Equal(New PointF(65, 25), At(Tile(doc, "left")))
+    End Sub
+
+    <Fact>
+    Public Sub TheResultIsCutToTheDrawnROI()
+        Dim doc As McTilingDocument = TwoTilesInARow()
+        Item(Of ButtonItem)("biROIMode").PerformClick()
+        Drag(doc, New PointF(40, 40), New PointF(140, 90))
+        Assert.NotNull(doc.ROIRect)
+        Item(Of ButtonItem)("biResult").PerformClick()
+        Dim result As McImage = CType(_app.Windows.ToList().Last().Document, McImage)
+        Assert.Equal(New Size(100, 50), New Size(result.Width, result.Height))
+        Assert.Equal(_scene.GetPixel(20, 20).ToArgb(), result.Frame(0).GetPixel(5, 5).ToArgb())
+    End Sub
+
+    <Fact>
+    Public Sub ShadingCorrectionFlattensTheTilesAndBestFitSetsTheirDisplayRange()
+        Dim shaded As New Bitmap(100, 100)
+        For y As Integer = 0 To 99
+            For x As Integer = 0 To 99
+                shaded.SetPixel(x, y, Color.FromArgb(100 + x, 100 + x, 100 + x))
+            Next
+        Next
+        Dim files As New List(Of String)
+        For Each n As String In {"shadedA", "shadedB"}
+            files.Add(IO.Path.Combine(IO.Path.GetTempPath(), n & ".png"))
+            shaded.Save(files.Last(), Imaging.ImageFormat.Png)
+            CType(_app.MainForm, QuavoFen.Start.MainWindow).OpenDocument(files.Last())
+        Next
+        Dim img As McImage = _app.Images.Last()
+        Dim doc As McTilingDocument = NewTiling()
+        Item(Of ButtonItem)("biAddAll").PerformClick()
+        Item(Of ButtonItem)("biCorrect").PerformClick()
+        Assert.InRange(CInt(img.Frame(0).GetPixel(99, 50).R) - img.Frame(0).GetPixel(0, 50).R, -2, 2)
+
+        Item(Of ButtonItem)("biBestFit").PerformClick()
+        Assert.Equal(img.Frame(0).GetPixel(50, 50).R, img.LookupTable.BlackLevel, 2)
+    End Sub
+
+    <Fact>
+    Public Sub DisplayOptionsApplyToTheTilesAndDeleteRemovesThem()
+        Dim doc As McTilingDocument = TwoTilesInARow()
+        Item(Of CheckBoxItem)("cbiBoundaries").PerformClick()
+        Assert.True(doc.GetGraphObjBitmaps().Cast(Of McGraphObjBitmap)().All(Function(b) b.ShowRectangle))
+        Drag(doc, New PointF(150, 50), New PointF(150, 50))
+        Item(Of ButtonItem)("biDel").PerformClick()
+        Assert.Equal(1, doc.BitmapCount)
+        Item(Of ButtonItem)("biDelAll").PerformClick()
+        Assert.Equal(0, doc.BitmapCount)
+    End Sub
+
+    <Fact>
+    Public Sub AMovedTileIsRecordedUndoneAndReplayed()
+        Dim doc As McTilingDocument = TwoTilesInARow()
+        Item(Of ButtonItem)("biNone").PerformClick()
+        Drag(doc, New PointF(150, 50), New PointF(160, 55))
+        Dim move As MoveImage = CType(_app.Commands.Recorded.Last(), MoveImage)
+        Assert.Equal(New Rectangle(135, 30, 100, 100), move.Bounds)
+        doc.UndoStack.Undo()
+        Assert.Equal(New PointF(125, 25), At(Tile(doc, "right")))
+        move.Execute()
+        Assert.Equal(New PointF(135, 30), At(Tile(doc, "right")))
+    End Sub
 End Class
