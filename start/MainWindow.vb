@@ -9,7 +9,7 @@ Public Class MainWindow
     Inherits Form
 
     Private ReadOnly _app As McApplication
-    Public ReadOnly Tabs As New TabControl With {.Dock = DockStyle.Top, .Height = 120}
+    Public ReadOnly Tabs As New TabControl With {.Dock = DockStyle.Top, .Height = 180}
     Public ReadOnly SideDock As New Panel With {.Dock = DockStyle.Right, .Width = 320, .Visible = False}
 
     Public Sub New(ByVal app As McApplication)
@@ -21,6 +21,7 @@ Public Class MainWindow
         Dim menu As New MenuStrip()
         Dim file As New ToolStripMenuItem("&File")
         file.DropDownItems.Add("&Open...", Nothing, AddressOf OpenClick)
+        file.DropDownItems.Add("&Import Settings...", Nothing, AddressOf ImportSettingsClick)
         file.DropDownItems.Add("E&xit", Nothing, Sub() Close())
         menu.Items.Add(file)
         Controls.Add(SideDock)
@@ -59,7 +60,7 @@ Public Class MainWindow
             End If
             For Each g As XElement In t.Elements("group")
                 Dim box As New GroupBox With {.Text = g.@label, .AutoSize = True, .AutoSizeMode = AutoSizeMode.GrowAndShrink}
-                Dim items As New FlowLayoutPanel With {.Dock = DockStyle.Fill, .AutoSize = True, .WrapContents = False}
+                Dim items As New FlowLayoutPanel With {.Location = New Point(3, 16), .AutoSize = True, .AutoSizeMode = AutoSizeMode.GrowAndShrink, .WrapContents = False}
                 box.Controls.Add(items)
                 For Each i As XElement In g.Elements()
                     Select Case i.Name.LocalName
@@ -69,7 +70,7 @@ Public Class MainWindow
                             AddHandler b.Click, Sub() _app.Commands(name).Execute()
                             items.Controls.Add(b)
                         Case "control"
-                            items.Controls.Add(CType(Activator.CreateInstance(McAddIn.FindType(i.@type)), Control))
+                            items.Controls.Add(GiveApplication(CType(Activator.CreateInstance(McAddIn.FindType(i.@type)), Control)))
                     End Select
                 Next
                 page.Controls(0).Controls.Add(box)
@@ -93,10 +94,115 @@ Public Class MainWindow
         End Using
     End Sub
 
-    ''' <summary>Opens an image file as an image of the application, in a document window.</summary>
+    ''' <summary>Opens an image file in a document window; the window's image is the active one while it is.</summary>
     Public Function OpenDocument(ByVal fileName As String) As Form
-        Return _app.WindowsEx.Add(_app.Images.Open(fileName))
+        Dim img As QuavoFen.IQL.Engine.McImage = _app.Images.Open(fileName)
+        Dim view As New ImageView(img)
+        Dim window As McWindow = _app.Windows.Add(view, img)
+        window.Text = IO.Path.GetFileName(fileName)
+        view.OnViewSettingsChanged()
+        Return window
     End Function
+
+    Private ReadOnly _controls As New List(Of QuavoFen.Controls.Common.Vb.McUserControl)
+
+    ''' <summary>Gives an add-in's control the application, as the host does when it shows the control.</summary>
+    Private Function GiveApplication(ByVal c As Control) As Control
+        Dim uc As QuavoFen.Controls.Common.Vb.McUserControl = TryCast(c, QuavoFen.Controls.Common.Vb.McUserControl)
+        If uc IsNot Nothing Then
+            uc.Application = _app
+            _controls.Add(uc)
+        End If
+        Return c
+    End Function
+
+    ''' <summary>Takes the application back from the add-ins' controls (they save their state), before the add-ins disconnect.</summary>
+    Public Sub ReleaseControls()
+        For Each uc As QuavoFen.Controls.Common.Vb.McUserControl In _controls
+            uc.Application = Nothing
+        Next
+        _controls.Clear()
+    End Sub
+
+    Private Sub ImportSettingsClick(ByVal sender As Object, ByVal e As EventArgs)
+        Using dlg As New FolderBrowserDialog With {.Description = "Settings folder of the older version"}
+            If dlg.ShowDialog(Me) = DialogResult.OK Then _app.ImportSettingsFrom(dlg.SelectedPath)
+        End Using
+    End Sub
+
+    ''' <summary>The document and view of an image window: the image, shown to fit; its zoom is told as view settings.</summary>
+    Private Class ImageView
+        Inherits PictureBox
+        Implements IMcDocumentView
+
+        Public Event ViewSettingsChanged As IMcDocumentView.ViewSettingsChangedEventHandler Implements IMcDocumentView.ViewSettingsChanged
+
+        Private ReadOnly _image As QuavoFen.IQL.Engine.McImage
+
+        Public Sub New(ByVal image As QuavoFen.IQL.Engine.McImage)
+            _image = image
+            Dock = DockStyle.Fill
+            SizeMode = PictureBoxSizeMode.Zoom
+            Me.Image = image.Bitmap
+        End Sub
+
+        Public ReadOnly Property Document As IMcDocument Implements IMcDocumentView.Document
+            Get
+                Return _image
+            End Get
+        End Property
+
+        Public ReadOnly Property DisplayName As String Implements IMcDocumentView.DisplayName
+            Get
+                Return _image.Name
+            End Get
+        End Property
+
+        Public ReadOnly Property UndoStack As McUndoStack Implements IMcDocumentView.UndoStack
+            Get
+                Return _image.UndoStack
+            End Get
+        End Property
+
+        Public ReadOnly Property DataProvider As IMcDataProvider Implements IMcDocumentView.DataProvider
+            Get
+                Return Nothing
+            End Get
+        End Property
+
+        Public Sub OnActivate(ByVal oldActive As IMcDocumentView, ByVal newActive As IMcDocumentView) Implements IMcDocumentView.OnActivate
+        End Sub
+
+        Public Sub OnDeactivate(ByVal oldActive As IMcDocumentView, ByVal newActive As IMcDocumentView) Implements IMcDocumentView.OnDeactivate
+        End Sub
+
+        Public Sub OnClose() Implements IMcDocumentView.OnClose
+        End Sub
+
+        Public Function GetImage(ByVal parms As Dictionary(Of String, Object)) As Image Implements IMcDocumentView.GetImage
+            Return Image
+        End Function
+
+        Public Sub OnViewSettingsChanged(ByVal sender As Object, ByVal e As ViewSettingsChangedEventArgs) Implements IMcDocumentView.OnViewSettingsChanged
+        End Sub
+
+        Public ReadOnly Property Control As Object Implements IMcDocumentView.Control
+            Get
+                Return Me
+            End Get
+        End Property
+
+        Public Sub OnViewSettingsChanged()
+            Dim b As Bitmap = _image.Bitmap
+            Dim zoom As Double = If(b.Width = 0 OrElse b.Height = 0, 100, 100 * Math.Min(Width / b.Width, Height / b.Height))
+            RaiseEvent ViewSettingsChanged(Me, New ViewSettingsChangedEventArgs(zoom))
+        End Sub
+
+        Protected Overrides Sub OnResize(ByVal e As EventArgs)
+            MyBase.OnResize(e)
+            If _image IsNot Nothing Then OnViewSettingsChanged()
+        End Sub
+    End Class
 
     ''' <summary>The command behind a markup panel: shows the panel's control, made once.</summary>
     Private Class ShowPanelCommand
@@ -112,8 +218,10 @@ Public Class MainWindow
         End Sub
 
         Protected Overrides Sub OnExecuted(ByVal commandSource As DevComponents.DotNetBar.ICommandSource, ByVal e As EventArgs)
-            If _panel Is Nothing Then _panel = CType(Activator.CreateInstance(McAddIn.FindType(_type)), Control)
+            Dim made As Boolean = _panel Is Nothing
+            If made Then _panel = CType(Activator.CreateInstance(McAddIn.FindType(_type)), Control)
             _window.ShowPanel(_panel)
+            If made Then _window.GiveApplication(_panel)
         End Sub
     End Class
 End Class

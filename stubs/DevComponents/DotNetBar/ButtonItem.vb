@@ -1,13 +1,12 @@
-' Stand-in for DevComponents.DotNetBar.ButtonItem: a bar button item, checkable, bound to a
-' command, with a popup of sub-items.
+' Stand-in for DevComponents.DotNetBar.ButtonItem: a bar button (a Button), checkable; a click runs its command.
+Imports System.Drawing
 Imports System.Windows.Forms
 
 Namespace DevComponents.DotNetBar
     Public Class ButtonItem
         Inherits BaseItem
-        Implements ICommandSource
 
-        Public Event CheckedChanged As System.EventHandler
+        Public Event CheckedChanged As EventHandler
         Public Event PopupShowing As EventHandler
         Public Event PopupClose As EventHandler
 
@@ -19,7 +18,24 @@ Namespace DevComponents.DotNetBar
             Me.Text = text
         End Sub
 
+        Public Property ImagePaddingHorizontal As Integer
+        Public Property ImagePaddingVertical As Integer
+        Public Property PressedImage As Image
+        Public Property ButtonStyle As eButtonStyle
+        Public Property ImagePosition As eImagePosition
+        Public Property ImageSmall As Image
+        Public Property OptionGroup As String = ""
+        Public ReadOnly Property Shortcuts As New ShortcutsCollection()
+        Public Property SplitButton As Boolean
+        Public Property UseSmallImage As Boolean
+
+        Private _fixedSize As Size = Size.Empty
         Private _checked As Boolean
+
+        Protected Overrides Function CreateItemControl() As Control
+            Return New Button With {.AutoSize = True, .TextImageRelation = TextImageRelation.ImageBeforeText}
+        End Function
+
         Public Property Checked As Boolean
             Get
                 Return _checked
@@ -27,31 +43,52 @@ Namespace DevComponents.DotNetBar
             Set(ByVal value As Boolean)
                 If _checked = value Then Return
                 _checked = value
-                RaiseEvent CheckedChanged(Me, System.EventArgs.Empty)
+                CType(ItemControl, Button).FlatStyle = If(value, FlatStyle.Flat, FlatStyle.Standard)
+                RaiseEvent CheckedChanged(Me, EventArgs.Empty)
             End Set
         End Property
 
-        Public Property Command As Command Implements ICommandSource.Command
-        Public Property CommandParameter As Object Implements ICommandSource.CommandParameter
+        Public Property ImageFixedSize As Size
+            Get
+                Return _fixedSize
+            End Get
+            Set(ByVal value As Size)
+                _fixedSize = value
+                Image = Image
+            End Set
+        End Property
 
-        Protected Overrides Sub OnClick()
-            If AutoCheckOnClick Then Checked = Not Checked
-            MyBase.OnClick()
-            If Command IsNot Nothing Then Command.Execute(Me)
-        End Sub
-        Public Property ButtonStyle As eButtonStyle
-        Public Property ImageFixedSize As System.Drawing.Size
-        Public Property ImagePosition As eImagePosition
-        Public Property ImageSmall As System.Drawing.Image
-        Public Property OptionGroup As String = ""
-        Public ReadOnly Property Shortcuts As New ShortcutsCollection()
-        Public Property SplitButton As Boolean
-        Public Property UseSmallImage As Boolean
-        Public Property FixedSize As System.Drawing.Size
+        Public Overrides Property Image As Image
+            Get
+                Return MyBase.Image
+            End Get
+            Set(ByVal value As Image)
+                MyBase.Image = value
+                Dim shown As Image = value
+                If value IsNot Nothing AndAlso Not _fixedSize.IsEmpty Then shown = New Bitmap(value, _fixedSize)
+                CType(ItemControl, Button).Image = shown
+            End Set
+        End Property
+
+        Private _itemFixedSize As Size
+        ''' <summary>The fixed size of the item in a gallery.</summary>
+        Public Property FixedSize As Size
+            Get
+                Return _itemFixedSize
+            End Get
+            Set(ByVal value As Size)
+                _itemFixedSize = value
+            End Set
+        End Property
         Public Property SubItemsExpandWidth As Integer
         Public Property RibbonWordWrap As Boolean
         Public Property AutoCheckOnClick As Boolean
         Public Property Expanded As Boolean
+
+        Protected Overrides Sub OnClick()
+            If AutoCheckOnClick Then Checked = Not Checked
+            MyBase.OnClick()
+        End Sub
 
         ''' <summary>Opens the popup of sub-items as the user does.</summary>
         Public Sub Popup()
@@ -65,13 +102,5 @@ Namespace DevComponents.DotNetBar
             Expanded = False
             RaiseEvent PopupClose(Me, EventArgs.Empty)
         End Sub
-
-        Protected Overrides Function CreateControl() As Control
-            Dim b As New Button With {.Text = Text, .AutoSize = True}
-            AddHandler b.Click, Sub()
-                                    If SubItems.Count > 0 AndAlso Not SplitButton Then Popup() Else PerformClick()
-                                End Sub
-            Return b
-        End Function
     End Class
 End Namespace

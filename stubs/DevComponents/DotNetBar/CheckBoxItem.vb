@@ -21,7 +21,7 @@ Namespace DevComponents.DotNetBar
                         o.Checked = False
                     Next
                 End If
-                If _control IsNot Nothing Then CType(_control, CheckBox).Checked = value
+                CType(ItemControl, CheckBox).Checked = value
                 RaiseEvent CheckedChanged(Me, New CheckBoxChangeEventArgs With {.NewChecked = Me})
             End Set
         End Property
@@ -33,10 +33,8 @@ Namespace DevComponents.DotNetBar
             MyBase.OnClick()
         End Sub
 
-        Protected Overrides Function CreateControl() As Control
-            Dim c As New CheckBox With {.Text = Text, .AutoSize = True, .Checked = Checked, .AutoCheck = False}
-            AddHandler c.Click, Sub() PerformClick()
-            Return c
+        Protected Overrides Function CreateItemControl() As Control
+            Return New CheckBox With {.AutoSize = True, .AutoCheck = False}
         End Function
     End Class
 

@@ -21,15 +21,5 @@ Namespace DevComponents.DotNetBar
                 RaiseEvent SelectedColorChanged(Me, EventArgs.Empty)
             End Set
         End Property
-
-        Protected Overrides Function CreateControl() As Control
-            Dim b As New Button With {.Text = Text, .AutoSize = True}
-            AddHandler b.Click, Sub()
-                                    Using d As New ColorDialog With {.Color = SelectedColor}
-                                        If d.ShowDialog() = DialogResult.OK Then SelectedColor = d.Color
-                                    End Using
-                                End Sub
-            Return b
-        End Function
     End Class
 End Namespace

@@ -1,15 +1,104 @@
-' Stand-in for DevComponents.DotNetBar.ComboBoxItem: a combo box item of a bar (items, selected index).
+' Stand-in for DevComponents.DotNetBar.ComboBoxItem: a drop-down list in a bar (a ComboBoxEx holds its items).
 Imports System.Windows.Forms
 
 Namespace DevComponents.DotNetBar
     Public Class ComboBoxItem
         Inherits BaseItem
 
+        Public Event SelectedIndexChanged As EventHandler
+        Public Event ExpandChange As EventHandler
+
+        Public Property DropDownWidth As Integer
+        Public Property DropDownHeight As Integer
+        Public Property Stretch As Boolean
+
+        Public Property ItemHeight As Integer
+            Get
+                Return Combo.ItemHeight
+            End Get
+            Set(ByVal value As Integer)
+                Combo.ItemHeight = value
+            End Set
+        End Property
+
+        Private ReadOnly Property Combo As Controls.ComboBoxEx
+            Get
+                Return CType(ItemControl, Controls.ComboBoxEx)
+            End Get
+        End Property
+
+        Protected Overrides Function CreateItemControl() As Control
+            Dim c As New Controls.ComboBoxEx With {.DropDownStyle = ComboBoxStyle.DropDownList, .DrawMode = DrawMode.OwnerDrawFixed}
+            AddHandler c.SelectedIndexChanged, Sub(s, e) RaiseEvent SelectedIndexChanged(Me, e)
+            AddHandler c.DropDown, Sub(s, e) SetExpanded(True)
+            AddHandler c.DropDownClosed, Sub(s, e) SetExpanded(False)
+            Return c
+        End Function
+
+        Public ReadOnly Property Items As ComboBox.ObjectCollection
+            Get
+                Return Combo.Items
+            End Get
+        End Property
+
+        Public Property SelectedIndex As Integer
+            Get
+                Return Combo.SelectedIndex
+            End Get
+            Set(ByVal value As Integer)
+                Combo.SelectedIndex = value
+            End Set
+        End Property
+
+        Public Property SelectedItem As Object
+            Get
+                Return Combo.SelectedItem
+            End Get
+            Set(ByVal value As Object)
+                Combo.SelectedItem = value
+            End Set
+        End Property
+
+        Public Overrides Property Text As String
+            Get
+                Return Combo.Text
+            End Get
+            Set(ByVal value As String)
+                MyBase.Text = value
+            End Set
+        End Property
+
+        Public Property ComboWidth As Integer
+            Get
+                Return Combo.Width
+            End Get
+            Set(ByVal value As Integer)
+                Combo.Width = value
+            End Set
+        End Property
+
+        Private _expanded As Boolean
+
+        ''' <summary>True while the list is dropped down; a change raises ExpandChange.</summary>
+        Public Property Expanded As Boolean
+            Get
+                Return _expanded
+            End Get
+            Set(ByVal value As Boolean)
+                Combo.DroppedDown = value
+                SetExpanded(value)
+            End Set
+        End Property
+
+        Private Sub SetExpanded(ByVal value As Boolean)
+            If _expanded = value Then Return
+            _expanded = value
+            RaiseEvent ExpandChange(Me, EventArgs.Empty)
+        End Sub
+
         Public Property Caption As String = ""
         Public Property AlwaysShowCaption As Boolean
-        Public Property ComboWidth As Integer
-        Public Property DropDownHeight As Integer
-        Public Property ItemHeight As Integer
+
         Private _fontCombo As Boolean
         ''' <summary>A font combo lists the installed font families.</summary>
         Public Property FontCombo As Boolean
@@ -25,42 +114,5 @@ Namespace DevComponents.DotNetBar
                 End If
             End Set
         End Property
-        Public ReadOnly Property Items As New System.Collections.ArrayList()
-
-        Public Event SelectedIndexChanged As EventHandler
-
-        Private _index As Integer = -1
-        Public Property SelectedIndex As Integer
-            Get
-                Return _index
-            End Get
-            Set(ByVal value As Integer)
-                If _index = value Then Return
-                _index = value
-                If _control IsNot Nothing Then CType(_control, ComboBox).SelectedIndex = value
-                RaiseEvent SelectedIndexChanged(Me, EventArgs.Empty)
-            End Set
-        End Property
-
-        Public Property SelectedItem As DevComponents.Editors.ComboItem
-            Get
-                Return If(_index >= 0 AndAlso _index < Items.Count, TryCast(Items(_index), DevComponents.Editors.ComboItem), Nothing)
-            End Get
-            Set(ByVal value As DevComponents.Editors.ComboItem)
-                SelectedIndex = Items.IndexOf(value)
-            End Set
-        End Property
-
-        Protected Overrides Function CreateControl() As Control
-            Dim c As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .Width = Math.Max(80, ComboWidth)}
-            For Each i As Object In Items
-                c.Items.Add(i.ToString())
-            Next
-            If _index < c.Items.Count Then c.SelectedIndex = _index
-            AddHandler c.SelectedIndexChanged, Sub() SelectedIndex = c.SelectedIndex
-            Return c
-        End Function
-        Public Property DropDownWidth As Integer
-        Public Property Stretch As Boolean
     End Class
 End Namespace

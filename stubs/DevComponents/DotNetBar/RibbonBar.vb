@@ -1,45 +1,61 @@
-' Stand-in for DevComponents.DotNetBar.RibbonBar: a titled panel that shows its items as controls.
-Imports System.Drawing
+' Stand-in for DevComponents.DotNetBar.RibbonBar: a ribbon group that lays out its items (rows stacked when vertical).
 Imports System.Windows.Forms
 
 Namespace DevComponents.DotNetBar
     Public Class RibbonBar
-        Inherits UserControl
-
-        Private ReadOnly _flow As New FlowLayoutPanel With {.Dock = DockStyle.Fill, .AutoSize = True, .WrapContents = False}
+        Inherits FlowLayoutPanel
+        Implements System.ComponentModel.ISupportInitialize
 
         Public Sub New()
+            Items = New SubItemsCollection(Me)
             AutoSize = True
-            Controls.Add(_flow)
-            Items = New SubItemsCollection(New ItemContainer())
+            WrapContents = False
         End Sub
 
         Public ReadOnly Property Items As SubItemsCollection
         Public Property AutoOverflowEnabled As Boolean
-        Public Property CanCustomize As Boolean
         Public Property ContainerControlProcessDialogKey As Boolean
-        Public Property DragDropSupport As Boolean
-        Public Property LayoutOrientation As eOrientation
-        Public Property LicenseKey As String
-        Public Property OverflowButtonImage As Image
-        Public Property ResizeOrderIndex As Integer
+        Public Property LicenseKey As String = ""
+        Public Property OverflowButtonImage As System.Drawing.Image
         Public Property Style As eDotNetBarStyle
-        Public Property BackgroundStyle As New ElementStyle()
-        Public Property BackgroundMouseOverStyle As New ElementStyle()
-        Public Property TitleStyle As New ElementStyle()
-        Public Property TitleStyleMouseOver As New ElementStyle()
+        Public Property VerticalItemAlignment As eVerticalItemsAlignment
+        Public ReadOnly Property BackgroundStyle As New ElementStyle()
+        Public ReadOnly Property BackgroundMouseOverStyle As New ElementStyle()
+        Public ReadOnly Property TitleStyle As New ElementStyle()
+        Public ReadOnly Property TitleStyleMouseOver As New ElementStyle()
 
-        ''' <summary>Shows the items: a control for each.</summary>
-        Public Sub RecalcLayout()
-            _flow.Controls.Clear()
-            For Each i As BaseItem In Items
-                _flow.Controls.Add(i.GetControl())
-            Next
+        ''' <summary>Space between the items, in pixels.</summary>
+        Public Property ItemSpacing As Integer
+            Get
+                Return Padding.Top
+            End Get
+            Set(ByVal value As Integer)
+                Padding = New Padding(value)
+            End Set
+        End Property
+
+        Public Property LayoutOrientation As eOrientation
+            Get
+                Return If(FlowDirection = FlowDirection.TopDown, eOrientation.Vertical, eOrientation.Horizontal)
+            End Get
+            Set(ByVal value As eOrientation)
+                FlowDirection = If(value = eOrientation.Vertical, FlowDirection.TopDown, FlowDirection.LeftToRight)
+            End Set
+        End Property
+
+        Public Overridable Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
         End Sub
 
-        Protected Overrides Sub OnCreateControl()
-            MyBase.OnCreateControl()
-            If _flow.Controls.Count = 0 Then RecalcLayout()
+        Public Overridable Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
+
+        Public Property CanCustomize As Boolean = True
+        Public Property DragDropSupport As Boolean
+        Public Property ResizeOrderIndex As Integer
+
+        ''' <summary>Lays the items out again.</summary>
+        Public Sub RecalcLayout()
+            PerformLayout()
         End Sub
     End Class
 End Namespace

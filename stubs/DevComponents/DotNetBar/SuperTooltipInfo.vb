@@ -1,4 +1,4 @@
-' Stand-in for DevComponents.DotNetBar.SuperTooltipInfo: a tooltip's title, body and image.
+' Stand-in for DevComponents.DotNetBar.SuperTooltipInfo: the texts and image of a tooltip.
 Namespace DevComponents.DotNetBar
     Public Class SuperTooltipInfo
         Public Sub New()
@@ -11,9 +11,9 @@ Namespace DevComponents.DotNetBar
             Me.BodyImage = bodyImage
         End Sub
 
-        Public Property HeaderText As String
-        Public Property FooterText As String
-        Public Property BodyText As String
+        Public Property HeaderText As String = ""
+        Public Property BodyText As String = ""
+        Public Property FooterText As String = ""
         Public Property BodyImage As System.Drawing.Image
     End Class
 End Namespace

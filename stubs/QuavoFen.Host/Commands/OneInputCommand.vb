@@ -1,30 +1,19 @@
-' Stand-in for the host's base command with one input.
+' Stand-in for the host's QuavoFen.Commands.OneInputCommand(Of T): a command with one required input.
 Imports QuavoFen.IQL.Application
 
 Namespace QuavoFen.Commands
     Public Class OneInputCommand(Of T)
-        Inherits McCommand
+        Inherits McCommandExtended
 
         Public Sub New()
-            Init()
+            Me.New(Nothing)
         End Sub
 
         Public Sub New(ByVal parent As McCommand)
-            MyBase.New(parent)
-            Me.Parent = parent
-            Init()
-        End Sub
-
-        Private Sub Init()
-            Input = New McCommandInputArgument(Of T)(Me)
+            MyBase.New(parent, "")
+            Input = New McCommandInputArgument(Of T)(Me, True)
         End Sub
 
         Public Property Input As McCommandInputArgument(Of T)
-
-        ''' <summary>Sets the input and runs the command.</summary>
-        Public Overloads Sub Run(ByVal input As T)
-            Me.Input.Value = input
-            Run()
-        End Sub
     End Class
 End Namespace

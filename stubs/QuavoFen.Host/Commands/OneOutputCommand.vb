@@ -1,21 +1,16 @@
-' Stand-in for the host's base command with one output.
+' Stand-in for the host's QuavoFen.Commands.OneOutputCommand(Of T): a command with one output.
 Imports QuavoFen.IQL.Application
 
 Namespace QuavoFen.Commands
     Public Class OneOutputCommand(Of T)
-        Inherits McCommand
+        Inherits McCommandExtended
 
         Public Sub New()
-            Init()
+            Me.New(Nothing)
         End Sub
 
         Public Sub New(ByVal parent As McCommand)
-            MyBase.New(parent)
-            Me.Parent = parent
-            Init()
-        End Sub
-
-        Private Sub Init()
+            MyBase.New(parent, "")
             Output = New McCommandOutputArgument(Of T)(Me)
         End Sub
 

@@ -1,30 +1,24 @@
-' Stand-in for the host's base command with two inputs.
+' Stand-in for the host's QuavoFen.Commands.TwoInputsCommand(Of T, U): a command with two required inputs.
 Imports QuavoFen.IQL.Application
 
 Namespace QuavoFen.Commands
-    Public Class TwoInputsCommand(Of TInput, TInput2)
-        Inherits McCommand
+    Public Class TwoInputsCommand(Of T, U)
+        Inherits OneInputCommand(Of T)
 
         Public Sub New()
-            Init()
+            Me.New(Nothing)
         End Sub
 
         Public Sub New(ByVal parent As McCommand)
             MyBase.New(parent)
-            Me.Parent = parent
-            Init()
+            Input2 = New McCommandInputArgument(Of U)(Me, True)
         End Sub
 
-        Private Sub Init()
-            Input = New McCommandInputArgument(Of TInput)(Me)
-            Input2 = New McCommandInputArgument(Of TInput2)(Me)
-        End Sub
-
-        Public Property Input As McCommandInputArgument(Of TInput)
-        Public Property Input2 As McCommandInputArgument(Of TInput2)
+        Public Property Input2 As McCommandInputArgument(Of U)
 
         ''' <summary>Sets both inputs and runs the command.</summary>
-        Public Overloads Sub Run(ByVal input As TInput, ByVal input2 As TInput2)
+        Public Overloads Sub Run(ByVal input As T, ByVal input2 As U)
+            OnRunning()
             Me.Input.Value = input
             Me.Input2.Value = input2
             Run()

@@ -1,4 +1,4 @@
-' Stand-in for the host's CommandParameter attribute: marks a command property as a recorded parameter.
+' Stand-in for the host's CommandParameter attribute: marks a command property that scripts set and recording writes.
 Namespace QuavoFen.IQL.Application
     <AttributeUsage(AttributeTargets.Property)>
     Public Class CommandParameterAttribute

@@ -1,12 +1,10 @@
-' Stand-in for the host's selected data: what the user has selected (an image).
+' Stand-in for the host's IMcData: the kinds of data that can be selected.
 Namespace QuavoFen.IQL.Application
     Public Interface IMcData
-        <Flags>
-        Enum DataTypes
+        <Flags()> Enum DataTypes
             None = 0
             Image = 1
+            ImageSet = 2
         End Enum
-        ReadOnly Property DataType As Integer
-        ReadOnly Property Image As QuavoFen.IQL.Engine.McImage
     End Interface
 End Namespace

@@ -1,4 +1,5 @@
-' Stand-in for the host's document view: the control a document window shows.
+' Stand-in for the host's IMcDocumentView: the view of a document (its control), which tells when its zoom or other
+' settings change.
 Namespace QuavoFen.IQL.Application
     Public Interface IMcDocumentView
         Delegate Sub ViewSettingsChangedEventHandler(ByVal sender As Object, ByVal e As ViewSettingsChangedEventArgs)

@@ -28,15 +28,18 @@ Namespace QuavoFen.IQL.Application
             Return c
         End Function
 
+        ''' <summary>A new instance of this command's class that also runs this command's Executed handlers.</summary>
         Public Function Clone() As McCommand
-            Return Instantiate()
+            Dim c As McCommand = Instantiate()
+            CopyExecutedHandlersTo(c)
+            Return c
         End Function
 
         Public Overrides Sub Execute(ByVal commandSource As DevComponents.DotNetBar.ICommandSource)
             Dim ce As New CancelEventArgs()
             OnPreviewExecuted(commandSource, ce)
-            RaiseEvent PreviewExecuted(Me, ce)
-            If ce.Cancel Then
+            RaiseEvent PreviewExecuted(If(commandSource, CObj(Me)), ce)
+            If ce.Cancel OrElse Not ValidateInput() Then
                 Status = TaskStatus.Cancelled
                 Return
             End If
@@ -63,20 +66,10 @@ Namespace QuavoFen.IQL.Application
             Cancelled
         End Enum
 
-        <Flags>
-        Public Enum RecordingFlags
-            None = 0
-        End Enum
-
-        <Flags>
-        Public Enum RecordOptions
-            None = 0
-            Merge = 1
-        End Enum
-
         ''' <summary>Raised before the command does its work, for the undo state before it.</summary>
         Public Event SaveUndoState As EventHandler
         Public Event StatusChanged(ByVal sender As McCommand, ByVal e As EventArgs)
+        Public Event Recording(ByVal source As McScript, ByVal e As CancelEventArgs)
 
         Private _status As TaskStatus = TaskStatus.Created
         Public Property Status As TaskStatus
@@ -89,89 +82,54 @@ Namespace QuavoFen.IQL.Application
             End Set
         End Property
 
-        Public ReadOnly Property Application As McApplication
-            Get
-                Return McApplication.ThisApplication
-            End Get
-        End Property
-
-        Public Property Parent As McCommand
-        Public Property IsHidden As Boolean
-        Public Property IsRecordable As Boolean = True
-
-        Public ReadOnly Property InstanceName As String
-            Get
-                Return "cmd" & Me.GetType().Name
-            End Get
-        End Property
-
-        Public Overridable ReadOnly Property References As String()
-            Get
-                Return New String() {"QuavoFen.IQL.Application.dll"}
-            End Get
-        End Property
-
-        Public Overridable Function IsPropertyActive(ByVal Name As String) As Boolean
-            Return True
-        End Function
-
-        ''' <summary>Runs the command as the host would: set up, then executed.</summary>
-        Public Sub Run()
-            OnRunning()
-            Execute()
-        End Sub
-
-        Protected Overridable Sub OnRunning()
-        End Sub
-
-        ''' <summary>The scheduler stand-in runs the command at once unless it was cancelled.</summary>
-        Public Sub Schedule(Optional ByVal affinity As ThreadAffinity = ThreadAffinity.Gui)
-            If Status <> TaskStatus.Cancelled Then Execute()
-        End Sub
-
         Public Sub Cancel()
             Status = TaskStatus.Cancelled
         End Sub
 
-        ''' <summary>Adds the command to the application's script recording.</summary>
-        Public Sub Record()
+        ''' <summary>Raises Recording; False when a handler cancels the recording.</summary>
+        Protected Function OnRecording() As Boolean
             Dim ce As New CancelEventArgs()
-            RaiseEvent Recording(Application.Commands.Script, ce)
-            If IsRecordable AndAlso Not ce.Cancel Then Application.Commands.Recorded.Add(Me)
-        End Sub
-
-        Public Event Recording(ByVal source As McScript, ByVal e As CancelEventArgs)
-
-        ''' <summary>A copy of the command with the same parameter values, under a new parent.</summary>
-        Public Overridable Function Clone(ByVal newParent As McCommand) As McCommand
-            Dim c As McCommand = Instantiate()
-            For Each p As PropertyDescriptor In ParameterDescriptors()
-                p.SetValue(c, p.GetValue(Me))
-            Next
-            c.Parent = newParent
-            Return c
+            RaiseEvent Recording(McApplication.ThisApplication.ActiveScript, ce)
+            Return Not ce.Cancel
         End Function
 
-        ''' <summary>The properties marked as command parameters.</summary>
-        Public Function ParameterDescriptors() As IEnumerable(Of PropertyDescriptor)
-            Return TypeDescriptor.GetProperties(Me).Cast(Of PropertyDescriptor)().Where(Function(p) p.Attributes.OfType(Of CommandParameterAttribute)().Any() AndAlso Not p.IsReadOnly)
+        ''' <summary>Checked after the preview: False keeps the command from running.</summary>
+        Protected Overridable Function ValidateInput() As Boolean
+            Return True
         End Function
 
-        Public Function GetPropertyDescriptor(ByVal name As String) As PropertyDescriptor
-            Return TypeDescriptor.GetProperties(Me)(name)
-        End Function
-
-        ''' <summary>Writes the active parameters as lines of script code.</summary>
-        Public Overridable Sub SaveParametersAsCode(ByVal writer As System.IO.TextWriter, ByVal tabs As String, Optional ByVal Flags As RecordingFlags = 0)
-            For Each p As PropertyDescriptor In ParameterDescriptors()
-                If IsPropertyActive(p.Name) Then SaveParameterAsCode(writer, tabs, p, Flags)
-            Next
+        ''' <summary>Runs the command with a parameter, as a ribbon item with that CommandParameter would.</summary>
+        Public Overloads Sub Execute(ByVal parameter As Object)
+            Dim source As DevComponents.DotNetBar.ICommandSource = TryCast(parameter, DevComponents.DotNetBar.ICommandSource)
+            If source Is Nothing Then source = New ParameterSource With {.Command = Me, .CommandParameter = parameter}
+            Execute(source)
         End Sub
 
-        ''' <summary>Writes one parameter as a line of script code.</summary>
-        Public Overridable Sub SaveParameterAsCode(ByVal writer As System.IO.TextWriter, ByVal tabs As String, ByVal p As PropertyDescriptor, Optional ByVal Flags As RecordingFlags = 0)
-            writer.WriteLine(tabs + "{0}.{1} = {2}", InstanceName, p.Name, p.GetValue(Me))
-        End Sub
+        Private Class ParameterSource
+            Implements DevComponents.DotNetBar.ICommandSource
+            Public Property Command As DevComponents.DotNetBar.Command Implements DevComponents.DotNetBar.ICommandSource.Command
+            Public Property CommandParameter As Object Implements DevComponents.DotNetBar.ICommandSource.CommandParameter
+        End Class
+
+        ''' <summary>The kinds of script variables (McVariables) that commands look up.</summary>
+        Public Enum VariableScope
+            All = 0
+            mcMicroscopyLens = 1
+            mcMicroscopyDye = 2
+            mcSpatialCalibration = 3
+        End Enum
+
+        ''' <summary>How a command's parameters are written when it is recorded.</summary>
+        <Flags()> Public Enum RecordingFlags
+            None = 0
+            AllParameters = 1
+        End Enum
+
+        ''' <summary>Options of McCommandExtended.Record.</summary>
+        <Flags()> Public Enum RecordOptions
+            None = 0
+            Merge = 1
+        End Enum
 
         Public Property ImageSmall As System.Drawing.Image
 
@@ -202,14 +160,13 @@ Namespace QuavoFen.IQL.Application
             _items(name) = command
         End Sub
 
-        ''' <summary>True when this very command instance is registered.</summary>
+        ''' <summary>True when this very instance is one of the application's commands (run from the ribbon).</summary>
         Public Function Exists(ByVal command As McCommand) As Boolean
             Return _items.ContainsValue(command)
         End Function
 
         ''' <summary>The commands recorded for the script, in order.</summary>
         Public ReadOnly Property Recorded As New List(Of McCommand)
-        Public ReadOnly Property Script As New McScript()
     End Class
 
 End Namespace

@@ -1,32 +1,22 @@
-' Stand-in for the host's command input argument: a value handed to a command.
+' Stand-in for the host's command input argument: a value that a command takes, required or optional.
 Namespace QuavoFen.IQL.Application
-    Public MustInherit Class McCommandInputArgument
-        Public ReadOnly Property Command As McCommand
-        Public ReadOnly Property IsOptional As Boolean
+    Public Class McCommandInputArgument
+        Private _value As Object
 
-        Protected Sub New(ByVal command As McCommand, ByVal isOptional As Boolean)
-            Me.Command = command
-            Me.IsOptional = isOptional
+        Public Sub New(ByVal owner As McCommand, Optional ByVal required As Boolean = True)
+            Me.Owner = owner
+            Me.Required = required
         End Sub
 
-        Public MustOverride Property ValueObject As Object
-    End Class
+        Public ReadOnly Property Owner As McCommand
+        Public ReadOnly Property Required As Boolean
 
-    Public Class McCommandInputArgument(Of T)
-        Inherits McCommandInputArgument
-
-        Public Sub New(ByVal command As McCommand, Optional ByVal isOptional As Boolean = False)
-            MyBase.New(command, isOptional)
-        End Sub
-
-        Public Property Value As T
-
-        Public Overrides Property ValueObject As Object
+        Public Property Value As Object
             Get
-                Return Value
+                Return _value
             End Get
-            Set(ByVal v As Object)
-                Value = CType(v, T)
+            Set(ByVal value As Object)
+                _value = value
             End Set
         End Property
     End Class

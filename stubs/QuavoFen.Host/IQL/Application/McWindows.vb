@@ -10,6 +10,8 @@ Namespace QuavoFen.IQL.Application
 
         Public Delegate Sub BeforeCloseEventHandler(ByVal Window As Interop.IMcWindow, ByRef bCancel As Boolean)
         Public Event BeforeClose As BeforeCloseEventHandler
+        Public Event Activating(ByVal Window As Interop.IMcWindow, ByRef bHandled As Boolean)
+        Public Event Deactivating(ByVal Window As Interop.IMcWindow, ByRef bHandled As Boolean)
 
         Private ReadOnly _app As McApplication
         Private ReadOnly _items As New List(Of McWindow)
@@ -18,29 +20,58 @@ Namespace QuavoFen.IQL.Application
             _app = app
         End Sub
 
-        Public Function Add(ByVal view As IMcDocumentView) As McWindow
+        Public Function Add(ByVal view As IMcDocumentView, Optional ByVal document As IMcDocument = Nothing) As McWindow
             Dim v As QuavoFen.IQL.Display.Viewer.McView = TryCast(view.Control, QuavoFen.IQL.Display.Viewer.McView)
-            Dim title As String = If(v IsNot Nothing AndAlso v.ImageToDisplay IsNot Nothing, v.ImageToDisplay.Name, "")
+            Dim title As String = If(document IsNot Nothing, document.DisplayName, If(v IsNot Nothing AndAlso v.ImageToDisplay IsNot Nothing, v.ImageToDisplay.Name, ""))
             Dim w As New McWindow(view, title)
+            If document IsNot Nothing Then w.Document = document
             _items.Add(w)
             AddHandler w.FormClosing, Sub(s, e)
                                           Dim cancel As Boolean = False
                                           RaiseEvent BeforeClose(w, cancel)
                                           e.Cancel = cancel
                                       End Sub
-            AddHandler w.FormClosed, Sub() _items.Remove(w)
+            AddHandler w.FormClosed, Sub()
+                                         _items.Remove(w)
+                                         If ActiveWindow Is w Then Activate(Nothing)
+                                     End Sub
+            AddHandler w.Activated, Sub() Activate(w)
             Dim main As Form = _app.MainForm
             If main IsNot Nothing AndAlso main.IsMdiContainer Then w.MdiParent = main
             w.Show()
+            Activate(w)
             Return w
         End Function
+
+        Public ReadOnly Property ActiveWindow As McWindow
+
+        ''' <summary>Makes a window the active one (Nothing: none is): its document becomes the application's active document.</summary>
+        Public Sub Activate(ByVal window As McWindow)
+            If window Is _ActiveWindow Then Return
+            Dim handled As Boolean
+            If _ActiveWindow IsNot Nothing Then RaiseEvent Deactivating(_ActiveWindow, handled)
+            Dim old As McWindow = _ActiveWindow
+            _ActiveWindow = window
+            If old IsNot Nothing Then old.DocumentView.OnDeactivate(old.DocumentView, window?.DocumentView)
+            _app.ActiveDocument = If(window Is Nothing, Nothing, window.Document)
+            If window IsNot Nothing Then
+                RaiseEvent Activating(window, handled)
+                window.DocumentView.OnActivate(old?.DocumentView, window.DocumentView)
+            End If
+        End Sub
 
         ''' <summary>The window whose title is this name (Nothing when there is none).</summary>
         Default Public ReadOnly Property Item(ByVal name As String, Optional ByVal index As Integer = -1) As McWindow
             Get
-                Return _items.FirstOrDefault(Function(w) w.Text = name)
+                Return _items.FirstOrDefault(Function(w) w.Text = name OrElse ImageName(w) = name)
             End Get
         End Property
+
+        ''' <summary>The name of the image a window shows (Nothing when it shows none).</summary>
+        Private Shared Function ImageName(ByVal w As McWindow) As String
+            Dim v As QuavoFen.IQL.Display.Viewer.McView = TryCast(w.DocumentView.Control, QuavoFen.IQL.Display.Viewer.McView)
+            Return If(v IsNot Nothing AndAlso v.ImageToDisplay IsNot Nothing, v.ImageToDisplay.Name, Nothing)
+        End Function
 
         Public ReadOnly Property Count As Integer
             Get
@@ -63,8 +94,6 @@ Namespace QuavoFen.IQL.Application
             mcDefault = 0
         End Enum
 
-        Private _active As McWindow
-
         ''' <summary>The window that shows the document (or image), or Nothing.</summary>
         Default Public ReadOnly Property Item(ByVal document As Object) As McWindow
             Get
@@ -80,30 +109,12 @@ Namespace QuavoFen.IQL.Application
                 If v IsNot Nothing Then Exit For
             Next
             If v Is Nothing Then v = _app.Controllers.CreateDocumentView(document.Data, view)
-            Dim w As McWindow = Add(v)
-            w.Text = document.DisplayName
-            w.Document = document
-            AddHandler w.Activated, Sub() ActivateWindow(w)
+            Dim w As McWindow = Add(v, document)
             AddHandler w.FormClosed, Sub() Closed(w)
-            If activate Then ActivateWindow(w)
             Return w
         End Function
 
-        ''' <summary>Makes the window the active one: its document is the active document.</summary>
-        Public Sub ActivateWindow(ByVal w As McWindow)
-            If w Is _active Then Return
-            Dim old As McWindow = _active
-            _active = w
-            If old IsNot Nothing Then old.DocumentView.OnDeactivate(old.DocumentView, w.DocumentView)
-            _app.ActiveDocument = w.Document
-            w.DocumentView.OnActivate(If(old Is Nothing, Nothing, old.DocumentView), w.DocumentView)
-        End Sub
-
         Private Sub Closed(ByVal w As McWindow)
-            If w Is _active Then
-                _active = Nothing
-                _app.ActiveDocument = Nothing
-            End If
             w.DocumentView.OnClose()
             If _items.All(Function(x) x.Document IsNot w.Document) Then
                 _app.Documents.Remove(w.Document.Data)

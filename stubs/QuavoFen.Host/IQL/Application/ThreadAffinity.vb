@@ -1,8 +1,10 @@
-' Stand-in for the host's ThreadAffinity: where a scheduled command runs.
+' Stand-in for the host's ThreadAffinity: the thread a command must run on.
 Namespace QuavoFen.IQL.Application
     Public Enum ThreadAffinity
-        Gui = 0
-        mcLowThread = 1
+        Any = 0
+        STA = 1
+        Gui = 1
         mcHighThread = 2
+        mcLowThread = 3
     End Enum
 End Namespace

@@ -1,4 +1,4 @@
-' Stand-in for the host's view settings: zoom and pan of a document view.
+' Stand-in for the host's ViewSettingsChangedEventArgs: zoom (magnification in percent) and pan of a document view.
 Namespace QuavoFen.IQL.Application
     Public Class ViewSettingsChangedEventArgs
         Inherits EventArgs
@@ -16,6 +16,13 @@ Namespace QuavoFen.IQL.Application
             mcCanAutoZoomDoNotClip = 1
             mcCanAutoZoomAll = 7
         End Enum
+
+        Public Sub New()
+        End Sub
+
+        Public Sub New(ByVal magnificationValue As Double)
+            Me.MagnificationValue = magnificationValue
+        End Sub
 
         Public Property HandleMagnification As Boolean
         Public Property AutoZoomMode As mcAutoZoomMode

@@ -1,6 +1,12 @@
-' Stand-in for the host's kinds of program folders.
+' Stand-in for the host's mcPathType: the folders that McApplication.Path gives (several names for one folder).
 Namespace QuavoFen.IQL.Application
     Public Enum mcPathType
+        mcAppPath = 0
+        mcPathApplication = 10
+        mcUserInfoPath = 11
+        mcUserConfigPath = 12
+        mcPathTypeCalibrations = 13
+        Settings = 14
         mcPathApp = 0
         mcPathCurrSettings = 1
         mcPathInitialization = 2

@@ -12,11 +12,7 @@ Namespace QuavoFen.IQL.Engine
 
         ''' <summary>Opens an image file (PNG, TIFF, BMP, JPEG) as a new image.</summary>
         Public Function Open(ByVal fileName As String) As McImage
-            Dim bmp As System.Drawing.Bitmap
-            Using src As New System.Drawing.Bitmap(fileName)
-                bmp = New System.Drawing.Bitmap(src)
-            End Using
-            Dim im As New McImage(bmp) With {.Name = System.IO.Path.GetFileName(fileName), .FileName = fileName}
+            Dim im As McImage = McImage.Open(fileName)
             Add(im)
             ' An opened image is a document of the application.
             If QuavoFen.IQL.Application.McApplication.ThisApplication IsNot Nothing Then QuavoFen.IQL.Application.McApplication.ThisApplication.Documents(im) = im

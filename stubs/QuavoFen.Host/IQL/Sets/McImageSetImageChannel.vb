@@ -6,6 +6,7 @@ Namespace QuavoFen.IQL.Sets
         Private ReadOnly _contrast As New McLookupTable()
 
         Public Property Name As String = ""
+        Public Property Dye As QuavoFen.IQL.Microscopy.Info.McDye
         Public Property EmissionWavelength As Double
         Public Property Tint As Integer = -1
         Public Property XOffset As Integer

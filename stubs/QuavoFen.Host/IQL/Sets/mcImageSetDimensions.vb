@@ -1,6 +1,10 @@
-' Stand-in for the engine's image set dimensions.
+' Stand-in for the host's mcImageSetDimensions: the dimensions of an image set.
 Namespace QuavoFen.IQL.Sets
     Public Enum mcImageSetDimensions
+        Channel
+        ZPosition
+        Time
+        Site
         mcImageSetDimensionChannels = 0
         mcImageSetDimensionZ = 1
         mcImageSetDimensionFrames = 2

@@ -1,6 +1,7 @@
-' Stand-in for the engine's image set location matching.
+' Stand-in for the host's mcImageSetLocationMatchTypes: how a location is matched to a source.
 Namespace QuavoFen.IQL.Sets
     Public Enum mcImageSetLocationMatchTypes
+        Exact
         mcImageSetLocationMatchTypeDefault = 0
     End Enum
 End Namespace

@@ -1,6 +1,7 @@
-' Stand-in for the shared controls library's helper module: formats a frame time; thumbnails,
-' tooltip images and the image of a window.
+' Stand-in for the host's QuavoFen.Controls.Common.Vb.Common: time formatting, bitmap resizing, the file dialog of
+' commands, thumbnails, tooltip images and the image of a window.
 Imports System.Drawing
+Imports System.Windows.Forms
 Imports QuavoFen.IQL.Engine
 
 Namespace QuavoFen.Controls.Common.Vb
@@ -27,6 +28,30 @@ Namespace QuavoFen.Controls.Common.Vb
         Public Function GetImageFromWindow(ByVal window As QuavoFen.IQL.Application.Interop.McWindow) As McImage
             If window Is Nothing Then Return Nothing
             Return TryCast(window.Document?.Data, McImage)
+        End Function
+
+        Public Function ResizeBitmap(ByVal bmp As Bitmap, ByVal width As Integer, ByVal height As Integer) As Bitmap
+            Return New Bitmap(bmp, width, height)
+        End Function
+
+        ''' <summary>
+        ''' Asks for a file to open (or save) and returns True with the chosen name and filter; False when cancelled.
+        ''' </summary>
+        Public Function GetFileName(ByRef fileName As String, ByVal extension As String, ByVal filter As String, ByRef filterIndex As Integer,
+                                    ByVal initialDirectory As String, ByVal loadElseSave As Boolean, ByVal app As Object,
+                                    ByVal title As String, ByVal settingsKey As String) As Boolean
+            Using dlg As FileDialog = If(loadElseSave, CType(New OpenFileDialog With {.CheckFileExists = True}, FileDialog), New SaveFileDialog())
+                dlg.FileName = fileName
+                dlg.DefaultExt = extension
+                dlg.Filter = filter
+                dlg.FilterIndex = filterIndex
+                dlg.InitialDirectory = initialDirectory
+                dlg.Title = title
+                If dlg.ShowDialog() <> DialogResult.OK Then Return False
+                fileName = dlg.FileName
+                filterIndex = dlg.FilterIndex
+                Return True
+            End Using
         End Function
     End Module
 End Namespace

@@ -1,8 +1,5 @@
-' Stand-in for QuavoFen.Controls.Common.Vb.McRibbonBar: a ribbon bar that shows its items as
-' controls (a button item's sub-items drop down from it), with init suppression and super
-' tooltips. Put on a window of the application, it is attached: ApplicationChanged, then
-' LoadSettings with its settings section.
-Imports System.ComponentModel
+' Stand-in for the host's McRibbonBar: a ribbon bar that knows the application. The control that holds it hands the
+' application over; a bar put straight into the main window takes the application itself when it gets a parent.
 Imports System.Windows.Forms
 Imports DevComponents.DotNetBar
 Imports QuavoFen.IQL.Application
@@ -10,7 +7,6 @@ Imports QuavoFen.IQL.Application
 Namespace QuavoFen.Controls.Common.Vb
     Public Class McRibbonBar
         Inherits RibbonBar
-        Implements ISupportInitialize
 
         Public Event ApplicationChanged(ByVal mcApplication As Interop.McApplication)
         Public Event ApplicationSettingChanged(ByVal mcApplication As McApplication, ByVal [Module] As String, ByVal Section As String, ByVal Key As String, ByVal Value As Object)
@@ -19,7 +15,18 @@ Namespace QuavoFen.Controls.Common.Vb
         Protected m_bInit As Boolean
         Private ReadOnly _tooltips As New SuperTooltipContainer()
 
-        Public Property ActiveImage As Object
+        ''' <summary>How the bar scales (kept; the bar lays its items out itself).</summary>
+        Public Property AutoScaleMode As AutoScaleMode
+
+        Public Overrides Sub BeginInit()
+            m_bInit = True
+        End Sub
+
+        Public Overrides Sub EndInit()
+            m_bInit = False
+        End Sub
+
+        Public Property ActiveImage As QuavoFen.IQL.Engine.McImage
         Public Property UseActiveDocument As Boolean
 
         Public Property Application As McApplication
@@ -28,6 +35,8 @@ Namespace QuavoFen.Controls.Common.Vb
             End Get
             Set(ByVal value As McApplication)
                 m_mcApplication = value
+                RaiseEvent ApplicationChanged(value)
+                If value IsNot Nothing Then LoadSettings(value.Settings(Me.GetType().FullName, "RibbonBar"))
             End Set
         End Property
 
@@ -37,30 +46,23 @@ Namespace QuavoFen.Controls.Common.Vb
         Public Overridable Sub SaveSettings(ByVal mcSettings As Interop.McSettings)
         End Sub
 
+        ''' <summary>Tells the bar that a setting of the application changed.</summary>
         Public Sub OnApplicationSettingChanged(ByVal [Module] As String, ByVal Section As String, ByVal Key As String, ByVal Value As Object)
             RaiseEvent ApplicationSettingChanged(Application, [Module], Section, Key, Value)
         End Sub
 
         Protected Overrides Sub OnParentChanged(ByVal e As EventArgs)
             MyBase.OnParentChanged(e)
-            If Parent Is Nothing OrElse m_mcApplication IsNot Nothing OrElse McApplication.ThisApplication Is Nothing Then Return
-            m_mcApplication = McApplication.ThisApplication
-            RaiseEvent ApplicationChanged(m_mcApplication)
-            LoadSettings(m_mcApplication.Settings(Me.GetType().FullName, "RibbonBar"))
-            RebuildItems()
+            If Parent Is Nothing OrElse TypeOf Parent Is McUserControl OrElse m_mcApplication IsNot Nothing OrElse McApplication.ThisApplication Is Nothing Then Return
+            Application = McApplication.ThisApplication
         End Sub
 
-        ''' <summary>Shows the items again (a control for each).</summary>
+        ''' <summary>Shows the items' controls again, in the items' order.</summary>
         Public Sub RebuildItems()
-            RecalcLayout()
-        End Sub
-
-        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
-            m_bInit = True
-        End Sub
-
-        Public Sub EndInit() Implements ISupportInitialize.EndInit
-            m_bInit = False
+            Controls.Clear()
+            For Each item As BaseItem In Items
+                Controls.Add(item.ItemControl)
+            Next
         End Sub
 
         Public Sub SetSuperToolTip(ByVal control As Object, Optional ByVal title As String = "DefName", Optional ByVal image As System.Drawing.Image = Nothing, Optional ByVal body As Object = "DefTooltip", Optional ByVal [module] As String = Nothing)

@@ -4,8 +4,14 @@ Imports System.Windows.Forms
 
 Namespace QuavoFen.Controls.Common.Vb
     Public Class McUpDownItem
-        Inherits DevComponents.DotNetBar.ButtonItem
+        Inherits DevComponents.DotNetBar.BaseItem
         Implements ISupportInitialize
+
+        Public Property ImageFixedSize As System.Drawing.Size
+        Public Property AutoCollapseOnClick As Boolean
+        Public Property ItemSpacing As Integer
+        Public ReadOnly Property BackgroundStyle As New DevComponents.DotNetBar.ElementStyle()
+        Public ReadOnly Property TitleStyle As New DevComponents.DotNetBar.ElementStyle()
 
         Public Property Caption As String
         Public Property AlwaysShowCaption As Boolean
@@ -13,7 +19,6 @@ Namespace QuavoFen.Controls.Common.Vb
         Public Property CenterValue As Double
         Public Property MarkCenterValue As Boolean
         Public Property DigitsAfterDecimal As Integer
-        Public Property Font As System.Drawing.Font
         Public Property Minimum As Double
         Public Property Maximum As Double = 100
         Public Property MenuVisibility As DevComponents.DotNetBar.eMenuVisibility
@@ -41,7 +46,7 @@ Namespace QuavoFen.Controls.Common.Vb
             Set(ByVal v As Single)
                 If _value.Equals(v) Then Return
                 _value = v
-                If _control IsNot Nothing Then CType(_control.Controls(1), TextBox).Text = If(Single.IsNaN(v), "", v.ToString())
+                ItemControl.Controls(1).Text = If(Single.IsNaN(v), "", v.ToString())
                 RaiseEvent ValueChanged(Me, EventArgs.Empty)
             End Set
         End Property
@@ -52,9 +57,11 @@ Namespace QuavoFen.Controls.Common.Vb
         Public Sub EndInit() Implements ISupportInitialize.EndInit
         End Sub
 
-        Protected Overrides Function CreateControl() As Control
+        Protected Overrides Function CreateItemControl() As Control
             Dim p As New FlowLayoutPanel With {.AutoSize = True, .WrapContents = False}
-            p.Controls.Add(New Label With {.Text = Text, .AutoSize = True})
+            Dim caption As New Label With {.AutoSize = True}
+            AddHandler TextChanged, Sub() caption.Text = Text
+            p.Controls.Add(caption)
             Dim t As New TextBox With {.Width = Math.Max(40, TextBoxWidth), .Text = If(Double.IsNaN(Value), "", Value.ToString())}
             AddHandler t.Validated, Sub()
                                         Dim d As Double

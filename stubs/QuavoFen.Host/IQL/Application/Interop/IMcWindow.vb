@@ -1,6 +1,7 @@
-' Stand-in for the host's document-window interface.
+' Stand-in for the host's Interop.IMcWindow: a document window, its name and document.
 Namespace QuavoFen.IQL.Application.Interop
     Public Interface IMcWindow
         ReadOnly Property Name As String
+        ReadOnly Property Document As IMcDocument
     End Interface
 End Namespace
