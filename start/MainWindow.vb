@@ -96,9 +96,8 @@ Public Class MainWindow
 
     ''' <summary>Opens an image file in a document window; the window's image is the active one while it is.</summary>
     Public Function OpenDocument(ByVal fileName As String) As Form
-        Dim img As QuavoFen.IQL.Engine.McImage = _app.Images.Open(fileName)
-        Dim view As New ImageView(img)
-        Dim window As McWindow = _app.Windows.Add(view, img)
+        Dim view As New ImageView(_app.Images.Open(fileName))
+        Dim window As McWindow = _app.Windows.Add(CType(view, IMcDocumentView))
         window.Text = IO.Path.GetFileName(fileName)
         view.OnViewSettingsChanged()
         Return window
@@ -133,7 +132,7 @@ Public Class MainWindow
     ''' <summary>The document and view of an image window: the image, shown to fit; its zoom is told as view settings.</summary>
     Private Class ImageView
         Inherits PictureBox
-        Implements IMcDocumentView
+        Implements IMcDocument, IMcDocumentView
 
         Public Event ViewSettingsChanged As IMcDocumentView.ViewSettingsChangedEventHandler Implements IMcDocumentView.ViewSettingsChanged
 
@@ -146,51 +145,58 @@ Public Class MainWindow
             Me.Image = image.Bitmap
         End Sub
 
-        Public ReadOnly Property Document As IMcDocument Implements IMcDocumentView.Document
+        Public ReadOnly Property Data As Object Implements IMcDocument.Data
             Get
                 Return _image
             End Get
         End Property
-
-        Public ReadOnly Property DisplayName As String Implements IMcDocumentView.DisplayName
-            Get
-                Return _image.Name
-            End Get
-        End Property
-
-        Public ReadOnly Property UndoStack As McUndoStack Implements IMcDocumentView.UndoStack
-            Get
-                Return _image.UndoStack
-            End Get
-        End Property
-
-        Public ReadOnly Property DataProvider As IMcDataProvider Implements IMcDocumentView.DataProvider
-            Get
-                Return Nothing
-            End Get
-        End Property
-
-        Public Sub OnActivate(ByVal oldActive As IMcDocumentView, ByVal newActive As IMcDocumentView) Implements IMcDocumentView.OnActivate
-        End Sub
-
-        Public Sub OnDeactivate(ByVal oldActive As IMcDocumentView, ByVal newActive As IMcDocumentView) Implements IMcDocumentView.OnDeactivate
-        End Sub
-
-        Public Sub OnClose() Implements IMcDocumentView.OnClose
-        End Sub
-
-        Public Function GetImage(ByVal parms As Dictionary(Of String, Object)) As Image Implements IMcDocumentView.GetImage
-            Return Image
-        End Function
-
-        Public Sub OnViewSettingsChanged(ByVal sender As Object, ByVal e As ViewSettingsChangedEventArgs) Implements IMcDocumentView.OnViewSettingsChanged
-        End Sub
 
         Public ReadOnly Property Control As Object Implements IMcDocumentView.Control
             Get
                 Return Me
             End Get
         End Property
+
+        ' The rest of the document: an image file window, named after its image, saved by its image.
+        Public Event PropertyChanged(ByVal sender As Object, ByVal e As DocumentPropertyChangedEventArgs) Implements IMcDocument.PropertyChanged
+        Public ReadOnly Property DataType As mcDocumentType = mcDocumentType.MC_DOC_IMAGE Implements IMcDocument.DataType
+        Public ReadOnly Property Description As String = "" Implements IMcDocument.Description
+        Public ReadOnly Property DataProvider As IMcDataProvider Implements IMcDocument.DataProvider, IMcDocumentView.DataProvider
+        Public ReadOnly Property Flags As mcDocumentFlags = mcDocumentFlags.MC_DOCFLAG_SAVEAS Implements IMcDocument.Flags
+        Public ReadOnly Property UndoStack As New QuavoFen.IQL.Engine.McUndoStack() Implements IMcDocument.UndoStack, IMcDocumentView.UndoStack
+        Public ReadOnly Property DocumentName As String Implements IMcDocument.Name, IMcDocument.DisplayName, IMcDocumentView.DisplayName
+            Get
+                Return _image.Name
+            End Get
+        End Property
+        Public ReadOnly Property FileName As String Implements IMcDocument.FileName
+            Get
+                Return _image.FileName
+            End Get
+        End Property
+        Public Property Modified As Boolean Implements IMcDocument.Modified
+            Get
+                Return _image.Modified
+            End Get
+            Set(ByVal value As Boolean)
+                _image.Modified = value
+            End Set
+        End Property
+        Public Function GetData(ByVal type As Type, ByVal parms As Dictionary(Of String, Object)) As Object Implements IMcDocument.GetData
+            Return If(type.IsInstanceOfType(_image), _image, Nothing)
+        End Function
+        Public Sub OnBeforeClose(ByRef Cancel As Boolean) Implements IMcDocument.OnBeforeClose
+        End Sub
+        Public Sub OnClose() Implements IMcDocument.OnClose
+        End Sub
+        Public Sub Reload() Implements IMcDocument.Reload
+        End Sub
+        Public Sub Save() Implements IMcDocument.Save
+            _image.SaveAs(_image.FileName)
+        End Sub
+        Public Sub SaveAs(Optional ByVal filename As String = "") Implements IMcDocument.SaveAs
+            _image.SaveAs(filename)
+        End Sub
 
         Public Sub OnViewSettingsChanged()
             Dim b As Bitmap = _image.Bitmap
@@ -202,6 +208,29 @@ Public Class MainWindow
             MyBase.OnResize(e)
             If _image IsNot Nothing Then OnViewSettingsChanged()
         End Sub
+
+        Public ReadOnly Property Document As IMcDocument Implements IMcDocumentView.Document
+            Get
+                Return Me
+            End Get
+        End Property
+
+        Public Sub OnActivate(ByVal oldActive As IMcDocumentView, ByVal newActive As IMcDocumentView) Implements IMcDocumentView.OnActivate
+        End Sub
+
+        Public Sub OnDeactivate(ByVal oldActive As IMcDocumentView, ByVal newActive As IMcDocumentView) Implements IMcDocumentView.OnDeactivate
+        End Sub
+
+        Public Sub OnViewClose() Implements IMcDocumentView.OnClose
+        End Sub
+
+        Public Function GetImage(ByVal parms As Dictionary(Of String, Object)) As Image Implements IMcDocumentView.GetImage
+            Return Image
+        End Function
+
+        Public Sub OnViewSettingsChanged(ByVal sender As Object, ByVal e As ViewSettingsChangedEventArgs) Implements IMcDocumentView.OnViewSettingsChanged
+        End Sub
+
     End Class
 
     ''' <summary>The command behind a markup panel: shows the panel's control, made once.</summary>

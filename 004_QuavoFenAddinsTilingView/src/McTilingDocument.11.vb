@@ -2,6 +2,7 @@ Imports QuavoFen.IQL.Align
 Imports QuavoFen.IQL.Application
 Imports QuavoFen.IQL.Display.Overlays
 Imports QuavoFen.IQL.Engine
+Imports QuavoFen.IQL.ObjectManager
 
 Partial Public Class McTilingDocument
     Implements IMcDocument, IMcUndoable, ComponentModel.ISupportInitialize
@@ -13,6 +14,11 @@ Partial Public Class McTilingDocument
     ''' result joins the application's images. Only the image result type is made; the set types
     ''' and errors are reported and give Nothing.
     ''' </summary>
+    ''' <summary>Gives the document a layout state that Backup made, as Restore does.</summary>
+    Public Sub Apply(ByVal RestoreFrom As Object) Implements IMcUndoable.Apply
+        Restore(RestoreFrom, Nothing, 0, 0, 1)
+    End Sub
+
     Public Function ApplyBy(ByVal bUseROI As Boolean, ByVal rROI As Rectangle, ByVal bTemporary As Boolean) As Object
         Dim bitmaps As ArrayList = GetGraphObjBitmaps()
         If bitmaps.Count = 0 Then Return Nothing

@@ -40,5 +40,7 @@ Namespace DevComponents.DotNetBar
         Public Sub HideTooltip()
             _tip.Hide(New Control())
         End Sub
+        Public Property IgnoreFormActiveState As Boolean
+        Public Property MinimumTooltipSize As System.Drawing.Size
     End Class
 End Namespace

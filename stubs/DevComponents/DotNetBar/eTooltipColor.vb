@@ -2,6 +2,8 @@
 Namespace DevComponents.DotNetBar
     Public Enum eTooltipColor
         Office2003
+        System
+        Yellow
         [Default]
         Gray
     End Enum

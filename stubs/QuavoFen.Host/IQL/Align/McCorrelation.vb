@@ -1,6 +1,7 @@
 ' Stand-in for the engine's correlation: normalised cross-correlation of grey values of two
 ' pixel grids at a shift (sampled for speed), used by the tiling and pattern matching stand-ins.
 Imports QuavoFen.IQL.Engine
+Imports QuavoFen.IQL.ObjectManager
 
 Namespace QuavoFen.IQL.Align
     Friend Module McCorrelation

@@ -1,6 +1,7 @@
 ' Stand-in for the engine's pattern matching: finds where a pattern region lies in a target
 ' region by correlation.
 Imports QuavoFen.IQL.Engine
+Imports QuavoFen.IQL.ObjectManager
 
 Namespace QuavoFen.IQL.Align
     Public Class McPatternMatching

@@ -3,6 +3,7 @@
 ' tiles' pixels at their offsets into one image.
 Imports System.Drawing
 Imports QuavoFen.IQL.Engine
+Imports QuavoFen.IQL.ObjectManager
 
 Namespace QuavoFen.IQL.Align
     Public Class McTiling

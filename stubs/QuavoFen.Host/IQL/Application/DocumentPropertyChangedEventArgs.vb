@@ -1,10 +1,12 @@
-' Stand-in for the host's document property change: which property of a document changed.
+' Stand-in for the host's event data of a document property change.
 Namespace QuavoFen.IQL.Application
     Public Class DocumentPropertyChangedEventArgs
         Inherits EventArgs
 
         Public Enum mcDocumentProperty
-            mcDocumentPropertyName = 1
+            MC_DOCPROP_MODIFIED
+            MC_DOCPROP_DISPLAY_NAME
+            mcDocumentPropertyName = MC_DOCPROP_DISPLAY_NAME
         End Enum
 
         Public Property [Property] As mcDocumentProperty

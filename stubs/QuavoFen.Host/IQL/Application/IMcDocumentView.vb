@@ -12,7 +12,7 @@ Namespace QuavoFen.IQL.Application
         Function GetImage(ByVal parms As Dictionary(Of String, Object)) As System.Drawing.Image
         ReadOnly Property DisplayName As String
         Sub OnViewSettingsChanged(ByVal sender As Object, ByVal e As ViewSettingsChangedEventArgs)
-        ReadOnly Property UndoStack As McUndoStack
+        ReadOnly Property UndoStack As QuavoFen.IQL.Engine.McUndoStack
         ReadOnly Property DataProvider As IMcDataProvider
     End Interface
 End Namespace

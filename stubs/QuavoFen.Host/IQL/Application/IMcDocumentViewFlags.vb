@@ -1,4 +1,4 @@
-' Stand-in for the host's view flags interface.
+' Stand-in for the host's interface of a view that tells what it shows.
 Namespace QuavoFen.IQL.Application
     Public Interface IMcDocumentViewFlags
         ReadOnly Property DocumentViewFlags As mcDocumentViewFlags

@@ -78,7 +78,7 @@ Namespace QuavoFen.IQL.Application
         Private Sub OnViewSettingsChanged(ByVal sender As Object, ByVal e As ViewSettingsChangedEventArgs) Implements IMcDocumentView.OnViewSettingsChanged
         End Sub
 
-        Private ReadOnly Property UndoStack As McUndoStack Implements IMcDocumentView.UndoStack
+        Private ReadOnly Property UndoStack As QuavoFen.IQL.Engine.McUndoStack Implements IMcDocumentView.UndoStack
             Get
                 Return Document?.UndoStack
             End Get

@@ -1,9 +1,18 @@
-' Stand-in for the host's document types.
+' Stand-in for the host's kinds of document data (the parts use several names for each).
 Namespace QuavoFen.IQL.Application
     Public Enum mcDocumentType
-        mcDocTypeImage = 0
-        mcDocumentTypeImage = 0
-        mcDocTypeImageSet = 1
-        mcDocumentTypeImageSet = 1
+        MC_DOC_IMAGE = 1
+        Image = 1
+        MC_DOC_IMAGESET = 2
+        ImageSet = 2
+        mcDTImageSet = 2
+        mcDocumentTypeImageSequence = 3
+        Slicer = 4
+        mc_doc_Measurement = 5
+        mcdtColorComposite = 6
+        mcDocTypeImage = 1
+        mcDocumentTypeImage = 1
+        mcDocTypeImageSet = 2
+        mcDocumentTypeImageSet = 2
     End Enum
 End Namespace

@@ -1,9 +1,10 @@
-' Stand-in for the host's imaging engine: one per process; it holds the images, spatial calibrations, lenses and dyes.
+' Stand-in for the host's imaging engine: one per process; it holds the images, image sets, spatial calibrations, lenses and dyes.
 Namespace QuavoFen.IQL.Engine
     Public Class McEngine
         Public Shared ReadOnly Property Instance As New McEngine()
 
         Public ReadOnly Property Images As New McImages()
+        Public ReadOnly Property ImageSets As New QuavoFen.IQL.Sets.McImageSets()
         Public ReadOnly Property SpatialCalibs As New QuavoFen.IQL.Calibrations.McSpatialCalibs()
         Public ReadOnly Property Lenses As QuavoFen.IQL.Microscopy.Info.McLenses = New QuavoFen.IQL.Microscopy.Info.McLensesClass()
         Public ReadOnly Property LensLibrary As QuavoFen.IQL.Microscopy.Info.McLenses = New QuavoFen.IQL.Microscopy.Info.McLensesClass()

@@ -5,7 +5,6 @@ Namespace QuavoFen.IQL.Engine
     Public Class McLookupTable
         Implements IMcLookupTablesEx
         Implements IMcLookupTable2
-        Implements IMcLookupTables2
 
         Public Property Brightness As Integer = 50
         Public Property Contrast As Integer = 50
@@ -47,13 +46,6 @@ Namespace QuavoFen.IQL.Engine
             Gamma = 1.0
             _map = Nothing
         End Sub
-
-        ''' <summary>The table of a channel group: the image has one, this one.</summary>
-        Default Public ReadOnly Property Item(ByVal index As Integer) As McLookupTable Implements IMcLookupTables2.Item
-            Get
-                Return Me
-            End Get
-        End Property
 
         Private Property Lut2WhiteLevel As Double Implements IMcLookupTable2.WhiteLevel
             Get

@@ -35,5 +35,10 @@ Namespace QuavoFen.IQL.Sets
         ''' <summary>As an entry of a McImageSetLocations: the dimension and the position along it.</summary>
         Public Property Dimension As mcImageSetDimensions
         Public Property Location As Integer
+
+        ''' <summary>An entry of a McImageSetLocations as a dimension and position.</summary>
+        Public Shared Widening Operator CType(ByVal entry As KeyValuePair(Of mcImageSetDimensions, Integer)) As McImageSetLocation
+            Return New McImageSetLocation With {.Dimension = entry.Key, .Location = entry.Value}
+        End Operator
     End Class
 End Namespace

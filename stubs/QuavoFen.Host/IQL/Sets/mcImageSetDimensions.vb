@@ -5,6 +5,11 @@ Namespace QuavoFen.IQL.Sets
         ZPosition
         Time
         Site
+        mcisdChannel = Channel
+        mcisdLuminaires = Channel
+        mcisdFocalPlanes = ZPosition
+        mcisdTimes = Time
+        mcisdPositions = Site
         mcImageSetDimensionChannels = 0
         mcImageSetDimensionZ = 1
         mcImageSetDimensionFrames = 2

@@ -5,6 +5,7 @@ Imports System.Windows.Forms
 Imports QuavoFen.IQL.Display.Overlays
 Imports QuavoFen.IQL.Display.Viewer
 Imports QuavoFen.IQL.Engine
+Imports QuavoFen.IQL.ObjectManager
 
 Namespace QuavoFen.IQL.Display.AxViewer
     Public Class AxMcView

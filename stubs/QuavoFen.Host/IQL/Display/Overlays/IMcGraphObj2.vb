@@ -1,5 +1,6 @@
 ' Stand-in for the display's graphic object interface.
 Imports QuavoFen.IQL.Engine
+Imports QuavoFen.IQL.ObjectManager
 
 Namespace QuavoFen.IQL.Display.Overlays
     Public Interface IMcGraphObj2

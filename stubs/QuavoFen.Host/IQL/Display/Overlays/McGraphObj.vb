@@ -3,6 +3,7 @@
 ' text label.
 Imports System.Drawing
 Imports QuavoFen.IQL.Engine
+Imports QuavoFen.IQL.ObjectManager
 
 Namespace QuavoFen.IQL.Display.Overlays
     Public Class McGraphObj

@@ -1,6 +1,7 @@
 ' Stand-in for the display's bitmap object: a rectangle that shows a frame of an image.
 Imports System.Drawing
 Imports QuavoFen.IQL.Engine
+Imports QuavoFen.IQL.ObjectManager
 
 Namespace QuavoFen.IQL.Display.Overlays
     Public Class McGraphObjBitmap
