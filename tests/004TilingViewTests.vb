@@ -246,4 +246,46 @@ Public Class TilingViewTests
         move.Execute()
         Assert.Equal(New PointF(135, 30), At(Tile(doc, "right")))
     End Sub
+
+    <Fact>
+    Public Sub AFrameChosenInTheGalleryOfAMultiFrameImageBecomesATile()
+        ' An image of two frames, in a window as the host opens one (libgdiplus writes no multi-page TIFF).
+        Dim img As New McImage("frames.tif", _scene.Clone(New Rectangle(0, 0, 50, 50), Imaging.PixelFormat.Format32bppArgb), _scene.Clone(New Rectangle(50, 0, 50, 50), Imaging.PixelFormat.Format32bppArgb))
+        _app.Images.Add(img)
+        _app.Documents(img) = img
+        _app.WindowsEx.Add(img)
+        Dim doc As McTilingDocument = NewTiling()
+        Dim add As ButtonItem = Item(Of ButtonItem)("biAdd")
+        add.Popup()
+        Dim imageButton As ButtonItem = add.SubItems.OfType(Of ButtonItem)().First(Function(b) b.Text = "frames.tif")
+        imageButton.Popup()
+        Dim frameButtons As List(Of ButtonItem) = imageButton.SubItems(0).SubItems.OfType(Of ButtonItem)().ToList()
+        Assert.Equal(2, frameButtons.Count)
+        Assert.NotNull(frameButtons(1).Image)
+        frameButtons(1).PerformClick()
+        Assert.Equal(1, doc.BitmapCount)
+        Assert.Equal(1, CType(CType(doc.GetGraphObjBitmaps()(0), McGraphObj).UserData, McUserData).FrameIndex)
+    End Sub
+
+    <Fact>
+    Public Sub NormalizingMatchesTheIntensitiesOfNeighbouringTiles()
+        Dim images As New List(Of McImage)
+        For Each v As Integer In {100, 200}
+            Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "flat" & v & ".png")
+            Using b As New Bitmap(100, 100)
+                Using g As Graphics = Graphics.FromImage(b)
+                    g.Clear(Color.FromArgb(v, v, v))
+                End Using
+                b.Save(file, Imaging.ImageFormat.Png)
+            End Using
+            CType(_app.MainForm, QuavoFen.Start.MainWindow).OpenDocument(file)
+            images.Add(_app.Images.Last())
+        Next
+        Dim doc As McTilingDocument = NewTiling()
+        Item(Of ButtonItem)("biAddAll").PerformClick()
+        Item(Of ButtonItem)("biRow").PerformClick()
+        Item(Of QuavoFen.Controls.Common.Vb.McUpDownItem)("udColumns").Value = 2
+        Item(Of ButtonItem)("biNormalize").PerformClick()
+        Assert.InRange(CInt(images(0).Frame(0).GetPixel(50, 50).R) - images(1).Frame(0).GetPixel(50, 50).R, -3, 3)
+    End Sub
 End Class
