@@ -288,4 +288,21 @@ Public Class TilingViewTests
         Item(Of ButtonItem)("biNormalize").PerformClick()
         Assert.InRange(CInt(images(0).Frame(0).GetPixel(50, 50).R) - images(1).Frame(0).GetPixel(50, 50).R, -3, 3)
     End Sub
+
+    <Fact>
+    Public Sub ATileHeldStillWhileDraggedIsMatchedToTheTileItOverlaps()
+        Dim doc As McTilingDocument = TwoTilesInARow()
+        Item(Of ButtonItem)("biPatternMatching").PerformClick()
+        Assert.Equal(McStitchingMode.mcstPatternMatching, doc.StitchingMode)
+        doc.Overlay.MouseDown(150, 50)
+        doc.Overlay.MouseMove(116, 53)
+        ' The user holds the tile still: the delayed match runs, its result comes from another thread.
+        Dim until As Date = Now.AddSeconds(20)
+        While Now < until AndAlso Not doc.Overlay.Cast(Of McGraphObj)().Any(Function(o) TypeOf o.UserData Is McGraphObj)
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+        doc.Overlay.MouseUp(116, 53)
+        Assert.Equal(New PointF(85, 25), At(Tile(doc, "right")))
+    End Sub
 End Class

@@ -10,16 +10,17 @@ Namespace QuavoFen.IQL.Align
 
         ''' <summary>
         ''' The best place of the pattern in the target: an array of one transform whose dx, dy is
-        ''' the pattern's centre in target frame coordinates; Nothing when the pattern does not fit.
+        ''' the pattern's centre in target frame coordinates; Nothing when nothing matches.
         ''' </summary>
         Public Function FindPattern(ByVal pattern As McRegionAccess, ByVal method As mcMAtchTemplateMethod, ByVal flags As Integer, ByVal target As McRegionAccess, ByRef state As Object) As Object
             Dim pw As Integer = pattern.Bounds.Width, ph As Integer = pattern.Bounds.Height
             Dim tw As Integer = target.Bounds.Width, th As Integer = target.Bounds.Height
-            If pw < 2 OrElse ph < 2 OrElse pw > tw OrElse ph > th Then Return Nothing
+            If pw < 2 OrElse ph < 2 Then Return Nothing
+            ' The pattern may lie partly outside the target; at least a third of it must cover it.
             Dim best As Double = -2, bx, by As Integer
-            For y As Integer = 0 To th - ph
-                For x As Integer = 0 To tw - pw
-                    Dim c As Double = Ncc(AddressOf target.Gray, tw, th, AddressOf pattern.Gray, pw, ph, x, y, pw * ph)
+            For y As Integer = -ph \ 2 To th - ph \ 2
+                For x As Integer = -pw \ 2 To tw - pw \ 2
+                    Dim c As Double = Ncc(AddressOf target.Gray, tw, th, AddressOf pattern.Gray, pw, ph, x, y, pw * ph \ 3)
                     If c > best Then best = c : bx = x : by = y
                 Next
             Next
