@@ -227,6 +227,8 @@ Public Class TilingViewTests
         Dim doc As McTilingDocument = TwoTilesInARow()
         Item(Of CheckBoxItem)("cbiBoundaries").PerformClick()
         Assert.True(doc.GetGraphObjBitmaps().Cast(Of McGraphObjBitmap)().All(Function(b) b.ShowRectangle))
+        Item(Of ButtonItem)("biBold").PerformClick()
+        Assert.True(doc.Font.Bold)
         Drag(doc, New PointF(150, 50), New PointF(150, 50))
         Item(Of ButtonItem)("biDel").PerformClick()
         Assert.Equal(1, doc.BitmapCount)
