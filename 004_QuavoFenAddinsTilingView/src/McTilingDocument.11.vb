@@ -7,6 +7,11 @@ Imports QuavoFen.IQL.ObjectManager
 Partial Public Class McTilingDocument
     Implements IMcDocument, IMcUndoable, ComponentModel.ISupportInitialize
 
+    ''' <summary>Gives the document a layout state that Backup made, as Restore does.</summary>
+    Public Sub Apply(ByVal RestoreFrom As Object) Implements IMcUndoable.Apply
+        Restore(RestoreFrom, Nothing, 0, 0, 1)
+    End Sub
+
     ''' <summary>
     ''' Stitches the tiles into one image: each tile's frame is put where its top-left corner lies
     ''' on the canvas, overlaps joined by BlendingMethod, tile borders drawn when Boundaries is on.
@@ -14,11 +19,6 @@ Partial Public Class McTilingDocument
     ''' result joins the application's images. Only the image result type is made; the set types
     ''' and errors are reported and give Nothing.
     ''' </summary>
-    ''' <summary>Gives the document a layout state that Backup made, as Restore does.</summary>
-    Public Sub Apply(ByVal RestoreFrom As Object) Implements IMcUndoable.Apply
-        Restore(RestoreFrom, Nothing, 0, 0, 1)
-    End Sub
-
     Public Function ApplyBy(ByVal bUseROI As Boolean, ByVal rROI As Rectangle, ByVal bTemporary As Boolean) As Object
         Dim bitmaps As ArrayList = GetGraphObjBitmaps()
         If bitmaps.Count = 0 Then Return Nothing
