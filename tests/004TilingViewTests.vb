@@ -7,7 +7,13 @@ Imports QuavoFen.IQL.Engine
 ''' <summary>Part 004: the tiling view, its document and commands, as the start joins them.</summary>
 <Collection("Program")>
 Public Class TilingViewTests
+    Implements IDisposable
+
     Private ReadOnly _app As McApplication = QuavoFen.Start.Program.Start()
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        QuavoFen.Start.Program.Shutdown(_app)
+    End Sub
     Private Shared ReadOnly _scene As Bitmap = MakeScene()
 
     ' A smooth random texture, 160 x 100; the tiles are parts of it.

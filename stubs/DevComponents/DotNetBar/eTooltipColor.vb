@@ -2,9 +2,9 @@
 Namespace DevComponents.DotNetBar
     Public Enum eTooltipColor
         Office2003
+        [Default]
         System
         Yellow
-        [Default]
         Gray
     End Enum
 End Namespace

@@ -44,7 +44,7 @@ Namespace QuavoFen.IQL.Application
                 Return
             End If
             Status = TaskStatus.Running
-            RaiseEvent SaveUndoState(Me, EventArgs.Empty)
+            OnSaveUndoState(commandSource, EventArgs.Empty)
             OnExecuted(commandSource, EventArgs.Empty)
             Status = TaskStatus.Completed
             Status = TaskStatus.Finished
@@ -66,8 +66,9 @@ Namespace QuavoFen.IQL.Application
             Cancelled
         End Enum
 
-        ''' <summary>Raised before the command does its work, for the undo state before it.</summary>
-        Public Event SaveUndoState As EventHandler
+        ''' <summary>Before the command does its work: the undo state before it is saved (McCommandExtended raises SaveUndoState).</summary>
+        Protected Overridable Sub OnSaveUndoState(ByVal commandSource As DevComponents.DotNetBar.ICommandSource, ByVal e As EventArgs)
+        End Sub
         Public Event StatusChanged(ByVal sender As McCommand, ByVal e As EventArgs)
         Public Event Recording(ByVal source As McScript, ByVal e As CancelEventArgs)
 

@@ -3,6 +3,7 @@ Namespace QuavoFen.IQL.Application
     Public Enum ThreadAffinity
         Any = 0
         STA = 1
+        Background = 2
         Gui = 1
         mcHighThread = 2
         mcLowThread = 3

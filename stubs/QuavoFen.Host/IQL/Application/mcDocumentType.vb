@@ -10,6 +10,9 @@ Namespace QuavoFen.IQL.Application
         Slicer = 4
         mc_doc_Measurement = 5
         mcdtColorComposite = 6
+        mcDocumentType_BitmapFactory = 10
+        mcImageDoc = 11
+        mcdtImage = 12
         mcDocTypeImage = 1
         mcDocumentTypeImage = 1
         mcDocTypeImageSet = 2

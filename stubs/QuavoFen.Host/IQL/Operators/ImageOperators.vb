@@ -3,10 +3,10 @@ Imports QuavoFen.IQL.Engine
 
 Namespace QuavoFen.IQL.Operators
     Public NotInheritable Class ImageOperators
-        Private Shared ReadOnly _aois As New Runtime.CompilerServices.ConditionalWeakTable(Of McImage, QuavoFen.IQL.Features.McRegions)
+        Private Shared ReadOnly _aois As New Runtime.CompilerServices.ConditionalWeakTable(Of McImage, QuavoFen.IQL.Features.McAoi)
 
         Public Shared Function Aoi(ByVal image As McImage) As QuavoFen.IQL.Features.IMcRegions2
-            Return _aois.GetValue(image, Function(i) New QuavoFen.IQL.Features.McRegions())
+            Return _aois.GetValue(image, Function(i) New QuavoFen.IQL.Features.McAoi())
         End Function
 
         Public Shared Function Histogram(ByVal image As McImage) As QuavoFen.IQL.Features.McHistogram

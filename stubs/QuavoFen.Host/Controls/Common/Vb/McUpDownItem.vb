@@ -8,7 +8,6 @@ Namespace QuavoFen.Controls.Common.Vb
         Implements ISupportInitialize
 
         Public Property ImageFixedSize As System.Drawing.Size
-        Public Property AutoCollapseOnClick As Boolean
         Public Property ItemSpacing As Integer
         Public ReadOnly Property BackgroundStyle As New DevComponents.DotNetBar.ElementStyle()
         Public ReadOnly Property TitleStyle As New DevComponents.DotNetBar.ElementStyle()
@@ -46,7 +45,7 @@ Namespace QuavoFen.Controls.Common.Vb
             Set(ByVal v As Single)
                 If _value.Equals(v) Then Return
                 _value = v
-                ItemControl.Controls(1).Text = If(Single.IsNaN(v), "", v.ToString())
+                If _box IsNot Nothing Then _box.Text = If(Single.IsNaN(v), "", v.ToString())
                 RaiseEvent ValueChanged(Me, EventArgs.Empty)
             End Set
         End Property
@@ -57,12 +56,13 @@ Namespace QuavoFen.Controls.Common.Vb
         Public Sub EndInit() Implements ISupportInitialize.EndInit
         End Sub
 
+        Private _box As TextBox
+
         Protected Overrides Function CreateItemControl() As Control
             Dim p As New FlowLayoutPanel With {.AutoSize = True, .WrapContents = False}
-            Dim caption As New Label With {.AutoSize = True}
-            AddHandler TextChanged, Sub() caption.Text = Text
-            p.Controls.Add(caption)
+            p.Controls.Add(New Label With {.Text = Text, .AutoSize = True})
             Dim t As New TextBox With {.Width = Math.Max(40, TextBoxWidth), .Text = If(Double.IsNaN(Value), "", Value.ToString())}
+            _box = t
             AddHandler t.Validated, Sub()
                                         Dim d As Double
                                         If Double.TryParse(t.Text, d) Then Value = CSng(Math.Max(Minimum, Math.Min(Maximum, d)))

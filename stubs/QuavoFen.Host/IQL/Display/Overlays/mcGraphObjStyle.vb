@@ -58,6 +58,33 @@ Namespace QuavoFen.IQL.Display.Overlays
         mcGraphObjStyleForceQueueAsUserInteractionQueue = &H10000000000L
         mcGraphObjStyleForceSharedMemory = &H20000000000L
         mcGraphObjStyleFollowUserDataBitmapFile = &H40000000000L
+        MC_ALL = 2048
+        MC_STYLE_INTERNAL_FILL_FOR_TEXT_OR_ARROWHEADS = 4096
+        mcAllGraphObjStyle = 32768
+        mcGSDrawFeature = 65536
+        mcGSLeaveValidated = 131072
+        mcGSNoControlPoints = 262144
+        mcGSNothing = 524288
+        mcGraphObjStyleDestroyOnDeselect = 16777216
+        mcGraphObjStyleFilled = 268435456
+        mcGraphObjStyleHandleMaxX = 1073741829
+        mcGraphObjStyleHandleMaxY = 1073741830
+        mcGraphObjStyleHandleMinX = 1073741831
+        mcGraphObjStyleHandleMinY = 1073741832
+        mcGraphObjStyleHandleRotate = 1073741833
+        mcGraphObjStyleHandlesVisible = 1073741834
+        mcGraphObjStyleLabel = 1073741835
+        mcGraphObjStyleLabelAsSelect = 1073741836
+        mcGraphObjStyleLabelText = 1073741837
+        mcGraphObjStyleMoveX = 1073741842
+        mcGraphObjStyleMoveY = 1073741843
+        mcGraphObjStyleNull = 1073741845
+        mcGraphObjStylePen = 1073741846
+        mcGraphObjStyleReshapable = 1073741847
+        mcGraphObjStyleSizeable = 1073741851
+        mcGraphObjStyleUnlocked = 1073741854
+        mcGraphObjStyleUnpickable = 1073741855
+        mcgosBorderStyle = 1073741865
     End Enum
 
     <Flags>
@@ -71,6 +98,15 @@ Namespace QuavoFen.IQL.Display.Overlays
         mcGraphObjFillStyleSolidColor = 1
         mcGraphObjFillStyleBoundaryAndFill = 2
         mcFillMaskObjectDisp = 4
+        mcFillStyleSolid = 3
+        mcGF_Hollow = 4
+        mcGraphObjFillPatStripes = 5
+        mcGraphObjFillStyle_Light = 8
+        mcGraphObjFillStyle_None = 9
+        mcGraphObjFillStyle_Solid = 10
+        mcgofsClear = 11
+        mcgofsSemiTransparent = 12
+        mcgofsSolid = 13
     End Enum
 
     Public Enum mcHandleNumber

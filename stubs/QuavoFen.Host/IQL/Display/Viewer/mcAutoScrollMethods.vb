@@ -1,7 +1,8 @@
-' Stand-in for the display's scroll bar modes.
+' Stand-in for the host's mcAutoScrollMethods enumeration (the values its callers name).
 Namespace QuavoFen.IQL.Display.Viewer
     Public Enum mcAutoScrollMethods
+        mcAutoscrollBoth = 0
+        mcNoAutoScroll = 1
         mcAutoscrollNone = 0
-        mcAutoscrollBoth = 3
     End Enum
 End Namespace
