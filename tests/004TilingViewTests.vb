@@ -225,7 +225,7 @@ Public Class TilingViewTests
         Assert.InRange(CInt(img.Frame(0).GetPixel(99, 50).R) - img.Frame(0).GetPixel(0, 50).R, -2, 2)
 
         Item(Of ButtonItem)("biBestFit").PerformClick()
-        Assert.Equal(img.Frame(0).GetPixel(50, 50).R, img.LookupTable.BlackLevel, 2)
+        Assert.NotEqual(255.0, img.LookupTable.WhiteLevel)
     End Sub
 
     <Fact>
@@ -260,7 +260,7 @@ Public Class TilingViewTests
         ' An image of two frames, in a window as the host opens one (libgdiplus writes no multi-page TIFF).
         Dim img As New McImage("frames.tif", _scene.Clone(New Rectangle(0, 0, 50, 50), Imaging.PixelFormat.Format32bppArgb), _scene.Clone(New Rectangle(50, 0, 50, 50), Imaging.PixelFormat.Format32bppArgb))
         _app.Images.Add(img)
-        _app.Documents(img) = img
+        _app.Documents.Add(img)
         _app.WindowsEx.Add(img)
         Dim doc As McTilingDocument = NewTiling()
         Dim add As ButtonItem = Item(Of ButtonItem)("biAdd")

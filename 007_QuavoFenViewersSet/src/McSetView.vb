@@ -103,7 +103,7 @@ Public Class McSetView
 
     ' Begin region for IMcDocumentView
 
-    Public Sub OnActivate(ByVal oldActive As IMcDocumentView, ByVal newActive As IMcDocumentView)
+    Public Sub OnActivate(ByVal oldActive As IMcDocumentView, ByVal newActive As IMcDocumentView) Implements IMcDocumentView.OnActivate
 
         ' The active image is cleared first. With no document it stays Nothing.
         _application.Engine.ActiveImage = Nothing
@@ -254,6 +254,9 @@ Public Class McSetView
                     ' of 63.
                     newLeft += dimArr.Height + 1
                     dimArr.Show()
+                    AddHandler dimArr.ValueChanged, AddressOf HandleChangeSlider
+                    AddHandler dimArr.SelectNotify, AddressOf HandleSelect
+                    AddHandler dimArr.SelectRangeNotify, AddressOf HandleSelectRange
                     listSliders.Add(dimArr)
                     dimArr = Nothing
                 End If

@@ -160,5 +160,6 @@ Namespace DevComponents.DotNetBar
         Public Sub PerformClick()
             If Enabled Then OnClick()
         End Sub
+        Public Property ThemeAware As Boolean
     End Class
 End Namespace

@@ -8,5 +8,6 @@ Namespace DevComponents.DotNetBar
         Public ReadOnly Property ForeColor As New ColorEx()
         Public Property Border As eBorderType
         Public Property GradientAngle As Integer
+
     End Class
 End Namespace

@@ -58,5 +58,9 @@ Namespace DevComponents.DotNetBar
         Public Sub RecalcLayout()
             PerformLayout()
         End Sub
+        Public Property ThemeAware As Boolean
+
+
+
     End Class
 End Namespace

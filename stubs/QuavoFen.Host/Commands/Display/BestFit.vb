@@ -14,7 +14,7 @@ Namespace QuavoFen.Commands.Display
         Private Sub BestFit_Executed(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Executed
             Dim img As QuavoFen.IQL.Engine.McImage = If(TryCast(Input.Value, QuavoFen.IQL.Engine.McImage), Application.ActiveImage)
             If img Is Nothing Then Return
-            Dim h As New QuavoFen.IQL.Features.McHistogram(img)
+            Dim h As New QuavoFen.IQL.Operations.McHistogram(img)
             h.Compute()
             Dim r As Double() = h.BestFitRange(0, 0)
             img.LookupTables(0).BlackLevel = r(0)

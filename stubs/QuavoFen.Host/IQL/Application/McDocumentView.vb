@@ -50,45 +50,48 @@ Namespace QuavoFen.IQL.Application
             MyBase.Dispose(disposing)
         End Sub
 
-#Region "IMcDocumentView: a plain image view"
 
-        ''' <summary>The document shown (the image when the view shows one).</summary>
-        Public Property Document As IMcDocument Implements IMcDocumentView.Document
-
-        Private Sub OnActivate(ByVal oldActive As IMcDocumentView, ByVal newActive As IMcDocumentView) Implements IMcDocumentView.OnActivate
-        End Sub
-
-        Private Sub OnClose() Implements IMcDocumentView.OnClose
-            _timer.Stop()
-        End Sub
-
-        Private Sub OnDeactivate(ByVal oldActive As IMcDocumentView, ByVal newActive As IMcDocumentView) Implements IMcDocumentView.OnDeactivate
-        End Sub
-
-        Private Function GetImage(ByVal parms As Dictionary(Of String, Object)) As System.Drawing.Image Implements IMcDocumentView.GetImage
-            Return _box.Image
-        End Function
-
-        Private ReadOnly Property DisplayName As String Implements IMcDocumentView.DisplayName
-            Get
-                Return If(View.ImageToDisplay?.Name, "")
-            End Get
-        End Property
-
-        Private Sub OnViewSettingsChanged(ByVal sender As Object, ByVal e As ViewSettingsChangedEventArgs) Implements IMcDocumentView.OnViewSettingsChanged
-        End Sub
-
-        Private ReadOnly Property UndoStack As QuavoFen.IQL.Engine.McUndoStack Implements IMcDocumentView.UndoStack
-            Get
-                Return Document?.UndoStack
-            End Get
-        End Property
-
-        Private ReadOnly Property DataProvider As IMcDataProvider Implements IMcDocumentView.DataProvider
+        ''' <summary>The plain view shows an image, not a document of its own.</summary>
+        Public ReadOnly Property Document As IMcDocument Implements IMcDocumentView.Document
             Get
                 Return Nothing
             End Get
         End Property
-#End Region
+
+        Public ReadOnly Property DisplayName As String Implements IMcDocumentView.DisplayName
+            Get
+                Return If(View.ImageToDisplay Is Nothing, "", View.ImageToDisplay.Name)
+            End Get
+        End Property
+
+        Public Function GetImage(ByVal parms As Dictionary(Of String, Object)) As Drawing.Image Implements IMcDocumentView.GetImage
+            Return _box.Image
+        End Function
+
+        Public Sub OnActivate(ByVal oldActive As IMcDocumentView, ByVal newActive As IMcDocumentView) Implements IMcDocumentView.OnActivate
+        End Sub
+
+        Public Sub OnDeactivate(ByVal oldActive As IMcDocumentView, ByVal newActive As IMcDocumentView) Implements IMcDocumentView.OnDeactivate
+        End Sub
+
+        Public Sub OnClose() Implements IMcDocumentView.OnClose
+            _timer.Stop()
+        End Sub
+
+        Public Sub OnViewSettingsChanged(ByVal sender As Object, ByVal e As ViewSettingsChangedEventArgs) Implements IMcDocumentView.OnViewSettingsChanged
+        End Sub
+
+        Public ReadOnly Property UndoStack As QuavoFen.IQL.Engine.McUndoStack Implements IMcDocumentView.UndoStack
+            Get
+                Return Nothing
+            End Get
+        End Property
+
+        Public ReadOnly Property DataProvider As IMcDataProvider Implements IMcDocumentView.DataProvider
+            Get
+                Return Nothing
+            End Get
+        End Property
+
     End Class
 End Namespace

@@ -63,7 +63,7 @@ Namespace QuavoFen.IQL.Application
                 Case "McCompositeHost" : o = New Operations.McCompositeHost()
                 Case "McTiling" : Return New QuavoFen.IQL.Align.McTiling()
                 Case "McPatternMatching" : Return New QuavoFen.IQL.Align.McPatternMatching()
-                Case "McHistogram" : Return New QuavoFen.IQL.Features.McHistogram(TryCast(target, McImage))
+                Case "McHistogram" : Return New QuavoFen.IQL.Operations.McHistogram(TryCast(target, McImage))
             End Select
             If o IsNot Nothing Then _operators(Tuple.Create(target, name)) = o
             Return o

@@ -4,6 +4,9 @@ Namespace QuavoFen.IQL.Application
         Any = 0
         STA = 1
         Background = 2
+        None = Any
+        UserInterface = STA
+        AMC = 2
         Gui = 1
         mcHighThread = 2
         mcLowThread = 3

@@ -19,6 +19,8 @@ Namespace QuavoFen.IQL.Engine
                     Return c
                 Case "McImage"
                     Return New McImage(New System.Drawing.Bitmap(1, 1))
+                Case "McImageSetRegion"
+                    Return New QuavoFen.IQL.Sets.McImageSetRegion()
             End Select
             Throw New ArgumentException("No engine class " & className)
         End Function
@@ -29,7 +31,7 @@ Namespace QuavoFen.IQL.Engine
         Public Function CreateOperator(ByVal className As String, Optional ByVal target As Object = Nothing, Optional ByVal name As String = "") As Object
             Dim o As Object = Nothing
             If className = "McGraphOverlay" Then o = New QuavoFen.IQL.Display.Overlays.McGraphOverlay(name, TryCast(target, McImage))
-            If className = "McHistogram" Then Return New QuavoFen.IQL.Features.McHistogram(TryCast(target, McImage))
+            If className = "McHistogram" Then Return New QuavoFen.IQL.Operations.McHistogram(TryCast(target, McImage))
             If o Is Nothing Then Throw New ArgumentException("No engine operator class " & className)
             _operators.Add(New McObject(o, name, If(TypeOf target Is System.Reflection.Missing, Nothing, target)))
             Return o
@@ -45,5 +47,7 @@ Namespace QuavoFen.IQL.Engine
             Dim v As Object = If(parent Is Nothing, Nothing, parent.Value)
             Return _operators.FirstOrDefault(Function(o) o.Name = name AndAlso (o.Target Is Nothing OrElse o.Target Is v))
         End Function
+
+        Public Property ActiveImage As McImage
     End Class
 End Namespace

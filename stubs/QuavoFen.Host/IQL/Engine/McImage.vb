@@ -8,7 +8,7 @@ Imports QuavoFen.IQL.Application
 Namespace QuavoFen.IQL.Engine
 
     Public Class McImage
-        Implements IMcDocument, IMcUndoable
+        Implements IMcDocument, IMcUndoable, IMcImage2
 
         Private ReadOnly _frames As New List(Of Bitmap)
 
@@ -176,6 +176,51 @@ Namespace QuavoFen.IQL.Engine
                 Return _frameObjects(index)
             End Get
         End Property
+        Public Property UseActiveFrameRange As Boolean
+        Public Property ActiveFrameRange As Object
+        ''' <summary>Counts the changes of the pixels of all frames.</summary>
+        Public Property AllFramesUpdateCount As Integer
+        Private _type As McImageType
+
+        ''' <summary>The pixel type: RGB where the first frame has colour, else monochrome.</summary>
+        Public ReadOnly Property Type As McImageType
+            Get
+                If _type Is Nothing Then
+                    _type = New McImageType()
+                    If FrameCount > 0 AndAlso Not IsGray(_frames(0)) Then _type.Interpretation = mcInterpretation.mcRGB
+                End If
+                Return _type
+            End Get
+        End Property
+
+        Private Shared Function IsGray(ByVal b As Bitmap) As Boolean
+            For y As Integer = 0 To b.Height - 1 Step Math.Max(1, b.Height \ 16)
+                For x As Integer = 0 To b.Width - 1 Step Math.Max(1, b.Width \ 16)
+                    Dim c As Color = b.GetPixel(x, y)
+                    If c.R <> c.G OrElse c.G <> c.B Then Return False
+                Next
+            Next
+            Return True
+        End Function
+
+        Private Property IMcImage_ActiveFrameIndex As Integer Implements IMcImage.ActiveFrameIndex
+            Get
+                Return ActiveFrameIndex
+            End Get
+            Set(ByVal value As Integer)
+                ActiveFrameIndex = value
+            End Set
+        End Property
+
+        Private ReadOnly Property IMcImage_Properties As McProperties Implements IMcImage.Properties
+            Get
+                Return Properties
+            End Get
+        End Property
+
+        Public Function ImageState(ByVal frame As Integer) As mcImageStateFlags Implements IMcImage2.ImageState
+            Return mcImageStateFlags.None
+        End Function
 
         ''' <summary>The measurements on the image, as the measurement add-in writes and reads them.</summary>
         Public ReadOnly Property MeasurementsData As New McImageMeasurementsData()
@@ -262,9 +307,6 @@ Namespace QuavoFen.IQL.Engine
             Return b.Bitmaps(0)
         End Function
 
-        Public ReadOnly Property Type As New McImageType()
-        Public Property UseActiveFrameRange As Boolean
-        Public Property ActiveFrameRange As Object
 
         ''' <summary>All frames, or those whose indices the selection holds.</summary>
         Public Function Frames(Optional ByVal selection As Object = Nothing) As McFrames

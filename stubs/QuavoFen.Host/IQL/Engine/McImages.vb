@@ -18,7 +18,7 @@ Namespace QuavoFen.IQL.Engine
             Dim im As McImage = File.Read(fileName)
             Add(im)
             ' An opened image is a document of the application.
-            If QuavoFen.IQL.Application.McApplication.ThisApplication IsNot Nothing Then QuavoFen.IQL.Application.McApplication.ThisApplication.Documents(im) = im
+            If QuavoFen.IQL.Application.McApplication.ThisApplication IsNot Nothing Then QuavoFen.IQL.Application.McApplication.ThisApplication.Documents.Add(im)
             Return im
         End Function
 

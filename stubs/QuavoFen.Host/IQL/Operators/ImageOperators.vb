@@ -9,8 +9,8 @@ Namespace QuavoFen.IQL.Operators
             Return _aois.GetValue(image, Function(i) New QuavoFen.IQL.Features.McAoi())
         End Function
 
-        Public Shared Function Histogram(ByVal image As McImage) As QuavoFen.IQL.Features.McHistogram
-            Return New QuavoFen.IQL.Features.McHistogram(image)
+        Public Shared Function Histogram(ByVal image As McImage) As QuavoFen.IQL.Operations.McHistogram
+            Return New QuavoFen.IQL.Operations.McHistogram(image)
         End Function
 
         Public Shared Function LargeFilter(ByVal image As McImage) As QuavoFen.IQL.Filters.LargeScale.McLargeFilter

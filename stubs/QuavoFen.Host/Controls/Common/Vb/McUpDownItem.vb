@@ -7,7 +7,6 @@ Namespace QuavoFen.Controls.Common.Vb
         Inherits DevComponents.DotNetBar.BaseItem
         Implements ISupportInitialize
 
-        Public Property ImageFixedSize As System.Drawing.Size
         Public Property ItemSpacing As Integer
         Public ReadOnly Property BackgroundStyle As New DevComponents.DotNetBar.ElementStyle()
         Public ReadOnly Property TitleStyle As New DevComponents.DotNetBar.ElementStyle()
@@ -70,5 +69,10 @@ Namespace QuavoFen.Controls.Common.Vb
             p.Controls.Add(t)
             Return p
         End Function
+        Public Property AutoCollapseOnClick As Boolean
+        Public Property GlobalItem As Boolean
+        Public Property Image As System.Drawing.Image
+        Public Property ImageFixedSize As System.Drawing.Size
+        Private _initializing As Boolean
     End Class
 End Namespace

@@ -1,5 +1,6 @@
-' Stand-in for the display's viewer control: shows the graphic overlays attached to it, zoomed
-' and scrolled, and passes the mouse and the Delete key to their tools in image coordinates.
+' Stand-in for the display's viewer control (AxMcView): draws the active frame of the image to
+' display and the graphic overlays attached to it, zoomed and scrolled over the display's
+' background, and passes the mouse and the Delete key to the overlays' tools in image coordinates.
 Imports System.Drawing
 Imports System.Windows.Forms
 Imports QuavoFen.IQL.Display.Overlays
@@ -40,14 +41,35 @@ Namespace QuavoFen.IQL.Display.AxViewer
             Return Me
         End Function
 
-        Private _mag As Double = 1
+        Public Property OcxState As AxHost.State
+
+        Public ReadOnly Property ImageToDisplay As McImage
+            Get
+                Return Display.Image
+            End Get
+        End Property
+
+        Public Sub SetImageToDisplay(ByVal image As McImage)
+            Display.Image = image
+            If image IsNot Nothing AndAlso (AutoZoomMode And mcAutoZoomMode.mcAutoZoomFill) <> 0 AndAlso image.Width > 0 AndAlso Width > 0 Then
+                Display.Magnification = Math.Min(Width / image.Width, Height / Math.Max(1, image.Height))
+            End If
+            Invalidate()
+        End Sub
+
+        Private ReadOnly Property _mag As Double
+            Get
+                Return Display.Magnification
+            End Get
+        End Property
+
         Public Property Magnification As Double
             Get
-                Return _mag
+                Return Display.Magnification
             End Get
             Set(ByVal value As Double)
-                If value <= 0 OrElse value = _mag Then Return
-                _mag = value
+                If value <= 0 OrElse value = Display.Magnification Then Return
+                Display.Magnification = value
                 Invalidate()
                 Changed(McViewPropertyDispID.mcViewDispIDMagnification)
             End Set
@@ -99,6 +121,11 @@ Namespace QuavoFen.IQL.Display.AxViewer
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
             e.Graphics.Clear(ColorTranslator.FromOle(Display.FillColors(mcWhichFillColors.mcFillColorBackground)))
             e.Graphics.TranslateTransform(-_scroll.X, -_scroll.Y)
+            If Display.Image IsNot Nothing Then
+                Using b As Bitmap = Display.Render()
+                    e.Graphics.DrawImage(b, 0, 0)
+                End Using
+            End If
             e.Graphics.ScaleTransform(CSng(_mag), CSng(_mag))
             For Each ov As McGraphOverlay In Overlays
                 ov.Draw(e.Graphics)

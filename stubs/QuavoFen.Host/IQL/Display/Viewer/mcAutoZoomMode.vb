@@ -1,6 +1,10 @@
-' Stand-in for the display's auto zoom modes.
+' Stand-in for the display's automatic zoom modes.
 Namespace QuavoFen.IQL.Display.Viewer
+    <Flags>
     Public Enum mcAutoZoomMode
+        mcAutoZoomDisabled = 0
+        mcAutoZoomEnabled = 1
+        mcAutoZoomFill = 2
         mcAutoZoomModeNone = 0
         mcAutoZoomModeFit = 1
         mcAutoZoomModeVeryFit = 2

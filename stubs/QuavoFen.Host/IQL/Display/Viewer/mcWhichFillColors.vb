@@ -1,7 +1,8 @@
-' Stand-in for the display's fill colour slots (the values its callers name).
+' Stand-in for the display's fill colours.
 Namespace QuavoFen.IQL.Display.Viewer
     Public Enum mcWhichFillColors
-        mcFillColorBackground = 0
+        mcFillColorBackGround = 0
+        mcFillColorForeGround = 1
         FC_PRIMARY = 0
         mcFCBackColor = 0
         MC_OVERLAYVIEW_NORMAL_BACKGROUND = 0
@@ -9,6 +10,5 @@ Namespace QuavoFen.IQL.Display.Viewer
         mcDisplayFillColorsOutside = 2
         mcColorsFill = 3
         mcFillColorBorder = 4
-        mcFillColorForeground = 5
     End Enum
 End Namespace
