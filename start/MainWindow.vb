@@ -29,6 +29,7 @@ Public Class MainWindow
         file.DropDownItems.Add("E&xit", Nothing, Sub() Close())
         menu.Items.Add(file)
         Controls.Add(SideDock)
+        Controls.Add(app.Ribbon)
         Controls.Add(Tabs)
         app.Panels.Container = SideDock
         Controls.Add(menu)
@@ -123,7 +124,7 @@ Public Class MainWindow
     ''' <summary>Opens an image file in a document window; the window's image is the active one while it is.</summary>
     Public Function OpenDocument(ByVal fileName As String) As Form
         Dim view As New ImageView(_app.Images.Open(fileName))
-        Dim window As McWindow = _app.Windows.Add(view)
+        Dim window As McWindow = _app.Windows.Add(CType(view, IMcDocumentView))
         window.Text = IO.Path.GetFileName(fileName)
         view.OnViewSettingsChanged()
         Return window

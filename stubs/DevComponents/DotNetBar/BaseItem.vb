@@ -29,6 +29,9 @@ Namespace DevComponents.DotNetBar
         Public Property CanCustomize As Boolean = True
         Public Property GlobalItem As Boolean = True
         Public Property KeyTips As String = ""
+        Public Property BeginGroup As Boolean
+        Public Property AutoCollapseOnClick As Boolean = True
+        Public Property AutoExpandOnClick As Boolean
         Public Property CommandParameter As Object Implements ICommandSource.CommandParameter
         Public ReadOnly Property SubItems As SubItemsCollection
         Public Property Parent As BaseItem
@@ -153,6 +156,10 @@ Namespace DevComponents.DotNetBar
             If _command IsNot Nothing AndAlso _command.Enabled Then _command.Execute(Me)
         End Sub
 
+        ''' <summary>Clicks the item as the user does (nothing when disabled).</summary>
+        Public Sub PerformClick()
+            If Enabled Then OnClick()
+        End Sub
         Public Property ThemeAware As Boolean
     End Class
 End Namespace

@@ -24,6 +24,11 @@ Namespace DevComponents.DotNetBar
             RaiseEvent Executed(If(commandSource, CObj(Me)), System.EventArgs.Empty)
         End Sub
 
+        ''' <summary>Raises Executed for a derived command that runs its own cycle.</summary>
+        Protected Sub RaiseExecuted(ByVal sender As Object)
+            RaiseEvent Executed(sender, System.EventArgs.Empty)
+        End Sub
+
         ''' <summary>Raised when Enabled changes, so that the items bound to the command follow it.</summary>
         Public Event EnabledChanged As System.EventHandler
 

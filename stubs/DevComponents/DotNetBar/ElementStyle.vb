@@ -26,6 +26,7 @@ Namespace DevComponents.DotNetBar
         Public Property CornerDiameter As Integer
         Public Property TextAlignment As eStyleTextAlignment
         Public Property TextLineAlignment As eStyleTextAlignment
+        Public Property MarginLeft As Integer
 
         Public Property BackColor2 As System.Drawing.Color
         Public Property BackColorGradientAngle As Integer

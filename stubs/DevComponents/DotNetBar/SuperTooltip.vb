@@ -36,6 +36,10 @@ Namespace DevComponents.DotNetBar
             _tip.ToolTipTitle = info.HeaderText
             _tip.SetToolTip(ctl, body)
         End Sub
+
+        Public Sub HideTooltip()
+            _tip.Hide(New Control())
+        End Sub
         Public Property IgnoreFormActiveState As Boolean
         Public Property MinimumTooltipSize As System.Drawing.Size
     End Class

@@ -5,5 +5,6 @@ Namespace DevComponents.DotNetBar
         [Default]
         System
         Yellow
+        Gray
     End Enum
 End Namespace

@@ -24,5 +24,10 @@ Namespace QuavoFen.IQL.Application
             grid.DefaultCellStyle.ForeColor = PreferredColors(McPreferredColors.Text)
             grid.DefaultCellStyle.SelectionBackColor = PreferredColors(McPreferredColors.Selection)
         End Sub
+
+        ''' <summary>Applies the program's colours to a ribbon container.</summary>
+        Public Sub UpdateColorScheme(ByVal container As System.Windows.Forms.Control)
+            container.BackColor = SystemColors.Control
+        End Sub
     End Class
 End Namespace

@@ -39,10 +39,13 @@ Namespace QuavoFen.IQL.Application
             Dim ce As New CancelEventArgs()
             OnPreviewExecuted(commandSource, ce)
             RaiseEvent PreviewExecuted(If(commandSource, CObj(Me)), ce)
-            If ce.Cancel OrElse Not ValidateInput() Then Return
+            If ce.Cancel OrElse Not ValidateInput() Then
+                Status = TaskStatus.Cancelled
+                Return
+            End If
             Status = TaskStatus.Running
+            OnSaveUndoState(commandSource, EventArgs.Empty)
             OnExecuted(commandSource, EventArgs.Empty)
-            MyBase.Execute(commandSource)
             ' An asynchronous command completes later, when its work ends.
             If Not Attribute.IsDefined(Me.GetType(), GetType(AsynchronousAttribute)) AndAlso Status = TaskStatus.Running Then Status = TaskStatus.Completed
         End Sub
@@ -50,8 +53,35 @@ Namespace QuavoFen.IQL.Application
         Protected Overridable Sub OnPreviewExecuted(ByVal commandSource As DevComponents.DotNetBar.ICommandSource, ByVal e As CancelEventArgs)
         End Sub
 
+        ''' <summary>Raises Executed: the command's work, done by its Executed handlers.</summary>
         Protected Overridable Sub OnExecuted(ByVal commandSource As DevComponents.DotNetBar.ICommandSource, ByVal e As EventArgs)
+            RaiseExecuted(If(commandSource, CObj(Me)))
         End Sub
+
+        Public Enum TaskStatus
+            NotStarted
+            Created = NotStarted
+            Running
+            Completed
+            Finished = Completed
+            Cancelled
+        End Enum
+
+        ''' <summary>Before the command does its work: the undo state before it is saved (McCommandExtended raises SaveUndoState).</summary>
+        Protected Overridable Sub OnSaveUndoState(ByVal commandSource As DevComponents.DotNetBar.ICommandSource, ByVal e As EventArgs)
+        End Sub
+        Public Event Recording(ByVal source As McScript, ByVal e As CancelEventArgs)
+
+        Public Sub Cancel()
+            Status = TaskStatus.Cancelled
+        End Sub
+
+        ''' <summary>Raises Recording; False when a handler cancels the recording.</summary>
+        Protected Function OnRecording() As Boolean
+            Dim ce As New CancelEventArgs()
+            RaiseEvent Recording(McApplication.ThisApplication.ActiveScript, ce)
+            Return Not ce.Cancel
+        End Function
 
         ''' <summary>Checked after the preview: False keeps the command from running.</summary>
         Protected Overridable Function ValidateInput() As Boolean
@@ -111,11 +141,6 @@ Namespace QuavoFen.IQL.Application
         End Enum
         ' ---- The state, check state and parameters of a command (members the capture commands call). ----
 
-        Public Enum TaskStatus
-            NotStarted
-            Running
-            Completed
-        End Enum
 
 
         Public Event StatusChanged(ByVal sender As McCommand, ByVal e As EventArgs)
@@ -190,6 +215,9 @@ Namespace QuavoFen.IQL.Application
         Public Function Exists(ByVal command As McCommand) As Boolean
             Return _items.ContainsValue(command)
         End Function
+
+        ''' <summary>The commands recorded for the script, in order.</summary>
+        Public ReadOnly Property Recorded As New List(Of McCommand)
     End Class
 
 End Namespace

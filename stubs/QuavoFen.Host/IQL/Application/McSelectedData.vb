@@ -23,5 +23,12 @@ Namespace QuavoFen.IQL.Application
         End Property
 
         Public Property DocumentViewFlags As mcDocumentViewFlags
+
+        ''' <summary>The type of the selected data: 0 for an image.</summary>
+        Public ReadOnly Property DataType As Integer
+            Get
+                Return If(Image IsNot Nothing, 0, 1)
+            End Get
+        End Property
     End Class
 End Namespace

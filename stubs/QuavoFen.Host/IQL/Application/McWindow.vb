@@ -4,7 +4,7 @@ Imports System.Windows.Forms
 Namespace QuavoFen.IQL.Application
     Public Class McWindow
         Inherits DevComponents.DotNetBar.RibbonForm
-        Implements Interop.IMcWindow
+        Implements Interop.IMcWindow, Interop.McWindow
 
         Public Sub New(ByVal view As IMcDocumentView, ByVal title As String)
             DocumentView = view

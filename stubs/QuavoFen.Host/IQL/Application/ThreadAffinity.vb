@@ -9,5 +9,8 @@ Namespace QuavoFen.IQL.Application
         None = Any
         UserInterface = STA
         AMC = 2
+        Gui = 1
+        mcHighThread = 2
+        mcLowThread = 3
     End Enum
 End Namespace

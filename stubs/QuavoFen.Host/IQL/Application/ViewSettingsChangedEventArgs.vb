@@ -4,6 +4,20 @@ Namespace QuavoFen.IQL.Application
     Public Class ViewSettingsChangedEventArgs
         Inherits EventArgs
 
+        <Flags>
+        Public Enum mcAutoZoomMode
+            mcAutoZoomMin = 0
+            mcAutoZoomModeFit = 1
+            mcAutoZoomModeVeryFit = 2
+            mcAutoZoomModeUser = 3
+        End Enum
+
+        <Flags>
+        Public Enum mcCanAutoZoomMode
+            mcCanAutoZoomDoNotClip = 1
+            mcCanAutoZoomAll = 7
+        End Enum
+
         Public Sub New()
         End Sub
 
@@ -26,5 +40,8 @@ Namespace QuavoFen.IQL.Application
         Public MagnificationMaximum As Integer = 3200
         Public MagnificationMinimum As Integer = 1
         Public MagnificationStep As Integer = 10
+        Public Property HandlePanScroll As Boolean
+        Public Property Pan As System.Drawing.Point
+        Public Property Scroll As System.Drawing.Point
     End Class
 End Namespace

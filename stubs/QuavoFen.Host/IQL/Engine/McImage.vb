@@ -1,12 +1,14 @@
 ' Stand-in for the engine's image: it holds a bitmap's pixels per frame, opened from and saved to
 ' ordinary image files (PNG, TIFF, BMP, JPEG; a multi-page TIFF or GIF gives several frames).
+' It is also the document an image window shows, and undoable (its pixels).
 Imports System.Drawing
 Imports System.Drawing.Imaging
+Imports QuavoFen.IQL.Application
 
 Namespace QuavoFen.IQL.Engine
 
     Public Class McImage
-        Implements IMcImage2
+        Implements IMcDocument, IMcUndoable, IMcImage2
 
         Private ReadOnly _frames As New List(Of Bitmap)
 
@@ -176,7 +178,6 @@ Namespace QuavoFen.IQL.Engine
                 Return _frameObjects(index)
             End Get
         End Property
-        Public ReadOnly Property UndoStack As New McUndoStack()
         Public Property UseActiveFrameRange As Boolean
         Public Property ActiveFrameRange As Object
         ''' <summary>Counts the changes of the pixels of all frames.</summary>
@@ -307,6 +308,136 @@ Namespace QuavoFen.IQL.Engine
         Public Property AnnotationOverlay As QuavoFen.IQL.Display.Overlays.McGraphOverlay
         Public Property Visible As Boolean
 
+        ''' <summary>An image from frames of ARGB pixels, row by row.</summary>
+        Public Sub New(ByVal name As String, ByVal width As Integer, ByVal height As Integer, ByVal frames As IEnumerable(Of Integer()))
+            Me.Name = name
+            For Each px As Integer() In frames
+                _frames.Add(New Bitmap(width, height, PixelFormat.Format32bppArgb))
+                Frame(_frames.Count - 1).Pixels = px
+            Next
+            ResetRange()
+        End Sub
+
+        ''' <summary>The frame as a bitmap, shown through the image's lookup table.</summary>
+        Public Function ToBitmap(Optional ByVal frame As Integer = 0) As Bitmap
+            Dim lut As McLookupTable = LookupTables(0)
+            Dim px As Integer() = Me.Frame(frame).Pixels
+            For i As Integer = 0 To px.Length - 1
+                Dim c As Integer = px(i)
+                px(i) = (c And &HFF000000) Or (CInt(lut.Map((c >> 16) And 255)) << 16) Or (CInt(lut.Map((c >> 8) And 255)) << 8) Or lut.Map(c And 255)
+            Next
+            Dim b As New McImage(Name, Width, Height, New List(Of Integer()) From {px})
+            Return b.Bitmaps(0)
+        End Function
+
+
+        ''' <summary>All frames, or those whose indices the selection holds.</summary>
+        Public Function Frames(Optional ByVal selection As Object = Nothing) As McFrames
+            If selection Is Nothing Then Return New McFrames(Enumerable.Range(0, FrameCount).Select(Function(i) Frame(i)))
+            Return New McFrames(CType(selection, IEnumerable).Cast(Of Object)().Select(Function(i) Frame(CInt(i))))
+        End Function
+
+#Region "IMcDocument"
+        Public Event PropertyChanged As IMcDocument.PropertyChangedEventHandler Implements IMcDocument.PropertyChanged
+
+        Private ReadOnly Property Data As Object Implements IMcDocument.Data
+            Get
+                Return Me
+            End Get
+        End Property
+
+        Private ReadOnly Property DataType As mcDocumentType Implements IMcDocument.DataType
+            Get
+                Return mcDocumentType.mcDocTypeImage
+            End Get
+        End Property
+
+        Private ReadOnly Property Description As String Implements IMcDocument.Description
+            Get
+                Return "Image"
+            End Get
+        End Property
+
+        Private ReadOnly Property DocDisplayName As String Implements IMcDocument.DisplayName
+            Get
+                Return Name
+            End Get
+        End Property
+
+        Private ReadOnly Property DocFileName As String Implements IMcDocument.FileName
+            Get
+                Return FileName
+            End Get
+        End Property
+
+        Private Property DocModified As Boolean Implements IMcDocument.Modified
+            Get
+                Return Modified
+            End Get
+            Set(ByVal value As Boolean)
+                Modified = value
+            End Set
+        End Property
+
+        Private ReadOnly Property DocName As String Implements IMcDocument.Name
+            Get
+                Return Name
+            End Get
+        End Property
+
+        Private Sub OnBeforeClose(ByRef Cancel As Boolean) Implements IMcDocument.OnBeforeClose
+        End Sub
+
+        Private Sub OnClose() Implements IMcDocument.OnClose
+        End Sub
+
+        Private Sub Reload() Implements IMcDocument.Reload
+        End Sub
+
+        Private Sub Save() Implements IMcDocument.Save
+            If FileName <> "" Then SaveAs(FileName)
+        End Sub
+
+        Private Sub DocSaveAs(Optional ByVal filename As String = "") Implements IMcDocument.SaveAs
+            SaveAs(If(filename = "", Me.FileName, filename))
+        End Sub
+
+        Public ReadOnly Property UndoStack As New McUndoStack() Implements IMcDocument.UndoStack
+
+        Private ReadOnly Property DataProvider As IMcDataProvider Implements IMcDocument.DataProvider
+            Get
+                Return Nothing
+            End Get
+        End Property
+
+        Private Function GetData(ByVal type As System.Type, ByVal parms As Dictionary(Of String, Object)) As Object Implements IMcDocument.GetData
+            Return If(type.IsInstanceOfType(Me), Me, Nothing)
+        End Function
+
+        Private ReadOnly Property Flags As mcDocumentFlags Implements IMcDocument.Flags
+            Get
+                Return mcDocumentFlags.None
+            End Get
+        End Property
+
+#End Region
+
+#Region "IMcUndoable: the pixels of every frame"
+        Private Sub Backup(ByRef BackupTo As Object, ByRef Context As Object, ByVal StateID As Integer, ByRef Operation As Integer, ByVal IsUndoState As Integer) Implements IMcUndoable.Backup
+            BackupTo = _frames.Select(Function(b) New Bitmap(b)).ToList()
+        End Sub
+
+        Private Sub Apply(ByVal RestoreFrom As Object) Implements IMcUndoable.Apply
+            Restore(RestoreFrom, Nothing, 0, 0, 1)
+        End Sub
+
+        Private Sub Restore(ByVal RestoreFrom As Object, ByVal Context As Object, ByVal StateID As Integer, ByVal Operation As Integer, ByVal IsUndoState As Integer) Implements IMcUndoable.Restore
+            Dim saved As List(Of Bitmap) = CType(RestoreFrom, List(Of Bitmap))
+            For i As Integer = 0 To Math.Min(saved.Count, _frames.Count) - 1
+                _frames(i) = New Bitmap(saved(i))
+            Next
+        End Sub
+#End Region
         Private _regions As QuavoFen.IQL.Features.McRegions
         Private _lines As QuavoFen.IQL.Features.McLines
         Private _points As QuavoFen.IQL.Features.McPoints

@@ -32,5 +32,9 @@ Namespace QuavoFen.IQL.Sets
         msdUser2 = 6
         McImageSetFrames = 7
         DimImagePage = 7
+        mcImageSetDimensionChannels = 0
+        mcImageSetDimensionZ = 1
+        mcImageSetDimensionFrames = 4
+        mcImageSetDimensionSites = 3
     End Enum
 End Namespace

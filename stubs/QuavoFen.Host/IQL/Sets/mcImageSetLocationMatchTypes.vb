@@ -9,5 +9,6 @@ Namespace QuavoFen.IQL.Sets
         mcImageSetMatchSingle = 1
         mcImageSetLocationMatchSame = 1
         Exact = 1
+        mcImageSetLocationMatchTypeDefault = 0
     End Enum
 End Namespace

@@ -1,4 +1,5 @@
-' Stand-in for the Adjust ribbon's shared functions: channel tints and the gamma scale.
+' Stand-in for the Adjust ribbon's shared functions: channel tints, the gamma scale, colours
+' stored as an index (an OLE colour) and the least of several numbers.
 Imports System.Drawing
 Imports QuavoFen.IQL.Engine
 
@@ -10,7 +11,6 @@ Namespace QuavoFen.Ribbon.Adjust
             {"TRITC", Color.Red}, {"Cy3", Color.Red}, {"Texas Red", Color.Red}, {"Red", Color.Red},
             {"Cy5", Color.Magenta}, {"YFP", Color.Yellow}, {"CFP", Color.Cyan}}
 
-        ''' <summary>The tint of a known channel name, Color.Empty otherwise; it is also put in color.</summary>
         Public Shared Function GetTintColor(ByVal channelName As String, ByRef color As Color) As Color
             If channelName Is Nothing OrElse Not Tints.TryGetValue(channelName, color) Then color = Color.Empty
             Return color
@@ -34,7 +34,11 @@ Namespace QuavoFen.Ribbon.Adjust
             Return ColorTranslator.FromOle(tint)
         End Function
 
-        ''' <summary>Gamma 0.1 .. 10 on a 0 .. 100 scale, 1 at 50.</summary>
+        ''' <summary>The least of several numbers.</summary>
+        Public Shared Function Min(ByVal ParamArray values As Integer()) As Integer
+            Return values.Min()
+        End Function
+
         Public Shared Function NormalisedGamma(ByVal gamma As Double) As Integer
             Return CInt(Math.Round(50 + 50 * Math.Log10(Math.Max(0.1, Math.Min(10, gamma)))))
         End Function

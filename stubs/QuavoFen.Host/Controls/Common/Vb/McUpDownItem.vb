@@ -4,8 +4,12 @@ Imports System.Windows.Forms
 
 Namespace QuavoFen.Controls.Common.Vb
     Public Class McUpDownItem
-        Inherits DevComponents.DotNetBar.ButtonItem
+        Inherits DevComponents.DotNetBar.BaseItem
         Implements ISupportInitialize
+
+        Public Property ItemSpacing As Integer
+        Public ReadOnly Property BackgroundStyle As New DevComponents.DotNetBar.ElementStyle()
+        Public ReadOnly Property TitleStyle As New DevComponents.DotNetBar.ElementStyle()
 
         Public Property Caption As String
         Public Property AlwaysShowCaption As Boolean
@@ -13,7 +17,6 @@ Namespace QuavoFen.Controls.Common.Vb
         Public Property CenterValue As Double
         Public Property MarkCenterValue As Boolean
         Public Property DigitsAfterDecimal As Integer
-        Public Property Font As System.Drawing.Font
         Public Property Minimum As Double
         Public Property Maximum As Double = 100
         Public Property MenuVisibility As DevComponents.DotNetBar.eMenuVisibility
@@ -75,8 +78,5 @@ Namespace QuavoFen.Controls.Common.Vb
         Public Property ImageFixedSize As System.Drawing.Size
         Private _initializing As Boolean
 
-        Public ReadOnly Property BackgroundStyle As New DevComponents.DotNetBar.ElementStyle()
-        Public ReadOnly Property TitleStyle As New DevComponents.DotNetBar.ElementStyle()
-        Public Property ItemSpacing As Integer
     End Class
 End Namespace

@@ -1,43 +1,72 @@
-' Stand-in for the display's graphic-object enums: style bits and handle numbers.
+' Stand-in for the display's graphic-object enums: style bits (several names stand for one bit),
+' fill style and handle numbers.
 Namespace QuavoFen.IQL.Display.Overlays
     <Flags>
-    Public Enum mcGraphObjStyle
+    Public Enum mcGraphObjStyle As Long
+        mcGraphObjStyleNone = 0
         mcGraphObjStyleVisible = 1
+        mcObjVisible = 1
         mcGraphObjStyleClippedText = 2
         mcGraphObjStyleWordWrap = 4
         mcGraphObjStyleSelectable = 8
+        mcGOCanBeSelected = 8
+        cGBS_SELECTABLE = 8
         mcGraphObjStyleMovable = 16
+        mcGOCanBeMoved = 16
         mcGraphObjStyleResizeable = 32
+        mcGraphObjStyleResizable = 32
+        mcGOCanBeResized = 32
+        mcObjIsResizable = 32
+        cGBS_RESIZABLE = 32
         mcGraphObjStyleEditable = 64
         mcGraphObjStyleHandles = 128
         mcGraphObjStyleCorners = 256
         mcGraphObjStyleFill = 512
         mcGraphObjStyleDashDot = 1024
         mcGraphObjStyleAll = 2047
+        mcGraphObjStyleSquare = &H800
+        mcObjCanHorizontalSize = &H1000
+        mcObjCanVerticalSize = &H2000
+        mcGraphObjStyleText = &H4000
+        mcGraphObjStyleAnchored = &H8000
+        mcObjSnapToGrid = &H10000
+        mcObjSnapTo = &H30000
+        mcObjSnapToNone = 0
+        mcObjFillBorder = &H40000
+        mcObjInvisible = &H80000
+        mcGOHideShadow = &H100000
+        mcGraphObjStyleMinHandles = &H200000
+        mcGraphObjStyleHandleInterior = &H400000
+        mcGraphObjStyleShowLockIcon = &H800000
+        mcGraphObjStyleLockSize = &H1000000
+        mcGraphObjStyleLockMove = &H2000000
+        mcGraphObjStyleLockRatio = &H4000000
+        mcGraphObjStyleFixedSizeWhenZoomed = &H8000000
+        mcGraphObjStyleFixedSizeWhileZooming = &H10000000
+        mcGraphObjStyleDataSources = &H20000000
+        mcGOAlwaysShowHandles = &H40000000
+        mcGraphObjStyleAllHandles = &H40000000
+        mcGOCreateLabelObject = &H80000000L
+        mcGOCanBeRotated = &H100000000L
+        mcGOCanBeSkewed = &H200000000L
+        mcGOCanBeReshaped = &H400000000L
+        mcGraphObjStyleBeingDestroyed = &H800000000L
+        mcGraphObjStyleSelectedInvisible = &H1000000000L
+        mcGraphObjStyleDontDispose = &H2000000000L
+        mcGraphObjStyleDisposeOnDeleteWithoutSharedMemory = &H4000000000L
+        mcGraphObjStyleDontDeleteGroupOnDelete = &H8000000000L
+        mcGraphObjStyleForceQueueAsUserInteractionQueue = &H10000000000L
+        mcGraphObjStyleForceSharedMemory = &H20000000000L
+        mcGraphObjStyleFollowUserDataBitmapFile = &H40000000000L
         MC_ALL = 2048
         MC_STYLE_INTERNAL_FILL_FOR_TEXT_OR_ARROWHEADS = 4096
-        cGBS_RESIZABLE = 8192
-        cGBS_SELECTABLE = 16384
         mcAllGraphObjStyle = 32768
         mcGSDrawFeature = 65536
         mcGSLeaveValidated = 131072
         mcGSNoControlPoints = 262144
         mcGSNothing = 524288
-        mcGraphObjStyleAllHandles = 1048576
-        mcGraphObjStyleAnchored = 2097152
-        mcGraphObjStyleBeingDestroyed = 4194304
-        mcGraphObjStyleDataSources = 8388608
         mcGraphObjStyleDestroyOnDeselect = 16777216
-        mcGraphObjStyleDisposeOnDeleteWithoutSharedMemory = 33554432
-        mcGraphObjStyleDontDeleteGroupOnDelete = 67108864
-        mcGraphObjStyleDontDispose = 134217728
         mcGraphObjStyleFilled = 268435456
-        mcGraphObjStyleFixedSizeWhenZoomed = 536870912
-        mcGraphObjStyleFixedSizeWhileZooming = 1073741824
-        mcGraphObjStyleFollowUserDataBitmapFile = 1073741825
-        mcGraphObjStyleForceQueueAsUserInteractionQueue = 1073741826
-        mcGraphObjStyleForceSharedMemory = 1073741827
-        mcGraphObjStyleHandleInterior = 1073741828
         mcGraphObjStyleHandleMaxX = 1073741829
         mcGraphObjStyleHandleMaxY = 1073741830
         mcGraphObjStyleHandleMinX = 1073741831
@@ -47,46 +76,31 @@ Namespace QuavoFen.IQL.Display.Overlays
         mcGraphObjStyleLabel = 1073741835
         mcGraphObjStyleLabelAsSelect = 1073741836
         mcGraphObjStyleLabelText = 1073741837
-        mcGraphObjStyleLockMove = 1073741838
-        mcGraphObjStyleLockRatio = 1073741839
-        mcGraphObjStyleLockSize = 1073741840
-        mcGraphObjStyleMinHandles = 1073741841
         mcGraphObjStyleMoveX = 1073741842
         mcGraphObjStyleMoveY = 1073741843
-        mcGraphObjStyleNone = 1073741844
         mcGraphObjStyleNull = 1073741845
         mcGraphObjStylePen = 1073741846
         mcGraphObjStyleReshapable = 1073741847
-        mcGraphObjStyleResizable = 1073741848
-        mcGraphObjStyleSelectedInvisible = 1073741849
-        mcGraphObjStyleShowLockIcon = 1073741850
         mcGraphObjStyleSizeable = 1073741851
-        mcGraphObjStyleSquare = 1073741852
-        mcGraphObjStyleText = 1073741853
         mcGraphObjStyleUnlocked = 1073741854
         mcGraphObjStyleUnpickable = 1073741855
-        mcObjCanHorizontalSize = 1073741856
-        mcObjCanVerticalSize = 1073741857
-        mcObjFillBorder = 1073741858
-        mcObjInvisible = 1073741859
-        mcObjIsResizable = 1073741860
-        mcObjSnapTo = 1073741861
-        mcObjSnapToGrid = 1073741862
-        mcObjSnapToNone = 1073741863
-        mcObjVisible = 1073741864
         mcgosBorderStyle = 1073741865
     End Enum
 
+    <Flags>
     Public Enum mcGraphObjFillStyle
         mcGraphObjFillStyleTransparent = 0
+        mcFillStyleNone = 0
+        cGBS_NO_FILL = 0
+        mcFillTransparent = 0
         mcGraphObjFillStyleSolid = 1
         mcGraphObjFillSolid = 1
-        cGBS_NO_FILL = 2
+        mcGraphObjFillStyleSolidColor = 1
+        mcGraphObjFillStyleBoundaryAndFill = 2
+        mcFillMaskObjectDisp = 4
         mcFillStyleSolid = 3
         mcGF_Hollow = 4
         mcGraphObjFillPatStripes = 5
-        mcGraphObjFillStyleBoundaryAndFill = 6
-        mcGraphObjFillStyleSolidColor = 7
         mcGraphObjFillStyle_Light = 8
         mcGraphObjFillStyle_None = 9
         mcGraphObjFillStyle_Solid = 10
@@ -97,6 +111,6 @@ Namespace QuavoFen.IQL.Display.Overlays
 
     Public Enum mcHandleNumber
         mcHandleNearCorner = 1
-        mcHandleFarCorner = 2
+        mcHandleFarCorner = 5
     End Enum
 End Namespace

@@ -7,5 +7,7 @@ Namespace QuavoFen.IQL.Display.Overlays
         mcGraphObjTextCtrlShadow = 4
         mcGraphObjTextCtrlShadowReserveSpace = 8
         mcGraphObjTextWordWrap = 16
+        None = 0
+        mcTxtNoPopupMenu = 2
     End Enum
 End Namespace
