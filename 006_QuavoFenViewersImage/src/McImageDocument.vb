@@ -175,7 +175,7 @@ Public Class McImageDocument
     ''' <summary>
     ''' Window.File is enabled only when FileName names a file that currently exists on disk.
     ''' </summary>
-    Public Sub OnActivate() Implements IMcDocument.OnActivate
+    Public Sub OnActivate()
         If String.IsNullOrEmpty(FileName) = False OrElse _
             _application.McObjects("File", _application.McObject(Data)) IsNot Nothing Then
             If My.Computer.FileSystem.FileExists(FileName) Then
@@ -308,7 +308,7 @@ Public Class McImageDocument
 
 #Region "Audit Trail Methods"
 
-    Public ReadOnly Property UndoStack As Engine.McUndoStack Implements IMcAuditableDocument.UndoStack
+    Public ReadOnly Property UndoStack As Engine.McUndoStack Implements IMcDocument.UndoStack
         Get
             If Not _data Is Nothing Then
                 Return _data.UndoStack
@@ -450,7 +450,7 @@ Public Class McImageDocument
 #End Region
 
 #Region "Serialization Interface Implementation"
-    Public Sub Save()
+    Public Sub Save() Implements IMcDocument.Save
         Try
             ' Saves in place when a filename exists or prompting is on. With no name and
             ' prompting on, the probe below throws and SaveAs is called without a name.
@@ -514,7 +514,7 @@ Public Class McImageDocument
         End Try
     End Sub
 
-    Public Overridable Sub Reload()
+    Public Overridable Sub Reload() Implements IMcDocument.Reload
         _data.Reload()
     End Sub
 
