@@ -73,8 +73,13 @@ Public Class MainWindow
                         Case "button"
                             Dim name As String = i.@command
                             Dim parameter As String = i.@parameter
+                            Dim toggle As String = i.@toggle
                             Dim b As New Button With {.Text = i.@label, .AutoSize = True, .Name = name}
-                            AddHandler b.Click, Sub() _app.Commands(name).Execute(If(parameter Is Nothing, Nothing, New DevComponents.DotNetBar.ButtonItem(name) With {.CommandParameter = parameter}))
+                            AddHandler b.Click, Sub()
+                                                    Dim cmd As McCommand = _app.Commands(name)
+                                                    If toggle IsNot Nothing Then CallByName(cmd, toggle, CallType.Let, Not CBool(CallByName(cmd, toggle, CallType.Get)))
+                                                    cmd.Execute(If(parameter Is Nothing, Nothing, New DevComponents.DotNetBar.ButtonItem(name) With {.CommandParameter = parameter}))
+                                                End Sub
                             items.Controls.Add(b)
                         Case "control"
                             items.Controls.Add(GiveApplication(CType(Activator.CreateInstance(McAddIn.FindType(i.@type)), Control)))

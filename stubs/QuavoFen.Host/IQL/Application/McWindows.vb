@@ -95,5 +95,59 @@ Namespace QuavoFen.IQL.Application
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return _items.GetEnumerator()
         End Function
+
+        ' ---- Windows of images and views, placement (members the capture commands call). ----
+
+        Public Enum mcTabLocation
+            mcTabLocationLast = 0
+            mcTabLocationAfterCurrent = 1
+        End Enum
+
+        Private _preferredSite As McWindow
+
+        ''' <summary>The window of an image, an image name, a view or a window index; Nothing when none.</summary>
+        Default Public ReadOnly Property Item(ByVal key As Object, Optional ByVal index As Integer = -1) As McWindow
+            Get
+                If key Is Nothing Then Return Nothing
+                If TypeOf key Is String Then Return Item(CStr(key), index)
+                If TypeOf key Is Integer Then Return If(CInt(key) >= 0 AndAlso CInt(key) < _items.Count, _items(CInt(key)), Nothing)
+                For Each w As McWindow In _items
+                    If TypeOf key Is QuavoFen.IQL.Engine.McImage AndAlso w.Image Is key Then Return w
+                    If TypeOf key Is QuavoFen.IQL.Display.Viewer.McView AndAlso w.ImageView Is key Then Return w
+                Next
+                Return Nothing
+            End Get
+        End Property
+
+        ''' <summary>A window showing the image or view, added last or after the active window (or after the preferred site).</summary>
+        Public Function Add(ByVal item As Object, Optional ByVal name As String = "", Optional ByVal activate As Boolean = True, Optional ByVal location As mcTabLocation = mcTabLocation.mcTabLocationLast) As McWindow
+            Dim view As IMcDocumentView = TryCast(item, IMcDocumentView)
+            If view Is Nothing Then view = _app.Controllers.CreateDocumentView(item, "McImageView")
+            Dim at As Integer = If(location = mcTabLocation.mcTabLocationAfterCurrent AndAlso ActiveWindow IsNot Nothing, _items.IndexOf(ActiveWindow) + 1, _items.Count)
+            If _preferredSite IsNot Nothing Then at = _items.IndexOf(_preferredSite) + 1
+            _preferredSite = Nothing
+            Dim previous As McWindow = ActiveWindow
+            Dim w As McWindow = Add(view)
+            w.DocumentViewClass = "McImageView"
+            If w.Image IsNot Nothing Then w.Image.Visible = True
+            _items.Remove(w)
+            _items.Insert(Math.Max(0, Math.Min(at, _items.Count)), w)
+            If Not activate AndAlso previous IsNot Nothing Then Me.Activate(previous)
+            Return w
+        End Function
+
+        ''' <summary>Places two windows side by side in the main window.</summary>
+        Public Sub SideBySide(ByVal left As McWindow, ByVal right As McWindow)
+            Dim area As System.Drawing.Size = If(_app.MainForm IsNot Nothing, _app.MainForm.ClientSize, New System.Drawing.Size(1200, 800))
+            left.SetBounds(0, 0, area.Width \ 2, area.Height)
+            right.SetBounds(area.Width \ 2, 0, area.Width \ 2, area.Height)
+        End Sub
+
+        ''' <summary>The next window added goes right after this one; True when it is set.</summary>
+        Public Function SetPreferedDockSiteToNext(ByVal window As McWindow) As Boolean
+            If window Is Nothing OrElse Not _items.Contains(window) Then Return False
+            _preferredSite = window
+            Return True
+        End Function
     End Class
 End Namespace

@@ -3,7 +3,9 @@ Namespace QuavoFen.IQL.Application
     Public Enum ThreadAffinity
         Any = 0
         STA = 1
-        Background = 2
+        UIThread = 2
+        ForceUI = 3
+        Background = 4
         None = Any
         UserInterface = STA
         AMC = 2

@@ -10,5 +10,10 @@ Namespace QuavoFen.IQL.Engine
         Public Sub SetMeasurementsFromXMLString(ByVal xml As String)
             _xml = If(xml, "")
         End Sub
+
+        ''' <summary>The measurements as XML (the name the measurement add-in's data uses).</summary>
+        Public Function GetMeasurementsAsXMLStr() As String
+            Return _xml
+        End Function
     End Class
 End Namespace

@@ -65,6 +65,16 @@ Namespace QuavoFen.IQL.IO
             Return CType(values, Array).Length
         End Function
 
+        Private Shared ReadOnly _extensions As String() = {"*.tif;*.tiff", "*.png", "*.bmp", "*.jpg;*.jpeg"}
+        Private Shared ReadOnly _descriptions As String() = {"TIFF (*.tif)", "PNG (*.png)", "Bitmap (*.bmp)", "JPEG (*.jpg)"}
+
+        ''' <summary>The file extensions and descriptions of the formats for the mode; returns their number.</summary>
+        Public Function GetAllFileFormats(ByVal mode As mcfmFileMode, ByRef extensions As Object, ByRef descriptions As Object) As Integer
+            extensions = _extensions.Clone()
+            descriptions = _descriptions.Clone()
+            Return _extensions.Length
+        End Function
+
         ''' <summary>Reads an image: as the raw descriptor says for "flf", else as an image file.</summary>
         Public Function Read(ByVal fileName As String) As Engine.McImage
             Dim fmt As String = Format

@@ -69,6 +69,47 @@ Namespace QuavoFen.IQL.Display.Overlays
             If Overlay IsNot Nothing Then Overlay.Remove(Me)
             Overlay = Nothing
         End Sub
+
+        ' ---- Class, handles, border and label (members the capture region selection calls). ----
+
+        Public ReadOnly Property ClassName As String
+            Get
+                Return Me.GetType().Name
+            End Get
+        End Property
+
+        Public Property ZoomWithImageLimit As Integer
+        Public Property BorderStyle As mcGraphObjBorderStyle = mcGraphObjBorderStyle.mcGraphObjBorderSolid
+
+        Public Sub GetHandle(ByVal handle As mcHandleNumber, ByRef x As Single, ByRef y As Single)
+            Dim p As Drawing.PointF = If(handle = mcHandleNumber.mcHandleNearCorner, Near, Far)
+            x = p.X
+            y = p.Y
+        End Sub
+
+        Private _label As McGraphObjText
+
+        ''' <summary>The label: made when the label style bit is set, gone when it is cleared.</summary>
+        Public ReadOnly Property LabelObject As McGraphObjText
+            Get
+                If Style(mcGraphObjStyle.mcGraphObjStyleLabel) = 0 Then Return Nothing
+                If _label Is Nothing Then _label = New McGraphObjText()
+                Return _label
+            End Get
+        End Property
+
+        ''' <summary>Copies the look of another object (a template).</summary>
+        Friend Sub CopyLookFrom(ByVal t As McGraphObj)
+            ZoomWithImage = t.ZoomWithImage
+            ZoomWithImageLimit = t.ZoomWithImageLimit
+            FillColor = t.FillColor
+            FillStyle = t.FillStyle
+            Opacity = t.Opacity
+            BorderStyle = t.BorderStyle
+            BorderColor = t.BorderColor
+            BorderWidth = t.BorderWidth
+            Style(mcGraphObjStyle.mcGraphObjStyleAll) = t.Style(mcGraphObjStyle.mcGraphObjStyleAll)
+        End Sub
     End Class
 
     Public Class McGraphObjText

@@ -1,7 +1,7 @@
 ' Stand-in for the OLE font of a graphic object (stdole.Font): name, size and style.
 Namespace QuavoFen.IQL.Display.Overlays
     Public Class McStdFont
-        Implements stdole.Font
+        Implements stdole.IFontDisp
         Private _name As String = "Arial"
         Public Property Name As String Implements stdole.Font.Name
             Get

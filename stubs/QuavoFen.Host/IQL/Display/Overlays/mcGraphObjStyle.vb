@@ -1,4 +1,4 @@
-' Stand-in for the display's graphic-object enums: style bits, fill style and handle numbers.
+' Stand-in for the display's graphic-object enums: style bits and handle numbers.
 Namespace QuavoFen.IQL.Display.Overlays
     <Flags>
     Public Enum mcGraphObjStyle

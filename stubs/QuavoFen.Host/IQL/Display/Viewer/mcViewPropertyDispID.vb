@@ -12,8 +12,8 @@ Namespace QuavoFen.IQL.Display.Viewer
         VIEW_PROP_SEQUENCE_FRAME_RANGE = 9
         mcViewPropertyDispIDFrameToDisplay = 10
         mcViewPropertyDispIDSequenceFrameTo = 11
-        mcViewPropertyImage = 12
-        mcViewPropertyMagnification = 13
+        mcViewPropertyImage = 1
+        mcViewPropertyMagnification = 3
         mcviewProps_AutoZoomMode = 14
         mcviewProps_FrameToDisplay = 15
         mcviewProps_MagnificationValue = 16
