@@ -368,6 +368,13 @@ Public Class McAddInTilingView
         End Get
     End Property
 
+    '''<summary>
+    '''A document window is activated: the tiling view takes its own activation, so the window is
+    '''left to the other controllers.
+    '''</summary>
+    Public Sub OnActivate(ByVal Window As Interop.IMcWindow, ByRef bHandled As Boolean) Implements IMcDocumentController.OnActivate
+    End Sub
+
 #End Region
 
 #Region "IQL Ribbon Extensibility"

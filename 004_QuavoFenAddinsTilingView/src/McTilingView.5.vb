@@ -21,7 +21,6 @@ Imports QuavoFen.IQL.Display.Overlays
 
 Imports DC = DevComponents.DotNetBar
 Imports MIC = QuavoFen.IQL.Calibrations
-Imports MY = QuavoFen.Addins.TilingView.My.Resources
 
 #End Region
 
@@ -744,11 +743,11 @@ End Sub
    ''' Controls are refreshed whenever an image is closed, created or opened, so the ribbon
    ''' follows the set of images.
    ''' </summary>
-   Private Sub m_mcImages_Close(ByVal Image As McImage)
+   Private Sub m_mcImages_Close(ByVal Image As McImage) Handles m_mcImages.Close
       UpdateControls()
    End Sub
 
-   Private Sub m_mcImages_New(ByVal Image As McImage, ByVal CreationFlags As Integer)
+   Private Sub m_mcImages_New(ByVal Image As McImage, ByVal CreationFlags As Integer) Handles m_mcImages.New
       UpdateControls()
    End Sub
 

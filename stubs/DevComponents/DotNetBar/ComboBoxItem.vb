@@ -96,8 +96,24 @@ Namespace DevComponents.DotNetBar
             _expanded = value
             RaiseEvent ExpandChange(Me, EventArgs.Empty)
         End Sub
-        Public Property CanCustomize As Boolean = True
-        Public Property KeyTips As String = ""
+
+        Public Property Caption As String = ""
         Public Property AlwaysShowCaption As Boolean
+
+        Private _fontCombo As Boolean
+        ''' <summary>A font combo lists the installed font families.</summary>
+        Public Property FontCombo As Boolean
+            Get
+                Return _fontCombo
+            End Get
+            Set(ByVal value As Boolean)
+                _fontCombo = value
+                If value Then
+                    For Each f As System.Drawing.FontFamily In System.Drawing.FontFamily.Families
+                        Items.Add(New DevComponents.Editors.ComboItem With {.Text = f.Name})
+                    Next
+                End If
+            End Set
+        End Property
     End Class
 End Namespace

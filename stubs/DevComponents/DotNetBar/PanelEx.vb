@@ -3,8 +3,8 @@ Namespace DevComponents.DotNetBar
     Public Class PanelEx
         Inherits System.Windows.Forms.Panel
         Public Property CanvasColor As System.Drawing.Color
+        Public Property DisabledBackColor As System.Drawing.Color
         Public Property ColorSchemeStyle As eDotNetBarStyle
         Public ReadOnly Property Style As New ItemStyle()
-        Public Property DisabledBackColor As System.Drawing.Color
     End Class
 End Namespace

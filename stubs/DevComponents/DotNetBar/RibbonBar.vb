@@ -44,12 +44,20 @@ Namespace DevComponents.DotNetBar
             End Set
         End Property
 
-        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        Public Overridable Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
         End Sub
 
-        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        Public Overridable Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
         End Sub
+
+        Public Property CanCustomize As Boolean = True
         Public Property DragDropSupport As Boolean
+        Public Property ResizeOrderIndex As Integer
+
+        ''' <summary>Lays the items out again.</summary>
+        Public Sub RecalcLayout()
+            PerformLayout()
+        End Sub
         Public Property ThemeAware As Boolean
 
 

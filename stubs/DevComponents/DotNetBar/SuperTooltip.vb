@@ -36,6 +36,7 @@ Namespace DevComponents.DotNetBar
             _tip.ToolTipTitle = info.HeaderText
             _tip.SetToolTip(ctl, body)
         End Sub
+
         Public Property IgnoreFormActiveState As Boolean
         Public Property MinimumTooltipSize As System.Drawing.Size
 
@@ -43,6 +44,7 @@ Namespace DevComponents.DotNetBar
         Public Event TooltipClosed As EventHandler
 
         Public Sub HideTooltip()
+            _tip.Hide(New Control())
             RaiseEvent TooltipClosed(Me, EventArgs.Empty)
         End Sub
     End Class

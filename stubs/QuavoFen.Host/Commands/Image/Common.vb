@@ -24,6 +24,11 @@ Namespace QuavoFen.Commands.Image
             Return TryCast(data, McImageSet)
         End Function
 
+        ''' <summary>True for a very large image kept on disk (VLI); the stand-in marks such an image by the property _MCVLI.</summary>
+        Public Shared Function IsVLI(ByVal image As McImage) As Boolean
+            Return image IsNot Nothing AndAlso image.Properties.Exists("_MCVLI")
+        End Function
+
         ''' <summary>The grey values of the active frame (the brightest channel of each pixel), sorted.</summary>
         Private Shared Function SortedLuminance(ByVal image As McImage) As Integer()
             Dim b As System.Drawing.Bitmap = image.Bitmaps(Math.Max(0, Math.Min(image.FrameCount - 1, image.ActiveFrameIndex)))

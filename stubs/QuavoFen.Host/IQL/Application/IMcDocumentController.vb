@@ -4,6 +4,8 @@ Imports System.Collections.Generic
 Namespace QuavoFen.IQL.Application
     Public Interface IMcDocumentController
         Enum mcDocumentControllerMode
+            mcdcModeOpen = 0
+            mcdcModeSave = 1
             Load = 0
             mcDocumentControllerModeRead = 0
             mcDocumentControllerModeWrite = 1
@@ -15,6 +17,10 @@ Namespace QuavoFen.IQL.Application
             mcLowPriority = 0
             mcNormalPriority = 1
             mcHighPriority = 2
+            mcdcLow = 0
+            mcdcNormal = 1
+            mcdcHigh = 2
+            mcdcVeryHigh = 3
         End Enum
 
         Function CreateDocument(ByVal data As Object) As IMcDocument

@@ -197,6 +197,7 @@ Namespace QuavoFen.IQL.Application
         Public Property Title As String = "QuavoFen"
         Public ReadOnly Property StatusBar As New McStatusBar()
 
+
         ''' <summary>Raised before the application shuts down; a handler may cancel.</summary>
         Public Event BeforeShutdown(ByRef Cancel As Boolean)
 
@@ -207,6 +208,18 @@ Namespace QuavoFen.IQL.Application
         End Function
 
         Public ReadOnly Property Documents As New McDocuments()
+
+        ''' <summary>Opens document windows (the same list as Windows).</summary>
+        Public ReadOnly Property WindowsEx As McWindows
+            Get
+                Return Windows
+            End Get
+        End Property
+
+        Public Function SetBusyState(Optional ByVal cursor As mcApplicationCursor = mcApplicationCursor.mcAppCursorWait) As McBusyState
+            Return New McBusyState()
+        End Function
+
         Public ReadOnly Property McObjects As New McObjects()
         Public ReadOnly Property FileDialogs As New McFileDialogs()
         Public ReadOnly Property AuditTrail As New McAuditTrail()
@@ -314,12 +327,6 @@ Namespace QuavoFen.IQL.Application
 
         ' ---- Windows, documents, folders, help and messages (members the capture commands call). ----
 
-        ''' <summary>The window list with its extended members (the same list).</summary>
-        Public ReadOnly Property WindowsEx As McWindows
-            Get
-                Return Windows
-            End Get
-        End Property
 
         ''' <summary>The active document window.</summary>
         Public Property ActiveWindow As McWindow

@@ -23,7 +23,7 @@ Namespace QuavoFen.IQL.Application
             If Not String.IsNullOrEmpty(name) Then MyBase.Name = name
         End Sub
 
-        Public ReadOnly Property Parent As McCommand
+        Public Property Parent As McCommand
 
         Public ReadOnly Property Application As McApplication
             Get
@@ -71,7 +71,7 @@ Namespace QuavoFen.IQL.Application
         End Function
 
         ''' <summary>Runs the command with the inputs set (the scripting entry).</summary>
-        Public Overridable Sub Run()
+        Public Overridable Overloads Sub Run()
             Execute()
         End Sub
 
@@ -91,7 +91,8 @@ Namespace QuavoFen.IQL.Application
 
         ''' <summary>Writes the command as script code (creation, parameters, Run) to the application's recorded code.</summary>
         Public Sub Record(Optional ByVal options As RecordOptions = RecordOptions.None)
-            If Not IsRecordable OrElse Application Is Nothing Then Return
+            If Not IsRecordable OrElse Application Is Nothing OrElse Not OnRecording() Then Return
+            Application.Commands.Recorded.Add(Me)
             Using w As New StringWriter()
                 w.WriteLine("Dim {0} As New {1}", InstanceName, Me.GetType().FullName)
                 For Each p As PropertyDescriptor In TypeDescriptor.GetProperties(Me)
@@ -120,6 +121,48 @@ Namespace QuavoFen.IQL.Application
             Return "Nothing"
         End Function
 
+        Public Property IsHidden As Boolean
+
+        Public Overridable ReadOnly Property References As String()
+            Get
+                Return New String() {"QuavoFen.IQL.Application.dll"}
+            End Get
+        End Property
+
+        Public Overridable Function IsPropertyActive(ByVal Name As String) As Boolean
+            Return True
+        End Function
+
+        ''' <summary>The scheduler stand-in runs the command at once unless it was cancelled.</summary>
+        Public Sub Schedule(Optional ByVal affinity As ThreadAffinity = ThreadAffinity.Gui)
+            If Status <> TaskStatus.Cancelled Then Execute()
+        End Sub
+
+
+        ''' <summary>Sets the input (and runs the command).</summary>
+        Public Overloads Sub Run(ByVal input As Object)
+            OnRunning()
+            GetInputArguments()(0).Value = input
+            Run()
+        End Sub
+
+
+        ''' <summary>The properties marked as command parameters.</summary>
+        Public Function ParameterDescriptors() As IEnumerable(Of PropertyDescriptor)
+            Return TypeDescriptor.GetProperties(Me).Cast(Of PropertyDescriptor)().Where(Function(p) p.Attributes.OfType(Of CommandParameterAttribute)().Any() AndAlso Not p.IsReadOnly)
+        End Function
+
+        Public Function GetPropertyDescriptor(ByVal name As String) As PropertyDescriptor
+            Return TypeDescriptor.GetProperties(Me)(name)
+        End Function
+
+        ''' <summary>Writes the active parameters as lines of script code.</summary>
+        Public Overridable Sub SaveParametersAsCode(ByVal writer As TextWriter, ByVal tabs As String, Optional ByVal Flags As RecordingFlags = 0)
+            For Each p As PropertyDescriptor In ParameterDescriptors()
+                If IsPropertyActive(p.Name) Then SaveParameterAsCode(writer, tabs, p, Flags)
+            Next
+        End Sub
+
         ''' <summary>The text that asks the user for the command's input.</summary>
         Public Overridable Property Prompt As String = ""
 
@@ -127,7 +170,7 @@ Namespace QuavoFen.IQL.Application
         Public Event SaveUndoState(ByVal commandSource As DevComponents.DotNetBar.ICommandSource, ByVal e As EventArgs)
 
         ''' <summary>Saves an undo step before the command changes its target (raises SaveUndoState).</summary>
-        Protected Overridable Sub OnSaveUndoState(ByVal commandSource As DevComponents.DotNetBar.ICommandSource, ByVal e As EventArgs)
+        Protected Overrides Sub OnSaveUndoState(ByVal commandSource As DevComponents.DotNetBar.ICommandSource, ByVal e As EventArgs)
             RaiseEvent SaveUndoState(commandSource, e)
         End Sub
 
@@ -151,12 +194,6 @@ Namespace QuavoFen.IQL.Application
             Return CodeLiteral(value)
         End Function
 
-        ''' <summary>The assemblies a recorded script of this command needs.</summary>
-        Public Overridable ReadOnly Property References As String()
-            Get
-                Return New String() {}
-            End Get
-        End Property
     End Class
 
 End Namespace

@@ -1,9 +1,11 @@
-' Stand-in for the host's ribbon: the quick access toolbar's items, and the binding of item Tags to commands.
+' Stand-in for the host's ribbon: the quick access toolbar's items, and the binding of item Tags to commands; the
+' recent documents; the ribbon control that views merge their tabs into.
 Imports System.Windows.Forms
 Imports DevComponents.DotNetBar
 
 Namespace QuavoFen.IQL.Application
     Public Class McRibbon
+        Inherits DevComponents.DotNetBar.RibbonControl
         Public ReadOnly Property RecentDocuments As New List(Of String)
 
         Public Sub AddToRecentDocuments(ByVal path As String, Optional ByVal pinned As Boolean = False)

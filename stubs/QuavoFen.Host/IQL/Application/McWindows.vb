@@ -1,5 +1,7 @@
 ' Stand-in for the host's document windows: adds a window for a view, finds windows by title
-' (the image's name), docks one to a side, and asks before a window closes.
+' (the image's name), docks one to a side, and asks before a window closes. A document's window
+' shows the view a connected document controller makes for it; the active window's document is
+' the application's active document.
 Imports System.Windows.Forms
 
 Namespace QuavoFen.IQL.Application
@@ -20,10 +22,11 @@ Namespace QuavoFen.IQL.Application
             _app = app
         End Sub
 
-        Public Function Add(ByVal view As IMcDocumentView) As McWindow
+        Public Function Add(ByVal view As IMcDocumentView, Optional ByVal document As IMcDocument = Nothing) As McWindow
             Dim v As QuavoFen.IQL.Display.Viewer.McView = TryCast(view.Control, QuavoFen.IQL.Display.Viewer.McView)
-            Dim title As String = If(v IsNot Nothing AndAlso v.ImageToDisplay IsNot Nothing, v.ImageToDisplay.Name, "")
+            Dim title As String = If(document IsNot Nothing, document.DisplayName, If(v IsNot Nothing AndAlso v.ImageToDisplay IsNot Nothing, v.ImageToDisplay.Name, ""))
             Dim w As New McWindow(view, title)
+            If document IsNot Nothing Then w.Document = document
             _items.Add(w)
             AddHandler w.FormClosing, Sub(s, e)
                                           Dim cancel As Boolean = False
@@ -102,6 +105,7 @@ Namespace QuavoFen.IQL.Application
 
         Public Enum mcTabLocation
             mcTabLocationLast = 0
+            mcDefault = mcTabLocationLast
             mcTabLocationAfterCurrent = 1
         End Enum
 
@@ -114,6 +118,7 @@ Namespace QuavoFen.IQL.Application
                 If TypeOf key Is String Then Return Item(CStr(key), index)
                 If TypeOf key Is Integer Then Return If(CInt(key) >= 0 AndAlso CInt(key) < _items.Count, _items(CInt(key)), Nothing)
                 For Each w As McWindow In _items
+                    If w.Document IsNot Nothing AndAlso (w.Document Is key OrElse w.Document.Data Is key) Then Return w
                     If TypeOf key Is QuavoFen.IQL.Engine.McImage AndAlso w.Image Is key Then Return w
                     If TypeOf key Is QuavoFen.IQL.Display.Viewer.McView AndAlso w.ImageView Is key Then Return w
                 Next
@@ -150,6 +155,31 @@ Namespace QuavoFen.IQL.Application
             If window Is Nothing OrElse Not _items.Contains(window) Then Return False
             _preferredSite = window
             Return True
+        End Function
+
+        ''' <summary>Opens a window on the document with the named view (or the best the controllers give) and activates it.</summary>
+        Public Function Add(ByVal document As IMcDocument, Optional ByVal view As String = "", Optional ByVal activate As Boolean = True, Optional ByVal location As mcTabLocation = mcTabLocation.mcDefault) As McWindow
+            Dim v As IMcDocumentView = Nothing
+            For Each c As IMcDocumentController In _app.AddIns.Connected.Select(Function(a) TryCast(a.Object, IMcDocumentController)).Where(Function(x) x IsNot Nothing).OrderByDescending(Function(x) x.Priority)
+                v = c.CreateDocumentView(document, view)
+                If v IsNot Nothing Then Exit For
+            Next
+            If v Is Nothing Then v = _app.Controllers.CreateDocumentView(document.Data, view)
+            Dim w As McWindow = Add(v, document)
+            AddHandler w.FormClosed, Sub() Closed(w)
+            Return w
+        End Function
+
+        Private Sub Closed(ByVal w As McWindow)
+            w.DocumentView.OnClose()
+            If _items.All(Function(x) x.Document IsNot w.Document) Then
+                _app.Documents.Remove(w.Document.Data)
+                w.Document.OnClose()
+            End If
+        End Sub
+
+        Public Function ToList() As List(Of McWindow)
+            Return _items.ToList()
         End Function
     End Class
 End Namespace

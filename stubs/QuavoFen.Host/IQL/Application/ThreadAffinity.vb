@@ -9,6 +9,9 @@ Namespace QuavoFen.IQL.Application
         None = Any
         UserInterface = STA
         AMC = 2
+        Gui = 1
         UI = STA
+        mcHighThread = 2
+        mcLowThread = 3
     End Enum
 End Namespace

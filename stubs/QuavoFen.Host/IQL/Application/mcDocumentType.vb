@@ -10,12 +10,12 @@ Namespace QuavoFen.IQL.Application
         Slicer = 4
         mc_doc_Measurement = 5
         mcdtColorComposite = 6
-        mcDocTypeImage = 0
-        mcDocTypeImageSet = 7
-        mcDocumentTypeImage = 8
-        mcDocumentTypeImageSet = 9
         mcDocumentType_BitmapFactory = 10
         mcImageDoc = 11
         mcdtImage = 12
+        mcDocTypeImage = 1
+        mcDocumentTypeImage = 1
+        mcDocTypeImageSet = 2
+        mcDocumentTypeImageSet = 2
     End Enum
 End Namespace

@@ -2,6 +2,7 @@
 Namespace QuavoFen.IQL.Application
     <Flags()> Public Enum mcDocumentViewFlags
         None = 0
+        mcViewerOverlay = 1
         mcDocumentViewFlagHasImage = 1
         FlagShowLocation = 2
         Equalization = 16

@@ -7,22 +7,20 @@ Namespace QuavoFen.IQL.Engine
         Public Const PropertySpatialCalibration As Integer = 9000
 
         Public Event PropertyChanged(ByVal Image As McImage, ByVal iProperty As Integer)
+        Public Event [New](ByVal Image As McImage, ByVal CreationFlags As Integer)
+        Public Event Close(ByVal Image As McImage)
 
         ''' <summary>The shared file stream: its format and attributes apply to the next Open.</summary>
         Public ReadOnly Property File As New IO.McStream()
 
-
-        Public Event Activate(ByVal Image As McImage)
-        Public Event Deactivate(ByVal Image As McImage)
-        Public Event Close(ByVal Image As McImage)
-        Public Event Open(ByVal Image As McImage, ByVal Stream As Object, ByVal CreationFlags As Integer)
-        Public Event Save(ByVal Image As McImage, ByVal Stream As Object)
-        Public Event ImageChanged(ByVal Image As McImage, ByVal Frame As IMcFrame)
-
-        ''' <summary>Tells that an image was opened from a stream (its file).</summary>
-        Public Sub OnOpen(ByVal image As McImage, ByVal stream As Object, ByVal flags As Integer)
-            RaiseEvent Open(image, stream, flags)
-        End Sub
+        ''' <summary>Opens an image file (PNG, TIFF, BMP, JPEG; every page a frame; raw through the "flf" format) as a new image.</summary>
+        Public Function Open(ByVal fileName As String, Optional ByVal flags As mcImageCreateFlags = 0) As McImage
+            Dim im As McImage = File.Read(fileName)
+            Add(im)
+            ' An opened image is a document of the application.
+            If QuavoFen.IQL.Application.McApplication.ThisApplication IsNot Nothing Then QuavoFen.IQL.Application.McApplication.ThisApplication.Documents.Add(im)
+            Return im
+        End Function
 
         Public Sub OnPropertyChanged(ByVal image As McImage, ByVal iProperty As Integer)
             RaiseEvent PropertyChanged(image, iProperty)
@@ -37,5 +35,16 @@ Namespace QuavoFen.IQL.Engine
             Add(im)
             Return im
         End Function
+
+        Protected Overrides Sub InsertItem(ByVal index As Integer, ByVal item As McImage)
+            MyBase.InsertItem(index, item)
+            RaiseEvent [New](item, 0)
+        End Sub
+
+        Protected Overrides Sub RemoveItem(ByVal index As Integer)
+            Dim im As McImage = Me(index)
+            MyBase.RemoveItem(index)
+            RaiseEvent Close(im)
+        End Sub
     End Class
 End Namespace

@@ -2,7 +2,7 @@
 ' with the display tint.
 Namespace QuavoFen.IQL.Engine
     Public Class McLookupTables
-        Implements IMcLookupTablesEx
+        Implements IMcLookupTablesEx, IMcLookupTables2
 
         Private ReadOnly _tables As New List(Of McLookupTable)
 
@@ -10,7 +10,7 @@ Namespace QuavoFen.IQL.Engine
             _tables.Add(If(first, New McLookupTable()))
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As McLookupTable
+        Default Public ReadOnly Property Item(ByVal index As Integer) As McLookupTable Implements IMcLookupTables2.Item
             Get
                 Return _tables(index)
             End Get

@@ -6,5 +6,6 @@ Namespace QuavoFen.IQL.Engine
         mcLutResetMode_Image = 1
         mcLutResetMinMax = 2
         mclutUpdateEveryImage = 3
+        mcLutResetModeLinearBoth = 0
     End Enum
 End Namespace

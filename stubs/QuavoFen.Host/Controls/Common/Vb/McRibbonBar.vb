@@ -12,6 +12,19 @@ Namespace QuavoFen.Controls.Common.Vb
         Public Event ApplicationSettingChanged(ByVal mcApplication As McApplication, ByVal [Module] As String, ByVal Section As String, ByVal Key As String, ByVal Value As Object)
 
         Protected m_mcApplication As Interop.McApplication
+        Protected m_bInit As Boolean
+        Private ReadOnly _tooltips As New SuperTooltipContainer()
+
+        ''' <summary>How the bar scales (kept; the bar lays its items out itself).</summary>
+        Public Property AutoScaleMode As AutoScaleMode
+
+        Public Overrides Sub BeginInit()
+            m_bInit = True
+        End Sub
+
+        Public Overrides Sub EndInit()
+            m_bInit = False
+        End Sub
 
         Public Property ActiveImage As QuavoFen.IQL.Engine.McImage
         Public Property UseActiveDocument As Boolean
@@ -55,6 +68,7 @@ Namespace QuavoFen.Controls.Common.Vb
         Public Sub SetSuperToolTip(ByVal control As Object, Optional ByVal title As String = "DefName", Optional ByVal image As System.Drawing.Image = Nothing, Optional ByVal body As Object = "DefTooltip", Optional ByVal [module] As String = Nothing)
             Dim item As BaseItem = TryCast(control, BaseItem)
             If item IsNot Nothing Then item.Tooltip = title
+            _tooltips.AddSuperTooltip(control, title, image, If(TypeOf body Is String(), String.Join(vbCrLf, CType(body, String())), TryCast(body, String)), "")
         End Sub
     End Class
 End Namespace

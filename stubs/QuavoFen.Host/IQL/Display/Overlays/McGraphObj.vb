@@ -1,60 +1,36 @@
-' Stand-in for a graphic object of an overlay: its two corner handles (its geometry), style bits,
-' colours, text and font.
+' Stand-in for the display's graphic object: a rectangle of geometry on an overlay (its near
+' and far corner handles), with style flags, selection, colours, text and font, user data and a
+' text label.
+Imports System.Drawing
+Imports QuavoFen.IQL.Engine
+Imports QuavoFen.IQL.ObjectManager
+
 Namespace QuavoFen.IQL.Display.Overlays
-
     Public Class McGraphObj
-        Private _style As mcGraphObjStyle = mcGraphObjStyle.mcGraphObjStyleVisible
+        Implements IMcGraphObjRect2
 
-        Public Property UserData As Object
-        Public Property TextColor As Integer
-        Public Property Opacity As Integer = 100
-        Public Property FillStyle As mcGraphObjFillStyle
-        Public Property AutoSize As Boolean
-        Public Property WordBreak As Boolean
-        Public Property ZoomWithImage As Boolean
-        Public Overridable Property Text As String = ""
-        Public Property Font As Object = New McStdFont()
-        Public Property Near As Drawing.PointF
-        Public Property Far As Drawing.PointF
-        ''' <summary>True once the object is complete (NotifyCreationComplete).</summary>
-        Public Property IsComplete As Boolean
+        Friend _overlay As McGraphOverlay
+        Private _style As mcGraphObjStyle = mcGraphObjStyle.mcGOCanBeSelected Or mcGraphObjStyle.mcGOCanBeMoved Or mcGraphObjStyle.mcGOCanBeResized Or mcGraphObjStyle.mcObjVisible
+        Protected L, T, R, B As Single
 
-        Public Property Style(ByVal bits As mcGraphObjStyle) As mcGraphObjStyle
+        ''' <summary>The overlay the object belongs to.</summary>
+        Public Property Overlay As McGraphOverlay Implements IMcGraphObj2.Overlay
             Get
-                Return _style And bits
+                Return _overlay
             End Get
-            Set(ByVal value As mcGraphObjStyle)
-                _style = (_style And Not bits) Or (value And bits)
+            Friend Set(ByVal value As McGraphOverlay)
+                _overlay = value
             End Set
         End Property
 
-        Public Sub NotifyCreationComplete()
-            IsComplete = True
-        End Sub
-
-        Public Sub SetHandle(ByVal handle As mcHandleNumber, ByVal x As Single, ByVal y As Single, ByVal notify As Boolean, ByVal constrain As Boolean)
-            If handle = mcHandleNumber.mcHandleNearCorner Then Near = New Drawing.PointF(x, y) Else Far = New Drawing.PointF(x, y)
-        End Sub
-
-        ''' <summary>The size: of the text in its font for an auto-sized text, else between the handles.</summary>
-        Public Overridable Sub GetSize(ByRef width As Single, ByRef height As Single)
-            width = Math.Abs(Far.X - Near.X)
-            height = Math.Abs(Far.Y - Near.Y)
-        End Sub
-
-        Public Property Selected As Boolean
-        Public Property FillColor As Integer
-        Public Property BorderColor As Integer
+        Public Property UserData As Object Implements IMcGraphObj2.UserData
+        Public Property Layer As Integer
+        Public Property Square As Boolean
+        Public Property FillStyle As mcGraphObjFillStyle Implements IMcGraphObjRect2.FillStyle
+        Public Property BorderColor As Integer = &HFFFF Implements IMcGraphObjRect2.BorderColor
+        Public Property FillColor As Integer Implements IMcGraphObjRect2.FillColor
+        Public Property Opacity As Integer = 100 Implements IMcGraphObjRect2.Opacity
         Public Property BorderWidth As Integer = 1
-        ''' <summary>The overlay the object belongs to.</summary>
-        Public Property Overlay As McGraphOverlay
-
-        ''' <summary>Moves the object so that its near corner is at (x, y), keeping its size.</summary>
-        Public Sub SetPosition(ByVal x As Single, ByVal y As Single, ByVal notify As Boolean, ByVal constrain As Boolean)
-            Dim dx As Single = x - Near.X, dy As Single = y - Near.Y
-            Near = New Drawing.PointF(x, y)
-            Far = New Drawing.PointF(Far.X + dx, Far.Y + dy)
-        End Sub
 
         ''' <summary>The bounding box: left, top, right, bottom.</summary>
         Public Sub GetBounds(ByRef left As Object, ByRef top As Object, ByRef right As Object, ByRef bottom As Object)
@@ -64,11 +40,6 @@ Namespace QuavoFen.IQL.Display.Overlays
             bottom = Math.Max(Near.Y, Far.Y)
         End Sub
 
-        ''' <summary>Takes the object off its overlay.</summary>
-        Public Sub Remove(Optional ByVal notify As Boolean = True)
-            If Overlay IsNot Nothing Then Overlay.Remove(Me)
-            Overlay = Nothing
-        End Sub
 
         Private ReadOnly _lineEndings As New Dictionary(Of mcGraphObjWhichEnd, mcGraphObjLineEnding)
 
@@ -88,6 +59,8 @@ Namespace QuavoFen.IQL.Display.Overlays
         End Property
 
         ' ---- Class, handles, border and label (members the capture region selection calls). ----
+        Public Property ZoomWithImage As Boolean = True
+        Public Property ZoomWithImageLimit As Double
 
         Public ReadOnly Property ClassName As String
             Get
@@ -95,21 +68,191 @@ Namespace QuavoFen.IQL.Display.Overlays
             End Get
         End Property
 
-        Public Property ZoomWithImageLimit As Integer
+        Public Property Style(ByVal mask As mcGraphObjStyle) As mcGraphObjStyle Implements IMcGraphObj2.Style
+            Get
+                Return _style And mask
+            End Get
+            Set(ByVal value As mcGraphObjStyle)
+                _style = (_style And Not mask) Or (value And mask)
+                _overlay?.Changed()
+            End Set
+        End Property
+
+        Private _selected As Boolean
+        ''' <summary>Selecting or deselecting raises the overlay's ObjectSelected or ObjectDeselected.</summary>
+        Public Property Selected As Boolean
+            Get
+                Return _selected
+            End Get
+            Set(ByVal value As Boolean)
+                If _selected = value Then Return
+                _selected = value
+                If _overlay Is Nothing Then Return
+                If value Then _overlay.OnSelected(Me) Else _overlay.OnDeselected(Me)
+                _overlay.Changed()
+            End Set
+        End Property
+
+        Public ReadOnly Property DrawingOrder As Integer
+            Get
+                Return If(_overlay Is Nothing, -1, _overlay.Objects.IndexOf(Me))
+            End Get
+        End Property
+
+
+        Public ReadOnly Property Bounds As RectangleF
+            Get
+                Return RectangleF.FromLTRB(Math.Min(L, R), Math.Min(T, B), Math.Max(L, R), Math.Max(T, B))
+            End Get
+        End Property
+
+        ''' <summary>Handle 1 is the top-left corner, then clockwise: 3 top-right, 5 bottom-right, 7 bottom-left; even handles are edges.</summary>
+        Public Sub GetHandle(ByVal handle As Integer, ByRef x As Single, ByRef y As Single)
+            Select Case handle
+                Case 1 : x = L : y = T
+                Case 2 : x = (L + R) / 2 : y = T
+                Case 3 : x = R : y = T
+                Case 4 : x = R : y = (T + B) / 2
+                Case 5 : x = R : y = B
+                Case 6 : x = (L + R) / 2 : y = B
+                Case 7 : x = L : y = B
+                Case Else : x = L : y = (T + B) / 2
+            End Select
+        End Sub
+
+        Public Sub SetHandle(ByVal handle As Integer, ByVal x As Single, ByVal y As Single, Optional ByVal snap As Boolean = False, Optional ByVal notify As Boolean = False) Implements IMcGraphObj2.SetHandle
+            Select Case handle
+                Case 1 : L = x : T = y
+                Case 2 : T = y
+                Case 3 : R = x : T = y
+                Case 4 : R = x
+                Case 5 : R = x : B = y
+                Case 6 : B = y
+                Case 7 : L = x : B = y
+                Case Else : L = x
+            End Select
+            _overlay?.Changed()
+        End Sub
+
+        ''' <summary>Moves the object so that its top-left corner is at x, y.</summary>
+        Public Sub SetPosition(ByVal x As Single, ByVal y As Single, Optional ByVal snap As Boolean = False, Optional ByVal notify As Boolean = False)
+            Dim w As Single = R - L, h As Single = B - T
+            L = x : T = y : R = x + w : B = y + h
+            _overlay?.Changed()
+        End Sub
+
+        Public Sub GetBounds(ByRef left As Single, ByRef top As Single, ByRef right As Single, ByRef bottom As Single) Implements IMcGraphObj2.GetBounds
+            Dim r As RectangleF = Bounds
+            left = r.Left : top = r.Top : right = r.Right : bottom = r.Bottom
+        End Sub
+
+        Public Sub GetCenter(ByRef x As Single, ByRef y As Single) Implements IMcGraphObj2.GetCenter
+            x = (L + R) / 2 : y = (T + B) / 2
+        End Sub
+
+        ''' <summary>The four corners: 0 top-left, 1 top-right, 2 bottom-right, 3 bottom-left.</summary>
+        Public Sub GetPoints(ByVal which As Integer, ByRef points() As LONGPOINT) Implements IMcGraphObj2.GetPoints
+            Dim r As RectangleF = Bounds
+            ReDim points(3)
+            points(0) = New LONGPOINT With {.x = CInt(r.Left), .y = CInt(r.Top)}
+            points(1) = New LONGPOINT With {.x = CInt(r.Right), .y = CInt(r.Top)}
+            points(2) = New LONGPOINT With {.x = CInt(r.Right), .y = CInt(r.Bottom)}
+            points(3) = New LONGPOINT With {.x = CInt(r.Left), .y = CInt(r.Bottom)}
+        End Sub
+
+        ''' <summary>The group that holds the object, or Nothing.</summary>
+        Public Function MemberOfGroup(ByVal type As McGraphObjGroupType) As McGraphObjGroup
+            If _overlay Is Nothing Then Return Nothing
+            Return _overlay.Objects.OfType(Of McGraphObjGroup)().FirstOrDefault(Function(g) g.Members.Contains(Me))
+        End Function
+
+        Public Sub NotifyCreationComplete() Implements IMcGraphObjRect2.NotifyCreationComplete
+            _complete = True
+            _overlay?.Changed()
+        End Sub
+
+        ''' <summary>Takes the object off its overlay; ObjectAboutToBeDeleted is raised first.</summary>
+        Public Sub Remove(Optional ByVal notify As Boolean = True) Implements IMcGraphObjRect2.Remove
+            If _overlay Is Nothing Then Return
+            Style(mcGraphObjStyle.mcGraphObjStyleBeingDestroyed) = mcGraphObjStyle.mcGraphObjStyleBeingDestroyed
+            Dim ov As McGraphOverlay = _overlay
+            ov.OnAboutToBeDeleted(Me)
+            For Each g As McGraphObjGroup In ov.Objects.OfType(Of McGraphObjGroup)()
+                g.Members.Remove(Me)
+            Next
+            ov.Objects.Remove(Me)
+            _overlay = Nothing
+            ov.Changed()
+        End Sub
+
+        Friend Overridable Sub Draw(ByVal g As Graphics)
+            Dim r As RectangleF = Bounds
+            If FillStyle = mcGraphObjFillStyle.mcGraphObjFillStyleSolidColor Then
+                Using br As New SolidBrush(Color.FromArgb(CInt(255 * Opacity / 100), ColorTranslator.FromOle(FillColor)))
+                    g.FillRectangle(br, r)
+                End Using
+            End If
+            Using p As New Pen(ColorTranslator.FromOle(BorderColor), BorderWidth)
+                g.DrawRectangle(p, r.X, r.Y, r.Width, r.Height)
+            End Using
+        End Sub
+
+        Friend Sub DrawLabel(ByVal g As Graphics)
+            If _label Is Nothing OrElse String.IsNullOrEmpty(_label.Text) OrElse Style(mcGraphObjStyle.mcObjInvisible) <> 0 Then Return
+            Using f As Font = If(QuavoFen.Utilities.Interop.McCOMFontSupport.GetFont(TryCast(_label.Font, stdole.IFontDisp)), New Font("Arial", 10)), br As New SolidBrush(ColorTranslator.FromOle(_label.TextColor))
+                g.DrawString(_label.Text, f, br, Bounds.Location)
+            End Using
+        End Sub
+
+        Public Property TextColor As Integer
+        Public Property AutoSize As Boolean
+        Public Property WordBreak As Boolean
+        Public Overridable Property Text As String = ""
+        Public Property Font As Object = New McStdFont()
+        ''' <summary>True once the object is complete (NotifyCreationComplete).</summary>
+        Public ReadOnly Property IsComplete As Boolean
+            Get
+                Return _complete
+            End Get
+        End Property
+        Private _complete As Boolean
+
+        ''' <summary>The near corner (handle 1).</summary>
+        Public Property Near As PointF
+            Get
+                Return New PointF(L, T)
+            End Get
+            Set(ByVal value As PointF)
+                L = value.X : T = value.Y
+            End Set
+        End Property
+
+        ''' <summary>The far corner (handle 5).</summary>
+        Public Property Far As PointF
+            Get
+                Return New PointF(R, B)
+            End Get
+            Set(ByVal value As PointF)
+                R = value.X : B = value.Y
+            End Set
+        End Property
+
+        ''' <summary>The size: of the text in its font for an auto-sized text, else between the handles.</summary>
+        Public Overridable Sub GetSize(ByRef width As Single, ByRef height As Single)
+            width = Math.Abs(R - L)
+            height = Math.Abs(B - T)
+        End Sub
+
+        ' ---- Class, handles, border and label (members the capture region selection calls). ----
+
         Public Property BorderStyle As mcGraphObjBorderStyle = mcGraphObjBorderStyle.mcGraphObjBorderSolid
 
-        Public Sub GetHandle(ByVal handle As mcHandleNumber, ByRef x As Single, ByRef y As Single)
-            Dim p As Drawing.PointF = If(handle = mcHandleNumber.mcHandleNearCorner, Near, Far)
-            x = p.X
-            y = p.Y
-        End Sub
 
         Private _label As McGraphObjText
 
-        ''' <summary>The label: made when the label style bit is set, gone when it is cleared.</summary>
+        ''' <summary>The label, made when it is first asked for.</summary>
         Public ReadOnly Property LabelObject As McGraphObjText
             Get
-                If Style(mcGraphObjStyle.mcGraphObjStyleLabel) = 0 Then Return Nothing
                 If _label Is Nothing Then _label = New McGraphObjText()
                 Return _label
             End Get
@@ -128,22 +271,4 @@ Namespace QuavoFen.IQL.Display.Overlays
             Style(mcGraphObjStyle.mcGraphObjStyleAll) = t.Style(mcGraphObjStyle.mcGraphObjStyleAll)
         End Sub
     End Class
-
-    Public Class McGraphObjText
-        Inherits McGraphObj
-
-        Public Overrides Sub GetSize(ByRef width As Single, ByRef height As Single)
-            If Not AutoSize Then
-                MyBase.GetSize(width, height)
-                Return
-            End If
-            Dim f As stdole.Font = CType(Font, stdole.Font)
-            Using font As New Drawing.Font(f.Name, CSng(Math.Max(1D, f.Size)), Drawing.GraphicsUnit.Pixel)
-                Dim s As Drawing.Size = Windows.Forms.TextRenderer.MeasureText(If(Text, ""), font)
-                width = s.Width
-                height = s.Height
-            End Using
-        End Sub
-    End Class
-
 End Namespace

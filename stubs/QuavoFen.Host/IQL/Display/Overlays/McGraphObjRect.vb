@@ -1,4 +1,4 @@
-' Stand-in for the host display's rectangle graphic object.
+' Stand-in for the display's rectangle object.
 Namespace QuavoFen.IQL.Display.Overlays
     Public Class McGraphObjRect
         Inherits McGraphObj

@@ -10,5 +10,6 @@ Namespace QuavoFen.IQL.Display.Overlays
         mcgolNoLineEnding = 6
         mcgolSmallArrow = 7
         mcgolSmallTickMarks = 8
+        mcGraphObjLineEndingNone = 0
     End Enum
 End Namespace

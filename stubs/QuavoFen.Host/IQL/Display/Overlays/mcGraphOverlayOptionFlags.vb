@@ -5,5 +5,7 @@ Namespace QuavoFen.IQL.Display.Overlays
         mcGraphOverlayOptionNone = 0
         mcGraphOverlayOptionMouseDragMap = &H3
         mcGraphOverlayOptionMouseDragAllow = &H1
+        mcGROFAllowOverlapping = 1
+        mcGROFDisableNotifyExtentsChanged = 2
     End Enum
 End Namespace

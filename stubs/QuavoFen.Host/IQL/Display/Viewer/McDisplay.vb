@@ -5,6 +5,24 @@ Namespace QuavoFen.IQL.Display.Viewer
 
         Public Property DisplayWhat As mcDisplayWhat
 
+        Private ReadOnly _view As System.Windows.Forms.Control
+
+        Public Sub New()
+        End Sub
+
+        Public Sub New(ByVal view As System.Windows.Forms.Control)
+            _view = view
+        End Sub
+
+
+        ''' <summary>What the view of the display shows, as a bitmap.</summary>
+        Public Function ToBitmap() As System.Drawing.Bitmap
+            If _view Is Nothing Then Return Render()
+            Dim b As New System.Drawing.Bitmap(Math.Max(1, _view.Width), Math.Max(1, _view.Height))
+            _view.DrawToBitmap(b, New System.Drawing.Rectangle(0, 0, b.Width, b.Height))
+            Return b
+        End Function
+
         Public ReadOnly Property McEngineMcObject As QuavoFen.IQL.Engine.McObject Implements QuavoFen.IQL.Engine.IMcHasObject.McEngineMcObject
             Get
                 Return New QuavoFen.IQL.Engine.McObject(QuavoFen.IQL.Engine.McEngine.Instance, "Engine", Nothing)

@@ -5,5 +5,9 @@ Namespace QuavoFen.IQL.Display.Viewer
         mcAutoZoomDisabled = 0
         mcAutoZoomEnabled = 1
         mcAutoZoomFill = 2
+        mcAutoZoomModeNone = 0
+        mcAutoZoomModeFit = 1
+        mcAutoZoomModeVeryFit = 2
+        mcAutoZoomModeFitDoNotResize = 4
     End Enum
 End Namespace

@@ -1,0 +1,316 @@
+Imports DevComponents.DotNetBar
+Imports QuavoFen.Addins.TilingView
+Imports QuavoFen.IQL.Application
+Imports QuavoFen.IQL.Display.Overlays
+Imports QuavoFen.IQL.Engine
+
+''' <summary>Part 004: the tiling view, its document and commands, as the start joins them.</summary>
+<Collection("Program")>
+Public Class TilingViewTests
+    Implements IDisposable
+
+    Private ReadOnly _app As McApplication = QuavoFen.Start.Program.Start()
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        QuavoFen.Start.Program.Shutdown(_app)
+    End Sub
+    Private Shared ReadOnly _scene As Bitmap = MakeScene()
+
+    ' A smooth random texture, 160 x 100; the tiles are parts of it.
+    Private Shared Function MakeScene() As Bitmap
+        Dim rnd As New Random(4)
+        Dim b As New Bitmap(160, 100)
+        Dim g(19, 12) As Integer
+        For i As Integer = 0 To 19
+            For j As Integer = 0 To 12
+                g(i, j) = rnd.Next(256)
+            Next
+        Next
+        For y As Integer = 0 To 99
+            For x As Integer = 0 To 159
+                Dim fx As Double = x / 8.5, fy As Double = y / 8.5
+                Dim i As Integer = CInt(Math.Floor(fx)), j As Integer = CInt(Math.Floor(fy))
+                Dim tx As Double = fx - i, ty As Double = fy - j
+                Dim v As Double = g(i, j) * (1 - tx) * (1 - ty) + g(i + 1, j) * tx * (1 - ty) + g(i, j + 1) * (1 - tx) * ty + g(i + 1, j + 1) * tx * ty
+                b.SetPixel(x, y, Color.FromArgb(CInt(v), CInt(v), CInt(v)))
+            Next
+        Next
+        Return b
+    End Function
+
+    ''' <summary>Opens a part of the scene as an image file through the main window (File > Open).</summary>
+    Private Function OpenTile(ByVal r As Rectangle, ByVal name As String) As McImage
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), name & ".png")
+        Using b As Bitmap = _scene.Clone(r, Imaging.PixelFormat.Format32bppArgb)
+            b.Save(file, Imaging.ImageFormat.Png)
+        End Using
+        CType(_app.MainForm, QuavoFen.Start.MainWindow).OpenDocument(file)
+        Return _app.Images.Last()
+    End Function
+
+    ''' <summary>A new tiling document in its window, made by the ribbon button.</summary>
+    Private Function NewTiling() As McTilingDocument
+        _app.Commands("TilingView.Create").Execute()
+        Return CType(_app.ActiveDocument, McTilingDocument)
+    End Function
+
+    ''' <summary>An item of the tiling view's ribbon tab, by name.</summary>
+    Private Function Item(Of T As BaseItem)(ByVal name As String) As T
+        Dim all As IEnumerable(Of BaseItem) = _app.Ribbon.SelectedRibbonTabItem.Panel.Controls.OfType(Of RibbonBar)().SelectMany(Function(b) b.Items)
+        Dim found As BaseItem = Nothing
+        Dim walk As Action(Of IEnumerable(Of BaseItem)) = Sub(items)
+                                                                 For Each i As BaseItem In items
+                                                                     If i.Name = name Then found = i
+                                                                     walk(i.SubItems)
+                                                                 Next
+                                                             End Sub
+        walk(all)
+        Return CType(found, T)
+    End Function
+
+    Private Shared Function TopLeft(ByVal doc As McTilingDocument, ByVal index As Integer) As PointF
+        Dim x, y As Single
+        CType(doc.GetGraphObjBitmaps()(index), McGraphObj).GetHandle(1, x, y)
+        Return New PointF(x, y)
+    End Function
+
+    <Fact>
+    Public Sub TwoImagesAreAddedArrangedStitchedAndGiveTheSceneInAWindow()
+        OpenTile(New Rectangle(0, 0, 100, 100), "left")
+        OpenTile(New Rectangle(60, 0, 100, 100), "right")
+        Dim doc As McTilingDocument = NewTiling()
+        Assert.NotNull(_app.Windows(doc))
+
+        Item(Of ButtonItem)("biAddAll").PerformClick()
+        Assert.Equal(2, doc.BitmapCount)
+        Item(Of ButtonItem)("biRow").PerformClick()
+        Assert.Equal(McAlignMode.mcaiRows, doc.AlignMode)
+        Item(Of QuavoFen.Controls.Common.Vb.McUpDownItem)("udColumns").Value = 2
+        Item(Of ButtonItem)("biPatternMatching").Popup()
+        Item(Of QuavoFen.Controls.Common.Vb.McUpDownItem)("udOverlapX").Value = 35
+        Item(Of ButtonItem)("biAuto").PerformClick()
+        Assert.Equal(60, TopLeft(doc, 1).X - TopLeft(doc, 0).X)
+
+        Dim before As Integer = _app.Windows.Count
+        Item(Of ButtonItem)("biResult").PerformClick()
+        Assert.Equal(before + 1, _app.Windows.Count)
+        Dim result As McImage = CType(_app.Windows.ToList().Last().Document, McImage)
+        Assert.Equal(New Size(160, 100), New Size(result.Width, result.Height))
+        Assert.Equal(_scene.GetPixel(130, 50).ToArgb(), result.Frame(0).GetPixel(130, 50).ToArgb())
+    End Sub
+
+    ''' <summary>Two scene tiles (x 0-99 and 60-159) added and put in a row at (25, 25) and (125, 25).</summary>
+    Private Function TwoTilesInARow() As McTilingDocument
+        OpenTile(New Rectangle(0, 0, 100, 100), "left")
+        OpenTile(New Rectangle(60, 0, 100, 100), "right")
+        Dim doc As McTilingDocument = NewTiling()
+        Item(Of ButtonItem)("biAddAll").PerformClick()
+        Item(Of ButtonItem)("biRow").PerformClick()
+        Item(Of QuavoFen.Controls.Common.Vb.McUpDownItem)("udColumns").Value = 2
+        Return doc
+    End Function
+
+    Private Shared Function Tile(ByVal doc As McTilingDocument, ByVal name As String) As McGraphObj
+        Return doc.GetGraphObjBitmaps().Cast(Of McGraphObj)().First(Function(o) CType(o.UserData, McUserData).Image.Name = name & ".png")
+    End Function
+
+    Private Shared Function At(ByVal o As McGraphObj) As PointF
+        Dim x, y As Single
+        o.GetHandle(1, x, y)
+        Return New PointF(x, y)
+    End Function
+
+    Private Shared Sub Drag(ByVal doc As McTilingDocument, ByVal from As PointF, ByVal [to] As PointF)
+        doc.Overlay.MouseDown(from.X, from.Y)
+        doc.Overlay.MouseMove([to].X, [to].Y)
+        doc.Overlay.MouseUp([to].X, [to].Y)
+    End Sub
+
+    <Fact>
+    Public Sub TheViewRecordsZoomAndTakesDroppedImageWindowsAsTiles()
+        OpenTile(New Rectangle(0, 0, 100, 100), "left")
+        OpenTile(New Rectangle(60, 0, 100, 100), "right")
+        Dim doc As McTilingDocument = NewTiling()
+        Dim view As McTilingView = CType(_app.Windows(doc).DocumentView, McTilingView)
+        CType(view.Control, QuavoFen.IQL.Display.AxViewer.AxMcView).Magnification = 2
+        Assert.IsType(Of QuavoFen.Commands.Window.ZoomPanScroll)(_app.Commands.Recorded.Last())
+
+        Dim data As New DataObject(DataFormats.CommaSeparatedValue, "left.png,right.png")
+        GetType(McTilingView).GetMethod("OnDragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(view, {New DragEventArgs(data, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)})
+        Assert.Equal(2, doc.BitmapCount)
+    End Sub
+
+    <Fact>
+    Public Sub AnImageChosenInTheAddMenuBecomesATile()
+        Dim img As McImage = OpenTile(New Rectangle(0, 0, 100, 100), "left")
+        Dim doc As McTilingDocument = NewTiling()
+        Dim add As ButtonItem = Item(Of ButtonItem)("biAdd")
+        add.Popup()
+        add.SubItems.OfType(Of ButtonItem)().First(Function(b) b.Text = "left.png").PerformClick()
+        Assert.Equal(1, doc.BitmapCount)
+        Assert.Same(img, CType(CType(doc.GetGraphObjBitmaps()(0), McGraphObj).UserData, McUserData).Image)
+    End Sub
+
+    <Fact>
+    Public Sub TilesWithStagePositionsAreArrangedByThem()
+        Dim a As McImage = OpenTile(New Rectangle(0, 0, 100, 100), "left")
+        Dim b As McImage = OpenTile(New Rectangle(60, 0, 100, 100), "right")
+        For Each f As McFrame In {a.Frame(0), b.Frame(0)}
+            f.IsXYPositionValid = True
+            f.YPosition = 500
+        Next
+        a.Frame(0).XPosition = 1000
+        b.Frame(0).XPosition = 1060
+        Dim doc As McTilingDocument = NewTiling()
+        Item(Of ButtonItem)("biAddAll").PerformClick()
+        Assert.Equal(McAlignMode.mcaiXYZ, doc.AlignMode)
+        Assert.Equal(New PointF(85, 25), At(Tile(doc, "right")))
+        Assert.Equal(New PointF(25, 25), At(Tile(doc, "left")))
+    End Sub
+
+    <Fact>
+    Public Sub ADraggedTileSnapsToTheEdgeOfItsNeighbour()
+        Dim doc As McTilingDocument = TwoTilesInARow()
+        Assert.Equal(McStitchingMode.mcstSnapToEdge, doc.StitchingMode)
+        Drag(doc, New PointF(150, 50), New PointF(160, 56))
+        Assert.Equal(New PointF(125, 25), At(Tile(doc, "right")))
+        Assert.IsType(Of MoveImage)(_app.Commands.Recorded.Last())
+    End Sub
+
+    <Fact>
+    Public Sub AutoStitchingInAPickedOrderMovesTheLaterTile()
+        Dim doc As McTilingDocument = TwoTilesInARow()
+        Item(Of ButtonItem)("biAuto").Popup()
+        Item(Of CheckBoxItem)("cbStitchingOrder").PerformClick()
+        Item(Of ButtonItem)("biAuto").PerformClick()
+        Assert.True(doc.WaitingStitchingOrder)
+        Drag(doc, New PointF(150, 50), New PointF(150, 50))
+        Drag(doc, New PointF(50, 50), New PointF(50, 50))
+        Item(Of ButtonItem)("biAuto").PerformClick()
+        Assert.False(doc.WaitingStitchingOrder)
+        Assert.Equal(New PointF(125, 25), At(Tile(doc, "right")))
+        Assert.Equal(New PointF(65, 25), At(Tile(doc, "left")))
+    End Sub
+
+    <Fact>
+    Public Sub TheResultIsCutToTheDrawnROI()
+        Dim doc As McTilingDocument = TwoTilesInARow()
+        Item(Of ButtonItem)("biROIMode").PerformClick()
+        Drag(doc, New PointF(40, 40), New PointF(140, 90))
+        Assert.NotNull(doc.ROIRect)
+        Item(Of ButtonItem)("biResult").PerformClick()
+        Dim result As McImage = CType(_app.Windows.ToList().Last().Document, McImage)
+        Assert.Equal(New Size(100, 50), New Size(result.Width, result.Height))
+        Assert.Equal(_scene.GetPixel(20, 20).ToArgb(), result.Frame(0).GetPixel(5, 5).ToArgb())
+    End Sub
+
+    <Fact>
+    Public Sub ShadingCorrectionFlattensTheTilesAndBestFitSetsTheirDisplayRange()
+        Dim shaded As New Bitmap(100, 100)
+        For y As Integer = 0 To 99
+            For x As Integer = 0 To 99
+                shaded.SetPixel(x, y, Color.FromArgb(100 + x, 100 + x, 100 + x))
+            Next
+        Next
+        Dim files As New List(Of String)
+        For Each n As String In {"shadedA", "shadedB"}
+            files.Add(IO.Path.Combine(IO.Path.GetTempPath(), n & ".png"))
+            shaded.Save(files.Last(), Imaging.ImageFormat.Png)
+            CType(_app.MainForm, QuavoFen.Start.MainWindow).OpenDocument(files.Last())
+        Next
+        Dim img As McImage = _app.Images.Last()
+        Dim doc As McTilingDocument = NewTiling()
+        Item(Of ButtonItem)("biAddAll").PerformClick()
+        Item(Of ButtonItem)("biCorrect").PerformClick()
+        Assert.InRange(CInt(img.Frame(0).GetPixel(99, 50).R) - img.Frame(0).GetPixel(0, 50).R, -2, 2)
+
+        Item(Of ButtonItem)("biBestFit").PerformClick()
+        Assert.NotEqual(255.0, img.LookupTable.WhiteLevel)
+    End Sub
+
+    <Fact>
+    Public Sub DisplayOptionsApplyToTheTilesAndDeleteRemovesThem()
+        Dim doc As McTilingDocument = TwoTilesInARow()
+        Item(Of CheckBoxItem)("cbiBoundaries").PerformClick()
+        Assert.True(doc.GetGraphObjBitmaps().Cast(Of McGraphObjBitmap)().All(Function(b) b.ShowRectangle))
+        Item(Of ButtonItem)("biBold").PerformClick()
+        Assert.True(doc.Font.Bold)
+        Drag(doc, New PointF(150, 50), New PointF(150, 50))
+        Item(Of ButtonItem)("biDel").PerformClick()
+        Assert.Equal(1, doc.BitmapCount)
+        Item(Of ButtonItem)("biDelAll").PerformClick()
+        Assert.Equal(0, doc.BitmapCount)
+    End Sub
+
+    <Fact>
+    Public Sub AMovedTileIsRecordedUndoneAndReplayed()
+        Dim doc As McTilingDocument = TwoTilesInARow()
+        Item(Of ButtonItem)("biNone").PerformClick()
+        Drag(doc, New PointF(150, 50), New PointF(160, 55))
+        Dim move As MoveImage = CType(_app.Commands.Recorded.Last(), MoveImage)
+        Assert.Equal(New Rectangle(135, 30, 100, 100), move.Bounds)
+        doc.UndoStack.Undo()
+        Assert.Equal(New PointF(125, 25), At(Tile(doc, "right")))
+        move.Execute()
+        Assert.Equal(New PointF(135, 30), At(Tile(doc, "right")))
+    End Sub
+
+    <Fact>
+    Public Sub AFrameChosenInTheGalleryOfAMultiFrameImageBecomesATile()
+        ' An image of two frames, in a window as the host opens one (libgdiplus writes no multi-page TIFF).
+        Dim img As New McImage("frames.tif", _scene.Clone(New Rectangle(0, 0, 50, 50), Imaging.PixelFormat.Format32bppArgb), _scene.Clone(New Rectangle(50, 0, 50, 50), Imaging.PixelFormat.Format32bppArgb))
+        _app.Images.Add(img)
+        _app.Documents.Add(img)
+        _app.WindowsEx.Add(img)
+        Dim doc As McTilingDocument = NewTiling()
+        Dim add As ButtonItem = Item(Of ButtonItem)("biAdd")
+        add.Popup()
+        Dim imageButton As ButtonItem = add.SubItems.OfType(Of ButtonItem)().First(Function(b) b.Text = "frames.tif")
+        imageButton.Popup()
+        Dim frameButtons As List(Of ButtonItem) = imageButton.SubItems(0).SubItems.OfType(Of ButtonItem)().ToList()
+        Assert.Equal(2, frameButtons.Count)
+        Assert.NotNull(frameButtons(1).Image)
+        frameButtons(1).PerformClick()
+        Assert.Equal(1, doc.BitmapCount)
+        Assert.Equal(1, CType(CType(doc.GetGraphObjBitmaps()(0), McGraphObj).UserData, McUserData).FrameIndex)
+    End Sub
+
+    <Fact>
+    Public Sub NormalizingMatchesTheIntensitiesOfNeighbouringTiles()
+        Dim images As New List(Of McImage)
+        For Each v As Integer In {100, 200}
+            Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "flat" & v & ".png")
+            Using b As New Bitmap(100, 100)
+                Using g As Graphics = Graphics.FromImage(b)
+                    g.Clear(Color.FromArgb(v, v, v))
+                End Using
+                b.Save(file, Imaging.ImageFormat.Png)
+            End Using
+            CType(_app.MainForm, QuavoFen.Start.MainWindow).OpenDocument(file)
+            images.Add(_app.Images.Last())
+        Next
+        Dim doc As McTilingDocument = NewTiling()
+        Item(Of ButtonItem)("biAddAll").PerformClick()
+        Item(Of ButtonItem)("biRow").PerformClick()
+        Item(Of QuavoFen.Controls.Common.Vb.McUpDownItem)("udColumns").Value = 2
+        Item(Of ButtonItem)("biNormalize").PerformClick()
+        Assert.InRange(CInt(images(0).Frame(0).GetPixel(50, 50).R) - images(1).Frame(0).GetPixel(50, 50).R, -3, 3)
+    End Sub
+
+    <Fact>
+    Public Sub ATileHeldStillWhileDraggedIsMatchedToTheTileItOverlaps()
+        Dim doc As McTilingDocument = TwoTilesInARow()
+        Item(Of ButtonItem)("biPatternMatching").PerformClick()
+        Assert.Equal(McStitchingMode.mcstPatternMatching, doc.StitchingMode)
+        doc.Overlay.MouseDown(150, 50)
+        doc.Overlay.MouseMove(116, 53)
+        ' The user holds the tile still: the delayed match runs, its result comes from another thread.
+        Dim until As Date = Now.AddSeconds(20)
+        While Now < until AndAlso Not doc.Overlay.Cast(Of McGraphObj)().Any(Function(o) TypeOf o.UserData Is McGraphObj)
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+        doc.Overlay.MouseUp(116, 53)
+        Assert.Equal(New PointF(85, 25), At(Tile(doc, "right")))
+    End Sub
+End Class
