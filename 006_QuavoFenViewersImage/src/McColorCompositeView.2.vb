@@ -36,4 +36,9 @@ Partial Public Class McColorCompositeView
         RaiseEvent ViewSettingsChanged(Me, vsc)
     End Sub
 
+    ''' <summary>The view closes: its sequence toolbars close with it.</summary>
+    Public Sub OnClose() Implements IMcDocumentView.OnClose
+        SetToolbar(True)
+    End Sub
+
 End Class

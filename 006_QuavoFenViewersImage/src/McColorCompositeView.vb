@@ -71,7 +71,7 @@ Public Class McColorCompositeView
 
     Friend WithEvents m_axMcView As QuavoFen.IQL.Display.AxViewer.AxMcView
     Private m_mcSequenceToolbar As McOnScreenSeqToolbar
-    Private m_SuperTooltipContainer As QuavoFen.IQL.Application.SuperTooltipContainer
+    Private m_SuperTooltipContainer As QuavoFen.Controls.Common.Vb.SuperTooltipContainer
 
     Private Sub UpdateViewColors()
         m_axMcView.Display.FillPattern = CType(m_mcApplication.Settings("Application", "Images").Get("BackgroundPattern", 0), QuavoFen.IQL.Display.Viewer.mcFillPattern)
@@ -131,7 +131,7 @@ Public Class McColorCompositeView
         Get
             ' Returns the underlying ActiveX object rather than the AxHost wrapper. ViewControl
             ' casts this to McView.
-            Return CType(m_axMcView, System.Windows.Forms.AxHost).GetOcx
+            Return m_axMcView.GetOcx
         End Get
     End Property
 
@@ -517,7 +517,7 @@ Public Class McColorCompositeView
 
     Public Event PropertyChanged(ByVal mcImage As QuavoFen.IQL.Engine.McImage, ByVal [Property] As Integer) Implements QuavoFen.IQL.Application.IMcFramesHost.PropertyChanged
 
-    Property ToolbarType() As QuavoFen.IQL.Application.mcseqToolbarType Implements QuavoFen.IQL.Application.IMcFramesHost.ToolbarType
+    Property ToolbarType() As QuavoFen.IQL.Application.mcseqToolbarType Implements QuavoFen.IQL.Application.IMcOnScreenFormHost.ToolbarType
         Get
             ' With fewer than two frames the type is reported as -1, which matches no toolbar
             ' case. SetToolbar then removes the on-screen toolbar and hides the bottom decoration
@@ -598,7 +598,7 @@ Public Class McColorCompositeView
         End Try
     End Sub
 
-    ReadOnly Property ViewControl() As QuavoFen.IQL.Display.Viewer.McView Implements QuavoFen.IQL.Application.IMcFramesHost.ViewControl
+    ReadOnly Property ViewControl() As QuavoFen.IQL.Display.Viewer.McView Implements QuavoFen.IQL.Application.IMcOnScreenFormHost.ViewControl
         Get
             Return CType(Me.Control, QuavoFen.IQL.Display.Viewer.McView)
         End Get
@@ -610,7 +610,7 @@ Public Class McColorCompositeView
         End Get
     End Property
 
-    Sub UpdateToolbar(ByVal [Property] As Integer)
+    Sub UpdateToolbar(ByVal [Property] As Integer) Implements QuavoFen.IQL.Application.IMcFramesHost.UpdateToolbar
         RaiseEvent PropertyChanged(Nothing, [Property])
     End Sub
 
@@ -626,7 +626,7 @@ Public Class McColorCompositeView
         End Get
     End Property
 
-    ReadOnly Property OnScreenToolbar() As System.Windows.Forms.Form Implements QuavoFen.IQL.Application.IMcFramesHost.OnScreenToolbar
+    ReadOnly Property OnScreenToolbar() As System.Windows.Forms.Form Implements QuavoFen.IQL.Application.IMcOnScreenFormHost.OnScreenToolbar
         Get
             Return m_mcSequenceToolbar
         End Get

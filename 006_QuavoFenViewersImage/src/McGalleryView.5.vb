@@ -235,9 +235,9 @@ Partial Public Class McGalleryView
     End Sub
 
 
-    Public ReadOnly Property Controls() As System.Windows.Forms.Control() Implements MCCommon.IMcDocumentView.Controls
+    Public ReadOnly Property ContextBarControls() As System.Windows.Forms.Control() Implements MCCommon.IMcDocumentViewContextBar.Controls
         Get
-            Controls = New System.Windows.Forms.Control() {rbContextBar}
+            ContextBarControls = New System.Windows.Forms.Control() {rbContextBar}
         End Get
     End Property
 
@@ -506,7 +506,7 @@ Partial Public Class McGalleryView
                 ' yield no image are skipped, and each image that does is added at the same
                 ' location.
                 For Each sRefWin In e.Data.GetData(DataFormats.CommaSeparatedValue).ToString.Split(","c)
-                    srcImage = Common.GetImageFromWindow(m_mcApplication.Windows(sRefWin))
+                    srcImage = QuavoFen.Controls.Common.Vb.Common.GetImageFromWindow(m_mcApplication.Windows(sRefWin))
                     If Not srcImage Is Nothing Then
                         ' With m_bAddActiveFrameOnly set, one frame is taken from each source
                         ' image instead of all of its frames.

@@ -17,7 +17,6 @@ Partial Public Class McImageController
         AddHandler _images.BeforeSave, AddressOf _images_BeforeSave
         AddHandler _images.Close, AddressOf _images_Close
         AddHandler _images.New, AddressOf _images_New
-        AddHandler _images.Open, AddressOf _images_Open
         AddHandler _images.PropertyChanged, AddressOf _images_PropertyChanged
         AddHandler _application.SettingChanged, AddressOf _application_SettingChanged
         AddHandler _application.WindowActivating, AddressOf OnWindowActivating

@@ -96,7 +96,7 @@ Public Class McImageController
         Return My.Resources.Ribbon
     End Function
 
-    Function GetImage(ByVal image As String) As Object Implements IRibbonExtensibility.GetImage
+    Function GetImage(ByVal image As String) As Object
         Return My.Resources.ResourceManager.GetObject(image)
     End Function
 
@@ -878,13 +878,13 @@ Public Class McImageController
         End If
     End Sub
 
-    Private Sub OnWindowActivating(ByVal window As Interop.IMcWindow, ByRef handled As Boolean)
+    Private Sub OnWindowActivating(ByVal window As Interop.IMcWindow, ByRef handled As Boolean) Implements IMcDocumentController.OnActivate
         Try
             Dim viewClass As String = ""
             ' A location view wraps another view. Its inner view's class name picks the
             ' View.Configure command to check.
             If DirectCast(_application.ActiveWindow, McWindow).DocumentViewClass = "McSetLocationViewBase" Then
-                viewClass = _application.ActiveWindow.DocumentView.BaseDocumentView.GetType().Name
+                viewClass = CType(_application.ActiveWindow.DocumentView, IMcHasBaseDocumentView).BaseDocumentView.GetType().Name
             Else
                 viewClass = DirectCast(_application.ActiveWindow, McWindow).DocumentViewClass
             End If
@@ -1040,7 +1040,7 @@ Public Class McImageController
                 Dim saveDlg As McSaveFileDialog = TryCast(saveFileDlg, McSaveFileDialog)
 
                 saveDlg.FileDlgInitialDirectory = _application.Settings("Application", "SaveFileDialog").Get("InitialDirectory", _application.Path(mcPathType.mcPTPath) & "Images")
-                saveDlg.FileDlgFileName = IO.Path.GetFileNameWithoutExtension(dlgFileName)
+                saveDlg.FileDlgFileName = Path.GetFileNameWithoutExtension(dlgFileName)
                 While Not ValidateFilename(saveFileDlg, result)
                     result = saveDlg.ShowDialog(_application.MainForm)
                 End While

@@ -465,7 +465,7 @@ Public Class McImageDocument
                     SaveAs()
                     Return
                 End Try
-                _data.Save()
+                CType(_data, IMcDocument).Save()
             Else
                 ' Unnamed images are saved under the application's unnamed-saves folder. The
                 ' folder is created if needed.

@@ -631,7 +631,7 @@ Public Class McImageStatusBar
         End If
     End Sub
 
-    Private Sub m_mcNotifySinkImage_SpecialNotify(ByVal pmcobjSource As QuavoFen.IQL.ObjectManager.McObject, ByVal lNotifyCode As Integer,
+    Private Sub m_mcNotifySinkImage_SpecialNotify(ByVal pmcobjSource As Object, ByVal lNotifyCode As Integer,
                                                   ByRef pvarNotifyData As Object, ByRef pbCancel As Boolean) Handles m_mcNotifySinkImage.SpecialNotify
         ' Notifications arriving while the application unloads or deactivates are ignored.
         If (IQL.Application.McApplication.ObjectState.mcStateUnLoading = m_mcApplication.State) OrElse (IQL.Application.McApplication.ObjectState.mcStateDeActivating = m_mcApplication.State) Then

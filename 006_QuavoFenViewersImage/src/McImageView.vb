@@ -455,7 +455,7 @@ Public Class McImageView
 	End Sub
 
 
-	Public Sub SetDocument(ByVal document As QuavoFen.IQL.Application.IMcDocument) Implements QuavoFen.IQL.Application.IMcDocumentView.SetDocument
+	Public Sub SetDocument(ByVal document As QuavoFen.IQL.Application.IMcDocument) Implements QuavoFen.IQL.Application.IMcDocumentViewMutable.SetDocument
 		' The same document is a no-op, so the current one is not closed below.
 		If document Is _document Then Exit Sub
 		If Not document Is Nothing Then
@@ -535,7 +535,7 @@ Public Class McImageView
 		End If
 	End Sub
 
-	Public ReadOnly Property Controls() As Control() Implements QuavoFen.IQL.Application.IMcDocumentViewContextBar.Controls
+	Public ReadOnly Property ContextBarControls() As Control() Implements QuavoFen.IQL.Application.IMcDocumentViewContextBar.Controls
 		Get
 			' Built anew on each read. The ROI and annotation ribbons appear only when the
 			' overlay's active tool targets that overlay.
@@ -736,7 +736,7 @@ Public Class McImageView
 	End Sub
 
 
-	Public Property ToolbarType() As mcseqToolbarType Implements IMcFramesHost.ToolbarType
+	Public Property ToolbarType() As mcseqToolbarType Implements IMcOnScreenFormHost.ToolbarType
 		Get
 			' Reads -1 with no stream or fewer than 2 frames, so SetToolbar then hides every
 			' toolbar style.
@@ -765,7 +765,7 @@ Public Class McImageView
 		m_OnScreenToolbar = Nothing
 	End Sub
 
-	Public ReadOnly Property ViewControl() As QuavoFen.IQL.Display.Viewer.McView Implements IMcFramesHost.ViewControl
+	Public ReadOnly Property ViewControl() As QuavoFen.IQL.Display.Viewer.McView Implements IMcOnScreenFormHost.ViewControl
 		Get
 			' Relies on the OCX returned by Control being an McView.
 			Return CType(Me.Control, QuavoFen.IQL.Display.Viewer.McView)

@@ -66,4 +66,24 @@ Partial Public Class McSeqView
         Return vsc
     End Function
 
+    ''' <summary>The start values of a pane's pan and scroll (the slicer sets them before the first zoom).</summary>
+    Public Enum PanType
+        Pan = 0
+    End Enum
+
+    Public Enum ScrollType
+        None = 0
+    End Enum
+
+    ''' <summary>
+    ''' The viewer frame of a view frame index: in colour-composite view of a set, the composite's
+    ''' frame at that index (as Globals maps it); otherwise the index itself.
+    ''' </summary>
+    Private Function ConvertToCompositeViewFrameIndex(ByVal ind As Long) As Long
+        If Me.ColorCompositeView AndAlso ColorCompositeDocument IsNot Nothing AndAlso ColorCompositeDocument.CompositeHost IsNot Nothing Then
+            Return Globals.ConvertToCompositeViewFrameIndex(ColorCompositeDocument.CompositeHost, ind, True)
+        End If
+        Return ind
+    End Function
+
 End Class

@@ -342,7 +342,7 @@ Partial Public Class McSeqView
     End Property
 
 
-    Public Shadows Property ToolbarType() As mcseqToolbarType
+    Public Shadows Property ToolbarType() As mcseqToolbarType Implements IMcOnScreenFormHost.ToolbarType
         Get
             ' Single-frame images report -1, so toolbar code treats them as having no sequence
             ' toolbar.
@@ -1073,7 +1073,7 @@ Partial Public Class McSeqView
         End If
     End Sub
 
-    Public Function GetImage(ByVal parms As Dictionary(Of String, Object)) As System.Drawing.Image
+    Public Function GetImage(ByVal parms As Dictionary(Of String, Object)) As System.Drawing.Image Implements IMcDocumentView.GetImage
         Dim bmp As Bitmap = Nothing
         ' With an "IconSize" entry a thumbnail of that size is rendered. Otherwise the full
         ' display is rendered.
@@ -1226,7 +1226,7 @@ Partial Public Class McSeqView
         End If
     End Sub
 
-    Public Sub RemoveOnScreenToolbar()
+    Public Sub RemoveOnScreenToolbar() Implements IMcOnScreenFormHost.RemoveOnScreenToolbar
         If Not Me.m_OnScreenToolbar Is Nothing Then Me.m_OnScreenToolbar.Clear()
         Me.m_OnScreenToolbar = Nothing
     End Sub
@@ -1575,7 +1575,7 @@ Partial Public Class McSeqView
 #End Region
 
 #Region "Frames View methods"
-    Public Sub SetDocument(ByVal document As IMcDocument) Implements IMcFramesHost.SetDocument
+    Public Sub SetDocument(ByVal document As IMcDocument) Implements IMcDocumentViewMutable.SetDocument
         ' For the same document, only an image set needs its location re-read, since the view
         ' position within the set may have changed.
         If document Is _document Then
@@ -1799,7 +1799,7 @@ Partial Public Class McSeqView
 #End Region
 
 #Region "UpdateToolbar"
-    Public Sub UpdateToolbar(ByVal [Property] As Int32)
+    Public Sub UpdateToolbar(ByVal [Property] As Int32) Implements IMcFramesHost.UpdateToolbar
         RaiseEvent PropertyChanged(_image, [Property])
     End Sub
     Private Sub _image_PropertyChanged(ByVal Image As McImage, ByVal [Property] As Int32) Handles _image.PropertyChanged
@@ -1817,7 +1817,7 @@ Partial Public Class McSeqView
 
 #Region "Properties"
 
-    Public ReadOnly Property ViewControl() As McView Implements IMcDocumentView.View
+    Public ReadOnly Property ViewControl() As McView Implements IMcOnScreenFormHost.ViewControl
         Get
             Return Control
         End Get
@@ -1845,7 +1845,7 @@ Partial Public Class McSeqView
     ''' <summary>
     ''' New ribbon controls are created on every read.
     ''' </summary>
-    Public ReadOnly Property Controls() As System.Windows.Forms.Control()
+    Public ReadOnly Property ContextBarControls() As System.Windows.Forms.Control() Implements IMcDocumentViewContextBar.Controls
         Get
             Dim al As New ArrayList
             Dim ovl As McGraphOverlay
@@ -2044,13 +2044,13 @@ Partial Public Class McSeqView
         End Get
     End Property
 
-    Public ReadOnly Property View() As McView Implements IMcDocumentViewData.View
+    Public ReadOnly Property View() As McView Implements IMcFramesHost.View
         Get
             Return Control
         End Get
     End Property
 
-    Public ReadOnly Property OnScreenToolbar() As System.Windows.Forms.Form Implements IMcDocumentView.OnScreenToolbar
+    Public ReadOnly Property OnScreenToolbar() As System.Windows.Forms.Form Implements IMcOnScreenFormHost.OnScreenToolbar
         Get
             Return Me.m_OnScreenToolbar
         End Get

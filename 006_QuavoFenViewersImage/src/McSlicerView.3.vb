@@ -1,6 +1,5 @@
 Imports QuavoFen.IQL.Application
 Imports QuavoFen.IQL.Engine
-Imports QuavoFen.IQL.Sets.IMcImageSet
 Imports QuavoFen.IQL.Sets
 Imports QuavoFen.IQL.Sets.IMcImageSetSource
 Imports System.ComponentModel

@@ -255,7 +255,7 @@ Public Partial Class McSlicerView
         Return Nothing
     End Function
 
-    Public Function Window3D() As IMcDocumentView Implements IMcFramesHost.Window3D
+    Public Function Window3D() As IMcDocumentView
         Return ViewerByType(McSeqView.SeqViewerType.BottomRight)
     End Function
 

@@ -143,5 +143,24 @@ Namespace DevComponents.AdvTree
             Next
             Return row
         End Function
+        Public Property ColumnsVisible As Boolean = True
+        Public Property GridColumnLines As Boolean = True
+        ''' <summary>The selected nodes.</summary>
+        Public ReadOnly Property SelectedNodes As New List(Of Node)
+
+        ''' <summary>The node's index among all nodes shown top to bottom (expanded ones' children included); -1 when it is not in the tree.</summary>
+        Public Function GetNodeFlatIndex(ByVal node As Node) As Integer
+            Dim index As Integer = 0
+            Return If(FlatIndex(Nodes, node, index), index, -1)
+        End Function
+
+        Private Shared Function FlatIndex(ByVal nodes As NodeCollection, ByVal target As Node, ByRef index As Integer) As Boolean
+            For Each n As Node In nodes
+                If n Is target Then Return True
+                index += 1
+                If n.Expanded AndAlso FlatIndex(n.Nodes, target, index) Then Return True
+            Next
+            Return False
+        End Function
     End Class
 End Namespace

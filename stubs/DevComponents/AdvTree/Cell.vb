@@ -32,5 +32,8 @@ Namespace DevComponents.AdvTree
                 If Parent IsNot Nothing Then Parent.Changed()
             End Set
         End Property
+        Public Property Name As String = ""
+        ''' <summary>The images of the cell.</summary>
+        Public ReadOnly Property Images As New CellImages()
     End Class
 End Namespace

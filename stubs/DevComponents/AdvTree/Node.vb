@@ -96,5 +96,32 @@ Namespace DevComponents.AdvTree
             Dim tree As AdvTree = TreeControl
             If tree IsNot Nothing Then tree.RefreshNodes()
         End Sub
+        ''' <summary>The control hosted in the node's first cell.</summary>
+        Public Property HostedControl As System.Windows.Forms.Control
+            Get
+                Return If(Cells.Count = 0, Nothing, Cells(0).HostedControl)
+            End Get
+            Set(ByVal value As System.Windows.Forms.Control)
+                If Cells.Count = 0 Then Cells.Add(New Cell())
+                Cells(0).HostedControl = value
+            End Set
+        End Property
+
+        ''' <summary>The image of the node's first cell.</summary>
+        Public Property Image As System.Drawing.Image
+            Get
+                Return If(Cells.Count = 0, Nothing, Cells(0).Images.Image)
+            End Get
+            Set(ByVal value As System.Drawing.Image)
+                If Cells.Count = 0 Then Cells.Add(New Cell())
+                Cells(0).Images.Image = value
+            End Set
+        End Property
+
+        Public Property NodesIndent As Integer
+
+        Public Sub Expand()
+            Expanded = True
+        End Sub
     End Class
 End Namespace

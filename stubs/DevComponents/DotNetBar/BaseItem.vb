@@ -161,5 +161,7 @@ Namespace DevComponents.DotNetBar
             If Enabled Then OnClick()
         End Sub
         Public Property ThemeAware As Boolean
+        ''' <summary>Whether the user changed the item (its visibility) in the customize dialog.</summary>
+        Public Property UserCustomized As Boolean
     End Class
 End Namespace

@@ -105,5 +105,8 @@ Namespace DevComponents.DotNetBar
             Expanded = False
             RaiseEvent PopupClose(Me, EventArgs.Empty)
         End Sub
+        Public Property ColorTable As eButtonColor
+        Public Property FontBold As Boolean
+        Public Property Style As eDotNetBarStyle
     End Class
 End Namespace

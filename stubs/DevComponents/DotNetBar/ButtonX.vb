@@ -71,5 +71,24 @@ Namespace DevComponents.DotNetBar
                 menu.Items.Add(t)
             End If
         End Sub
+
+        Public Event PopupShowing As EventHandler
+        Public Event PopupOpen As EventHandler
+        Public Event PopupClose As EventHandler
+        Public Property Shape As RoundRectangleShapeDescriptor
+        Public Property SplitButton As Boolean
+        Public Property Tooltip As String = ""
+        Public Property CommandParameter As Object
+
+        ''' <summary>Opens the button's drop-down of sub-items below it, telling of it before and after.</summary>
+        Public Sub ShowPopup()
+            RaiseEvent PopupShowing(Me, EventArgs.Empty)
+            Popup(PointToScreen(New System.Drawing.Point(0, Height)))
+            RaiseEvent PopupOpen(Me, EventArgs.Empty)
+        End Sub
+
+        Public Sub ClosePopup()
+            RaiseEvent PopupClose(Me, EventArgs.Empty)
+        End Sub
     End Class
 End Namespace

@@ -3,5 +3,6 @@ Namespace DevComponents.DotNetBar
     Public Class ColorEx
         Public Property ColorSchemePart As eColorSchemePart
         Public Property Color As System.Drawing.Color = System.Drawing.Color.Empty
+        Public Property Alpha As Byte = 255
     End Class
 End Namespace

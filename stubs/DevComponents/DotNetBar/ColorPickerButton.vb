@@ -30,5 +30,6 @@ Namespace DevComponents.DotNetBar
                 If dlg.ShowDialog(FindForm()) = Windows.Forms.DialogResult.OK Then SelectedColor = dlg.Color
             End Using
         End Sub
+        Public Property Tooltip As String = ""
     End Class
 End Namespace

@@ -19,5 +19,6 @@ Namespace DevComponents.DotNetBar
             Invalidate()
         End Sub
         Public Property PaddingLeft As Integer
+        Public Property SingleLineColor As System.Drawing.Color
     End Class
 End Namespace

@@ -31,5 +31,8 @@ Namespace DevComponents.DotNetBar
                 Controls.Add(bar)
             Next
         End Sub
+        Public Property CanvasColor As System.Drawing.Color
+        ''' <summary>The tab group of the ribbon the merged tab joins.</summary>
+        Public Property MergeRibbonGroupName As String = ""
     End Class
 End Namespace

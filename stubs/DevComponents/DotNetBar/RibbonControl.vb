@@ -34,6 +34,11 @@ Namespace DevComponents.DotNetBar
         Public Sub SelectFirstVisibleRibbonTab()
             SelectedRibbonTabItem = Items.OfType(Of RibbonTabItem)().FirstOrDefault(Function(t) t.Visible)
         End Sub
+        Public ReadOnly Property BackgroundStyle As New ElementStyle()
+        Public Property KeyTipsFont As System.Drawing.Font
+        Public Property Style As eDotNetBarStyle
+        Public ReadOnly Property SystemText As New RibbonSystemText()
+        Public Property TabGroupHeight As Integer
     End Class
 
     ''' <summary>The tabs of a ribbon, also found by name.</summary>
@@ -49,5 +54,10 @@ Namespace DevComponents.DotNetBar
                 Return Me.FirstOrDefault(Function(i) i.Name = name)
             End Get
         End Property
+        Public Sub AddRange(ByVal items As BaseItem())
+            For Each i As BaseItem In items
+                Add(i)
+            Next
+        End Sub
     End Class
 End Namespace

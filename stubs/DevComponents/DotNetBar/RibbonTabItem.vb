@@ -5,6 +5,6 @@ Namespace DevComponents.DotNetBar
     Public Class RibbonTabItem
         Inherits ButtonItem
 
-        Public ReadOnly Property Panel As New RibbonPanel()
+        Public Property Panel As New RibbonPanel()
     End Class
 End Namespace

@@ -47,5 +47,30 @@ Namespace DevComponents.DotNetBar
             _tip.Hide(New Control())
             RaiseEvent TooltipClosed(Me, EventArgs.Empty)
         End Sub
+        Public Property CheckTooltipPosition As Boolean
+        Public Property PositionBelowControl As Boolean
+        Private _visibleFor As Object
+
+        ''' <summary>Whether a tooltip shows now.</summary>
+        Public ReadOnly Property IsTooltipVisible As Boolean
+            Get
+                Return _visibleFor IsNot Nothing
+            End Get
+        End Property
+
+        ''' <summary>Shows the tooltip of a control or item now.</summary>
+        Public Sub ShowTooltip(ByVal item As Object)
+            Dim ctl As Control = If(TryCast(item, Control), TryCast(item, BaseItem)?.ItemControl)
+            If ctl Is Nothing Then Return
+            _visibleFor = item
+            ShowFor(item, ctl)
+        End Sub
+
+        ''' <summary>The tooltips of the items (by item).</summary>
+        Public ReadOnly Property SuperTooltipInfoTable As Dictionary(Of Object, SuperTooltipInfo)
+            Get
+                Return _infos
+            End Get
+        End Property
     End Class
 End Namespace

@@ -12,5 +12,7 @@ Namespace DevComponents.DotNetBar
         ItemPressedBackground2
         ItemDesignTimeBorder
         BarDockedBorder
+        ItemBackground2 = 1
+        ItemBackground = 2
     End Enum
 End Namespace

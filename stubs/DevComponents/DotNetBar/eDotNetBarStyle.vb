@@ -9,5 +9,6 @@ Namespace DevComponents.DotNetBar
         Metro
         Office2010
         Windows7
+        OfficeMobile2014 = 1
     End Enum
 End Namespace

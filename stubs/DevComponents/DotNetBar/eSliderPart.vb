@@ -5,5 +5,7 @@ Namespace DevComponents.DotNetBar
         BackLower
         BackUpper
         Thumb
+        IncreaseButton = 1
+        DecreaseButton = 2
     End Enum
 End Namespace

@@ -4,5 +4,6 @@ Namespace DevComponents.DotNetBar
         [Default]
         Office2003
         Office2007
+        Mozilla = 1
     End Enum
 End Namespace

@@ -38,5 +38,6 @@ Namespace DevComponents.Editors
                 MyBase.Value = Math.Max(Minimum, Math.Min(Maximum, v))
             End Set
         End Property
+        Public ReadOnly Property BackgroundStyle As New DevComponents.DotNetBar.ElementStyle()
     End Class
 End Namespace

@@ -95,5 +95,23 @@ Namespace QuavoFen.Commands
             MyBase.OnExecuted(commandSource, e)
             If BaseObject IsNot Nothing Then ApplyProperties(BaseObject)
         End Sub
+        ''' <summary>The file name of the assembly of the command ("Name.dll").</summary>
+        Public ReadOnly Property AssemblyName As String
+            Get
+                Return Me.GetType().Assembly.GetName().Name & ".dll"
+            End Get
+        End Property
+
+        ''' <summary>The command this one's values belong to (its View, say).</summary>
+        Public Property ParentObjectCommand As McCommand
+
+        ''' <summary>Takes every property's value from an object (nothing marked to set).</summary>
+        Public Sub ReadFromObject(ByVal obj As Object)
+            If obj Is Nothing Then Return
+            For Each prop As P In [Enum].GetValues(GetType(P))
+                ReadProperty(obj, prop)
+            Next
+            _propertiesToSet.Clear()
+        End Sub
     End Class
 End Namespace

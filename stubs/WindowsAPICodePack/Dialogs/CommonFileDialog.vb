@@ -19,16 +19,31 @@ Namespace Microsoft.WindowsAPICodePack.Dialogs
             Places.Add(path)
         End Sub
 
-        Public Function ShowDialog() As DialogResult
+        Public Function ShowDialog(Optional ByVal ownerHandle As Object = Nothing) As DialogResult
             Using d As FileDialog = CreateDialog()
                 d.InitialDirectory = InitialDirectory
                 d.FileName = DefaultFileName
                 d.DefaultExt = DefaultExtension
+                If Filters.Count > 0 Then
+                    d.Filter = String.Join("|", Filters.Select(Function(f) f.DisplayName & "|" & String.Join(";", f.Extensions.Select(Function(x) "*." & x))))
+                    d.FilterIndex = Math.Max(1, SelectedFileTypeIndex)
+                End If
+                AddHandler d.FileOk, Sub(s, e)
+                                         FileName = d.FileName
+                                         SelectedFileTypeIndex = d.FilterIndex
+                                         RaiseEvent FileOk(Me, e)
+                                     End Sub
                 Dim r As DialogResult = d.ShowDialog()
                 If r = DialogResult.OK Then FileName = d.FileName
                 Return r
             End Using
         End Function
+
+        ''' <summary>The file type filters; SelectedFileTypeIndex (1-based) is the one chosen.</summary>
+        Public ReadOnly Property Filters As New List(Of CommonFileDialogFilter)
+        Public Property SelectedFileTypeIndex As Integer = 1
+        ''' <summary>The user chose a file; a handler may cancel (the dialog stays).</summary>
+        Public Event FileOk As System.ComponentModel.CancelEventHandler
 
         Public Sub Dispose() Implements IDisposable.Dispose
         End Sub

@@ -7,6 +7,8 @@ Namespace QuavoFen.IQL.Application
             MC_DOCPROP_MODIFIED
             MC_DOCPROP_DISPLAY_NAME
             mcDocumentPropertyName = MC_DOCPROP_DISPLAY_NAME
+            Optical = 1
+            Data = 2
         End Enum
 
         Public Property [Property] As mcDocumentProperty

@@ -5,6 +5,9 @@ Namespace QuavoFen.IQL.Application
             None = 0
             Image = 1
             ImageSet = 2
+            mcDTImage = 1
+            imagepixels = 4
+            mcData_Document = 8
         End Enum
     End Interface
 End Namespace

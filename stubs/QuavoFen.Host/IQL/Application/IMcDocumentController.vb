@@ -11,6 +11,8 @@ Namespace QuavoFen.IQL.Application
             mcDocumentControllerModeWrite = 1
             mcOpen = 0
             mcSave = 1
+            mc_document_open = 0
+            dcmFileSource = 1
         End Enum
 
         Enum mcDocumentControllerPriority
@@ -21,6 +23,7 @@ Namespace QuavoFen.IQL.Application
             mcdcNormal = 1
             mcdcHigh = 2
             mcdcVeryHigh = 3
+            mc_document_viewer = 1
         End Enum
 
         Function CreateDocument(ByVal data As Object) As IMcDocument

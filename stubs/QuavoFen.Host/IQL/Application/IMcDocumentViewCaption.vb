@@ -1,9 +1,7 @@
-' Stand-in for the host's interface of a view with a caption bar (its control, name, caption and the sequence buttons it shows).
+' Stand-in for the host's interface of a view with a caption bar (a frames host with a caption).
 Namespace QuavoFen.IQL.Application
     Public Interface IMcDocumentViewCaption
-        ReadOnly Property Control As Object
-        ReadOnly Property DisplayName As String
+        Inherits IMcFramesHost
         ReadOnly Property Caption As String
-        ReadOnly Property VisibleButtons As McSeqToolbarVisibleButtons
     End Interface
 End Namespace

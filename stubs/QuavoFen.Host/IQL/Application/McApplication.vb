@@ -207,7 +207,7 @@ Namespace QuavoFen.IQL.Application
             Return cancel
         End Function
 
-        Public ReadOnly Property Documents As New McDocuments()
+        Public ReadOnly Property Documents As New McDocuments() Implements Interop.McApplication.Documents
 
         ''' <summary>Opens document windows (the same list as Windows).</summary>
         Public ReadOnly Property WindowsEx As McWindows
@@ -218,6 +218,11 @@ Namespace QuavoFen.IQL.Application
 
         Public Function SetBusyState(Optional ByVal cursor As mcApplicationCursor = mcApplicationCursor.mcAppCursorWait) As McBusyState
             Return New McBusyState()
+        End Function
+
+        ''' <summary>A busy state with the interop cursor (and whether it shows a progress bar).</summary>
+        Public Function SetBusyState(ByVal cursor As Interop.mcApplicationCursor, ByVal showProgress As Boolean) As McBusyState
+            Return New McBusyState() With {.ShowProgressMeter = showProgress}
         End Function
 
         Public ReadOnly Property McObjects As New McObjects()
@@ -377,6 +382,62 @@ Namespace QuavoFen.IQL.Application
                 Return _captureManager
             End Get
         End Property
+        ''' <summary>Tells the add-ins that the selected data changed.</summary>
+        Public Sub RaiseSelectedDataChanged(ByVal flags As IMcData.DataTypes)
+            RaiseEvent SelectedDataChanged(flags)
+        End Sub
+
+        ''' <summary>The application's name (its title).</summary>
+        Public ReadOnly Property Name As String
+            Get
+                Return Title
+            End Get
+        End Property
+
+        ''' <summary>The states of the application.</summary>
+        Public Enum ObjectState
+            mcStateLoading = 0
+            mc_appState_Ready = 1
+            mcStateUnLoading = 2
+            mcStateDeActivating = 3
+        End Enum
+
+        ''' <summary>The application's state: ready once it has started.</summary>
+        Public Property State As ObjectState = ObjectState.mc_appState_Ready
+
+        Public ReadOnly Property Options As New McOptions()
+        Public ReadOnly Property IdentitiesObject As New McIdentities()
+
+        ''' <summary>A window is about to be activated.</summary>
+        Public Event WindowActivating(ByVal Window As Interop.IMcWindow, ByRef bHandled As Boolean)
+        ''' <summary>The main window is about to go full screen; a handler may cancel.</summary>
+        Public Event BeforeFullScreen(ByRef Cancel As Boolean)
+
+        ''' <summary>The small window shown in full screen to leave it (a panel of ribbon bars).</summary>
+        Public ReadOnly Property CloseFullScreen As System.Windows.Forms.Form
+            Get
+                If _closeFullScreen Is Nothing Then
+                    _closeFullScreen = New System.Windows.Forms.Form With {.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow, .ShowInTaskbar = False}
+                    _closeFullScreen.Controls.Add(New DevComponents.DotNetBar.RibbonPanel() With {.Dock = System.Windows.Forms.DockStyle.Fill})
+                End If
+                Return _closeFullScreen
+            End Get
+        End Property
+
+        Private _closeFullScreen As System.Windows.Forms.Form
+
+        ''' <summary>Goes full screen unless a handler cancels; returns whether it did.</summary>
+        Public Function OnBeforeFullScreen() As Boolean
+            Dim cancel As Boolean = False
+            RaiseEvent BeforeFullScreen(cancel)
+            Return Not cancel
+        End Function
+
+        ''' <summary>Tells of the activation of a window.</summary>
+        Public Sub OnWindowActivating(ByVal window As Interop.IMcWindow)
+            Dim handled As Boolean = False
+            RaiseEvent WindowActivating(window, handled)
+        End Sub
     End Class
 
     ''' <summary>The add-ins that the application has connected, by ProgId or full class name.</summary>

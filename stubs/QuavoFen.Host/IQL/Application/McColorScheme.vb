@@ -7,6 +7,10 @@ Namespace QuavoFen.IQL.Application
             Background
             Text
             Selection
+            ColorScheme_NoImageRect = 1
+            PanelBackgroundHi = 2
+            Timeline = 3
+            SliderAxis = 4
         End Enum
 
         Public Event PreferredColorsChanged(ByVal preferredColors As Dictionary(Of McPreferredColors, Color))
@@ -28,6 +32,9 @@ Namespace QuavoFen.IQL.Application
         ''' <summary>Applies the program's colours to a ribbon container.</summary>
         Public Sub UpdateColorScheme(ByVal container As System.Windows.Forms.Control)
             container.BackColor = SystemColors.Control
+        End Sub
+        ''' <summary>Applies the scheme to the controls that follow it (the stand-in's colours are fixed).</summary>
+        Public Sub Apply()
         End Sub
     End Class
 End Namespace

@@ -194,6 +194,17 @@ Namespace QuavoFen.IQL.Application
         ''' <summary>Writes the command's parameters as script lines.</summary>
         Public Overridable Sub SaveParametersAsCode(ByVal writer As System.IO.TextWriter, ByVal tabs As String, Optional ByVal Flags As RecordingFlags = RecordingFlags.None)
         End Sub
+        ''' <summary>The values the command handed out (its output arguments', as set by its run).</summary>
+        Public Overridable Function GetOutputValues() As Object()
+            Return New Object() {}
+        End Function
+
+        ''' <summary>Runs the command with several parameters (given as an array).</summary>
+        Public Overloads Sub Execute(ByVal first As Object, ByVal second As Object, ByVal ParamArray more As Object())
+            Dim all As New List(Of Object) From {first, second}
+            all.AddRange(more)
+            Execute(CObj(all.ToArray()))
+        End Sub
     End Class
 
     ''' <summary>The commands of the application, by name.</summary>
@@ -225,6 +236,10 @@ Namespace QuavoFen.IQL.Application
 
         ''' <summary>The commands recorded for the script, in order.</summary>
         Public ReadOnly Property Recorded As New List(Of McCommand)
+        ''' <summary>Enables or disables a command by name (when it exists).</summary>
+        Public Sub Enable(ByVal name As String, ByVal enabled As Boolean)
+            If Exists(name) Then Item(name).Enabled = enabled
+        End Sub
     End Class
 
 End Namespace

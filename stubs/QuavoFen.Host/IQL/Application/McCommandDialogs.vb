@@ -23,5 +23,9 @@ Namespace QuavoFen.IQL.Application
         Public Function Exists(ByVal name As String) As Boolean
             Return _items.ContainsKey(name)
         End Function
+        ''' <summary>Registers a modeless dialog (a tool window) showing a page of the type.</summary>
+        Public Sub RegisterModeless(ByVal name As String, ByVal pageType As Type, ByVal title As String)
+            _items(name) = New McCommandDialog(_app, pageType, title)
+        End Sub
     End Class
 End Namespace

@@ -23,7 +23,7 @@ Namespace QuavoFen.IQL.Application
         ''' The image file formats that can be written or read: each extension pattern with its
         ''' name, into the dictionary given (or a new one).
         ''' </summary>
-        Public Sub GetDocumentFormats(ByVal docType As String, ByVal mode As IMcDocumentController.mcDocumentControllerMode, ByRef formats As Object, ByRef formatControls As Object)
+        Public Sub GetDocumentFormats(ByVal docType As Object, ByVal mode As IMcDocumentController.mcDocumentControllerMode, ByRef formats As Object, ByRef formatControls As Object)
             Dim d As IDictionary = TryCast(formats, IDictionary)
             If d Is Nothing Then
                 d = New Dictionary(Of String, String)
@@ -62,7 +62,7 @@ Namespace QuavoFen.IQL.Application
         End Function
 
         ''' <summary>The document the first controller that opens the source (a file, a folder, several files) makes.</summary>
-        Public Function LoadDocument(ByVal source As Object) As IMcDocument
+        Public Function LoadDocument(ByVal source As Object, Optional ByVal type As String = "") As IMcDocument
             For Each c As IMcDocumentController In Items
                 Dim d As IMcDocument = c.LoadDocument(source)
                 If d IsNot Nothing Then

@@ -15,6 +15,8 @@ Namespace QuavoFen.IQL.Application
             Site = 3
             T = 4
             Frames = 7
+            mcViewDimension2D = 8
+            mcViewDimension0 = -1
         End Enum
 
         Public Event StartPlaying As EventHandler
@@ -84,11 +86,11 @@ Namespace QuavoFen.IQL.Application
         End Sub
 
         ''' <summary>A 3D mouse's translation.</summary>
-        Public Structure Point3D
+        Public Class Point3D
             Public X As Double
             Public Y As Double
             Public Z As Double
-        End Structure
+        End Class
 
         ''' <summary>A 3D mouse's rotation: its axis and angle.</summary>
         Public Structure Rotation3D
@@ -97,5 +99,42 @@ Namespace QuavoFen.IQL.Application
             Public Z As Double
             Public Angle As Double
         End Structure
+        ''' <summary>The frame the view shows along its play dimension (the image's active frame for a single image).</summary>
+        Public Overridable Property ViewFrameIndex As Integer
+
+        ''' <summary>Makes the view's location the current location of its set (when it shows one).</summary>
+        Public Overridable Sub ActivateViewLocation()
+            Dim loc As QuavoFen.IQL.Sets.McImageSetLocations = ViewSetLocation
+            Dim doc As IMcDocument = TryCast(Me, IMcDocumentViewBase)?.Document
+            Dim imgSet As QuavoFen.IQL.Sets.McImageSet = TryCast(doc?.Data, QuavoFen.IQL.Sets.McImageSet)
+            If loc IsNot Nothing AndAlso imgSet IsNot Nothing Then imgSet.SetCurrentLocation(loc)
+        End Sub
+
+        ''' <summary>The image of the view's document (the set's image at the view's location for a set).</summary>
+        Protected Function GetDocumentImage() As QuavoFen.IQL.Engine.McImage
+            Dim doc As IMcDocument = TryCast(Me, IMcDocumentViewBase)?.Document
+            If doc Is Nothing Then Return Nothing
+            If TypeOf doc.Data Is QuavoFen.IQL.Engine.McImage Then Return CType(doc.Data, QuavoFen.IQL.Engine.McImage)
+            Dim imgSet As QuavoFen.IQL.Sets.McImageSet = TryCast(doc.Data, QuavoFen.IQL.Sets.McImageSet)
+            If imgSet Is Nothing Then Return Nothing
+            Dim src As QuavoFen.IQL.Sets.McImageSetSource = imgSet.GetSourceAtLocation(If(ViewSetLocation, imgSet.GetCurrentLocation()))
+            Return If(src Is Nothing, Nothing, src.Image)
+        End Function
+
+        ''' <summary>The length of a dimension: the frames of the document's image, or the set's length at the view's location.</summary>
+        Protected Function GetDimensionLength(ByVal dimension As Object) As Integer
+            Dim doc As IMcDocument = TryCast(Me, IMcDocumentViewBase)?.Document
+            Dim imgSet As QuavoFen.IQL.Sets.McImageSet = TryCast(doc?.Data, QuavoFen.IQL.Sets.McImageSet)
+            If imgSet IsNot Nothing Then Return imgSet.GetDimensionLength(CType(CInt(dimension), QuavoFen.IQL.Sets.mcImageSetDimensions), If(ViewSetLocation, imgSet.GetCurrentLocation()))
+            Dim img As QuavoFen.IQL.Engine.McImage = GetDocumentImage()
+            Return If(img Is Nothing, 0, img.FrameCount)
+        End Function
+
+        ''' <summary>A picture of a control as it shows now.</summary>
+        Protected Shared Function CaptureWindowToBitmap(ByVal control As System.Windows.Forms.Control, ByVal clientOnly As Boolean) As System.Drawing.Bitmap
+            Dim b As New System.Drawing.Bitmap(Math.Max(1, control.Width), Math.Max(1, control.Height))
+            control.DrawToBitmap(b, New System.Drawing.Rectangle(0, 0, b.Width, b.Height))
+            Return b
+        End Function
     End Class
 End Namespace

@@ -57,5 +57,17 @@ Namespace QuavoFen.IQL.Application
                 Return _items.Values
             End Get
         End Property
+        ''' <summary>Opens the image files of a folder (all of them when no pattern is given); the documents opened.</summary>
+        Public Function OpenFolder(ByVal folder As String, ByVal pattern As String, ByVal showWindows As Boolean) As List(Of IMcDocument)
+            Dim docs As New List(Of IMcDocument)
+            If String.IsNullOrEmpty(folder) OrElse Not System.IO.Directory.Exists(folder) Then Return docs
+            For Each f As String In System.IO.Directory.GetFiles(folder, If(String.IsNullOrEmpty(pattern), "*.*", pattern))
+                Try
+                    docs.Add(OpenFile(f, showWindows))
+                Catch ex As Exception
+                End Try
+            Next
+            Return docs
+        End Function
     End Class
 End Namespace

@@ -50,6 +50,7 @@ Namespace QuavoFen.IQL.Application
         ''' <summary>The operator of that name made for the object (an image's overlay), or Nothing.</summary>
         Public Function GetOperator(ByVal name As String, ByVal target As Object) As Object
             If target Is Nothing AndAlso String.Equals(name, "SCalibration", StringComparison.OrdinalIgnoreCase) Then Return QuavoFen.Addins.SCalibration.McSCalibration.ThisAddin()
+            If String.Equals(name, "Geometry", StringComparison.OrdinalIgnoreCase) AndAlso TypeOf target Is McImage Then Return New Operations.McGeometry(CType(target, McImage))
             Dim o As Object = Nothing
             _operators.TryGetValue(Tuple.Create(target, name), o)
             Return o

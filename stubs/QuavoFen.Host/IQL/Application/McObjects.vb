@@ -44,5 +44,11 @@ Namespace QuavoFen.IQL.Application
         Public Sub Attach(ByVal name As String, ByVal owner As Object, ByVal data As Object)
             _attached(Tuple.Create(name, owner)) = data
         End Sub
+        ''' <summary>An object by name and owner (the third argument, a class filter, is the engine's).</summary>
+        Default Public ReadOnly Property Item(ByVal name As String, ByVal owner As Object, ByVal filter As String) As Object
+            Get
+                Return Item(name, owner)
+            End Get
+        End Property
     End Class
 End Namespace

@@ -48,5 +48,39 @@ Namespace QuavoFen.IQL.Application
 
         Public Sub RecalcLayout()
         End Sub
+        ''' <summary>Whether a view's merged (contextual) tab is selected when it is merged.</summary>
+        Public Property ActivateContextualTab As Boolean
+        ''' <summary>Whether the ribbon tells merged views of tab changes.</summary>
+        Public Property MonitorTabChange As Boolean
+        Private ReadOnly _merged As New Dictionary(Of DevComponents.DotNetBar.RibbonBarMergeContainer, String)
+
+        ''' <summary>The tab groups of the ribbon by name (Nothing when there is none of the name).</summary>
+        Public ReadOnly Property TabGroups(ByVal name As String) As Object
+            Get
+                Return Nothing
+            End Get
+        End Property
+
+        ''' <summary>Merges a view's ribbon bars as a tab after the named one.</summary>
+        Public Sub MergeRibbonBars(ByVal container As DevComponents.DotNetBar.RibbonBarMergeContainer, ByVal afterTab As String)
+            _merged(container) = afterTab
+        End Sub
+
+        Public Sub RemoveMergedRibbonBars(ByVal container As DevComponents.DotNetBar.RibbonBarMergeContainer)
+            _merged.Remove(container)
+        End Sub
+
+        ''' <summary>The merged ribbon bars (and the tab each follows).</summary>
+        Public ReadOnly Property MergedRibbonBars As Dictionary(Of DevComponents.DotNetBar.RibbonBarMergeContainer, String)
+            Get
+                Return _merged
+            End Get
+        End Property
+        ''' <summary>Adds files to the recent documents.</summary>
+        Public Sub AddToRecentDocuments(ByVal paths As String())
+            For Each p As String In paths
+                AddToRecentDocuments(p)
+            Next
+        End Sub
     End Class
 End Namespace

@@ -1,7 +1,6 @@
-' Stand-in for a tab of the host's ribbon.
+' Stand-in for a tab of the host's ribbon (a ribbon tab item: name, visibility, checked).
 Namespace QuavoFen.IQL.Application
     Public Class McRibbonItem
-        Public Property Name As String
-        Public Property Visible As Boolean
+        Inherits DevComponents.DotNetBar.RibbonTabItem
     End Class
 End Namespace

@@ -30,5 +30,9 @@ Namespace QuavoFen.IQL.Application
                 Return If(Image IsNot Nothing, 0, 1)
             End Get
         End Property
+        ''' <summary>Tells the application that the selected data (image, document) changed.</summary>
+        Public Sub OnDataChanged(ByVal flags As IMcData.DataTypes)
+            _app.RaiseSelectedDataChanged(flags)
+        End Sub
     End Class
 End Namespace

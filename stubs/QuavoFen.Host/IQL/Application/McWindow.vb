@@ -50,7 +50,7 @@ Namespace QuavoFen.IQL.Application
         Public Property DocumentViewClass As String
 
         ''' <summary>The image viewer of the window.</summary>
-        Public ReadOnly Property ImageView As QuavoFen.IQL.Display.Viewer.McView
+        Public ReadOnly Property ImageView As QuavoFen.IQL.Display.Viewer.McView Implements Interop.IMcWindow.View
             Get
                 For Each v As IMcDocumentView In DocumentViews.Values
                     If TypeOf v.Control Is QuavoFen.IQL.Display.Viewer.McView Then Return CType(v.Control, QuavoFen.IQL.Display.Viewer.McView)
@@ -112,5 +112,10 @@ Namespace QuavoFen.IQL.Application
 
         ''' <summary>The window's right-click menu over the image.</summary>
         Public ReadOnly Property WorkspaceMenu As New Interop.McCommandBarPopup()
+        ''' <summary>The view the window's document view wraps (its own view when it wraps none).</summary>
+        Public Function GetBaseDocumentView() As IMcDocumentView
+            Dim wrapper As IMcHasBaseDocumentView = TryCast(DocumentView, IMcHasBaseDocumentView)
+            Return If(wrapper Is Nothing, DocumentView, wrapper.BaseDocumentView)
+        End Function
     End Class
 End Namespace

@@ -181,5 +181,25 @@ Namespace QuavoFen.IQL.Application
         Public Function ToList() As List(Of McWindow)
             Return _items.ToList()
         End Function
+
+        ''' <summary>A window is closing.</summary>
+        Public Event Closing(ByVal Window As Interop.IMcWindow)
+        ''' <summary>The mouse moved over a window's view (view coordinates).</summary>
+        Public Event MouseMove(ByVal Window As Interop.IMcWindow, ByVal lMouseButton As Integer, ByVal lShift As Integer, ByVal lMouseX As Integer, ByVal lMouseY As Integer, ByRef bHandled As Boolean)
+        ''' <summary>The windows of a document (or showing an image).</summary>
+        Public Function Find(ByVal documentOrImage As Object) As List(Of McWindow)
+            Return _items.Where(Function(w) w.Document Is documentOrImage OrElse (w.Document IsNot Nothing AndAlso w.Document.Data Is documentOrImage) OrElse w.Image Is documentOrImage).ToList()
+        End Function
+
+        ''' <summary>Closes the windows showing the image.</summary>
+        Public Sub Remove(ByVal image As Object)
+            For Each w As McWindow In Find(image)
+                _items.Remove(w)
+                w.Close()
+            Next
+        End Sub
+
+        ''' <summary>Which windows play, zoom and scroll together.</summary>
+        Public ReadOnly Property SyncManager As New McSyncManager()
     End Class
 End Namespace

@@ -13,5 +13,6 @@ Namespace QuavoFen.IQL.Application
         UI = STA
         mcHighThread = 2
         mcLowThread = 3
+        Associated = Any
     End Enum
 End Namespace

@@ -10,12 +10,29 @@ Namespace QuavoFen.IQL.Application
             mcAutoZoomModeFit = 1
             mcAutoZoomModeVeryFit = 2
             mcAutoZoomModeUser = 3
+            mcAutoZoomNone = 0
+            Disabled = 0
+            mcAutoZoomFit = 1
+            mcAutoZoomFill = 4
+            mcAutoZoomWidth = 8
+            mcAutoZoomHeight = 16
+            mcAutoZoomShrink = 32
         End Enum
 
         <Flags>
         Public Enum mcCanAutoZoomMode
             mcCanAutoZoomDoNotClip = 1
             mcCanAutoZoomAll = 7
+            Width = 8
+            Both = 16
+            Plane = 32
+            Height = 64
+            mcCanAutoZoomFill = 128
+            mcCanAutoZoomNone = 0
+            mcCanAutoZoomFit = 256
+            mcCanAutoZoomWidth = 512
+            mcCanAutoZoomHeight = 1024
+            ZoomEstimate = 2048
         End Enum
 
         Public Sub New()
@@ -43,5 +60,16 @@ Namespace QuavoFen.IQL.Application
         Public Property HandlePanScroll As Boolean
         Public Property Pan As System.Drawing.Point
         Public Property Scroll As System.Drawing.Point
+        ''' <summary>A magnification (percent) as a zoom slider position: its log (when LogScale) times 100, else the value.</summary>
+        Public Function MagnificationToZoom(ByVal magnification As Double) As Double
+            If Not LogScale Then Return magnification
+            Return Math.Log10(Math.Max(0.0001, magnification)) * 100
+        End Function
+
+        ''' <summary>A zoom slider position as a magnification (percent); a click on the slider's buttons steps one.</summary>
+        Public Function ZoomToMagnification(ByVal zoom As Double, Optional ByVal part As Object = Nothing) As Double
+            If Not LogScale Then Return zoom
+            Return Math.Pow(10, zoom / 100)
+        End Function
     End Class
 End Namespace

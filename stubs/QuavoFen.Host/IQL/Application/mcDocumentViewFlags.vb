@@ -8,5 +8,13 @@ Namespace QuavoFen.IQL.Application
         Equalization = 16
         Transfer = 64
         BrightnessContrast = 256
+        mcdvfNoZoom = 512
+        DocumentViewFlags_ViewRelatedActiveOverlays = 1024
+        FullSetAsComposite = 2048
+        MC_DOCVIEW_WINDOW_VIEW = 4096
+        SlicingSupported = 8192
+        TransformInterfacesSupported = 16384
+        mcDocumentViewFlagsMerge = 32768
+        mcDocumentViewFlagsZStack = 65536
     End Enum
 End Namespace

@@ -109,5 +109,15 @@ Namespace QuavoFen.IQL.Calibrations
         Public Function IsEquivalent(ByVal other As McSpatialCalib, Optional ByVal ignoreName As Boolean = False) As Boolean
             Return other IsNot Nothing AndAlso other.PixelSizeX = PixelSizeX AndAlso other.PixelSizeY = PixelSizeY AndAlso other.Unit = Unit AndAlso (ignoreName OrElse other.Name = Name)
         End Function
+        ''' <summary>Pixel points (x, y pairs, in place) in calibrated units.</summary>
+        Public Sub CalibrateFloatPoints(ByRef points As Object)
+            Dim a As Array = TryCast(points, Array)
+            If a Is Nothing Then Return
+            Dim result(a.Length - 1) As Double
+            For i As Integer = 0 To a.Length - 1
+                result(i) = CDbl(a.GetValue(i)) * If(i Mod 2 = 0, PixelSizeX, PixelSizeY)
+            Next
+            points = result
+        End Sub
     End Class
 End Namespace

@@ -57,5 +57,6 @@ Namespace QuavoFen.IQL.Capture
         cmDefInputOffset = 97
         ciCaptAttrTriggerCnt = 110
         mccafThresholdEnabled = 120
+        CaptExposureCbl = 121
     End Enum
 End Namespace

@@ -2,5 +2,7 @@
 Namespace QuavoFen.IQL.Engine
     Public Interface IMcHasObject
         ReadOnly Property McEngineMcObject As McObject
+        ReadOnly Property McObject As McObject
+        Property ValueOfChild(ByVal attribute As Object) As Object
     End Interface
 End Namespace

@@ -16,7 +16,7 @@ Namespace QuavoFen.IQL.Engine
         Public ReadOnly Property ParentImage As McImage Implements IMcFrame.ParentImage
         Public ReadOnly Property FrameIndex As Integer Implements IMcFrame.FrameIndex
 
-        Public Property [Date] As DateTime
+        Public Property [Date] As DateTime Implements IMcFrame.Date
             Get
                 Return ParentImage.FrameDates(FrameIndex)
             End Get
@@ -26,11 +26,11 @@ Namespace QuavoFen.IQL.Engine
         End Property
 
         Public ReadOnly Property Properties As New McProperties()
-        Public Property XPosition As Double
-        Public Property YPosition As Double
-        Public Property ZPosition As Double
-        Public Property IsXYPositionValid As Boolean
-        Public Property IsZPositionValid As Boolean
+        Public Property XPosition As Double Implements IMcFrame.XPosition
+        Public Property YPosition As Double Implements IMcFrame.YPosition
+        Public Property ZPosition As Double Implements IMcFrame.ZPosition
+        Public Property IsXYPositionValid As Boolean Implements IMcFrame.IsXYPositionValid
+        Public Property IsZPositionValid As Boolean Implements IMcFrame.IsZPositionValid
 
         Private ReadOnly Property Bitmap As Bitmap
             Get

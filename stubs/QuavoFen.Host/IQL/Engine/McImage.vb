@@ -87,13 +87,23 @@ Namespace QuavoFen.IQL.Engine
             End Get
         End Property
 
-        Public Property Name As String = ""
+        Public Property Name As String = "" Implements IMcImage.Name
         Public Property FileName As String = ""
-        Public Property Modified As Boolean
+        Private _modified As Boolean
+
+        ''' <summary>Whether the image changed since it was saved (the argument, all frames, is the engine's and changes nothing here).</summary>
+        Public Property Modified(Optional ByVal allFrames As Boolean = False) As Boolean
+            Get
+                Return _modified
+            End Get
+            Set(ByVal value As Boolean)
+                _modified = value
+            End Set
+        End Property
         Public Property ActiveFrameIndex As Integer
 
         ''' <summary>The title shown for the image (its Name until set).</summary>
-        Public Property DisplayName As String
+        Public Property DisplayName As String Implements IMcImage.DisplayName
             Get
                 Return If(_displayName, Name)
             End Get
@@ -178,8 +188,8 @@ Namespace QuavoFen.IQL.Engine
                 Return _frameObjects(index)
             End Get
         End Property
-        Public Property UseActiveFrameRange As Boolean
-        Public Property ActiveFrameRange As Object
+        Public Property UseActiveFrameRange As Boolean Implements IMcImage.UseActiveFrameRange
+        Public Property ActiveFrameRange As Object Implements IMcImage.ActiveFrameRange
         ''' <summary>Counts the changes of the pixels of all frames.</summary>
         Public Property AllFramesUpdateCount As Integer
         Private _type As McImageType
@@ -268,7 +278,7 @@ Namespace QuavoFen.IQL.Engine
             Return New McImage(Name, _frames.ToArray())
         End Function
 
-        Public Sub Close()
+        Public Sub Close() Implements IMcImage.Close
             Closed = True
             Collection = Nothing
         End Sub
@@ -338,7 +348,7 @@ Namespace QuavoFen.IQL.Engine
         End Function
 
 #Region "IMcDocument"
-        Public Event PropertyChanged As IMcDocument.PropertyChangedEventHandler Implements IMcDocument.PropertyChanged
+        Private Event DocumentPropertyChanged As IMcDocument.PropertyChangedEventHandler Implements IMcDocument.PropertyChanged
 
         Private ReadOnly Property Data As Object Implements IMcDocument.Data
             Get
@@ -352,7 +362,7 @@ Namespace QuavoFen.IQL.Engine
             End Get
         End Property
 
-        Private ReadOnly Property Description As String Implements IMcDocument.Description
+        Private ReadOnly Property Description As String Implements IMcDocument.Description, IMcImage.Description
             Get
                 Return "Image"
             End Get
@@ -391,10 +401,10 @@ Namespace QuavoFen.IQL.Engine
         Private Sub OnClose() Implements IMcDocument.OnClose
         End Sub
 
-        Private Sub Reload() Implements IMcDocument.Reload
+        Public Sub Reload() Implements IMcDocument.Reload
         End Sub
 
-        Private Sub Save() Implements IMcDocument.Save
+        Private Sub SaveDocument() Implements IMcDocument.Save
             If FileName <> "" Then SaveAs(FileName)
         End Sub
 
@@ -472,6 +482,104 @@ Namespace QuavoFen.IQL.Engine
                 Return _aoi
             End Get
         End Property
+
+        ''' <summary>A property of the image changed (its id).</summary>
+        Public Event PropertyChanged(ByVal Image As McImage, ByVal [Property] As Integer)
+        ''' <summary>The image is about to close; a handler may cancel.</summary>
+        Public Event BeforeClose(ByVal Image As McImage, ByRef bCancel As Boolean)
+        ''' <summary>The image was saved to a stream.</summary>
+        Public Event Save(ByVal Image As McImage, ByVal Stream As Object)
+        Public Event FrameAdded(ByVal Image As McImage, ByVal Frame As Integer)
+        Public Event FrameRemoved(ByVal Image As McImage, ByVal Frame As Integer)
+        Public Event LutChanged(ByVal Image As McImage)
+        ''' <summary>The kind of image: palette (indexed colours, from an indexed file) or typed.</summary>
+        Public ReadOnly Property QuickType As mcImageQuickTypes
+            Get
+                Return If(_palette, mcImageQuickTypes.mc_Image_Palette, mcImageQuickTypes.mc_Image_Typed)
+            End Get
+        End Property
+
+        Private _palette As Boolean
+
+        ''' <summary>Marks the image as a palette image (its file held indexed colours).</summary>
+        Public Sub SetPalette(ByVal palette As Boolean)
+            _palette = palette
+        End Sub
+
+        ''' <summary>A typed copy of a palette image (the same pixels, as RGB).</summary>
+        Public Function Convert(ByVal type As Object, Optional ByVal flags As mcImageCreateFlags = 0) As McImage
+            Dim copy As New McImage(Name, Bitmaps.Select(Function(b) New Bitmap(b)).ToArray())
+            copy.FileName = FileName
+            Return copy
+        End Function
+
+        Public ReadOnly Property BitsPerChannel As Integer
+            Get
+                Return Type.BitsPerChannel
+            End Get
+        End Property
+
+        Public ReadOnly Property Interpretation As Integer
+            Get
+                Return CInt(Type.Interpretation)
+            End Get
+        End Property
+
+        Private _updateBlocks As Integer
+
+        ''' <summary>Begins (True) or ends (False) a block of changes told as one.</summary>
+        Public Sub BeginEndUpdateBlock(ByVal begin As Boolean)
+            _updateBlocks += If(begin, 1, -1)
+        End Sub
+
+        ''' <summary>The pixel at x, y of a frame (its red, green and blue).</summary>
+        Public Sub GetPixel(ByRef value As Object, ByVal x As Integer, ByVal y As Integer, Optional ByVal frame As Integer = -1)
+            If FrameCount = 0 Then value = Nothing : Return
+            Dim c As Color = Bitmaps(If(frame < 0, ActiveFrameIndex, Math.Min(frame, FrameCount - 1))).GetPixel(x, y)
+            value = New Integer() {c.R, c.G, c.B}
+        End Sub
+
+        ''' <summary>Tells that a frame's pixels changed.</summary>
+        Public Sub SignalImageChanged(Optional ByVal frame As Integer = -1)
+            RaiseEvent ImageChanged(Me, If(frame >= 0 AndAlso frame < FrameCount, Me.Frame(frame), Nothing))
+        End Sub
+
+        ''' <summary>The image's pixel memory (its frames' bitmaps).</summary>
+        Public ReadOnly Property PixelBuffer As Object
+            Get
+                Return New McPixelBuffer(Me)
+            End Get
+        End Property
+
+        ''' <summary>How many property changes the image told of (a document compares it to know of changes).</summary>
+        Public Property PropertyChangeCount As Integer
+
+        ''' <summary>Tells of a change of a property.</summary>
+        Public Sub OnPropertyChanged(ByVal [property] As Integer)
+            PropertyChangeCount += 1
+            RaiseEvent PropertyChanged(Me, [property])
+        End Sub
+
+        ''' <summary>Tells of a save to a stream.</summary>
+        Public Sub OnSave(ByVal stream As Object)
+            RaiseEvent Save(Me, stream)
+        End Sub
+
+        ''' <summary>Asks whether the image may close; returns True when a handler cancelled.</summary>
+        Public Function OnBeforeClose() As Boolean
+            Dim cancel As Boolean = False
+            RaiseEvent BeforeClose(Me, cancel)
+            Return cancel
+        End Function
+
+        Public Sub OnLutChanged()
+            RaiseEvent LutChanged(Me)
+        End Sub
+        ''' <summary>Access to the pixels of a rectangle (left, top, right, bottom) of a frame.</summary>
+        Public Function CreateRegionAccess2(ByVal roi As Object, ByVal channel As Integer, ByVal frame As Integer, ByVal bounds As Integer(), ByVal sizeRatio As Double, ByVal flags As Integer, ByVal mode As mcRegionAccessMode) As IMcRegionAccess2 Implements IMcImage2.CreateRegionAccess2
+            Dim f As Integer = If(frame < 0, ActiveFrameIndex, Math.Min(frame, FrameCount - 1))
+            Return New McFrameRegionAccess(Me, f, bounds(0), bounds(1))
+        End Function
     End Class
 
 End Namespace

@@ -9,12 +9,12 @@ Namespace QuavoFen.IQL.Engine
         Public Property BitsPerChannel As Integer = 8
         Public Property NumberOfChannels As Integer = 1
 
-        Public Sub Initialize(ByVal organization As mcOrganization, ByVal dataType As mcPixelDataType, ByVal interpretation As mcInterpretation, ByVal bits As Integer, ByVal channels As Integer)
+        Public Sub Initialize(ByVal organization As mcOrganization, ByVal pixelDataType As mcPixelDataType, ByVal interpretation As mcInterpretation, ByVal bitsPerChannel As Integer, ByVal numberOfChannels As Integer)
             Me.Organization = organization
-            Me.DataType = dataType
+            Me.DataType = pixelDataType
             Me.Interpretation = interpretation
-            BitsPerChannel = bits
-            NumberOfChannels = channels
+            Me.BitsPerChannel = bitsPerChannel
+            Me.NumberOfChannels = numberOfChannels
         End Sub
 
         ''' <summary>True when the other type has the same pixel layout.</summary>
@@ -25,6 +25,27 @@ Namespace QuavoFen.IQL.Engine
         Public ReadOnly Property IsValid As Boolean
             Get
                 Return (BitsPerChannel = 8 OrElse BitsPerChannel = 16) AndAlso Interpretation >= 0
+            End Get
+        End Property
+        ''' <summary>Takes the organisation, data type, interpretation, bits and channels of another type.</summary>
+        Public Sub MakeDuplicateOf(ByVal other As McImageType)
+            Initialize(other.Organization, other.DataType, other.Interpretation, other.BitsPerChannel, other.NumberOfChannels)
+        End Sub
+
+        Public Property PixelDataType As mcPixelDataType
+            Get
+                Return DataType
+            End Get
+            Set(ByVal value As mcPixelDataType)
+                DataType = value
+            End Set
+        End Property
+
+        ''' <summary>The type's name ("Gray", "RGB"), or a channel's ("Red", "Green", "Blue").</summary>
+        Public ReadOnly Property NameOfTypeOrChannel(ByVal channel As Integer) As String
+            Get
+                If channel >= 0 AndAlso NumberOfChannels = 3 Then Return {"Red", "Green", "Blue"}(Math.Min(2, channel))
+                Return If(NumberOfChannels = 3, "RGB", "Gray")
             End Get
         End Property
     End Class

@@ -46,5 +46,34 @@ Namespace QuavoFen.IQL.Engine
             MyBase.RemoveItem(index)
             RaiseEvent Close(im)
         End Sub
+
+        ''' <summary>The area of interest of an image changed.</summary>
+        Public Event AoiChanged(ByVal Image As McImage, ByVal AoiPropertyChanged As Integer)
+        Public Event Activate(ByVal Image As McImage)
+        Public Event BeforeOpen(ByVal FileName As Object, ByVal CreationFlags As Integer, ByRef Image As McImage, ByRef bCancel As Boolean)
+        Public Event BeforeSave(ByVal Image As McImage, ByVal FileName As Object, ByVal bSaveAs As Boolean, ByRef bCancel As Boolean)
+
+        ''' <summary>Makes an image the active one (telling Activate).</summary>
+        Public Sub OnActivate(ByVal image As McImage)
+            RaiseEvent Activate(image)
+        End Sub
+
+        ''' <summary>Asks before a file opens; returns True when a handler took it over (Image is what it opened).</summary>
+        Public Function OnBeforeOpen(ByVal fileName As Object, ByRef image As McImage) As Boolean
+            Dim cancel As Boolean = False
+            RaiseEvent BeforeOpen(fileName, 0, image, cancel)
+            Return cancel
+        End Function
+
+        ''' <summary>Asks before an image is saved; returns True when a handler took it over.</summary>
+        Public Function OnBeforeSave(ByVal image As McImage, ByVal fileName As Object, ByVal saveAs As Boolean) As Boolean
+            Dim cancel As Boolean = False
+            RaiseEvent BeforeSave(image, fileName, saveAs, cancel)
+            Return cancel
+        End Function
+        ''' <summary>Adds a new black image of the size, frames and image type.</summary>
+        Public Overloads Function Add(ByVal name As String, ByVal width As Integer, ByVal height As Integer, ByVal frames As Integer, ByVal type As McImageType, Optional ByVal flags As mcImageCreateFlags = 0) As McImage
+            Return Add(name, width, height, frames, If(type IsNot Nothing AndAlso type.NumberOfChannels = 3, mcImageQuickTypes.mcIQTColor, mcImageQuickTypes.mcIQTGray), flags)
+        End Function
     End Class
 End Namespace

@@ -77,6 +77,25 @@ Namespace QuavoFen.IQL.Engine
                 Return Me
             End Get
         End Property
+        ''' <summary>The table as values 0..1 of each input level (its scaling, black to white level, with gamma).</summary>
+        Public ReadOnly Property ExtendedLut(ByVal type As mcExtendedLUTType) As Object
+            Get
+                Dim v(255) As Single
+                For i As Integer = 0 To 255
+                    v(i) = CSng(Map(i) / 255.0)
+                Next
+                Return v
+            End Get
+        End Property
+        ''' <summary>Takes the settings of another table.</summary>
+        Public Sub CopyFrom(ByVal other As McLookupTable)
+            If other Is Nothing Then Return
+            Brightness = other.Brightness
+            Contrast = other.Contrast
+            Gamma = other.Gamma
+            BlackLevel = other.BlackLevel
+            WhiteLevel = other.WhiteLevel
+        End Sub
     End Class
 
 End Namespace

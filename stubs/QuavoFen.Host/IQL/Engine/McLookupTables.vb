@@ -37,5 +37,23 @@ Namespace QuavoFen.IQL.Engine
                 t.Reset(mode)
             Next
         End Sub
+        ''' <summary>Takes the settings of another image's tables.</summary>
+        Public Sub CopyFrom(ByVal other As McLookupTables)
+            If other Is Nothing Then Return
+            For i As Integer = 0 To Math.Min(Count, other.Count) - 1
+                Me(i).Brightness = other(i).Brightness
+                Me(i).Contrast = other(i).Contrast
+                Me(i).Gamma = other(i).Gamma
+                Me(i).BlackLevel = other(i).BlackLevel
+                Me(i).WhiteLevel = other(i).WhiteLevel
+            Next
+        End Sub
+
+        ''' <summary>Applies the tables' settings.</summary>
+        Public Sub Realize()
+            For i As Integer = 0 To Count - 1
+                Me(i).Realize()
+            Next
+        End Sub
     End Class
 End Namespace

@@ -5,5 +5,7 @@ Namespace QuavoFen.IQL.Engine
         Event SpecialNotify(ByVal pmcobjSource As Object, ByVal NotifyCode As Integer, ByRef Param As Object, ByRef pbCancel As Boolean)
         Sub AttachToObject(ByVal source As Object)
         Sub DetachFromObject(ByVal source As Object)
+        Sub AttachToType(ByVal typeName As String)
+        Sub DetachFromType(ByVal typeName As String)
     End Interface
 End Namespace

@@ -10,6 +10,19 @@ Namespace QuavoFen.IQL.Engine
         Public ReadOnly Property Value As Object
         Public ReadOnly Property Name As String
         Public ReadOnly Property Target As Object
+        Private ReadOnly _userFlags As New Dictionary(Of Object, Object)
+
+        ''' <summary>Flags a user of the object set on it (by flag).</summary>
+        Public Property UserFlags(ByVal flag As Object) As Object
+            Get
+                Dim v As Object = Nothing
+                _userFlags.TryGetValue(flag, v)
+                Return v
+            End Get
+            Set(ByVal value As Object)
+                _userFlags(flag) = value
+            End Set
+        End Property
 
         ''' <summary>The value as an interface (the value itself).</summary>
         Public ReadOnly Property [Interface] As Object

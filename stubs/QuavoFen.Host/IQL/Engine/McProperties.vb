@@ -30,6 +30,13 @@ Namespace QuavoFen.IQL.Engine
         Public Sub Remove(ByVal name As String, Optional ByVal section As String = "")
             _values.Remove(Key(name, section))
         End Sub
+        ''' <summary>The sections the property names enumerated are taken from ("*" for all).</summary>
+        Public Property NamespaceFilter As String = "*"
+
+        ''' <summary>The names of the properties.</summary>
+        Public Function GetEnumerator() As IEnumerator
+            Return _values.Keys.GetEnumerator()
+        End Function
     End Class
 
 End Namespace

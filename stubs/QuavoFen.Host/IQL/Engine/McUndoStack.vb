@@ -54,5 +54,23 @@ Namespace QuavoFen.IQL.Engine
             _redo.Clear()
             Descriptions.Clear()
         End Sub
+
+        Public Event PushDone(ByVal UndoStack As McUndoStack)
+        Public Event UndoDone(ByVal UndoStack As McUndoStack)
+        Public Event RedoDone(ByVal UndoStack As McUndoStack)
+        ''' <summary>The most steps kept (older ones drop off); 0 keeps all.</summary>
+        Public Property MaxSize As Integer
+
+        Public ReadOnly Property CanUndo As Boolean
+            Get
+                Return _steps.Count > 0
+            End Get
+        End Property
+
+        Public ReadOnly Property CanRedo As Boolean
+            Get
+                Return _redo.Count > 0
+            End Get
+        End Property
     End Class
 End Namespace

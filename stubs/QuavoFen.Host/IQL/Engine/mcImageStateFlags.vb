@@ -4,5 +4,7 @@ Namespace QuavoFen.IQL.Engine
     Public Enum mcImageStateFlags
         None = 0
         MC_IMAGESTATE_HAS_ASSOCIATED_LOCATION_IMAGES = 1
+        mcImageStateBuffered = 2
+        mcImageStateAllFlags = 4
     End Enum
 End Namespace

@@ -7,5 +7,8 @@ Namespace QuavoFen.IQL.Engine
         mcLutResetMinMax = 2
         mclutUpdateEveryImage = 3
         mcLutResetModeLinearBoth = 0
+        mc_ResetLutToMode = 5
+        mc_ResetLutBlackWhite = 2
+        mc_ResetLutToZoomSettings = 6
     End Enum
 End Namespace

@@ -3,5 +3,7 @@ Namespace QuavoFen.IQL.Engine
     Public Enum mcRegionAccessMode
         mcRegionAccessMode_R = 1
         mcRegionAccessMode_RW = 3
+        mcRAReadRegion = 1
+        mcRACoordSizeRegion = 4
     End Enum
 End Namespace

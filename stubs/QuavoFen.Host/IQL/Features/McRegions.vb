@@ -41,5 +41,23 @@ Namespace QuavoFen.IQL.Features
             Next
             SetFeaturePoints(index, pts)
         End Sub
+        ''' <summary>The bounds of all regions (left, top, right, bottom); all 0 when there is none.</summary>
+        Public Sub GetBounds(ByRef left As Integer, ByRef top As Integer, ByRef right As Integer, ByRef bottom As Integer)
+            left = 0 : top = 0 : right = 0 : bottom = 0
+            Dim first As Boolean = True
+            For i As Integer = 0 To Count - 1
+                Dim pts As Object = Nothing
+                GetFeaturePoints(i, pts)
+                For Each p As QuavoFen.IQL.ObjectManager.SINGLEPOINT In CType(pts, QuavoFen.IQL.ObjectManager.SINGLEPOINT())
+                    If first Then
+                        left = CInt(p.x) : right = CInt(p.x) : top = CInt(p.y) : bottom = CInt(p.y)
+                        first = False
+                    Else
+                        left = Math.Min(left, CInt(p.x)) : right = Math.Max(right, CInt(p.x))
+                        top = Math.Min(top, CInt(p.y)) : bottom = Math.Max(bottom, CInt(p.y))
+                    End If
+                Next
+            Next
+        End Sub
     End Class
 End Namespace

@@ -30,20 +30,16 @@ Namespace QuavoFen.IQL.IO
             End Get
         End Property
 
-        ''' <summary>A writer attribute: JPEG takes CompressionQuality (0-100), "flf" its Descriptor file; other names or formats throw.</summary>
-        Default Public Property Attributes(ByVal name As String) As Object
+        ''' <summary>The writer attributes: JPEG takes CompressionQuality (0-100), "flf" its Descriptor file; other names or formats throw.</summary>
+        Public ReadOnly Property Attributes As McStreamAttributes
             Get
-                Return _attributes(name)
+                Return New McStreamAttributes(Me, _attributes)
             End Get
-            Set(ByVal value As Object)
-                If Key(Format) = "flf" AndAlso String.Equals(name, "Descriptor", StringComparison.OrdinalIgnoreCase) Then
-                    _attributes(name) = value
-                    Return
-                End If
-                If SubClass Is Nothing OrElse Not String.Equals(name, "CompressionQuality", StringComparison.OrdinalIgnoreCase) Then Throw New ArgumentException("No attribute " & name & " for " & Format)
-                _attributes(name) = value
-            End Set
         End Property
+
+        Friend Shared Function FormatKey(ByVal format As String) As String
+            Return Key(format)
+        End Function
 
         ''' <summary>The compressions the format writes: their names and values; returns their number.</summary>
         Public Function GetCompressionTypes(ByVal format As String, ByVal mode As mcfmFileMode, ByVal type As Object, ByRef names As Object, ByRef values As Object) As Integer
@@ -120,5 +116,103 @@ Namespace QuavoFen.IQL.IO
             img.FileName = fileName
             Return img
         End Function
+        ''' <summary>The full path of the file the stream is on.</summary>
+        Public Property FullPathName As String
+            Get
+                Return FileName
+            End Get
+            Set(ByVal value As String)
+                FileName = value
+            End Set
+        End Property
+
+        Public Property Flags As mcsfStreamFlags
+        Private ReadOnly _tags As New Dictionary(Of mcctSTREAMTAGS, Object)
+
+        ''' <summary>What the format is: a TIFF kind (it keeps tags) or not.</summary>
+        Public ReadOnly Property FormatCharacteristics As mcsfStreamFormatCharacteristics
+            Get
+                Return If(Key(Format) = "tif" OrElse Key(Format) = "tiff", mcsfStreamFormatCharacteristics.mcsfFormatCharacteristicUseAsTif, mcsfStreamFormatCharacteristics.mcsfFormatCharacteristicNone)
+            End Get
+        End Property
+
+        ''' <summary>Whether the format loses data (JPEG).</summary>
+        Public ReadOnly Property IsLossy As Boolean
+            Get
+                Return Key(Format) = "jpg" OrElse Key(Format) = "jpeg"
+            End Get
+        End Property
+
+        ''' <summary>Adds a tag the file keeps (its value is set by TagValue).</summary>
+        Public Sub AddTag(ByVal dataType As Object, ByVal tag As mcctSTREAMTAGS)
+            If Not _tags.ContainsKey(tag) Then _tags(tag) = Nothing
+        End Sub
+
+        ''' <summary>A tag's value: written beside the file as "&lt;file&gt;.tag&lt;id&gt;" and read from there.</summary>
+        Public Property TagValue(ByVal tag As mcctSTREAMTAGS) As Object
+            Get
+                If _tags.ContainsKey(tag) AndAlso _tags(tag) IsNot Nothing Then Return _tags(tag)
+                Dim p As String = FileName & ".tag" & CInt(tag)
+                If FileName <> "" AndAlso System.IO.File.Exists(p) Then Return System.IO.File.ReadAllText(p)
+                Return Nothing
+            End Get
+            Set(ByVal value As Object)
+                _tags(tag) = value
+            End Set
+        End Property
+
+        ''' <summary>Opens the stream on a file for the mode.</summary>
+        Public Sub Open(Optional ByVal fileName As String = Nothing, Optional ByVal mode As mcfmFileMode = mcfmFileMode.mcfmRead)
+            If fileName Is Nothing Then fileName = Me.FileName
+            Me.FileName = fileName
+            ReadWriteMode = mode
+            Dim ext As String = System.IO.Path.GetExtension(fileName)
+            If ext <> "" Then Format = Key(ext)
+        End Sub
+
+        Public Sub Close()
+        End Sub
+
+        ''' <summary>Writes the image to the stream's file in its format, with the tags set.</summary>
+        Public Sub Write(ByVal image As Engine.McImage)
+            image.SaveAs(FileName)
+            For Each t As KeyValuePair(Of mcctSTREAMTAGS, Object) In _tags
+                If t.Value IsNot Nothing Then System.IO.File.WriteAllText(FileName & ".tag" & CInt(t.Key), CStr(t.Value))
+            Next
+        End Sub
+
+        ''' <summary>The formats that read (or write) the image or type: extensions and names; returns their number.</summary>
+        Public Function GetCompatibleFileFormats(ByVal mode As mcfmFileMode, ByVal typeOrObject As Object, ByVal flags As Integer, ByRef extensions As Object, ByRef descriptions As Object) As Integer
+            Return GetAllFileFormats(mode, extensions, descriptions)
+        End Function
+
+        ''' <summary>The one extra write option of a format (JPEG: its quality); optionNumber -1 when there is none.</summary>
+        Public Sub GetAdditionalOptions(ByRef optionNumber As Object, ByVal format As String, ByVal mode As mcfmFileMode, ByRef description As Object, ByRef valueType As Object, ByRef gui As Object, ByRef valueMin As Object, ByRef valueMax As Object, ByRef valueDefault As Object, ByRef propertyId As Object)
+            If Key(format) = "jpg" OrElse Key(format) = "jpeg" Then
+                optionNumber = 0
+                description = "Quality"
+                valueType = mcsovtValueType.mc_sov_Long
+                gui = mcsguiGuiRepresentation.mc_gui_spin
+                valueMin = 0
+                valueMax = 100
+                valueDefault = 90
+                propertyId = "CompressionQuality"
+            Else
+                optionNumber = -1
+            End If
+        End Sub
+        ''' <summary>Whether the stream is open on a file.</summary>
+        Public ReadOnly Property IsOpen As Boolean
+            Get
+                Return FileName <> ""
+            End Get
+        End Property
+
+        ''' <summary>The software that wrote the file (its Software tag).</summary>
+        Public ReadOnly Property Software As String
+            Get
+                Return CStr(TagValue(mcctSTREAMTAGS.mcctSTREAMTAGS_Software))
+            End Get
+        End Property
     End Class
 End Namespace

@@ -11,5 +11,12 @@ Namespace QuavoFen.IQL.ObjectManager
             Me.Y = y
             Me.Z = z
         End Sub
+        Public Shared Widening Operator CType(ByVal p As PointL3D) As LONGPOINT3D
+            Return New LONGPOINT3D With {.x = p.X, .y = p.Y, .z = p.Z}
+        End Operator
+
+        Public Shared Widening Operator CType(ByVal p As LONGPOINT3D) As PointL3D
+            Return New PointL3D(p.x, p.y, p.z)
+        End Operator
     End Structure
 End Namespace

@@ -174,6 +174,21 @@ Namespace QuavoFen.IQL.Operations
             Next
             Return New McImage("Composite", result.ToArray())
         End Function
+        ''' <summary>The frames of the source set the composite maps (-1 when all are mapped).</summary>
+        Public Property MappedFrameSelector As Object = -1
+
+        ''' <summary>The composite frame index of a location of the source set: its position along time.</summary>
+        Public Function ConvertSetLocationToIndex(ByVal locations As QuavoFen.IQL.Sets.McImageSetLocations) As Integer
+            Return locations(QuavoFen.IQL.Sets.mcImageSetDimensions.McTimePoints).Location
+        End Function
+
+        ''' <summary>The composite image of a frame (made now; the stand-in keeps no cache).</summary>
+        Public Function CachedCompositeImage(ByVal index As Integer, ByVal flags As mcCachedCompositeImageFlags, ByVal rect As Object) As McImage
+            If SourceCount = 0 Then Return Nothing
+            Dim all As McImage = ExecuteComposite(0)
+            If all Is Nothing OrElse all.FrameCount = 0 Then Return Nothing
+            Return New McImage(all.Name, New Bitmap(all.Bitmaps(Math.Max(0, Math.Min(index, all.FrameCount - 1)))))
+        End Function
     End Class
 
 End Namespace

@@ -1,4 +1,5 @@
 ' Stand-in for the engine's image arithmetic.
+Imports System.Drawing
 Imports QuavoFen.IQL.Engine
 
 Namespace QuavoFen.IQL.Operations
@@ -29,5 +30,45 @@ Namespace QuavoFen.IQL.Operations
                 f.Scale(Function(i) factor)
             Next
         End Sub
+        ''' <summary>The pixelwise maximum of the frames (an image's frames or a list of frames), as a one-frame image.</summary>
+        Public Function MaxFrames(ByVal frames As Object, Optional ByVal Flags As mcImageCreateFlags = 0) As McImage
+            Return Combine(frames, True)
+        End Function
+
+        ''' <summary>The pixelwise minimum of the frames, as a one-frame image.</summary>
+        Public Function MinFrames(ByVal frames As Object, Optional ByVal Flags As mcImageCreateFlags = 0) As McImage
+            Return Combine(frames, False)
+        End Function
+
+        Private Shared Function Combine(ByVal frames As Object, ByVal max As Boolean) As McImage
+            Dim bmps As New List(Of Bitmap)
+            If TypeOf frames Is McImage Then
+                bmps.AddRange(CType(frames, McImage).Bitmaps)
+            ElseIf TypeOf frames Is IEnumerable Then
+                For Each f As Object In CType(frames, IEnumerable)
+                    Dim fr As McFrame = TryCast(f, McFrame)
+                    If fr IsNot Nothing Then bmps.Add(fr.ParentImage.Bitmaps(fr.FrameIndex))
+                Next
+            End If
+            If bmps.Count = 0 Then Return Nothing
+            Dim w As Integer = bmps(0).Width, h As Integer = bmps(0).Height
+            Dim result As New Bitmap(w, h)
+            For y As Integer = 0 To h - 1
+                For x As Integer = 0 To w - 1
+                    Dim r As Integer = If(max, 0, 255), g As Integer = r, b As Integer = r
+                    For Each bm As Bitmap In bmps
+                        If x >= bm.Width OrElse y >= bm.Height Then Continue For
+                        Dim c As Color = bm.GetPixel(x, y)
+                        If max Then
+                            r = Math.Max(r, c.R) : g = Math.Max(g, c.G) : b = Math.Max(b, c.B)
+                        Else
+                            r = Math.Min(r, c.R) : g = Math.Min(g, c.G) : b = Math.Min(b, c.B)
+                        End If
+                    Next
+                    result.SetPixel(x, y, Color.FromArgb(r, g, b))
+                Next
+            Next
+            Return New McImage(If(max, "Maximum", "Minimum"), result)
+        End Function
     End Class
 End Namespace

@@ -16,5 +16,19 @@ Namespace QuavoFen.IQL.Operators
         Public Shared Function LargeFilter(ByVal image As McImage) As QuavoFen.IQL.Filters.LargeScale.McLargeFilter
             Return New QuavoFen.IQL.Filters.LargeScale.McLargeFilter(image)
         End Function
+        ''' <summary>The file stream of an image.</summary>
+        Public Shared Function File(ByVal image As McImage) As QuavoFen.IQL.IO.McStream
+            If image Is Nothing Then Return Nothing
+            If image.File.FileName = "" Then image.File.FileName = image.FileName
+            Return image.File
+        End Function
+
+        ''' <summary>The set an image is in (the stand-in's images are in none).</summary>
+        Public Shared Function ImageSet(ByVal image As McImage) As QuavoFen.IQL.Sets.McImageSet
+            For Each s As QuavoFen.IQL.Sets.McImageSet In QuavoFen.IQL.Engine.McEngine.Instance.ImageSets
+                If s.IsImageASetMember(image) Then Return s
+            Next
+            Return Nothing
+        End Function
     End Class
 End Namespace

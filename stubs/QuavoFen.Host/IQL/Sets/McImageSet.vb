@@ -244,7 +244,7 @@ Namespace QuavoFen.IQL.Sets
         End Property
 
         ''' <summary>The sources at the location along one dimension, in order (all of them when count is negative).</summary>
-        Public Function GetSourcesAlongDimension(ByVal location As McImageSetLocations, ByVal dimension As mcImageSetDimensions, ByVal count As Integer) As List(Of McImageSetSource)
+        Public Function GetSourcesAlongDimension(ByVal location As McImageSetLocations, ByVal dimension As mcImageSetDimensions, Optional ByVal count As Integer = -1) As List(Of McImageSetSource)
             Dim found As New List(Of McImageSetSource)
             Dim loc As McImageSetLocations = location.Copy()
             For i As Integer = 0 To GetDimensionLength(dimension, location) - 1
@@ -281,6 +281,28 @@ Namespace QuavoFen.IQL.Sets
         Public ReadOnly Property Sources As McImageSetSources
             Get
                 Return _sources
+            End Get
+        End Property
+        ''' <summary>How an image belongs to the set: as one of its sources, or not.</summary>
+        Private Function MembershipOf(ByVal image As McImage) As mcImageSetImageMembershipTypes Implements IMcImageSet.IsImageASetMember
+            Return If(_sources.Any(Function(s) s.Image Is image), mcImageSetImageMembershipTypes.mcImageSetImageMembershipSource, mcImageSetImageMembershipTypes.None)
+        End Function
+
+        ''' <summary>Whether a frame belongs to one of the set's source images.</summary>
+        Public Function IsFrameASetMember(ByVal frame As QuavoFen.IQL.Engine.McFrame) As Boolean
+            Return frame IsNot Nothing AndAlso _sources.Any(Function(s) s.Image Is frame.ParentImage)
+        End Function
+
+        ''' <summary>The location of the source a frame belongs to (the set's current location when none).</summary>
+        Public Function GetFrameLocation(ByVal frame As QuavoFen.IQL.Engine.McFrame) As McImageSetLocations
+            Dim src As McImageSetSource = _sources.FirstOrDefault(Function(s) frame IsNot Nothing AndAlso s.Image Is frame.ParentImage)
+            Return If(src Is Nothing, GetCurrentLocation(), src.Location)
+        End Function
+
+        ''' <summary>The number of source images.</summary>
+        Public ReadOnly Property ImageCount As Integer
+            Get
+                Return _sources.Count
             End Get
         End Property
     End Class

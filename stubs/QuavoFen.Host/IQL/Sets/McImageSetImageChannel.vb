@@ -16,7 +16,7 @@ Namespace QuavoFen.IQL.Sets
         Public Property XBinning As Integer = 1
         Public Property YBinning As Integer = 1
 
-        Public ReadOnly Property ContrastSettings(ByVal index As Integer) As McLookupTable
+        Public ReadOnly Property ContrastSettings(Optional ByVal index As Integer = 0) As McLookupTable
             Get
                 Return _contrast
             End Get

@@ -25,5 +25,17 @@ Namespace QuavoFen.IQL.Sets
             Next
             Position = p
         End Sub
+        ''' <summary>The location of the source in its set (its position along each dimension).</summary>
+        Public ReadOnly Property Location As McImageSetLocations
+            Get
+                Dim l As New McImageSetLocations()
+                If Position IsNot Nothing Then
+                    For d As Integer = 0 To Position.Length - 1
+                        l.Add(CType(d, mcImageSetDimensions), Position(d))
+                    Next
+                End If
+                Return l
+            End Get
+        End Property
     End Class
 End Namespace

@@ -21,5 +21,8 @@ Namespace QuavoFen.IQL.Sets
             Add(s)
             Return s
         End Function
+
+        ''' <summary>The area of interest of a set changed.</summary>
+        Public Event AoiChanged(ByVal ImageSet As McImageSet, ByVal AoiPropertyChanged As Integer)
     End Class
 End Namespace

@@ -36,5 +36,21 @@ Namespace QuavoFen.IQL.Sets
         mcImageSetDimensionZ = 1
         mcImageSetDimensionFrames = 4
         mcImageSetDimensionSites = 3
+        mcImageSetDimensionT = 4
+        [None] = -1
+        C = 0
+        X = 2
+        Y = 2
+        Z = 1
+        T = 4
+        L = 0
+        S = 3
+        set_cf = 8
+        Undefined = -1
+        mcImageSetDimensionChannel = 0
+        mcImageSetDimensionResolution = 9
+        mcImageSetDimensionScan = 2
+        mcImageSetDimensionWell = 10
+        mcImageSetDimensionUser2 = 6
     End Enum
 End Namespace

@@ -10,5 +10,6 @@ Namespace QuavoFen.IQL.Sets
         mcImageSetLocationMatchSame = 1
         Exact = 1
         mcImageSetLocationMatchTypeDefault = 0
+        mcImageSetLocationMatchLower = 2
     End Enum
 End Namespace

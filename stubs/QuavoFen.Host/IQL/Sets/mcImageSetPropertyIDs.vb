@@ -5,5 +5,6 @@ Namespace QuavoFen.IQL.Sets
         MC_SETPROP_SET_NAME = 2
         mcImageSetPropSelection = 3
         mcImageSetPropUseActiveRegion = 4
+        ActiveFrameRange = 5
     End Enum
 End Namespace

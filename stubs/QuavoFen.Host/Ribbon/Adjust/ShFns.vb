@@ -60,5 +60,25 @@ Namespace QuavoFen.Ribbon.Adjust
             Next
             Return If(m = Double.MinValue, 0, m)
         End Function
+        ''' <summary>Whether two colours are the same (their ARGB values).</summary>
+        Public Shared Function IsEquals(ByVal a As Color, ByVal b As Color) As Boolean
+            Return a.ToArgb() = b.ToArgb()
+        End Function
+
+        ''' <summary>The value clamped into min..max.</summary>
+        Public Shared Function InRange(ByVal value As Double, ByVal min As Double, ByVal max As Double) As Double
+            Return Math.Max(min, Math.Min(max, value))
+        End Function
+
+        ''' <summary>Whether the value lies in min..max.</summary>
+        Public Shared Function IsInRange(ByVal value As Double, ByVal min As Double, ByVal max As Double) As Boolean
+            Return value >= min AndAlso value <= max
+        End Function
+
+        ''' <summary>The key tip of the n-th item: 1..9, then A..Z.</summary>
+        Public Shared Function GetKeyTip(ByVal index As Integer) As String
+            If index < 9 Then Return CStr(index + 1)
+            Return ChrW(AscW("A"c) + Math.Min(25, index - 9)).ToString()
+        End Function
     End Class
 End Namespace

@@ -11,7 +11,7 @@ Namespace QuavoFen.Controls.Common.Vb
         End Function
 
         ''' <summary>A thumbnail (at most 64 pixels a side) of a frame of the image (-1: the active frame).</summary>
-        Public Function GetImageThumbnail(ByVal image As McImage, ByVal frame As Integer, ByVal keepRatio As Boolean) As Image
+        Public Function GetImageThumbnail(ByVal image As McImage, Optional ByVal frame As Integer = -1, Optional ByVal keepRatio As Boolean = True) As Image
             If image Is Nothing Then Return Nothing
             Dim f As Integer = If(frame < 0, image.ActiveFrameIndex, frame)
             Dim s As Double = 64.0 / Math.Max(image.Width, image.Height)
@@ -52,6 +52,25 @@ Namespace QuavoFen.Controls.Common.Vb
                 filterIndex = dlg.FilterIndex
                 Return True
             End Using
+        End Function
+        ''' <summary>Sets whether the user may customize the items of a control and of the controls under it.</summary>
+        Public Sub SetCanCustomizeToTree(ByVal root As System.Windows.Forms.Control, ByVal canCustomize As Boolean)
+            For Each c As System.Windows.Forms.Control In root.Controls
+                Dim bar As DevComponents.DotNetBar.RibbonBar = TryCast(c, DevComponents.DotNetBar.RibbonBar)
+                If bar IsNot Nothing Then
+                    bar.CanCustomize = canCustomize
+                    For Each i As DevComponents.DotNetBar.BaseItem In bar.Items
+                        i.CanCustomize = canCustomize
+                    Next
+                End If
+                SetCanCustomizeToTree(c, canCustomize)
+            Next
+        End Sub
+
+        ''' <summary>The whole part of the log10 of the value's magnitude (0 for 0).</summary>
+        Public Function GetAbsLog10(ByVal value As Double) As Integer
+            If value = 0 Then Return 0
+            Return CInt(Math.Floor(Math.Log10(Math.Abs(value))))
         End Function
     End Module
 End Namespace

@@ -5,7 +5,7 @@ Imports DevComponents.DotNetBar
 
 Namespace QuavoFen.Controls.Common.Vb
     Public Class McSuperTooltip
-        Public ReadOnly Property SuperTooltip As New SuperTooltip()
+        Inherits SuperTooltipContainer
 
         Private Function InfoOf(ByVal item As Object) As SuperTooltipInfo
             Dim info As SuperTooltipInfo = SuperTooltip.GetSuperTooltip(item)
@@ -16,7 +16,7 @@ Namespace QuavoFen.Controls.Common.Vb
             Return info
         End Function
 
-        Public Sub AddSuperTooltip(ByVal item As Object, ByVal title As String, ByVal image As Image, ByVal body As String, ByVal footer As String)
+        Public Shadows Sub AddSuperTooltip(ByVal item As Object, ByVal title As String, ByVal image As Image, ByVal body As String, ByVal footer As String)
             Dim info As SuperTooltipInfo = InfoOf(item)
             info.HeaderText = title
             info.BodyImage = image
@@ -25,7 +25,7 @@ Namespace QuavoFen.Controls.Common.Vb
         End Sub
 
         ''' <summary>Gives each control and item under the control a tooltip from its Tooltip text (or its text).</summary>
-        Public Sub AddSuperTooltipToTree(ByVal root As Control, ByVal recursive As Boolean, ByVal footer As String)
+        Public Shadows Sub AddSuperTooltipToTree(ByVal root As Control, ByVal recursive As Boolean, ByVal footer As String)
             For Each c As Control In root.Controls
                 Dim items As SubItemsCollection = TryCast(If(TryCast(c, RibbonBar)?.Items, TryCast(c, Bar)?.Items), SubItemsCollection)
                 If items IsNot Nothing Then AddItems(items, footer)
@@ -43,7 +43,7 @@ Namespace QuavoFen.Controls.Common.Vb
             Next
         End Sub
 
-        Public Property Image(ByVal item As Object) As Image
+        Public Shadows Property Image(ByVal item As Object) As Image
             Get
                 Return InfoOf(item).BodyImage
             End Get
@@ -52,7 +52,7 @@ Namespace QuavoFen.Controls.Common.Vb
             End Set
         End Property
 
-        Public Property Title(ByVal item As Object) As String
+        Public Shadows Property Title(ByVal item As Object) As String
             Get
                 Return InfoOf(item).HeaderText
             End Get

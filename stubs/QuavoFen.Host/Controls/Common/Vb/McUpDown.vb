@@ -90,6 +90,15 @@ Namespace QuavoFen.Controls.Common.Vb
             RaiseEvent ValueChanging(Me, EventArgs.Empty)
             MyBase.DownButton()
         End Sub
+        ''' <summary>The step of the arrows.</summary>
+        Public Property ValueStep As Double
+            Get
+                Return CDbl(Increment)
+            End Get
+            Set(ByVal value As Double)
+                Increment = CDec(value)
+            End Set
+        End Property
     End Class
 
 End Namespace

@@ -78,5 +78,7 @@ Namespace QuavoFen.Controls.Common.Vb
         Public Property ImageFixedSize As System.Drawing.Size
         Private _initializing As Boolean
 
+        ''' <summary>The format of the value shown.</summary>
+        Public Property ValueFormat As String = ""
     End Class
 End Namespace

@@ -40,10 +40,17 @@ Namespace QuavoFen.Controls.Common.Vb
             RaiseEvent ApplicationChanged(app)
         End Sub
 
-        Public ReadOnly Property ActiveImage As QuavoFen.IQL.Engine.McImage
+        Private _activeImage As QuavoFen.IQL.Engine.McImage
+
+        ''' <summary>The image the control works on: the one set, else the application's active image.</summary>
+        Public Property ActiveImage As QuavoFen.IQL.Engine.McImage
             Get
+                If _activeImage IsNot Nothing Then Return _activeImage
                 Return If(Application Is Nothing, Nothing, Application.ActiveImage)
             End Get
+            Set(ByVal value As QuavoFen.IQL.Engine.McImage)
+                _activeImage = value
+            End Set
         End Property
 
         Public ReadOnly Property MySuperTooltip As McSuperTooltip
@@ -64,5 +71,9 @@ Namespace QuavoFen.Controls.Common.Vb
 
         Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
         End Sub
+        ''' <summary>Whether the control loads and saves its settings itself.</summary>
+        Public Property LoadSaveSettings As Boolean
+        ''' <summary>Whether the control follows the active document.</summary>
+        Public Property UseActiveDocument As Boolean
     End Class
 End Namespace

@@ -38,10 +38,10 @@ Namespace QuavoFen.Controls.Common.Vb
             If app IsNot Nothing Then RaiseEvent PanelInitialized(app)
         End Sub
 
-        Public Overridable Sub LoadSettings(ByVal mcApplication As Interop.McApplication)
+        Public Overridable Overloads Sub LoadSettings(ByVal mcApplication As Interop.McApplication)
         End Sub
 
-        Public Overridable Sub SaveSettings(ByVal mcApplication As Interop.McApplication)
+        Public Overridable Overloads Sub SaveSettings(ByVal mcApplication As Interop.McApplication)
         End Sub
 
         ''' <summary>Raised when the host closes the panel for good (PanelTerminated) and when it is expanded.</summary>
@@ -58,7 +58,24 @@ Namespace QuavoFen.Controls.Common.Vb
         ''' <summary>Panel options the host keeps for the panel (set by the forms that hold one).</summary>
         Public Property ActivePanelControl As Boolean
         Public Property Expanded As Boolean
-        Public Property LoadSaveSettings As Boolean
-        Public Property UseActiveDocument As Boolean
+
+        ''' <summary>The panel's settings under the application (panels that name the application class).</summary>
+        Public Overridable Overloads Sub LoadSettings(ByVal mcApplication As McApplication)
+        End Sub
+
+        Public Overridable Overloads Sub SaveSettings(ByVal mcApplication As McApplication)
+        End Sub
+        ''' <summary>Set while the panel sets its controls itself (their events then change nothing).</summary>
+        Protected m_bInit As Boolean
+        Private ReadOnly _panelTooltips As New SuperTooltipContainer()
+
+        ''' <summary>Gives the items of a bar (and their sub-items) tooltips from their texts.</summary>
+        Public Sub SetSuperToolTipToTree(ByVal root As Object, ByVal moduleName As String)
+            _panelTooltips.AddSuperTooltipToTree(root, True, moduleName)
+        End Sub
+
+        Public Sub RemoveSuperToolTip(ByVal item As Object)
+            _panelTooltips.RemoveSuperTooltip(item)
+        End Sub
     End Class
 End Namespace

@@ -9,6 +9,7 @@ Namespace QuavoFen.Controls.Common.Vb
 
         Public Sub AddSuperTooltip(ByVal item As Object, ByVal title As String, ByVal image As System.Drawing.Image, ByVal body As String, ByVal footer As String)
             _items(item) = New SuperTooltipInfo(title, footer, body, image, Nothing, eTooltipColor.Default)
+            SuperTooltip.SetSuperTooltip(item, _items(item))
         End Sub
 
         ''' <summary>Gives every item of the tree that has none a tooltip from its text and plain tooltip.</summary>
@@ -51,6 +52,24 @@ Namespace QuavoFen.Controls.Common.Vb
                 Info(item).BodyText = value
             End Set
         End Property
+        ''' <summary>The image of an item's tooltip.</summary>
+        Public Property Image(ByVal item As Object) As System.Drawing.Image
+            Get
+                Return Info(item).BodyImage
+            End Get
+            Set(ByVal value As System.Drawing.Image)
+                Info(item).BodyImage = value
+            End Set
+        End Property
+
+        ''' <summary>Removes the tooltips of a control and of every control under it.</summary>
+        Public Sub RemoveSuperTooltipFromTree(ByVal root As System.Windows.Forms.Control)
+            For Each c As System.Windows.Forms.Control In root.Controls
+                RemoveSuperTooltip(c)
+                RemoveSuperTooltipFromTree(c)
+            Next
+            RemoveSuperTooltip(root)
+        End Sub
     End Class
 
 End Namespace

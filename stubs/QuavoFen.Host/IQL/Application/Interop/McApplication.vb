@@ -6,6 +6,7 @@ Namespace QuavoFen.IQL.Application.Interop
     <HideModuleName>
     Public Module InteropApplication
     Public Interface McApplication
+        ReadOnly Property Documents As McDocuments
         ReadOnly Property AddIns As McAddIns
         ReadOnly Property Commands As McCommands
         Function Settings(ByVal moduleName As String, ByVal section As String) As McSettings

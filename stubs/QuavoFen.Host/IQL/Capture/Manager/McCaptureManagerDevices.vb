@@ -24,5 +24,11 @@ Namespace QuavoFen.IQL.Capture.Manager
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return _items.GetEnumerator()
         End Function
+        ''' <summary>The device in use (the first one), or Nothing.</summary>
+        Public ReadOnly Property ActiveDevice As Object
+            Get
+                Return If(_items.Count = 0, Nothing, _items(0))
+            End Get
+        End Property
     End Class
 End Namespace

@@ -10,25 +10,20 @@ Imports QuavoFen.IQL.ObjectManager
 
 Namespace QuavoFen.IQL.Display.AxViewer
     Public Class AxMcView
-        Inherits UserControl
+        Inherits McView
         Implements System.ComponentModel.ISupportInitialize
 
         Public Event MouseMoveEvent(ByVal sender As Object, ByVal e As _IMcViewEvents_MouseMoveEvent)
         Public Event MouseDownEvent(ByVal sender As Object, ByVal e As _IMcViewEvents_MouseDownEvent)
-        Public Event PropertyChanged(ByVal sender As Object, ByVal e As _IMcViewEvents_PropertyChangedEvent)
-        Public Event Deactivate(ByVal sender As Object, ByVal e As _IMcViewEvents_DeactivateEvent)
+        Public Shadows Event PropertyChanged(ByVal sender As Object, ByVal e As _IMcViewEvents_PropertyChangedEvent)
+        Public Shadows Event Deactivate(ByVal sender As Object, ByVal e As _IMcViewEvents_DeactivateEvent)
+        Public Event MouseUpEvent(ByVal sender As Object, ByVal e As _IMcViewEvents_MouseUpEvent)
+        Public Event KeyDownEvent(ByVal sender As Object, ByVal e As _IMcViewEvents_KeyDownEvent)
 
         ''' <summary>The overlays that show in this view (an overlay adds itself when the view joins its Views).</summary>
         Public ReadOnly Property Overlays As New List(Of McGraphOverlay)
-        Public ReadOnly Property Display As McDisplay
-        Public Property ViewerGroup As mcViewGroupEnum
         Public Property AutoScrollMethod As mcAutoScrollMethods
         Private _pan As Point, _scroll As Point
-
-        Public Sub New()
-            Display = New McDisplay(Me)
-            DoubleBuffered = True
-        End Sub
 
         Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
         End Sub
@@ -43,48 +38,10 @@ Namespace QuavoFen.IQL.Display.AxViewer
 
         Public Property OcxState As AxHost.State
 
-        Public ReadOnly Property ImageToDisplay As McImage
-            Get
-                Return Display.Image
-            End Get
-        End Property
-
-        Public Sub SetImageToDisplay(ByVal image As McImage)
-            Display.Image = image
-            If image IsNot Nothing AndAlso (AutoZoomMode And mcAutoZoomMode.mcAutoZoomFill) <> 0 AndAlso image.Width > 0 AndAlso Width > 0 Then
-                Display.Magnification = Math.Min(Width / image.Width, Height / Math.Max(1, image.Height))
-            End If
-            Invalidate()
-        End Sub
-
         Private ReadOnly Property _mag As Double
             Get
                 Return Display.Magnification
             End Get
-        End Property
-
-        Public Property Magnification As Double
-            Get
-                Return Display.Magnification
-            End Get
-            Set(ByVal value As Double)
-                If value <= 0 OrElse value = Display.Magnification Then Return
-                Display.Magnification = value
-                Invalidate()
-                Changed(McViewPropertyDispID.mcViewDispIDMagnification)
-            End Set
-        End Property
-
-        Private _zoomMode As mcAutoZoomMode
-        Public Property AutoZoomMode As mcAutoZoomMode
-            Get
-                Return _zoomMode
-            End Get
-            Set(ByVal value As mcAutoZoomMode)
-                If value = _zoomMode Then Return
-                _zoomMode = value
-                Changed(McViewPropertyDispID.mcViewDispIDAutoZoomMode)
-            End Set
         End Property
 
         Public Sub SetPanScroll(ByVal pan As Point, ByVal scroll As Point)
@@ -99,12 +56,24 @@ Namespace QuavoFen.IQL.Display.AxViewer
             scroll = _scroll
         End Sub
 
+        ''' <summary>The view's pan and scroll (image pixels) as the control's offset.</summary>
+        Protected Overrides Sub OnPanScrollChanged()
+            _scroll = New Point(CInt(Pan * _mag), CInt(Scroll * _mag))
+            MyBase.OnPanScrollChanged()
+        End Sub
+
         Private Sub Changed(ByVal id As McViewPropertyDispID)
+            OnPropertyChanged(id)
+        End Sub
+
+        ''' <summary>Tells of a change both as the viewer object (McView) and as the control.</summary>
+        Protected Overrides Sub OnPropertyChanged(ByVal id As mcViewPropertyDispID)
+            MyBase.OnPropertyChanged(id)
             RaiseEvent PropertyChanged(Me, New _IMcViewEvents_PropertyChangedEvent With {.lPropertyDispID = id})
         End Sub
 
         ''' <summary>A point of the control in image coordinates.</summary>
-        Public Sub MapZoomedToImage(ByVal zoomed As LONGPOINT, ByRef image As SINGLEPOINT)
+        Public Overrides Sub MapZoomedToImage(ByVal zoomed As LONGPOINT, ByRef image As SINGLEPOINT)
             image.x = CSng((zoomed.x + _scroll.X) / _mag)
             image.y = CSng((zoomed.y + _scroll.Y) / _mag)
         End Sub
@@ -132,6 +101,11 @@ Namespace QuavoFen.IQL.Display.AxViewer
             Next
         End Sub
 
+        ''' <summary>The viewer's code of a mouse button (mcMouseButtonConstants): left 1, right 2, middle 16.</summary>
+        Private Shared Function ButtonCode(ByVal b As MouseButtons) As Integer
+            Return If((b And MouseButtons.Left) <> 0, 1, 0) Or If((b And MouseButtons.Right) <> 0, 2, 0) Or If((b And MouseButtons.Middle) <> 0, 16, 0)
+        End Function
+
         Private Function ToImage(ByVal e As MouseEventArgs) As SINGLEPOINT
             Dim p As SINGLEPOINT
             MapZoomedToImage(New LONGPOINT With {.x = e.X, .y = e.Y}, p)
@@ -141,7 +115,7 @@ Namespace QuavoFen.IQL.Display.AxViewer
         Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
             MyBase.OnMouseDown(e)
             Focus()
-            RaiseEvent MouseDownEvent(Me, New _IMcViewEvents_MouseDownEvent With {.lButton = e.Button, .lMouseX = e.X, .lMouseY = e.Y})
+            RaiseEvent MouseDownEvent(Me, New _IMcViewEvents_MouseDownEvent With {.lMouseButton = ButtonCode(e.Button), .lMouseX = e.X, .lMouseY = e.Y})
             Dim p As SINGLEPOINT = ToImage(e)
             For Each ov As McGraphOverlay In Overlays
                 ov.MouseDown(p.x, p.y)
@@ -150,7 +124,7 @@ Namespace QuavoFen.IQL.Display.AxViewer
 
         Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
             MyBase.OnMouseMove(e)
-            RaiseEvent MouseMoveEvent(Me, New _IMcViewEvents_MouseMoveEvent With {.lButton = e.Button, .lMouseX = e.X, .lMouseY = e.Y})
+            RaiseEvent MouseMoveEvent(Me, New _IMcViewEvents_MouseMoveEvent With {.lMouseButton = ButtonCode(e.Button), .lMouseX = e.X, .lMouseY = e.Y})
             If e.Button = MouseButtons.None Then Return
             Dim p As SINGLEPOINT = ToImage(e)
             For Each ov As McGraphOverlay In Overlays
@@ -160,6 +134,7 @@ Namespace QuavoFen.IQL.Display.AxViewer
 
         Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
             MyBase.OnMouseUp(e)
+            RaiseEvent MouseUpEvent(Me, New _IMcViewEvents_MouseUpEvent(ButtonCode(e.Button), 0, e.X, e.Y, False))
             Dim p As SINGLEPOINT = ToImage(e)
             For Each ov As McGraphOverlay In Overlays
                 ov.MouseUp(p.x, p.y)
@@ -168,6 +143,7 @@ Namespace QuavoFen.IQL.Display.AxViewer
 
         Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
             MyBase.OnKeyDown(e)
+            RaiseEvent KeyDownEvent(Me, New _IMcViewEvents_KeyDownEvent With {.lKeyCode = e.KeyCode, .lShift = CInt(e.Modifiers) >> 16})
             If e.KeyCode = Keys.Delete Then
                 For Each ov As McGraphOverlay In Overlays
                     ov.DeleteSelected()

@@ -22,5 +22,11 @@ Namespace QuavoFen.IQL.Display.Overlays
 
         Friend Overrides Sub Draw(ByVal g As System.Drawing.Graphics)
         End Sub
+        ''' <summary>The number of objects of the group.</summary>
+        Public ReadOnly Property Count As Integer
+            Get
+                Return Members.Count
+            End Get
+        End Property
     End Class
 End Namespace

@@ -121,7 +121,7 @@ Namespace QuavoFen.IQL.Display.Overlays
         End Function
 
         ''' <summary>Sets which objects the next enumeration gives (the selected ones, or all).</summary>
-        Public Sub SetEnumFilter(ByVal what As McGraphOverlayEnumWhat, ByVal className As String, ByVal layer As Integer)
+        Public Sub SetEnumFilter(ByVal what As McGraphOverlayEnumWhat, Optional ByVal className As String = "", Optional ByVal layer As Integer = -1)
             _filter = what
         End Sub
 

@@ -1,7 +1,7 @@
 ' Stand-in for the host display behind a view: what it shows, and the engine it belongs to.
 Namespace QuavoFen.IQL.Display.Viewer
     Public Class McDisplay
-        Implements QuavoFen.IQL.Engine.IMcHasObject
+        Implements QuavoFen.IQL.Engine.IMcHasObject, IMcDisplayEx
 
         Public Property DisplayWhat As mcDisplayWhat
 
@@ -60,5 +60,82 @@ Namespace QuavoFen.IQL.Display.Viewer
             End Using
             Return b
         End Function
+        Public Property AutoZoomMode As mcAutoZoomMode
+        ''' <summary>Separate horizontal and vertical zoom (a scaled pane); setting either sets the magnification.</summary>
+        Public Property MagnificationX As Double
+            Get
+                Return Magnification
+            End Get
+            Set(ByVal value As Double)
+                Magnification = value
+            End Set
+        End Property
+        Public Property MagnificationY As Double
+
+        ''' <summary>The part of the image shown (image pixels).</summary>
+        Public ReadOnly Property SourceRect As QuavoFen.IQL.ObjectManager.LONGRECT
+            Get
+                Dim r As New QuavoFen.IQL.ObjectManager.LONGRECT()
+                If Image Is Nothing Then Return r
+                Dim v As McView = TryCast(_view, McView)
+                r.left = If(v Is Nothing, 0, v.Pan)
+                r.top = If(v Is Nothing, 0, v.Scroll)
+                r.right = If(_view Is Nothing, Image.Width, Math.Min(Image.Width, r.left + CInt(_view.Width / Math.Max(0.0001, Magnification))))
+                r.bottom = If(_view Is Nothing, Image.Height, Math.Min(Image.Height, r.top + CInt(_view.Height / Math.Max(0.0001, Magnification))))
+                Return r
+            End Get
+        End Property
+
+        ''' <summary>What the display shows, as a picture.</summary>
+        Public Function CreatePicture(ByVal withOverlays As Boolean) As stdole.Picture
+            Return New stdole.Picture With {.Image = ToBitmap()}
+        End Function
+
+        Private _commandData As Object
+        Private ReadOnly _commandFlags As New Dictionary(Of mcDisplayExCommandFlags, mcDisplayExCommandFlags)
+
+        Private Property CommandData As Object Implements IMcDisplayEx.CommandData
+            Get
+                Return _commandData
+            End Get
+            Set(ByVal value As Object)
+                _commandData = value
+            End Set
+        End Property
+
+        Private Property CommandFlags(ByVal flag As mcDisplayExCommandFlags) As mcDisplayExCommandFlags Implements IMcDisplayEx.CommandFlags
+            Get
+                Dim v As mcDisplayExCommandFlags = mcDisplayExCommandFlags.mcDisplayExCommandFlagNone
+                _commandFlags.TryGetValue(flag, v)
+                Return v
+            End Get
+            Set(ByVal value As mcDisplayExCommandFlags)
+                _commandFlags(flag) = value
+            End Set
+        End Property
+
+        Private Sub SetCommandFlags(ByVal flag As mcDisplayExCommandFlags, ByVal value As mcDisplayExCommandFlags) Implements IMcDisplayExCommands.set_CommandFlags
+            _commandFlags(flag) = value
+        End Sub
+        ''' <summary>The engine object of the display.</summary>
+        Public ReadOnly Property McObject As QuavoFen.IQL.Engine.McObject Implements QuavoFen.IQL.Engine.IMcHasObject.McObject
+            Get
+                Return McEngineMcObject
+            End Get
+        End Property
+
+        Private ReadOnly _children As New Dictionary(Of Object, Object)
+
+        ''' <summary>Attributes of the display's child objects (by id).</summary>
+        Public Property ValueOfChild(ByVal attribute As Object) As Object Implements QuavoFen.IQL.Engine.IMcHasObject.ValueOfChild
+            Get
+                Dim v As Object = Nothing
+                _children.TryGetValue(attribute, v)
+                Return v
+            End Get
+            Set(ByVal value As Object)
+                _children(attribute) = value
+            End Set
+        End Property
     End Class
 End Namespace

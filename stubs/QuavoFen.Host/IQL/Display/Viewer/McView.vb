@@ -1,22 +1,36 @@
-' Stand-in for the display's viewer object (the logic behind AxMcView): the image and frame it
-' shows, zoom and pan; it tells of each change by PropertyChanged.
+' Stand-in for the display's viewer object (the logic behind AxMcView, which derives from it): the
+' image and frame it shows, zoom, pan and the playing of a sequence's frames; it tells of each
+' change by PropertyChanged. As a control it shows the frame; AxMcView adds the overlays and the
+' viewer's mouse and key events.
 Imports QuavoFen.IQL.Engine
 
 Namespace QuavoFen.IQL.Display.Viewer
 
     Public Class McView
-        Public Event PropertyChanged(ByVal lPropertyDispID As mcViewPropertyDispID)
+        Inherits System.Windows.Forms.UserControl
+        Implements IMcView
+
+        Public Shadows Event PropertyChanged(ByVal lPropertyDispID As mcViewPropertyDispID)
 
         Private _image As McImage
         Private _frame As Integer = -1
 
+        Public Sub New()
+            Display = New McDisplay(Me)
+            DoubleBuffered = True
+        End Sub
+
+        ''' <summary>The image shown; one that fills the view (AutoZoomMode) is zoomed to fit it.</summary>
         Public Property ImageToDisplay As McImage
             Get
                 Return _image
             End Get
             Set(ByVal value As McImage)
                 _image = value
-                RaiseEvent PropertyChanged(mcViewPropertyDispID.mcViewPropImageToDisplay)
+                Display.Image = value
+                If value IsNot Nothing AndAlso (AutoZoomMode And (mcAutoZoomMode.mcAutoZoomFill Or mcAutoZoomMode.mcAutoZoomEnabled)) <> 0 Then ZoomToFit()
+                Invalidate()
+                OnPropertyChanged(mcViewPropertyDispID.mcViewPropImageToDisplay)
             End Set
         End Property
 
@@ -27,11 +41,14 @@ Namespace QuavoFen.IQL.Display.Viewer
             End Get
             Set(ByVal value As Integer)
                 _frame = value
-                RaiseEvent PropertyChanged(mcViewPropertyDispID.mcViewPropFrameToDisplay)
+                If _image IsNot Nothing AndAlso value >= 0 AndAlso value < _image.FrameCount Then _image.ActiveFrameIndex = value
+                Invalidate()
+                OnPropertyChanged(mcViewPropertyDispID.mcViewPropFrameToDisplay)
             End Set
         End Property
 
-        Protected Sub OnPropertyChanged(ByVal id As mcViewPropertyDispID)
+        ''' <summary>Tells of a change of a property.</summary>
+        Protected Overridable Sub OnPropertyChanged(ByVal id As mcViewPropertyDispID)
             RaiseEvent PropertyChanged(id)
         End Sub
 
@@ -41,31 +58,258 @@ Namespace QuavoFen.IQL.Display.Viewer
         End Sub
 
         ''' <summary>The display behind the view (what it shows).</summary>
-        Public ReadOnly Property Display As New McDisplay()
+        Public ReadOnly Property Display As McDisplay Implements IMcView.Display
         Public Property ViewerGroup As mcViewGroupEnum
 
         ' The display's mouse events: button, shift state, position in image pixels; a handler sets bHandled.
-        Public Event Deactivate(ByRef bHandled As Boolean)
-        Public Event MouseDown(ByVal lMouseButton As Integer, ByVal lShift As Integer, ByVal lMouseX As Integer, ByVal lMouseY As Integer, ByRef bHandled As Boolean)
-        Public Event MouseMove(ByVal lMouseButton As Integer, ByVal lShift As Integer, ByVal lMouseX As Integer, ByVal lMouseY As Integer, ByRef bHandled As Boolean)
-        Public Event MouseUp(ByVal lMouseButton As Integer, ByVal lShift As Integer, ByVal lMouseX As Integer, ByVal lMouseY As Integer, ByRef bHandled As Boolean)
+        Public Shadows Event Deactivate(ByRef bHandled As Boolean)
+        Public Shadows Event MouseDown(ByVal lMouseButton As Integer, ByVal lShift As Integer, ByVal lMouseX As Integer, ByVal lMouseY As Integer, ByRef bHandled As Boolean)
+        Public Shadows Event MouseMove(ByVal lMouseButton As Integer, ByVal lShift As Integer, ByVal lMouseX As Integer, ByVal lMouseY As Integer, ByRef bHandled As Boolean)
+        Public Shadows Event MouseUp(ByVal lMouseButton As Integer, ByVal lShift As Integer, ByVal lMouseX As Integer, ByVal lMouseY As Integer, ByRef bHandled As Boolean)
         Public Event DblClick(ByVal lMouseButton As Integer, ByVal lShift As Integer, ByVal lMouseX As Integer, ByVal lMouseY As Integer, ByRef bHandled As Boolean)
 
-        Private _magnification As Double = 1.0
-
         ''' <summary>The zoom factor of the view.</summary>
-        Public Property Magnification As Double
+        Public Property Magnification As Double Implements IMcView.Magnification
             Get
-                Return _magnification
+                Return Display.Magnification
             End Get
             Set(ByVal value As Double)
-                _magnification = value
-                RaiseEvent PropertyChanged(mcViewPropertyDispID.mcViewPropZoom)
+                If value <= 0 OrElse value = Display.Magnification Then Return
+                Display.Magnification = value
+                Invalidate()
+                OnPropertyChanged(mcViewPropertyDispID.mcViewDispIDMagnification)
             End Set
         End Property
 
-        ''' <summary>Zoom mode flags of the view (bits 0-1: 1 = fit to the window).</summary>
-        Public Property AutoZoomMode As Integer
+        Private _zoomMode As mcAutoZoomMode
+
+        ''' <summary>Zoom mode flags of the view (fit to the window when set).</summary>
+        Public Property AutoZoomMode As mcAutoZoomMode
+            Get
+                Return _zoomMode
+            End Get
+            Set(ByVal value As mcAutoZoomMode)
+                If value = _zoomMode Then Return
+                _zoomMode = value
+                If (value And (mcAutoZoomMode.mcAutoZoomFill Or mcAutoZoomMode.mcAutoZoomEnabled)) <> 0 Then ZoomToFit()
+                OnPropertyChanged(mcViewPropertyDispID.mcViewDispIDAutoZoomMode)
+            End Set
+        End Property
+
+        ''' <summary>Zooms so that the whole image fits the view.</summary>
+        Protected Sub ZoomToFit()
+            If _image Is Nothing OrElse _image.Width <= 0 OrElse _image.Height <= 0 OrElse Width <= 0 OrElse Height <= 0 Then Return
+            Magnification = Math.Min(Width / _image.Width, Height / _image.Height)
+        End Sub
+
+        Protected Overrides Sub OnResize(ByVal e As EventArgs)
+            MyBase.OnResize(e)
+            If (_zoomMode And (mcAutoZoomMode.mcAutoZoomFill Or mcAutoZoomMode.mcAutoZoomEnabled)) <> 0 Then ZoomToFit()
+        End Sub
+
+        Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
+            If _image Is Nothing Then
+                e.Graphics.Clear(BackColor)
+                Return
+            End If
+            Using b As System.Drawing.Bitmap = Display.Render()
+                e.Graphics.DrawImage(b, 0, 0)
+            End Using
+        End Sub
+
+        Protected Sub RaiseViewMouse(ByVal kind As Integer, ByVal button As Integer, ByVal shift As Integer, ByVal x As Integer, ByVal y As Integer, ByRef handled As Boolean)
+            Select Case kind
+                Case 0
+                    RaiseEvent MouseDown(button, shift, x, y, handled)
+                Case 1
+                    RaiseEvent MouseMove(button, shift, x, y, handled)
+                Case 2
+                    RaiseEvent MouseUp(button, shift, x, y, handled)
+            End Select
+        End Sub
+
+        Private _pan As Integer, _scroll As Integer
+
+        ''' <summary>The image column at the left of the view.</summary>
+        Public Property Pan As Integer Implements IMcView.Pan
+            Get
+                Return _pan
+            End Get
+            Set(ByVal value As Integer)
+                _pan = value
+                OnPanScrollChanged()
+                OnPropertyChanged(mcViewPropertyDispID.mcViewDispIDPan)
+            End Set
+        End Property
+
+        ''' <summary>The image row at the top of the view.</summary>
+        Public Shadows Property Scroll As Integer Implements IMcView.Scroll
+            Get
+                Return _scroll
+            End Get
+            Set(ByVal value As Integer)
+                _scroll = value
+                OnPanScrollChanged()
+                OnPropertyChanged(mcViewPropertyDispID.mcViewDispIDScroll)
+            End Set
+        End Property
+
+        Protected Overridable Sub OnPanScrollChanged()
+            Invalidate()
+        End Sub
+
+        ''' <summary>Zooms to a magnification, keeping the image point at the view's centre there.</summary>
+        Public Sub SetCenteredMagnification(ByVal magnification As Double, Optional ByVal center As mcImagePtToCenter = mcImagePtToCenter.mcImagePtToCenterCurrent)
+            If magnification <= 0 Then Return
+            Dim old As Double = Me.Magnification
+            Dim cx As Double = _pan + Width / 2 / old, cy As Double = _scroll + Height / 2 / old
+            AutoZoomMode = mcAutoZoomMode.mcAutoZoomDisabled
+            Me.Magnification = magnification
+            _pan = CInt(Math.Max(0, cx - Width / 2 / magnification))
+            _scroll = CInt(Math.Max(0, cy - Height / 2 / magnification))
+            OnPanScrollChanged()
+        End Sub
+
+        ''' <summary>The size of the image as it is shown (zoomed).</summary>
+        Public ReadOnly Property ZoomedImageWidth As Integer
+            Get
+                Return If(_image Is Nothing, 0, CInt(_image.Width * Magnification))
+            End Get
+        End Property
+
+        Public ReadOnly Property ZoomedImageHeight As Integer
+            Get
+                Return If(_image Is Nothing, 0, CInt(_image.Height * Magnification))
+            End Get
+        End Property
+
+        Public Property EnableScrollBars As Boolean = True
+        ''' <summary>Whether the view follows the image's active frame.</summary>
+        Public Property TrackActiveFrame As Boolean = True
+        ''' <summary>What playing does at the end of the frames (0 loops).</summary>
+        Public Property SequenceEndBehavior As Integer
+
+        Private WithEvents _playTimer As System.Windows.Forms.Timer
+        Private _direction As McSequenceDirection = McSequenceDirection.displaySequenceStop
+        Private _frameRate As Double = 10
+        Private _frameRange As Object = -1
+
+        ''' <summary>Frames a second while playing.</summary>
+        Public Property SequenceFrameRate As Double
+            Get
+                Return _frameRate
+            End Get
+            Set(ByVal value As Double)
+                If value <= 0 Then Return
+                _frameRate = value
+                If _playTimer IsNot Nothing Then _playTimer.Interval = Math.Max(1, CInt(1000 / value))
+            End Set
+        End Property
+
+        ''' <summary>The frames played: -1 for all, or the frame indices (an array) to play through.</summary>
+        Public Property SequenceFrameRange As Object
+            Get
+                Return _frameRange
+            End Get
+            Set(ByVal value As Object)
+                _frameRange = value
+                OnPropertyChanged(mcViewPropertyDispID.VIEW_PROP_SEQUENCE_FRAME_RANGE)
+            End Set
+        End Property
+
+        ''' <summary>The direction the view plays in (stopped when not playing).</summary>
+        Public ReadOnly Property SequenceDirection As McSequenceDirection
+            Get
+                Return _direction
+            End Get
+        End Property
+
+        Private Function PlayedFrames() As List(Of Integer)
+            Dim n As Integer = If(_image Is Nothing, 0, _image.FrameCount)
+            Dim frames As New List(Of Integer)
+            If TypeOf _frameRange Is Array Then
+                For Each f As Object In CType(_frameRange, Array)
+                    If TypeOf f Is QuavoFen.IQL.ObjectManager.LONGRANGE Then
+                        Dim r As QuavoFen.IQL.ObjectManager.LONGRANGE = CType(f, QuavoFen.IQL.ObjectManager.LONGRANGE)
+                        For i As Integer = CInt(r.start) To CInt(r.end)
+                            If i >= 0 AndAlso i < n Then frames.Add(i)
+                        Next
+                    ElseIf IsNumeric(f) AndAlso CInt(f) >= 0 AndAlso CInt(f) < n Then
+                        frames.Add(CInt(f))
+                    End If
+                Next
+            End If
+            If frames.Count = 0 Then frames.AddRange(Enumerable.Range(0, n))
+            Return frames
+        End Function
+
+        ''' <summary>Shows the frame steps away among the played frames (wrapping round).</summary>
+        Private Sub StepBy(ByVal steps As Integer)
+            If _image Is Nothing OrElse _image.FrameCount = 0 Then Return
+            Dim frames As List(Of Integer) = PlayedFrames()
+            Dim pos As Integer = frames.IndexOf(_image.ActiveFrameIndex)
+            If pos < 0 Then pos = 0 Else pos = ((pos + steps) Mod frames.Count + frames.Count) Mod frames.Count
+            FrameToDisplay = frames(pos)
+            OnPropertyChanged(mcViewPropertyDispID.VIEW_PROP_SEQUENCE_ACTIVE_FRAME_TIME)
+        End Sub
+
+        Private Sub Play(ByVal direction As McSequenceDirection)
+            _direction = direction
+            If _playTimer Is Nothing Then _playTimer = New System.Windows.Forms.Timer()
+            _playTimer.Interval = Math.Max(1, CInt(1000 / _frameRate))
+            _playTimer.Start()
+            OnPropertyChanged(mcViewPropertyDispID.mcViewPropertyDispIDSequenceFrameTo)
+        End Sub
+
+        Private Sub _playTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles _playTimer.Tick
+            StepBy(If(_direction = McSequenceDirection.displaySequenceBackwardIter, -1, 1))
+        End Sub
+
+        Public Sub SequencePlayForward()
+            Play(McSequenceDirection.displaySequenceForwardIter)
+        End Sub
+
+        Public Sub SequencePlayBackward()
+            Play(McSequenceDirection.displaySequenceBackwardIter)
+        End Sub
+
+        ''' <summary>Plays forward at twice the rate.</summary>
+        Public Sub SequenceFastForward()
+            Play(McSequenceDirection.displaySequenceForwardIter)
+            _playTimer.Interval = Math.Max(1, CInt(500 / _frameRate))
+        End Sub
+
+        Public Sub SequencePause()
+            If _playTimer IsNot Nothing Then _playTimer.Stop()
+            _direction = McSequenceDirection.displaySequenceStop
+            OnPropertyChanged(mcViewPropertyDispID.mcViewPropertyDispIDSequenceFrameTo)
+        End Sub
+
+        Public Sub SequenceStepForward(Optional ByVal frames As Integer = 0)
+            StepBy(1)
+        End Sub
+
+        Public Sub SequenceStepBackward(Optional ByVal frames As Integer = 0)
+            StepBy(-1)
+        End Sub
+
+        ''' <summary>A point of the view in image coordinates.</summary>
+        Public Overridable Sub MapZoomedToImage(ByVal zoomed As QuavoFen.IQL.ObjectManager.LONGPOINT, ByRef image As QuavoFen.IQL.ObjectManager.SINGLEPOINT)
+            image.x = CSng(_pan + zoomed.x / Magnification)
+            image.y = CSng(_scroll + zoomed.y / Magnification)
+        End Sub
+        ''' <summary>A point of the view in image coordinates (rounded as the viewer does when asked).</summary>
+        Public Sub MapZoomedToImage(ByVal zoomed As QuavoFen.IQL.ObjectManager.LONGPOINT, ByRef image As QuavoFen.IQL.ObjectManager.SINGLEPOINT, ByVal clip As Boolean)
+            MapZoomedToImage(zoomed, image)
+        End Sub
+
+        ''' <summary>Points of the view in image coordinates.</summary>
+        Public Sub MapZoomedToImage(ByVal zoomed As QuavoFen.IQL.ObjectManager.LONGPOINT(), ByRef image As QuavoFen.IQL.ObjectManager.SINGLEPOINT())
+            ReDim image(zoomed.Length - 1)
+            For i As Integer = 0 To zoomed.Length - 1
+                MapZoomedToImage(zoomed(i), image(i))
+            Next
+        End Sub
     End Class
 
 End Namespace

@@ -9,5 +9,13 @@ Namespace QuavoFen.IQL.Display.Viewer
         mcAutoZoomModeFit = 1
         mcAutoZoomModeVeryFit = 2
         mcAutoZoomModeFitDoNotResize = 4
+        mcAutoZoomAll = 1
+        ZoomAndAlign = 8
+        ToCurrentBounds = 16
+        mcAutoZoomModeNoScaleUpFit = 32
+        mcAutoZoomModeDontScaleActiveImageToFit = 64
+        mcAutoZoomModeMask = 255
+        mcAutoZoomModeFill = 2
+        mcAutoZoomModeSquare = 128
     End Enum
 End Namespace

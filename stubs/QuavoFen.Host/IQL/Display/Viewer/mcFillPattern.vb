@@ -1,5 +1,5 @@
 ' Stand-in for the host's mcFillPattern enumeration (the values its callers name).
-Namespace QuavoFen.IQL.Display.Overlays
+Namespace QuavoFen.IQL.Display.Viewer
     Public Enum mcFillPattern
         MC_FILL_PATTERN_NONE = 0
         McFillPat_NONE = 1
