@@ -192,6 +192,58 @@ Public Class TilingViewTests
         Assert.Equal(New PointF(65, 25), At(Tile(doc, "left")))
     End Sub
 
+    ''' <summary>The image set that Result makes with the result type of that box checked in its menu.</summary>
+    Private Function ResultSet(ByVal resultType As String) As QuavoFen.IQL.Sets.McImageSet
+        Item(Of ButtonItem)("biResult").Popup()
+        Item(Of CheckBoxItem)(resultType).PerformClick()
+        Item(Of ButtonItem)("biResult").PerformClick()
+        Return _app.Engine.ImageSets.Last()
+    End Function
+
+    <Fact>
+    Public Sub TheSetResultHoldsTheTileImagesAsSites()
+        Dim doc As McTilingDocument = TwoTilesInARow()
+        Dim result As QuavoFen.IQL.Sets.McImageSet = ResultSet("cbiResultTypeSet")
+        Assert.Equal(doc.DisplayName, result.Name)
+        Assert.Equal({"left.png", "right.png"}, result.Sources.Select(Function(s) s.Image.Name))
+        Assert.Same(CType(Tile(doc, "right").UserData, McUserData).Image, result.Sources(1).Image)
+    End Sub
+
+    <Fact>
+    Public Sub TheSetCopyResultHoldsCopiesOfTheTiles()
+        Dim doc As McTilingDocument = TwoTilesInARow()
+        Dim right As McImage = CType(Tile(doc, "right").UserData, McUserData).Image
+        Dim copy As McImage = ResultSet("cbiResultTypeSetCopy").Sources(1).Image
+        Assert.NotSame(right, copy)
+        Assert.Equal(right.Frame(0).Pixels, copy.Frame(0).Pixels)
+    End Sub
+
+    <Fact>
+    Public Sub TheTiledSetResultCutsTheBlendedMosaicAtTheTiles()
+        For Each v As Integer In {100, 200}
+            Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "flat" & v & ".png")
+            Using b As New Bitmap(100, 100)
+                Using g As Graphics = Graphics.FromImage(b)
+                    g.Clear(Color.FromArgb(v, v, v))
+                End Using
+                b.Save(file, Imaging.ImageFormat.Png)
+            End Using
+            CType(_app.MainForm, QuavoFen.Start.MainWindow).OpenDocument(file)
+        Next
+        Dim doc As McTilingDocument = NewTiling()
+        Item(Of ButtonItem)("biAddAll").PerformClick()
+        Item(Of ButtonItem)("biRow").PerformClick()
+        Item(Of QuavoFen.Controls.Common.Vb.McUpDownItem)("udColumns").Value = 2
+        Item(Of QuavoFen.Controls.Common.Vb.McUpDownItem)("udGapX").Value = -50
+        Item(Of ButtonItem)("biResult").Popup()
+        Dim blending As ComboBoxItem = Item(Of ComboBoxItem)("cbiBlending")
+        blending.SelectedItem = blending.Items(1)
+        Assert.Equal(QuavoFen.IQL.Align.mcTileStitchingMethod.mcTileStitchingInterpolLinearBlend, doc.BlendingMethod)
+        Dim site As McFrame = ResultSet("cbiResultTypeSetTiled").Sources(1).Image.Frame(0)
+        Assert.InRange(CInt(site.GetPixel(10, 50).R), 101, 199)
+        Assert.Equal(200, CInt(site.GetPixel(90, 50).R))
+    End Sub
+
     <Fact>
     Public Sub TheResultIsCutToTheDrawnROI()
         Dim doc As McTilingDocument = TwoTilesInARow()

@@ -87,11 +87,11 @@ Public Class Apply
 	Private Sub Apply_Executed(ByVal sender As Object, ByVal e As System.EventArgs) _
 					Handles Me.Executed
 		' Blending and boundary settings go onto the tiling before ApplyBy so the stitch uses
-		' them. ROI is passed even when UseROI is false. DirectCast throws if the result is not an
-		' McImage.
+		' them. ROI is passed even when UseROI is false. The output is the result image; a set
+		' result (not an McImage) is shown by ApplyBy itself.
 		Me.m_Tiling.BlendingMethod = Me.BlendingMethod
 		Me.m_Tiling.Boundaries = Me.Boundaries
-		Me.Output.Value = DirectCast(Me.m_Tiling.ApplyBy(Me.UseROI, Me.ROI, False), McImage)
+		Me.Output.Value = TryCast(Me.m_Tiling.ApplyBy(Me.UseROI, Me.ROI, False), McImage)
 		Me.m_Tiling = Nothing
 	End Sub
 

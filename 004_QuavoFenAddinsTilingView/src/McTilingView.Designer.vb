@@ -318,7 +318,7 @@ Partial Class McTilingView
         Me.icResult.BeginGroup = True
         Me.icResult.LayoutOrientation = DevComponents.DotNetBar.eOrientation.Vertical
         Me.icResult.Name = "icResult"
-        Me.icResult.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.cbiBlending})
+        Me.icResult.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.cbiResultTypeImage, Me.cbiResultTypeSet, Me.cbiResultTypeSetCopy, Me.cbiResultTypeSetTiled, Me.cbiBlending})
         Me.icResult.TitleStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
         '
         'cbiBlending
