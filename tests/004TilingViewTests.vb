@@ -245,6 +245,24 @@ Public Class TilingViewTests
     End Sub
 
     <Fact>
+    Public Sub ASiteOfAnImageSetChosenInTheAddMenuBecomesATile()
+        TwoTilesInARow()
+        Dim tiles As QuavoFen.IQL.Sets.McImageSet = ResultSet("cbiResultTypeSetCopy")
+        ' The set's document, as the set controller (part 007) makes it.
+        _app.Documents.Add(New QuavoFen.Viewers.Set.SetDocument(_app, tiles))
+        Dim doc As McTilingDocument = NewTiling()
+        Dim add As ButtonItem = Item(Of ButtonItem)("biAdd")
+        add.Popup()
+        Dim setButton As ButtonItem = add.SubItems.OfType(Of ButtonItem)().First(Function(b) b.Text = tiles.Name)
+        setButton.Popup()
+        Dim siteButtons As List(Of ButtonItem) = setButton.SubItems(0).SubItems.OfType(Of ButtonItem)().ToList()
+        Assert.Equal({"left.png", "right.png"}, siteButtons.Select(Function(b) b.Text))
+        siteButtons(1).PerformClick()
+        Assert.Equal(1, doc.BitmapCount)
+        Assert.Same(tiles.Sources(1).Image, CType(CType(doc.GetGraphObjBitmaps()(0), McGraphObj).UserData, McUserData).Image)
+    End Sub
+
+    <Fact>
     Public Sub TheResultIsCutToTheDrawnROI()
         Dim doc As McTilingDocument = TwoTilesInARow()
         Item(Of ButtonItem)("biROIMode").PerformClick()
