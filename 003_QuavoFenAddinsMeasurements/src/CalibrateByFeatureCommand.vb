@@ -45,7 +45,7 @@ Public Class SetAsXAxisCommand
 
         ' The feature needs at least two points to define a line. Fewer points throw before any
         ' default is changed.
-        Dim gg = Nothing, n = m_sf.Features.GetFeaturePoints(m_sf.FeatureIndex, gg)
+        Dim gg = Nothing, n = m_sf.GetFeatures().GetFeaturePoints(m_sf.FeatureIndex, gg)
         If n < 2 Then Throw New Exception(LocalString("LineRequiredForCalibration"))
 
         ' The default name is set before the call, so it stays changed even if the call fails.

@@ -77,6 +77,9 @@ Public Module Globals
         TabChanged = 1 << 6
         ViewerSelChange = 1 << 7
         DataGridSelChange = 1 << 8
+        Overlay = 1 << 9
+        ecfIQRPropsChanged = 1 << 10
+        ecfMeasFeatureRefresh = 1 << 11
     End Enum
 
 

@@ -47,6 +47,23 @@ Partial Public Class McMMData
         sfdfParentFeature = 524288
         sfdfOverlayProperty = 1048576
         sfdfAll = -1
+        sfdfData = sfdfValue
+        sfdfClass = 1 << 21
+        sfdfColor = 1 << 22
+        sfdfStatistics = 1 << 23
+        sfdfCatGroupsSort = 1 << 24
+        sfdfFeatureBorderStyle = sfdfLineProperties
+        sfdfFeatureBorderWidth = sfdfLineProperties
+        sfdfFeaturePointShape = sfdfLineProperties
+        sfdfFeaturesSelect = sfdfSelectedSubFeatures
+        sfdfObjectsSelect = sfdfSelected
+        sfdfObjectsList = sfdfShownRows
+        sfdfMeasValues = sfdfValue
+        sfdfNeedsDisplayObj = 1 << 25
+        sfdfNeedsMMObj = 1 << 26
+        sfdfPolyFormatSet = 1 << 27
+        sfdfOverlayAdditional = 1 << 28
+        sfdfOverlayMisc = sfdfOverlayProperty
     End Enum
 
     ''' <summary>

@@ -68,7 +68,7 @@ Partial Public Class McMMData
             ' Passing False for the limit collects all selected polygon, triangle, oval and area
             ' subfeatures, not just the first three. It also requires more than one selection.
             If Not IsToolEnabled(McMeasurements.enumMMTypesButtons.mmtGrow, col, False) Then
-                Globals.MsgBox(LocalString(My.Resources.NoObjectsAreSelectedPleaseSelect2OrMoreObj), MsgBoxStyle.Exclamation, LocalString(My.Resources.DerivedMeasurements))
+                QuavoFen.IQL.Application.Globals.MsgBox(LocalString(My.Resources.NoObjectsAreSelectedPleaseSelect2OrMoreObj), MsgBoxStyle.Exclamation, LocalString(My.Resources.DerivedMeasurements))
                 Return Nothing
             End If
         End If
@@ -200,7 +200,7 @@ Partial Public Class McMMData
         Else
             bAutoSel = True
             If Not IsToolEnabled(McMeasurements.enumMMTypesButtons.mmtMerge, col, False) Then
-                Globals.MsgBox(LocalString(My.Resources.NoObjectsAreSelectedPleaseSelect2OrMoreObj), MsgBoxStyle.Exclamation, LocalString(My.Resources.DerivedMeasurements))
+                QuavoFen.IQL.Application.Globals.MsgBox(LocalString(My.Resources.NoObjectsAreSelectedPleaseSelect2OrMoreObj), MsgBoxStyle.Exclamation, LocalString(My.Resources.DerivedMeasurements))
                 Return Nothing
             End If
         End If

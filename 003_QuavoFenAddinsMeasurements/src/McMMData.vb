@@ -576,7 +576,7 @@ Partial Public Class McMMData
     ''' <summary>
     ''' Forty entries, indexes 0 to 39.
     ''' </summary>
-    Private m_EnabledTools(39) As Boolean
+    Private m_EnabledTools(McMeasurements.enumMMTypesButtons.mmtLast) As Boolean
 #End Region
 
     Friend m_Busy As Boolean

@@ -436,6 +436,7 @@ Public Class McMMOptions
 		mcmmslaExpand20 = 3
 		mcmmslaExpand30 = 4
 		mcmmslaAddBorder = 8
+		mcmmslaPilCol = 16
 	End Enum
 
 	Public Enum mcmmSeparationMethod

@@ -30,6 +30,7 @@ Public Class McMMSubFeature
         mcmmsffSelectable = 512
         mcmmsffDataHidden = 1024     ' The data is not included in averages, totals, etc
         mcmmsffDisplHidden = 2048    ' The display object is not shown in the image but the data is shown in the reports
+        mcmmsffEFPoint = 64
     End Enum
 
     ''' <summary>
@@ -46,6 +47,10 @@ Public Class McMMSubFeature
         mcmmsfAny = mcmmsfPoint Or mcmmsfLine Or mcmmsfRegion Or mcmmsfAngle Or mcmmsfBestFit
         mcmmsfCustom1 = 32
         mcmmsfCustom2 = 64
+        mcmmsfArea = mcmmsfRegion
+        mcmmsfPolygon = mcmmsfRegion
+        mcmmsfTriangle = 128
+        mcmmsfOvalEx = 256
     End Enum
 
     Private m_ContainerType As mcmmsfTypes

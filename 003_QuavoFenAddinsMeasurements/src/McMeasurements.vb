@@ -121,7 +121,25 @@ Public Class McMeasurements
       mmtGrow
       mmtShrink
       mmtIncrementalDistance
-      mmtLast = mmtIncrementalDistance
+      mmtLock
+      mmtCalibrate
+      mmtFilter
+      mmtPropagateTags
+      mmtUnDo
+      mmtRedo
+      mmtAttachTag
+      mmtRemoveAttachedTag
+      mmtName
+      mmtNewName
+      mmtMorpho
+      mmtWatershed
+      mmtDelete
+      mmtProperties
+      mmtMeasure
+      mmtPushApart
+      mmtInFill
+      mmtInFillObj
+      mmtLast = mmtInFillObj
    End Enum
 
    Public Enum enumMMTypes
@@ -148,6 +166,15 @@ Public Class McMeasurements
       mmttFirstPoint = 29
       mmttLastPoint = 30
       mmttCentroidPoint = 31
+      mmttSelect = 1
+      mmttSplit = 34
+      mmttStar = 40
+      mmttFlowPattern
+      mmttVelocity
+      mmttVelocityX
+      mmttVelocityY
+      mmttMagnitude
+      mmttDirection
    End Enum
 
    Public Enum enumMMSTypes
@@ -165,6 +192,7 @@ Public Class McMeasurements
       mmtsBestFitArc = 25
       mmtsEllipse = 32
       mmtsRectangle
+      mmstPoint = 1
    End Enum
    Public Enum enumMMSelTypes
       mcmmsfAddWithReset = 0 'Reset the current selection prior executing the add command

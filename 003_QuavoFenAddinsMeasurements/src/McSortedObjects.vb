@@ -108,13 +108,13 @@ Public Class McSortedObjects
                         ' a direction of 30 gives 60, or -30 for Horizontal.
                         Dim angle As Double = 0
                         If m_Options.ObjectOrientation <> SortedObjectImageOptions.eObjectOrientation.AsIs Then
-                            angle = 90 - mmfsubfeature.Meas(entryDirection)
+                            angle = 90 - mmfsubfeature.Value(entryDirection)
                             If m_Options.ObjectOrientation = SortedObjectImageOptions.eObjectOrientation.Horizontal Then
                                 angle = angle - 90
                             End If
                         End If
                         ssf = New SortedSf(mmfsubfeature, angle, imgFeatures)
-                        val = mmfsubfeature.Meas(meas)
+                        val = mmfsubfeature.Value(meas)
                         ' A non-numeric measurement gets value 0 and switches off sorting, so the
                         ' objects keep feature order.
                         If IsNumeric(val) Then
@@ -226,8 +226,9 @@ Public Class McSortedObjects
         SetBackground(sortImage, m_backCol)
         geomFlags = mcBlendControlFlags.mcBlendControl_UseAlphaChannel + mcBlendControlFlags.mcBlendControl_Aoi
 
-        ' Assigning _image hooks its Close event.
+        ' The image list tells when _image closes.
         _image = sortImage
+        AddHandler g_pApp.Images.Close, AddressOf _image_Close
         mcshims = _image.Op
         geom = GetGeom(_image)
 
@@ -383,6 +384,7 @@ Public Class McSortedObjects
         If Not Me.disposedValue Then
             m_ObjectsColl.Cleanup()
             m_MMData = Nothing
+            RemoveHandler g_pApp.Images.Close, AddressOf _image_Close
             _image = Nothing
             _view = Nothing
             mLocalEvents = Nothing
@@ -403,7 +405,8 @@ Public Class McSortedObjects
     ''' Unregisters from the measurement data before disposing, so the data no longer holds this
     ''' instance.
     ''' </summary>
-    Private Sub _image_Close(ByVal Image As McImage) Handles _image.Close
+    Private Sub _image_Close(ByVal Image As McImage)
+        If Image IsNot _image Then Exit Sub
         If (Not m_MMData Is Nothing) Then
             m_MMData.RemoveSortedObjects(Me)
         End If

@@ -31,4 +31,15 @@ Public Class MeasCollection
         Dim i As Integer = IndexOfMeas(name)
         If i >= 0 Then RemoveAt(i)
     End Sub
+
+    ''' <summary>The measurement types (point, line, region...) the entries of the name are kept for; an entry of index -1 is kept for every type.</summary>
+    Public Function TypesList(ByVal name As String) As List(Of MeasTypeIndex)
+        Dim res As New List(Of MeasTypeIndex)
+        For Each m As MeasEntry In Me
+            If m.CombinedName <> name AndAlso m.MeasDBName <> name Then Continue For
+            If m.Index < 0 Then Return [Enum].GetValues(GetType(MeasTypeIndex)).Cast(Of MeasTypeIndex)().ToList()
+            If Not res.Contains(CType(m.Index, MeasTypeIndex)) Then res.Add(CType(m.Index, MeasTypeIndex))
+        Next
+        Return res
+    End Function
 End Class

@@ -84,4 +84,11 @@ Public Class MeasEntry
     Public Overrides Function ToString() As String
         Return CombinedName
     End Function
+
+    ''' <summary>True when the measurement has more than one value per object (statistics over its values).</summary>
+    Public ReadOnly Property IsMultiDim As Boolean
+        Get
+            Return IsMultiDimensional()
+        End Get
+    End Property
 End Class

@@ -104,4 +104,5 @@ Public Enum eIncrDistType As Integer
 
     ShortestBidir = 3               'Experimental option
     DistanceMap = 4                 'Experimental option to measure every pixel
+    BaseToPerim = 5                 'From the base feature to the perimeter of the next
 End Enum

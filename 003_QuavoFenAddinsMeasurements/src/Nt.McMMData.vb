@@ -246,7 +246,7 @@ Partial Public Class McMMData
                             ' False.
                             bContinue = oMeasBS.SetProgress(i / iProgStep)
                             If bContinue Then
-                                Globals.MsgBox(LocalString("The process is canceled by user"))
+                                QuavoFen.IQL.Application.Globals.MsgBox(LocalString("The process is canceled by user"))
                                 oMeasBS.ShowProgressMeter = False
                                 oMeasBS = Nothing
                                 Exit Function
@@ -269,7 +269,7 @@ Partial Public Class McMMData
 
                     ' For a single-blob measurement, one value is read from the first sub-feature.
                     ' When it is an array, element i goes to row i.
-                    sf = Me(0).rawSubFeature(0)
+                    sf = Me(0)
 
 
                     Dim oVal As Object = sf.GetValueObject(meas)
@@ -283,7 +283,7 @@ Partial Public Class McMMData
                                 If oMeasBS IsNot Nothing Then
                                     bContinue = oMeasBS.SetProgress(i / iProgStep)
                                     If bContinue Then
-                                        Globals.MsgBox(LocalString("The process is canceled by user"))
+                                        QuavoFen.IQL.Application.Globals.MsgBox(LocalString("The process is canceled by user"))
                                         oMeasBS.ShowProgressMeter = False
                                         oMeasBS = Nothing
                                         Exit Function
@@ -306,7 +306,7 @@ Partial Public Class McMMData
                             If oMeasBS IsNot Nothing Then
                                 bContinue = oMeasBS.SetProgress(i / iProgStep)
                                 If bContinue Then
-                                    Globals.MsgBox(LocalString("The process is canceled by user"))
+                                    QuavoFen.IQL.Application.Globals.MsgBox(LocalString("The process is canceled by user"))
                                     oMeasBS.ShowProgressMeter = False
                                     oMeasBS = Nothing
                                     Exit Function

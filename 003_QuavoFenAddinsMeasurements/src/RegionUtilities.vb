@@ -266,4 +266,24 @@ Public Class CollectionSortedSf : Inherits List(Of SortedSf)
         Me.Clear()
     End Sub
 
+
+    ''' <summary>
+    ''' Reorients the object's outline in its destination rectangle: turned by 180 degrees, mirrored
+    ''' left to right, or transposed (x and y swapped about the rectangle's centre).
+    ''' </summary>
+    Public Sub OrientObject(ByVal orientOp As mcOrientType)
+        If _fOutlinePoints Is Nothing Then Return
+        Dim cx As Single = _DestRect.Left + _DestRect.Width / 2.0F
+        Dim cy As Single = _DestRect.Top + _DestRect.Height / 2.0F
+        For i As Integer = 0 To _fOutlinePoints.Length - 1
+            Dim x As Single = _fOutlinePoints(i).x, y As Single = _fOutlinePoints(i).y
+            Select Case orientOp
+                Case mcOrientType.mcOrientRot180 : x = 2 * cx - x : y = 2 * cy - y
+                Case mcOrientType.mcOrientXFlip : x = 2 * cx - x
+                Case mcOrientType.mcOrientTranspose : Dim t As Single = x : x = cx + (y - cy) : y = cy + (t - cx)
+            End Select
+            _fOutlinePoints(i).x = x
+            _fOutlinePoints(i).y = y
+        Next
+    End Sub
 End Class

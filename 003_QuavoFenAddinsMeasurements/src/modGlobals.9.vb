@@ -75,7 +75,7 @@ Partial Module modGlobals
             originTracking = System.Reflection.Assembly.LoadFrom(My.Application.Info.DirectoryPath & "\" & "QuavoFen.Addins.Tracking.dll")
 
             Dim opt As Object = Nothing
-            Dim doc = g_pApp.ActiveDocument
+            Dim doc As Object = g_pApp.ActiveDocument
             Dim instance As Object
             If doc IsNot Nothing AndAlso doc.GetType().Name = "McTrackingDocument" Then
                 opt = doc.Options

@@ -307,12 +307,12 @@ Err:
 
                 End If
 
-                GetMD = Img.MeasurementsData
+                GetMD = g_pApp.McObjects("MeasurementsData", g_pApp.McObject(Img))
 
             Else
                 If g_pApp.McObjects("MeasurementsData", _
                     g_pApp.McObject(Img)) IsNot Nothing Then
-                    GetMD = Img.MeasurementsData
+                    GetMD = g_pApp.McObjects("MeasurementsData", g_pApp.McObject(Img))
                 Else
                     GetMD = Nothing
                 End If

@@ -568,9 +568,9 @@ Namespace My.Resources
             End Get
         End Property
 
-        Friend ReadOnly Property MCBfMin() As String
+        Friend ReadOnly Property MCBfMin() As System.Drawing.Bitmap
             Get
-                Return ResourceManager.GetString("MCBfMin", resourceCulture)
+                Return CType(ResourceManager.GetObject("MCBfMin", resourceCulture), System.Drawing.Bitmap)
             End Get
         End Property
 
@@ -610,69 +610,69 @@ Namespace My.Resources
             End Get
         End Property
 
-        Friend ReadOnly Property McAnAngle() As String
+        Friend ReadOnly Property McAnAngle() As System.Drawing.Bitmap
             Get
-                Return ResourceManager.GetString("McAnAngle", resourceCulture)
+                Return CType(ResourceManager.GetObject("McAnAngle", resourceCulture), System.Drawing.Bitmap)
             End Get
         End Property
 
-        Friend ReadOnly Property McAnCenterX() As String
+        Friend ReadOnly Property McAnCenterX() As System.Drawing.Bitmap
             Get
-                Return ResourceManager.GetString("McAnCenterX", resourceCulture)
+                Return CType(ResourceManager.GetObject("McAnCenterX", resourceCulture), System.Drawing.Bitmap)
             End Get
         End Property
 
-        Friend ReadOnly Property McAnCenterY() As String
+        Friend ReadOnly Property McAnCenterY() As System.Drawing.Bitmap
             Get
-                Return ResourceManager.GetString("McAnCenterY", resourceCulture)
+                Return CType(ResourceManager.GetObject("McAnCenterY", resourceCulture), System.Drawing.Bitmap)
             End Get
         End Property
 
-        Friend ReadOnly Property McAnRadius() As String
+        Friend ReadOnly Property McAnRadius() As System.Drawing.Bitmap
             Get
-                Return ResourceManager.GetString("McAnRadius", resourceCulture)
+                Return CType(ResourceManager.GetObject("McAnRadius", resourceCulture), System.Drawing.Bitmap)
             End Get
         End Property
 
-        Friend ReadOnly Property McAnyClassName() As String
+        Friend ReadOnly Property McAnyClassName() As System.Drawing.Bitmap
             Get
-                Return ResourceManager.GetString("McAnyClassName", resourceCulture)
+                Return CType(ResourceManager.GetObject("McAnyClassName", resourceCulture), System.Drawing.Bitmap)
             End Get
         End Property
 
-        Friend ReadOnly Property McAnyParentName() As String
+        Friend ReadOnly Property McAnyParentName() As System.Drawing.Bitmap
             Get
-                Return ResourceManager.GetString("McAnyParentName", resourceCulture)
+                Return CType(ResourceManager.GetObject("McAnyParentName", resourceCulture), System.Drawing.Bitmap)
             End Get
         End Property
 
-        Friend ReadOnly Property McBfMax() As String
+        Friend ReadOnly Property McBfMax() As System.Drawing.Bitmap
             Get
-                Return ResourceManager.GetString("McBfMax", resourceCulture)
+                Return CType(ResourceManager.GetObject("McBfMax", resourceCulture), System.Drawing.Bitmap)
             End Get
         End Property
 
-        Friend ReadOnly Property McBfMean() As String
+        Friend ReadOnly Property McBfMean() As System.Drawing.Bitmap
             Get
-                Return ResourceManager.GetString("McBfMean", resourceCulture)
+                Return CType(ResourceManager.GetObject("McBfMean", resourceCulture), System.Drawing.Bitmap)
             End Get
         End Property
 
-        Friend ReadOnly Property McBfRMSE() As String
+        Friend ReadOnly Property McBfRMSE() As System.Drawing.Bitmap
             Get
-                Return ResourceManager.GetString("McBfRMSE", resourceCulture)
+                Return CType(ResourceManager.GetObject("McBfRMSE", resourceCulture), System.Drawing.Bitmap)
             End Get
         End Property
 
-        Friend ReadOnly Property McNoImage() As String
+        Friend ReadOnly Property McNoImage() As System.Drawing.Bitmap
             Get
-                Return ResourceManager.GetString("McNoImage", resourceCulture)
+                Return CType(ResourceManager.GetObject("McNoImage", resourceCulture), System.Drawing.Bitmap)
             End Get
         End Property
 
-        Friend ReadOnly Property McRgnPercentArea() As String
+        Friend ReadOnly Property McRgnPercentArea() As System.Drawing.Bitmap
             Get
-                Return ResourceManager.GetString("McRgnPercentArea", resourceCulture)
+                Return CType(ResourceManager.GetObject("McRgnPercentArea", resourceCulture), System.Drawing.Bitmap)
             End Get
         End Property
 

@@ -95,5 +95,30 @@ Namespace QuavoFen.Commands
             MyBase.OnExecuted(commandSource, e)
             If BaseObject IsNot Nothing Then ApplyProperties(BaseObject)
         End Sub
+
+        ''' <summary>True while the command takes its values from an object (setters then mark nothing).</summary>
+        Public Property IsLoading As Boolean
+
+        ''' <summary>Takes every property's value from the object; nothing is marked to set.</summary>
+        Public Sub ReadFromObject(ByVal fromObj As Object)
+            If fromObj Is Nothing Then Return
+            IsLoading = True
+            Try
+                For Each prop As P In [Enum].GetValues(GetType(P))
+                    ReadProperty(fromObj, prop)
+                Next
+            Finally
+                IsLoading = False
+            End Try
+            _propertiesToSet.Clear()
+        End Sub
+
+        ''' <summary>Whether any of the properties was set on this command.</summary>
+        Public Function IsActiveProperties(ByVal ParamArray props As P()) As Boolean
+            Return props.Any(Function(x) _propertiesToSet.Contains(x))
+        End Function
+
+        ''' <summary>The command this one stands in (an options command holding sub-options).</summary>
+        Public Property ParentObjectCommand As Object
     End Class
 End Namespace

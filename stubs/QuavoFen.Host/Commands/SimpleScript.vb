@@ -2,5 +2,8 @@
 Namespace QuavoFen.Commands
     Public Class SimpleScript
         Inherits QuavoFen.IQL.Application.McCommandExtended
+
+        ''' <summary>Whether the script's steps are kept for undo.</summary>
+        Public Property SaveUndoSteps As Boolean = True
     End Class
 End Namespace

@@ -1,5 +1,79 @@
 ' Stand-in for the host's ThresholdTool add-in: the intensity range tool of the count/size panel.
+' It keeps the segmentation classes (intensity ranges) of each image; AutoThreshold sets one class
+' from Otsu's threshold of the image (dark or bright objects).
 Namespace QuavoFen.Addins.ThresholdTool
     Public Class McThresholdTool
+        Public Shared ReadOnly Property Instance As New McThresholdTool()
+
+        Private ReadOnly _data As New Dictionary(Of QuavoFen.IQL.Engine.McImage, SegmentationData)
+
+        ''' <summary>Whether the tool's panel shows.</summary>
+        Public Property Visible As Boolean
+
+        Friend Sub SetClasses(ByVal image As QuavoFen.IQL.Engine.McImage, ByVal classes As List(Of SegmentationClass))
+            _data(image) = New SegmentationData With {.Classes = New List(Of SegmentationClass)(classes)}
+        End Sub
+
+        ''' <summary>The classes of the image (create: make one of the range 128-255 when it has none).</summary>
+        Public Function GetSegmentationData(ByVal image As QuavoFen.IQL.Engine.McImage, Optional ByVal create As Boolean = False) As SegmentationData
+            Dim d As SegmentationData = Nothing
+            If image Is Nothing Then Return Nothing
+            If Not _data.TryGetValue(image, d) AndAlso create Then
+                d = New SegmentationData()
+                d.Classes.Add(New SegmentationClass("Class 1", System.Drawing.Color.Red, {128, 255}))
+                _data(image) = d
+            End If
+            Return d
+        End Function
+
+        ''' <summary>How the image's intensities are read.</summary>
+        Public Function Interpretation(ByVal image As QuavoFen.IQL.Engine.McImage) As QuavoFen.IQL.Engine.mcInterpretation
+            Dim d As SegmentationData = GetSegmentationData(image)
+            Return If(d Is Nothing, CType(0, QuavoFen.IQL.Engine.mcInterpretation), d.Interpretation)
+        End Function
+
+        ''' <summary>The intensity range of the image's first class {low, high} (Nothing when it has none).</summary>
+        Public Function Thresholds(ByVal image As QuavoFen.IQL.Engine.McImage) As Object
+            Dim d As SegmentationData = GetSegmentationData(image)
+            If d Is Nothing OrElse d.Classes.Count = 0 Then Return Nothing
+            Return d.Classes(0).Thresholds
+        End Function
+
+        ''' <summary>Sets the image's class to the range above (bright) or below (dark) Otsu's threshold.</summary>
+        Public Sub AutoThreshold(ByVal image As QuavoFen.IQL.Engine.McImage, ByVal darkObjects As Boolean, Optional ByVal update As Boolean = True)
+            If image Is Nothing Then Return
+            Dim t As Integer = New QuavoFen.IQL.Operations.McHistogram(image).OtsuThreshold(0)
+            Dim range As Double() = If(darkObjects, New Double() {0, t}, New Double() {t + 1, 255})
+            Dim d As SegmentationData = GetSegmentationData(image, True)
+            d.Classes(0).Thresholds = range
+        End Sub
+
+        Public Sub Show(Optional ByVal style As Object = Nothing)
+            Visible = True
+        End Sub
+
+        Public Sub Hide()
+            Visible = False
+        End Sub
+
+        ''' <summary>Writes the image's ranges to settings ("Thresholds" = low;high|...).</summary>
+        Public Sub Save(ByVal settings As Object, ByVal image As QuavoFen.IQL.Engine.McImage)
+            Dim d As SegmentationData = GetSegmentationData(image)
+            If d Is Nothing Then Return
+            settings.Set("Thresholds", String.Join("|", d.Classes.Select(Function(c) String.Join(";", c.Thresholds.Select(Function(v) v.ToString(Globalization.CultureInfo.InvariantCulture))))))
+        End Sub
+
+        ''' <summary>Reads the ranges Save wrote into the image's classes.</summary>
+        Public Sub Load(ByVal settings As Object, ByVal image As QuavoFen.IQL.Engine.McImage)
+            Dim text As String = CStr(settings.Get("Thresholds", ""))
+            If String.IsNullOrEmpty(text) OrElse image Is Nothing Then Return
+            Dim d As New SegmentationData()
+            Dim i As Integer = 1
+            For Each part As String In text.Split("|"c)
+                d.Classes.Add(New SegmentationClass("Class " & i, System.Drawing.Color.Red, part.Split(";"c).Select(Function(v) Double.Parse(v, Globalization.CultureInfo.InvariantCulture)).ToArray()))
+                i += 1
+            Next
+            _data(image) = d
+        End Sub
     End Class
 End Namespace

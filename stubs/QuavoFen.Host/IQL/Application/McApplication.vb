@@ -242,7 +242,9 @@ Namespace QuavoFen.IQL.Application
 
         ''' <summary>The entry that stands for some data in the object manager (McObjects).</summary>
         Public Function McObject(ByVal data As Object) As IMcObject
-            Return McObjects.Find(data)
+            If data Is Nothing Then Return Nothing
+            ' Every object has an entry in the object manager (made at the first look-up).
+            Return If(McObjects.Find(data), McObjects.Add(data))
         End Function
 
         ''' <summary>Notices of the program's state (a command waiting for a file, failed), kept for the session.</summary>
@@ -377,6 +379,42 @@ Namespace QuavoFen.IQL.Application
                 Return _captureManager
             End Get
         End Property
+        ''' <summary>The settings of a module's own section (the module name is the section).</summary>
+        Public Function Settings(ByVal moduleName As String) As Interop.McSettings
+            Return Settings(moduleName, moduleName)
+        End Function
+
+        ''' <summary>The application's name (its title).</summary>
+        Public ReadOnly Property Name As String
+            Get
+                Return Title
+            End Get
+        End Property
+
+        ''' <summary>The data-collector providers the add-ins register (the measurement data and others).</summary>
+        Public ReadOnly Property DataProviders As New List(Of IMcDataProvider)
+
+        ''' <summary>The ThresholdTool add-in.</summary>
+        Public ReadOnly Property ThresholdTool As QuavoFen.Addins.ThresholdTool.McThresholdTool
+            Get
+                Return QuavoFen.Addins.ThresholdTool.McThresholdTool.Instance
+            End Get
+        End Property
+
+        ''' <summary>The panels (the same as Panels).</summary>
+        Public ReadOnly Property PanelsManager As McPanels
+            Get
+                Return Panels
+            End Get
+        End Property
+
+        ''' <summary>The script recorder.</summary>
+        Public ReadOnly Property Recorder As New McRecorder()
+
+        ''' <summary>A busy state with a cursor, a cancel flag and a text (as the old interface takes them).</summary>
+        Public Function SetBusyState(ByVal cursor As mcApplicationCursor, ByVal allowCancel As Boolean, Optional ByVal text As String = "") As McBusyState
+            Return New McBusyState() With {.Info = text}
+        End Function
     End Class
 
     ''' <summary>The add-ins that the application has connected, by ProgId or full class name.</summary>

@@ -187,13 +187,53 @@ Namespace QuavoFen.IQL.Application
             Return Instantiate()
         End Function
 
-        Public Function GetPropertyDescriptor(ByVal name As String) As PropertyDescriptor
-            Return TypeDescriptor.GetProperties(Me)(name)
+        Public Function GetPropertyDescriptor(ByVal name As String) As McPropertyDescriptor
+            Dim d As McPropertyDescriptor = Nothing
+            If Not _descriptors.TryGetValue(name, d) Then
+                Dim inner As PropertyDescriptor = TypeDescriptor.GetProperties(Me)(name)
+                If inner Is Nothing Then Return Nothing
+                d = New McPropertyDescriptor(inner)
+                _descriptors(name) = d
+            End If
+            Return d
         End Function
+
+        Private ReadOnly _descriptors As New Dictionary(Of String, McPropertyDescriptor)
 
         ''' <summary>Writes the command's parameters as script lines.</summary>
         Public Overridable Sub SaveParametersAsCode(ByVal writer As System.IO.TextWriter, ByVal tabs As String, Optional ByVal Flags As RecordingFlags = RecordingFlags.None)
         End Sub
+        ''' <summary>Whether running the command records it in the script being recorded.</summary>
+        Public Property IsRecordable As Boolean = True
+
+        ''' <summary>The script the command runs in (Nothing when run from the ribbon).</summary>
+        Public Property Script As McScript
+
+        ''' <summary>The registered command of the name (Nothing when none is).</summary>
+        Public Shared Function FromName(ByVal name As String) As McCommand
+            Dim app As McApplication = McApplication.ThisApplication
+            If app Is Nothing OrElse String.IsNullOrEmpty(name) OrElse Not app.Commands.Exists(name) Then Return Nothing
+            Return app.Commands(name)
+        End Function
+
+        Public Enum AssignVariablesAction
+            None = 0
+            SelectMethods = 1
+        End Enum
+
+        ''' <summary>Takes the values of the script's variables named by the command's arguments.</summary>
+        Public Sub AssignVariables(ByVal script As McScript, ByVal action As AssignVariablesAction)
+        End Sub
+
+        ''' <summary>The value as VB code (a string literal, a number, an enum member, True/False).</summary>
+        Public Function ValueToCodeString(ByVal value As Object, Optional ByVal flags As RecordingFlags = 0) As String
+            If value Is Nothing Then Return "Nothing"
+            If TypeOf value Is String Then Return """" & CStr(value).Replace("""", """""") & """"
+            If TypeOf value Is Boolean Then Return If(CBool(value), "True", "False")
+            If TypeOf value Is [Enum] Then Return value.GetType().Name & "." & value.ToString()
+            If TypeOf value Is IFormattable Then Return CType(value, IFormattable).ToString(Nothing, Globalization.CultureInfo.InvariantCulture)
+            Return value.ToString()
+        End Function
     End Class
 
     ''' <summary>The commands of the application, by name.</summary>
@@ -225,6 +265,7 @@ Namespace QuavoFen.IQL.Application
 
         ''' <summary>The commands recorded for the script, in order.</summary>
         Public ReadOnly Property Recorded As New List(Of McCommand)
+
     End Class
 
 End Namespace

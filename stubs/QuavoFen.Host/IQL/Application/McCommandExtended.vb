@@ -31,7 +31,6 @@ Namespace QuavoFen.IQL.Application
             End Get
         End Property
 
-        Public Property IsRecordable As Boolean = True
         Public Property Priority As TaskPriority = TaskPriority.Normal
         Public Property CanMergeProperties As Boolean = True
 
@@ -152,9 +151,18 @@ Namespace QuavoFen.IQL.Application
             Return TypeDescriptor.GetProperties(Me).Cast(Of PropertyDescriptor)().Where(Function(p) p.Attributes.OfType(Of CommandParameterAttribute)().Any() AndAlso Not p.IsReadOnly)
         End Function
 
-        Public Function GetPropertyDescriptor(ByVal name As String) As PropertyDescriptor
-            Return TypeDescriptor.GetProperties(Me)(name)
+        Public Function GetPropertyDescriptor(ByVal name As String) As McPropertyDescriptor
+            Dim d As McPropertyDescriptor = Nothing
+            If Not _descriptors.TryGetValue(name, d) Then
+                Dim inner As PropertyDescriptor = TypeDescriptor.GetProperties(Me)(name)
+                If inner Is Nothing Then Return Nothing
+                d = New McPropertyDescriptor(inner)
+                _descriptors(name) = d
+            End If
+            Return d
         End Function
+
+        Private ReadOnly _descriptors As New Dictionary(Of String, McPropertyDescriptor)
 
         ''' <summary>Writes the active parameters as lines of script code.</summary>
         Public Overridable Sub SaveParametersAsCode(ByVal writer As TextWriter, ByVal tabs As String, Optional ByVal Flags As RecordingFlags = 0)
@@ -194,6 +202,52 @@ Namespace QuavoFen.IQL.Application
             Return CodeLiteral(value)
         End Function
 
+
+        ''' <summary>The input argument property of the name.</summary>
+        Public Function GetInputArgument(ByVal name As String) As McCommandInputArgument
+            Return TryCast(Me.GetType().GetProperty(name)?.GetValue(Me, Nothing), McCommandInputArgument)
+        End Function
+
+        ''' <summary>The output argument property of the name.</summary>
+        Public Function GetOutputArgument(ByVal name As String) As McCommandOutputArgument
+            Return TryCast(Me.GetType().GetProperty(name)?.GetValue(Me, Nothing), McCommandOutputArgument)
+        End Function
+
+        ''' <summary>Whether the command runs with the user (not from a script).</summary>
+        Public ReadOnly Property IsInteractive As Boolean
+            Get
+                Return Interactive AndAlso Script Is Nothing
+            End Get
+        End Property
+
+        ''' <summary>True while the command waits for the user's drawing.</summary>
+        Public Property IsInteracting As Boolean
+
+        ''' <summary>Whether the input is filtered to the types the command takes.</summary>
+        Public Property FilterInput As Boolean
+
+        ''' <summary>The file of the assembly that holds the command (for the script's references).</summary>
+        Public ReadOnly Property AssemblyName As String
+            Get
+                Return System.IO.Path.GetFileName(Me.GetType().Assembly.Location)
+            End Get
+        End Property
+
+        ''' <summary>Sets properties from a parameter of Name='value' (or "value") pairs.</summary>
+        Protected Sub ParseCommandParameters(ByVal parameter As Object)
+            For Each m As System.Text.RegularExpressions.Match In System.Text.RegularExpressions.Regex.Matches(CStr(parameter), "(\w+)\s*=\s*(['""])(.*?)\2")
+                Dim pi As System.Reflection.PropertyInfo = Me.GetType().GetProperty(m.Groups(1).Value)
+                If pi Is Nothing OrElse Not pi.CanWrite Then Continue For
+                Dim text As String = m.Groups(3).Value
+                Dim t As Type = pi.PropertyType
+                Dim v As Object = If(t.IsEnum, [Enum].Parse(t, text, True), Convert.ChangeType(text, t, Globalization.CultureInfo.InvariantCulture))
+                pi.SetValue(Me, v, Nothing)
+            Next
+        End Sub
+
+        ''' <summary>Shows the ribbon tab of the command (the start's main window shows its tabs side by side).</summary>
+        Protected Sub SelectRibbonTab(ByVal command As McCommand)
+        End Sub
     End Class
 
 End Namespace

@@ -19,5 +19,8 @@ Namespace QuavoFen.IQL.Application
                 _value = value
             End Set
         End Property
+
+        ''' <summary>The script variable the argument takes its value from (Nothing: none).</summary>
+        Public Property Variable As Object
     End Class
 End Namespace

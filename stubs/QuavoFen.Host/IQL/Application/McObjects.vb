@@ -7,6 +7,11 @@ Namespace QuavoFen.IQL.Application
             Implements IMcObject
             Public Property Name As String Implements IMcObject.Name
             Public Property Data As Object Implements IMcObject.Data
+            Public Property Owner As McObjects
+
+            Public Sub KillObjectAndChildren() Implements IMcObject.KillObjectAndChildren
+                If Owner IsNot Nothing Then Owner.Kill(Me)
+            End Sub
         End Class
 
         Public ReadOnly Property Count As Integer
@@ -16,7 +21,7 @@ Namespace QuavoFen.IQL.Application
         End Property
 
         Public Function Add(ByVal data As Object, Optional ByVal name As String = "") As IMcObject
-            Dim e As New Entry With {.Data = data, .Name = If(String.IsNullOrEmpty(name), data.GetType().Name, name)}
+            Dim e As New Entry With {.Data = data, .Name = If(String.IsNullOrEmpty(name), data.GetType().Name, name), .Owner = Me}
             _items.Add(e)
             Return e
         End Function
@@ -43,6 +48,26 @@ Namespace QuavoFen.IQL.Application
         ''' <summary>Attaches data of a name to an object's entry.</summary>
         Public Sub Attach(ByVal name As String, ByVal owner As Object, ByVal data As Object)
             _attached(Tuple.Create(name, owner)) = data
+        End Sub
+
+        ''' <summary>
+        ''' Adds data of a name attached to an owner's entry (the old form: type, name, class, data,
+        ''' owner, flags). An operator attached to an image's entry is attached to the image.
+        ''' </summary>
+        Public Function Add(ByVal type As QuavoFen.IQL.ObjectManager.mcobjTypeEnum, ByVal name As String, ByVal className As Object, ByVal data As Object, ByVal owner As Object, Optional ByVal flags As Integer = 0) As IMcObject
+            Attach(name, owner, data)
+            Dim ownerEntry As IMcObject = TryCast(owner, IMcObject)
+            Dim op As QuavoFen.IQL.Framework.McOperator = TryCast(data, QuavoFen.IQL.Framework.McOperator)
+            If op IsNot Nothing AndAlso ownerEntry IsNot Nothing AndAlso TypeOf ownerEntry.Data Is QuavoFen.IQL.Engine.McImage Then op.Attach(CType(ownerEntry.Data, QuavoFen.IQL.Engine.McImage))
+            Return Add(data, name)
+        End Function
+
+        ''' <summary>Removes an entry and what is attached to it.</summary>
+        Friend Sub Kill(ByVal entry As IMcObject)
+            _items.Remove(entry)
+            For Each k In _attached.Keys.Where(Function(x) x.Item2 Is entry).ToList()
+                _attached.Remove(k)
+            Next
         End Sub
     End Class
 End Namespace

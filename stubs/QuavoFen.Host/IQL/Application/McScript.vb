@@ -7,5 +7,8 @@ Namespace QuavoFen.IQL.Application
             If Not _variables.ContainsKey(scope) Then _variables(scope) = New McVariables()
             Return _variables(scope)
         End Function
+
+        ''' <summary>The priority scripts run at by default (Normal: 0).</summary>
+        Public Shared Property DefaultPriority As TaskPriority
     End Class
 End Namespace

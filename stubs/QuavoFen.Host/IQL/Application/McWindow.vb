@@ -112,5 +112,19 @@ Namespace QuavoFen.IQL.Application
 
         ''' <summary>The window's right-click menu over the image.</summary>
         Public ReadOnly Property WorkspaceMenu As New Interop.McCommandBarPopup()
+
+        ''' <summary>The image view of the window (the same as ImageView).</summary>
+        Public ReadOnly Property View As QuavoFen.IQL.Display.Viewer.McView
+            Get
+                Return ImageView
+            End Get
+        End Property
+
+        ''' <summary>The window's title.</summary>
+        Public ReadOnly Property Caption As String
+            Get
+                Return Name
+            End Get
+        End Property
     End Class
 End Namespace

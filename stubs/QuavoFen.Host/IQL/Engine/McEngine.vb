@@ -25,7 +25,7 @@ Namespace QuavoFen.IQL.Engine
             Throw New ArgumentException("No engine class " & className)
         End Function
 
-        Private ReadOnly _operators As New List(Of McObject)
+        Private ReadOnly _operators As New List(Of QuavoFen.IQL.ObjectManager.McObject)
 
         ''' <summary>Makes an operator of the class (McGraphOverlay) under a name, for a target object (Type.Missing: none).</summary>
         Public Function CreateOperator(ByVal className As String, Optional ByVal target As Object = Nothing, Optional ByVal name As String = "") As Object
@@ -33,21 +33,24 @@ Namespace QuavoFen.IQL.Engine
             If className = "McGraphOverlay" Then o = New QuavoFen.IQL.Display.Overlays.McGraphOverlay(name, TryCast(target, McImage))
             If className = "McHistogram" Then Return New QuavoFen.IQL.Operations.McHistogram(TryCast(target, McImage))
             If o Is Nothing Then Throw New ArgumentException("No engine operator class " & className)
-            _operators.Add(New McObject(o, name, If(TypeOf target Is System.Reflection.Missing, Nothing, target)))
+            _operators.Add(New QuavoFen.IQL.ObjectManager.McObject(o, name, If(TypeOf target Is System.Reflection.Missing, Nothing, target)))
             Return o
         End Function
 
         ''' <summary>The engine object of a value (an image).</summary>
-        Public Function McObject(ByVal value As Object) As McObject
-            Return New McObject(value, "", Nothing)
+        Public Function McObject(ByVal value As Object) As QuavoFen.IQL.ObjectManager.McObject
+            Return New QuavoFen.IQL.ObjectManager.McObject(value, "", Nothing)
         End Function
 
         ''' <summary>The operator of that name made for the object's value or for no target, or Nothing.</summary>
-        Public Function McObjects(ByVal name As String, ByVal parent As McObject) As McObject
+        Public Function McObjects(ByVal name As String, ByVal parent As QuavoFen.IQL.ObjectManager.McObject) As QuavoFen.IQL.ObjectManager.McObject
             Dim v As Object = If(parent Is Nothing, Nothing, parent.Value)
             Return _operators.FirstOrDefault(Function(o) o.Name = name AndAlso (o.Target Is Nothing OrElse o.Target Is v))
         End Function
 
         Public Property ActiveImage As McImage
+
+        ''' <summary>The engine's intensity calibrations.</summary>
+        Public ReadOnly Property IntensityCalibs As New QuavoFen.IQL.Calibrations.McIntensityCalibs()
     End Class
 End Namespace

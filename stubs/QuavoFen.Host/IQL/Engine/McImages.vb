@@ -13,15 +13,6 @@ Namespace QuavoFen.IQL.Engine
         ''' <summary>The shared file stream: its format and attributes apply to the next Open.</summary>
         Public ReadOnly Property File As New IO.McStream()
 
-        ''' <summary>Opens an image file (PNG, TIFF, BMP, JPEG; every page a frame; raw through the "flf" format) as a new image.</summary>
-        Public Function Open(ByVal fileName As String, Optional ByVal flags As mcImageCreateFlags = 0) As McImage
-            Dim im As McImage = File.Read(fileName)
-            Add(im)
-            ' An opened image is a document of the application.
-            If QuavoFen.IQL.Application.McApplication.ThisApplication IsNot Nothing Then QuavoFen.IQL.Application.McApplication.ThisApplication.Documents.Add(im)
-            Return im
-        End Function
-
         Public Sub OnPropertyChanged(ByVal image As McImage, ByVal iProperty As Integer)
             RaiseEvent PropertyChanged(image, iProperty)
         End Sub
@@ -45,6 +36,30 @@ Namespace QuavoFen.IQL.Engine
             Dim im As McImage = Me(index)
             MyBase.RemoveItem(index)
             RaiseEvent Close(im)
+        End Sub
+        ''' <summary>An image window became active or inactive.</summary>
+        Public Event Activate(ByVal Image As McImage)
+        Public Event Deactivate(ByVal Image As McImage)
+        ''' <summary>An image was read from or is written to a file stream (its format and tags).</summary>
+        Public Event Open(ByVal Image As McImage, ByVal Stream As Object, ByVal CreationFlags As Integer)
+        Public Event Save(ByVal Image As McImage, ByVal Stream As Object)
+        ''' <summary>An image's pixels or features changed (Frame: the frame changed, Nothing: all).</summary>
+        Public Event ImageChanged(ByVal Image As McImage, ByVal Frame As IMcFrame)
+
+        Public Sub OnActivate(ByVal image As McImage, ByVal active As Boolean)
+            If active Then RaiseEvent Activate(image) Else RaiseEvent Deactivate(image)
+        End Sub
+
+        Public Sub OnOpen(ByVal image As McImage, ByVal stream As Object, ByVal creationFlags As Integer)
+            RaiseEvent Open(image, stream, creationFlags)
+        End Sub
+
+        Public Sub OnSave(ByVal image As McImage, ByVal stream As Object)
+            RaiseEvent Save(image, stream)
+        End Sub
+
+        Public Sub OnImageChanged(ByVal image As McImage, ByVal frame As IMcFrame)
+            RaiseEvent ImageChanged(image, frame)
         End Sub
     End Class
 End Namespace

@@ -5,6 +5,7 @@ Imports System.Drawing
 
 Namespace QuavoFen.IQL.Features
     Public Class McThreshold
+        Implements IMcThreshold
         Private ReadOnly _owner As McFeatures
         Private _range As Double() = {128, 255}
 
@@ -12,7 +13,7 @@ Namespace QuavoFen.IQL.Features
             _owner = owner
         End Sub
 
-        Public Property AutoFindPhase As mcFindPhase = mcFindPhase.mcFindPhaseBright
+        Public Property AutoFindPhase As mcFindPhase = mcFindPhase.mcFindPhaseBright Implements IMcThreshold.AutoFindPhase
         Public Property Interpretation As Object
         Public Property Smoothing As Integer
 
@@ -24,7 +25,7 @@ Namespace QuavoFen.IQL.Features
         End Property
 
         ''' <summary>The intensity range {low, high}; an index 0 or 1 reads or writes one end.</summary>
-        Public Property IntensityRange(Optional ByVal index As Integer = -1) As Object
+        Public Property IntensityRange(Optional ByVal index As Integer = -1) As Object Implements IMcThreshold.IntensityRange
             Get
                 If index >= 0 Then Return _range(index)
                 Return _range.Clone()

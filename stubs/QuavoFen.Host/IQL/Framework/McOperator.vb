@@ -33,5 +33,14 @@ Namespace QuavoFen.IQL.Framework
             _image = image
             If wasAttached Then RaiseEvent ParentChanged() Else RaiseEvent Connect()
         End Sub
+
+        ''' <summary>The object the operator is attached to, as a type (Nothing when it is another).</summary>
+        Public Function GetParent(Of T As Class)() As T
+            Return TryCast(Parent, T)
+        End Function
+
+        Public Function GetParent() As Object
+            Return Parent
+        End Function
     End Class
 End Namespace

@@ -7,7 +7,7 @@ Namespace QuavoFen.IQL.ObjectManager
         Function McBasicStatistics(ByVal values As Object) As BASIC_STATISTICS
         Function McOpSelect(ByVal values As Object, ByVal indexes As Object) As Object
         Function McCStr(ByVal text As String) As String
-        Function McToText(ByVal values As Object, ByVal format As String, ByVal ParamArray separators() As Object) As QuavoFen.IQL.Engine.McObject
+        Function McToText(ByVal values As Object, ByVal format As String, ByVal ParamArray separators() As Object) As QuavoFen.IQL.ObjectManager.McObject
         Sub McFromText(ByVal text As String, ByRef values As Object)
     End Interface
 End Namespace

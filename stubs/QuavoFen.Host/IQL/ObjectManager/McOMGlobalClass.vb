@@ -76,10 +76,10 @@ Namespace QuavoFen.IQL.ObjectManager
         ''' The numbers of the values as text, each in the C format given ("%g": shortest form),
         ''' joined by the last separator.
         ''' </summary>
-        Public Function McToText(ByVal values As Object, ByVal format As String, ByVal ParamArray separators() As Object) As QuavoFen.IQL.Engine.McObject Implements McOMGlobal.McToText
+        Public Function McToText(ByVal values As Object, ByVal format As String, ByVal ParamArray separators() As Object) As QuavoFen.IQL.ObjectManager.McObject Implements McOMGlobal.McToText
             Dim sep As String = If(separators IsNot Nothing AndAlso separators.Length > 0, CStr(separators(separators.Length - 1)), " ")
             Dim text As String = String.Join(sep, Flatten(values).Select(Function(v) v.ToString("R", CultureInfo.InvariantCulture)))
-            Return New QuavoFen.IQL.Engine.McObject(text, "Text", values)
+            Return New QuavoFen.IQL.ObjectManager.McObject(text, "Text", values)
         End Function
 
         ''' <summary>The numbers in a text (separated by blanks, commas or semicolons), as a Double array.</summary>

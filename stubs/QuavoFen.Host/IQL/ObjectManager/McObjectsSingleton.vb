@@ -4,8 +4,8 @@ Namespace QuavoFen.IQL.ObjectManager
     Public Class McObjectsSingleton
         Public Const ApplicationTag As Integer = 20001
 
-        Public Function LookupByTagNumber(ByVal tag As Integer) As QuavoFen.IQL.Engine.McObject
-            If tag = ApplicationTag Then Return New QuavoFen.IQL.Engine.McObject(QuavoFen.IQL.Application.McApplication.ThisApplication, "Application", Nothing)
+        Public Function LookupByTagNumber(ByVal tag As Integer) As QuavoFen.IQL.ObjectManager.McObject
+            If tag = ApplicationTag Then Return New QuavoFen.IQL.ObjectManager.McObject(QuavoFen.IQL.Application.McApplication.ThisApplication, "Application", Nothing)
             Return Nothing
         End Function
     End Class

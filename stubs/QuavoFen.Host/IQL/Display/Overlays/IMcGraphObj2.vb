@@ -11,5 +11,6 @@ Namespace QuavoFen.IQL.Display.Overlays
         Sub GetCenter(ByRef x As Single, ByRef y As Single)
         Sub GetPoints(ByVal which As Integer, ByRef points() As LONGPOINT)
         Sub SetHandle(ByVal handle As Integer, ByVal x As Single, ByVal y As Single, Optional ByVal snap As Boolean = False, Optional ByVal notify As Boolean = False)
+        Property Layer As Integer
     End Interface
 End Namespace

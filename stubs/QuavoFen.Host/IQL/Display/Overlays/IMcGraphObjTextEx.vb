@@ -2,5 +2,8 @@
 Namespace QuavoFen.IQL.Display.Overlays
     Public Interface IMcGraphObjTextEx
         Property TextControlFlags(ByVal mask As mcGraphObjTextControlFlags) As mcGraphObjTextControlFlags
+        Property BoxRounding As Integer
+        Property ShadowColor As Integer
+        Property ShadowOffsetXY As Object
     End Interface
 End Namespace

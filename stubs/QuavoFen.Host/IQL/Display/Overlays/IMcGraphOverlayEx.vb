@@ -2,5 +2,6 @@
 Namespace QuavoFen.IQL.Display.Overlays
     Public Interface IMcGraphOverlayEx
         Property OptionFlags(ByVal mask As McGraphOverlayOptionFlags) As McGraphOverlayOptionFlags
+        Property SelectedLabelHandling(ByVal mask As mcGraphOverlaySelectedLabelHandling) As mcGraphOverlaySelectedLabelHandling
     End Interface
 End Namespace

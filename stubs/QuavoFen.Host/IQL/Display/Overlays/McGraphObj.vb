@@ -24,7 +24,7 @@ Namespace QuavoFen.IQL.Display.Overlays
         End Property
 
         Public Property UserData As Object Implements IMcGraphObj2.UserData
-        Public Property Layer As Integer
+        Public Property Layer As Integer Implements IMcGraphObj2.Layer
         Public Property Square As Boolean
         Public Property FillStyle As mcGraphObjFillStyle Implements IMcGraphObjRect2.FillStyle
         Public Property BorderColor As Integer = &HFFFF Implements IMcGraphObjRect2.BorderColor
@@ -270,5 +270,15 @@ Namespace QuavoFen.IQL.Display.Overlays
             BorderWidth = t.BorderWidth
             Style(mcGraphObjStyle.mcGraphObjStyleAll) = t.Style(mcGraphObjStyle.mcGraphObjStyleAll)
         End Sub
+
+        ''' <summary>The position (the near corner) of the object.</summary>
+        Public Sub GetPosition(ByRef x As Single, ByRef y As Single)
+            x = L : y = T
+        End Sub
+
+        ''' <summary>Whether the object's bounds meet the rectangle.</summary>
+        Public Function Intersects(ByVal left As Single, ByVal top As Single, ByVal right As Single, ByVal bottom As Single) As Boolean
+            Return Bounds.IntersectsWith(RectangleF.FromLTRB(Math.Min(left, right), Math.Min(top, bottom), Math.Max(left, right), Math.Max(top, bottom)))
+        End Function
     End Class
 End Namespace

@@ -39,5 +39,17 @@ Namespace QuavoFen.IQL.Display.Overlays
             End If
             If ShowRectangle OrElse Selected Then MyBase.Draw(g)
         End Sub
+
+        Private _palette As Object
+
+        ''' <summary>The bitmap's palette (the argument says whether it applies to the display; one palette here).</summary>
+        Public Property Palette(ByVal display As Boolean) As Object
+            Get
+                Return _palette
+            End Get
+            Set(ByVal value As Object)
+                _palette = value
+            End Set
+        End Property
     End Class
 End Namespace

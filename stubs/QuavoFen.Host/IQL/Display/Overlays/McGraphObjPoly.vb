@@ -38,5 +38,22 @@ Namespace QuavoFen.IQL.Display.Overlays
                 g.DrawLines(p, Points.ToArray())
             End Using
         End Sub
+
+        ''' <summary>Whether the last point joins the first (a polygon).</summary>
+        Public Property Closed As Boolean
+
+        Public ReadOnly Property PointCount As Integer
+            Get
+                Return Points.Count
+            End Get
+        End Property
+
+        ''' <summary>Appends points.</summary>
+        Public Sub AddPoints(ByVal pts As QuavoFen.IQL.ObjectManager.SINGLEPOINT())
+            For Each p As QuavoFen.IQL.ObjectManager.SINGLEPOINT In pts
+                Points.Add(New PointF(p.x, p.y))
+            Next
+            Overlay?.Changed()
+        End Sub
     End Class
 End Namespace

@@ -44,5 +44,9 @@ Namespace QuavoFen.IQL.Display.Overlays
                 _flags = (_flags And Not mask) Or (value And mask)
             End Set
         End Property
+
+        Public Property BoxRounding As Integer Implements IMcGraphObjTextEx.BoxRounding
+        Public Property ShadowColor As Integer Implements IMcGraphObjTextEx.ShadowColor
+        Public Property ShadowOffsetXY As Object Implements IMcGraphObjTextEx.ShadowOffsetXY
     End Class
 End Namespace

@@ -74,6 +74,12 @@ Namespace QuavoFen.IQL.Display.Overlays
                 Case "McGraphObjGroup" : Return New McGraphObjGroup()
                 Case "McGraphObjPoly" : Return New McGraphObjPoly()
                 Case "McGraphObjText" : Return New McGraphObjText()
+                Case "McGraphObjPoint" : Return New McGraphObjPoint()
+                Case "McGraphObjEllipse" : Return New McGraphObjEllipse()
+                Case "McGraphObjCircle" : Return New McGraphObjCircle()
+                Case "McGraphObjLine" : Return New McGraphObjPoly()
+                Case "McGraphObjRRect" : Return New McGraphObjRect()
+                Case "McGraphObj" : Return New McGraphObj()
             End Select
             Throw New ArgumentException("No graphic object class " & className)
         End Function
@@ -226,6 +232,37 @@ Namespace QuavoFen.IQL.Display.Overlays
             End Property
 
             Public ReadOnly Property ToolClassName As String Implements IMcGraphToolServer.ToolClassName
+
+            Public ReadOnly Property ActiveClassName As String Implements IMcGraphToolServer.ActiveClassName
+                Get
+                    Return _overlay.ToolClass
+                End Get
+            End Property
+
+            Private _flags As Integer
+            Private ReadOnly _data As New Dictionary(Of Integer, Object)
+
+            ''' <summary>Setting -1 (or a mask) selects the command; reading a mask tells which of its bits are set.</summary>
+            Public Property CommandFlags(ByVal mask As Integer) As Integer Implements IMcGraphToolServer.CommandFlags
+                Get
+                    Return _flags And mask
+                End Get
+                Set(ByVal value As Integer)
+                    _flags = (_flags And Not mask) Or (value And mask)
+                End Set
+            End Property
+
+            ''' <summary>The data of the selected command (what was last given for it).</summary>
+            Public Property CommandData As Object Implements IMcGraphToolServer.CommandData
+                Get
+                    Dim v As Object = Nothing
+                    _data.TryGetValue(_flags, v)
+                    Return v
+                End Get
+                Set(ByVal value As Object)
+                    _data(_flags) = value
+                End Set
+            End Property
         End Class
 
         ''' <summary>A user selected an object (a click with the selection tool).</summary>
@@ -351,5 +388,56 @@ Namespace QuavoFen.IQL.Display.Overlays
             Next
         End Sub
 #End Region
+
+        ''' <summary>The template of a class by id (the one template a class has here).</summary>
+        Public ReadOnly Property Template(ByVal className As String, Optional ByVal id As Integer = 0, Optional ByVal selection As mcGraphOverlayTemplateSelection = 0) As McGraphObj
+            Get
+                Return Template(className)
+            End Get
+        End Property
+
+        Public Sub SetEnumFilter(ByVal what As McGraphOverlayEnumWhat, ByVal className As String)
+            SetEnumFilter(what, className, -1)
+        End Sub
+
+        ''' <summary>Moves the selected objects by dx, dy.</summary>
+        Public Sub MoveSelectedObjects(ByVal dx As Single, ByVal dy As Single, Optional ByVal snap As Boolean = False, Optional ByVal notify As Boolean = False)
+            For Each o As McGraphObj In Objects.Where(Function(x) x.Selected).ToList()
+                Dim x0 As Single, y0 As Single
+                o.GetPosition(x0, y0)
+                o.SetPosition(x0 + dx, y0 + dy, snap, notify)
+            Next
+            Changed()
+        End Sub
+
+        ''' <summary>The n-th selected object.</summary>
+        Public ReadOnly Property SelectedGraphObj(ByVal index As Integer) As McGraphObj
+            Get
+                Return Objects.Where(Function(o) o.Selected).ElementAt(index)
+            End Get
+        End Property
+
+        ''' <summary>The topmost object under a point (Nothing when none is).</summary>
+        Default Public ReadOnly Property Item(ByVal point As QuavoFen.IQL.ObjectManager.SINGLEPOINT) As McGraphObj
+            Get
+                For i As Integer = Objects.Count - 1 To 0 Step -1
+                    If Objects(i).Intersects(point.x - 2, point.y - 2, point.x + 2, point.y + 2) Then Return Objects(i)
+                Next
+                Return Nothing
+            End Get
+        End Property
+
+        Private ReadOnly _labelHandling As New Dictionary(Of Integer, Integer)
+
+        Public Property SelectedLabelHandling(ByVal mask As mcGraphOverlaySelectedLabelHandling) As mcGraphOverlaySelectedLabelHandling Implements IMcGraphOverlayEx.SelectedLabelHandling
+            Get
+                Dim v As Integer = 0
+                _labelHandling.TryGetValue(CInt(mask), v)
+                Return CType(v And CInt(mask), mcGraphOverlaySelectedLabelHandling)
+            End Get
+            Set(ByVal value As mcGraphOverlaySelectedLabelHandling)
+                _labelHandling(CInt(mask)) = CInt(value)
+            End Set
+        End Property
     End Class
 End Namespace

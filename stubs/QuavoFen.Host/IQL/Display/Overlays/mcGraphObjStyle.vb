@@ -85,6 +85,7 @@ Namespace QuavoFen.IQL.Display.Overlays
         mcGraphObjStyleUnlocked = 1073741854
         mcGraphObjStyleUnpickable = 1073741855
         mcgosBorderStyle = 1073741865
+        mcGraphObjStyleHidden = &H80000
     End Enum
 
     <Flags>

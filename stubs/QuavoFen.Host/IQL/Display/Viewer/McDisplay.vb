@@ -23,9 +23,9 @@ Namespace QuavoFen.IQL.Display.Viewer
             Return b
         End Function
 
-        Public ReadOnly Property McEngineMcObject As QuavoFen.IQL.Engine.McObject Implements QuavoFen.IQL.Engine.IMcHasObject.McEngineMcObject
+        Public ReadOnly Property McEngineMcObject As QuavoFen.IQL.ObjectManager.McObject Implements QuavoFen.IQL.Engine.IMcHasObject.McEngineMcObject
             Get
-                Return New QuavoFen.IQL.Engine.McObject(QuavoFen.IQL.Engine.McEngine.Instance, "Engine", Nothing)
+                Return New QuavoFen.IQL.ObjectManager.McObject(QuavoFen.IQL.Engine.McEngine.Instance, "Engine", Nothing)
             End Get
         End Property
 
@@ -59,6 +59,34 @@ Namespace QuavoFen.IQL.Display.Viewer
                 If frame IsNot Nothing Then g.DrawImage(frame, 0, 0, w, h)
             End Using
             Return b
+        End Function
+
+        ''' <summary>The image drawn over the displayed one as a mask (Nothing: none).</summary>
+        Public Property MaskingImage As QuavoFen.IQL.Engine.McImage
+
+        ''' <summary>The image the display shows (the same as Image).</summary>
+        Public Property ImageToDisplay As QuavoFen.IQL.Engine.McImage
+            Get
+                Return Image
+            End Get
+            Set(ByVal value As QuavoFen.IQL.Engine.McImage)
+                Image = value
+            End Set
+        End Property
+
+        ''' <summary>Zoom mode flags (1: fit to the window).</summary>
+        Public Property AutoZoomMode As Integer
+
+        ''' <summary>A new image of what the display shows (addToCollection: also one of the open images).</summary>
+        Public Function CreateImage(Optional ByVal addToCollection As Boolean = True) As QuavoFen.IQL.Engine.McImage
+            Dim im As New QuavoFen.IQL.Engine.McImage("Display", ToBitmap())
+            If addToCollection Then QuavoFen.IQL.Engine.McEngine.Instance.Images.Add(im)
+            Return im
+        End Function
+
+        ''' <summary>What the display shows, as a picture (a bitmap).</summary>
+        Public Function CreatePicture(Optional ByVal withOverlays As Boolean = True) As System.Drawing.Bitmap
+            Return ToBitmap()
         End Function
     End Class
 End Namespace

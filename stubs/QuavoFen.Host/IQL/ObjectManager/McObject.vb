@@ -1,5 +1,5 @@
 ' Stand-in for an engine object: a value (an image, an operator) under a name, with what it was made for.
-Namespace QuavoFen.IQL.Engine
+Namespace QuavoFen.IQL.ObjectManager
     Public Class McObject
         Public Sub New(ByVal value As Object, ByVal name As String, ByVal target As Object)
             Me.Value = value

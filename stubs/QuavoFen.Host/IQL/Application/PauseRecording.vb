@@ -1,5 +1,5 @@
 ' Stand-in for the host's recorder pause: commands run inside it are not recorded.
-Namespace QuavoFen.Commands
+Namespace QuavoFen.IQL.Application
     Public Class PauseRecording
         Implements IDisposable
 

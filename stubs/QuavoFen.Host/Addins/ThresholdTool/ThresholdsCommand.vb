@@ -1,0 +1,18 @@
+' Stand-in for the ThresholdTool add-in's command that sets the segmentation classes of an image
+' (its ranges and colours), which the tool then holds for that image.
+Namespace QuavoFen.Addins.ThresholdTool
+    Public Class ThresholdsCommand
+        Inherits QuavoFen.IQL.Application.McCommandExtended
+
+        Public ReadOnly Property Input As New QuavoFen.IQL.Application.McCommandInputArgument(Me)
+        Public Property Interpretation As eInterpretation
+        Public Property Classes As List(Of SegmentationClass)
+
+        Protected Overrides Sub OnExecuted(ByVal commandSource As DevComponents.DotNetBar.ICommandSource, ByVal e As EventArgs)
+            MyBase.OnExecuted(commandSource, e)
+            Dim im As QuavoFen.IQL.Engine.McImage = TryCast(Input.Value, QuavoFen.IQL.Engine.McImage)
+            If im Is Nothing OrElse Classes Is Nothing Then Return
+            McThresholdTool.Instance.SetClasses(im, Classes)
+        End Sub
+    End Class
+End Namespace
