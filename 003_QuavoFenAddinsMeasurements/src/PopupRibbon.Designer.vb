@@ -1,7 +1,7 @@
 <System.Runtime.InteropServices.ComVisible(False)> _
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class PopupRibbon
-    Inherits QuavoFen.Controls.Common.Vb.McOnImageBar
+    Inherits McOnImageBar
 
     'UserControl overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()> _

@@ -8,7 +8,7 @@ Imports QuavoFen.IQL.Display.Viewer
 Imports QuavoFen.IQL.Engine
 
 Public Class PopupRibbon
-    Inherits QuavoFen.Controls.Common.Vb.McOnImageBar
+    Inherits McOnImageBar
     Private m_Parent As QuavoFen.IQL.Display.Viewer.McView
     Private m_ContextBar As QuavoFen.IQL.Application.McContextBar
     Private mySuperToolTip As New SuperTooltipContainer

@@ -130,7 +130,7 @@ Partial Class RibbonMeasControl
             GetMD(Nothing, True).SelectCurrentTool()
         End If
 
-        UpdateDataWindowsIfNecessary(Me.m_Options, McMMData.enumSFDirtyFlags.sfdfHidden)
+        UpdateDataWindowsIfNecessary(m_Options, McMMData.enumSFDirtyFlags.sfdfHidden)
         UpdateControls()
     End Sub
 
@@ -155,7 +155,7 @@ Partial Class RibbonMeasControl
 
         OptionsCommand.FromObject(MeasurementsAddin.Options).RecordProperty(OptionsCommand.Properties.ShowPerpBaseLine)
 
-        MeasurementsAddin.BeginUpdateBlock()
+        MeasurementsAddin.BeginUpdateBlock(False)
         EnableControls()
     End Sub
 

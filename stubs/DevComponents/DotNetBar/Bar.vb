@@ -21,5 +21,13 @@ Namespace DevComponents.DotNetBar
         End Sub
         ''' <summary>The tab strip of a dock bar's documents.</summary>
         Public Property DockTabControl As TabStrip
+        Public Property BarType As eBarType
+        Public Property DisplayMoreItemsOnMenu As Boolean
+        Public Property DockOrientation As eOrientation
+        Public Property LayoutType As eLayoutType
+        Public Property PaddingBottom As Integer
+        Public Property PaddingLeft As Integer
+        Public Property PaddingRight As Integer
+        Public Property PaddingTop As Integer
     End Class
 End Namespace

@@ -47,6 +47,9 @@ Namespace DevComponents.DotNetBar
                     _control.Text = _text
                     _control.Enabled = _enabled
                     AddHandler _control.Click, Sub(s, e) OnClick()
+                    AddHandler _control.LostFocus, Sub(s, e) RaiseEvent LostFocus(Me, e)
+                    AddHandler _control.MouseEnter, Sub(s, e) OnMouseEnter(e)
+                    AddHandler _control.MouseLeave, Sub(s, e) OnMouseLeave(e)
                 End If
                 Return _control
             End Get
@@ -161,5 +164,41 @@ Namespace DevComponents.DotNetBar
             If Enabled Then OnClick()
         End Sub
         Public Property ThemeAware As Boolean
+
+        Public Event LostFocus As EventHandler
+        Public Event ExpandChange As EventHandler
+        Private _expanded As Boolean
+
+        ''' <summary>True while the item's popup or list is open; a change raises ExpandChange.</summary>
+        Public Overridable Property Expanded As Boolean
+            Get
+                Return _expanded
+            End Get
+            Set(ByVal value As Boolean)
+                If _expanded = value Then Return
+                _expanded = value
+                RaiseEvent ExpandChange(Me, EventArgs.Empty)
+            End Set
+        End Property
+
+        ''' <summary>Closes the item's open popup and those of its sub-items.</summary>
+        Public Shared Sub CollapseAll(ByVal item As BaseItem)
+            If item Is Nothing Then Return
+            For Each i As BaseItem In item.SubItems
+                CollapseAll(i)
+            Next
+            item.Expanded = False
+        End Sub
+
+        Public Event MouseEnter As EventHandler
+        Public Event MouseLeave As EventHandler
+
+        Protected Sub OnMouseEnter(ByVal e As EventArgs)
+            RaiseEvent MouseEnter(Me, e)
+        End Sub
+
+        Protected Sub OnMouseLeave(ByVal e As EventArgs)
+            RaiseEvent MouseLeave(Me, e)
+        End Sub
     End Class
 End Namespace

@@ -86,7 +86,6 @@ Namespace DevComponents.DotNetBar
         Public Property SubItemsExpandWidth As Integer
         Public Property RibbonWordWrap As Boolean
         Public Property AutoCheckOnClick As Boolean
-        Public Property Expanded As Boolean
 
         Protected Overrides Sub OnClick()
             If AutoCheckOnClick Then Checked = Not Checked
@@ -104,6 +103,29 @@ Namespace DevComponents.DotNetBar
             If Not Expanded Then Return
             Expanded = False
             RaiseEvent PopupClose(Me, EventArgs.Empty)
+        End Sub
+        Public Property ImageIndex As Integer = -1
+        Public Property AccessibleRole As System.Windows.Forms.AccessibleRole
+        Public Property ColorTable As eButtonColor
+        Public Property MenuVisibility As eMenuVisibility
+
+        ''' <summary>The item's place in the control that shows it.</summary>
+        Public ReadOnly Property Bounds As Rectangle
+            Get
+                Return ItemControl.Bounds
+            End Get
+        End Property
+
+        ''' <summary>Shows the sub-items as a popup menu at a screen point.</summary>
+        Public Sub PopupBar(ByVal location As Point)
+            Dim menu As New ContextMenuStrip()
+            For Each i As BaseItem In SubItems
+                Dim item As BaseItem = i
+                menu.Items.Add(New ToolStripMenuItem(i.Text, i.Image, Sub(s, e) item.PerformClick()) With {.Enabled = i.Enabled})
+            Next
+            Expanded = True
+            AddHandler menu.Closed, Sub(s, e) Expanded = False
+            menu.Show(location)
         End Sub
     End Class
 End Namespace

@@ -36,6 +36,14 @@ Namespace DevComponents.DotNetBar
         Protected Overrides Function CreateItemControl() As Control
             Return New CheckBox With {.AutoSize = True, .AutoCheck = False}
         End Function
+        Public Property CheckState As System.Windows.Forms.CheckState
+            Get
+                Return If(Checked, System.Windows.Forms.CheckState.Checked, System.Windows.Forms.CheckState.Unchecked)
+            End Get
+            Set(ByVal value As System.Windows.Forms.CheckState)
+                Checked = (value <> System.Windows.Forms.CheckState.Unchecked)
+            End Set
+        End Property
     End Class
 
     Public Delegate Sub CheckBoxChangeEventHandler(ByVal sender As Object, ByVal e As CheckBoxChangeEventArgs)

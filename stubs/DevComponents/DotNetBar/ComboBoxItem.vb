@@ -6,7 +6,6 @@ Namespace DevComponents.DotNetBar
         Inherits BaseItem
 
         Public Event SelectedIndexChanged As EventHandler
-        Public Event ExpandChange As EventHandler
 
         Public Property DropDownWidth As Integer
         Public Property DropDownHeight As Integer
@@ -78,12 +77,10 @@ Namespace DevComponents.DotNetBar
             End Set
         End Property
 
-        Private _expanded As Boolean
-
         ''' <summary>True while the list is dropped down; a change raises ExpandChange.</summary>
-        Public Property Expanded As Boolean
+        Public Overrides Property Expanded As Boolean
             Get
-                Return _expanded
+                Return MyBase.Expanded
             End Get
             Set(ByVal value As Boolean)
                 Combo.DroppedDown = value
@@ -92,9 +89,7 @@ Namespace DevComponents.DotNetBar
         End Property
 
         Private Sub SetExpanded(ByVal value As Boolean)
-            If _expanded = value Then Return
-            _expanded = value
-            RaiseEvent ExpandChange(Me, EventArgs.Empty)
+            MyBase.Expanded = value
         End Sub
 
         Public Property Caption As String = ""
@@ -113,6 +108,31 @@ Namespace DevComponents.DotNetBar
                         Items.Add(New DevComponents.Editors.ComboItem With {.Text = f.Name})
                     Next
                 End If
+            End Set
+        End Property
+
+        ''' <summary>The combo box that shows the item.</summary>
+        Public ReadOnly Property ComboBoxEx As Controls.ComboBoxEx
+            Get
+                Return Combo
+            End Get
+        End Property
+
+        Public Property DisplayMember As String
+            Get
+                Return Combo.DisplayMember
+            End Get
+            Set(ByVal value As String)
+                Combo.DisplayMember = value
+            End Set
+        End Property
+
+        Public Property DropDownStyle As ComboBoxStyle
+            Get
+                Return Combo.DropDownStyle
+            End Get
+            Set(ByVal value As ComboBoxStyle)
+                Combo.DropDownStyle = value
             End Set
         End Property
     End Class

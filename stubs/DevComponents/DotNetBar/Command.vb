@@ -48,6 +48,13 @@ Namespace DevComponents.DotNetBar
         Protected Sub CopyExecutedHandlersTo(ByVal other As Command)
             other.ExecutedEvent = ExecutedEvent
         End Sub
+
+        ''' <summary>Raised before the command runs; a handler may cancel it.</summary>
+        Public Event PreviewExecuted As System.ComponentModel.CancelEventHandler
+
+        Protected Sub RaisePreviewExecuted(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+            RaiseEvent PreviewExecuted(sender, e)
+        End Sub
     End Class
 
 End Namespace

@@ -37,5 +37,8 @@ Namespace DevComponents.DotNetBar
             BackColor2 = System.Drawing.Color.Empty
             BackColorGradientAngle = 0
         End Sub
+        Public Property BorderColor2 As System.Drawing.Color
+        Public Property BorderColorLight As System.Drawing.Color
+        Public Property BorderColorLight2 As System.Drawing.Color
     End Class
 End Namespace

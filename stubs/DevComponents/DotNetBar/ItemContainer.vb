@@ -19,5 +19,6 @@ Namespace DevComponents.DotNetBar
                 CType(ItemControl, FlowLayoutPanel).FlowDirection = If(value = eOrientation.Vertical, FlowDirection.TopDown, FlowDirection.LeftToRight)
             End Set
         End Property
+        Public Property ResizeItemsToFit As Boolean = True
     End Class
 End Namespace

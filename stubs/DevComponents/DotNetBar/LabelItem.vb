@@ -26,5 +26,15 @@ Namespace DevComponents.DotNetBar
                 CType(ItemControl, Label).Image = value
             End Set
         End Property
+        Public Property BorderSide As eBorderSide
+        Public Property BorderType As eBorderType
+        Public Property Height As Integer
+            Get
+                Return ItemControl.Height
+            End Get
+            Set(ByVal value As Integer)
+                ItemControl.Height = value
+            End Set
+        End Property
     End Class
 End Namespace

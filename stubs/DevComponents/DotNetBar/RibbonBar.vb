@@ -59,8 +59,11 @@ Namespace DevComponents.DotNetBar
             PerformLayout()
         End Sub
         Public Property ThemeAware As Boolean
-
-
-
+        Public Property BackgroundHoverEnabled As Boolean = True
+        Public Property HorizontalItemAlignment As eHorizontalItemsAlignment
+        Public Property ResizeItemsToFit As Boolean = True
+        Public Property AntiAlias As Boolean = True
+        Public Property FadeEffect As Boolean
+        Public Property OverflowButtonText As String = ""
     End Class
 End Namespace

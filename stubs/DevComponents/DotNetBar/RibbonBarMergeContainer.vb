@@ -31,5 +31,6 @@ Namespace DevComponents.DotNetBar
                 Controls.Add(bar)
             Next
         End Sub
+        Public Property AutoActivateTab As Boolean = True
     End Class
 End Namespace

@@ -31,10 +31,13 @@ Namespace DevComponents.DotNetBar
         Private Sub ShowFor(ByVal item As Object, ByVal ctl As Control)
             Dim info As SuperTooltipInfo = GetSuperTooltip(item)
             If info Is Nothing Then Return
-            RaiseEvent BeforeTooltipDisplay(Me, New SuperTooltipEventArgs(item, info))
+            Dim ea As New SuperTooltipEventArgs(item, info)
+            RaiseEvent BeforeTooltipDisplay(Me, ea)
+            If ea.Cancel Then Return
             Dim body As String = Regex.Replace(info.BodyText.Replace("<br/>", vbLf), "<[^>]+>", "").Replace("&lt;", "<").Replace("&gt;", ">")
             _tip.ToolTipTitle = info.HeaderText
             _tip.SetToolTip(ctl, body)
+            _visible = True
         End Sub
 
         Public Property IgnoreFormActiveState As Boolean
@@ -45,7 +48,24 @@ Namespace DevComponents.DotNetBar
 
         Public Sub HideTooltip()
             _tip.Hide(New Control())
+            _visible = False
             RaiseEvent TooltipClosed(Me, EventArgs.Empty)
+        End Sub
+
+        Private _visible As Boolean
+        Public Property CheckTooltipPosition As Boolean = True
+        Public Property PositionBelowControl As Boolean = True
+
+        Public ReadOnly Property IsTooltipVisible As Boolean
+            Get
+                Return _visible
+            End Get
+        End Property
+
+        ''' <summary>Shows the tooltip of a control or item now.</summary>
+        Public Sub ShowTooltip(ByVal item As Object)
+            Dim ctl As Control = If(TryCast(item, Control), TryCast(item, BaseItem)?.ItemControl)
+            If ctl IsNot Nothing Then ShowFor(item, ctl)
         End Sub
     End Class
 End Namespace

@@ -10,5 +10,6 @@ Namespace DevComponents.DotNetBar
 
         Public ReadOnly Property Source As Object
         Public ReadOnly Property TooltipInfo As SuperTooltipInfo
+        Public Property Cancel As Boolean
     End Class
 End Namespace

@@ -19,5 +19,6 @@ Namespace DevComponents.DotNetBar
         Public Sub New(ByVal headerText As String, ByVal footerText As String, ByVal bodyText As String, ByVal bodyImage As System.Drawing.Image, ByVal footerImage As System.Drawing.Image, ByVal color As Object, ByVal bodyImageVisible As Boolean, ByVal footerVisible As Boolean, ByVal customSize As System.Drawing.Size)
             Me.New(headerText, footerText, bodyText, bodyImage, footerImage, color)
         End Sub
+        Public Property FooterVisible As Boolean = True
     End Class
 End Namespace

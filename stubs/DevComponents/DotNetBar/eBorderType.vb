@@ -8,5 +8,6 @@ Namespace DevComponents.DotNetBar
         Raised
         Etched
         Bump
+        SingleBorder
     End Enum
 End Namespace

@@ -12,5 +12,8 @@ Namespace DevComponents.DotNetBar
         ItemPressedBackground2
         ItemDesignTimeBorder
         BarDockedBorder
+        DockSiteBackColor
+        DockSiteBackColor2
+        ItemCheckedBackground
     End Enum
 End Namespace

@@ -9,5 +9,7 @@ Namespace DevComponents.DotNetBar
         Metro
         Office2010
         Windows7
+        OfficeMobile2014
+        VS2010
     End Enum
 End Namespace

@@ -3,5 +3,6 @@ Namespace DevComponents.DotNetBar
     Public Enum eStyleBorderType
         None
         Solid
+        Dotted
     End Enum
 End Namespace

@@ -22,6 +22,8 @@ Namespace DevComponents.DotNetBar.Controls
                 Dim item As Object = Items(e.Index)
                 Dim x As Integer = e.Bounds.X
                 Dim img As Image = TryCast(CallByNameOrNothing(item, "Image"), Image)
+                Dim idx As Object = CallByNameOrNothing(item, "ImageIndex")
+                If img Is Nothing AndAlso _images IsNot Nothing AndAlso idx IsNot Nothing AndAlso CInt(idx) >= 0 AndAlso CInt(idx) < _images.Images.Count Then img = _images.Images(CInt(idx))
                 If img IsNot Nothing Then
                     e.Graphics.DrawImage(img, x, e.Bounds.Y, e.Bounds.Height, e.Bounds.Height)
                     x += e.Bounds.Height + 2
@@ -36,5 +38,18 @@ Namespace DevComponents.DotNetBar.Controls
             Dim p As Reflection.PropertyInfo = item.GetType().GetProperty(name)
             Return If(p Is Nothing, Nothing, p.GetValue(item, Nothing))
         End Function
+
+        Private _images As ImageList
+        ''' <summary>The images of the entries: an entry with an ImageIndex shows that image.</summary>
+        Public Property Images As ImageList
+            Get
+                Return _images
+            End Get
+            Set(ByVal value As ImageList)
+                _images = value
+                If value IsNot Nothing Then DrawMode = DrawMode.OwnerDrawFixed
+            End Set
+        End Property
+        Public Property IsStandalone As Boolean = True
     End Class
 End Namespace

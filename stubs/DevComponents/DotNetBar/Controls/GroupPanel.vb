@@ -27,5 +27,8 @@ Namespace DevComponents.DotNetBar.Controls
             e.Graphics.DrawRectangle(SystemPens.ControlDark, 0, 0, Width - 1, Height - 1)
             TextRenderer.DrawText(e.Graphics, Text, Font, New Point(4, 2), ForeColor)
         End Sub
+        Public Property DisabledBackColor As Color
+        Public Property DrawTitleBox As Boolean = True
+        Public Property IsShadowEnabled As Boolean
     End Class
 End Namespace

@@ -123,5 +123,55 @@ Namespace Janus.Windows.GridEX
             MyBase.OnSorted(e)
             RaiseEvent SortKeysChanged(Me, e)
         End Sub
+
+        Public Event CellEdited As EventHandler(Of ColumnActionEventArgs)
+        Public Event ColumnButtonClick As EventHandler(Of ColumnActionEventArgs)
+        Public Event EditingCell As EventHandler(Of EditingCellEventArgs)
+        Public Event InitCustomEdit As EventHandler(Of InitCustomEditEventArgs)
+        Public Event EndCustomEdit As EventHandler(Of EndCustomEditEventArgs)
+
+        ''' <summary>Keys of the columns whose cells a control of the handler of InitCustomEdit edits.</summary>
+        Public ReadOnly Property CustomEditColumns As New List(Of String)
+
+        Protected Overrides Sub OnCellBeginEdit(ByVal e As DataGridViewCellCancelEventArgs)
+            MyBase.OnCellBeginEdit(e)
+            If e.Cancel OrElse e.ColumnIndex < 0 OrElse e.RowIndex < 0 Then Return
+            Dim col As New GridEXColumn(Columns(e.ColumnIndex))
+            Dim value As Object = Rows(e.RowIndex).Cells(e.ColumnIndex).Value
+            Dim ea As New EditingCellEventArgs(col, value)
+            RaiseEvent EditingCell(Me, ea)
+            If ea.Cancel Then
+                e.Cancel = True
+                Return
+            End If
+            If Not CustomEditColumns.Contains(col.Key) Then Return
+            e.Cancel = True
+            Dim ie As New InitCustomEditEventArgs(col, value)
+            RaiseEvent InitCustomEdit(Me, ie)
+            Dim ctl As Control = ie.EditControl
+            If ctl Is Nothing Then Return
+            ctl.Parent = Me
+            ctl.Bounds = GetCellDisplayRectangle(e.ColumnIndex, e.RowIndex, True)
+            ctl.BringToFront()
+            ctl.Focus()
+            Dim done As EventHandler = Nothing
+            done = Sub(s, a)
+                       RemoveHandler ctl.Leave, done
+                       RaiseEvent EndCustomEdit(Me, New EndCustomEditEventArgs(col, ctl))
+                   End Sub
+            AddHandler ctl.Leave, done
+        End Sub
+
+        Protected Overrides Sub OnCellEndEdit(ByVal e As DataGridViewCellEventArgs)
+            MyBase.OnCellEndEdit(e)
+            If e.ColumnIndex >= 0 Then RaiseEvent CellEdited(Me, New ColumnActionEventArgs(New GridEXColumn(Columns(e.ColumnIndex))))
+        End Sub
+
+        Protected Overrides Sub OnCellContentClick(ByVal e As DataGridViewCellEventArgs)
+            MyBase.OnCellContentClick(e)
+            If e.ColumnIndex >= 0 AndAlso e.RowIndex >= 0 AndAlso TypeOf Columns(e.ColumnIndex) Is DataGridViewButtonColumn Then
+                RaiseEvent ColumnButtonClick(Me, New ColumnActionEventArgs(New GridEXColumn(Columns(e.ColumnIndex))))
+            End If
+        End Sub
     End Class
 End Namespace

@@ -16,6 +16,18 @@ Namespace Janus.Windows.GridEX
             End Get
         End Property
 
+        Default Public ReadOnly Property Item(ByVal index As Integer) As GridEXColumn
+            Get
+                Return New GridEXColumn(_grid.Columns(index))
+            End Get
+        End Property
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Return _grid.Columns.Count
+            End Get
+        End Property
+
         Public Sub Clear()
             _grid.Columns.Clear()
         End Sub

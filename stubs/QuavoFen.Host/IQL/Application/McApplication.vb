@@ -119,7 +119,16 @@ Namespace QuavoFen.IQL.Application
         End Property
 
         Public Event Shutdown() Implements Interop.McApplication.Shutdown
-        Public ReadOnly Property Measurements As New McApplicationMeasurements()
+        Private ReadOnly _measurementsService As New McApplicationMeasurements()
+
+        ''' <summary>The measurements add-in (QuavoFen.Addins.Measurements.McMeasurements) once connected; before, the
+        ''' plain service that keeps the view measurements are taken on.</summary>
+        Public ReadOnly Property Measurements As Object
+            Get
+                Dim addIn As McAddIn = AddIns.Connected.FirstOrDefault(Function(a) a.ProgId = "QuavoFen.Addins.Measurements.McMeasurements")
+                Return If(addIn Is Nothing, _measurementsService, addIn.Object)
+            End Get
+        End Property
         Public ReadOnly Property Ribbon As New McRibbon()
         ''' <summary>The spatial calibration add-in of the host.</summary>
         Public ReadOnly Property SCalibration As QuavoFen.Addins.SCalibration.McSCalibration
@@ -176,7 +185,7 @@ Namespace QuavoFen.IQL.Application
 
         Private ReadOnly Property InteropMeasurements As McApplicationMeasurements Implements Interop.McApplication.Measurements
             Get
-                Return Measurements
+                Return _measurementsService
             End Get
         End Property
 
@@ -216,11 +225,27 @@ Namespace QuavoFen.IQL.Application
             End Get
         End Property
 
-        Public Function SetBusyState(Optional ByVal cursor As mcApplicationCursor = mcApplicationCursor.mcAppCursorWait) As McBusyState
-            Return New McBusyState()
+        Public Function SetBusyState(Optional ByVal cursor As mcApplicationCursor = mcApplicationCursor.mcAppCursorWait, Optional ByVal showProgress As Boolean = False) As McBusyState
+            Return New McBusyState() With {.ShowProgressMeter = showProgress}
         End Function
 
         Public ReadOnly Property McObjects As New McObjects()
+
+        ''' <summary>The application's name, the module name of its own settings.</summary>
+        Public ReadOnly Property Name As String = "Application"
+
+        ''' <summary>Gives the grid's column captions in the user's language: each caption that the resources hold
+        ''' under the column's key (or caption) as a string.</summary>
+        Public Sub LocalizeGrid(ByVal grid As Janus.Windows.GridEX.GridEX, ByVal resources As System.Resources.ResourceManager)
+            For Each c As Janus.Windows.GridEX.GridEXColumn In grid.RootTable.Columns
+                Dim text As String = Nothing
+                Try
+                    text = resources.GetString(c.Key)
+                Catch ex As Exception
+                End Try
+                If Not String.IsNullOrEmpty(text) Then c.Caption = text
+            Next
+        End Sub
         Public ReadOnly Property FileDialogs As New McFileDialogs()
         Public ReadOnly Property AuditTrail As New McAuditTrail()
         ''' <summary>The active document window (as the scripting interface names it).</summary>

@@ -7,12 +7,15 @@ Namespace QuavoFen.IQL.Application
             Background
             Text
             Selection
+            mcForeground
+            DisplayActiveSubFeature
         End Enum
 
         Public Event PreferredColorsChanged(ByVal preferredColors As Dictionary(Of McPreferredColors, Color))
 
         Public ReadOnly Property PreferredColors As New Dictionary(Of McPreferredColors, Color) From {
-            {McPreferredColors.Background, SystemColors.Window}, {McPreferredColors.Text, SystemColors.WindowText}, {McPreferredColors.Selection, SystemColors.Highlight}}
+            {McPreferredColors.Background, SystemColors.Window}, {McPreferredColors.Text, SystemColors.WindowText}, {McPreferredColors.Selection, SystemColors.Highlight},
+            {McPreferredColors.mcForeground, SystemColors.ControlText}, {McPreferredColors.DisplayActiveSubFeature, Color.Yellow}}
 
         Public Sub SetPreferredColor(ByVal part As McPreferredColors, ByVal c As Color)
             PreferredColors(part) = c

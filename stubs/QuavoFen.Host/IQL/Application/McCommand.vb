@@ -6,8 +6,6 @@ Namespace QuavoFen.IQL.Application
     Public Class McCommand
         Inherits DevComponents.DotNetBar.Command
 
-        Public Event PreviewExecuted As CancelEventHandler
-
         Public Sub New()
         End Sub
 
@@ -38,7 +36,7 @@ Namespace QuavoFen.IQL.Application
         Public Overrides Sub Execute(ByVal commandSource As DevComponents.DotNetBar.ICommandSource)
             Dim ce As New CancelEventArgs()
             OnPreviewExecuted(commandSource, ce)
-            RaiseEvent PreviewExecuted(If(commandSource, CObj(Me)), ce)
+            RaisePreviewExecuted(If(commandSource, CObj(Me)), ce)
             If ce.Cancel OrElse Not ValidateInput() Then
                 Status = TaskStatus.Cancelled
                 Return
@@ -127,6 +125,8 @@ Namespace QuavoFen.IQL.Application
         <Flags()> Public Enum RecordOptions
             None = 0
             Merge = 1
+            ''' <summary>Records the command as a segment of its own (the recorder starts a new line group).</summary>
+            kSegment = 2
         End Enum
 
         Public Property ImageSmall As System.Drawing.Image
@@ -225,6 +225,12 @@ Namespace QuavoFen.IQL.Application
 
         ''' <summary>The commands recorded for the script, in order.</summary>
         Public ReadOnly Property Recorded As New List(Of McCommand)
+
+        ''' <summary>The command's description (its tooltip text).</summary>
+        Public Property Description As String = ""
+
+        ''' <summary>False hides the items bound to the command.</summary>
+        Public Property CommandVisible As Boolean = True
     End Class
 
 End Namespace

@@ -53,5 +53,46 @@ Namespace QuavoFen.Controls.Common.Vb
                 Return True
             End Using
         End Function
+
+        ''' <summary>The image scaled to width x height with the text drawn at its lower right (x, y shift it).</summary>
+        Public Function CreateLabeledBitmap(ByVal image As Image, ByVal text As String, ByVal width As Integer, ByVal height As Integer, ByVal x As Integer, ByVal y As Integer) As Bitmap
+            Dim bmp As New Bitmap(width, height)
+            Using g As Graphics = Graphics.FromImage(bmp)
+                If image IsNot Nothing Then g.DrawImage(image, 0, 0, width, height)
+                If Not String.IsNullOrEmpty(text) Then
+                    Using f As New Font(FontFamily.GenericSansSerif, Math.Max(6, height \ 3), FontStyle.Bold, GraphicsUnit.Pixel)
+                        Dim sz As SizeF = g.MeasureString(text, f)
+                        Dim pt As New PointF(width - sz.Width + x, height - sz.Height + y)
+                        g.FillRectangle(Brushes.White, pt.X, pt.Y, sz.Width, sz.Height)
+                        g.DrawString(text, f, Brushes.Black, pt)
+                    End Using
+                End If
+            End Using
+            Return bmp
+        End Function
+
+        ''' <summary>The corner of a bitmap where MergeBitmaps draws the second one.</summary>
+        Public Enum eCornerPos
+            TopLeft
+            TopRight
+            BottomLeft
+            BottomRight
+            mcrpNorthWest = TopLeft
+            mcrpNorthEast = TopRight
+            mcrpSouthWest = BottomLeft
+            mcrpSouthEast = BottomRight
+        End Enum
+
+        ''' <summary>A copy of the first image with the second drawn over it, scaled to width x height, in a corner.</summary>
+        Public Function MergeBitmaps(ByVal image As Image, ByVal overlay As Image, ByVal width As Integer, ByVal height As Integer, ByVal corner As eCornerPos) As Bitmap
+            Dim bmp As New Bitmap(image)
+            If overlay Is Nothing Then Return bmp
+            Dim x As Integer = If(corner = eCornerPos.TopRight OrElse corner = eCornerPos.BottomRight, bmp.Width - width, 0)
+            Dim y As Integer = If(corner = eCornerPos.BottomLeft OrElse corner = eCornerPos.BottomRight, bmp.Height - height, 0)
+            Using g As Graphics = Graphics.FromImage(bmp)
+                g.DrawImage(overlay, x, y, width, height)
+            End Using
+            Return bmp
+        End Function
     End Module
 End Namespace

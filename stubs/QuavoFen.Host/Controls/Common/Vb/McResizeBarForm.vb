@@ -61,6 +61,7 @@ Namespace QuavoFen.Controls.Common.Vb
             MyBase.OnMouseMove(e)
             If _dragY < 0 OrElse Parent Is Nothing Then Return
             Parent.Height = Math.Max(Height, Parent.Height + e.Y - _dragY)
+            RaiseEvent SizeAdjusting(Parent.Size)
         End Sub
 
         Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
@@ -68,5 +69,8 @@ Namespace QuavoFen.Controls.Common.Vb
             _dragY = -1
             If _app IsNot Nothing AndAlso Parent IsNot Nothing Then _app.Settings("Application", SettingsSection).Set("Height", Parent.Height)
         End Sub
+
+        ''' <summary>Raised while the bar is dragged, with the parent's new size.</summary>
+        Public Event SizeAdjusting(ByVal newSize As Size)
     End Class
 End Namespace

@@ -16,7 +16,7 @@ Namespace QuavoFen.Controls.Common.Vb
             Return info
         End Function
 
-        Public Sub AddSuperTooltip(ByVal item As Object, ByVal title As String, ByVal image As Image, ByVal body As String, ByVal footer As String)
+        Public Sub AddSuperTooltip(ByVal item As Object, ByVal title As String, ByVal image As Image, ByVal body As String, Optional ByVal footer As String = "")
             Dim info As SuperTooltipInfo = InfoOf(item)
             info.HeaderText = title
             info.BodyImage = image
@@ -58,6 +58,15 @@ Namespace QuavoFen.Controls.Common.Vb
             End Get
             Set(ByVal value As String)
                 InfoOf(item).HeaderText = value
+            End Set
+        End Property
+
+        Public Property Body(ByVal item As Object) As String
+            Get
+                Return InfoOf(item).BodyText
+            End Get
+            Set(ByVal value As String)
+                InfoOf(item).BodyText = value
             End Set
         End Property
     End Class

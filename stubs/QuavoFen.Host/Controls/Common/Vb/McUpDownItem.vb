@@ -77,6 +77,6 @@ Namespace QuavoFen.Controls.Common.Vb
         Public Property Image As System.Drawing.Image
         Public Property ImageFixedSize As System.Drawing.Size
         Private _initializing As Boolean
-
+        Public Property MenuSideBar As Boolean
     End Class
 End Namespace

@@ -66,6 +66,48 @@ Namespace QuavoFen.IQL.Display.Viewer
 
         ''' <summary>Zoom mode flags of the view (bits 0-1: 1 = fit to the window).</summary>
         Public Property AutoZoomMode As Integer
+
+        ''' <summary>The window that shows the view (the viewer control); its handle and client size.</summary>
+        Public Property ClientWindow As System.Windows.Forms.Control
+
+        Public ReadOnly Property ClientWindowHandle As Integer
+            Get
+                Return If(ClientWindow Is Nothing, 0, ClientWindow.Handle.ToInt32())
+            End Get
+        End Property
+
+        Public ReadOnly Property ClientWindowWidth As Integer
+            Get
+                Return If(ClientWindow Is Nothing, 0, ClientWindow.ClientSize.Width)
+            End Get
+        End Property
+
+        Public ReadOnly Property ClientWindowHeight As Integer
+            Get
+                Return If(ClientWindow Is Nothing, 0, ClientWindow.ClientSize.Height)
+            End Get
+        End Property
+
+        ''' <summary>A point of the image (x, y) in window coordinates: zoomed(0, 0) is x, zoomed(1, 0) is y.</summary>
+        Public Sub MapImageToZoomed(ByVal image As Object, ByRef zoomed As Object, Optional ByVal round As Boolean = True, Optional ByVal mode As mcViewZoomMappingMode = 0)
+            Dim z(1, 0) As Double
+            z(0, 0) = image.x * _magnification
+            z(1, 0) = image.y * _magnification
+            If round Then
+                z(0, 0) = Math.Round(z(0, 0))
+                z(1, 0) = Math.Round(z(1, 0))
+            End If
+            zoomed = z
+        End Sub
+
+        ''' <summary>A point of the window (x, y) in image coordinates: image(0, 0) is x, image(1, 0) is y.</summary>
+        Public Sub MapZoomedToImage(ByVal zoomed As Object, ByRef image As Object)
+            Dim p(1, 0) As Double
+            p(0, 0) = zoomed.x / _magnification
+            p(1, 0) = zoomed.y / _magnification
+            image = p
+        End Sub
     End Class
+
 
 End Namespace
