@@ -75,5 +75,7 @@ Namespace QuavoFen.Addins.ThresholdTool
             Next
             _data(image) = d
         End Sub
+        ''' <summary>Raised when the tool's mode (bright, dark or manual ranges) changes.</summary>
+        Public Event ThresholdModeChanged(ByVal mode As QuavoFen.IQL.Features.mcFindPhase)
     End Class
 End Namespace

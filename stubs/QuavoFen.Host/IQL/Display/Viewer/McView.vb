@@ -68,16 +68,30 @@ Namespace QuavoFen.IQL.Display.Viewer
         ''' <summary>Zoom mode flags of the view (bits 0-1: 1 = fit to the window).</summary>
         Public Property AutoZoomMode As Integer
 
+        ''' <summary>The window that shows the view (the viewer control); its handle and client size.</summary>
+        Public Property ClientWindow As System.Windows.Forms.Control
+
+        Public ReadOnly Property ClientWindowHandle As Integer
+            Get
+                Return If(ClientWindow Is Nothing, 0, ClientWindow.Handle.ToInt32())
+            End Get
+        End Property
+
+        Public ReadOnly Property ClientWindowWidth As Integer
+            Get
+                Return If(ClientWindow Is Nothing, 0, ClientWindow.ClientSize.Width)
+            End Get
+        End Property
+
+        Public ReadOnly Property ClientWindowHeight As Integer
+            Get
+                Return If(ClientWindow Is Nothing, 0, ClientWindow.ClientSize.Height)
+            End Get
+        End Property
+
         ''' <summary>The pan position: the image point at the view's top left corner.</summary>
         Public Property PanX As Single
         Public Property PanY As Single
-
-        ''' <summary>The size of the view's client area in screen pixels.</summary>
-        Public Property ClientWindowWidth As Integer = 640
-        Public Property ClientWindowHeight As Integer = 480
-
-        ''' <summary>The window handle of the view's client area (0 when it has no window).</summary>
-        Public Property ClientWindowHandle As IntPtr
 
         Public ReadOnly Property ScrollBarsAreVisible As Boolean
             Get
@@ -114,7 +128,7 @@ Namespace QuavoFen.IQL.Display.Viewer
         End Sub
 
         ''' <summary>Maps an image point (a 2 x 1 array, a SINGLEPOINT or an array of them) to view points the same way back.</summary>
-        Public Sub MapImageToZoomed(ByVal image As Object, ByRef zoomed As Object)
+        Public Sub MapImageToZoomed(ByVal image As Object, ByRef zoomed As Object, Optional ByVal round As Boolean = False, Optional ByVal mode As mcViewZoomMappingMode = 0)
             Dim m As Double = If(Magnification = 0, 1, Magnification)
             If TypeOf image Is Array AndAlso CType(image, Array).Rank = 2 Then
                 Dim a As Array = CType(image, Array)
@@ -140,5 +154,6 @@ Namespace QuavoFen.IQL.Display.Viewer
             MapZoomedToImage(zoomed, image)
         End Sub
     End Class
+
 
 End Namespace
