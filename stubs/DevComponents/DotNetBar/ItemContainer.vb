@@ -20,5 +20,6 @@ Namespace DevComponents.DotNetBar
             End Set
         End Property
         Public Property VerticalItemAlignment As eVerticalItemsAlignment
+        Public Property ResizeItemsToFit As Boolean = True
     End Class
 End Namespace

@@ -34,5 +34,6 @@ Namespace DevComponents.DotNetBar
         Public Property CanvasColor As System.Drawing.Color
         ''' <summary>The tab group of the ribbon the merged tab joins.</summary>
         Public Property MergeRibbonGroupName As String = ""
+        Public Property AutoActivateTab As Boolean = True
     End Class
 End Namespace

@@ -22,5 +22,6 @@ Namespace DevComponents.DotNetBar
         Public Property FooterImage As System.Drawing.Image
         Public Property Color As Object
         Public Property HeaderVisible As Boolean = True
+        Public Property FooterVisible As Boolean = True
     End Class
 End Namespace

@@ -14,5 +14,8 @@ Namespace DevComponents.DotNetBar
         BarDockedBorder
         ItemBackground2 = 1
         ItemBackground = 2
+        DockSiteBackColor
+        DockSiteBackColor2
+        ItemCheckedBackground
     End Enum
 End Namespace

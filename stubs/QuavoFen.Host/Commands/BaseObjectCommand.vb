@@ -102,16 +102,29 @@ Namespace QuavoFen.Commands
             End Get
         End Property
 
-        ''' <summary>The command this one's values belong to (its View, say).</summary>
-        Public Property ParentObjectCommand As McCommand
+        ''' <summary>True while the command takes its values from an object (setters then mark nothing).</summary>
+        Public Property IsLoading As Boolean
 
-        ''' <summary>Takes every property's value from an object (nothing marked to set).</summary>
-        Public Sub ReadFromObject(ByVal obj As Object)
-            If obj Is Nothing Then Return
-            For Each prop As P In [Enum].GetValues(GetType(P))
-                ReadProperty(obj, prop)
-            Next
+        ''' <summary>Takes every property's value from the object; nothing is marked to set.</summary>
+        Public Sub ReadFromObject(ByVal fromObj As Object)
+            If fromObj Is Nothing Then Return
+            IsLoading = True
+            Try
+                For Each prop As P In [Enum].GetValues(GetType(P))
+                    ReadProperty(fromObj, prop)
+                Next
+            Finally
+                IsLoading = False
+            End Try
             _propertiesToSet.Clear()
         End Sub
+
+        ''' <summary>Whether any of the properties was set on this command.</summary>
+        Public Function IsActiveProperties(ByVal ParamArray props As P()) As Boolean
+            Return props.Any(Function(x) _propertiesToSet.Contains(x))
+        End Function
+
+        ''' <summary>The command this one stands in (an options command holding sub-options).</summary>
+        Public Property ParentObjectCommand As Object
     End Class
 End Namespace

@@ -117,5 +117,19 @@ Namespace QuavoFen.IQL.Application
             Dim wrapper As IMcHasBaseDocumentView = TryCast(DocumentView, IMcHasBaseDocumentView)
             Return If(wrapper Is Nothing, DocumentView, wrapper.BaseDocumentView)
         End Function
+
+        ''' <summary>The image view of the window (the same as ImageView).</summary>
+        Public ReadOnly Property View As QuavoFen.IQL.Display.Viewer.McView
+            Get
+                Return ImageView
+            End Get
+        End Property
+
+        ''' <summary>The window's title.</summary>
+        Public ReadOnly Property Caption As String
+            Get
+                Return Name
+            End Get
+        End Property
     End Class
 End Namespace

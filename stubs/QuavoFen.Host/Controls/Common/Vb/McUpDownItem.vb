@@ -80,5 +80,6 @@ Namespace QuavoFen.Controls.Common.Vb
 
         ''' <summary>The format of the value shown.</summary>
         Public Property ValueFormat As String = ""
+        Public Property MenuSideBar As Boolean
     End Class
 End Namespace

@@ -23,9 +23,9 @@ Namespace QuavoFen.IQL.Display.Viewer
             Return b
         End Function
 
-        Public ReadOnly Property McEngineMcObject As QuavoFen.IQL.Engine.McObject Implements QuavoFen.IQL.Engine.IMcHasObject.McEngineMcObject
+        Public ReadOnly Property McEngineMcObject As QuavoFen.IQL.ObjectManager.McObject Implements QuavoFen.IQL.Engine.IMcHasObject.McEngineMcObject
             Get
-                Return New QuavoFen.IQL.Engine.McObject(QuavoFen.IQL.Engine.McEngine.Instance, "Engine", Nothing)
+                Return New QuavoFen.IQL.ObjectManager.McObject(QuavoFen.IQL.Engine.McEngine.Instance, "Engine", Nothing)
             End Get
         End Property
 
@@ -87,7 +87,7 @@ Namespace QuavoFen.IQL.Display.Viewer
         End Property
 
         ''' <summary>What the display shows, as a picture.</summary>
-        Public Function CreatePicture(ByVal withOverlays As Boolean) As stdole.Picture
+        Public Function CreatePicture(Optional ByVal withOverlays As Boolean = True) As stdole.Picture
             Return New stdole.Picture With {.Image = ToBitmap()}
         End Function
 
@@ -118,7 +118,7 @@ Namespace QuavoFen.IQL.Display.Viewer
             _commandFlags(flag) = value
         End Sub
         ''' <summary>The engine object of the display.</summary>
-        Public ReadOnly Property McObject As QuavoFen.IQL.Engine.McObject Implements QuavoFen.IQL.Engine.IMcHasObject.McObject
+        Public ReadOnly Property McObject As QuavoFen.IQL.ObjectManager.McObject Implements QuavoFen.IQL.Engine.IMcHasObject.McObject
             Get
                 Return McEngineMcObject
             End Get
@@ -137,5 +137,27 @@ Namespace QuavoFen.IQL.Display.Viewer
                 _children(attribute) = value
             End Set
         End Property
+
+        ''' <summary>The image drawn over the displayed one as a mask (Nothing: none).</summary>
+        Public Property MaskingImage As QuavoFen.IQL.Engine.McImage
+
+        ''' <summary>The image the display shows (the same as Image).</summary>
+        Public Property ImageToDisplay As QuavoFen.IQL.Engine.McImage
+            Get
+                Return Image
+            End Get
+            Set(ByVal value As QuavoFen.IQL.Engine.McImage)
+                Image = value
+            End Set
+        End Property
+
+
+        ''' <summary>A new image of what the display shows (addToCollection: also one of the open images).</summary>
+        Public Function CreateImage(Optional ByVal addToCollection As Boolean = True) As QuavoFen.IQL.Engine.McImage
+            Dim im As New QuavoFen.IQL.Engine.McImage("Display", ToBitmap())
+            If addToCollection Then QuavoFen.IQL.Engine.McEngine.Instance.Images.Add(im)
+            Return im
+        End Function
+
     End Class
 End Namespace
