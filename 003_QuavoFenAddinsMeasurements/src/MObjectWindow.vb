@@ -420,6 +420,9 @@ L0:
         m_mcColorScheme.UpdateGridEXColorScheme(GridEXObjectData)
     End Sub
 
+    ''' <summary>True while the window sets itself up (colour changes then wait).</summary>
+    Private m_bInit As Boolean
+
     Private Sub m_mcColorScheme_PreferredColorsChanged(ByVal preferredColors As System.Collections.Generic.Dictionary(Of QuavoFen.IQL.Application.McColorScheme.McPreferredColors, System.Drawing.Color)) Handles m_mcColorScheme.PreferredColorsChanged
         If m_bInit Then Exit Sub
         UpdateColorScheme()

@@ -965,6 +965,32 @@ NextIndex:
         End If
     End Sub
 
+    ''' <summary>
+    ''' While a limit is dragged it follows the mouse through the Min or Max input (whose change
+    ''' updates the filter range); while a range is selected its end follows the mouse; otherwise
+    ''' the cursor shows whether a limit is under the mouse. Attached in New.
+    ''' </summary>
+    Private Sub chtHisto_MouseMove(sender As Object, e As MouseEventArgs)
+        Dim vecScalePoint As New NVector2DD
+        If m_MovingLevel <> mcMovingLevel.mcmlNone Then
+            If ConvertMouseToScale(e.X, e.Y, True, vecScalePoint) Then
+                If (m_MovingLevel And (mcMovingLevel.mcmlMin Or mcMovingLevel.mcmlFilterMin)) <> 0 Then
+                    DoubleInputMin.Value = Math.Min(vecScalePoint.X, DoubleInputMax.Value)
+                Else
+                    DoubleInputMax.Value = Math.Max(vecScalePoint.X, DoubleInputMin.Value)
+                End If
+            End If
+        ElseIf m_Selecting Then
+            If ConvertMouseToScale(e.X, e.Y, True, vecScalePoint) Then
+                m_SelEnd = vecScalePoint.X
+                DrawSelectionStripe(False)
+                UpdateChart()
+            End If
+        Else
+            chtHisto.Cursor = If(MovingLevel(e.X, e.Y) = mcMovingLevel.mcmlNone, Cursors.Default, Cursors.VSplit)
+        End If
+    End Sub
+
     Public Event FillFiltersPaneEvent()
     Public Sub FillFiltersPane()
         RaiseEvent FillFiltersPaneEvent()

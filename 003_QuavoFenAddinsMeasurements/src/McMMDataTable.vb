@@ -821,7 +821,7 @@ ErrH:
 
 
         cell = row.Cells(0)
-        cell.Image = CType(m_Options.Classes(feature.SfClass).Icon, Image)
+        cell.Image = CType(m_Options.Classes(feature.SfClass).Icon, System.Drawing.Image)
         Dim m As MeasEntry
         Dim iCol As MeasTypeIndex
         For i = 1 To row.Cells.Count - 1
@@ -1120,7 +1120,7 @@ ErrH:
         For Each classDescr As MMClassDescr In m_Options.Classes.Items.Values
             t = New DevComponents.DotNetBar.ButtonItem()
             t.Text = My.Resources.sShow & " " & classDescr.DisplayName
-            t.Image = CType(classDescr.Icon, Image)
+            t.Image = CType(classDescr.Icon, System.Drawing.Image)
             t.Tag = classDescr.Value
             AddHandler t.Click, AddressOf ShowClassClick
             ButtonItemShowAll.SubItems.Add(t)

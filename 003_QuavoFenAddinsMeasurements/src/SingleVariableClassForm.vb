@@ -77,7 +77,7 @@ Public Class SingleVariableClassForm
         Dim ItemCurrent As DevComponents.Editors.ComboItem = ComboBoxMeasNames.SelectedItem
         Dim Measurement As MeasEntry
         Dim SelectedMeas As MeasEntry = New MeasEntry(m_MMData.SingleVarClassification.Measurement)
-        Dim Cartoon As Image
+        Dim Cartoon As System.Drawing.Image
         Dim SelectedComboItem As DevComponents.Editors.ComboItem
         Dim ComboItem As DevComponents.Editors.ComboItem
         Dim sLabel As String

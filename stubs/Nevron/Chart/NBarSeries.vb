@@ -1,5 +1,13 @@
-' Stand-in for Nevron.Chart.NBarSeries.
+' Stand-in for Nevron.Chart.NBarSeries: a series drawn as bars, stacked on the series before it or standing alone.
+Imports System.Drawing
+Imports Nevron.GraphicsCore
+
 Namespace Nevron.Chart
     Public Class NBarSeries
+        Inherits NSeries
+
+        Public Property MultiBarMode As MultiBarMode
+        Public Property WidthPercent As Double = 70
+        Public Property BarWidth As New NLength(10, NGraphicsUnit.Pixel)
     End Class
 End Namespace

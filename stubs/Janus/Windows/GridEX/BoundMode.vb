@@ -3,5 +3,6 @@ Namespace Janus.Windows.GridEX
     Public Enum BoundMode
         Unbound
         Bound
+        UseExtensionMode
     End Enum
 End Namespace

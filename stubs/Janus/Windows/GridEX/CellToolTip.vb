@@ -4,5 +4,7 @@ Namespace Janus.Windows.GridEX
         None
         OnSpace
         UseCellToolTipText
+        TableTooltip
+        ToolTip
     End Enum
 End Namespace

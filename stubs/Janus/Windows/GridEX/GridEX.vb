@@ -25,7 +25,16 @@ Namespace Janus.Windows.GridEX
             RowHeadersVisible = False
         End Sub
 
-        Public ReadOnly Property RootTable As GridEXTable
+        Private _rootTable As GridEXTable
+        ''' <summary>The grid's table; a new table set here takes the grid's columns.</summary>
+        Public Property RootTable As GridEXTable
+            Get
+                Return _rootTable
+            End Get
+            Set(ByVal value As GridEXTable)
+                _rootTable = If(value Is Nothing OrElse value.Columns IsNot Nothing, value, New GridEXTable(Me))
+            End Set
+        End Property
         Public Property AllowAddNew As InheritableBoolean
         Public Property AllowEdit As InheritableBoolean
         Public Property BackgroundImageDrawMode As BackgroundImageDrawMode
@@ -80,9 +89,9 @@ Namespace Janus.Windows.GridEX
             Return If(CurrentRow Is Nothing, Nothing, New GridEXRow(CurrentRow))
         End Function
 
-        Public Shadows ReadOnly Property SelectedItems As List(Of GridEXSelectedItem)
+        Public Shadows ReadOnly Property SelectedItems As GridEXSelectedItemCollection
             Get
-                Return SelectedRows.Cast(Of DataGridViewRow)().Select(Function(r) New GridEXSelectedItem(r)).ToList()
+                Return New GridEXSelectedItemCollection(Me)
             End Get
         End Property
 
@@ -171,6 +180,189 @@ Namespace Janus.Windows.GridEX
             MyBase.OnCellContentClick(e)
             If e.ColumnIndex >= 0 AndAlso e.RowIndex >= 0 AndAlso TypeOf Columns(e.ColumnIndex) Is DataGridViewButtonColumn Then
                 RaiseEvent ColumnButtonClick(Me, New ColumnActionEventArgs(New GridEXColumn(Columns(e.ColumnIndex))))
+            End If
+        End Sub
+
+        ' Members of the grid as the data table, class and measurement list views use it.
+        Public Property GroupIndent As Integer = 16
+        Public Property GroupTotals As GroupTotals
+        Public Property HideSelection As HideSelection
+        Public Property ImageList As ImageList
+        Public Property KeepRowSettings As Boolean
+        Public Property RowHeaderContent As RowHeaderContent
+        Public Property SelectOnExpand As Boolean = True
+        Public Property AutomaticSort As Boolean = True
+        Public Property ColumnAutoSizeMode As ColumnAutoSizeMode
+
+        Public Property RowHeaders As InheritableBoolean
+            Get
+                Return If(RowHeadersVisible, InheritableBoolean.True, InheritableBoolean.False)
+            End Get
+            Set(ByVal value As InheritableBoolean)
+                RowHeadersVisible = (value = InheritableBoolean.True)
+            End Set
+        End Property
+
+        Public Property ColumnHeaders As InheritableBoolean
+            Get
+                Return If(ColumnHeadersVisible, InheritableBoolean.True, InheritableBoolean.False)
+            End Get
+            Set(ByVal value As InheritableBoolean)
+                ColumnHeadersVisible = (value <> InheritableBoolean.False)
+            End Set
+        End Property
+
+        ''' <summary>True sizes the columns to fill the grid's width.</summary>
+        Public Property ColumnAutoResize As Boolean
+            Get
+                Return AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
+            End Get
+            Set(ByVal value As Boolean)
+                AutoSizeColumnsMode = If(value, DataGridViewAutoSizeColumnsMode.Fill, DataGridViewAutoSizeColumnsMode.None)
+            End Set
+        End Property
+
+        Public Sub AutoSizeColumns()
+            AutoResizeColumns(DataGridViewAutoSizeColumnsMode.AllCells)
+        End Sub
+
+        Public Property HorizontalScrollPosition As Integer
+            Get
+                Return HorizontalScrollingOffset
+            End Get
+            Set(ByVal value As Integer)
+                HorizontalScrollingOffset = Math.Max(0, value)
+            End Set
+        End Property
+
+        ''' <summary>Binds the grid to a data source (a table, a view or a data set with the member's table).</summary>
+        Public Sub SetDataBinding(ByVal dataSource As Object, ByVal dataMember As String)
+            MyBase.DataMember = If(dataMember, "")
+            MyBase.DataSource = dataSource
+        End Sub
+
+        ''' <summary>Adds an unbound row of values and returns it.</summary>
+        Public Function AddItem(ByVal ParamArray values As Object()) As GridEXRow
+            If values.Length = 1 AndAlso TypeOf values(0) Is Object() Then values = CType(values(0), Object())
+            While ColumnCount < values.Length
+                Columns.Add("Column" & ColumnCount, "")
+            End While
+            Return New GridEXRow(Rows(Rows.Add(values)))
+        End Function
+
+        Public Sub ClearItems()
+            Rows.Clear()
+        End Sub
+
+        ''' <summary>The row at a position among the records.</summary>
+        Public Function GetRow(ByVal position As Integer) As GridEXRow
+            If position < 0 OrElse position >= Rows.Count Then Return Nothing
+            Return New GridEXRow(Rows(position))
+        End Function
+
+        ''' <summary>The records, in the grid's order.</summary>
+        Public Function GetDataRows() As GridEXRow()
+            Return Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) New GridEXRow(r)).ToArray()
+        End Function
+
+        ''' <summary>The grid's top rows: the records, or with groups the group headers of the first grouping (their
+        ''' records below them).</summary>
+        Public Function GetRows() As GridEXRow()
+            Dim records As GridEXRow() = GetDataRows()
+            If RootTable.Groups.Count = 0 Then Return records
+            Dim grp As GridEXGroup = RootTable.Groups(0)
+            Dim key As String = grp.Column.Key
+            Dim heads As New List(Of GridEXRow)
+            Dim groups = records.GroupBy(Function(r) r.Cells(key).Value)
+            groups = If(grp.SortOrder = SortOrder.Descending, groups.OrderByDescending(Function(g) g.Key), groups.OrderBy(Function(g) g.Key))
+            For Each g In groups
+                heads.Add(New GridEXRow(grp, g.Key, g.ToArray(), heads.Count))
+            Next
+            Return heads.ToArray()
+        End Function
+
+        ''' <summary>The position of the current row (-1: none); setting it makes that row current.</summary>
+        Public Property Row As Integer
+            Get
+                Return If(CurrentRow Is Nothing, -1, CurrentRow.Index)
+            End Get
+            Set(ByVal value As Integer)
+                If value < 0 OrElse value >= Rows.Count OrElse ColumnCount = 0 Then Return
+                Dim col As Integer = If(CurrentCell Is Nothing, FirstVisibleColumnIndex(), CurrentCell.ColumnIndex)
+                If col >= 0 Then CurrentCell = Rows(value).Cells(col)
+            End Set
+        End Property
+
+        Private Function FirstVisibleColumnIndex() As Integer
+            For Each c As DataGridViewColumn In Columns
+                If c.Visible Then Return c.Index
+            Next
+            Return -1
+        End Function
+
+        ''' <summary>The first row shown.</summary>
+        Public Property FirstRow As Integer
+            Get
+                Return FirstDisplayedScrollingRowIndex
+            End Get
+            Set(ByVal value As Integer)
+                If value >= 0 AndAlso value < Rows.Count Then FirstDisplayedScrollingRowIndex = value
+            End Set
+        End Property
+
+        Public Sub EnsureVisible()
+            If CurrentRow IsNot Nothing AndAlso Not CurrentRow.Displayed Then FirstRow = CurrentRow.Index
+        End Sub
+
+        Public Sub EnsureVisible(ByVal position As Integer)
+            If position >= 0 AndAlso position < Rows.Count AndAlso Not Rows(position).Displayed Then FirstRow = position
+        End Sub
+
+        ''' <summary>The groups and the record trees show expanded.</summary>
+        Public Sub ExpandGroups()
+        End Sub
+
+        Public Sub ExpandRecords()
+        End Sub
+
+        ''' <summary>The row position under the mouse pointer (-1: none).</summary>
+        Public Function RowPositionFromPoint() As Integer
+            Dim p As Point = PointToClient(Cursor.Position)
+            Return RowPositionFromPoint(p.X, p.Y)
+        End Function
+
+        Public Function RowPositionFromPoint(ByVal x As Integer, ByVal y As Integer) As Integer
+            Return HitTest(x, y).RowIndex
+        End Function
+
+        ''' <summary>The column under the mouse pointer (Nothing: none).</summary>
+        Public Function ColumnFromPoint() As GridEXColumn
+            Dim p As Point = PointToClient(Cursor.Position)
+            Return ColumnFromPoint(p.X, p.Y)
+        End Function
+
+        Public Function ColumnFromPoint(ByVal x As Integer, ByVal y As Integer) As GridEXColumn
+            Dim i As Integer = HitTest(x, y).ColumnIndex
+            Return If(i < 0, Nothing, New GridEXColumn(Columns(i)))
+        End Function
+
+        Friend Function OnGroupsChanging(ByVal group As GridEXGroup) As Boolean
+            Dim e As New GroupsChangingEventArgs(group)
+            RaiseEvent GroupsChanging(Me, e)
+            Return Not e.Cancel
+        End Function
+
+        Friend Sub OnGroupsChanged()
+            RaiseEvent GroupsChanged(Me, New GroupsChangedEventArgs())
+        End Sub
+
+        Protected Overrides Sub OnCellFormatting(ByVal e As DataGridViewCellFormattingEventArgs)
+            MyBase.OnCellFormatting(e)
+            If e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Return
+            Dim t As String = Nothing
+            If GridEXCell.ShownTexts.TryGetValue(Rows(e.RowIndex).Cells(e.ColumnIndex), t) Then
+                e.Value = t
+                e.FormattingApplied = True
             End If
         End Sub
     End Class

@@ -9,13 +9,25 @@ Namespace Janus.Windows.GridEX
 
         Public ReadOnly Property Count As Integer
             Get
-                Return _row.Cells.Count
+                Return If(_row Is Nothing, 0, _row.Cells.Count)
             End Get
         End Property
 
         Default Public ReadOnly Property Item(ByVal key As String) As GridEXCell
             Get
-                Return New GridEXCell(_row.Cells(key))
+                Return New GridEXCell(If(_row Is Nothing, Nothing, _row.Cells(key)))
+            End Get
+        End Property
+
+        Default Public ReadOnly Property Item(ByVal index As Integer) As GridEXCell
+            Get
+                Return New GridEXCell(If(_row Is Nothing, Nothing, _row.Cells(index)))
+            End Get
+        End Property
+
+        Default Public ReadOnly Property Item(ByVal column As GridEXColumn) As GridEXCell
+            Get
+                Return New GridEXCell(If(_row Is Nothing, Nothing, _row.Cells(column.Column.Index)))
             End Get
         End Property
     End Class

@@ -28,6 +28,14 @@ Namespace Janus.Windows.GridEX
             End Get
         End Property
 
+        Public Function Contains(ByVal key As String) As Boolean
+            Return _grid.Columns.Contains(key)
+        End Function
+
+        Public Function Contains(ByVal column As GridEXColumn) As Boolean
+            Return column IsNot Nothing AndAlso _grid.Columns.Contains(column.Column)
+        End Function
+
         Public Sub Clear()
             _grid.Columns.Clear()
         End Sub
@@ -39,5 +47,13 @@ Namespace Janus.Windows.GridEX
         Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
             Return GetEnumerator()
         End Function
+
+        Public Sub Insert(ByVal index As Integer, ByVal column As GridEXColumn)
+            _grid.Columns.Insert(index, column.Column)
+        End Sub
+
+        Public Sub RemoveAt(ByVal index As Integer)
+            _grid.Columns.RemoveAt(index)
+        End Sub
     End Class
 End Namespace

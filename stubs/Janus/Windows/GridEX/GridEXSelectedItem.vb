@@ -10,5 +10,11 @@ Namespace Janus.Windows.GridEX
         Public Function GetRow() As GridEXRow
             Return New GridEXRow(_row)
         End Function
+
+        Public ReadOnly Property Position As Integer
+            Get
+                Return _row.Index
+            End Get
+        End Property
     End Class
 End Namespace

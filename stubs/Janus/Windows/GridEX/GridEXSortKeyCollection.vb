@@ -20,11 +20,22 @@ Namespace Janus.Windows.GridEX
             End Get
         End Property
 
+        Public Sub Add(ByVal sortKey As GridEXSortKey)
+            Add(sortKey.Column.Key, sortKey.SortOrder)
+        End Sub
+
         ''' <summary>Sorts the grid by the column of that key.</summary>
         Public Sub Add(ByVal key As String, ByVal order As SortOrder)
             Dim c As System.Windows.Forms.DataGridViewColumn = _grid.Columns(key)
             If c Is Nothing Then Return
             _grid.Sort(c, If(order = SortOrder.Descending, System.ComponentModel.ListSortDirection.Descending, System.ComponentModel.ListSortDirection.Ascending))
+        End Sub
+
+        ''' <summary>Drops the sort: the rows return to the data source's order.</summary>
+        Public Sub Clear()
+            If _grid.SortedColumn Is Nothing Then Return
+            Dim view As System.Data.DataView = TryCast(_grid.DataSource, System.Data.DataView)
+            If view IsNot Nothing Then view.Sort = ""
         End Sub
     End Class
 End Namespace

@@ -8,5 +8,7 @@ Namespace Janus.Windows.GridEX
         End Sub
 
         Public ReadOnly Property Column As GridEXColumn
+        ''' <summary>The display position the column is dragged to.</summary>
+        Public Property ProposedPosition As Integer
     End Class
 End Namespace

@@ -9,13 +9,18 @@ Namespace QuavoFen.IQL.Application
             Selection
             mcForeground
             DisplayActiveSubFeature
+            mcBackground
+            mcFirstColorForBorderGradient
+            mcSecondColorForBorderGradient
         End Enum
 
         Public Event PreferredColorsChanged(ByVal preferredColors As Dictionary(Of McPreferredColors, Color))
 
         Public ReadOnly Property PreferredColors As New Dictionary(Of McPreferredColors, Color) From {
             {McPreferredColors.Background, SystemColors.Window}, {McPreferredColors.Text, SystemColors.WindowText}, {McPreferredColors.Selection, SystemColors.Highlight},
-            {McPreferredColors.mcForeground, SystemColors.ControlText}, {McPreferredColors.DisplayActiveSubFeature, Color.Yellow}}
+            {McPreferredColors.mcForeground, SystemColors.ControlText}, {McPreferredColors.DisplayActiveSubFeature, Color.Yellow},
+            {McPreferredColors.mcBackground, SystemColors.Window}, {McPreferredColors.mcFirstColorForBorderGradient, SystemColors.Control},
+            {McPreferredColors.mcSecondColorForBorderGradient, SystemColors.ControlLight}}
 
         Public Sub SetPreferredColor(ByVal part As McPreferredColors, ByVal c As Color)
             PreferredColors(part) = c

@@ -194,6 +194,11 @@ Namespace QuavoFen.IQL.Application
         ''' <summary>Writes the command's parameters as script lines.</summary>
         Public Overridable Sub SaveParametersAsCode(ByVal writer As System.IO.TextWriter, ByVal tabs As String, Optional ByVal Flags As RecordingFlags = RecordingFlags.None)
         End Sub
+        ''' <summary>The command's description (its tooltip text).</summary>
+        Public Property Description As String = ""
+
+        ''' <summary>False hides the items bound to the command.</summary>
+        Public Property CommandVisible As Boolean = True
     End Class
 
     ''' <summary>The commands of the application, by name.</summary>
@@ -225,12 +230,6 @@ Namespace QuavoFen.IQL.Application
 
         ''' <summary>The commands recorded for the script, in order.</summary>
         Public ReadOnly Property Recorded As New List(Of McCommand)
-
-        ''' <summary>The command's description (its tooltip text).</summary>
-        Public Property Description As String = ""
-
-        ''' <summary>False hides the items bound to the command.</summary>
-        Public Property CommandVisible As Boolean = True
     End Class
 
 End Namespace

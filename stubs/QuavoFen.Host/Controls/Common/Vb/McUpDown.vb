@@ -90,6 +90,9 @@ Namespace QuavoFen.Controls.Common.Vb
             RaiseEvent ValueChanging(Me, EventArgs.Empty)
             MyBase.DownButton()
         End Sub
+
+        ''' <summary>True steps the value on a logarithmic scale (each step multiplies it).</summary>
+        Public Property SliderLog As Boolean
     End Class
 
 End Namespace

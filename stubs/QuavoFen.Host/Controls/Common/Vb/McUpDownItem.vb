@@ -78,5 +78,7 @@ Namespace QuavoFen.Controls.Common.Vb
         Public Property ImageFixedSize As System.Drawing.Size
         Private _initializing As Boolean
         Public Property MenuSideBar As Boolean
+        ''' <summary>The format of the value's text (as Double.ToString takes it).</summary>
+        Public Property ValueFormat As String = ""
     End Class
 End Namespace

@@ -179,5 +179,14 @@ Namespace QuavoFen.IQL.Display.AxViewer
             MyBase.OnLeave(e)
             RaiseEvent Deactivate(Me, New _IMcViewEvents_DeactivateEvent())
         End Sub
+
+        Public Property EnableScrollBars As Boolean = True
+        ''' <summary>True shows the image's active frame as it changes.</summary>
+        Public Property TrackActiveFrame As Boolean
+
+        ''' <summary>Scrolls so that the image point (x, y) is at the view's top left.</summary>
+        Public Sub SetPanScroll(ByVal x As Single, ByVal y As Single)
+            SetPanScroll(Point.Empty, New Point(CInt(x * _mag), CInt(y * _mag)))
+        End Sub
     End Class
 End Namespace

@@ -60,5 +60,9 @@ Namespace QuavoFen.IQL.Display.Viewer
             End Using
             Return b
         End Function
+
+        ''' <summary>The mask shown over the image (Nothing: none) and the lookup table it is shown through.</summary>
+        Public Property MaskingImage As QuavoFen.IQL.Engine.McImage
+        Public Property MaskingLUT As Object
     End Class
 End Namespace

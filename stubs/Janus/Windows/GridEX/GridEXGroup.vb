@@ -1,0 +1,12 @@
+' Stand-in for Janus.Windows.GridEX.GridEXGroup: a grouping of the grid's records by a column's value.
+Namespace Janus.Windows.GridEX
+    Public Class GridEXGroup
+        Public Sub New(ByVal column As GridEXColumn, Optional ByVal sortOrder As SortOrder = SortOrder.Ascending)
+            Me.Column = column
+            Me.SortOrder = sortOrder
+        End Sub
+
+        Public ReadOnly Property Column As GridEXColumn
+        Public Property SortOrder As SortOrder
+    End Class
+End Namespace

@@ -1,0 +1,8 @@
+' Stand-in for Janus.Windows.GridEX.GroupTotals: where group totals show.
+Namespace Janus.Windows.GridEX
+    Public Enum GroupTotals
+        Never
+        Always
+        ExpandedGroup
+    End Enum
+End Namespace

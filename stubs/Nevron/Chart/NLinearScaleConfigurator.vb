@@ -1,0 +1,6 @@
+' Stand-in for Nevron.Chart.NLinearScaleConfigurator: a linear scale.
+Namespace Nevron.Chart
+    Public Class NLinearScaleConfigurator
+        Inherits NStandardScaleConfigurator
+    End Class
+End Namespace
