@@ -80,6 +80,16 @@ Public Module Globals
         Overlay = 1 << 9
         ecfIQRPropsChanged = 1 << 10
         ecfMeasFeatureRefresh = 1 << 11
+        ' Names the views' handlers test: the same bits as the changes they stand for, or bits of their own.
+        DataTable = Data
+        NewCount = Data
+        NewDOH = Data
+        Tools = ToolButtons
+        NewActiveFeature = Selection
+        ActiveClass = 1 << 10
+        eApplication = 1 << 11
+        ePropertiesDialogBox = 1 << 12
+        eWindow = 1 << 13
     End Enum
 
 

@@ -64,6 +64,16 @@ Partial Public Class McMMData
         sfdfPolyFormatSet = 1 << 27
         sfdfOverlayAdditional = 1 << 28
         sfdfOverlayMisc = sfdfOverlayProperty
+        ' Names the views' handlers test: the same bits as the changes they stand for, or bits of their own.
+        sfdfObjLabelText = sfdfLabelText
+        sfdfMeasUnits = sfdfLabelShowUnits
+        sfdfObjMeasUnits = sfdfLabelShowUnits
+        sfdfDataChanged = sfdfValue
+        sfdfSFClassChanged = sfdfClass
+        sfdfGeneral = sfdfValue
+        sfdfSelection = sfdfSelected
+        sfdfCalibration = 1 << 29
+        sfdfCustom = 1 << 30
     End Enum
 
     ''' <summary>

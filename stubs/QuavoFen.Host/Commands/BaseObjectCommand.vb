@@ -120,5 +120,15 @@ Namespace QuavoFen.Commands
 
         ''' <summary>The command this one stands in (an options command holding sub-options).</summary>
         Public Property ParentObjectCommand As Object
+
+        ''' <summary>Records the command with every property set (nothing while recording is paused).</summary>
+        Public Sub DoRecordAllProperties()
+            If PauseRecording.Depth > 0 Then Return
+            _propertiesToSet.Clear()
+            For Each prop As P In [Enum].GetValues(GetType(P))
+                AddProp(prop)
+            Next
+            Record()
+        End Sub
     End Class
 End Namespace

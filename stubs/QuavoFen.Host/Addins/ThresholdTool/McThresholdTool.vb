@@ -78,5 +78,16 @@ Namespace QuavoFen.Addins.ThresholdTool
 
         ''' <summary>Raised when the tool's mode (bright, dark or manual ranges) changes.</summary>
         Public Event ThresholdModeChanged(ByVal mode As QuavoFen.IQL.Features.mcFindPhase)
+
+        ''' <summary>The low and high ends of the image's first intensity range (0 when it has none).</summary>
+        Public Function ThresholdStart(ByVal image As QuavoFen.IQL.Engine.McImage) As Double
+            Dim t As Object = Thresholds(image)
+            Return If(t Is Nothing, 0.0, CDbl(t(0)))
+        End Function
+
+        Public Function ThresholdEnd(ByVal image As QuavoFen.IQL.Engine.McImage) As Double
+            Dim t As Object = Thresholds(image)
+            Return If(t Is Nothing, 0.0, CDbl(t(1)))
+        End Function
     End Class
 End Namespace

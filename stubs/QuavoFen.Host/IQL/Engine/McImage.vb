@@ -472,6 +472,27 @@ Namespace QuavoFen.IQL.Engine
                 Return _aoi
             End Get
         End Property
+
+        ''' <summary>The bits of each channel of a pixel.</summary>
+        Public ReadOnly Property BitsPerChannel As Integer
+            Get
+                Return Type.BitsPerChannel
+            End Get
+        End Property
+
+        ''' <summary>The histogram of the image (of a sample of its pixels; the stand-in counts them all).</summary>
+        Public ReadOnly Property HistogramSampled As QuavoFen.IQL.Operations.McHistogram
+            Get
+                Return New QuavoFen.IQL.Operations.McHistogram(Me)
+            End Get
+        End Property
+
+        ''' <summary>Access to the pixels of a range {left, top, right, bottom} (inclusive) of a frame (-1: the active one).</summary>
+        Public Function CreateRegionAccessEx(ByVal type As McImageType, ByVal frame As Integer, ByVal channel As Integer, ByVal range As Object, Optional ByVal mode As mcRegionAccessMode = mcRegionAccessMode.mcRegionAccessMode_R) As McRegionAccess
+            Dim f As McFrame = Me.Frame(If(frame < 0, ActiveFrameIndex, frame))
+            If range Is Nothing Then Return f.CreateRegionAccess()
+            Return f.CreateRegionAccess(Nothing, channel, CInt(range(0)), CInt(range(1)), CInt(range(2)), CInt(range(3)), mode)
+        End Function
     End Class
 
 End Namespace

@@ -27,5 +27,18 @@ Namespace QuavoFen.IQL.Engine
                 Return (BitsPerChannel = 8 OrElse BitsPerChannel = 16) AndAlso Interpretation >= 0
             End Get
         End Property
+
+        Public Property PixelDataType As mcPixelDataType
+            Get
+                Return DataType
+            End Get
+            Set(ByVal value As mcPixelDataType)
+                DataType = value
+            End Set
+        End Property
+
+        ''' <summary>The intensities mapped to the ends of the type's range when an image is cast to it.</summary>
+        Public Property MinCastingLuminance As Double
+        Public Property MaxCastingLuminance As Double = 255
     End Class
 End Namespace

@@ -27,5 +27,11 @@ Namespace QuavoFen.IQL.Engine
             Next
             Return New McImage(Frame.ParentImage.Name & " region", Bounds.Width, Bounds.Height, New List(Of Integer()) From {px})
         End Function
+
+        ''' <summary>The pixel at a point of the region: its red, green and blue values (an array of three).</summary>
+        Public Sub GetPixel(ByRef value As Object, ByVal x As Integer, ByVal y As Integer)
+            Dim c As Color = Frame.GetPixel(Bounds.Left + x, Bounds.Top + y)
+            value = New Integer() {c.R, c.G, c.B}
+        End Sub
     End Class
 End Namespace

@@ -3,5 +3,7 @@ Namespace QuavoFen.IQL.Engine
     Public Enum mcRegionAccessMode
         mcRegionAccessMode_R = 1
         mcRegionAccessMode_RW = 3
+        mcWriteRA = 2
+        mcInplaceRA = 8
     End Enum
 End Namespace
