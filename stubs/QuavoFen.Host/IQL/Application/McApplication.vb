@@ -231,9 +231,6 @@ Namespace QuavoFen.IQL.Application
 
         Public ReadOnly Property McObjects As New McObjects()
 
-        ''' <summary>The application's name, the module name of its own settings.</summary>
-        Public ReadOnly Property Name As String = "Application"
-
         ''' <summary>Gives the grid's column captions in the user's language: each caption that the resources hold
         ''' under the column's key (or caption) as a string.</summary>
         Public Sub LocalizeGrid(ByVal grid As Janus.Windows.GridEX.GridEX, ByVal resources As System.Resources.ResourceManager)

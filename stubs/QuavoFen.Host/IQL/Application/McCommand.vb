@@ -234,6 +234,12 @@ Namespace QuavoFen.IQL.Application
             If TypeOf value Is IFormattable Then Return CType(value, IFormattable).ToString(Nothing, Globalization.CultureInfo.InvariantCulture)
             Return value.ToString()
         End Function
+
+        ''' <summary>The command's description (its tooltip text).</summary>
+        Public Property Description As String = ""
+
+        ''' <summary>False hides the items bound to the command.</summary>
+        Public Property CommandVisible As Boolean = True
     End Class
 
     ''' <summary>The commands of the application, by name.</summary>
@@ -266,11 +272,6 @@ Namespace QuavoFen.IQL.Application
         ''' <summary>The commands recorded for the script, in order.</summary>
         Public ReadOnly Property Recorded As New List(Of McCommand)
 
-        ''' <summary>The command's description (its tooltip text).</summary>
-        Public Property Description As String = ""
-
-        ''' <summary>False hides the items bound to the command.</summary>
-        Public Property CommandVisible As Boolean = True
     End Class
 
 End Namespace
