@@ -406,13 +406,6 @@ Namespace QuavoFen.IQL.Application
             Return Settings(moduleName, moduleName)
         End Function
 
-        ''' <summary>The application's name (its title).</summary>
-        Public ReadOnly Property Name As String
-            Get
-                Return Title
-            End Get
-        End Property
-
         ''' <summary>The data-collector providers the add-ins register (the measurement data and others).</summary>
         Public ReadOnly Property DataProviders As New List(Of IMcDataProvider)
 
