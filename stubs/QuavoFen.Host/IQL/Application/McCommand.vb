@@ -108,10 +108,6 @@ Namespace QuavoFen.IQL.Application
             Completed
         End Enum
 
-        Public Enum mcCheckState
-            mcCommandNotChecked = 0
-            mcCommandChecked = 1
-        End Enum
 
         Public Event StatusChanged(ByVal sender As McCommand, ByVal e As EventArgs)
 
@@ -157,6 +153,15 @@ Namespace QuavoFen.IQL.Application
         ''' <summary>Writes the command's parameters as script lines.</summary>
         Public Overridable Sub SaveParametersAsCode(ByVal writer As System.IO.TextWriter, ByVal tabs As String, Optional ByVal Flags As RecordingFlags = RecordingFlags.None)
         End Sub
+        ''' <summary>The check state a toggling command is set to (both spellings the callers use).</summary>
+        Public Enum mcCheckState
+            mcUnchecked = 0
+            mcChecked = 1
+            cUnchecked = mcUnchecked
+            cChecked = mcChecked
+            mcCommandNotChecked = mcUnchecked
+            mcCommandChecked = mcChecked
+        End Enum
     End Class
 
     ''' <summary>The commands of the application, by name.</summary>

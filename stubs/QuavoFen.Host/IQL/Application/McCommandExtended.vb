@@ -131,6 +131,8 @@ Namespace QuavoFen.IQL.Application
             RaiseEvent SaveUndoState(commandSource, e)
         End Sub
 
+        ''' <summary>Whether the command may ask the user (dialogs, drawing on the image) while it runs.</summary>
+        Public Property Interactive As Boolean = True
         ''' <summary>The namespaces that recorded script code of the command imports.</summary>
         Public Overridable ReadOnly Property [Imports] As String()
             Get

@@ -1,34 +1,38 @@
-' Stand-in for the host's mcSpatialUnit: units of a spatial calibration (muPixel is 4, the pixel unit the measurement code passes as a number).
+' Stand-in for the host's mcSpatialUnit: units of a spatial calibration.
 Namespace QuavoFen.IQL.Calibrations
+    ''' <summary>
+    ''' The units nanometer to mil run in this order without gaps (part 002 lists them by a loop);
+    ''' the host's other spellings of the same units are aliases. Part 003 passes 4 as muPixel.
+    ''' </summary>
     Public Enum mcSpatialUnit
         mcSpatialUnitPixel = 0
         mcSpatialUnitMicron = 1
-        mcSpatialUnitMillimeter = 2
         mcSpatialUnitUserDefined = 99
         eCalibPixelUnit = 3
-        mcSpatialUnitcentimeter = 28
-        mcSpatialUnitfoot = 5
-        mcSpatialUnitinch = 6
-        mcSpatialUnitkilometer = 7
-        mcSpatialUnitmeter = 8
-        mcSpatialUnitmicrometer = 9
-        mcSpatialUnitmil = 10
-        mcSpatialUnitmile = 11
-        mcSpatialUnitnanometer = 12
-        mcSpatialUnityard = 13
-        mcUnitCentimeter = 14
-        mcUnitFoot = 15
-        mcUnitInch = 16
-        mcUnitKilometer = 17
-        mcUnitMeter = 18
-        mcUnitMicrometer = 19
-        mcUnitMil = 20
-        mcUnitMile = 21
-        mcUnitMillimeter = 22
-        mcUnitNanometer = 23
-        mcUnitYard = 24
-        msuMicrometer = 25
         muPixel = 4
         um = 27
+        mcSpatialUnitnanometer = 5
+        mcSpatialUnitmicrometer = 6
+        mcSpatialUnitMillimeter = 7
+        mcSpatialUnitcentimeter = 8
+        mcSpatialUnitmeter = 9
+        mcSpatialUnitkilometer = 10
+        mcSpatialUnitinch = 11
+        mcSpatialUnitfoot = 12
+        mcSpatialUnityard = 13
+        mcSpatialUnitmile = 14
+        mcSpatialUnitmil = 15
+        msuMicrometer = mcSpatialUnitmicrometer
+        mcUnitNanometer = mcSpatialUnitnanometer
+        mcUnitMicrometer = mcSpatialUnitmicrometer
+        mcUnitMillimeter = mcSpatialUnitMillimeter
+        mcUnitCentimeter = mcSpatialUnitcentimeter
+        mcUnitMeter = mcSpatialUnitmeter
+        mcUnitKilometer = mcSpatialUnitkilometer
+        mcUnitInch = mcSpatialUnitinch
+        mcUnitFoot = mcSpatialUnitfoot
+        mcUnitYard = mcSpatialUnityard
+        mcUnitMile = mcSpatialUnitmile
+        mcUnitMil = mcSpatialUnitmil
     End Enum
 End Namespace
