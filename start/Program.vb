@@ -10,8 +10,8 @@ Public Module Program
     Public ReadOnly AddInNames As String() = {
         "QuavoFen.Addins.SystemSettings.McSystemSettings",
         "QuavoFen.Addins.Capture.McAddInCaptureControls",
-        "QuavoFen.Commands.Capture.McCommands",
-        "QuavoFen.AddIns.Microscopy.AutomationConfiguration.McAddInAutomationConfiguration"
+        "QuavoFen.AddIns.Microscopy.AutomationConfiguration.McAddInAutomationConfiguration",
+        "QuavoFen.Commands.Capture.McCommands"
     }
 
     Public Sub Main()

@@ -100,6 +100,15 @@ Namespace QuavoFen.IQL.Application
             Return TryCast(command, McCommand)
         End Function
 
+        ''' <summary>The check state a toggling command is set to (both spellings the callers use).</summary>
+        Public Enum mcCheckState
+            mcUnchecked = 0
+            mcChecked = 1
+            cUnchecked = mcUnchecked
+            cChecked = mcChecked
+            mcCommandNotChecked = mcUnchecked
+            mcCommandChecked = mcChecked
+        End Enum
         ' ---- The state, check state and parameters of a command (members the capture commands call). ----
 
         Public Enum TaskStatus
@@ -153,15 +162,6 @@ Namespace QuavoFen.IQL.Application
         ''' <summary>Writes the command's parameters as script lines.</summary>
         Public Overridable Sub SaveParametersAsCode(ByVal writer As System.IO.TextWriter, ByVal tabs As String, Optional ByVal Flags As RecordingFlags = RecordingFlags.None)
         End Sub
-        ''' <summary>The check state a toggling command is set to (both spellings the callers use).</summary>
-        Public Enum mcCheckState
-            mcUnchecked = 0
-            mcChecked = 1
-            cUnchecked = mcUnchecked
-            cChecked = mcChecked
-            mcCommandNotChecked = mcUnchecked
-            mcCommandChecked = mcChecked
-        End Enum
     End Class
 
     ''' <summary>The commands of the application, by name.</summary>
