@@ -11,7 +11,8 @@ Public Module Program
         "QuavoFen.Addins.SystemSettings.McSystemSettings",
         "QuavoFen.Addins.Capture.McAddInCaptureControls",
         "QuavoFen.AddIns.Microscopy.AutomationConfiguration.McAddInAutomationConfiguration",
-        "QuavoFen.Commands.Capture.McCommands"
+        "QuavoFen.Commands.Capture.McCommands",
+        "QuavoFen.Addins.TilingView.McAddInTilingView"
     }
 
     Public Sub Main()

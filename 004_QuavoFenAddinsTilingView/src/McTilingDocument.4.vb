@@ -125,7 +125,7 @@ Partial Class McTilingDocument
         Return frames
     End Function
 
-    Public Function CanAdd(document As IMcDocument, Optional selection As Integer() = Nothing) As Boolean Implements IMcDocument.CanAdd
+    Public Function CanAdd(document As IMcDocument, Optional selection As Integer() = Nothing) As Boolean
         ' True only when at least one frame is not already on the overlay.
         Return CanAddFrames(document, selection).Count > 0
     End Function
@@ -183,7 +183,7 @@ Partial Class McTilingDocument
         End If
         Return sFrames
     End Function
-    Public Sub AddFrames(document As IMcDocument, Optional selection As Integer() = Nothing, Optional bBackup As Boolean = True) Implements IMcDocument.Add
+    Public Sub AddFrames(document As IMcDocument, Optional selection As Integer() = Nothing, Optional bBackup As Boolean = True)
         ' document can be an image or an image set or nothing
         ' If nothing, the frames of all open documents are used
         ' selection is an array of integers determining the selection of frames
@@ -196,7 +196,7 @@ Partial Class McTilingDocument
             Next
             ' The bitmap update is scheduled once, after every rectangle exists, rather than once
             ' per frame.
-            Call SetBitmap.CreateAndSchedule(Me, ThreadAffinity.mcHighThread)
+            Call Global.QuavoFen.Addins.TilingView.SetBitmap.CreateAndSchedule(Me, ThreadAffinity.mcHighThread)
 
             ' Callers pass False to fold this addition into an undo step of their own.
             If bBackup Then

@@ -126,10 +126,15 @@ Public Class Settings
     End Sub
 
     ''' <summary>
-    ''' Writes the assigned settings to the device.
+    ''' Writes the assigned settings to the device, then raises Executed (the work of a command
+    ''' built on these settings).
     ''' </summary>
     Protected Overrides Sub OnExecuted(ByVal commandSource As DevComponents.DotNetBar.ICommandSource, ByVal e As System.EventArgs)
+        ApplySettings()
         MyBase.OnExecuted(commandSource, e)
+    End Sub
+
+    Private Sub ApplySettings()
         If _DynamicAutoRangeSet Then Common.m_bDynamicAutoRangeOn = _DynamicAutoRange
         Dim CaptMgrDev As IMcCaptureManagerDevice2 = GetCaptureManagerDevice()
         If CaptMgrDev Is Nothing Then Return

@@ -7,6 +7,8 @@ Namespace DevComponents.DotNetBar
         Inherits BaseItem
 
         Public Event CheckedChanged As EventHandler
+        Public Event PopupShowing As EventHandler
+        Public Event PopupClose As EventHandler
 
         Public Sub New()
         End Sub
@@ -19,9 +21,6 @@ Namespace DevComponents.DotNetBar
         Public Property ImagePaddingHorizontal As Integer
         Public Property ImagePaddingVertical As Integer
         Public Property PressedImage As Image
-        Public Property AutoCollapseOnClick As Boolean
-        Public Property AutoExpandOnClick As Boolean
-        Public Property BeginGroup As Boolean
         Public Property ButtonStyle As eButtonStyle
         Public Property ImagePosition As eImagePosition
         Public Property ImageSmall As Image
@@ -71,6 +70,40 @@ Namespace DevComponents.DotNetBar
             End Set
         End Property
 
+        Public Sub OnPopupClose()
+            RaiseEvent PopupClose(Me, EventArgs.Empty)
+        End Sub
+        Private _itemFixedSize As Size
+        ''' <summary>The fixed size of the item in a gallery.</summary>
+        Public Property FixedSize As Size
+            Get
+                Return _itemFixedSize
+            End Get
+            Set(ByVal value As Size)
+                _itemFixedSize = value
+            End Set
+        End Property
         Public Property SubItemsExpandWidth As Integer
+        Public Property RibbonWordWrap As Boolean
+        Public Property AutoCheckOnClick As Boolean
+        Public Property Expanded As Boolean
+
+        Protected Overrides Sub OnClick()
+            If AutoCheckOnClick Then Checked = Not Checked
+            MyBase.OnClick()
+        End Sub
+
+        ''' <summary>Opens the popup of sub-items as the user does.</summary>
+        Public Sub Popup()
+            RaisePopupOpen()
+            RaiseEvent PopupShowing(Me, EventArgs.Empty)
+            Expanded = True
+        End Sub
+
+        Public Sub ClosePopup()
+            If Not Expanded Then Return
+            Expanded = False
+            RaiseEvent PopupClose(Me, EventArgs.Empty)
+        End Sub
     End Class
 End Namespace

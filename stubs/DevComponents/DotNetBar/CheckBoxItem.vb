@@ -1,9 +1,11 @@
 ' Stand-in for DevComponents.DotNetBar.CheckBoxItem: a check box (or option button) item.
+Imports System.Windows.Forms
+
 Namespace DevComponents.DotNetBar
     Public Class CheckBoxItem
         Inherits BaseItem
 
-        Public Event CheckedChanged As System.EventHandler
+        Public Event CheckedChanged As CheckBoxChangeEventHandler
 
         Private _checked As Boolean
         Public Property Checked As Boolean
@@ -13,11 +15,33 @@ Namespace DevComponents.DotNetBar
             Set(ByVal value As Boolean)
                 If _checked = value Then Return
                 _checked = value
-                RaiseEvent CheckedChanged(Me, System.EventArgs.Empty)
+                ' A radio button clears the other radio buttons of its container.
+                If value AndAlso CheckBoxStyle = eCheckBoxStyle.RadioButton AndAlso Parent IsNot Nothing Then
+                    For Each o As CheckBoxItem In Parent.SubItems.OfType(Of CheckBoxItem)().Where(Function(x) x IsNot Me AndAlso x.CheckBoxStyle = eCheckBoxStyle.RadioButton)
+                        o.Checked = False
+                    Next
+                End If
+                CType(ItemControl, CheckBox).Checked = value
+                RaiseEvent CheckedChanged(Me, New CheckBoxChangeEventArgs With {.NewChecked = Me})
             End Set
         End Property
         Public Property CheckBoxStyle As eCheckBoxStyle
         Public Property Command As Command
-        Public Property GlobalItem As Boolean
+
+        Protected Overrides Sub OnClick()
+            Checked = If(CheckBoxStyle = eCheckBoxStyle.RadioButton, True, Not Checked)
+            MyBase.OnClick()
+        End Sub
+
+        Protected Overrides Function CreateItemControl() As Control
+            Return New CheckBox With {.AutoSize = True, .AutoCheck = False}
+        End Function
+    End Class
+
+    Public Delegate Sub CheckBoxChangeEventHandler(ByVal sender As Object, ByVal e As CheckBoxChangeEventArgs)
+
+    Public Class CheckBoxChangeEventArgs
+        Inherits EventArgs
+        Public Property NewChecked As CheckBoxItem
     End Class
 End Namespace

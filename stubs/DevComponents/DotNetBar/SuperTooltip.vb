@@ -36,7 +36,16 @@ Namespace DevComponents.DotNetBar
             _tip.ToolTipTitle = info.HeaderText
             _tip.SetToolTip(ctl, body)
         End Sub
+
         Public Property IgnoreFormActiveState As Boolean
         Public Property MinimumTooltipSize As System.Drawing.Size
+
+        ''' <summary>Raised when a tooltip shown has closed.</summary>
+        Public Event TooltipClosed As EventHandler
+
+        Public Sub HideTooltip()
+            _tip.Hide(New Control())
+            RaiseEvent TooltipClosed(Me, EventArgs.Empty)
+        End Sub
     End Class
 End Namespace

@@ -17,6 +17,7 @@ Namespace DevComponents.Editors
         Public Property Value As Object
         Public Property FontStyle As System.Drawing.FontStyle
         Public Property ForeColor As System.Drawing.Color
+        Public ReadOnly Property SubItems As New System.Collections.ArrayList()
 
         Public Overrides Function ToString() As String
             Return Text

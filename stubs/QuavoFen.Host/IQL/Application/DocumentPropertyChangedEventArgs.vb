@@ -6,6 +6,7 @@ Namespace QuavoFen.IQL.Application
         Public Enum mcDocumentProperty
             MC_DOCPROP_MODIFIED
             MC_DOCPROP_DISPLAY_NAME
+            mcDocumentPropertyName = MC_DOCPROP_DISPLAY_NAME
         End Enum
 
         Public Property [Property] As mcDocumentProperty

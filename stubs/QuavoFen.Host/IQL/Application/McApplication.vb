@@ -197,6 +197,7 @@ Namespace QuavoFen.IQL.Application
         Public Property Title As String = "QuavoFen"
         Public ReadOnly Property StatusBar As New McStatusBar()
 
+
         ''' <summary>Raised before the application shuts down; a handler may cancel.</summary>
         Public Event BeforeShutdown(ByRef Cancel As Boolean)
 
@@ -207,6 +208,18 @@ Namespace QuavoFen.IQL.Application
         End Function
 
         Public ReadOnly Property Documents As New McDocuments()
+
+        ''' <summary>Opens document windows (the same list as Windows).</summary>
+        Public ReadOnly Property WindowsEx As McWindows
+            Get
+                Return Windows
+            End Get
+        End Property
+
+        Public Function SetBusyState(Optional ByVal cursor As mcApplicationCursor = mcApplicationCursor.mcAppCursorWait) As McBusyState
+            Return New McBusyState()
+        End Function
+
         Public ReadOnly Property McObjects As New McObjects()
         Public ReadOnly Property FileDialogs As New McFileDialogs()
         Public ReadOnly Property AuditTrail As New McAuditTrail()
@@ -239,6 +252,7 @@ Namespace QuavoFen.IQL.Application
             SpecialNotifies.Add(code)
         End Sub
         Public Event AfterInitialize(ByVal Starting As Boolean)
+        Public Event Initialize(ByVal Starting As Boolean)
         Public Event SelectedDataChanged(ByVal Flags As IMcData.DataTypes)
         Public Event BeforeImportSettings(ByVal sender As Object, ByVal args As ImportSettingsArgs)
         Public Event ImportSettings(ByVal sender As Object, ByVal args As ImportSettingsArgs)
@@ -266,6 +280,7 @@ Namespace QuavoFen.IQL.Application
 
         ''' <summary>Tells the add-ins that the program has started (or is ending).</summary>
         Public Sub OnAfterInitialize(ByVal starting As Boolean)
+            RaiseEvent Initialize(starting)
             RaiseEvent AfterInitialize(starting)
         End Sub
 
@@ -307,14 +322,11 @@ Namespace QuavoFen.IQL.Application
             End Property
         End Class
 
+        ''' <summary>Raised when another user identity has been made the active one.</summary>
+        Public Event AfterActivateIdentity(ByVal NewIdentity As McIdentity)
+
         ' ---- Windows, documents, folders, help and messages (members the capture commands call). ----
 
-        ''' <summary>The window list with its extended members (the same list).</summary>
-        Public ReadOnly Property WindowsEx As McWindows
-            Get
-                Return Windows
-            End Get
-        End Property
 
         ''' <summary>The active document window.</summary>
         Public Property ActiveWindow As McWindow
@@ -322,7 +334,7 @@ Namespace QuavoFen.IQL.Application
                 Return Windows.ActiveWindow
             End Get
             Set(ByVal value As McWindow)
-                Windows.Activate(value)
+                Windows.ActivateWindow(value)
             End Set
         End Property
 

@@ -47,5 +47,15 @@ Namespace QuavoFen.IQL.Application
             Add(document)
             Return document
         End Function
+        ''' <summary>Adds a document under its data (the key given).</summary>
+        Public Sub Add(ByVal data As Object, ByVal document As IMcDocument)
+            If data IsNot Nothing Then _items(data) = document
+        End Sub
+
+        Public ReadOnly Property Values As ICollection(Of IMcDocument)
+            Get
+                Return _items.Values
+            End Get
+        End Property
     End Class
 End Namespace

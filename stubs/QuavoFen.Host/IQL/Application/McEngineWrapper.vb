@@ -13,7 +13,7 @@ Namespace QuavoFen.IQL.Application
             End Get
         End Property
 
-        Public ReadOnly Property Images As McImages
+        Public ReadOnly Property Images As McImagesClass
             Get
                 Return McEngine.Instance.Images
             End Get
@@ -31,13 +31,14 @@ Namespace QuavoFen.IQL.Application
             End Set
         End Property
 
+        ''' <summary>The image of the active document; setting an image makes it the active document.</summary>
         Public Property ActiveImage As McImage
             Get
                 If _activeDocument Is Nothing Then Return Nothing
                 Return TryCast(_activeDocument.Data, McImage)
             End Get
             Set(ByVal value As McImage)
-                ActiveDocument = If(value Is Nothing, Nothing, New McImageDocument(value))
+                If value IsNot Nothing Then ActiveDocument = value
             End Set
         End Property
 
@@ -54,12 +55,15 @@ Namespace QuavoFen.IQL.Application
             Return o
         End Function
 
-        ''' <summary>Makes an operator of the class (McGraphOverlay) for the object under a name.</summary>
-        Public Function CreateOperator(ByVal className As String, ByVal target As Object, ByVal name As String) As Object
+        ''' <summary>Makes an operator of the class (an overlay of an image, tiling, pattern matching, histogram) for the object under a name.</summary>
+        Public Function CreateOperator(ByVal className As String, Optional ByVal target As Object = Nothing, Optional ByVal name As String = "") As Object
             Dim o As Object = Nothing
             Select Case className
-                Case "McGraphOverlay" : o = New Display.Overlays.McGraphOverlay(name)
+                Case "McGraphOverlay" : o = New Display.Overlays.McGraphOverlay(name, TryCast(target, McImage))
                 Case "McCompositeHost" : o = New Operations.McCompositeHost()
+                Case "McTiling" : Return New QuavoFen.IQL.Align.McTiling()
+                Case "McPatternMatching" : Return New QuavoFen.IQL.Align.McPatternMatching()
+                Case "McHistogram" : Return New QuavoFen.IQL.Operations.McHistogram(TryCast(target, McImage))
             End Select
             If o IsNot Nothing Then _operators(Tuple.Create(target, name)) = o
             Return o

@@ -4,7 +4,7 @@ Imports System.Windows.Forms
 Namespace QuavoFen.IQL.Application
     Public Class McWindow
         Inherits DevComponents.DotNetBar.RibbonForm
-        Implements Interop.IMcWindow
+        Implements Interop.IMcWindow, Interop.McWindow
 
         Public Sub New(ByVal view As IMcDocumentView, ByVal title As String)
             DocumentView = view
@@ -103,5 +103,14 @@ Namespace QuavoFen.IQL.Application
                 Controls.Add(c)
             End If
         End Sub
+
+        ' The host window's own events (in place of the form's): deactivation and the mouse on its image view.
+        Public Shadows Event Deactivate(ByVal tWindow As McWindow, ByRef bHandled As Boolean)
+        Public Shadows Event MouseDown(ByVal tWindow As McWindow, ByVal lMouseButton As Integer, ByVal lShift As Integer, ByVal lMouseX As Integer, ByVal lMouseY As Integer, ByRef bHandled As Boolean)
+        Public Shadows Event MouseMove(ByVal tWindow As McWindow, ByVal lMouseButton As Integer, ByVal lShift As Integer, ByVal lMouseX As Integer, ByVal lMouseY As Integer, ByRef bHandled As Boolean)
+        Public Shadows Event MouseUp(ByVal tWindow As McWindow, ByVal lMouseButton As Integer, ByVal lShift As Integer, ByVal lMouseX As Integer, ByVal lMouseY As Integer, ByRef bHandled As Boolean)
+
+        ''' <summary>The window's right-click menu over the image.</summary>
+        Public ReadOnly Property WorkspaceMenu As New Interop.McCommandBarPopup()
     End Class
 End Namespace

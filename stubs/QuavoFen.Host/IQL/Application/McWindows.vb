@@ -1,5 +1,7 @@
 ' Stand-in for the host's document windows: adds a window for a view, finds windows by title
-' (the image's name), docks one to a side, and asks before a window closes.
+' (the image's name), docks one to a side, and asks before a window closes. A document's window
+' shows the view a connected document controller makes for it; the active window's document is
+' the application's active document.
 Imports System.Windows.Forms
 
 Namespace QuavoFen.IQL.Application
@@ -10,6 +12,8 @@ Namespace QuavoFen.IQL.Application
         Public Event BeforeClose As BeforeCloseEventHandler
         Public Event Activating(ByVal Window As Interop.IMcWindow, ByRef bHandled As Boolean)
         Public Event Deactivating(ByVal Window As Interop.IMcWindow, ByRef bHandled As Boolean)
+        Public Event Activate(ByVal Window As McWindow, ByRef bHandled As Boolean)
+        Public Event Deactivate(ByVal Window As McWindow, ByRef bHandled As Boolean)
 
         Private ReadOnly _app As McApplication
         Private ReadOnly _items As New List(Of McWindow)
@@ -18,10 +22,11 @@ Namespace QuavoFen.IQL.Application
             _app = app
         End Sub
 
-        Public Function Add(ByVal view As IMcDocumentView) As McWindow
+        Public Function Add(ByVal view As IMcDocumentView, Optional ByVal document As IMcDocument = Nothing) As McWindow
             Dim v As QuavoFen.IQL.Display.Viewer.McView = TryCast(view.Control, QuavoFen.IQL.Display.Viewer.McView)
-            Dim title As String = If(v IsNot Nothing AndAlso v.ImageToDisplay IsNot Nothing, v.ImageToDisplay.Name, "")
+            Dim title As String = If(document IsNot Nothing, document.DisplayName, If(v IsNot Nothing AndAlso v.ImageToDisplay IsNot Nothing, v.ImageToDisplay.Name, ""))
             Dim w As New McWindow(view, title)
+            If document IsNot Nothing Then w.Document = document
             _items.Add(w)
             AddHandler w.FormClosing, Sub(s, e)
                                           Dim cancel As Boolean = False
@@ -30,26 +35,26 @@ Namespace QuavoFen.IQL.Application
                                       End Sub
             AddHandler w.FormClosed, Sub()
                                          _items.Remove(w)
-                                         If ActiveWindow Is w Then Activate(Nothing)
+                                         If ActiveWindow Is w Then ActivateWindow(Nothing)
                                      End Sub
-            AddHandler w.Activated, Sub() Activate(w)
+            AddHandler w.Activated, Sub() ActivateWindow(w)
             Dim main As Form = _app.MainForm
             If main IsNot Nothing AndAlso main.IsMdiContainer Then w.MdiParent = main
             w.Show()
-            Activate(w)
+            ActivateWindow(w)
             Return w
         End Function
 
         Public ReadOnly Property ActiveWindow As McWindow
 
         ''' <summary>Makes a window the active one (Nothing: none is): its document becomes the application's active document.</summary>
-        Public Sub Activate(ByVal window As McWindow)
+        Public Sub ActivateWindow(ByVal window As McWindow)
             If window Is _ActiveWindow Then Return
             Dim handled As Boolean
-            If _ActiveWindow IsNot Nothing Then RaiseEvent Deactivating(_ActiveWindow, handled)
+            If _ActiveWindow IsNot Nothing Then RaiseEvent Deactivating(_ActiveWindow, handled) : RaiseEvent Deactivate(_ActiveWindow, handled)
             _ActiveWindow = window
             _app.ActiveDocument = If(window Is Nothing, Nothing, window.Document)
-            If window IsNot Nothing Then RaiseEvent Activating(window, handled)
+            If window IsNot Nothing Then RaiseEvent Activating(window, handled) : RaiseEvent Activate(window, handled)
             ' the views and the document controllers are told too
             Dim old As IMcDocumentView = If(_previous Is Nothing, Nothing, _previous.DocumentView)
             Dim [new] As IMcDocumentView = If(window Is Nothing, Nothing, window.DocumentView)
@@ -100,6 +105,7 @@ Namespace QuavoFen.IQL.Application
 
         Public Enum mcTabLocation
             mcTabLocationLast = 0
+            mcDefault = mcTabLocationLast
             mcTabLocationAfterCurrent = 1
         End Enum
 
@@ -112,6 +118,7 @@ Namespace QuavoFen.IQL.Application
                 If TypeOf key Is String Then Return Item(CStr(key), index)
                 If TypeOf key Is Integer Then Return If(CInt(key) >= 0 AndAlso CInt(key) < _items.Count, _items(CInt(key)), Nothing)
                 For Each w As McWindow In _items
+                    If w.Document IsNot Nothing AndAlso (w.Document Is key OrElse w.Document.Data Is key) Then Return w
                     If TypeOf key Is QuavoFen.IQL.Engine.McImage AndAlso w.Image Is key Then Return w
                     If TypeOf key Is QuavoFen.IQL.Display.Viewer.McView AndAlso w.ImageView Is key Then Return w
                 Next
@@ -132,7 +139,7 @@ Namespace QuavoFen.IQL.Application
             If w.Image IsNot Nothing Then w.Image.Visible = True
             _items.Remove(w)
             _items.Insert(Math.Max(0, Math.Min(at, _items.Count)), w)
-            If Not activate AndAlso previous IsNot Nothing Then Me.Activate(previous)
+            If Not activate AndAlso previous IsNot Nothing Then Me.ActivateWindow(previous)
             Return w
         End Function
 
@@ -148,6 +155,31 @@ Namespace QuavoFen.IQL.Application
             If window Is Nothing OrElse Not _items.Contains(window) Then Return False
             _preferredSite = window
             Return True
+        End Function
+
+        ''' <summary>Opens a window on the document with the named view (or the best the controllers give) and activates it.</summary>
+        Public Function Add(ByVal document As IMcDocument, Optional ByVal view As String = "", Optional ByVal activate As Boolean = True, Optional ByVal location As mcTabLocation = mcTabLocation.mcDefault) As McWindow
+            Dim v As IMcDocumentView = Nothing
+            For Each c As IMcDocumentController In _app.AddIns.Connected.Select(Function(a) TryCast(a.Object, IMcDocumentController)).Where(Function(x) x IsNot Nothing).OrderByDescending(Function(x) x.Priority)
+                v = c.CreateDocumentView(document, view)
+                If v IsNot Nothing Then Exit For
+            Next
+            If v Is Nothing Then v = _app.Controllers.CreateDocumentView(document.Data, view)
+            Dim w As McWindow = Add(v, document)
+            AddHandler w.FormClosed, Sub() Closed(w)
+            Return w
+        End Function
+
+        Private Sub Closed(ByVal w As McWindow)
+            w.DocumentView.OnClose()
+            If _items.All(Function(x) x.Document IsNot w.Document) Then
+                _app.Documents.Remove(w.Document.Data)
+                w.Document.OnClose()
+            End If
+        End Sub
+
+        Public Function ToList() As List(Of McWindow)
+            Return _items.ToList()
         End Function
     End Class
 End Namespace

@@ -9,5 +9,6 @@ Namespace QuavoFen.IQL.Application
         Fileable = 2
         MC_DOCFLAG_SAVE_TO_ORIGINAL = 4
         Dirty = 8
+        None = 0
     End Enum
 End Namespace

@@ -97,6 +97,14 @@ Namespace QuavoFen.IQL.Calibrations
             Return (_flags And mcCalibrationFlags.mcCalibrationFlagLocked) <> 0
         End Function
 
+        ''' <summary>Converts x, y pairs from calibrated units (microns) to pixels, in place.</summary>
+        Public Sub UnCalibrateFloatPoints(ByRef points() As Single)
+            For i As Integer = 0 To points.Length - 2 Step 2
+                points(i) = CSng(points(i) / PixelSizeX)
+                points(i + 1) = CSng(points(i + 1) / PixelSizeY)
+            Next
+        End Sub
+
         ''' <summary>True when both give the same pixel size in the same unit (and name unless ignored).</summary>
         Public Function IsEquivalent(ByVal other As McSpatialCalib, Optional ByVal ignoreName As Boolean = False) As Boolean
             Return other IsNot Nothing AndAlso other.PixelSizeX = PixelSizeX AndAlso other.PixelSizeY = PixelSizeY AndAlso other.Unit = Unit AndAlso (ignoreName OrElse other.Name = Name)

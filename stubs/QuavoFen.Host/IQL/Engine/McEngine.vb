@@ -3,7 +3,7 @@ Namespace QuavoFen.IQL.Engine
     Public Class McEngine
         Public Shared ReadOnly Property Instance As New McEngine()
 
-        Public ReadOnly Property Images As New McImages()
+        Public ReadOnly Property Images As New McImagesClass()
         Public ReadOnly Property ImageSets As New QuavoFen.IQL.Sets.McImageSets()
         Public ReadOnly Property SpatialCalibs As New QuavoFen.IQL.Calibrations.McSpatialCalibs()
         Public ReadOnly Property Lenses As QuavoFen.IQL.Microscopy.Info.McLenses = New QuavoFen.IQL.Microscopy.Info.McLensesClass()
@@ -28,9 +28,10 @@ Namespace QuavoFen.IQL.Engine
         Private ReadOnly _operators As New List(Of McObject)
 
         ''' <summary>Makes an operator of the class (McGraphOverlay) under a name, for a target object (Type.Missing: none).</summary>
-        Public Function CreateOperator(ByVal className As String, ByVal target As Object, ByVal name As String) As Object
+        Public Function CreateOperator(ByVal className As String, Optional ByVal target As Object = Nothing, Optional ByVal name As String = "") As Object
             Dim o As Object = Nothing
-            If className = "McGraphOverlay" Then o = New QuavoFen.IQL.Display.Overlays.McGraphOverlay(name)
+            If className = "McGraphOverlay" Then o = New QuavoFen.IQL.Display.Overlays.McGraphOverlay(name, TryCast(target, McImage))
+            If className = "McHistogram" Then Return New QuavoFen.IQL.Operations.McHistogram(TryCast(target, McImage))
             If o Is Nothing Then Throw New ArgumentException("No engine operator class " & className)
             _operators.Add(New McObject(o, name, If(TypeOf target Is System.Reflection.Missing, Nothing, target)))
             Return o

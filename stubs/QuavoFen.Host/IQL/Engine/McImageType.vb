@@ -17,6 +17,11 @@ Namespace QuavoFen.IQL.Engine
             NumberOfChannels = channels
         End Sub
 
+        ''' <summary>True when the other type has the same pixel layout.</summary>
+        Public Function IsEquivalent(ByVal other As McImageType) As Boolean
+            Return other IsNot Nothing AndAlso other.BitsPerChannel = BitsPerChannel AndAlso other.NumberOfChannels = NumberOfChannels
+        End Function
+
         Public ReadOnly Property IsValid As Boolean
             Get
                 Return (BitsPerChannel = 8 OrElse BitsPerChannel = 16) AndAlso Interpretation >= 0

@@ -7,6 +7,8 @@ Namespace QuavoFen.IQL.Engine
         Public Const PropertySpatialCalibration As Integer = 9000
 
         Public Event PropertyChanged(ByVal Image As McImage, ByVal iProperty As Integer)
+        Public Event [New](ByVal Image As McImage, ByVal CreationFlags As Integer)
+        Public Event Close(ByVal Image As McImage)
 
         ''' <summary>The shared file stream: its format and attributes apply to the next Open.</summary>
         Public ReadOnly Property File As New IO.McStream()
@@ -15,6 +17,8 @@ Namespace QuavoFen.IQL.Engine
         Public Function Open(ByVal fileName As String, Optional ByVal flags As mcImageCreateFlags = 0) As McImage
             Dim im As McImage = File.Read(fileName)
             Add(im)
+            ' An opened image is a document of the application.
+            If QuavoFen.IQL.Application.McApplication.ThisApplication IsNot Nothing Then QuavoFen.IQL.Application.McApplication.ThisApplication.Documents.Add(im)
             Return im
         End Function
 
@@ -31,5 +35,16 @@ Namespace QuavoFen.IQL.Engine
             Add(im)
             Return im
         End Function
+
+        Protected Overrides Sub InsertItem(ByVal index As Integer, ByVal item As McImage)
+            MyBase.InsertItem(index, item)
+            RaiseEvent [New](item, 0)
+        End Sub
+
+        Protected Overrides Sub RemoveItem(ByVal index As Integer)
+            Dim im As McImage = Me(index)
+            MyBase.RemoveItem(index)
+            RaiseEvent Close(im)
+        End Sub
     End Class
 End Namespace

@@ -33,5 +33,6 @@ Namespace QuavoFen.IQL.Engine
         mcicfHoldPixelData = 67108864
         mcicfHoldSeparators = 134217728
         mcicfNoAddToCollection = 268435456
+        mciTypeDefault = 0
     End Enum
 End Namespace

@@ -15,10 +15,17 @@ Namespace QuavoFen.IQL.Operations
             Public Property [End] As Double
         End Class
 
-        Private ReadOnly _counts As Double(,)
-        Private ReadOnly _channels As Integer
+        Private _counts As Double(,)
+        Private _channels As Integer
+        Private ReadOnly _image As McImage
 
         Public Sub New(ByVal image As McImage)
+            _image = image
+            If image Is Nothing OrElse image.FrameCount = 0 Then
+                ReDim _counts(255, 0)
+                _channels = 1
+                Return
+            End If
             Dim bmp As Bitmap = image.Bitmaps(image.ActiveFrameIndex)
             Dim grey As Boolean = True
             For y As Integer = 0 To bmp.Height - 1 Step Math.Max(1, bmp.Height \ 16)
@@ -144,5 +151,34 @@ Namespace QuavoFen.IQL.Operations
         Public Sub SetThresholdParameters(ByVal method As Object, ByVal multiplier As Object, ByVal p1 As Double, ByVal p2 As Double, ByVal p3 As Double) Implements IMcHistogram2.SetThresholdParameters
             ThresholdMethod = method
         End Sub
+
+        Public Property Interpretation As mcInterpretation
+        Public Property SampledFrame As Integer
+
+        ''' <summary>
+        ''' Counts the grey values of the frames again (or of the sampled frame of the image, within
+        ''' its area of interest when it has one).
+        ''' </summary>
+        Public Sub Compute(Optional ByVal frames As McFrame() = Nothing)
+            If frames Is Nothing Then frames = {_image.Frame(SampledFrame)}
+            ReDim _counts(255, 0)
+            _channels = 1
+            Dim stp As Integer = Math.Max(1, CInt(Math.Sqrt(100 / Math.Max(1, SamplingCoverage))))
+            For Each f As McFrame In frames
+                Dim im As McImage = f.ParentImage
+                Dim g As Single() = f.GrayValues()
+                Dim boxes As List(Of Rectangle) = QuavoFen.IQL.Operators.ImageOperators.Aoi(im).Boxes.Where(Function(b) Not b.IsEmpty).ToList()
+                If boxes.Count = 0 OrElse frames.Length > 1 Then boxes = New List(Of Rectangle) From {New Rectangle(0, 0, im.Width, im.Height)}
+                For Each b As Rectangle In boxes
+                    b.Intersect(New Rectangle(0, 0, im.Width, im.Height))
+                    For y As Integer = b.Top To b.Bottom - 1 Step stp
+                        For x As Integer = b.Left To b.Right - 1 Step stp
+                            _counts(CInt(Math.Min(255, Math.Max(0, g(y * im.Width + x)))), 0) += 1
+                        Next
+                    Next
+                Next
+            Next
+        End Sub
+
     End Class
 End Namespace

@@ -88,6 +88,23 @@ Namespace QuavoFen.IQL.Sets
             Return s
         End Function
 
+        ''' <summary>The sources whose position lies in the region along every dimension (all without a region).</summary>
+        Public Function GetSources(ByVal region As McImageSetRegion, ByVal location As McImageSetLocations, ByVal match As mcImageSetLocationMatchTypes) As McImageSetSources
+            Dim s As New McImageSetSources()
+            For Each src As McImageSetSource In _sources
+                Dim inside As Boolean = True
+                If region IsNot Nothing Then
+                    For d As Integer = 0 To Math.Min(DimensionCount, src.Position.Length) - 1
+                        Dim locs As Object = Nothing
+                        region.Sections(CType(d, mcImageSetDimensions)).GetLocations(locs)
+                        If Not CType(locs, Integer()).Contains(src.Position(d)) Then inside = False
+                    Next
+                End If
+                If inside Then s.Add(src)
+            Next
+            Return s
+        End Function
+
         ''' <summary>The sources are opened on load; the stand-in holds them open already.</summary>
         Public Sub LoadSources(ByVal flags As mcImageCreateFlags)
         End Sub

@@ -2,6 +2,6 @@
 Namespace QuavoFen.IQL.Display.Overlays
     Public Enum mcGraphObjPtType
         mcPtHandle_HitCornerMin = 1
-        mcPtHandle_HitCornerMax = 2
+        mcPtHandle_HitCornerMax = 5
     End Enum
 End Namespace

@@ -44,6 +44,13 @@ Namespace QuavoFen.IQL.Display.Viewer
         Public ReadOnly Property Display As New McDisplay()
         Public Property ViewerGroup As mcViewGroupEnum
 
+        ' The display's mouse events: button, shift state, position in image pixels; a handler sets bHandled.
+        Public Event Deactivate(ByRef bHandled As Boolean)
+        Public Event MouseDown(ByVal lMouseButton As Integer, ByVal lShift As Integer, ByVal lMouseX As Integer, ByVal lMouseY As Integer, ByRef bHandled As Boolean)
+        Public Event MouseMove(ByVal lMouseButton As Integer, ByVal lShift As Integer, ByVal lMouseX As Integer, ByVal lMouseY As Integer, ByRef bHandled As Boolean)
+        Public Event MouseUp(ByVal lMouseButton As Integer, ByVal lShift As Integer, ByVal lMouseX As Integer, ByVal lMouseY As Integer, ByRef bHandled As Boolean)
+        Public Event DblClick(ByVal lMouseButton As Integer, ByVal lShift As Integer, ByVal lMouseX As Integer, ByVal lMouseY As Integer, ByRef bHandled As Boolean)
+
         Private _magnification As Double = 1.0
 
         ''' <summary>The zoom factor of the view.</summary>

@@ -3,5 +3,6 @@ Namespace QuavoFen.IQL.Display.Viewer
     Public Enum mcAutoScrollMethods
         mcAutoscrollBoth = 0
         mcNoAutoScroll = 1
+        mcAutoscrollNone = 0
     End Enum
 End Namespace

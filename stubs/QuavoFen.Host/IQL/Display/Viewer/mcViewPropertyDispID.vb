@@ -17,5 +17,9 @@ Namespace QuavoFen.IQL.Display.Viewer
         mcviewProps_AutoZoomMode = 14
         mcviewProps_FrameToDisplay = 15
         mcviewProps_MagnificationValue = 16
+        mcViewDispIDAutoZoomMode = 11
+        mcViewDispIDMagnification = 12
+        mcViewDispIDPan = 13
+        mcViewDispIDScroll = 14
     End Enum
 End Namespace

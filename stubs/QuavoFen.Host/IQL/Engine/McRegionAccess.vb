@@ -1,0 +1,31 @@
+' Stand-in for the engine's region access: a rectangle of one frame's pixels.
+Imports System.Drawing
+
+Namespace QuavoFen.IQL.Engine
+    Public Class McRegionAccess
+        Public ReadOnly Property Frame As McFrame
+        Public ReadOnly Property Bounds As Rectangle
+        Private ReadOnly _gray As Single()
+
+        Friend Sub New(ByVal frame As McFrame, ByVal bounds As Rectangle)
+            Me.Frame = frame
+            Me.Bounds = bounds
+            _gray = frame.GrayValues()
+        End Sub
+
+        ''' <summary>The grey value at a point of the region.</summary>
+        Public Function Gray(ByVal x As Integer, ByVal y As Integer) As Single
+            Return _gray((Bounds.Top + y) * Frame.ParentImage.Width + Bounds.Left + x)
+        End Function
+
+        ''' <summary>A new one-frame image holding a copy of the region.</summary>
+        Public Function CreateImage() As McImage
+            Dim src As Integer() = Frame.Pixels
+            Dim px(Bounds.Width * Bounds.Height - 1) As Integer
+            For y As Integer = 0 To Bounds.Height - 1
+                Array.Copy(src, (Bounds.Top + y) * Frame.ParentImage.Width + Bounds.Left, px, y * Bounds.Width, Bounds.Width)
+            Next
+            Return New McImage(Frame.ParentImage.Name & " region", Bounds.Width, Bounds.Height, New List(Of Integer()) From {px})
+        End Function
+    End Class
+End Namespace
