@@ -91,6 +91,11 @@ Public Class CommandsCaptureTests
         Assert.Equal(InquireStatus.CaptureStatus.Previewing, Status(app))
         Dim win As McWindow = app.Windows.Item(CObj(Device().PreviewView))
         Assert.Equal("Live Preview", win.Image.DisplayName)
+        Dim settings As Settings = CType(app.Commands("Capture.Settings").Instantiate(), Settings)
+        settings.DynamicAutoRange = True
+        settings.Execute()
+        app.Commands("Capture.ResetAutoRange").Execute()
+        Assert.False(CType(app.Commands("Capture.Settings").Instantiate(), Settings).DynamicAutoRange)
         preview.PreviewOn = False
         preview.Execute()
         Assert.False(Device().CaptureDevice.IsPreviewOn)
@@ -138,6 +143,14 @@ Public Class CommandsCaptureTests
         Assert.Equal(3, record.Output.Value.FrameCount)
         Assert.NotNull(app.Windows.Item(CObj(record.Output.Value)))
 
+        ' A slow movie: timed snaps into one image.
+        Device().FastMovieCapture = False
+        record.Execute()
+        WaitFor(Function() record.Status = McCommand.TaskStatus.Completed)
+        Assert.True(record.Success, record.ErrorString)
+        Assert.Equal(3, record.Output.Value.FrameCount)
+
+        Device().FastMovieCapture = True
         Device().StreamToDisk = True
         Device().FilePath = IO.Path.Combine(IO.Path.GetTempPath(), "p005-" & Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
         record.Execute()
@@ -175,6 +188,33 @@ Public Class CommandsCaptureTests
     End Sub
 
     <Fact>
+    Public Sub HdrPromptsOnTheLivePreviewWithTheCapturePanelOpen()
+        Dim app As McApplication = StartWithSimulation()
+        Dim hdr As HDRCapture = CType(app.Commands("Capture.HDRCapture").Instantiate(), HDRCapture)
+        hdr.SetExpMethod = HDRCaptureSetExpMethod.LowHighExposure
+        ' The user confirms the low exposure, turns it up to 8x on the live preview and confirms the high one.
+        Dim prompts As Integer = 0
+        Dim user As New Windows.Forms.Timer With {.Interval = 100}
+        AddHandler user.Tick, Sub()
+                                  For Each f As HDRCaptureBalloon In Windows.Forms.Application.OpenForms.OfType(Of HDRCaptureBalloon).Where(Function(b) b.Visible).ToList()
+                                      prompts += 1
+                                      If prompts = 2 Then Attr(mcCaptAttrIDs.mcCaptAttrExposure).PvwValue = 160.0
+                                      CType(f.Controls.Find("btnOk", True)(0), Windows.Forms.Button).PerformClick()
+                                  Next
+                              End Sub
+        user.Start()
+        hdr.Execute()
+        user.Stop()
+        Assert.Equal(2, prompts)
+        ' Capture.ControlPanel opened the camera's panel through part 008's CameraLoadControlPanel.
+        Assert.IsAssignableFrom(Of QuavoFen.Addins.Capture.McCapturePanel)(app.Panels.Control("Simulation"))
+        Assert.StartsWith("HDR Acquire", hdr.Output.Value.DisplayName)
+        ' The camera's exposure is put back after the bracket of 20, 40 and 80 ms.
+        Assert.Equal(20.0, CDbl(Attr(mcCaptAttrIDs.mcCaptAttrExposure).Value), 3)
+        Finish(app)
+    End Sub
+
+    <Fact>
     Public Sub RegionDrawnOnThePreviewLandsInTheDeviceAttribute()
         Dim app As McApplication = StartWithSimulation()
         Dim region As PreviewRegionSelection = CType(app.Commands("Capture.PreviewRegionSelection").Instantiate(), PreviewRegionSelection)
@@ -200,6 +240,9 @@ Public Class CommandsCaptureTests
         Assert.True(MeanLevel(Device().CaptureDevice.MakeFrame(False)) > before * 1.5)
         app.Commands("Capture.AutoExposure").Execute()
         Assert.InRange(MeanLevel(Device().CaptureDevice.MakeFrame(False)), 100.0, 160.0)
+        Attr(mcCaptAttrIDs.mcCaptAttrWhiteBalance).Value = New Double() {2.0, 1.0, 1.0}
+        app.Commands("Capture.WhiteBalance").Execute()
+        Assert.InRange(CType(Attr(mcCaptAttrIDs.mcCaptAttrWhiteBalance).Value, Double())(0), 0.8, 1.5)
         Finish(app)
     End Sub
 
