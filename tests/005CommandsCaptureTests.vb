@@ -230,6 +230,17 @@ Public Class CommandsCaptureTests
     End Sub
 
     <Fact>
+    Public Sub RibbonRegionButtonWritesTheFrameRegionOnItsSecondPress()
+        Dim app As McApplication = StartWithSimulation()
+        Dim region As PreviewRegionSelection = CType(app.Commands("Capture.PreviewRegionSelection"), PreviewRegionSelection)
+        region.Execute()
+        CType(Device().CreatePreviewOverlay(), McGraphOverlay).DrawWithTool(100, 50, 299, 149)
+        region.Execute()
+        Assert.Equal(New Integer() {100, 50, 299, 149}, CType(Attr(mcCaptAttrIDs.mcCaptAttrFrameRegion).Value, Integer()))
+        Finish(app)
+    End Sub
+
+    <Fact>
     Public Sub ExposureGainAndAutoExposureChangeTheFrames()
         Dim app As McApplication = StartWithSimulation()
         Dim before As Double = MeanLevel(Device().CaptureDevice.MakeFrame(False))
