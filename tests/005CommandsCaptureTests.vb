@@ -276,6 +276,29 @@ Public Class CommandsCaptureTests
     End Sub
 
     <Fact>
+    Public Sub DriverDialogsSetTheCameraOnOkOnly()
+        Dim app As McApplication = StartWithSimulation()
+        ' The user types 50 into the dialog's exposure and presses OK, then Cancel in the next one.
+        Dim answer As String = "OK"
+        Dim user As New Windows.Forms.Timer With {.Interval = 100}
+        AddHandler user.Tick, Sub()
+                                  For Each f As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).Where(Function(d) d.Modal).ToList()
+                                      CType(f.Controls.Find("Exposure", False)(0), Windows.Forms.NumericUpDown).Value = 50
+                                      CType(f.Controls.Find(answer, False)(0), Windows.Forms.Button).PerformClick()
+                                  Next
+                              End Sub
+        user.Start()
+        app.Commands("Capture.ConfigureDialog").Execute()
+        Assert.Equal(50.0, CDbl(Attr(mcCaptAttrIDs.mcCaptAttrExposure).Value), 3)
+        Attr(mcCaptAttrIDs.mcCaptAttrExposure).Value = 20.0
+        answer = "Cancel"
+        app.Commands("Capture.OptionsDialog").Execute()
+        user.Stop()
+        Assert.Equal(20.0, CDbl(Attr(mcCaptAttrIDs.mcCaptAttrExposure).Value), 3)
+        Finish(app)
+    End Sub
+
+    <Fact>
     Public Sub CaptureSettingsFilesSaveAndLoad()
         Dim app As McApplication = StartWithSimulation()
         Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "p005-" & Guid.NewGuid().ToString("N") & ".icq")

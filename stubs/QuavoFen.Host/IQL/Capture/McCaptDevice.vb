@@ -45,6 +45,8 @@ Namespace QuavoFen.IQL.Capture
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrAutoExpCmd, "AutoExposure", 0, supportPvw:=False) With {.IsCommand = True})
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrWhiteBalCmd, "WhiteBalanceCmd", 0, supportPvw:=False) With {.IsCommand = True})
                 .Add(New McCaptDevAttribute(Me, CType(200, mcCaptAttrIDs), "Preview FPS", 0.0, supportPvw:=False) With {.IsCommand = True})
+                .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrShowCaptureConfigureDialog, "Configure", 0, supportPvw:=False) With {.IsCommand = True})
+                .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrShowCaptureDialog, "Capture Options", 0, supportPvw:=False) With {.IsCommand = True})
             End With
         End Sub
 
@@ -110,6 +112,7 @@ Namespace QuavoFen.IQL.Capture
             If prop <> mcCaptDevAttributeProp.mcCaptDevAttributePropValue Then Return
             If attr.AttrID = mcCaptAttrIDs.mcCaptAttrAutoExpCmd AndAlso CInt(attr.Value) <> 0 Then AutoExpose()
             If attr.AttrID = mcCaptAttrIDs.mcCaptAttrWhiteBalCmd AndAlso CInt(attr.Value) <> 0 Then WhiteBalance()
+            If (attr.AttrID = mcCaptAttrIDs.mcCaptAttrShowCaptureConfigureDialog OrElse attr.AttrID = mcCaptAttrIDs.mcCaptAttrShowCaptureDialog) AndAlso CInt(attr.Value) <> 0 Then ShowDriverDialog(attr.Name)
         End Sub
 
         Private Function Num(ByVal id As mcCaptAttrIDs, ByVal preview As Boolean) As Double
@@ -303,5 +306,29 @@ Namespace QuavoFen.IQL.Capture
         Public Function NumAvailFrames(ByVal frameType As mcCaptFrameType) As Integer
             Return 100
         End Function
+
+        ''' <summary>The driver's own dialog (configure, capture options): the camera's exposure and gain, written on OK.</summary>
+        Private Sub ShowDriverDialog(ByVal title As String)
+            Dim ids As mcCaptAttrIDs() = {mcCaptAttrIDs.mcCaptAttrExposure, mcCaptAttrIDs.mcCaptAttrGain}
+            Using dlg As New Form With {.Text = DevName & " - " & title, .FormBorderStyle = FormBorderStyle.FixedDialog, .ClientSize = New Size(260, 40 + 30 * ids.Length), .ShowInTaskbar = False}
+                Dim edits As New List(Of NumericUpDown)
+                For i As Integer = 0 To ids.Length - 1
+                    Dim a As McCaptDevAttribute = Attributes(ids(i))
+                    dlg.Controls.Add(New Label With {.Text = a.Name, .Location = New Point(10, 12 + 30 * i), .AutoSize = True})
+                    Dim edit As New NumericUpDown With {.Name = a.Name, .DecimalPlaces = 1, .Minimum = CDec(a.Min), .Maximum = CDec(a.Max), .Value = CDec(a.Value), .Location = New Point(100, 10 + 30 * i), .Width = 150}
+                    dlg.Controls.Add(edit)
+                    edits.Add(edit)
+                Next
+                Dim ok As New Button With {.Name = "OK", .Text = "OK", .DialogResult = DialogResult.OK, .Location = New Point(90, 10 + 30 * ids.Length)}
+                Dim cancel As New Button With {.Name = "Cancel", .Text = "Cancel", .DialogResult = DialogResult.Cancel, .Location = New Point(175, 10 + 30 * ids.Length)}
+                dlg.Controls.AddRange(New Control() {ok, cancel})
+                dlg.AcceptButton = ok
+                dlg.CancelButton = cancel
+                If dlg.ShowDialog() <> DialogResult.OK Then Return
+                For i As Integer = 0 To ids.Length - 1
+                    Attributes(ids(i)).Value = CDbl(edits(i).Value)
+                Next
+            End Using
+        End Sub
     End Class
 End Namespace
