@@ -1,6 +1,9 @@
-' Stand-in for Nevron's background of a chart control.
+' Stand-in for Nevron.Chart.NBackgroundStyle: the background of a chart control.
+Imports System.Drawing
+Imports Nevron.GraphicsCore
+
 Namespace Nevron.Chart
     Public Class NBackgroundStyle
-        Public Property FillStyle As Nevron.GraphicsCore.NFillStyle
+        Public Property FillStyle As NFillStyle
     End Class
 End Namespace

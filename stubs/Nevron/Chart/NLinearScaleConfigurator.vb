@@ -1,4 +1,4 @@
-' Stand-in for Nevron's linear scale configurator.
+' Stand-in for Nevron.Chart.NLinearScaleConfigurator: a linear scale.
 Namespace Nevron.Chart
     Public Class NLinearScaleConfigurator
         Inherits NStandardScaleConfigurator

@@ -1,7 +1,9 @@
-' Stand-in for Nevron's gradient directions.
+' Stand-in for Nevron.GraphicsCore.GradientStyle: the directions of a gradient.
 Namespace Nevron.GraphicsCore
     Public Enum GradientStyle
-        Horizontal = 0
-        Vertical = 1
+        Horizontal
+        Vertical
+        DiagonalUp
+        DiagonalDown
     End Enum
 End Namespace

@@ -1,7 +1,9 @@
-' Stand-in for Nevron's units of a length.
+' Stand-in for Nevron.GraphicsCore.NGraphicsUnit: the units of a length.
 Namespace Nevron.GraphicsCore
     Public Enum NGraphicsUnit
-        Pixel = 0
-        Point = 1
+        Pixel
+        Point
+        Millimeter
+        Inch
     End Enum
 End Namespace

@@ -1,11 +1,12 @@
-' Stand-in for Nevron's point of a view.
+' Stand-in for Nevron.GraphicsCore.NPointF: a point in pixels.
 Namespace Nevron.GraphicsCore
-    Public Structure NPointF
-        Public X As Single
-        Public Y As Single
+    Public Class NPointF
         Public Sub New(ByVal x As Single, ByVal y As Single)
             Me.X = x
             Me.Y = y
         End Sub
-    End Structure
+
+        Public Property X As Single
+        Public Property Y As Single
+    End Class
 End Namespace

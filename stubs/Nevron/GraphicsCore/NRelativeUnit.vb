@@ -1,6 +1,8 @@
-' Stand-in for Nevron's relative units of a length.
+' Stand-in for Nevron.GraphicsCore.NRelativeUnit: the relative units of a length.
 Namespace Nevron.GraphicsCore
     Public Enum NRelativeUnit
-        ParentPercentage = 100
+        ParentPercentage
+        ParentWidthPercentage
+        ParentHeightPercentage
     End Enum
 End Namespace

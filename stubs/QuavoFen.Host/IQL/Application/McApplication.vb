@@ -204,6 +204,8 @@ Namespace QuavoFen.IQL.Application
 
 
         Public Property Title As String = "QuavoFen"
+        ''' <summary>The application's name.</summary>
+        Public ReadOnly Property Name As String = "Application"
         Public ReadOnly Property StatusBar As New McStatusBar()
 
 
@@ -235,9 +237,6 @@ Namespace QuavoFen.IQL.Application
         End Function
 
         Public ReadOnly Property McObjects As New McObjects()
-
-        ''' <summary>The application's name, the module name of its own settings.</summary>
-        Public ReadOnly Property Name As String = "Application"
 
         ''' <summary>Gives the grid's column captions in the user's language: each caption that the resources hold
         ''' under the column's key (or caption) as a string.</summary>

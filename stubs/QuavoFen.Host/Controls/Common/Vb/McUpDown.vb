@@ -99,6 +99,9 @@ Namespace QuavoFen.Controls.Common.Vb
                 Increment = CDec(value)
             End Set
         End Property
+
+        ''' <summary>True steps the value on a logarithmic scale (each step multiplies it).</summary>
+        Public Property SliderLog As Boolean
     End Class
 
 End Namespace

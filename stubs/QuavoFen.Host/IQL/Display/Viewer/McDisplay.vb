@@ -159,5 +159,7 @@ Namespace QuavoFen.IQL.Display.Viewer
             Return im
         End Function
 
+
+        Public Property MaskingLUT As Object
     End Class
 End Namespace

@@ -322,25 +322,39 @@ Namespace QuavoFen.IQL.Display.Viewer
             End Set
         End Property
 
-        Public ReadOnly Property ClientWindowHandle As Integer
+        Private _clientWidth As Integer?, _clientHeight As Integer?, _clientHandle As IntPtr?
+
+        ''' <summary>The size of the view's client area in screen pixels (the client window's unless set).</summary>
+        Public Property ClientWindowWidth As Integer
             Get
-                Return ClientWindow.Handle.ToInt32()
+                Return If(_clientWidth, ClientWindow.ClientSize.Width)
             End Get
+            Set(ByVal value As Integer)
+                _clientWidth = value
+            End Set
         End Property
 
-        Public ReadOnly Property ClientWindowWidth As Integer
+        Public Property ClientWindowHeight As Integer
             Get
-                Return ClientWindow.ClientSize.Width
+                Return If(_clientHeight, ClientWindow.ClientSize.Height)
             End Get
+            Set(ByVal value As Integer)
+                _clientHeight = value
+            End Set
         End Property
 
-        Public ReadOnly Property ClientWindowHeight As Integer
+        ''' <summary>The window handle of the view's client area (the client window's unless set).</summary>
+        Public Property ClientWindowHandle As IntPtr
             Get
-                Return ClientWindow.ClientSize.Height
+                Return If(_clientHandle, ClientWindow.Handle)
             End Get
+            Set(ByVal value As IntPtr)
+                _clientHandle = value
+            End Set
         End Property
 
         ''' <summary>The pan position: the image point at the view's top left corner (Pan and Scroll).</summary>
+        ''' <summary>The pan position: the image point at the view's top left corner.</summary>
         Public Property PanX As Single
             Get
                 Return _pan
@@ -358,6 +372,7 @@ Namespace QuavoFen.IQL.Display.Viewer
                 Scroll = CInt(value)
             End Set
         End Property
+
 
         Public ReadOnly Property ScrollBarsAreVisible As Boolean
             Get
@@ -393,7 +408,7 @@ Namespace QuavoFen.IQL.Display.Viewer
         End Sub
 
         ''' <summary>Maps an image point (a 2 x 1 array, a SINGLEPOINT or an array of them) to view points the same way back.</summary>
-        Public Sub MapImageToZoomed(ByVal image As Object, ByRef zoomed As Object, Optional ByVal round As Boolean = False, Optional ByVal mode As mcViewZoomMappingMode = 0)
+        Public Sub MapImageToZoomed(ByVal image As Object, ByRef zoomed As Object, Optional ByVal round As Boolean = True, Optional ByVal mode As mcViewZoomMappingMode = 0)
             Dim m As Double = If(Magnification = 0, 1, Magnification)
             If TypeOf image Is Array AndAlso CType(image, Array).Rank = 2 Then
                 Dim a As Array = CType(image, Array)
