@@ -121,8 +121,18 @@ Public Class MainWindow
         End Using
     End Sub
 
-    ''' <summary>Opens an image file in a document window; the window's image is the active one while it is.</summary>
+    ''' <summary>
+    ''' Opens an image file in a document window: through the document controller that loads it
+    ''' (part 006's image controller, with its views) when one is connected, else in the start's
+    ''' own image window; the window's image is the active one while it is.
+    ''' </summary>
     Public Function OpenDocument(ByVal fileName As String) As Form
+        Dim doc As IMcDocument = _app.Controllers.LoadDocument(fileName)
+        If doc IsNot Nothing Then
+            Dim docWindow As McWindow = _app.Windows.Add(doc)
+            docWindow.Text = IO.Path.GetFileName(fileName)
+            Return docWindow
+        End If
         Dim view As New ImageView(_app.Images.Open(fileName))
         Dim window As McWindow = _app.Windows.Add(CType(view, IMcDocumentView))
         window.Text = IO.Path.GetFileName(fileName)

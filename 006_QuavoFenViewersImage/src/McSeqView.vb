@@ -814,6 +814,7 @@ Partial Public Class McSeqView
 
 
         Me.SetOriginalImage(Me._document)
+        Me._image = Me._OriginalImage
 
         Me.m_Composition = SeqViewerComposition.Slices
         Me.m_ShowCrossHair = False

@@ -52,6 +52,9 @@ Namespace QuavoFen.Commands
             Dim source As PropertyInfo = fromObj.GetType().GetProperty(prop.ToString(), BindingFlags.Public Or BindingFlags.Instance)
             If source Is Nothing Then Return
             Dim target As PropertyInfo = FindProperty(Me.GetType(), prop.ToString())
+            ' A value of another kind of object (a view's McView for a nested command) is not the command's to take.
+            Dim value As Object = source.GetValue(fromObj, Nothing)
+            If value IsNot Nothing AndAlso Not target.PropertyType.IsValueType AndAlso target.PropertyType IsNot GetType(String) AndAlso target.PropertyType IsNot GetType(Object) AndAlso Not target.PropertyType.IsInstanceOfType(value) Then Return
             If target.CanWrite Then
                 target.SetValue(Me, source.GetValue(fromObj, Nothing), Nothing)
             Else

@@ -102,12 +102,19 @@ Namespace QuavoFen.IQL.Application
         ''' <summary>The frame the view shows along its play dimension (the image's active frame for a single image).</summary>
         Public Overridable Property ViewFrameIndex As Integer
 
-        ''' <summary>Makes the view's location the current location of its set (when it shows one).</summary>
+        ''' <summary>
+        ''' Makes the view's location the current location of its set (a view of a set without a
+        ''' location takes the set's current one) and tells the view of it (ViewSetLocationChanged),
+        ''' which then shows its document there.
+        ''' </summary>
         Public Overridable Sub ActivateViewLocation()
             Dim loc As QuavoFen.IQL.Sets.McImageSetLocations = ViewSetLocation
             Dim doc As IMcDocument = TryCast(Me, IMcDocumentViewBase)?.Document
             Dim imgSet As QuavoFen.IQL.Sets.McImageSet = TryCast(doc?.Data, QuavoFen.IQL.Sets.McImageSet)
-            If loc IsNot Nothing AndAlso imgSet IsNot Nothing Then imgSet.SetCurrentLocation(loc)
+            If imgSet IsNot Nothing Then
+                If loc Is Nothing Then loc = imgSet.GetCurrentLocation() Else imgSet.SetCurrentLocation(loc)
+            End If
+            ViewSetLocation = loc
         End Sub
 
         ''' <summary>The image of the view's document (the set's image at the view's location for a set).</summary>

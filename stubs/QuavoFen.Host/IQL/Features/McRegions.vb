@@ -42,7 +42,7 @@ Namespace QuavoFen.IQL.Features
             SetFeaturePoints(index, pts)
         End Sub
         ''' <summary>The bounds of all regions (left, top, right, bottom); all 0 when there is none.</summary>
-        Public Sub GetBounds(ByRef left As Integer, ByRef top As Integer, ByRef right As Integer, ByRef bottom As Integer)
+        Public Overridable Sub GetBounds(ByRef left As Integer, ByRef top As Integer, ByRef right As Integer, ByRef bottom As Integer)
             left = 0 : top = 0 : right = 0 : bottom = 0
             Dim first As Boolean = True
             For i As Integer = 0 To Count - 1
