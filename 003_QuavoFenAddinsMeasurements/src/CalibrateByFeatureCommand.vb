@@ -5,7 +5,7 @@ Public Class SetAsXAxisCommand
     Inherits MeasurementsCommand
 
     Public Sub New()
-        Me.New(Nothing)
+        Me.New(CType(Nothing, McCommand))
     End Sub
 
     Public Sub New(ByVal name As String)
@@ -63,7 +63,7 @@ Public Class CalibrateByFeatureCommand
     Inherits MeasurementsCommand
 
     Public Sub New()
-        Me.New(Nothing)
+        Me.New(CType(Nothing, McCommand))
     End Sub
 
     Public Sub New(ByVal name As String)

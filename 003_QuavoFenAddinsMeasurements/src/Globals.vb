@@ -80,6 +80,15 @@ Public Module Globals
         Overlay = 1 << 9
         ecfIQRPropsChanged = 1 << 10
         ecfMeasFeatureRefresh = 1 << 11
+        NewDOH = 1 << 12
+        NewCount = 1 << 13
+        NewActiveFeature = 1 << 14
+        DataTable = 1 << 15
+        Tools = 1 << 16
+        ActiveClass = 1 << 17
+        eApplication = 1 << 18
+        ePropertiesDialogBox = 1 << 19
+        eWindow = 1 << 20
     End Enum
 
 

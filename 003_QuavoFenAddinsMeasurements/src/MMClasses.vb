@@ -56,6 +56,16 @@ Public Class MMClasses
         RaiseEvent ClassesChanged()
     End Sub
 
+    ''' <summary>Adds a class; renumber False keeps the class's own value (a class read back from a file).</summary>
+    Public Sub Add(ByVal cd As MMClassDescr, ByVal renumber As Boolean)
+        If renumber Then
+            Add(cd)
+            Return
+        End If
+        Items(cd.Value) = cd
+        RaiseEvent ClassesChanged()
+    End Sub
+
     ''' <summary>Takes the classes of a list, in its order.</summary>
     Public Sub Init(ByVal classes As IEnumerable(Of MMClassDescr))
         Items.Clear()
@@ -97,7 +107,7 @@ Public Class MMClasses
         End If
         outName = String.Format("Class {0}", value)
         If _options IsNot Nothing Then
-            Dim pal As McPseudoColorPalette = _options.ClassificationPalette
+            Dim pal As QuavoFen.IQL.Utils.McPseudoColorPalette = _options.ClassificationPalette
             If pal IsNot Nothing AndAlso pal.ColorBands.Count > 0 Then
                 Return pal.ColorBands(((value - 1) * 37 Mod pal.ColorBands.Count + pal.ColorBands.Count) Mod pal.ColorBands.Count).Color
             End If
@@ -153,6 +163,17 @@ End Class
 <System.Runtime.InteropServices.ComVisible(False)>
 Public Class MMClassDescr
     Public Property Value As Integer
+
+    Public Sub New()
+    End Sub
+
+    ''' <summary>A class of a value with the name and colour the list gives that value.</summary>
+    Public Sub New(ByVal classes As MMClasses, ByVal value As Integer)
+        Me.Value = value
+        Dim name As String = Nothing
+        LineColor = classes.GetClassColor(value, name)
+        DisplayName = name
+    End Sub
     Public Property DisplayName As String = ""
     Public Property LineColor As Color = Color.Red
     Public Property PointShape As ePointShape = ePointShape.SmallCircle

@@ -64,6 +64,15 @@ Partial Public Class McMMData
         sfdfPolyFormatSet = 1 << 27
         sfdfOverlayAdditional = 1 << 28
         sfdfOverlayMisc = sfdfOverlayProperty
+        sfdfDataChanged = sfdfValue
+        sfdfSFClassChanged = sfdfClass
+        sfdfSelection = sfdfSelectedSubFeatures
+        sfdfCalibration = sfdfValue
+        sfdfCustom = 1 << 29
+        sfdfGeneral = 1 << 30
+        sfdfObjLabelText = sfdfLabelText
+        sfdfMeasUnits = sfdfLabelShowUnits
+        sfdfObjMeasUnits = sfdfLabelShowUnits
     End Enum
 
     ''' <summary>

@@ -457,7 +457,7 @@ CatchAll:
             ' The XML copy is taken before the undo backup is recorded.
             m_LastValidXML = GetMeasurementsAsXMLStr()
             Dim nBackupData As Integer
-            IMcUndoable_Backup(s_CapturedBackupState, nBackupData, 0, s_nLastBackupOperationFlags, 1)
+            Backup(s_CapturedBackupState, nBackupData, 0, s_nLastBackupOperationFlags, 1)
         End If
     End Sub
 

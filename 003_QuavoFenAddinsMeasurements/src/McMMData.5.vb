@@ -151,7 +151,7 @@ Partial Public Class McMMData
                 oRegions.DisplayOverlays.Add(oMeasOverlay)
                 oRegions.DisplayOverlays.MasterGraphOverlay = oMeasOverlay
                 m_IgnoreChangeToolNotifications = True
-                gs = oPoints.DisplayOverlays.MasterGraphOverlay.SelectTool("McOvrMgr.McPickPointsTool")
+                oPoints.DisplayOverlays.MasterGraphOverlay.SelectTool("McOvrMgr.McPickPointsTool") : gs = oPoints.DisplayOverlays.MasterGraphOverlay.ActiveTool
                 m_IgnoreChangeToolNotifications = False
                 ' Each value put in CommandData is paired with the CommandFlags write that follows
                 ' it. Keep every pair together and in this order.

@@ -65,7 +65,7 @@ Partial Public Class McMMData
                Else
                   If emmtMeasType = McMeasurements.enumMMSTypes.mmtsCircle Or emmtMeasType = McMeasurements.enumMMSTypes.mmtsEllipse Then
                      eRegions.GetFeaturePoints(FeatureCount, ptsEllipse_Center)
-                     If (emmtMeasType = mmtsCircle) Then
+                     If (emmtMeasType = McMeasurements.enumMMSTypes.mmtsCircle) Then
                         ' When the second point's X and Y differ, the option flag is set and Y
                         ' is passed as the last argument. Otherwise the flag is cleared and 0.0
                         ' is passed.

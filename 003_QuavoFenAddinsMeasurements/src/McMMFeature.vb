@@ -1852,7 +1852,7 @@ ShowNegative:
                 ' this is why you have to create a phantom pick point tool
                 PickPointTool1 = g_pApp.CreateOperator("McPickPointsTool", Nothing, "")
             Else
-                PickPointTool1 = m_mcPoints.DisplayOverlays.MasterGraphOverlay.SelectTool("McOvrMgr.McPickPointsTool", "")
+                m_mcPoints.DisplayOverlays.MasterGraphOverlay.SelectTool("McOvrMgr.McPickPointsTool", "") : PickPointTool1 = m_mcPoints.DisplayOverlays.MasterGraphOverlay.ActiveTool
 
             End If
             modGlobals.m_IgnoreChangeToolNotifications = False

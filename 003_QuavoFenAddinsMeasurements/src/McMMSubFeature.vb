@@ -51,6 +51,10 @@ Public Class McMMSubFeature
         mcmmsfPolygon = mcmmsfRegion
         mcmmsfTriangle = 128
         mcmmsfOvalEx = 256
+        mcmmsfBlob = mcmmsfRegion
+        mcmmsfBrightfieldlineprofile = 1024
+        mcmmsfBrightfieldCircleintensityprofile = 2048
+        mcmmsfBrightfieldArcintensityprofile = 4096
     End Enum
 
     Private m_ContainerType As mcmmsfTypes

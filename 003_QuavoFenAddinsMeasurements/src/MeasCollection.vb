@@ -32,13 +32,11 @@ Public Class MeasCollection
         If i >= 0 Then RemoveAt(i)
     End Sub
 
-    ''' <summary>The measurement types (point, line, region...) the entries of the name are kept for; an entry of index -1 is kept for every type.</summary>
+    ''' <summary>The measurement types (point, line, region...) whose label measurement is the one of the name: the list of label measurements holds one entry a type, type n at position n - 1.</summary>
     Public Function TypesList(ByVal name As String) As List(Of MeasTypeIndex)
         Dim res As New List(Of MeasTypeIndex)
-        For Each m As MeasEntry In Me
-            If m.CombinedName <> name AndAlso m.MeasDBName <> name Then Continue For
-            If m.Index < 0 Then Return [Enum].GetValues(GetType(MeasTypeIndex)).Cast(Of MeasTypeIndex)().ToList()
-            If Not res.Contains(CType(m.Index, MeasTypeIndex)) Then res.Add(CType(m.Index, MeasTypeIndex))
+        For i As Integer = 0 To Count - 1
+            If Me(i).CombinedName = name OrElse Me(i).MeasDBName = name Then res.Add(CType(i + 1, MeasTypeIndex))
         Next
         Return res
     End Function

@@ -42,13 +42,16 @@ Public Class MeasEntry
     End Sub
 
     ''' <summary>The eMeasures value of the database name (the name without its leading "m").</summary>
-    Public ReadOnly Property Measurement As eMeasures
+    Public Property Measurement As eMeasures
         Get
             Dim m As eMeasures
             If MeasDBName.Length > 1 AndAlso [Enum].TryParse(MeasDBName.Substring(1), True, m) Then Return m
             If [Enum].TryParse(MeasDBName, True, m) Then Return m
             Return eMeasures.None
         End Get
+        Set(ByVal value As eMeasures)
+            MeasDBName = DBName(value)
+        End Set
     End Property
 
     ''' <summary>The database name of an eMeasures value: "m" and its name ("m"-names are already one).</summary>
@@ -89,6 +92,19 @@ Public Class MeasEntry
     Public ReadOnly Property IsMultiDim As Boolean
         Get
             Return IsMultiDimensional()
+        End Get
+    End Property
+
+    ''' <summary>An entry of a value a list or grid holds: an eMeasures value, else a (combined) name.</summary>
+    Public Sub New(ByVal nameOrMeasure As Object, Optional ByVal statsField As mcmmStatField = mcmmStatField.mcmmSFNone)
+        Me.New(If(TypeOf nameOrMeasure Is eMeasures, DBName(CType(nameOrMeasure, eMeasures)), CStr(nameOrMeasure)))
+        If statsField <> mcmmStatField.mcmmSFNone Then StatsField2D = statsField
+    End Sub
+
+    ''' <summary>True when the entry stands for the measurement itself (one value an object), not for a statistic over its values.</summary>
+    Public ReadOnly Property UseChannel As Boolean
+        Get
+            Return StatsField2D = mcmmStatField.mcmmSFNone OrElse StatsField2D = mcmmStatField.Values OrElse Not IsMultiDimensional()
         End Get
     End Property
 End Class

@@ -176,10 +176,24 @@ Public Class SortedSf
     End Property
 
     ' Position
-    Public ReadOnly Property Location() As Point
+    Public Property Location() As Point
         Get
             Return _location
         End Get
+        Set(ByVal value As Point)
+            ' The destination rectangle and the outline move with the object.
+            Dim dx As Integer = value.X - _location.X, dy As Integer = value.Y - _location.Y
+            _location = value
+            _DestRect = New Rectangle(value.X, value.Y, Width, Height)
+            _DestRectLR.left = _DestRect.Left : _DestRectLR.top = _DestRect.Top
+            _DestRectLR.right = _DestRect.Right - 1 : _DestRectLR.bottom = _DestRect.Bottom - 1
+            If _fOutlinePoints IsNot Nothing Then
+                For i As Integer = 0 To _fOutlinePoints.Length - 1
+                    _fOutlinePoints(i).x += dx
+                    _fOutlinePoints(i).y += dy
+                Next
+            End If
+        End Set
     End Property
 
     ' Value
@@ -251,21 +265,39 @@ Public Class SortedSf
 
     End Function
 
-End Class
-
-<System.Runtime.InteropServices.ComVisible(False)> _
-Public Class CollectionSortedSf : Inherits List(Of SortedSf)
-
     ''' <summary>
-    ''' Each element releases its references before the list is emptied.
+    ''' An object of a subfeature: its points in the source image, its bounding box, and its outline
+    ''' (turned by the angle, in degrees, about the box's centre) placed at (0, 0) until Location is set.
     ''' </summary>
-    Public Sub Cleanup()
-        For Each sf As SortedSf In Me
-            sf.Cleanup()
+    Public Sub New(ByVal subFeature As McMMSubFeature, ByVal angle As Double, ByVal image As McImage)
+        sf = subFeature
+        Me.Angle = angle
+        _image = image
+        Dim pts As Object = Nothing
+        sf.GetFeatures().GetFeaturePoints(sf.FeatureIndex, pts)
+        _fPoints = pts
+        Dim p As SINGLEPOINT() = CType(pts, SINGLEPOINT())
+        Dim l As Single = p.Min(Function(q) q.x), t As Single = p.Min(Function(q) q.y)
+        Dim r As Single = p.Max(Function(q) q.x), b As Single = p.Max(Function(q) q.y)
+        _rect = Rectangle.FromLTRB(CInt(Math.Floor(l)), CInt(Math.Floor(t)), CInt(Math.Ceiling(r)) + 1, CInt(Math.Ceiling(b)) + 1)
+        Dim cx As Double = (l + r) / 2, cy As Double = (t + b) / 2
+        Dim a As Double = angle * Math.PI / 180
+        Dim rot(p.Length - 1) As SINGLEPOINT
+        For i As Integer = 0 To p.Length - 1
+            Dim x As Double = p(i).x - cx, y As Double = p(i).y - cy
+            rot(i).x = CSng(x * Math.Cos(a) - y * Math.Sin(a))
+            rot(i).y = CSng(x * Math.Sin(a) + y * Math.Cos(a))
         Next
-        Me.Clear()
+        Dim rl As Single = rot.Min(Function(q) q.x), rt As Single = rot.Min(Function(q) q.y)
+        For i As Integer = 0 To rot.Length - 1
+            rot(i).x -= rl
+            rot(i).y -= rt
+        Next
+        _fOutlinePoints = rot
+        Width = CInt(Math.Ceiling(rot.Max(Function(q) q.x))) + 1
+        Height = CInt(Math.Ceiling(rot.Max(Function(q) q.y))) + 1
+        Location = New Point(0, 0)
     End Sub
-
 
     ''' <summary>
     ''' Reorients the object's outline in its destination rectangle: turned by 180 degrees, mirrored
@@ -286,4 +318,20 @@ Public Class CollectionSortedSf : Inherits List(Of SortedSf)
             _fOutlinePoints(i).y = y
         Next
     End Sub
+End Class
+
+<System.Runtime.InteropServices.ComVisible(False)> _
+Public Class CollectionSortedSf : Inherits List(Of SortedSf)
+
+    ''' <summary>
+    ''' Each element releases its references before the list is emptied.
+    ''' </summary>
+    Public Sub Cleanup()
+        For Each sf As SortedSf In Me
+            sf.Cleanup()
+        Next
+        Me.Clear()
+    End Sub
+
+
 End Class

@@ -67,5 +67,10 @@ Namespace DevComponents.DotNetBar
             Dim ctl As Control = If(TryCast(item, Control), TryCast(item, BaseItem)?.ItemControl)
             If ctl IsNot Nothing Then ShowFor(item, ctl)
         End Sub
+
+        ''' <summary>Whether a tooltip is kept on the screen.</summary>
+        Public Property CheckOnScreenPosition As Boolean = True
+        ''' <summary>The hover delay factor before a tooltip shows on its own.</summary>
+        Public Property HoverDelayMultiplier As Integer = 1
     End Class
 End Namespace

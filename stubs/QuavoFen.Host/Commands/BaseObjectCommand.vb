@@ -120,5 +120,14 @@ Namespace QuavoFen.Commands
 
         ''' <summary>The command this one stands in (an options command holding sub-options).</summary>
         Public Property ParentObjectCommand As Object
+
+        ''' <summary>Records the command with every property set.</summary>
+        Public Sub DoRecordAllProperties()
+            _propertiesToSet.Clear()
+            For Each prop As P In [Enum].GetValues(GetType(P))
+                AddProp(prop)
+            Next
+            Record()
+        End Sub
     End Class
 End Namespace

@@ -8,5 +8,8 @@ Namespace Janus.Windows.GridEX
 
         Public ReadOnly Property Column As GridEXColumn
         Public Property SortOrder As SortOrder
+
+        ''' <summary>The text before the group value in a group row.</summary>
+        Public Property GroupPrefix As String = ""
     End Class
 End Namespace

@@ -76,5 +76,10 @@ Namespace Janus.Windows.GridEX
                 Return _row
             End Get
         End Property
+
+        ''' <summary>The number of records under a group row (1 for a record row).</summary>
+        Public Function GetRecordCount() As Integer
+            Return If(RowType = RowType.Record, 1, GetChildRecords().Length)
+        End Function
     End Class
 End Namespace

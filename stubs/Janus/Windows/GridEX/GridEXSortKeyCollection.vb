@@ -37,5 +37,11 @@ Namespace Janus.Windows.GridEX
             Dim view As System.Data.DataView = TryCast(_grid.DataSource, System.Data.DataView)
             If view IsNot Nothing Then view.Sort = ""
         End Sub
+
+        ''' <summary>Sorts the grid by a column (ascending); the key returned sets the order.</summary>
+        Public Function Add(ByVal column As GridEXColumn) As GridEXSortKey
+            Add(column.Key, SortOrder.Ascending)
+            Return New GridEXSortKey(column, SortOrder.Ascending) With {.Owner = Me}
+        End Function
     End Class
 End Namespace

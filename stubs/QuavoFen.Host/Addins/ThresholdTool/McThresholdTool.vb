@@ -78,5 +78,16 @@ Namespace QuavoFen.Addins.ThresholdTool
 
         ''' <summary>Raised when the tool's mode (bright, dark or manual ranges) changes.</summary>
         Public Event ThresholdModeChanged(ByVal mode As QuavoFen.IQL.Features.mcFindPhase)
+
+        ''' <summary>The low and high end of the image's first class range (0 and 255 when it has none).</summary>
+        Public Function ThresholdStart(ByVal image As QuavoFen.IQL.Engine.McImage) As Double
+            Dim t As Double() = TryCast(Thresholds(image), Double())
+            Return If(t Is Nothing, 0, t(0))
+        End Function
+
+        Public Function ThresholdEnd(ByVal image As QuavoFen.IQL.Engine.McImage) As Double
+            Dim t As Double() = TryCast(Thresholds(image), Double())
+            Return If(t Is Nothing, 255, t(t.Length - 1))
+        End Function
     End Class
 End Namespace

@@ -11,5 +11,22 @@ Namespace QuavoFen.Addins.ThresholdTool
         Public Property Color As System.Drawing.Color
         ''' <summary>The intensity range {low, high}.</summary>
         Public Property Thresholds As Double()
+
+        ''' <summary>The name shown for the class (its Name).</summary>
+        Public Property DisplayName As String
+            Get
+                Return Name
+            End Get
+            Set(ByVal value As String)
+                Name = value
+            End Set
+        End Property
+
+        ''' <summary>The colour the class shows with on the image (its Color).</summary>
+        Public ReadOnly Property OvrColor As System.Drawing.Color
+            Get
+                Return Color
+            End Get
+        End Property
     End Class
 End Namespace

@@ -14,5 +14,15 @@ Namespace QuavoFen.Addins.ThresholdTool
             If im Is Nothing OrElse Classes Is Nothing Then Return
             McThresholdTool.Instance.SetClasses(im, Classes)
         End Sub
+
+        ''' <summary>Records a command that sets the image's present classes (when a script is being recorded).</summary>
+        Public Shared Sub RecordThresholds(ByVal image As QuavoFen.IQL.Engine.McImage)
+            Dim d As SegmentationData = McThresholdTool.Instance.GetSegmentationData(image)
+            If d Is Nothing Then Return
+            Dim cmd As New ThresholdsCommand()
+            cmd.Input.Value = image
+            cmd.Classes = New List(Of SegmentationClass)(d.Classes)
+            cmd.Record()
+        End Sub
     End Class
 End Namespace

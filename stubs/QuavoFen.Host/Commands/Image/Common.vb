@@ -62,5 +62,10 @@ Namespace QuavoFen.Commands.Image
         Public Shared Function IsPreview(ByVal image As McImage) As Boolean
             Return image IsNot Nothing AndAlso image.Properties.Exists("Preview")
         End Function
+
+        ''' <summary>The name of an image made from another: "<name> (<operation>)".</summary>
+        Public Shared Function GenerateDerivedImageName(ByVal sourceName As String, ByVal operation As String) As String
+            Return String.Format("{0} ({1})", If(sourceName, ""), operation)
+        End Function
     End Class
 End Namespace

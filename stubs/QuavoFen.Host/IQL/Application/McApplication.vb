@@ -7,7 +7,7 @@ Namespace QuavoFen.IQL.Application
 
     Public Class McApplication
         Inherits McEngineWrapper
-        Implements Interop.McApplication
+        Implements Interop.McApplication, QuavoFen.IQL.Engine.IMcEngine3
         Private Shared _this As McApplication
 
         Public Sub New()
@@ -406,6 +406,13 @@ Namespace QuavoFen.IQL.Application
             Return Settings(moduleName, moduleName)
         End Function
 
+        ''' <summary>The application's name (its title).</summary>
+        Public ReadOnly Property Name As String
+            Get
+                Return Title
+            End Get
+        End Property
+
         ''' <summary>The data-collector providers the add-ins register (the measurement data and others).</summary>
         Public ReadOnly Property DataProviders As New List(Of IMcDataProvider)
 
@@ -430,6 +437,15 @@ Namespace QuavoFen.IQL.Application
         Public Function SetBusyState(ByVal cursor As mcApplicationCursor, ByVal allowCancel As Boolean, Optional ByVal text As String = "") As McBusyState
             Return New McBusyState() With {.Info = text}
         End Function
+        Private ReadOnly Property Images3 As QuavoFen.IQL.Engine.McImagesClass Implements QuavoFen.IQL.Engine.IMcEngine3.Images
+            Get
+                Return Images
+            End Get
+        End Property
+
+        ''' <summary>The host's data manager and databases (no database here: Nothing).</summary>
+        Public ReadOnly Property DataManager As Object
+        Public ReadOnly Property Databases As Object
     End Class
 
     ''' <summary>The add-ins that the application has connected, by ProgId or full class name.</summary>
@@ -558,6 +574,29 @@ Namespace QuavoFen.IQL.Application.Interop
 
         ''' <summary>Told of each Set (the application raises SettingChanged from it).</summary>
         Friend Property Changed As Action(Of String, Object)
+
+        ''' <summary>Writes the values as lines of key=value (to a file or a stream).</summary>
+        Public Sub Save(ByVal target As Object)
+            Dim w As System.IO.StreamWriter = If(TypeOf target Is System.IO.Stream, New System.IO.StreamWriter(CType(target, System.IO.Stream), New System.Text.UTF8Encoding(False), 1024, True), New System.IO.StreamWriter(CStr(target), False))
+            Using w
+                For Each kv In _values
+                    w.WriteLine(kv.Key & "=" & Convert.ToString(kv.Value, Globalization.CultureInfo.InvariantCulture).Replace(vbCr, "").Replace(vbLf, "\n"))
+                Next
+            End Using
+        End Sub
+
+        ''' <summary>Reads values written by Save (from a file or a stream); values are read back as text.</summary>
+        Public Sub Load(ByVal source As Object)
+            Dim r As System.IO.StreamReader = If(TypeOf source Is System.IO.Stream, New System.IO.StreamReader(CType(source, System.IO.Stream), System.Text.Encoding.UTF8, False, 1024, True), New System.IO.StreamReader(CStr(source)))
+            Using r
+                Dim line As String = r.ReadLine()
+                While line IsNot Nothing
+                    Dim i As Integer = line.IndexOf("="c)
+                    If i > 0 Then _values(line.Substring(0, i)) = line.Substring(i + 1).Replace("\n", vbLf)
+                    line = r.ReadLine()
+                End While
+            End Using
+        End Sub
     End Class
     End Module
 

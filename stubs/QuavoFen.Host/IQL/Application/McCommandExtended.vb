@@ -248,6 +248,13 @@ Namespace QuavoFen.IQL.Application
         ''' <summary>Shows the ribbon tab of the command (the start's main window shows its tabs side by side).</summary>
         Protected Sub SelectRibbonTab(ByVal command As McCommand)
         End Sub
+
+        ''' <summary>Whether the command's selection is shown and recorded.</summary>
+        Public Property CanDisplaySelection As Boolean = True
+        Public Property CanRecordSelection As Boolean = True
+
+        ''' <summary>The namespaces a recorded script imports for the command's types.</summary>
+        Public Property DefaultNameSpaces As String() = {}
     End Class
 
 End Namespace

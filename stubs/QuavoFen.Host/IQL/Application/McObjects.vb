@@ -54,7 +54,7 @@ Namespace QuavoFen.IQL.Application
         ''' Adds data of a name attached to an owner's entry (the old form: type, name, class, data,
         ''' owner, flags). An operator attached to an image's entry is attached to the image.
         ''' </summary>
-        Public Function Add(ByVal type As QuavoFen.IQL.ObjectManager.mcobjTypeEnum, ByVal name As String, ByVal className As Object, ByVal data As Object, ByVal owner As Object, Optional ByVal flags As Integer = 0) As IMcObject
+        Public Function Add(ByVal type As QuavoFen.IQL.ObjectManager.mcobjTypeEnum, ByVal name As String, Optional ByVal className As Object = Nothing, Optional ByVal data As Object = Nothing, Optional ByVal owner As Object = Nothing, Optional ByVal flags As Integer = 0) As IMcObject
             Attach(name, owner, data)
             Dim ownerEntry As IMcObject = TryCast(owner, IMcObject)
             Dim op As QuavoFen.IQL.Framework.McOperator = TryCast(data, QuavoFen.IQL.Framework.McOperator)

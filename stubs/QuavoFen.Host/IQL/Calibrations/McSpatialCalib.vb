@@ -109,5 +109,15 @@ Namespace QuavoFen.IQL.Calibrations
         Public Function IsEquivalent(ByVal other As McSpatialCalib, Optional ByVal ignoreName As Boolean = False) As Boolean
             Return other IsNot Nothing AndAlso other.PixelSizeX = PixelSizeX AndAlso other.PixelSizeY = PixelSizeY AndAlso other.Unit = Unit AndAlso (ignoreName OrElse other.Name = Name)
         End Function
+
+        ''' <summary>Turns pixel points into calibrated units (scaled by the pixel size from the pixel origin), in place.</summary>
+        Public Sub CalibrateFloatPoints(ByRef points As Object)
+            For i As Integer = 0 To CType(points, Array).Length - 1
+                Dim p As QuavoFen.IQL.ObjectManager.SINGLEPOINT = CType(points(i), QuavoFen.IQL.ObjectManager.SINGLEPOINT)
+                p.x = CSng((p.x - PixelOriginX) * PixelSizeX)
+                p.y = CSng((p.y - PixelOriginY) * PixelSizeY)
+                points(i) = p
+            Next
+        End Sub
     End Class
 End Namespace

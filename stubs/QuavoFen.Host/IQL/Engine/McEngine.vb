@@ -32,6 +32,15 @@ Namespace QuavoFen.IQL.Engine
             Dim o As Object = Nothing
             If className = "McGraphOverlay" Then o = New QuavoFen.IQL.Display.Overlays.McGraphOverlay(name, TryCast(target, McImage))
             If className = "McHistogram" Then Return New QuavoFen.IQL.Operations.McHistogram(TryCast(target, McImage))
+            Dim img As McImage = TryCast(target, McImage)
+            Select Case className
+                Case "McRegions" : o = New QuavoFen.IQL.Features.McRegions With {.Image = img}
+                Case "McLines" : o = New QuavoFen.IQL.Features.McLines With {.Image = img}
+                Case "McPoints" : o = New QuavoFen.IQL.Features.McPoints With {.Image = img}
+                Case "McOperations" : o = New QuavoFen.IQL.Operations.McOperations With {.Image = img}
+                Case "McFilter3D" : o = New QuavoFen.IQL.Filters.Volume.McFilter3D(img)
+                Case "McGeometry" : o = New QuavoFen.IQL.Operations.McGeometry With {.Image = img}
+            End Select
             If o Is Nothing Then Throw New ArgumentException("No engine operator class " & className)
             _operators.Add(New QuavoFen.IQL.ObjectManager.McObject(o, name, If(TypeOf target Is System.Reflection.Missing, Nothing, target)))
             Return o

@@ -89,7 +89,17 @@ Namespace QuavoFen.IQL.Engine
 
         Public Property Name As String = ""
         Public Property FileName As String = ""
-        Public Property Modified As Boolean
+        Private _modified As Boolean
+
+        ''' <summary>Whether the image changed since it was opened or saved (the argument, notify, is taken and not used).</summary>
+        Public Property Modified(Optional ByVal notify As Boolean = True) As Boolean
+            Get
+                Return _modified
+            End Get
+            Set(ByVal value As Boolean)
+                _modified = value
+            End Set
+        End Property
         Public Property ActiveFrameIndex As Integer
 
         ''' <summary>The title shown for the image (its Name until set).</summary>
@@ -472,6 +482,116 @@ Namespace QuavoFen.IQL.Engine
                 Return _aoi
             End Get
         End Property
+
+        ' ---- Pixel access and processing (members the measurement add-in calls). ----
+
+        ''' <summary>The grey values (0-255) of a row of the active frame.</summary>
+        Public Sub GetLine(ByRef data As Object, ByVal y As Integer)
+            Dim g As Single() = Frame(ActiveFrameIndex).GrayValues()
+            Dim row(Width - 1) As Double
+            For x As Integer = 0 To Width - 1
+                row(x) = g(y * Width + x)
+            Next
+            data = row
+        End Sub
+
+        ''' <summary>Writes grey values (clamped to 0-255) into a row of the active frame.</summary>
+        Public Sub PutLine(ByVal data As Object, ByVal y As Integer)
+            Dim px As Integer() = Frame(ActiveFrameIndex).Pixels
+            For x As Integer = 0 To Width - 1
+                Dim v As Integer = CInt(Math.Max(0, Math.Min(255, CDbl(data(x)))))
+                px(y * Width + x) = &HFF000000 Or (v << 16) Or (v << 8) Or v
+            Next
+            Frame(ActiveFrameIndex).Pixels = px
+        End Sub
+
+        ''' <summary>The grey values of the active frame as a w*h array.</summary>
+        Friend Function Gray() As Double()
+            Return Frame(ActiveFrameIndex).GrayValues().Select(Function(v) CDbl(v)).ToArray()
+        End Function
+
+        ''' <summary>Sets the active frame to grey values (clamped to 0-255).</summary>
+        Friend Sub SetGray(ByVal values As Double())
+            Dim px(values.Length - 1) As Integer
+            For i As Integer = 0 To values.Length - 1
+                Dim v As Integer = CInt(Math.Max(0, Math.Min(255, values(i))))
+                px(i) = &HFF000000 Or (v << 16) Or (v << 8) Or v
+            Next
+            Frame(ActiveFrameIndex).Pixels = px
+        End Sub
+
+        ''' <summary>A copy of the image (flags: whether it joins the open images, ignored here).</summary>
+        Public Function Duplicate(Optional ByVal flags As mcImageCreateFlags = 0) As McImage
+            Return New McImage(Name, Bitmaps.ToArray())
+        End Function
+
+        Public ReadOnly Property Op As QuavoFen.IQL.Operations.McOperations
+            Get
+                Return New QuavoFen.IQL.Operations.McOperations With {.Image = Me}
+            End Get
+        End Property
+
+        Public ReadOnly Property Histogram As QuavoFen.IQL.Operations.McHistogram
+            Get
+                Return New QuavoFen.IQL.Operations.McHistogram(Me)
+            End Get
+        End Property
+
+        ''' <summary>The histogram of a sample of the pixels (all of them here).</summary>
+        Public ReadOnly Property HistogramSampled As QuavoFen.IQL.Operations.McHistogram
+            Get
+                Return Histogram
+            End Get
+        End Property
+
+        Public ReadOnly Property Morpho As QuavoFen.IQL.Filters.McMorpho
+            Get
+                Return New QuavoFen.IQL.Filters.McMorpho(Me)
+            End Get
+        End Property
+
+        Public ReadOnly Property Filter3D As QuavoFen.IQL.Filters.Volume.McFilter3D
+            Get
+                Return New QuavoFen.IQL.Filters.Volume.McFilter3D(Me)
+            End Get
+        End Property
+
+        Public ReadOnly Property Edges As QuavoFen.IQL.Filters.McEdges
+            Get
+                Return New QuavoFen.IQL.Filters.McEdges(Me)
+            End Get
+        End Property
+
+        Public ReadOnly Property Enhance As QuavoFen.IQL.Filters.McEnhance
+            Get
+                Return New QuavoFen.IQL.Filters.McEnhance(Me)
+            End Get
+        End Property
+
+        Public ReadOnly Property Hough As QuavoFen.IQL.Filters.Hough.McHough
+            Get
+                Return New QuavoFen.IQL.Filters.Hough.McHough(Me)
+            End Get
+        End Property
+
+        ''' <summary>Access to the pixels of the active frame.</summary>
+        Public Function CreateRegionAccess(Optional ByVal roi As Object = Nothing) As McRegionAccess
+            Return New McRegionAccess(Frame(ActiveFrameIndex), New Rectangle(0, 0, Width, Height))
+        End Function
+
+        ''' <summary>Access to a rectangle (left, top, right, bottom) of a frame (-2: the active one).</summary>
+        Public Function CreateRegionAccessEx(ByVal type As Object, ByVal channel As Integer, ByVal frameIndex As Integer, ByVal region As Object, Optional ByVal mode As Object = Nothing) As McRegionAccess
+            Dim r As Rectangle = Rectangle.FromLTRB(Math.Max(0, CInt(region.left)), Math.Max(0, CInt(region.top)), Math.Min(Width, CInt(region.right) + 1), Math.Min(Height, CInt(region.bottom) + 1))
+            Return New McRegionAccess(Frame(If(frameIndex < 0, ActiveFrameIndex, frameIndex)), r)
+        End Function
+
+        Private _snapMarker As QuavoFen.IQL.Display.Overlays.McGraphOverlay
+
+        ''' <summary>The overlay that shows where the cursor snaps to.</summary>
+        Public Function SnapMarkerOverlay() As QuavoFen.IQL.Display.Overlays.McGraphOverlay
+            If _snapMarker Is Nothing Then _snapMarker = New QuavoFen.IQL.Display.Overlays.McGraphOverlay("SnapMarkerOverlay", Me)
+            Return _snapMarker
+        End Function
     End Class
 
 End Namespace

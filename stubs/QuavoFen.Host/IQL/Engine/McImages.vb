@@ -2,6 +2,7 @@
 Namespace QuavoFen.IQL.Engine
     Public Class McImages
         Inherits System.Collections.ObjectModel.Collection(Of McImage)
+        Implements IMcImages
 
         ''' <summary>The property code of a change of an image's spatial calibration.</summary>
         Public Const PropertySpatialCalibration As Integer = 9000
@@ -61,5 +62,17 @@ Namespace QuavoFen.IQL.Engine
         Public Sub OnImageChanged(ByVal image As McImage, ByVal frame As IMcFrame)
             RaiseEvent ImageChanged(image, frame)
         End Sub
+
+        ''' <summary>The image of a name (or file name, or display name), or at a position from 0; Nothing when none is.</summary>
+        Private Function ItemByKey(ByVal key As Object) As McImage Implements IMcImages.Item
+            If TypeOf key Is String Then Return Me.FirstOrDefault(Function(i) i.Name = CStr(key) OrElse i.FileName = CStr(key) OrElse i.DisplayName = CStr(key))
+            Dim n As Integer = CInt(key)
+            Return If(n >= 0 AndAlso n < Count, Me(n), Nothing)
+        End Function
+
+        ''' <summary>Adds a new black image of the size and frames of another image's type.</summary>
+        Public Overloads Function Add(ByVal name As String, ByVal width As Integer, ByVal height As Integer, ByVal frames As Integer, ByVal type As McImageType, Optional ByVal flags As mcImageCreateFlags = 0) As McImage
+            Return Add(name, width, height, frames, CType(0, mcImageQuickTypes), flags)
+        End Function
     End Class
 End Namespace

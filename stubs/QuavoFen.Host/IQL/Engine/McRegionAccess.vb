@@ -27,5 +27,27 @@ Namespace QuavoFen.IQL.Engine
             Next
             Return New McImage(Frame.ParentImage.Name & " region", Bounds.Width, Bounds.Height, New List(Of Integer()) From {px})
         End Function
+
+        ''' <summary>The image whose pixels are accessed.</summary>
+        Public ReadOnly Property AccessedImage As McImage
+            Get
+                Return Frame.ParentImage
+            End Get
+        End Property
+
+        ''' <summary>The grey values of a row of the image (y in image pixels).</summary>
+        Public Sub GetLine(ByRef data As Object, ByVal y As Integer)
+            Dim w As Integer = Frame.ParentImage.Width
+            Dim row(w - 1) As Double
+            For x As Integer = 0 To w - 1
+                row(x) = _gray(y * w + x)
+            Next
+            data = row
+        End Sub
+
+        ''' <summary>A new image of the region (the flags are taken as given).</summary>
+        Public Function CreateImage(ByVal flags As mcImageCreateFlags) As McImage
+            Return CreateImage()
+        End Function
     End Class
 End Namespace

@@ -83,5 +83,32 @@ Namespace QuavoFen.IQL.Features
             Next
             Return c
         End Function
+
+        ''' <summary>The centre of the points (the mean of the polygon's vertices).</summary>
+        Public Function Centroid(ByVal pts As List(Of PointF)) As PointF
+            Return New PointF(pts.Average(Function(p) p.X), pts.Average(Function(p) p.Y))
+        End Function
+
+        ''' <summary>The point of the segment a-b nearest to p.</summary>
+        Public Function NearestOnSegment(ByVal p As PointF, ByVal a As PointF, ByVal b As PointF) As PointF
+            Dim dx As Double = b.X - a.X, dy As Double = b.Y - a.Y
+            Dim len2 As Double = dx * dx + dy * dy
+            If len2 = 0 Then Return a
+            Dim t As Double = Math.Max(0, Math.Min(1, ((p.X - a.X) * dx + (p.Y - a.Y) * dy) / len2))
+            Return New PointF(CSng(a.X + t * dx), CSng(a.Y + t * dy))
+        End Function
+
+        ''' <summary>The nearest point of a feature's outline (closed: polygon) to p.</summary>
+        Public Function NearestOnFeature(ByVal p As PointF, ByVal pts As List(Of PointF), ByVal closed As Boolean) As PointF
+            If pts.Count = 1 Then Return pts(0)
+            Dim best As PointF = pts(0), bestD As Double = Double.MaxValue
+            Dim n As Integer = If(closed, pts.Count, pts.Count - 1)
+            For i As Integer = 0 To n - 1
+                Dim q As PointF = NearestOnSegment(p, pts(i), pts((i + 1) Mod pts.Count))
+                Dim d As Double = (q.X - p.X) ^ 2 + (q.Y - p.Y) ^ 2
+                If d < bestD Then bestD = d : best = q
+            Next
+            Return best
+        End Function
     End Module
 End Namespace

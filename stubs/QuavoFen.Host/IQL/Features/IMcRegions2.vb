@@ -8,5 +8,7 @@ Namespace QuavoFen.IQL.Features
         Sub Reset()
         Sub SetBox(ByVal index As Integer, ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer)
         ReadOnly Property Boxes As List(Of Rectangle)
+        Sub CopyFrom(ByVal source As Object)
+        Function CreateFeatureMask(Optional ByVal flags As Object = Nothing, Optional ByVal selector As Object = Nothing) As Object
     End Interface
 End Namespace

@@ -22,5 +22,26 @@ Namespace QuavoFen.IQL.Features
             End While
             Boxes(index) = r
         End Sub
+
+        ''' <summary>Takes the boxes of another area (or the bounding boxes of regions).</summary>
+        Public Sub CopyFrom(ByVal source As Object) Implements IMcRegions2.CopyFrom
+            Dim src As IMcRegions2 = TryCast(source, IMcRegions2)
+            Boxes.Clear()
+            If src IsNot Nothing Then Boxes.AddRange(src.Boxes)
+        End Sub
+
+        ''' <summary>A mask image of the boxes (white inside), as large as the boxes reach.</summary>
+        Public Function CreateFeatureMask(Optional ByVal flags As Object = Nothing, Optional ByVal selector As Object = Nothing) As Object Implements IMcRegions2.CreateFeatureMask
+            Dim w As Integer = Math.Max(1, If(Boxes.Count = 0, 1, Boxes.Max(Function(b) b.Right)))
+            Dim h As Integer = Math.Max(1, If(Boxes.Count = 0, 1, Boxes.Max(Function(b) b.Bottom)))
+            Dim bmp As New Bitmap(w, h)
+            Using g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.Black)
+                For Each b As Rectangle In Boxes
+                    g.FillRectangle(Brushes.White, b)
+                Next
+            End Using
+            Return New McBitMask("Mask", bmp)
+        End Function
     End Class
 End Namespace

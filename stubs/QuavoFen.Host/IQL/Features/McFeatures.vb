@@ -14,7 +14,17 @@ Namespace QuavoFen.IQL.Features
         Private _measures As McMeasures
 
         Public Property Name As String = ""
-        Public Property Type As mcFeaturesType
+        Private _type As mcFeaturesType
+
+        ''' <summary>The kind of the features (an index asks for one feature's kind; all are of one kind here).</summary>
+        Public Property Type(Optional ByVal index As Integer = -1) As mcFeaturesType
+            Get
+                Return _type
+            End Get
+            Set(ByVal value As mcFeaturesType)
+                _type = value
+            End Set
+        End Property
 
         ''' <summary>The number of features.</summary>
         Public ReadOnly Property Count As Integer Implements IMcFeatures.Count
@@ -98,7 +108,13 @@ Namespace QuavoFen.IQL.Features
 
         ''' <summary>Removes a feature; with no index, all.</summary>
         Public Sub RemoveFeature(Optional ByVal index As Integer = -1)
-            If index < 0 Then
+            If index < 0 AndAlso Filtered.Count > 0 Then
+                ' After a filter, the features it left out are removed.
+                For Each i As Integer In Filtered.OrderByDescending(Function(x) x).ToList()
+                    If i < Items.Count Then Items.RemoveAt(i) : _ids.RemoveAt(i) : RaiseEvent FeatureRemoved(Me, i)
+                Next
+                Filtered.Clear()
+            ElseIf index < 0 Then
                 Reset()
             ElseIf index < Items.Count Then
                 Items.RemoveAt(index)
@@ -183,7 +199,7 @@ Namespace QuavoFen.IQL.Features
         End Property
 
         ''' <summary>The option bits of a mask; setting writes those bits.</summary>
-        Public Property OptionFlags(ByVal mask As mcOptionFlags) As mcOptionFlags
+        Public Property OptionFlags(Optional ByVal mask As mcOptionFlags = CType(-1, mcOptionFlags)) As mcOptionFlags
             Get
                 Return _options And mask
             End Get
@@ -235,7 +251,7 @@ Namespace QuavoFen.IQL.Features
         ''' feature's bounding box.
         ''' </summary>
         Public Function DisplayedObjects(Optional ByVal index As Integer = -1, Optional ByVal overlay As QuavoFen.IQL.Display.Overlays.McGraphOverlay = Nothing,
-                                         Optional ByVal reserved As Object = Nothing, Optional ByVal flags As Integer = 0) As McDisplayedObjects
+                                         Optional ByVal reserved As Object = Nothing, Optional ByVal flags As Integer = 0) As McDisplayedObjects Implements IMcFeatures.DisplayedObjects
             Dim overlays As IEnumerable(Of QuavoFen.IQL.Display.Overlays.McGraphOverlay) = If(overlay Is Nothing, DisplayOverlays, New QuavoFen.IQL.Display.Overlays.McGraphOverlay() {overlay})
             Dim indexes As IEnumerable(Of Integer) = If(index < 0, Enumerable.Range(0, Items.Count), New Integer() {index})
             Dim objs As New List(Of QuavoFen.IQL.Display.Overlays.McGraphObj)
@@ -260,6 +276,189 @@ Namespace QuavoFen.IQL.Features
 
         ''' <summary>The overlay that shows the features on the views added to it.</summary>
         Public ReadOnly Property AutoDisplayOverlay As New QuavoFen.IQL.Display.Overlays.McGraphOverlay("AutoDisplay")
+
+        ''' <summary>Access to the pixels of the features' image (its active frame, the whole image).</summary>
+        Public Function AccessMaskedImageData() As QuavoFen.IQL.Engine.McRegionAccess Implements IMcFeatures.AccessMaskedImageData
+            If Image Is Nothing OrElse Image.FrameCount = 0 Then Return Nothing
+            Return New QuavoFen.IQL.Engine.McRegionAccess(Image.Frame(Image.ActiveFrameIndex), New Rectangle(0, 0, Image.Width, Image.Height))
+        End Function
+
+        ''' <summary>Moves every feature by dx, dy.</summary>
+        Public Sub Move(ByVal dx As Single, ByVal dy As Single) Implements IMcFeatures.Move
+            For Each f As List(Of PointF) In Items
+                For i As Integer = 0 To f.Count - 1
+                    f(i) = New PointF(f(i).X + dx, f(i).Y + dy)
+                Next
+            Next
+        End Sub
+
+        ''' <summary>Removes the features that touch the image's border (cleanBorders) or the edge of an area of interest.</summary>
+        Public Sub CleanUpBordersAndNoise(Optional ByVal aoi As McRegions = Nothing, Optional ByVal cleanBorders As Boolean = True)
+            If Not cleanBorders OrElse Image Is Nothing Then Return
+            Dim l As Single = 0, t As Single = 0, r As Single = Image.Width - 1, b As Single = Image.Height - 1
+            If aoi IsNot Nothing AndAlso aoi.Count > 0 Then aoi.GetFeatureBoundingBox(0, l, t, r, b)
+            For i As Integer = Items.Count - 1 To 0 Step -1
+                If Items(i).Any(Function(p) p.X <= l OrElse p.Y <= t OrElse p.X >= r OrElse p.Y >= b) Then RemoveFeature(i)
+            Next
+        End Sub
+
+        ''' <summary>
+        ''' A mask of the features (some indexes, or all): an image of the features' image size, white
+        ''' (255) inside regions and along lines and points, black elsewhere.
+        ''' </summary>
+        Public Function CreateFeatureMask(Optional ByVal flags As Object = Nothing, Optional ByVal selector As Object = Nothing, Optional ByVal reserved1 As Object = Nothing, Optional ByVal reserved2 As Object = Nothing) As Object
+            Dim w As Integer = If(Image Is Nothing, 1, Image.Width), h As Integer = If(Image Is Nothing, 1, Image.Height)
+            If Image Is Nothing AndAlso Items.Count > 0 Then
+                w = CInt(Items.SelectMany(Function(f) f).Max(Function(p) p.X)) + 2
+                h = CInt(Items.SelectMany(Function(f) f).Max(Function(p) p.Y)) + 2
+            End If
+            Dim indexes As IEnumerable(Of Integer) = Enumerable.Range(0, Items.Count)
+            If selector IsNot Nothing AndAlso Not TypeOf selector Is Reflection.Missing Then
+                indexes = If(TypeOf selector Is IEnumerable, CType(selector, IEnumerable).Cast(Of Object)().Select(Function(x) CInt(x)), New Integer() {CInt(selector)})
+            End If
+            Dim bmp As New Bitmap(w, h)
+            Using g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.Black)
+                For Each i As Integer In indexes
+                    If i < 0 OrElse i >= Items.Count Then Continue For
+                    Dim pts As PointF() = Items(i).ToArray()
+                    If pts.Length = 1 Then
+                        g.FillRectangle(Brushes.White, pts(0).X, pts(0).Y, 1, 1)
+                    ElseIf ClosedShape AndAlso pts.Length > 2 Then
+                        g.FillPolygon(Brushes.White, pts)
+                    ElseIf pts.Length > 1 Then
+                        g.DrawLines(Pens.White, pts)
+                    End If
+                Next
+            End Using
+            Return New McBitMask("Mask", bmp)
+        End Function
+
+        ''' <summary>The centre, axes and angle (degrees) of the ellipse of the same second moments as the feature.</summary>
+        Public Sub GetEllipse(ByVal index As Integer, ByRef cx As Object, ByRef cy As Object, ByRef major As Object, ByRef minor As Object, ByRef angle As Object)
+            Dim pts As List(Of PointF) = Items(index)
+            Dim mx As Double = pts.Average(Function(p) CDbl(p.X)), my As Double = pts.Average(Function(p) CDbl(p.Y))
+            Dim sxx As Double = pts.Average(Function(p) (p.X - mx) ^ 2), syy As Double = pts.Average(Function(p) (p.Y - my) ^ 2), sxy As Double = pts.Average(Function(p) (p.X - mx) * (p.Y - my))
+            Dim common As Double = Math.Sqrt(((sxx - syy) / 2) ^ 2 + sxy ^ 2)
+            cx = CSng(mx) : cy = CSng(my)
+            major = CSng(2 * Math.Sqrt(2 * ((sxx + syy) / 2 + common)))
+            minor = CSng(2 * Math.Sqrt(Math.Max(0, 2 * ((sxx + syy) / 2 - common))))
+            angle = CSng(0.5 * Math.Atan2(2 * sxy, sxx - syy) * 180 / Math.PI)
+        End Sub
+
+        Private _holes As McRegions
+
+        ''' <summary>The holes of the features (the stand-in's features have none).</summary>
+        Public ReadOnly Property Holes As McRegions
+            Get
+                If _holes Is Nothing Then _holes = New McRegions With {.Image = Image}
+                Return _holes
+            End Get
+        End Property
+
+        Private _reference As McRefFeatures
+
+        ''' <summary>The measurements of these features against a reference feature.</summary>
+        Public ReadOnly Property Reference As McRefFeatures
+            Get
+                If _reference Is Nothing Then _reference = New McRefFeatures(Me)
+                Return _reference
+            End Get
+        End Property
+
+        ''' <summary>How features are made from a mask.</summary>
+        Public Property SetFromMaskMethod As mcSetFromMaskMethod
+
+        Private ReadOnly _sourceData As New Dictionary(Of Integer, String)
+
+        ''' <summary>A text kept with a feature (its source).</summary>
+        Public Property SourceData(ByVal index As Integer) As String
+            Get
+                Dim v As String = Nothing
+                Return If(_sourceData.TryGetValue(index, v), v, "")
+            End Get
+            Set(ByVal value As String)
+                _sourceData(index) = value
+            End Set
+        End Property
+
+        ''' <summary>The features' source flags; the current value of the property is the feature count above which a feature set is large.</summary>
+        Public ReadOnly Property SourceFlags(Optional ByVal mask As Object = Nothing, Optional ByVal which As Object = Nothing) As Integer
+            Get
+                Return 5000
+            End Get
+        End Property
+
+        ''' <summary>Derived features of each line's start, end or position, or of each region's centroid, as points.</summary>
+        Public ReadOnly Property mpLnStartAsPoint As McFeatureResult
+            Get
+                Return New McFeatureResult(Function() PointsOf(Function(f) f(0)))
+            End Get
+        End Property
+
+        Public ReadOnly Property mpLnEndAsPoint As McFeatureResult
+            Get
+                Return New McFeatureResult(Function() PointsOf(Function(f) f(f.Count - 1)))
+            End Get
+        End Property
+
+        Public ReadOnly Property mpLnPositionAsPoint As McFeatureResult
+            Get
+                Return New McFeatureResult(Function() PointsOf(Function(f) New PointF(f.Average(Function(p) p.X), f.Average(Function(p) p.Y))))
+            End Get
+        End Property
+
+        Public ReadOnly Property mpRgnCentroidAsPoint As McFeatureResult
+            Get
+                Return New McFeatureResult(Function() PointsOf(Function(f) Geometry.Centroid(f)))
+            End Get
+        End Property
+
+        ''' <summary>Derived regions: each region's convex hull, equivalent ellipse, or holes.</summary>
+        Public ReadOnly Property mrRgnConvexHullAsRegions As McFeatureResult
+            Get
+                Return New McFeatureResult(Function() RegionsOf(Function(f) Geometry.ConvexHull(f)))
+            End Get
+        End Property
+
+        Public ReadOnly Property mrRgnEquivEllipseAsRegions As McFeatureResult
+            Get
+                Return New McFeatureResult(Function()
+                                               Dim r As New McRegions With {.Image = Image}
+                                               For i As Integer = 0 To Items.Count - 1
+                                                   Dim cx, cy, ma, mi, an As Object
+                                                   GetEllipse(i, cx, cy, ma, mi, an)
+                                                   r.SetEllipse(r.Count, CSng(cx), CSng(cy), CSng(ma) / 2, CSng(mi) / 2, CSng(an))
+                                               Next
+                                               Return r
+                                           End Function)
+            End Get
+        End Property
+
+        Public ReadOnly Property mrRgnHolesAsRegions As McFeatureResult
+            Get
+                Return New McFeatureResult(Function() If(Holes, New McRegions With {.Image = Image}))
+            End Get
+        End Property
+
+        Private Function PointsOf(ByVal pick As Func(Of List(Of PointF), PointF)) As McFeatures
+            Dim res As New McPoints With {.Image = Image}
+            For Each f As List(Of PointF) In Items
+                res.SetFeaturePoints(res.Count, pick(f))
+            Next
+            Return res
+        End Function
+
+        Private Function RegionsOf(ByVal make As Func(Of List(Of PointF), List(Of PointF))) As McFeatures
+            Dim res As New McRegions With {.Image = Image}
+            For Each f As List(Of PointF) In Items
+                res.SetFeaturePoints(res.Count, make(f))
+            Next
+            Return res
+        End Function
+
+        ''' <summary>The indexes of the features the last filter left out (RemoveFeature() removes them).</summary>
+        Friend ReadOnly Filtered As New List(Of Integer)
     End Class
 
 End Namespace

@@ -4,6 +4,7 @@ Imports System.IO
 
 Namespace QuavoFen.IQL.Features
     Public Class McFeaturesList
+        Implements IMcFeaturesList2
         Private ReadOnly _items As New List(Of Tuple(Of McFeatures, String))
 
         Public Sub Add(ByVal features As McFeatures, ByVal group As String)
@@ -66,5 +67,11 @@ Namespace QuavoFen.IQL.Features
                 Next
             End Using
         End Sub
+
+        Private Function SaveList2(ByRef data As Object) As Integer Implements IMcFeaturesList2.SaveList
+            Dim b As Byte() = SaveList()
+            data = b
+            Return b.Length
+        End Function
     End Class
 End Namespace

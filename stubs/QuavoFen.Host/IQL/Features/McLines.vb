@@ -5,6 +5,7 @@ Imports System.Drawing
 Namespace QuavoFen.IQL.Features
     Public Class McLines
         Inherits McFeatures
+        Implements IMcLines
 
         Protected Friend Overrides Function MeasureDefinitions() As List(Of McMeasure.Definition)
             Return New List(Of McMeasure.Definition) From {
@@ -13,5 +14,19 @@ Namespace QuavoFen.IQL.Features
                 New McMeasure.Definition("mLnAngle", "Angle", "Angle of the line from its first to its last point, in degrees",
                                          Function(p) Math.Atan2(-(CDbl(p(p.Count - 1).Y) - p(0).Y), CDbl(p(p.Count - 1).X) - p(0).X) * 180 / Math.PI)}
         End Function
+
+        Private _profiles As McLineProfiles
+
+        ''' <summary>The intensity profiles along the lines.</summary>
+        Public ReadOnly Property Profiles As McLineProfiles
+            Get
+                If _profiles Is Nothing Then _profiles = New McLineProfiles() With {.Lines = Me}
+                Return _profiles
+            End Get
+        End Property
+
+        Private Sub SetFeaturePoints2(ByVal index As Integer, ByVal points As Object) Implements IMcLines.SetFeaturePoints
+            SetFeaturePoints(index, points)
+        End Sub
     End Class
 End Namespace

@@ -137,5 +137,16 @@ Namespace QuavoFen.IQL.Features
                 Return If(Count = 0, -1, Array.IndexOf(Values(), Max))
             End Get
         End Property
+
+        ''' <summary>The range a filter keeps (Nothing: open).</summary>
+        Public Property RangeMin As Double?
+        Public Property RangeMax As Double?
+
+        ''' <summary>The values of all features as an object with a shape (an array of values).</summary>
+        Public ReadOnly Property ValueMcObject As QuavoFen.IQL.ObjectManager.McObject
+            Get
+                Return New QuavoFen.IQL.ObjectManager.McObject(Values(), Name, _owner)
+            End Get
+        End Property
     End Class
 End Namespace

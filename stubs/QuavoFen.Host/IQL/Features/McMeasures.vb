@@ -38,5 +38,29 @@ Namespace QuavoFen.IQL.Features
                 Return _items(CInt(index) - 1)
             End Get
         End Property
+
+        ''' <summary>Turns every measurement off (all: also those the container always keeps).</summary>
+        Public Sub Unselect(Optional ByVal all As Boolean = False)
+            For Each m As McMeasure In _items
+                m.Enabled = False
+            Next
+        End Sub
+
+        ''' <summary>
+        ''' Marks the features outside the ranges of the enabled measurements (allInRange: a feature
+        ''' must be inside every range, else inside one); RemoveFeature() then removes them.
+        ''' </summary>
+        Public Sub Filter(Optional ByVal allInRange As Boolean = True)
+            _owner.Filtered.Clear()
+            Dim ranged As List(Of McMeasure) = _items.Where(Function(m) m.Enabled AndAlso (m.RangeMin.HasValue OrElse m.RangeMax.HasValue)).ToList()
+            If ranged.Count = 0 Then Return
+            For i As Integer = 0 To _owner.Count - 1
+                Dim ins As IEnumerable(Of Boolean) = ranged.Select(Function(m)
+                                                                      Dim v As Double = CDbl(m.Value(i))
+                                                                      Return (Not m.RangeMin.HasValue OrElse v >= m.RangeMin.Value) AndAlso (Not m.RangeMax.HasValue OrElse v <= m.RangeMax.Value)
+                                                                  End Function)
+                If Not (If(allInRange, ins.All(Function(b) b), ins.Any(Function(b) b))) Then _owner.Filtered.Add(i)
+            Next
+        End Sub
     End Class
 End Namespace

@@ -5,6 +5,7 @@ Imports System.Drawing
 Namespace QuavoFen.IQL.Features
     Public Class McRegions
         Inherits McFeatures
+        Implements IMcRegions2
 
         Protected Overrides ReadOnly Property ClosedShape As Boolean
             Get
@@ -41,5 +42,134 @@ Namespace QuavoFen.IQL.Features
             Next
             SetFeaturePoints(index, pts)
         End Sub
+
+        ''' <summary>Fills the regions' holes (the stand-in's regions are outlines without holes).</summary>
+        Public Sub FillHoles()
+            If Holes IsNot Nothing Then Holes.Reset()
+        End Sub
+
+        ''' <summary>The bounding box of all regions.</summary>
+        Public Sub GetBounds(ByRef left As Object, ByRef top As Object, ByRef right As Object, ByRef bottom As Object)
+            Dim all As List(Of PointF) = Items.SelectMany(Function(f) f).ToList()
+            If all.Count = 0 Then left = 0 : top = 0 : right = 0 : bottom = 0 : Return
+            left = CInt(Math.Floor(all.Min(Function(p) p.X))) : top = CInt(Math.Floor(all.Min(Function(p) p.Y)))
+            right = CInt(Math.Ceiling(all.Max(Function(p) p.X))) : bottom = CInt(Math.Ceiling(all.Max(Function(p) p.Y)))
+        End Sub
+
+        Private ReadOnly _boxes As New Dictionary(Of Integer, Tuple(Of RectangleF, Single))
+
+        ''' <summary>Sets a region to a box (left, top, right, bottom before rotation) turned by an angle (degrees) about its centre.</summary>
+        Public Sub SetRotatableBox(ByVal index As Integer, ByVal box As Object, ByVal angle As Single)
+            Dim r As RectangleF = RectangleF.FromLTRB(CSng(box.left), CSng(box.top), CSng(box.right), CSng(box.bottom))
+            Dim cx As Single = r.X + r.Width / 2, cy As Single = r.Y + r.Height / 2
+            Dim a As Double = angle * Math.PI / 180
+            Dim corners As PointF() = {New PointF(r.Left, r.Top), New PointF(r.Right, r.Top), New PointF(r.Right, r.Bottom), New PointF(r.Left, r.Bottom)}
+            For i As Integer = 0 To 3
+                Dim x As Double = corners(i).X - cx, y As Double = corners(i).Y - cy
+                corners(i) = New PointF(CSng(cx + x * Math.Cos(a) - y * Math.Sin(a)), CSng(cy + x * Math.Sin(a) + y * Math.Cos(a)))
+            Next
+            SetFeaturePoints(index, corners)
+            _boxes(Identifier(Math.Min(index, Count - 1))) = Tuple.Create(r, angle)
+        End Sub
+
+        ''' <summary>The box and angle a region was set to (else its bounding box, angle 0).</summary>
+        Public Sub GetRotatableBox(ByVal index As Integer, ByRef box As Object, ByRef angle As Object)
+            Dim t As Tuple(Of RectangleF, Single) = Nothing
+            Dim r As RectangleF
+            If _boxes.TryGetValue(Identifier(index), t) Then
+                r = t.Item1 : angle = t.Item2
+            Else
+                Dim l, tp, rt, b As Single
+                GetFeatureBoundingBox(index, l, tp, rt, b)
+                r = RectangleF.FromLTRB(l, tp, rt, b) : angle = 0.0F
+            End If
+            Dim sr As New QuavoFen.IQL.ObjectManager.SINGLERECT
+            sr.left = r.Left : sr.top = r.Top : sr.right = r.Right : sr.bottom = r.Bottom
+            box = sr
+        End Sub
+
+        ''' <summary>Removes the regions that lie inside the given ones (their centre inside).</summary>
+        Public Sub MaskOff(ByVal mask As McRegions)
+            If mask Is Nothing OrElse mask.Count = 0 Then Return
+            For i As Integer = Count - 1 To 0 Step -1
+                Dim c As PointF = Geometry.Centroid(Items(i))
+                For j As Integer = 0 To mask.Count - 1
+                    If mask.FeatureFromPoint(c.X, c.Y, 0) = j Then RemoveFeature(i) : Exit For
+                Next
+            Next
+        End Sub
+
+        ''' <summary>
+        ''' Splits regions along lines (or, without lines, at their narrowest waist): each region cut
+        ''' by a line becomes its two sides.
+        ''' </summary>
+        Public Sub SplitRegion(ByVal lines As Object, Optional ByVal selector As Object = Nothing, Optional ByVal options As Object = Nothing, Optional ByVal maxSize As Object = Nothing)
+            Dim cuts As McFeatures = TryCast(lines, McFeatures)
+            If cuts Is Nothing Then Return
+            For c As Integer = 0 To cuts.Count - 1
+                Dim l As List(Of PointF) = cuts.FeaturePoints(c)
+                If l.Count < 2 Then Continue For
+                Dim a As PointF = l(0), b As PointF = l(l.Count - 1)
+                For i As Integer = Count - 1 To 0 Step -1
+                    Dim side1 As New List(Of PointF), side2 As New List(Of PointF)
+                    For Each p As PointF In Items(i)
+                        Dim s As Double = (b.X - a.X) * (p.Y - a.Y) - (b.Y - a.Y) * (p.X - a.X)
+                        If s >= 0 Then side1.Add(p) Else side2.Add(p)
+                    Next
+                    If side1.Count >= 3 AndAlso side2.Count >= 3 Then
+                        SetFeaturePoints(i, side1)
+                        SetFeaturePoints(Count, side2)
+                    End If
+                Next
+            Next
+        End Sub
+
+        ''' <summary>The number of holes of each region (none here), and the indexes of its holes.</summary>
+        Public ReadOnly Property mRgnNumHoles As McMeasure
+            Get
+                Return New McMeasure(Me, New McMeasure.Definition("mRgnNumHoles", "Holes", "Number of holes of the region", Function(p) 0))
+            End Get
+        End Property
+
+        Public ReadOnly Property mvRgnHoleIndices As McMeasure
+            Get
+                Return New McMeasure(Me, New McMeasure.Definition("mvRgnHoleIndices", "Hole indexes", "Indexes of the region's holes", Function(p) -1))
+            End Get
+        End Property
+
+        Private Sub CopyFrom2(ByVal source As Object) Implements IMcRegions2.CopyFrom
+            CopyFrom(source)
+        End Sub
+
+        Private Function CreateFeatureMask2(Optional ByVal flags As Object = Nothing, Optional ByVal selector As Object = Nothing) As Object Implements IMcRegions2.CreateFeatureMask
+            Return CreateFeatureMask(flags, selector)
+        End Function
+
+        Private ReadOnly Property AutoDisplayOverlay2 As QuavoFen.IQL.Display.Overlays.McGraphOverlay Implements IMcRegions2.AutoDisplayOverlay
+            Get
+                Return AutoDisplayOverlay
+            End Get
+        End Property
+
+        Private Sub Reset2() Implements IMcRegions2.Reset
+            Reset()
+        End Sub
+
+        Private Sub SetBox2(ByVal index As Integer, ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer) Implements IMcRegions2.SetBox
+            SetBox(index, x1, y1, x2, y2)
+        End Sub
+
+        ''' <summary>The bounding boxes of the regions.</summary>
+        Private ReadOnly Property Boxes2 As List(Of Rectangle) Implements IMcRegions2.Boxes
+            Get
+                Dim res As New List(Of Rectangle)
+                For i As Integer = 0 To Count - 1
+                    Dim l, t, r, b As Single
+                    GetFeatureBoundingBox(i, l, t, r, b)
+                    res.Add(Rectangle.FromLTRB(CInt(l), CInt(t), CInt(r) + 1, CInt(b) + 1))
+                Next
+                Return res
+            End Get
+        End Property
     End Class
 End Namespace

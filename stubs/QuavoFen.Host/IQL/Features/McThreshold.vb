@@ -69,7 +69,7 @@ Namespace QuavoFen.IQL.Features
                 Next
             Next
             _owner.Reset()
-            Dim eight As Boolean = _owner.OptionFlags(QuavoFen.IQL.ObjectManager.mcOptionFlags.moNeighborHood8) <> 0
+            Dim eight As Boolean = _owner.OptionFlags(mcOptionFlags.moNeighborHood8) <> 0
             For Each outline As List(Of PointF) In Segmentation.Outlines(mask, eight)
                 _owner.SetFeaturePoints(_owner.Count, outline)
             Next

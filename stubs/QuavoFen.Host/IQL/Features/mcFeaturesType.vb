@@ -7,5 +7,6 @@ Namespace QuavoFen.IQL.Features
         mcPointType = 3
         mcRegionType = 4
         mcRegions = 5
+        mcFeatureTypeRgnEllipseExc = 6
     End Enum
 End Namespace

@@ -2,5 +2,7 @@
 Namespace QuavoFen.IQL.Features
     Public Enum mcRegionBorders
         None = 0
+        mcBorderNone = 0
+        mcBorderAll = 15
     End Enum
 End Namespace

@@ -9,5 +9,6 @@ Namespace QuavoFen.IQL.ObjectManager
         Function McCStr(ByVal text As String) As String
         Function McToText(ByVal values As Object, ByVal format As String, ByVal ParamArray separators() As Object) As QuavoFen.IQL.ObjectManager.McObject
         Sub McFromText(ByVal text As String, ByRef values As Object)
+        Function McSprintf(ByVal format As String, ByVal ParamArray args() As Object) As String
     End Interface
 End Namespace

@@ -87,5 +87,25 @@ Namespace QuavoFen.IQL.ObjectManager
             values = text.Split(New Char() {" "c, ","c, ";"c, ControlChars.Tab}, StringSplitOptions.RemoveEmptyEntries).
                 Select(Function(t) Double.Parse(t, CultureInfo.InvariantCulture)).ToArray()
         End Sub
+
+        ''' <summary>C-style formatting: %d, %g, %f, %s with an optional width (the escapes were made by McCStr).</summary>
+        Public Function McSprintf(ByVal format As String, ByVal ParamArray args() As Object) As String Implements McOMGlobal.McSprintf
+            Dim i As Integer = 0
+            Return System.Text.RegularExpressions.Regex.Replace(format, "%(-?\d*)(?:\.(\d+))?([dgfs])",
+                Function(m)
+                    Dim v As Object = If(i < args.Length, args(i), "")
+                    i += 1
+                    Dim text As String
+                    Select Case m.Groups(3).Value
+                        Case "d" : text = CLng(v).ToString(Globalization.CultureInfo.InvariantCulture)
+                        Case "f" : text = CDbl(v).ToString("F" & If(m.Groups(2).Success, m.Groups(2).Value, "6"), Globalization.CultureInfo.InvariantCulture)
+                        Case "g" : text = CDbl(v).ToString("G6", Globalization.CultureInfo.InvariantCulture)
+                        Case Else : text = CStr(v)
+                    End Select
+                    Dim w As Integer = 0
+                    If Integer.TryParse(m.Groups(1).Value, w) Then text = If(w < 0, text.PadRight(-w), text.PadLeft(w))
+                    Return text
+                End Function)
+        End Function
     End Class
 End Namespace

@@ -17,5 +17,16 @@ Namespace QuavoFen.IQL.ObjectManager
                 Return Value
             End Get
         End Property
+
+        ''' <summary>The shape of the value: its number of elements (negative: none), and for an array of arrays the largest inner length.</summary>
+        Public Function Shape(Optional ByVal control As mcobjShapeInfoControl = 0) As Object
+            Dim a As Array = TryCast(Value, Array)
+            If a Is Nothing Then Return New Integer() {-1}
+            Dim inner As Integer = 0
+            For Each v As Object In a
+                If TypeOf v Is Array Then inner = Math.Max(inner, CType(v, Array).Length)
+            Next
+            Return If(inner > 0, New Integer() {a.Length, inner}, New Integer() {a.Length})
+        End Function
     End Class
 End Namespace

@@ -180,5 +180,19 @@ Namespace QuavoFen.IQL.Operations
             Next
         End Sub
 
+
+        ''' <summary>The lowest and highest grey value present {min, max}.</summary>
+        Public ReadOnly Property AbsoluteRange(ByVal channel As Integer) As Object
+            Get
+                Return New Double() {Min(Math.Max(0, channel)), Max(Math.Max(0, channel))}
+            End Get
+        End Property
+
+        ''' <summary>The means of the channels (one channel: the grey values).</summary>
+        Public ReadOnly Property Mean As Object
+            Get
+                Return New Double() {Mean(0)}
+            End Get
+        End Property
     End Class
 End Namespace

@@ -60,5 +60,15 @@ Namespace QuavoFen.Ribbon.Adjust
             Next
             Return If(m = Double.MinValue, 0, m)
         End Function
+
+        ''' <summary>The ribbon tab that holds the item that sent a click (Nothing when none does).</summary>
+        Public Shared Function FindRibbonTab(ByVal sender As Object) As DevComponents.DotNetBar.RibbonTabItem
+            Dim item As DevComponents.DotNetBar.BaseItem = TryCast(sender, DevComponents.DotNetBar.BaseItem)
+            While item IsNot Nothing
+                If TypeOf item Is DevComponents.DotNetBar.RibbonTabItem Then Return CType(item, DevComponents.DotNetBar.RibbonTabItem)
+                item = item.Parent
+            End While
+            Return Nothing
+        End Function
     End Class
 End Namespace

@@ -39,7 +39,7 @@ Namespace QuavoFen.Controls.Common.Vb
         ''' </summary>
         Public Function GetFileName(ByRef fileName As String, ByVal extension As String, ByVal filter As String, ByRef filterIndex As Integer,
                                     ByVal initialDirectory As String, ByVal loadElseSave As Boolean, ByVal app As Object,
-                                    ByVal title As String, ByVal settingsKey As String) As Boolean
+                                    Optional ByVal title As String = Nothing, Optional ByVal settingsKey As String = Nothing) As Boolean
             Using dlg As FileDialog = If(loadElseSave, CType(New OpenFileDialog With {.CheckFileExists = True}, FileDialog), New SaveFileDialog())
                 dlg.FileName = fileName
                 dlg.DefaultExt = extension

@@ -7,7 +7,7 @@ Imports QuavoFen.IQL.ObjectManager
 
 Namespace QuavoFen.IQL.Display.Overlays
     Public Class McGraphObj
-        Implements IMcGraphObjRect2
+        Implements IMcGraphObjRect2, IMcGraphObj
 
         Friend _overlay As McGraphOverlay
         Private _style As mcGraphObjStyle = mcGraphObjStyle.mcGOCanBeSelected Or mcGraphObjStyle.mcGOCanBeMoved Or mcGraphObjStyle.mcGOCanBeResized Or mcGraphObjStyle.mcObjVisible
@@ -23,13 +23,13 @@ Namespace QuavoFen.IQL.Display.Overlays
             End Set
         End Property
 
-        Public Property UserData As Object Implements IMcGraphObj2.UserData
+        Public Property UserData As Object Implements IMcGraphObj2.UserData, IMcGraphObj.UserData
         Public Property Layer As Integer Implements IMcGraphObj2.Layer
         Public Property Square As Boolean
         Public Property FillStyle As mcGraphObjFillStyle Implements IMcGraphObjRect2.FillStyle
         Public Property BorderColor As Integer = &HFFFF Implements IMcGraphObjRect2.BorderColor
         Public Property FillColor As Integer Implements IMcGraphObjRect2.FillColor
-        Public Property Opacity As Integer = 100 Implements IMcGraphObjRect2.Opacity
+        Public Property Opacity As Integer = 100 Implements IMcGraphObjRect2.Opacity, IMcGraphObj.Opacity
         Public Property BorderWidth As Integer = 1
 
         ''' <summary>The bounding box: left, top, right, bottom.</summary>
@@ -44,7 +44,7 @@ Namespace QuavoFen.IQL.Display.Overlays
         Private ReadOnly _lineEndings As New Dictionary(Of mcGraphObjWhichEnd, mcGraphObjLineEnding)
 
         ''' <summary>The line ending drawn at an end of the object (setting both ends sets each).</summary>
-        Public Property LineEnding(ByVal which As mcGraphObjWhichEnd) As mcGraphObjLineEnding
+        Public Property LineEnding(ByVal which As mcGraphObjWhichEnd) As mcGraphObjLineEnding Implements IMcGraphObj.LineEnding
             Get
                 Dim e As mcGraphObjLineEnding
                 Return If(_lineEndings.TryGetValue(which, e), e, mcGraphObjLineEnding.mcGraphObjLineEnding_None)
@@ -62,13 +62,13 @@ Namespace QuavoFen.IQL.Display.Overlays
         Public Property ZoomWithImage As Boolean = True
         Public Property ZoomWithImageLimit As Double
 
-        Public ReadOnly Property ClassName As String
+        Public ReadOnly Property ClassName As String Implements IMcGraphObj.ClassName
             Get
                 Return Me.GetType().Name
             End Get
         End Property
 
-        Public Property Style(ByVal mask As mcGraphObjStyle) As mcGraphObjStyle Implements IMcGraphObj2.Style
+        Public Property Style(ByVal mask As mcGraphObjStyle) As mcGraphObjStyle Implements IMcGraphObj2.Style, IMcGraphObj.Style
             Get
                 Return _style And mask
             End Get
@@ -80,7 +80,7 @@ Namespace QuavoFen.IQL.Display.Overlays
 
         Private _selected As Boolean
         ''' <summary>Selecting or deselecting raises the overlay's ObjectSelected or ObjectDeselected.</summary>
-        Public Property Selected As Boolean
+        Public Property Selected As Boolean Implements IMcGraphObj.Selected
             Get
                 Return _selected
             End Get
@@ -251,7 +251,7 @@ Namespace QuavoFen.IQL.Display.Overlays
         Private _label As McGraphObjText
 
         ''' <summary>The label, made when it is first asked for.</summary>
-        Public ReadOnly Property LabelObject As McGraphObjText
+        Public ReadOnly Property LabelObject As McGraphObjText Implements IMcGraphObj.LabelObject
             Get
                 If _label Is Nothing Then _label = New McGraphObjText()
                 Return _label
@@ -277,7 +277,7 @@ Namespace QuavoFen.IQL.Display.Overlays
         End Sub
 
         ''' <summary>Whether the object's bounds meet the rectangle.</summary>
-        Public Function Intersects(ByVal left As Single, ByVal top As Single, ByVal right As Single, ByVal bottom As Single) As Boolean
+        Public Function Intersects(ByVal left As Single, ByVal top As Single, ByVal right As Single, ByVal bottom As Single) As Boolean Implements IMcGraphObj.Intersects
             Return Bounds.IntersectsWith(RectangleF.FromLTRB(Math.Min(left, right), Math.Min(top, bottom), Math.Max(left, right), Math.Max(top, bottom)))
         End Function
     End Class

@@ -55,5 +55,12 @@ Namespace QuavoFen.IQL.Display.Overlays
             Next
             Overlay?.Changed()
         End Sub
+
+
+        ''' <summary>The points as SINGLEPOINTs; returns their number (which -1: the number only).</summary>
+        Public Overloads Function GetPoints(ByVal which As Integer, ByRef points As Object) As Integer
+            If which <> -1 Then points = Me.Points.Select(Function(p) New QuavoFen.IQL.ObjectManager.SINGLEPOINT(p.X, p.Y)).ToArray()
+            Return Me.Points.Count
+        End Function
     End Class
 End Namespace

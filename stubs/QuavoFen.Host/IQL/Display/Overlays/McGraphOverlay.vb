@@ -28,7 +28,7 @@ Namespace QuavoFen.IQL.Display.Overlays
             Views = New McOverlayViews(Me)
         End Sub
 
-        Public ReadOnly Property Name As String
+        Public Property Name As String
         Public Property Visible As Boolean = True
         Public ReadOnly Property Image As McImage
         ''' <summary>The views (viewer controls) that show the overlay.</summary>

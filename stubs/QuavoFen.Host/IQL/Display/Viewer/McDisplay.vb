@@ -85,8 +85,8 @@ Namespace QuavoFen.IQL.Display.Viewer
         End Function
 
         ''' <summary>What the display shows, as a picture (a bitmap).</summary>
-        Public Function CreatePicture(Optional ByVal withOverlays As Boolean = True) As System.Drawing.Bitmap
-            Return ToBitmap()
+        Public Function CreatePicture(Optional ByVal withOverlays As Boolean = True) As McPicture
+            Return New McPicture(ToBitmap())
         End Function
 
         Public Property MaskingLUT As Object

@@ -1,5 +1,5 @@
 ' Stand-in for the host's mcOptionFlags enumeration (the values its callers name).
-Namespace QuavoFen.IQL.ObjectManager
+Namespace QuavoFen.IQL.Features
     <Flags>
     Public Enum mcOptionFlags
         foUpdateCompatibleObjects = 1

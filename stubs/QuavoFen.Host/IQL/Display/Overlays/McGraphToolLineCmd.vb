@@ -1,0 +1,6 @@
+' Stand-in for the display tools' command words (McGraphToolLineCmd).
+Namespace QuavoFen.IQL.Display.Overlays
+    Public Enum McGraphToolLineCmd
+        mcgtlcSetFeature = &H200
+    End Enum
+End Namespace
