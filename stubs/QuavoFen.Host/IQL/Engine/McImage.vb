@@ -531,6 +531,13 @@ Namespace QuavoFen.IQL.Engine
             End Get
         End Property
 
+        ''' <summary>The bits of each channel of a pixel.</summary>
+        Public ReadOnly Property BitsPerChannel As Integer
+            Get
+                Return Type.BitsPerChannel
+            End Get
+        End Property
+
         Public ReadOnly Property Histogram As QuavoFen.IQL.Operations.McHistogram
             Get
                 Return New QuavoFen.IQL.Operations.McHistogram(Me)
@@ -579,18 +586,25 @@ Namespace QuavoFen.IQL.Engine
             Return New McRegionAccess(Frame(ActiveFrameIndex), New Rectangle(0, 0, Width, Height))
         End Function
 
-        ''' <summary>Access to a rectangle (left, top, right, bottom) of a frame (-2: the active one).</summary>
-        Public Function CreateRegionAccessEx(ByVal type As Object, ByVal channel As Integer, ByVal frameIndex As Integer, ByVal region As Object, Optional ByVal mode As Object = Nothing) As McRegionAccess
-            Dim r As Rectangle = Rectangle.FromLTRB(Math.Max(0, CInt(region.left)), Math.Max(0, CInt(region.top)), Math.Min(Width, CInt(region.right) + 1), Math.Min(Height, CInt(region.bottom) + 1))
-            Return New McRegionAccess(Frame(If(frameIndex < 0, ActiveFrameIndex, frameIndex)), r)
-        End Function
-
         Private _snapMarker As QuavoFen.IQL.Display.Overlays.McGraphOverlay
 
         ''' <summary>The overlay that shows where the cursor snaps to.</summary>
         Public Function SnapMarkerOverlay() As QuavoFen.IQL.Display.Overlays.McGraphOverlay
             If _snapMarker Is Nothing Then _snapMarker = New QuavoFen.IQL.Display.Overlays.McGraphOverlay("SnapMarkerOverlay", Me)
             Return _snapMarker
+        End Function
+
+        ''' <summary>Access to a rectangle of a frame (negative: the active one): the range is {left, top, right, bottom} (inclusive) or a rectangle with those fields.</summary>
+        Public Function CreateRegionAccessEx(ByVal type As Object, ByVal frame As Integer, ByVal channel As Integer, ByVal range As Object, Optional ByVal mode As mcRegionAccessMode = mcRegionAccessMode.mcRegionAccessMode_R) As McRegionAccess
+            Dim f As McFrame = Me.Frame(If(frame < 0, ActiveFrameIndex, frame))
+            If range Is Nothing Then Return f.CreateRegionAccess()
+            Dim l, t, r, b As Integer
+            If TypeOf range Is Array Then
+                l = CInt(range(0)) : t = CInt(range(1)) : r = CInt(range(2)) : b = CInt(range(3))
+            Else
+                l = CInt(range.left) : t = CInt(range.top) : r = CInt(range.right) : b = CInt(range.bottom)
+            End If
+            Return f.CreateRegionAccess(Nothing, Math.Max(-1, channel), l, t, r, b, mode)
         End Function
     End Class
 

@@ -49,5 +49,11 @@ Namespace QuavoFen.IQL.Engine
         Public Function CreateImage(ByVal flags As mcImageCreateFlags) As McImage
             Return CreateImage()
         End Function
+
+        ''' <summary>The pixel at a point of the region: its red, green and blue values (an array of three).</summary>
+        Public Sub GetPixel(ByRef value As Object, ByVal x As Integer, ByVal y As Integer)
+            Dim c As Color = Frame.GetPixel(Bounds.Left + x, Bounds.Top + y)
+            value = New Integer() {c.R, c.G, c.B}
+        End Sub
     End Class
 End Namespace

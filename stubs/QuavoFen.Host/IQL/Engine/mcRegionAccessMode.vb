@@ -5,7 +5,7 @@ Namespace QuavoFen.IQL.Engine
         mcRegionAccessMode_R = 1
         mcRegionAccessMode_RW = 3
         mcWriteRA = 2
-        mcInplaceRA = 16
+        mcInplaceRA = 8
         mcRAReadRegion = 32
         mcRACoordSizeRegion = 64
     End Enum
