@@ -2,6 +2,8 @@
 Namespace QuavoFen.IQL.IO
     Public Enum mcTiffTagDataType
         mcTiffTagDTypeByte = 1
+        mcttdtByte = 1
+        mcttdtAscii = 2
         mcTiffTagDTypeString = 2
         mcTiffTagDTypeLong = 4
         mcTiffTagDTypeFloat = 11

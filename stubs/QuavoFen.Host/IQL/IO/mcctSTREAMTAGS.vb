@@ -1,6 +1,7 @@
 ' Stand-in for the file stream's tag ids (the tags a file keeps beside its pixels).
 Namespace QuavoFen.IQL.IO
     Public Enum mcctSTREAMTAGS
+        mcctNone = 0
         mcctSTREAMTAGS_Software = 305
         mcctSTREAMTAGS_ExifIFD = 34665
         mcctSTREAMTAGS_GPSIFD = 34853

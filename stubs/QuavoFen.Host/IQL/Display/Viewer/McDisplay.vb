@@ -86,10 +86,6 @@ Namespace QuavoFen.IQL.Display.Viewer
             End Get
         End Property
 
-        ''' <summary>What the display shows, as a picture.</summary>
-        Public Function CreatePicture(Optional ByVal withOverlays As Boolean = True) As stdole.Picture
-            Return New stdole.Picture With {.Image = ToBitmap()}
-        End Function
 
         Private _commandData As Object
         Private ReadOnly _commandFlags As New Dictionary(Of mcDisplayExCommandFlags, mcDisplayExCommandFlags)
@@ -159,6 +155,10 @@ Namespace QuavoFen.IQL.Display.Viewer
             Return im
         End Function
 
+        ''' <summary>What the display shows, as a picture (a bitmap).</summary>
+        Public Function CreatePicture(Optional ByVal withOverlays As Boolean = True) As McPicture
+            Return New McPicture(ToBitmap())
+        End Function
 
         Public Property MaskingLUT As Object
     End Class
