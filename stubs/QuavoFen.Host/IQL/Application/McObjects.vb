@@ -9,6 +9,10 @@ Namespace QuavoFen.IQL.Application
             Public Property Data As Object Implements IMcObject.Data
             Public Property Owner As McObjects
 
+            Public Function Shape(Optional ByVal control As QuavoFen.IQL.ObjectManager.mcobjShapeInfoControl = 0) As Object Implements IMcObject.Shape
+                Return New QuavoFen.IQL.ObjectManager.McObject(Data, Name, Nothing).Shape(control)
+            End Function
+
             Public Sub KillObjectAndChildren() Implements IMcObject.KillObjectAndChildren
                 If Owner IsNot Nothing Then Owner.Kill(Me)
             End Sub

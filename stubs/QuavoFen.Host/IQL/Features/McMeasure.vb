@@ -66,10 +66,10 @@ Namespace QuavoFen.IQL.Features
             End Get
         End Property
 
-        ''' <summary>The value of the feature at an index; with no index, the values of all.</summary>
-        Public ReadOnly Property Value(Optional ByVal index As Integer = -1) As Object
+        ''' <summary>The value of the feature at an index; with no index (or a missing one, or -1), the values of all.</summary>
+        Public ReadOnly Property Value(Optional ByVal index As Object = Nothing) As Object
             Get
-                If index >= 0 Then Return _def.Compute(_owner.FeaturePoints(index))
+                If index IsNot Nothing AndAlso Not TypeOf index Is System.Reflection.Missing AndAlso CInt(index) >= 0 Then Return _def.Compute(_owner.FeaturePoints(CInt(index)))
                 Return Values()
             End Get
         End Property

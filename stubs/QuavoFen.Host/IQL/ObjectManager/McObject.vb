@@ -1,6 +1,7 @@
 ' Stand-in for an engine object: a value (an image, an operator) under a name, with what it was made for.
 Namespace QuavoFen.IQL.ObjectManager
     Public Class McObject
+        Implements QuavoFen.IQL.Application.IMcObject
         Public Sub New(ByVal value As Object, ByVal name As String, ByVal target As Object)
             Me.Value = value
             Me.Name = name
@@ -8,7 +9,7 @@ Namespace QuavoFen.IQL.ObjectManager
         End Sub
 
         Public ReadOnly Property Value As Object
-        Public ReadOnly Property Name As String
+        Public ReadOnly Property Name As String Implements QuavoFen.IQL.Application.IMcObject.Name
         Public ReadOnly Property Target As Object
 
         ''' <summary>The value as an interface (the value itself).</summary>
@@ -19,7 +20,7 @@ Namespace QuavoFen.IQL.ObjectManager
         End Property
 
         ''' <summary>The shape of the value: its number of elements (negative: none), and for an array of arrays the largest inner length.</summary>
-        Public Function Shape(Optional ByVal control As mcobjShapeInfoControl = 0) As Object
+        Public Function Shape(Optional ByVal control As mcobjShapeInfoControl = 0) As Object Implements QuavoFen.IQL.Application.IMcObject.Shape
             Dim a As Array = TryCast(Value, Array)
             If a Is Nothing Then Return New Integer() {-1}
             Dim inner As Integer = 0
@@ -28,5 +29,14 @@ Namespace QuavoFen.IQL.ObjectManager
             Next
             Return If(inner > 0, New Integer() {a.Length, inner}, New Integer() {a.Length})
         End Function
+
+        Private ReadOnly Property Data As Object Implements QuavoFen.IQL.Application.IMcObject.Data
+            Get
+                Return Value
+            End Get
+        End Property
+
+        Private Sub KillObjectAndChildren() Implements QuavoFen.IQL.Application.IMcObject.KillObjectAndChildren
+        End Sub
     End Class
 End Namespace

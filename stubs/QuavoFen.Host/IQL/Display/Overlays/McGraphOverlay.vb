@@ -315,6 +315,10 @@ Namespace QuavoFen.IQL.Display.Overlays
         End Function
 
         Public Sub MouseDown(ByVal x As Single, ByVal y As Single)
+            If _picker IsNot Nothing AndAlso Tool = GetType(McZoomedPickerTool).FullName Then
+                _picker.Pick(CInt(x), CInt(y))
+                Return
+            End If
             _dragged = False
             _dragFrom = New PointF(x, y)
             If Tool <> "McGraphToolSelect" AndAlso ToolClass <> "" Then
@@ -439,5 +443,15 @@ Namespace QuavoFen.IQL.Display.Overlays
                 _labelHandling(CInt(mask)) = CInt(value)
             End Set
         End Property
+
+        Private _picker As McZoomedPickerTool
+
+        ''' <summary>Chooses a tool by its full name and gives the tool object (the area picker; Nothing for the
+        ''' others, which the overlay runs itself; an empty name deselects).</summary>
+        Private Function SelectToolObject(ByVal toolName As String, ByVal className As String, ByVal level As mcToolLevel) As Object Implements IMcGraphOverlay2.SelectTool
+            SelectTool(toolName, className)
+            _picker = If(toolName = GetType(McZoomedPickerTool).FullName, New McZoomedPickerTool(), Nothing)
+            Return _picker
+        End Function
     End Class
 End Namespace
