@@ -2,6 +2,7 @@
 Namespace QuavoFen.Controls.Common.Vb
     Public Class McForm
         Inherits System.Windows.Forms.Form
+        Implements System.ComponentModel.ISupportInitialize
 
         Private _tooltip As McSuperTooltip
 
@@ -12,5 +13,11 @@ Namespace QuavoFen.Controls.Common.Vb
                 Return _tooltip
             End Get
         End Property
+
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
     End Class
 End Namespace

@@ -93,6 +93,16 @@ Namespace QuavoFen.Controls.Common.Vb
 
         ''' <summary>True steps the value on a logarithmic scale (each step multiplies it).</summary>
         Public Property SliderLog As Boolean
+
+        ''' <summary>The spin box draws no transparent background: a transparent colour shows as its parent's.</summary>
+        Public Overrides Property BackColor As System.Drawing.Color
+            Get
+                Return MyBase.BackColor
+            End Get
+            Set(ByVal value As System.Drawing.Color)
+                MyBase.BackColor = If(value.A < 255, System.Drawing.SystemColors.Window, value)
+            End Set
+        End Property
     End Class
 
 End Namespace
