@@ -8,11 +8,11 @@ Namespace DevComponents.DotNetBar.Controls
 
         Public Property Style As eDotNetBarStyle
 
-        ''' <summary>Fills the list with the installed font families.</summary>
+        ''' <summary>Fills the list with the installed font families (an entry per family, its name the text).</summary>
         Public Sub LoadFonts()
             Items.Clear()
             For Each f As FontFamily In FontFamily.Families
-                Items.Add(f.Name)
+                Items.Add(New DevComponents.Editors.ComboItem With {.Text = f.Name})
             Next
         End Sub
 
