@@ -12,7 +12,8 @@ Public Module Program
         "QuavoFen.Addins.Capture.McAddInCaptureControls",
         "QuavoFen.AddIns.Microscopy.AutomationConfiguration.McAddInAutomationConfiguration",
         "QuavoFen.Commands.Capture.McCommands",
-        "QuavoFen.Addins.TilingView.McAddInTilingView"
+        "QuavoFen.Addins.TilingView.McAddInTilingView",
+        "QuavoFen.Addins.Measurements.McMeasurements"
     }
 
     Public Sub Main()

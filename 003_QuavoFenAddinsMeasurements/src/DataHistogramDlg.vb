@@ -53,7 +53,7 @@ Partial Public Class DataHistogramDlg
                 End If
             End If
 
-            Dim measShape As Object = CType(frMeas.ValueMcObject, IMcObject).Shape(mcobjShapeInfoControl.fptShape)
+            Dim measShape As Object = frMeas.ValueMcObject.Shape(mcobjShapeInfoControl.fptShape)
             Dim Size As Object = Math.Abs(measShape(0))
             Dim i As Integer
             Dim values(CInt(Size - 1)) As Double

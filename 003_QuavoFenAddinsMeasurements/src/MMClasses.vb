@@ -8,7 +8,7 @@ Public Class MMClasses
 
     Public Event ClassesChanged()
 
-    Public ReadOnly Property Items As New SortedDictionary(Of Integer, MMClassDescr)
+    Public ReadOnly Property Items As New SortedDictionary(Of Long, MMClassDescr)
 
     Public Sub New(ByVal options As McMMOptions)
         _options = options

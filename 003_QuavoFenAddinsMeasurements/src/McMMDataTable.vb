@@ -274,7 +274,7 @@ ErrH:
                 subFeature = m_MMData.SubFeature(mMenuRow)
                 Dim sfType As MeasTypeIndex
                 sfType = GetsfTypeIndex(subFeature.FeatureType)
-                m_Options.Entry(sfType) = New MeasEntry(mMenuColStr)
+                m_Options(sfType) = New MeasEntry(mMenuColStr)
                 LabelMeasurementsCommand.FromObject(m_Options, sfType).Execute()
             End If
         Catch ex As Exception
@@ -827,11 +827,11 @@ ErrH:
         For i = 1 To row.Cells.Count - 1
             cell = row.Cells(i)
             m = New MeasEntry(cell.Column.Key)
-            cell.Text = m_Options.FormatNumbers(feature.Item(m), m.MeasDBName)
+            cell.Text = m_Options.FormatNumbers(feature(m), m.MeasDBName)
             iCol = GetsfTypeIndex(feature.FeatureType)
             ' Only the cell of the default measurement for this feature's type gets the highlight
             ' colour, and only when a colour scheme is set.
-            If m_Options.Entry(iCol).CombinedName = m.CombinedName Then
+            If m_Options(iCol).CombinedName = m.CombinedName Then
                 If cell.FormatStyle Is Nothing Then _
                     cell.FormatStyle = New GridEXFormatStyle
                 If m_mcColorScheme IsNot Nothing Then _

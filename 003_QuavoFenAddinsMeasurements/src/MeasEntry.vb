@@ -107,4 +107,9 @@ Public Class MeasEntry
             Return StatsField2D = mcmmStatField.mcmmSFNone OrElse StatsField2D = mcmmStatField.Values OrElse Not IsMultiDimensional()
         End Get
     End Property
+
+    ''' <summary>An entry of a grid value with the statistic as the options keep it.</summary>
+    Public Sub New(ByVal nameOrMeasure As Object, ByVal statsField As McMMData.mcStatsTypes)
+        Me.New(nameOrMeasure, CType(CInt(statsField), mcmmStatField))
+    End Sub
 End Class

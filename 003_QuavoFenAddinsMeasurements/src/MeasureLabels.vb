@@ -71,7 +71,7 @@ Partial Class MeasureLabels
         Dim cbLabel As DevComponents.DotNetBar.ComboBoxItem = sender
         ' The entry is replaced before the command is built, so the command is created from
         ' the updated options.
-        m_Options.Item(CType(cbLabel.Tag, MeasTypeIndex)) = New MeasEntry(cbLabel.SelectedItem.Tag, m_Options.StatsField2Dim)
+        m_Options(CType(cbLabel.Tag, MeasTypeIndex)) = New MeasEntry(cbLabel.SelectedItem.Tag, m_Options.StatsField2Dim)
         Dim cmd As LabelMeasurementsCommand = LabelMeasurementsCommand.FromObject(m_Options, CType(cbLabel.Tag, MeasTypeIndex))
         cmd.Execute()
     End Sub

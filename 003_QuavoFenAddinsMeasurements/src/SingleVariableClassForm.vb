@@ -105,7 +105,7 @@ Public Class SingleVariableClassForm
             If Measurement.UseChannel Then
                 ComboItem.Text = sLabel
             Else
-                ComboItem.Text = MD.Item(Measurement.StatsField2D)
+                ComboItem.Text = MD(Measurement.StatsField2D)
             End If
 
             ComboItem.Tag = Measurement

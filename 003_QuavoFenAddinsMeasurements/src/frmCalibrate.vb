@@ -69,7 +69,7 @@ Friend Class frmCalibrate
             For Each ic In m_Options.AllMeasurements.Values
                 ' Only one-dimensional measurements of this feature type whose spatial unit
                 ' exponent is 1, that is plain lengths, can carry a calibration.
-                If (ic.MeasType And ft) <> 0 AndAlso MeasSf.get_SpatialUnitExponent(ic.NameForDB) = 1 AndAlso ic.NumberOfDimensions = 1 Then
+                If (ic.MeasType And ft) <> 0 AndAlso MeasSf.SpatialUnitExponent(ic.NameForDB) = 1 AndAlso ic.NumberOfDimensions = 1 Then
                     ci = New DevComponents.Editors.ComboItem
                     ci.Text = ic.Name
                     ci.Tag = ic.NameForDB

@@ -52,12 +52,24 @@ Namespace QuavoFen.Commands
             Dim source As PropertyInfo = fromObj.GetType().GetProperty(prop.ToString(), BindingFlags.Public Or BindingFlags.Instance)
             If source Is Nothing Then Return
             Dim target As PropertyInfo = FindProperty(Me.GetType(), prop.ToString())
+            Dim value As Object = source.GetValue(fromObj, Nothing)
+            If value IsNot Nothing AndAlso Not target.PropertyType.IsInstanceOfType(value) Then
+                ' A property that holds a command of its own (sub-options) takes the object's values;
+                ' another kind of value is converted to the property's type.
+                Dim current As Object = If(target.CanRead, target.GetValue(Me, Nothing), Nothing)
+                Dim read As MethodInfo = If(current Is Nothing, Nothing, current.GetType().GetMethod("ReadFromObject"))
+                If read IsNot Nothing Then
+                    read.Invoke(current, New Object() {value})
+                    Return
+                End If
+                value = Microsoft.VisualBasic.CompilerServices.Conversions.ChangeType(value, target.PropertyType)
+            End If
             If target.CanWrite Then
-                target.SetValue(Me, source.GetValue(fromObj, Nothing), Nothing)
+                target.SetValue(Me, value, Nothing)
             Else
                 Dim n As String = prop.ToString()
                 Dim f As FieldInfo = Me.GetType().GetField("_" & Char.ToLowerInvariant(n(0)) & n.Substring(1), BindingFlags.NonPublic Or BindingFlags.Instance)
-                If f IsNot Nothing Then f.SetValue(Me, source.GetValue(fromObj, Nothing))
+                If f IsNot Nothing Then f.SetValue(Me, value)
             End If
         End Sub
 

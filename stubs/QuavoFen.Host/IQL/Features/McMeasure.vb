@@ -148,5 +148,13 @@ Namespace QuavoFen.IQL.Features
                 Return New QuavoFen.IQL.ObjectManager.McObject(Values(), Name, _owner)
             End Get
         End Property
+
+        ''' <summary>The value of a feature, or (Missing or Nothing) the values of all.</summary>
+        Public ReadOnly Property Value(ByVal index As Object) As Object
+            Get
+                If index Is Nothing OrElse TypeOf index Is Reflection.Missing Then Return Values()
+                Return Value(CInt(index))
+            End Get
+        End Property
     End Class
 End Namespace

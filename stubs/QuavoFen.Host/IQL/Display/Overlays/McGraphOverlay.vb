@@ -439,5 +439,18 @@ Namespace QuavoFen.IQL.Display.Overlays
                 _labelHandling(CInt(mask)) = CInt(value)
             End Set
         End Property
+
+        ''' <summary>The zoomed picker tool of the overlay (made when first selected).</summary>
+        Public Property PickerTool As McZoomedPickerTool
+
+        ''' <summary>Chooses the tool as SelectTool does and returns it (the picker tool, or the tool server).</summary>
+        Private Function SelectTool2(ByVal toolName As String, Optional ByVal className As String = "", Optional ByVal level As Object = Nothing) As Object Implements IMcGraphOverlay2.SelectTool
+            SelectTool(toolName, className)
+            If toolName IsNot Nothing AndAlso toolName.EndsWith("McZoomedPickerTool") Then
+                If PickerTool Is Nothing Then PickerTool = New McZoomedPickerTool()
+                Return PickerTool
+            End If
+            Return ActiveTool
+        End Function
     End Class
 End Namespace
