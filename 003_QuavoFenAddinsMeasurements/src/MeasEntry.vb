@@ -107,8 +107,7 @@ Public Class MeasEntry
             Return StatsField2D = mcmmStatField.mcmmSFNone OrElse StatsField2D = mcmmStatField.Values OrElse Not IsMultiDimensional()
         End Get
     End Property
-
-    ''' <summary>An entry of a grid value with the statistic as the options keep it.</summary>
+    ''' <summary>An entry of a list or grid value with the options' statistic (McMMOptions.StatsField2Dim; same values).</summary>
     Public Sub New(ByVal nameOrMeasure As Object, ByVal statsField As McMMData.mcStatsTypes)
         Me.New(nameOrMeasure, CType(CInt(statsField), mcmmStatField))
     End Sub

@@ -315,6 +315,10 @@ Namespace QuavoFen.IQL.Display.Overlays
         End Function
 
         Public Sub MouseDown(ByVal x As Single, ByVal y As Single)
+            If _picker IsNot Nothing AndAlso Tool = GetType(McZoomedPickerTool).FullName Then
+                _picker.Pick(CInt(x), CInt(y))
+                Return
+            End If
             _dragged = False
             _dragFrom = New PointF(x, y)
             If Tool <> "McGraphToolSelect" AndAlso ToolClass <> "" Then
@@ -440,17 +444,14 @@ Namespace QuavoFen.IQL.Display.Overlays
             End Set
         End Property
 
-        ''' <summary>The zoomed picker tool of the overlay (made when first selected).</summary>
-        Public Property PickerTool As McZoomedPickerTool
+        Private _picker As McZoomedPickerTool
 
-        ''' <summary>Chooses the tool as SelectTool does and returns it (the picker tool, or the tool server).</summary>
-        Private Function SelectTool2(ByVal toolName As String, Optional ByVal className As String = "", Optional ByVal level As Object = Nothing) As Object Implements IMcGraphOverlay2.SelectTool
+        ''' <summary>Chooses a tool by its full name and gives the tool object (the area picker; Nothing for the
+        ''' others, which the overlay runs itself; an empty name deselects).</summary>
+        Private Function SelectToolObject(ByVal toolName As String, ByVal className As String, ByVal level As mcToolLevel) As Object Implements IMcGraphOverlay2.SelectTool
             SelectTool(toolName, className)
-            If toolName IsNot Nothing AndAlso toolName.EndsWith("McZoomedPickerTool") Then
-                If PickerTool Is Nothing Then PickerTool = New McZoomedPickerTool()
-                Return PickerTool
-            End If
-            Return ActiveTool
+            _picker = If(toolName = GetType(McZoomedPickerTool).FullName, New McZoomedPickerTool(), Nothing)
+            Return _picker
         End Function
     End Class
 End Namespace
