@@ -23,5 +23,19 @@ Namespace QuavoFen.IQL.Features
                 _templateIds(selected) = value
             End Set
         End Property
+
+        ''' <summary>The feature container the overlays belong to.</summary>
+        Friend Property Owner As McFeatures
+
+        ''' <summary>An overlay by name (Nothing when none has it), or by position; the first position
+        ''' is the container's own overlay on its image, made when first asked for.</summary>
+        Default Public Shadows ReadOnly Property Item(ByVal index As Object) As QuavoFen.IQL.Display.Overlays.McGraphOverlay
+            Get
+                If TypeOf index Is String Then Return Me.FirstOrDefault(Function(o) o.Name = CStr(index))
+                Dim i As Integer = CInt(index)
+                If i = 0 AndAlso Count = 0 Then MyBase.Add(New QuavoFen.IQL.Display.Overlays.McGraphOverlay("Features", If(Owner Is Nothing, Nothing, Owner.Image)))
+                Return MyBase.Item(i)
+            End Get
+        End Property
     End Class
 End Namespace

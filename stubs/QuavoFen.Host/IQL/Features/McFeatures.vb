@@ -155,6 +155,7 @@ Namespace QuavoFen.IQL.Features
             Dim d As McFeatures = CType(Activator.CreateInstance(Me.GetType()), McFeatures)
             d.Name = Name
             d.Type = Type
+            d.Image = Image
             d.Merge(Me)
             Return d
         End Function
@@ -241,7 +242,7 @@ Namespace QuavoFen.IQL.Features
         End Property
 
         ''' <summary>The overlays the features show on.</summary>
-        Public ReadOnly Property DisplayOverlays As New McFeatureOverlays()
+        Public ReadOnly Property DisplayOverlays As New McFeatureOverlays() With {.Owner = Me}
 
         Private ReadOnly _shown As New Dictionary(Of Tuple(Of QuavoFen.IQL.Display.Overlays.McGraphOverlay, Integer), QuavoFen.IQL.Display.Overlays.McGraphObj)
 

@@ -120,5 +120,31 @@ Namespace QuavoFen.IQL.IO
             img.FileName = fileName
             Return img
         End Function
+
+        ''' <summary>What the format can hold: TIFF keeps tags (2), the other formats none.</summary>
+        Public ReadOnly Property FormatCharacteristics As mcsfFormatCharacteristics
+            Get
+                Return If(Key(Format) = "tif" OrElse Key(Format) = "tiff", mcsfFormatCharacteristics.mcsfTags, mcsfFormatCharacteristics.mcsfNone)
+            End Get
+        End Property
+
+        Private ReadOnly _tags As New Dictionary(Of Integer, Object)
+
+        ''' <summary>A tag of the file being read or written (Nothing when it has none).</summary>
+        Public Property TagValue(ByVal tag As mcctSTREAMTAGS) As Object
+            Get
+                Dim v As Object = Nothing
+                _tags.TryGetValue(CInt(tag), v)
+                Return v
+            End Get
+            Set(ByVal value As Object)
+                _tags(CInt(tag)) = value
+            End Set
+        End Property
+
+        ''' <summary>Declares a tag of a data type for the file being written.</summary>
+        Public Sub AddTag(ByVal type As mcTiffTagDataType, ByVal tag As mcctSTREAMTAGS)
+            If Not _tags.ContainsKey(CInt(tag)) Then _tags(CInt(tag)) = Nothing
+        End Sub
     End Class
 End Namespace
