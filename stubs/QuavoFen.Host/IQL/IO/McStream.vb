@@ -129,10 +129,10 @@ Namespace QuavoFen.IQL.IO
         Public Property Flags As mcsfStreamFlags
         Private ReadOnly _tags As New Dictionary(Of mcctSTREAMTAGS, Object)
 
-        ''' <summary>What the format is: a TIFF kind (it keeps tags) or not.</summary>
+        ''' <summary>What the format is: a TIFF kind, which keeps tags (mcsfFormatCharacteristics.mcsfTags), or not.</summary>
         Public ReadOnly Property FormatCharacteristics As mcsfStreamFormatCharacteristics
             Get
-                Return If(Key(Format) = "tif" OrElse Key(Format) = "tiff", mcsfStreamFormatCharacteristics.mcsfFormatCharacteristicUseAsTif, mcsfStreamFormatCharacteristics.mcsfFormatCharacteristicNone)
+                Return If(Key(Format) = "tif" OrElse Key(Format) = "tiff", mcsfStreamFormatCharacteristics.mcsfFormatCharacteristicUseAsTif Or CType(mcsfFormatCharacteristics.mcsfTags, mcsfStreamFormatCharacteristics), mcsfStreamFormatCharacteristics.mcsfFormatCharacteristicNone)
             End Get
         End Property
 
