@@ -277,4 +277,36 @@ Public Class CaptureTests
             QuavoFen.Start.Program.Shutdown(app)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub SnapsAreSavedToTheDatabaseTargetFolderAndKeptThere()
+        Dim addin As McAddInCaptureControls = Nothing
+        Dim app As McApplication = StartWithCamera(addin)
+        Dim record As McAddInData.McDataNode = Nothing
+        Try
+            Assert.True(addin.OpenDevice(-1, True))
+            app.Commands("CameraSettings").Execute()
+            Dim panel As McCapturePanel = app.Panels.Keys.Select(Function(k) app.Panels.Control(k)).OfType(Of McCapturePanel)().Single()
+            Find(Of CheckBox)(panel, "chkSaveToDB").Checked = True
+            Dim target As McAddInData.McDataNode = app.DataManager.TargetDataNodes.Current.Node
+            Dim count As Integer = target.Children.Count
+            app.Commands("CameraSnap").Execute()
+            Assert.True(WaitFor(Function() target.Children.Count = count + 1 AndAlso Not addin.IsAcquiring(-1)), String.Join(";", app.Errors))
+            record = target.Children.Last()
+            Dim snap As QuavoFen.IQL.Engine.McImage = LastWindowImage(app)
+            Assert.Equal(snap.Name, record.Name)
+            Assert.Equal(snap.Width, QuavoFen.IQL.Engine.McImage.Open(record.File).Width)
+            Assert.False(snap.Modified)
+            Assert.Same(target, app.DataManager.SelectedDataNodes.Current.Node)
+        Finally
+            addin.CaptOption("AcquireDB") = False
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+        app = QuavoFen.Start.Program.Start()
+        Try
+            Assert.Contains(app.DataManager.Databases(0).Root.Children, Function(n) n.Name = record.Name AndAlso n.File = record.File)
+        Finally
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
 End Class

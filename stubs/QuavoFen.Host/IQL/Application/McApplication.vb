@@ -17,6 +17,7 @@ Namespace QuavoFen.IQL.Application
             ' the host's own commands that the parts run by name
             Commands.Register("Adjust.ImageSet.ExtractDimension", New QuavoFen.Commands.ImageSet.ExtractDimension())
             Commands.Register("View.Configure", New QuavoFen.Commands.Window.Configure())
+            Dialogs.Register("Database", GetType(McAddInData.McDatabasePage), "Database")
         End Sub
 
         Public Shared ReadOnly Property ThisApplication As McApplication
@@ -142,9 +143,10 @@ Namespace QuavoFen.IQL.Application
             End Get
         End Property
 
-        ''' <summary>The application-wide operator of that name: the capture manager for "CaptureManager", else Nothing.</summary>
+        ''' <summary>The application-wide operator of that name: the capture manager for "CaptureManager", the data manager for "DataManager", else Nothing.</summary>
         Public Overloads Function GetOperator(ByVal name As String) As Object Implements Interop.McApplication.GetOperator
             If name = "CaptureManager" Then Return CaptureManager
+            If name = "DataManager" Then Return DataManager
             Return GetOperator(name, Nothing)
         End Function
 
@@ -375,6 +377,16 @@ Namespace QuavoFen.IQL.Application
             Get
                 If _captureManager Is Nothing Then _captureManager = New QuavoFen.IQL.Capture.Manager.McCaptureManager()
                 Return _captureManager
+            End Get
+        End Property
+
+        Private _dataManager As McAddInData.McDataManager
+
+        ''' <summary>The application's data manager (the host's "DataManager" operator): the image database in the user's data folder, opened when first asked for.</summary>
+        Public ReadOnly Property DataManager As McAddInData.McDataManager
+            Get
+                If _dataManager Is Nothing Then _dataManager = New McAddInData.McDataManager(System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "QuavoFen", "Databases"))
+                Return _dataManager
             End Get
         End Property
     End Class

@@ -27,10 +27,11 @@ Namespace QuavoFen.IQL.Engine
 
         Private ReadOnly _operators As New List(Of McObject)
 
-        ''' <summary>Makes an operator of the class (McGraphOverlay) under a name, for a target object (Type.Missing: none).</summary>
+        ''' <summary>Makes an operator of the class (McGraphOverlay, an image's McStream) under a name, for a target object (Type.Missing: none).</summary>
         Public Function CreateOperator(ByVal className As String, Optional ByVal target As Object = Nothing, Optional ByVal name As String = "") As Object
             Dim o As Object = Nothing
             If className = "McGraphOverlay" Then o = New QuavoFen.IQL.Display.Overlays.McGraphOverlay(name, TryCast(target, McImage))
+            If className = "McStream" Then o = New QuavoFen.IQL.IO.McStream()
             If className = "McHistogram" Then Return New QuavoFen.IQL.Operations.McHistogram(TryCast(target, McImage))
             If o Is Nothing Then Throw New ArgumentException("No engine operator class " & className)
             _operators.Add(New McObject(o, name, If(TypeOf target Is System.Reflection.Missing, Nothing, target)))
