@@ -309,4 +309,47 @@ Public Class CaptureTests
             QuavoFen.Start.Program.Shutdown(app)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub SettingsProfileComboLoadsTheChosenProfileAndNoneTheLastCapture()
+        Dim addin As McAddInCaptureControls = Nothing
+        Dim app As McApplication = StartWithCamera(addin)
+        Dim profile As String = IO.Path.Combine(addin.SettingsPath(False), "Bright.icq")
+        Try
+            Assert.True(addin.OpenDevice(-1, True))
+            addin.GetDevice(-1).Attributes(mcCaptAttrIDs.mcCaptAttrExposure).Value = 33.0
+            Assert.True(addin.Serialize(-1, True, profile, False))
+            addin.GetDevice(-1).Attributes(mcCaptAttrIDs.mcCaptAttrExposure).Value = 44.0
+            Assert.True(addin.Serialize(-1, True, IO.Path.Combine(addin.SettingsPath(True), "LastCapture.icq"), False))
+            Dim combo As ComboBoxItem = CType(FindItem(FindRibbon(app.MainForm).First().Items, "m_cmbboxSettings"), ComboBoxItem)
+            combo.SelectedIndex = combo.Items.Cast(Of DevComponents.Editors.ComboItem).ToList().FindIndex(Function(i) i.Text = "Bright")
+            Assert.Equal(33.0, Exposure(addin))
+            combo.SelectedIndex = 0
+            Assert.Equal(44.0, Exposure(addin))
+        Finally
+            IO.File.Delete(profile)
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SecondSnapClickCancelsTheSnap()
+        Dim addin As McAddInCaptureControls = Nothing
+        Dim app As McApplication = StartWithCamera(addin)
+        Try
+            Assert.True(addin.OpenDevice(-1, True))
+            addin.GetDevice(-1).Attributes(mcCaptAttrIDs.mcCaptAttrExposure).Value = 1500.0
+            Dim windows As Integer = app.Windows.Count
+            app.Commands("CameraSnap").Execute()
+            Assert.True(WaitFor(Function() addin.IsAcquiring(-1)))
+            app.Commands("CameraSnap").Execute()
+            Assert.True(WaitFor(Function() Not addin.IsAcquiring(-1)))
+            WaitFor(Function() False, 2000)
+            Assert.Equal(windows, app.Windows.Count)
+            Assert.Empty(Application.OpenForms.OfType(Of frmExposureStatus)())
+        Finally
+            addin.GetDevice(-1).Attributes(mcCaptAttrIDs.mcCaptAttrExposure).Value = 20.0
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
 End Class

@@ -189,6 +189,11 @@ Partial Public Class McAddInCaptureControls
                     m_AcquiringCaptDevices.Remove(CaptDevStatus)
                 End If
             End If
+            ' No SnapComplete follows a cancelled snap, so its exposure status window is closed here.
+            If m_ExposureTimeDlg IsNot Nothing Then
+                m_ExposureTimeDlg.Close()
+                m_ExposureTimeDlg = Nothing
+            End If
             Return True
         End If
         Return False
