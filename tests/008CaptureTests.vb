@@ -352,4 +352,32 @@ Public Class CaptureTests
             QuavoFen.Start.Program.Shutdown(app)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub TimeLapseStatusCancelStopsTheSequenceAndClosesTheStatus()
+        Dim addin As McAddInCaptureControls = Nothing
+        Dim app As McApplication = StartWithCamera(addin)
+        Try
+            Assert.True(addin.OpenDevice(-1, True))
+            addin.Frames = 6
+            addin.Timed = DateTime.Parse("00:00:01")
+            app.Commands("CameraMovie").Execute()
+            ' The time-lapse runs its own message loop inside Acquire; Cancel is clicked from there.
+            Dim clickCancel As New Timer With {.Interval = 1500}
+            AddHandler clickCancel.Tick, Sub()
+                                             Dim status As frmMultiFrameStatus = Application.OpenForms.OfType(Of frmMultiFrameStatus)().FirstOrDefault()
+                                             If status Is Nothing Then Return
+                                             clickCancel.Stop()
+                                             Find(Of Button)(status, "btnCancel").PerformClick()
+                                         End Sub
+            clickCancel.Start()
+            Assert.True(addin.Acquire(-1, False))
+            Assert.True(WaitFor(Function() Not addin.IsAcquiring(-1)))
+            Assert.Empty(Application.OpenForms.OfType(Of frmMultiFrameStatus)())
+            Assert.InRange(LastWindowImage(app).FrameCount, 1, 5)
+        Finally
+            If addin.CaptOption("Movie") Then app.Commands("CameraMovie").Execute()
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
 End Class
