@@ -47,6 +47,33 @@ Partial Public Class McMMData
         sfdfParentFeature = 524288
         sfdfOverlayProperty = 1048576
         sfdfAll = -1
+        sfdfData = sfdfValue
+        sfdfClass = 1 << 21
+        sfdfColor = 1 << 22
+        sfdfStatistics = 1 << 23
+        sfdfCatGroupsSort = 1 << 24
+        sfdfFeatureBorderStyle = sfdfLineProperties
+        sfdfFeatureBorderWidth = sfdfLineProperties
+        sfdfFeaturePointShape = sfdfLineProperties
+        sfdfFeaturesSelect = sfdfSelectedSubFeatures
+        sfdfObjectsSelect = sfdfSelected
+        sfdfObjectsList = sfdfShownRows
+        sfdfMeasValues = sfdfValue
+        sfdfNeedsDisplayObj = 1 << 25
+        sfdfNeedsMMObj = 1 << 26
+        sfdfPolyFormatSet = 1 << 27
+        sfdfOverlayAdditional = 1 << 28
+        sfdfOverlayMisc = sfdfOverlayProperty
+        ' Names the views' handlers test: the same bits as the changes they stand for, or bits of their own.
+        sfdfObjLabelText = sfdfLabelText
+        sfdfMeasUnits = sfdfLabelShowUnits
+        sfdfObjMeasUnits = sfdfLabelShowUnits
+        sfdfDataChanged = sfdfValue
+        sfdfSFClassChanged = sfdfClass
+        sfdfGeneral = sfdfValue
+        sfdfSelection = sfdfSelected
+        sfdfCalibration = 1 << 29
+        sfdfCustom = 1 << 30
     End Enum
 
     ''' <summary>

@@ -12,5 +12,10 @@ Namespace DevComponents.DotNetBar
         ItemPressedBackground2
         ItemDesignTimeBorder
         BarDockedBorder
+        ItemBackground2 = 1
+        ItemBackground = 2
+        DockSiteBackColor
+        DockSiteBackColor2
+        ItemCheckedBackground
     End Enum
 End Namespace

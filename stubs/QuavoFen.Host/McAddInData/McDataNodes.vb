@@ -37,7 +37,7 @@ Namespace McAddInData
                     End If
                 Case Else
                     storageMethod = McDataManager.StoreFileData
-                    Dim stream As McObject = McEngine.Instance.McObjects("Storage", McEngine.Instance.McObject(image))
+                    Dim stream As QuavoFen.IQL.ObjectManager.McObject = McEngine.Instance.McObjects("Storage", McEngine.Instance.McObject(image))
                     Dim format As String = If(stream Is Nothing, "tif", CType(stream.Value, QuavoFen.IQL.IO.McStream).Format)
                     file = NewFile(folder, IO.Path.GetFileNameWithoutExtension(name), "." & format.TrimStart("*"c, "."c))
                     Dim stored As New McImage(name, image.Bitmaps.ToArray())

@@ -7,12 +7,24 @@ Namespace QuavoFen.IQL.Application
             Background
             Text
             Selection
+            ColorScheme_NoImageRect = 1
+            PanelBackgroundHi = 2
+            Timeline = 3
+            SliderAxis = 4
+            mcForeground
+            DisplayActiveSubFeature
+            mcBackground
+            mcFirstColorForBorderGradient
+            mcSecondColorForBorderGradient
         End Enum
 
         Public Event PreferredColorsChanged(ByVal preferredColors As Dictionary(Of McPreferredColors, Color))
 
         Public ReadOnly Property PreferredColors As New Dictionary(Of McPreferredColors, Color) From {
-            {McPreferredColors.Background, SystemColors.Window}, {McPreferredColors.Text, SystemColors.WindowText}, {McPreferredColors.Selection, SystemColors.Highlight}}
+            {McPreferredColors.Background, SystemColors.Window}, {McPreferredColors.Text, SystemColors.WindowText}, {McPreferredColors.Selection, SystemColors.Highlight},
+            {McPreferredColors.mcForeground, SystemColors.ControlText}, {McPreferredColors.DisplayActiveSubFeature, Color.Yellow},
+            {McPreferredColors.mcBackground, SystemColors.Window}, {McPreferredColors.mcFirstColorForBorderGradient, SystemColors.Control},
+            {McPreferredColors.mcSecondColorForBorderGradient, SystemColors.ControlLight}}
 
         Public Sub SetPreferredColor(ByVal part As McPreferredColors, ByVal c As Color)
             PreferredColors(part) = c
@@ -28,6 +40,9 @@ Namespace QuavoFen.IQL.Application
         ''' <summary>Applies the program's colours to a ribbon container.</summary>
         Public Sub UpdateColorScheme(ByVal container As System.Windows.Forms.Control)
             container.BackColor = SystemColors.Control
+        End Sub
+        ''' <summary>Applies the scheme to the controls that follow it (the stand-in's colours are fixed).</summary>
+        Public Sub Apply()
         End Sub
     End Class
 End Namespace

@@ -6,8 +6,6 @@ Namespace QuavoFen.IQL.Application
     Public Class McCommand
         Inherits DevComponents.DotNetBar.Command
 
-        Public Event PreviewExecuted As CancelEventHandler
-
         Public Sub New()
         End Sub
 
@@ -38,7 +36,7 @@ Namespace QuavoFen.IQL.Application
         Public Overrides Sub Execute(ByVal commandSource As DevComponents.DotNetBar.ICommandSource)
             Dim ce As New CancelEventArgs()
             OnPreviewExecuted(commandSource, ce)
-            RaiseEvent PreviewExecuted(If(commandSource, CObj(Me)), ce)
+            RaisePreviewExecuted(If(commandSource, CObj(Me)), ce)
             If ce.Cancel OrElse Not ValidateInput() Then
                 Status = TaskStatus.Cancelled
                 Return
@@ -127,6 +125,8 @@ Namespace QuavoFen.IQL.Application
         <Flags()> Public Enum RecordOptions
             None = 0
             Merge = 1
+            ''' <summary>Records the command as a segment of its own (the recorder starts a new line group).</summary>
+            kSegment = 2
         End Enum
 
         Public Property ImageSmall As System.Drawing.Image
@@ -187,13 +187,70 @@ Namespace QuavoFen.IQL.Application
             Return Instantiate()
         End Function
 
-        Public Function GetPropertyDescriptor(ByVal name As String) As PropertyDescriptor
-            Return TypeDescriptor.GetProperties(Me)(name)
+        Public Function GetPropertyDescriptor(ByVal name As String) As McPropertyDescriptor
+            Dim d As McPropertyDescriptor = Nothing
+            If Not _descriptors.TryGetValue(name, d) Then
+                Dim inner As PropertyDescriptor = TypeDescriptor.GetProperties(Me)(name)
+                If inner Is Nothing Then Return Nothing
+                d = New McPropertyDescriptor(inner)
+                _descriptors(name) = d
+            End If
+            Return d
         End Function
+
+        Private ReadOnly _descriptors As New Dictionary(Of String, McPropertyDescriptor)
 
         ''' <summary>Writes the command's parameters as script lines.</summary>
         Public Overridable Sub SaveParametersAsCode(ByVal writer As System.IO.TextWriter, ByVal tabs As String, Optional ByVal Flags As RecordingFlags = RecordingFlags.None)
         End Sub
+        ''' <summary>The values the command handed out (its output arguments', as set by its run).</summary>
+        Public Overridable Function GetOutputValues() As Object()
+            Return New Object() {}
+        End Function
+
+        ''' <summary>Runs the command with several parameters (given as an array).</summary>
+        Public Overloads Sub Execute(ByVal first As Object, ByVal second As Object, ByVal ParamArray more As Object())
+            Dim all As New List(Of Object) From {first, second}
+            all.AddRange(more)
+            Execute(CObj(all.ToArray()))
+        End Sub
+        ''' <summary>Whether running the command records it in the script being recorded.</summary>
+        Public Property IsRecordable As Boolean = True
+
+        ''' <summary>The script the command runs in (Nothing when run from the ribbon).</summary>
+        Public Property Script As McScript
+
+        ''' <summary>The registered command of the name (Nothing when none is).</summary>
+        Public Shared Function FromName(ByVal name As String) As McCommand
+            Dim app As McApplication = McApplication.ThisApplication
+            If app Is Nothing OrElse String.IsNullOrEmpty(name) OrElse Not app.Commands.Exists(name) Then Return Nothing
+            Return app.Commands(name)
+        End Function
+
+        Public Enum AssignVariablesAction
+            None = 0
+            SelectMethods = 1
+        End Enum
+
+        ''' <summary>Takes the values of the script's variables named by the command's arguments.</summary>
+        Public Sub AssignVariables(ByVal script As McScript, ByVal action As AssignVariablesAction)
+        End Sub
+
+        ''' <summary>The value as VB code (a string literal, a number, an enum member, True/False).</summary>
+        Public Function ValueToCodeString(ByVal value As Object, Optional ByVal flags As RecordingFlags = 0) As String
+            If value Is Nothing Then Return "Nothing"
+            If TypeOf value Is String Then Return """" & CStr(value).Replace("""", """""") & """"
+            If TypeOf value Is Boolean Then Return If(CBool(value), "True", "False")
+            If TypeOf value Is [Enum] Then Return value.GetType().Name & "." & value.ToString()
+            If TypeOf value Is IFormattable Then Return CType(value, IFormattable).ToString(Nothing, Globalization.CultureInfo.InvariantCulture)
+            Return value.ToString()
+        End Function
+
+        ''' <summary>The command's description (its tooltip text).</summary>
+        Public Property Description As String = ""
+
+        ''' <summary>False hides the items bound to the command.</summary>
+        Public Property CommandVisible As Boolean = True
     End Class
 
     ''' <summary>The commands of the application, by name.</summary>
@@ -225,6 +282,11 @@ Namespace QuavoFen.IQL.Application
 
         ''' <summary>The commands recorded for the script, in order.</summary>
         Public ReadOnly Property Recorded As New List(Of McCommand)
+        ''' <summary>Enables or disables a command by name (when it exists).</summary>
+        Public Sub Enable(ByVal name As String, ByVal enabled As Boolean)
+            If Exists(name) Then Item(name).Enabled = enabled
+        End Sub
+
     End Class
 
 End Namespace

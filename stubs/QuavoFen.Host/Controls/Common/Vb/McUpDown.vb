@@ -90,6 +90,18 @@ Namespace QuavoFen.Controls.Common.Vb
             RaiseEvent ValueChanging(Me, EventArgs.Empty)
             MyBase.DownButton()
         End Sub
+        ''' <summary>The step of the arrows.</summary>
+        Public Property ValueStep As Double
+            Get
+                Return CDbl(Increment)
+            End Get
+            Set(ByVal value As Double)
+                Increment = CDec(value)
+            End Set
+        End Property
+
+        ''' <summary>True steps the value on a logarithmic scale (each step multiplies it).</summary>
+        Public Property SliderLog As Boolean
     End Class
 
 End Namespace

@@ -1,7 +1,7 @@
 ' Stand-in for the host display behind a view: what it shows, and the engine it belongs to.
 Namespace QuavoFen.IQL.Display.Viewer
     Public Class McDisplay
-        Implements QuavoFen.IQL.Engine.IMcHasObject
+        Implements QuavoFen.IQL.Engine.IMcHasObject, IMcDisplayEx
 
         Public Property DisplayWhat As mcDisplayWhat
 
@@ -23,9 +23,9 @@ Namespace QuavoFen.IQL.Display.Viewer
             Return b
         End Function
 
-        Public ReadOnly Property McEngineMcObject As QuavoFen.IQL.Engine.McObject Implements QuavoFen.IQL.Engine.IMcHasObject.McEngineMcObject
+        Public ReadOnly Property McEngineMcObject As QuavoFen.IQL.ObjectManager.McObject Implements QuavoFen.IQL.Engine.IMcHasObject.McEngineMcObject
             Get
-                Return New QuavoFen.IQL.Engine.McObject(QuavoFen.IQL.Engine.McEngine.Instance, "Engine", Nothing)
+                Return New QuavoFen.IQL.ObjectManager.McObject(QuavoFen.IQL.Engine.McEngine.Instance, "Engine", Nothing)
             End Get
         End Property
 
@@ -60,5 +60,106 @@ Namespace QuavoFen.IQL.Display.Viewer
             End Using
             Return b
         End Function
+        Public Property AutoZoomMode As mcAutoZoomMode
+        ''' <summary>Separate horizontal and vertical zoom (a scaled pane); setting either sets the magnification.</summary>
+        Public Property MagnificationX As Double
+            Get
+                Return Magnification
+            End Get
+            Set(ByVal value As Double)
+                Magnification = value
+            End Set
+        End Property
+        Public Property MagnificationY As Double
+
+        ''' <summary>The part of the image shown (image pixels).</summary>
+        Public ReadOnly Property SourceRect As QuavoFen.IQL.ObjectManager.LONGRECT
+            Get
+                Dim r As New QuavoFen.IQL.ObjectManager.LONGRECT()
+                If Image Is Nothing Then Return r
+                Dim v As McView = TryCast(_view, McView)
+                r.left = If(v Is Nothing, 0, v.Pan)
+                r.top = If(v Is Nothing, 0, v.Scroll)
+                r.right = If(_view Is Nothing, Image.Width, Math.Min(Image.Width, r.left + CInt(_view.Width / Math.Max(0.0001, Magnification))))
+                r.bottom = If(_view Is Nothing, Image.Height, Math.Min(Image.Height, r.top + CInt(_view.Height / Math.Max(0.0001, Magnification))))
+                Return r
+            End Get
+        End Property
+
+        ''' <summary>What the display shows, as a picture.</summary>
+        Public Function CreatePicture(Optional ByVal withOverlays As Boolean = True) As stdole.Picture
+            Return New stdole.Picture With {.Image = ToBitmap()}
+        End Function
+
+        Private _commandData As Object
+        Private ReadOnly _commandFlags As New Dictionary(Of mcDisplayExCommandFlags, mcDisplayExCommandFlags)
+
+        Private Property CommandData As Object Implements IMcDisplayEx.CommandData
+            Get
+                Return _commandData
+            End Get
+            Set(ByVal value As Object)
+                _commandData = value
+            End Set
+        End Property
+
+        Private Property CommandFlags(ByVal flag As mcDisplayExCommandFlags) As mcDisplayExCommandFlags Implements IMcDisplayEx.CommandFlags
+            Get
+                Dim v As mcDisplayExCommandFlags = mcDisplayExCommandFlags.mcDisplayExCommandFlagNone
+                _commandFlags.TryGetValue(flag, v)
+                Return v
+            End Get
+            Set(ByVal value As mcDisplayExCommandFlags)
+                _commandFlags(flag) = value
+            End Set
+        End Property
+
+        Private Sub SetCommandFlags(ByVal flag As mcDisplayExCommandFlags, ByVal value As mcDisplayExCommandFlags) Implements IMcDisplayExCommands.set_CommandFlags
+            _commandFlags(flag) = value
+        End Sub
+        ''' <summary>The engine object of the display.</summary>
+        Public ReadOnly Property McObject As QuavoFen.IQL.ObjectManager.McObject Implements QuavoFen.IQL.Engine.IMcHasObject.McObject
+            Get
+                Return McEngineMcObject
+            End Get
+        End Property
+
+        Private ReadOnly _children As New Dictionary(Of Object, Object)
+
+        ''' <summary>Attributes of the display's child objects (by id).</summary>
+        Public Property ValueOfChild(ByVal attribute As Object) As Object Implements QuavoFen.IQL.Engine.IMcHasObject.ValueOfChild
+            Get
+                Dim v As Object = Nothing
+                _children.TryGetValue(attribute, v)
+                Return v
+            End Get
+            Set(ByVal value As Object)
+                _children(attribute) = value
+            End Set
+        End Property
+
+        ''' <summary>The image drawn over the displayed one as a mask (Nothing: none).</summary>
+        Public Property MaskingImage As QuavoFen.IQL.Engine.McImage
+
+        ''' <summary>The image the display shows (the same as Image).</summary>
+        Public Property ImageToDisplay As QuavoFen.IQL.Engine.McImage
+            Get
+                Return Image
+            End Get
+            Set(ByVal value As QuavoFen.IQL.Engine.McImage)
+                Image = value
+            End Set
+        End Property
+
+
+        ''' <summary>A new image of what the display shows (addToCollection: also one of the open images).</summary>
+        Public Function CreateImage(Optional ByVal addToCollection As Boolean = True) As QuavoFen.IQL.Engine.McImage
+            Dim im As New QuavoFen.IQL.Engine.McImage("Display", ToBitmap())
+            If addToCollection Then QuavoFen.IQL.Engine.McEngine.Instance.Images.Add(im)
+            Return im
+        End Function
+
+
+        Public Property MaskingLUT As Object
     End Class
 End Namespace

@@ -1,5 +1,5 @@
 ' Stand-in for an engine object: a value (an image, an operator) under a name, with what it was made for.
-Namespace QuavoFen.IQL.Engine
+Namespace QuavoFen.IQL.ObjectManager
     Public Class McObject
         Public Sub New(ByVal value As Object, ByVal name As String, ByVal target As Object)
             Me.Value = value
@@ -10,6 +10,19 @@ Namespace QuavoFen.IQL.Engine
         Public ReadOnly Property Value As Object
         Public ReadOnly Property Name As String
         Public ReadOnly Property Target As Object
+        Private ReadOnly _userFlags As New Dictionary(Of Object, Object)
+
+        ''' <summary>Flags a user of the object set on it (by flag).</summary>
+        Public Property UserFlags(ByVal flag As Object) As Object
+            Get
+                Dim v As Object = Nothing
+                _userFlags.TryGetValue(flag, v)
+                Return v
+            End Get
+            Set(ByVal value As Object)
+                _userFlags(flag) = value
+            End Set
+        End Property
 
         ''' <summary>The value as an interface (the value itself).</summary>
         Public ReadOnly Property [Interface] As Object
