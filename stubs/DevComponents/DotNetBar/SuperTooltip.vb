@@ -74,5 +74,9 @@ Namespace DevComponents.DotNetBar
                 Return _infos
             End Get
         End Property
+        ''' <summary>Whether a tooltip is kept on the screen.</summary>
+        Public Property CheckOnScreenPosition As Boolean = True
+        ''' <summary>The hover delay factor before a tooltip shows on its own.</summary>
+        Public Property HoverDelayMultiplier As Integer = 1
     End Class
 End Namespace

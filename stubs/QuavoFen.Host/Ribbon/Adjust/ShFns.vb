@@ -60,6 +60,17 @@ Namespace QuavoFen.Ribbon.Adjust
             Next
             Return If(m = Double.MinValue, 0, m)
         End Function
+
+        ''' <summary>The ribbon tab that holds the item that sent a click (Nothing when none does).</summary>
+        Public Shared Function FindRibbonTab(ByVal sender As Object) As DevComponents.DotNetBar.RibbonTabItem
+            Dim item As DevComponents.DotNetBar.BaseItem = TryCast(sender, DevComponents.DotNetBar.BaseItem)
+            While item IsNot Nothing
+                If TypeOf item Is DevComponents.DotNetBar.RibbonTabItem Then Return CType(item, DevComponents.DotNetBar.RibbonTabItem)
+                item = item.Parent
+            End While
+            Return Nothing
+        End Function
+
         ''' <summary>Whether two colours are the same (their ARGB values).</summary>
         Public Shared Function IsEquals(ByVal a As Color, ByVal b As Color) As Boolean
             Return a.ToArgb() = b.ToArgb()
