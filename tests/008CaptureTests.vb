@@ -277,4 +277,107 @@ Public Class CaptureTests
             QuavoFen.Start.Program.Shutdown(app)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub SnapsAreSavedToTheDatabaseTargetFolderAndKeptThere()
+        Dim addin As McAddInCaptureControls = Nothing
+        Dim app As McApplication = StartWithCamera(addin)
+        Dim record As McAddInData.McDataNode = Nothing
+        Try
+            Assert.True(addin.OpenDevice(-1, True))
+            app.Commands("CameraSettings").Execute()
+            Dim panel As McCapturePanel = app.Panels.Keys.Select(Function(k) app.Panels.Control(k)).OfType(Of McCapturePanel)().Single()
+            Find(Of CheckBox)(panel, "chkSaveToDB").Checked = True
+            Dim target As McAddInData.McDataNode = app.DataManager.TargetDataNodes.Current.Node
+            Dim count As Integer = target.Children.Count
+            app.Commands("CameraSnap").Execute()
+            Assert.True(WaitFor(Function() target.Children.Count = count + 1 AndAlso Not addin.IsAcquiring(-1)), String.Join(";", app.Errors))
+            record = target.Children.Last()
+            Dim snap As QuavoFen.IQL.Engine.McImage = LastWindowImage(app)
+            Assert.Equal(snap.Name, record.Name)
+            Assert.Equal(snap.Width, QuavoFen.IQL.Engine.McImage.Open(record.File).Width)
+            Assert.False(snap.Modified)
+            Assert.Same(target, app.DataManager.SelectedDataNodes.Current.Node)
+        Finally
+            addin.CaptOption("AcquireDB") = False
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+        app = QuavoFen.Start.Program.Start()
+        Try
+            Assert.Contains(app.DataManager.Databases(0).Root.Children, Function(n) n.Name = record.Name AndAlso n.File = record.File)
+        Finally
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SettingsProfileComboLoadsTheChosenProfileAndNoneTheLastCapture()
+        Dim addin As McAddInCaptureControls = Nothing
+        Dim app As McApplication = StartWithCamera(addin)
+        Dim profile As String = IO.Path.Combine(addin.SettingsPath(False), "Bright.icq")
+        Try
+            Assert.True(addin.OpenDevice(-1, True))
+            addin.GetDevice(-1).Attributes(mcCaptAttrIDs.mcCaptAttrExposure).Value = 33.0
+            Assert.True(addin.Serialize(-1, True, profile, False))
+            addin.GetDevice(-1).Attributes(mcCaptAttrIDs.mcCaptAttrExposure).Value = 44.0
+            Assert.True(addin.Serialize(-1, True, IO.Path.Combine(addin.SettingsPath(True), "LastCapture.icq"), False))
+            Dim combo As ComboBoxItem = CType(FindItem(FindRibbon(app.MainForm).First().Items, "m_cmbboxSettings"), ComboBoxItem)
+            combo.SelectedIndex = combo.Items.Cast(Of DevComponents.Editors.ComboItem).ToList().FindIndex(Function(i) i.Text = "Bright")
+            Assert.Equal(33.0, Exposure(addin))
+            combo.SelectedIndex = 0
+            Assert.Equal(44.0, Exposure(addin))
+        Finally
+            IO.File.Delete(profile)
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SecondSnapClickCancelsTheSnap()
+        Dim addin As McAddInCaptureControls = Nothing
+        Dim app As McApplication = StartWithCamera(addin)
+        Try
+            Assert.True(addin.OpenDevice(-1, True))
+            addin.GetDevice(-1).Attributes(mcCaptAttrIDs.mcCaptAttrExposure).Value = 1500.0
+            Dim windows As Integer = app.Windows.Count
+            app.Commands("CameraSnap").Execute()
+            Assert.True(WaitFor(Function() addin.IsAcquiring(-1)))
+            app.Commands("CameraSnap").Execute()
+            Assert.True(WaitFor(Function() Not addin.IsAcquiring(-1)))
+            WaitFor(Function() False, 2000)
+            Assert.Equal(windows, app.Windows.Count)
+            Assert.Empty(Application.OpenForms.OfType(Of frmExposureStatus)())
+        Finally
+            addin.GetDevice(-1).Attributes(mcCaptAttrIDs.mcCaptAttrExposure).Value = 20.0
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TimeLapseStatusCancelStopsTheSequenceAndClosesTheStatus()
+        Dim addin As McAddInCaptureControls = Nothing
+        Dim app As McApplication = StartWithCamera(addin)
+        Try
+            Assert.True(addin.OpenDevice(-1, True))
+            addin.Frames = 6
+            addin.Timed = DateTime.Parse("00:00:01")
+            app.Commands("CameraMovie").Execute()
+            ' The time-lapse runs its own message loop inside Acquire; Cancel is clicked from there.
+            Dim clickCancel As New Timer With {.Interval = 1500}
+            AddHandler clickCancel.Tick, Sub()
+                                             Dim status As frmMultiFrameStatus = Application.OpenForms.OfType(Of frmMultiFrameStatus)().FirstOrDefault()
+                                             If status Is Nothing Then Return
+                                             clickCancel.Stop()
+                                             Find(Of Button)(status, "btnCancel").PerformClick()
+                                         End Sub
+            clickCancel.Start()
+            Assert.True(addin.Acquire(-1, False))
+            Assert.True(WaitFor(Function() Not addin.IsAcquiring(-1)))
+            Assert.Empty(Application.OpenForms.OfType(Of frmMultiFrameStatus)())
+            Assert.InRange(LastWindowImage(app).FrameCount, 1, 5)
+        Finally
+            If addin.CaptOption("Movie") Then app.Commands("CameraMovie").Execute()
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
 End Class

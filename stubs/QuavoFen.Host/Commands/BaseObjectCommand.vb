@@ -55,13 +55,15 @@ Namespace QuavoFen.Commands
             Dim value As Object = source.GetValue(fromObj, Nothing)
             If value IsNot Nothing AndAlso Not target.PropertyType.IsInstanceOfType(value) Then
                 ' A property that holds a command of its own (sub-options) takes the object's values;
-                ' another kind of value is converted to the property's type.
+                ' a value of another kind of object (a view's McView for a nested command) is not the
+                ' command's to take; another kind of value is converted to the property's type.
                 Dim current As Object = If(target.CanRead, target.GetValue(Me, Nothing), Nothing)
                 Dim read As MethodInfo = If(current Is Nothing, Nothing, current.GetType().GetMethod("ReadFromObject"))
                 If read IsNot Nothing Then
                     read.Invoke(current, New Object() {value})
                     Return
                 End If
+                If Not target.PropertyType.IsValueType AndAlso target.PropertyType IsNot GetType(String) Then Return
                 value = Microsoft.VisualBasic.CompilerServices.Conversions.ChangeType(value, target.PropertyType)
             End If
             If target.CanWrite Then
