@@ -104,6 +104,8 @@ Namespace DevComponents.DotNetBar
             Expanded = False
             RaiseEvent PopupClose(Me, EventArgs.Empty)
         End Sub
+        Public Property FontBold As Boolean
+        Public Property Style As eDotNetBarStyle
         Public Property ImageIndex As Integer = -1
         Public Property AccessibleRole As System.Windows.Forms.AccessibleRole
         Public Property ColorTable As eButtonColor

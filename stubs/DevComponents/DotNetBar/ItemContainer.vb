@@ -19,6 +19,7 @@ Namespace DevComponents.DotNetBar
                 CType(ItemControl, FlowLayoutPanel).FlowDirection = If(value = eOrientation.Vertical, FlowDirection.TopDown, FlowDirection.LeftToRight)
             End Set
         End Property
+        Public Property VerticalItemAlignment As eVerticalItemsAlignment
         Public Property ResizeItemsToFit As Boolean = True
     End Class
 End Namespace

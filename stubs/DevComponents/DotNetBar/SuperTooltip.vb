@@ -68,6 +68,12 @@ Namespace DevComponents.DotNetBar
             If ctl IsNot Nothing Then ShowFor(item, ctl)
         End Sub
 
+        ''' <summary>The tooltips of the items (by item).</summary>
+        Public ReadOnly Property SuperTooltipInfoTable As Dictionary(Of Object, SuperTooltipInfo)
+            Get
+                Return _infos
+            End Get
+        End Property
         ''' <summary>Whether a tooltip is kept on the screen.</summary>
         Public Property CheckOnScreenPosition As Boolean = True
         ''' <summary>The hover delay factor before a tooltip shows on its own.</summary>

@@ -12,6 +12,8 @@ Namespace DevComponents.DotNetBar
         ItemPressedBackground2
         ItemDesignTimeBorder
         BarDockedBorder
+        ItemBackground2 = 1
+        ItemBackground = 2
         DockSiteBackColor
         DockSiteBackColor2
         ItemCheckedBackground

@@ -22,5 +22,6 @@ Namespace Nevron.Chart
                 Return Scale.ViewRange
             End Get
         End Property
+        Public ReadOnly Property PagingView As New NNumericAxisPagingView()
     End Class
 End Namespace

@@ -142,5 +142,7 @@ Namespace Nevron.Chart
             g.DrawString(yr.End.ToString("G4"), font, Brushes.Black, bounds.Left + 2, plot.Top)
             g.DrawString(yr.Begin.ToString("G4"), font, Brushes.Black, bounds.Left + 2, plot.Bottom - font.Height)
         End Sub
+        Public Property ContentAlignment As System.Drawing.ContentAlignment
+        Public Property Size As NSizeL
     End Class
 End Namespace

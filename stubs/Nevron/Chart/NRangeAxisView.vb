@@ -14,5 +14,9 @@ Namespace Nevron.Chart
         End Sub
 
         Public Property Range As New NRange1DD(0, 1)
+        ''' <summary>A view of the range (rounding to ticks is the chart's; the stand-in keeps the range).</summary>
+        Public Sub New(ByVal range As NRange1DD, ByVal roundToTickMin As Boolean, ByVal roundToTickMax As Boolean)
+            Me.Range = range
+        End Sub
     End Class
 End Namespace

@@ -6,5 +6,6 @@ Namespace Nevron.Chart
     Public Class NScaleLabelStyle
         Public Property TextStyle As New NTextStyle()
         Public Property Format As String = "G4"
+        Public Property Offset As NLength
     End Class
 End Namespace

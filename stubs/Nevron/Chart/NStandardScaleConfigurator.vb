@@ -13,5 +13,7 @@ Namespace Nevron.Chart
         Public Property OuterMajorTickStyle As New NTickStyle()
         Public Property MajorTickMode As MajorTickMode
         Public Property CustomStep As Double
+        Public Property InnerMinorTickStyle As New NTickStyle()
+        Public Property OuterMinorTickStyle As New NTickStyle()
     End Class
 End Namespace

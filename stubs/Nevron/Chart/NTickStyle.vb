@@ -7,5 +7,6 @@ Namespace Nevron.Chart
         Public Property Visible As Boolean = True
         Public Property LineStyle As New NStrokeStyle()
         Public Property Length As New NLength(5)
+        Public Property Offset As NLength
     End Class
 End Namespace

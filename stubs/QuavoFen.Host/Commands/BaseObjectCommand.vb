@@ -107,6 +107,12 @@ Namespace QuavoFen.Commands
             MyBase.OnExecuted(commandSource, e)
             If BaseObject IsNot Nothing Then ApplyProperties(BaseObject)
         End Sub
+        ''' <summary>The file name of the assembly of the command ("Name.dll").</summary>
+        Public ReadOnly Property AssemblyName As String
+            Get
+                Return Me.GetType().Assembly.GetName().Name & ".dll"
+            End Get
+        End Property
 
         ''' <summary>True while the command takes its values from an object (setters then mark nothing).</summary>
         Public Property IsLoading As Boolean

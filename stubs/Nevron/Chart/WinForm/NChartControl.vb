@@ -39,5 +39,20 @@ Namespace Nevron.Chart.WinForm
             MyBase.OnPaint(e)
             Render(e.Graphics, ClientRectangle)
         End Sub
+        ''' <summary>The charts of the control (its cartesian chart panels).</summary>
+        Public ReadOnly Property Charts As Nevron.Chart.NChartCollection
+            Get
+                Return New Nevron.Chart.NChartCollection(Panels)
+            End Get
+        End Property
+
+        Public ReadOnly Property Legends As New Nevron.Chart.NLegendCollection()
+
+        ''' <summary>Removes the panels and legends.</summary>
+        Public Sub Clear()
+            Panels.Clear()
+            Legends.Clear()
+            Invalidate()
+        End Sub
     End Class
 End Namespace

@@ -203,6 +203,17 @@ Namespace QuavoFen.IQL.Application
         ''' <summary>Writes the command's parameters as script lines.</summary>
         Public Overridable Sub SaveParametersAsCode(ByVal writer As System.IO.TextWriter, ByVal tabs As String, Optional ByVal Flags As RecordingFlags = RecordingFlags.None)
         End Sub
+        ''' <summary>The values the command handed out (its output arguments', as set by its run).</summary>
+        Public Overridable Function GetOutputValues() As Object()
+            Return New Object() {}
+        End Function
+
+        ''' <summary>Runs the command with several parameters (given as an array).</summary>
+        Public Overloads Sub Execute(ByVal first As Object, ByVal second As Object, ByVal ParamArray more As Object())
+            Dim all As New List(Of Object) From {first, second}
+            all.AddRange(more)
+            Execute(CObj(all.ToArray()))
+        End Sub
         ''' <summary>Whether running the command records it in the script being recorded.</summary>
         Public Property IsRecordable As Boolean = True
 
@@ -271,6 +282,10 @@ Namespace QuavoFen.IQL.Application
 
         ''' <summary>The commands recorded for the script, in order.</summary>
         Public ReadOnly Property Recorded As New List(Of McCommand)
+        ''' <summary>Enables or disables a command by name (when it exists).</summary>
+        Public Sub Enable(ByVal name As String, ByVal enabled As Boolean)
+            If Exists(name) Then Item(name).Enabled = enabled
+        End Sub
 
     End Class
 

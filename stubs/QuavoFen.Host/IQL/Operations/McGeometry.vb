@@ -38,5 +38,31 @@ Namespace QuavoFen.IQL.Operations
                 End Using
             End Using
         End Sub
+
+        Public Sub New()
+        End Sub
+
+        ''' <summary>Geometry operations that write into the target image.</summary>
+        Public Sub New(ByVal target As QuavoFen.IQL.Engine.McImage)
+            Image = target
+        End Sub
+
+        ''' <summary>A copy of the image resized to width x height (every frame).</summary>
+        Public Function Resize(ByVal width As Integer, ByVal height As Integer, ByVal smoothing As Object, ByVal flags As QuavoFen.IQL.Engine.mcImageCreateFlags, ByVal source As QuavoFen.IQL.Engine.McImage) As QuavoFen.IQL.Engine.McImage
+            Dim frames As New List(Of Bitmap)
+            For Each b As Bitmap In source.Bitmaps
+                frames.Add(New Bitmap(b, Math.Max(1, width), Math.Max(1, height)))
+            Next
+            Return New QuavoFen.IQL.Engine.McImage(source.Name, frames.ToArray())
+        End Function
+
+        ''' <summary>Pastes the source's active frame into the target's active frame (at its top left; -1 keeps the defaults).</summary>
+        Public Sub Paste(ByVal source As QuavoFen.IQL.Engine.McImage, ByVal x As Integer, ByVal y As Integer, ByVal a As Integer, ByVal b As Integer, ByVal c As Integer, ByVal d As Integer)
+            If Image Is Nothing OrElse source Is Nothing OrElse source.FrameCount = 0 OrElse Image.FrameCount = 0 Then Return
+            Dim dst As Bitmap = Image.Bitmaps(Math.Min(Image.ActiveFrameIndex, Image.FrameCount - 1))
+            Using g As Graphics = Graphics.FromImage(dst)
+                g.DrawImageUnscaled(source.Bitmaps(Math.Min(source.ActiveFrameIndex, source.FrameCount - 1)), Math.Max(0, x), Math.Max(0, y))
+            End Using
+        End Sub
     End Class
 End Namespace

@@ -7,6 +7,7 @@ Namespace QuavoFen.IQL.Application.Interop
         Public Enum mcApplicationCursor
             mcAppCursorBusy = QuavoFen.IQL.Application.mcApplicationCursor.mcAppCursorBusy
             mcAppCursorWait = QuavoFen.IQL.Application.mcApplicationCursor.mcAppCursorWait
+            mc_cursor_wait = QuavoFen.IQL.Application.mcApplicationCursor.mcAppCursorWait
         End Enum
     End Module
 End Namespace

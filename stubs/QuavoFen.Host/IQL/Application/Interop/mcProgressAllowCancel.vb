@@ -6,6 +6,7 @@ Namespace QuavoFen.IQL.Application.Interop
     Public Module InteropProgressAllowCancel
         Public Enum mcProgressAllowCancel
             mcProgressAllowCancel = QuavoFen.IQL.Application.mcProgressAllowCancel.mcProgressAllowCancel
+            mc_allow_cancel = QuavoFen.IQL.Application.mcProgressAllowCancel.mcProgressAllowCancel
         End Enum
     End Module
 End Namespace
