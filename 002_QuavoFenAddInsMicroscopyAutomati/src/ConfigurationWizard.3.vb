@@ -341,7 +341,7 @@ Partial Public Class ConfigurationWizard
                     If m_CalibrationMethod = CalibrationMethods.cCalPredictive Then
 
 
-                        Dim items As DotNetBar.CheckBoxItemCollection = Me.ipLensesList.Items
+                        Dim items As DotNetBar.SubItemsCollection = Me.ipLensesList.Items
 
                         m_aLensNames.Clear()
 

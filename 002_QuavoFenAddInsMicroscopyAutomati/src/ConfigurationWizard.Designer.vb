@@ -121,7 +121,7 @@
     Private m_RefObject As QuavoFen.Addins.Measurements.McMMSubFeature
     Private m_ROPixelSize As Double
     Private m_NumCameras As Integer
-    Private m_CurCalibCamera As Integer
+    Private m_CurCalibCamera As Integer = -1
     Private m_TotalCalibrations As Integer
     Private m_Automation As QuavoFen.IQL.Microscopy.Automation.McAutomation
     Private m_bLocalZoomWasOn As Boolean

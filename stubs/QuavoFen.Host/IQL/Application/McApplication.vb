@@ -17,6 +17,7 @@ Namespace QuavoFen.IQL.Application
             ' the host's own commands that the parts run by name
             Commands.Register("Adjust.ImageSet.ExtractDimension", New QuavoFen.Commands.ImageSet.ExtractDimension())
             Commands.Register("View.Configure", New QuavoFen.Commands.Window.Configure())
+            Commands.Register("Application.Gadgets.LocalZoom", New QuavoFen.Commands.Gadgets.LocalZoom())
         End Sub
 
         Public Shared ReadOnly Property ThisApplication As McApplication

@@ -57,5 +57,7 @@ Namespace QuavoFen.IQL.Capture
         cmDefInputOffset = 97
         ciCaptAttrTriggerCnt = 110
         mccafThresholdEnabled = 120
+        McCaptDevCamera = mcCaptAttrCamName
+        McCaptDevCameraMfg = 121
     End Enum
 End Namespace

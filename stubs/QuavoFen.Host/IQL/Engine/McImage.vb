@@ -128,7 +128,7 @@ Namespace QuavoFen.IQL.Engine
         Private _spatial As Calibrations.McSpatialCalib
 
         ''' <summary>The image's spatial calibration; a change is announced through McImages.PropertyChanged (9000).</summary>
-        Public Property SpatialCalibration As Calibrations.McSpatialCalib
+        Public Property SpatialCalibration As Calibrations.McSpatialCalib Implements IMcImage.SpatialCalibration
             Get
                 Return _spatial
             End Get

@@ -40,11 +40,16 @@ Namespace QuavoFen.Controls.Common.Vb
             RaiseEvent ApplicationChanged(app)
         End Sub
 
-        Public ReadOnly Property ActiveImage As QuavoFen.IQL.Engine.McImage
+        ''' <summary>The image the control works on: the one set, else the application's active image.</summary>
+        Public Property ActiveImage As QuavoFen.IQL.Engine.McImage
             Get
-                Return If(Application Is Nothing, Nothing, Application.ActiveImage)
+                Return If(_activeImage, If(Application Is Nothing, Nothing, Application.ActiveImage))
             End Get
+            Set(ByVal value As QuavoFen.IQL.Engine.McImage)
+                _activeImage = value
+            End Set
         End Property
+        Private _activeImage As QuavoFen.IQL.Engine.McImage
 
         Public ReadOnly Property MySuperTooltip As McSuperTooltip
             Get

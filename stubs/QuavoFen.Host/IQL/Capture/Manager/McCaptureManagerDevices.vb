@@ -15,7 +15,7 @@ Namespace QuavoFen.IQL.Capture.Manager
             End Get
         End Property
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As IMcCaptureManagerDevice2
+        Default Public ReadOnly Property Item(ByVal index As Integer) As IMcCaptureManagerDevice2 Implements IMcCaptureManagerDevices.Item
             Get
                 Return _items(index)
             End Get
@@ -24,5 +24,17 @@ Namespace QuavoFen.IQL.Capture.Manager
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return _items.GetEnumerator()
         End Function
+
+        ''' <summary>The device marked active (Nothing when none is); setting one marks only it.</summary>
+        Public Property ActiveDevice As IMcCaptureManagerDevice2 Implements IMcCaptureManagerDevices.ActiveDevice
+            Get
+                Return _items.FirstOrDefault(Function(d) d.Information.ActiveDevice)
+            End Get
+            Set(ByVal value As IMcCaptureManagerDevice2)
+                For Each d As IMcCaptureManagerDevice2 In _items
+                    d.Information.ActiveDevice = (d Is value)
+                Next
+            End Set
+        End Property
     End Class
 End Namespace
