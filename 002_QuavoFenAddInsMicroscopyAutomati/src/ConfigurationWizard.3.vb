@@ -521,7 +521,7 @@ Partial Public Class ConfigurationWizard
             Dim optCmd As New QuavoFen.Addins.Measurements.OptionsCommand()
             ' Snapping to edges is switched on for the whole measurement tool here and reset to
             ' None once the caliper line has been added.
-            optCmd.SnapToImage = QuavoFen.Addins.Measurements.McMMOptions.mcmmSnapMethods.Edge
+            optCmd.SnapToImage = QuavoFen.Addins.Measurements.McMMOptions.mcmmSnapMethods.mcmmSnapCursorToAnyEdge
             optCmd.Run(doc)
             optCmd = Nothing
 
@@ -537,14 +537,14 @@ Partial Public Class ConfigurationWizard
             '' Here we must add a MM
             Dim addCmd As New QuavoFen.Addins.Measurements.AddCommand
             addCmd.Prompt = My.Resources.sCalMeasCaliper
-            addCmd.MeasurementType = QuavoFen.Addins.Measurements.McMeasurements.enumMMSTypes.mcmmSTCaliperLine
+            addCmd.MeasurementType = QuavoFen.Addins.Measurements.McMeasurements.enumMMSTypes.mmtsLine
             addCmd.Points = New List(Of PointF)
             addCmd.Points.Add(New PointF(0, 0))
             addCmd.Points.Add(New PointF(10, 10))
 
             addCmd.FeatureName = My.Resources.sCalRef
             addCmd.SnapFeature = True
-            addCmd.SnapOptions.SnapToImage = QuavoFen.Addins.Measurements.McMMOptions.mcmmSnapMethods.Edge
+            addCmd.SnapOptions.SnapToImage = QuavoFen.Addins.Measurements.McMMOptions.mcmmSnapMethods.mcmmSnapCursorToAnyEdge
             addCmd.SnapOptions.SnapRadius = 16
             addCmd.SnapOptions.CaliperMatchLength = 7
             addCmd.SnapOptions.CaliperWidth = 3
@@ -554,13 +554,13 @@ Partial Public Class ConfigurationWizard
             addCmd = Nothing
 
             Dim optDefCmd As New QuavoFen.Addins.Measurements.OptionsCommand
-            optDefCmd.SnapToImage = QuavoFen.Addins.Measurements.McMMOptions.mcmmSnapMethods.None
+            optDefCmd.SnapToImage = QuavoFen.Addins.Measurements.McMMOptions.mcmmSnapMethods.mcmmSnapNone
             optDefCmd.Run(doc)
             optDefCmd = Nothing
 
             ' The new measurement is selected so that m_RefObject refers to the drawn caliper.
             Dim selCmd As New QuavoFen.Addins.Measurements.SelectionCommand
-            selCmd.SelectionFlag = QuavoFen.Addins.Measurements.McMeasurements.enumMMSelTypes.mcmmSelectByMouse
+            selCmd.SelectionFlag = QuavoFen.Addins.Measurements.McMeasurements.enumMMSelTypes.mcmmsfAddWithReset
             selCmd.Run(doc, m_RefObject)
             selCmd = Nothing
 
@@ -604,7 +604,7 @@ Partial Public Class ConfigurationWizard
 
             Dim addCmd As New QuavoFen.Addins.Measurements.AddCommand
             addCmd.Prompt = My.Resources.sCalMeasManual
-            addCmd.MeasurementType = QuavoFen.Addins.Measurements.McMeasurements.enumMMSTypes.mcmmSTCaliperLine
+            addCmd.MeasurementType = QuavoFen.Addins.Measurements.McMeasurements.enumMMSTypes.mmtsLine
             addCmd.Points = New List(Of PointF)
             addCmd.Points.Add(New PointF(0, 0))
             addCmd.Points.Add(New PointF(10, 10))
@@ -620,7 +620,7 @@ Partial Public Class ConfigurationWizard
             addCmd = Nothing
 
             Dim selCmd As New QuavoFen.Addins.Measurements.SelectionCommand
-            selCmd.SelectionFlag = QuavoFen.Addins.Measurements.McMeasurements.enumMMSelTypes.mcmmSelectByMouse
+            selCmd.SelectionFlag = QuavoFen.Addins.Measurements.McMeasurements.enumMMSelTypes.mcmmsfAddWithReset
             selCmd.Run(doc, m_RefObject)
             selCmd = Nothing
 
@@ -676,7 +676,7 @@ Partial Public Class ConfigurationWizard
             Dim selCmd As New QuavoFen.Addins.Measurements.SelectionCommand
 
             selCmd.Prompt = My.Resources.sCalMeasCountSelect
-            selCmd.SelectionFlag = QuavoFen.Addins.Measurements.McMeasurements.enumMMSelTypes.mcmmSelectByMouse
+            selCmd.SelectionFlag = QuavoFen.Addins.Measurements.McMeasurements.enumMMSelTypes.mcmmsfAddWithReset
             selCmd.Interactive = True
 
             ' The user picks the reference object interactively. Only the first selected

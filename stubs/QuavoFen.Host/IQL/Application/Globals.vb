@@ -1,5 +1,5 @@
 ' Stand-in for the host's QuavoFen.IQL.Application.Globals: the message box of the program (the
-' one with buttons and title also keeps each message, so the program's tests can read them).
+' one with buttons and title also keeps each message, so the program's tests can read them, and gives the queued Answers).
 Namespace QuavoFen.IQL.Application
     Public NotInheritable Class Globals
         Public Shared Function MsgBox(ByVal prompt As String) As System.Windows.Forms.DialogResult
@@ -12,7 +12,7 @@ Namespace QuavoFen.IQL.Application
         Public Shared Function MsgBox(ByVal prompt As Object, ByVal buttons As MsgBoxStyle, Optional ByVal title As Object = Nothing) As MsgBoxResult
             Messages.Add(CStr(prompt))
             Console.Error.WriteLine(CStr(prompt))
-            Return MsgBoxResult.Ok
+            Return If(Answers.Count > 0, Answers.Dequeue(), MsgBoxResult.Ok)
         End Function
 
         ''' <summary>Runs the method later, from the message loop of the main window (at once when there is none).</summary>
@@ -24,5 +24,8 @@ Namespace QuavoFen.IQL.Application
                 method.DynamicInvoke(args)
             End If
         End Sub
+
+        ''' <summary>The user's answers to the next messages with buttons, in order (OK when there is none).</summary>
+        Public Shared ReadOnly Property Answers As New Queue(Of MsgBoxResult)
     End Class
 End Namespace

@@ -248,6 +248,19 @@ Namespace QuavoFen.IQL.Application
         ''' <summary>Shows the ribbon tab of the command (the start's main window shows its tabs side by side).</summary>
         Protected Sub SelectRibbonTab(ByVal command As McCommand)
         End Sub
+        ''' <summary>How the command interacts with the user: its class's InteractionType attribute until one is set.</summary>
+        Public Property InteractionType As InteractionFlags
+            Get
+                If _interactionType.HasValue Then Return _interactionType.Value
+                Dim a As InteractionTypeAttribute = CType(Attribute.GetCustomAttribute(Me.GetType(), GetType(InteractionTypeAttribute)), InteractionTypeAttribute)
+                Return If(a Is Nothing, InteractionFlags.None, a.Flags)
+            End Get
+            Set(ByVal value As InteractionFlags)
+                _interactionType = value
+            End Set
+        End Property
+        Private _interactionType As InteractionFlags?
+
     End Class
 
 End Namespace

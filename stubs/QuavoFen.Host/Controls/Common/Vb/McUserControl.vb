@@ -18,6 +18,8 @@ Namespace QuavoFen.Controls.Common.Vb
                 Return TryCast(m_mcApplication, McApplication)
             End Get
             Set(ByVal value As McApplication)
+                ' ApplicationChanged is raised on a change only (the designer sets Nothing on a new control).
+                If value Is m_mcApplication Then Return
                 m_mcApplication = value
                 PassApplication(Me, value)
                 OnApplicationChanged(value)
