@@ -88,5 +88,7 @@ Namespace QuavoFen.IQL.Display.Viewer
         Public Function CreatePicture(Optional ByVal withOverlays As Boolean = True) As System.Drawing.Bitmap
             Return ToBitmap()
         End Function
+
+        Public Property MaskingLUT As Object
     End Class
 End Namespace

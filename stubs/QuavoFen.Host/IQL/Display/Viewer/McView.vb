@@ -114,7 +114,7 @@ Namespace QuavoFen.IQL.Display.Viewer
         End Sub
 
         ''' <summary>Maps an image point (a 2 x 1 array, a SINGLEPOINT or an array of them) to view points the same way back.</summary>
-        Public Sub MapImageToZoomed(ByVal image As Object, ByRef zoomed As Object)
+        Public Sub MapImageToZoomed(ByVal image As Object, ByRef zoomed As Object, Optional ByVal round As Boolean = True, Optional ByVal mode As mcViewZoomMappingMode = 0)
             Dim m As Double = If(Magnification = 0, 1, Magnification)
             If TypeOf image Is Array AndAlso CType(image, Array).Rank = 2 Then
                 Dim a As Array = CType(image, Array)
@@ -140,5 +140,6 @@ Namespace QuavoFen.IQL.Display.Viewer
             MapZoomedToImage(zoomed, image)
         End Sub
     End Class
+
 
 End Namespace
