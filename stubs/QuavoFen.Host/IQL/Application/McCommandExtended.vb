@@ -261,6 +261,13 @@ Namespace QuavoFen.IQL.Application
         End Property
         Private _interactionType As InteractionFlags?
 
+
+        ''' <summary>Whether the command's selection is shown and recorded.</summary>
+        Public Property CanDisplaySelection As Boolean = True
+        Public Property CanRecordSelection As Boolean = True
+
+        ''' <summary>The namespaces a recorded script imports for the command's types.</summary>
+        Public Property DefaultNameSpaces As String() = {}
     End Class
 
 End Namespace
