@@ -66,4 +66,280 @@ Public Class MicroscopyAutomationTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Clicks the Configure button of the hardware configuration ribbon group in the main window and
+    ''' drives the wizard it opens (modal) with the action, then closes it if the action did not.
+    ''' </summary>
+    Private Shared Sub RunWizard(ByVal app As McApplication, ByVal drive As Action(Of ConfigurationWizard))
+        Dim failure As Exception = Nothing
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick, Sub()
+                                   Dim wizard As ConfigurationWizard = Windows.Forms.Application.OpenForms.OfType(Of ConfigurationWizard)().FirstOrDefault()
+                                   If wizard Is Nothing OrElse Not wizard.Visible Then Return
+                                   timer.Stop()
+                                   Try
+                                       drive(wizard)
+                                   Catch ex As Exception
+                                       failure = ex
+                                   End Try
+                                   If wizard.Visible Then wizard.Close()
+                               End Sub
+        timer.Start()
+        Dim ribbon As XYZHardwareConfigurationRibbon = FindAll(Of XYZHardwareConfigurationRibbon)(app.MainForm).Single()
+        Dim group As DevComponents.DotNetBar.RibbonBar = CType(ribbon.Controls("HardwareConfigurationRibbonGroup"), DevComponents.DotNetBar.RibbonBar)
+        group.Items("Configure").PerformClick()
+        timer.Dispose()
+        If failure IsNot Nothing Then Throw New Exception("Driving the wizard failed", failure)
+    End Sub
+
+    Private Shared Function FindAll(Of T As Control)(ByVal parent As Control) As List(Of T)
+        Dim all As New List(Of T)
+        For Each c As Control In parent.Controls
+            If TypeOf c Is T Then all.Add(CType(c, T))
+            all.AddRange(FindAll(Of T)(c))
+        Next
+        Return all
+    End Function
+
+    Private Shared Function Find(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
+        Return CType(parent.Controls.Find(name, True).First(), T)
+    End Function
+
+    Private Shared Function Tabs(ByVal wizard As ConfigurationWizard) As DevComponents.DotNetBar.SuperTabControl
+        Return Find(Of DevComponents.DotNetBar.SuperTabControl)(wizard, "tabsWizard")
+    End Function
+
+    Private Shared Sub ClickButton(ByVal wizard As ConfigurationWizard, ByVal name As String)
+        Find(Of Button)(wizard, name).PerformClick()
+    End Sub
+
+    ''' <summary>Job 1: the Configure button opens the wizard on its welcome page; Finish there closes it with OK.</summary>
+    <Fact>
+    Public Sub ConfigureButtonOpensTheWizardOnTheWelcomePage()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Try
+            Dim result As DialogResult = DialogResult.None
+            RunWizard(app, Sub(w)
+                               Assert.Equal(0, Tabs(w).SelectedTabIndex)
+                               Assert.Equal("Welcome", Find(Of Control)(w, "lblPageTitle").Text)
+                               ClickButton(w, "btnFinishCancel")
+                               result = w.DialogResult
+                           End Sub)
+            Assert.Equal(DialogResult.OK, result)
+        Finally
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    Private Shared Sub NextPage(ByVal w As ConfigurationWizard)
+        ClickButton(w, "btnNext")
+    End Sub
+
+    Private Shared Function Title(ByVal w As ConfigurationWizard) As String
+        Return Find(Of Control)(w, "lblPageTitle").Text
+    End Function
+
+    ''' <summary>Starts the program with the simulated camera on and one lens of the magnification.</summary>
+    Private Shared Function StartWithLens(ByVal name As String, ByVal magnification As Double) As McApplication
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        app.Settings("QuavoFen.Addins.Capture", "Global").Set("EnableSimulation", True)
+        app.Lenses.Add(name).Magnification = magnification
+        _calibsAtStart = app.SpatialCalibs.ToList()
+        Return app
+    End Function
+
+    ''' <summary>Takes back the test's lenses and the calibrations made since the start (the saved lists stay as they were).</summary>
+    Private Shared Sub RemoveLenses(ByVal app As McApplication, ByVal ParamArray names As String())
+        For Each n As String In names
+            If app.Lenses(n) IsNot Nothing Then app.Lenses.Remove(n)
+        Next
+        For Each c As QuavoFen.IQL.Calibrations.McSpatialCalib In app.SpatialCalibs.Where(Function(x) Not _calibsAtStart.Contains(x)).ToList()
+            app.SpatialCalibs.Remove(c)
+        Next
+    End Sub
+
+    Private Shared _calibsAtStart As New List(Of QuavoFen.IQL.Calibrations.McSpatialCalib)
+
+    ''' <summary>Job 2: with no camera the welcome page offers the camera simulation; Yes turns it on and Next goes on to the cameras.</summary>
+    <Fact>
+    Public Sub WelcomeWithoutCameraOffersSimulation()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Try
+            app.Settings("QuavoFen.Addins.Capture", "Global").Set("EnableSimulation", False)
+            RunWizard(app, Sub(w)
+                               ' Next asks, and the page change asks again (the wizard's camera list is read once, when it opens).
+                               Globals.Answers.Enqueue(MsgBoxResult.Yes)
+                               Globals.Answers.Enqueue(MsgBoxResult.Yes)
+                               NextPage(w)
+                               Assert.Equal("No camera was found. Turn on camera simulation?", Globals.Messages.Last())
+                               Assert.True(CBool(app.Settings("QuavoFen.Addins.Capture", "Global").Get("EnableSimulation", False)))
+                               Assert.Equal(1, Tabs(w).SelectedTabIndex)
+                               Assert.Equal("Cameras", Title(w))
+                           End Sub)
+        Finally
+            Globals.Answers.Clear()
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    ''' <summary>Job 3: the cameras page shows part 008's camera list with the simulated camera; renaming it is counted for the summary.</summary>
+    <Fact>
+    Public Sub CamerasPageListsAndRenamesTheSimulatedCamera()
+        Dim app As McApplication = StartWithLens("Test cam lens", 10)
+        Try
+            RunWizard(app, Sub(w)
+                               NextPage(w)
+                               Dim list As QuavoFen.Addins.Capture.ctlCaptureDevices = FindAll(Of QuavoFen.Addins.Capture.ctlCaptureDevices)(w).Single()
+                               Dim view As ListView = Find(Of ListView)(list, "lvCameras")
+                               Assert.Equal("Capture Simulation", view.Items(0).SubItems(1).Text)
+                               view.Items(0).Selected = True
+                               Dim newName As String = "Bench camera " & Date.Now.Ticks
+                               Find(Of TextBox)(list, "txtName").Text = newName
+                               Find(Of Button)(list, "btnRename").PerformClick()
+                               Assert.Equal(newName, view.Items(0).Text)
+                               Assert.Equal(1, list.CamerasRenamed)
+                           End Sub)
+        Finally
+            RemoveLenses(app, "Test cam lens")
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    ''' <summary>Job 7: without the Microscopy tier, Next from the cameras skips the hardware pages to the lenses page, which shows part 001's lens list.</summary>
+    <Fact>
+    Public Sub LensesPageShowsTheSystemLensList()
+        Dim app As McApplication = StartWithLens("Test list lens", 10)
+        Try
+            RunWizard(app, Sub(w)
+                               NextPage(w)
+                               NextPage(w)
+                               Assert.Equal(4, Tabs(w).SelectedTabIndex)
+                               Dim lenses As QuavoFen.Addins.SystemSettings.LensList = FindAll(Of QuavoFen.Addins.SystemSettings.LensList)(w).Single()
+                               Assert.Same(app, lenses.Application)
+                           End Sub)
+        Finally
+            RemoveLenses(app, "Test list lens")
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    ''' <summary>Job 8: the method page offers micrometer, predictive and reference object; stage movement needs the Microscopy tier and stays hidden.</summary>
+    <Fact>
+    Public Sub MethodPageHidesStageMovementWithoutMicroscopy()
+        Dim app As McApplication = StartWithLens("Test method lens", 10)
+        Try
+            RunWizard(app, Sub(w)
+                               NextPage(w)
+                               NextPage(w)
+                               NextPage(w)
+                               Assert.Equal(5, Tabs(w).SelectedTabIndex)
+                               Assert.True(Find(Of RadioButton)(w, "rbPredictive").Visible)
+                               Assert.False(Find(Of RadioButton)(w, "rbStageCalibration").Visible)
+                           End Sub)
+        Finally
+            RemoveLenses(app, "Test method lens")
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Jobs 9 (predictive), 10 and 11: the checked lens gets a predictive calibration (camera pixel
+    ''' size over lens and coupler magnification), and the summary counts the lenses and calibrations.
+    ''' </summary>
+    <Fact>
+    Public Sub PredictiveCalibrationForTheCheckedLens()
+        Dim app As McApplication = StartWithLens("Test pred lens", 20)
+        Dim before As Integer = app.SpatialCalibs.Count
+        Try
+            RunWizard(app, Sub(w)
+                               NextPage(w)
+                               NextPage(w)
+                               NextPage(w)
+                               Find(Of RadioButton)(w, "rbPredictive").Checked = True
+                               NextPage(w)
+                               Assert.Equal(6, Tabs(w).SelectedTabIndex)
+                               Dim panel As DevComponents.DotNetBar.ItemPanel = Find(Of DevComponents.DotNetBar.ItemPanel)(w, "ipLensesList")
+                               For Each item As DevComponents.DotNetBar.CheckBoxItem In panel.Items
+                                   item.Checked = (item.Text = "Test pred lens")
+                               Next
+                               NextPage(w)
+                               Dim est As ctlEstCalibration = FindAll(Of ctlEstCalibration)(w).Single()
+                               est.CameraPixelSize = 6.4
+                               est.CouplerMagnification = 1.0
+                               NextPage(w)
+                               Dim calib As QuavoFen.IQL.Calibrations.McSpatialCalib = app.SpatialCalibs.Cast(Of QuavoFen.IQL.Calibrations.McSpatialCalib)().Last()
+                               Assert.Equal(before + 1, app.SpatialCalibs.Count)
+                               Assert.StartsWith("Test pred lens", calib.Name)
+                               Assert.Equal(0.32 / QuavoFen.Addins.SCalibration.Calibration.Spatial.CreatePredictive.MicronsPerUnit(calib.Unit), calib.PixelSizeX, 6)
+                               Find(Of RadioButton)(w, "rbDone").Checked = True
+                               NextPage(w)
+                               Assert.Equal("Summary", Title(w))
+                           End Sub)
+        Finally
+            RemoveLenses(app, "Test pred lens")
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Jobs 9 (micrometer), 10 and 11: the stage micrometer's image (lines 20 pixels apart, 10 um)
+    ''' calibrates the lens at 0.5 um/pixel and the calibration is assigned to it; a derived
+    ''' calibration follows for a lens of half the magnification (1 um/pixel), and the summary counts
+    ''' both calibrated lenses.
+    ''' </summary>
+    <Fact>
+    Public Sub MicrometerCalibrationThenDerivedAndSummary()
+        Dim app As McApplication = StartWithLens("Test micro lens", 1000)
+        Dim half As QuavoFen.IQL.Microscopy.Info.McLens = app.Lenses.Add("Test half lens")
+        half.Magnification = 500
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "002micrometer.png")
+        Using bmp As New Drawing.Bitmap(400, 100)
+            For x As Integer = 0 To 399
+                For y As Integer = 0 To 99
+                    bmp.SetPixel(x, y, If(x Mod 20 = 0, Drawing.Color.Black, Drawing.Color.White))
+                Next
+            Next
+            bmp.Save(file, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Dim cals As QuavoFen.Addins.SystemSettings.LensCalibrations = QuavoFen.Addins.SystemSettings.McSystemSettings.ThisAddin().LensCalibs()
+        Try
+            RunWizard(app, Sub(w)
+                               NextPage(w)
+                               NextPage(w)
+                               NextPage(w)
+                               Find(Of RadioButton)(w, "rbMicrometer").Checked = True
+                               NextPage(w)
+                               Dim lenses As ComboBox = Find(Of ComboBox)(w, "cbLenses")
+                               lenses.SelectedIndex = lenses.Items.Cast(Of DevComponents.Editors.ComboItem)().ToList().FindIndex(Function(i) i.Tag Is app.Lenses("Test micro lens"))
+                               NextPage(w)
+                               CType(app.MainForm, QuavoFen.Start.MainWindow).OpenDocument(file)
+                               NextPage(w)
+                               Find(Of QuavoFen.Controls.Common.Vb.McNumericUpDownForm)(w, "mcnSize").Value = 10
+                               NextPage(w)
+                               Dim calib As QuavoFen.IQL.Calibrations.McSpatialCalib = cals.GetCal(app.Lenses("Test micro lens"))
+                               Assert.NotNull(calib)
+                               Assert.Equal(0.5, calib.PixelSizeX, 3)
+
+                               For Each item As DevComponents.DotNetBar.CheckBoxItem In Find(Of DevComponents.DotNetBar.ItemPanel)(w, "ipDerivedLenses").Items
+                                   item.Checked = item.Tag Is half
+                               Next
+                               Assert.True(Find(Of RadioButton)(w, "rbGenerateDerived").Checked)
+                               NextPage(w)
+                               Assert.Equal(1.0, cals.GetCal(half).PixelSizeX, 3)
+
+                               Find(Of RadioButton)(w, "rbDone").Checked = True
+                               NextPage(w)
+                               Assert.Equal("Summary", Title(w))
+                               Dim summary As DevComponents.AdvTree.AdvTree = Find(Of DevComponents.AdvTree.AdvTree)(w, "atSummary")
+                               Dim lines As List(Of String) = summary.Nodes.Cast(Of DevComponents.AdvTree.Node)().SelectMany(Function(n) n.Nodes.Cast(Of DevComponents.AdvTree.Node)()).Select(Function(n) n.Text).ToList()
+                               Dim calibrated As Integer = app.Lenses.Cast(Of QuavoFen.IQL.Microscopy.Info.McLens)().Count(Function(l) cals.GetCal(l) IsNot Nothing)
+                               Assert.Contains(String.Format("Lenses: {0}, calibrated: {1}", app.Lenses.Count, calibrated), lines)
+                               Assert.Contains(String.Format("Spatial calibrations: {0}", app.SpatialCalibs.Count), lines)
+                           End Sub)
+        Finally
+            RemoveLenses(app, "Test micro lens", "Test half lens")
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
 End Class

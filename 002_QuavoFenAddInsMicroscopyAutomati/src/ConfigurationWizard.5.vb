@@ -587,7 +587,7 @@ Partial Public Class ConfigurationWizard
             If eCaptureStatus <> InquireStatus.CaptureStatus.Idle Then
                 Dim bOkay As Boolean = True
                 If eCaptureStatus = InquireStatus.CaptureStatus.RecordingMovie Then
-                    bOkay = (Globals.MsgBox(My.Resources.sCancelRecording, vbYesNo, My.Resources.sAcquisitionConfiguration) = vbYes)
+                    bOkay = (IQL.Application.Globals.MsgBox(My.Resources.sCancelRecording, vbYesNo, My.Resources.sAcquisitionConfiguration) = vbYes)
                 End If
                 If bOkay Then
                     Dim cmdCancel As CancelAcquire = CType(McApplication.ThisApplication.Commands("Capture.CancelAcquire").Instantiate(), CancelAcquire)
@@ -608,7 +608,7 @@ Partial Public Class ConfigurationWizard
 
             ' Yes turns on camera simulation and updates the camera, then validation passes. No
             ' disables tab 1 and fails.
-            If Globals.MsgBox(My.Resources.sNoCameras, vbYesNo, My.Resources.sAcquisitionConfiguration) = MsgBoxResult.Yes Then
+            If IQL.Application.Globals.MsgBox(My.Resources.sNoCameras, vbYesNo, My.Resources.sAcquisitionConfiguration) = MsgBoxResult.Yes Then
                 McApplication.ThisApplication.Settings("QuavoFen.Addins.Capture", "Global").Set("EnableSimulation", True)
                 UpdateCamera()
             Else
