@@ -18,6 +18,7 @@ Namespace QuavoFen.IQL.Application
             Commands.Register("Adjust.ImageSet.ExtractDimension", New QuavoFen.Commands.ImageSet.ExtractDimension())
             Commands.Register("View.Configure", New QuavoFen.Commands.Window.Configure())
             Dialogs.Register("Database", GetType(McAddInData.McDatabasePage), "Database")
+            Commands.Register("Application.Gadgets.LocalZoom", New QuavoFen.Commands.Gadgets.LocalZoom())
         End Sub
 
         Public Shared ReadOnly Property ThisApplication As McApplication

@@ -58,5 +58,7 @@ Namespace QuavoFen.IQL.Capture
         ciCaptAttrTriggerCnt = 110
         mccafThresholdEnabled = 120
         CaptExposureCbl = 121
+        McCaptDevCamera = mcCaptAttrCamName
+        McCaptDevCameraMfg = 122
     End Enum
 End Namespace

@@ -9,5 +9,6 @@ Namespace QuavoFen.IQL.Engine
         Property UseActiveFrameRange As Boolean
         Property ActiveFrameRange As Object
         Sub Close()
+        Property SpatialCalibration As Calibrations.McSpatialCalib
     End Interface
 End Namespace

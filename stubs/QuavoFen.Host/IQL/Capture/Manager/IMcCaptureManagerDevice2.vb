@@ -36,5 +36,7 @@ Namespace QuavoFen.IQL.Capture.Manager
         Property FilePath As String
         Property FileFormat As String
         ReadOnly Property CaptureErrorCode As mcCaptureErrorCodes
+        ''' <summary>The toolbar of a stream to disk shown on the preview (Nothing while none is).</summary>
+        Property StreamPreviewToolbar As IMcCaptStreamDiskToolbar
     End Interface
 End Namespace

@@ -355,5 +355,6 @@ Namespace QuavoFen.IQL.Capture.Manager
             _waitingSnap = Nothing
             CaptureDevice.BeginSnap(w.Item1, w.Item2)
         End Sub
+        Public Property StreamPreviewToolbar As IMcCaptStreamDiskToolbar Implements IMcCaptureManagerDevice2.StreamPreviewToolbar
     End Class
 End Namespace
