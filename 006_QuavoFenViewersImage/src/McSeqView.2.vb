@@ -40,8 +40,10 @@ Partial Public Class McSeqView
                     shownSet = composed
                 End If
             End If
+            ' The composite host takes the set's channels as its sources (the document's own
+            ' image list stays empty for a set), so the viewer shows the host's composite.
             ColorCompositeDocument.CompositeHost.SourceImageSet = shownSet
-            SetViewerImage(ColorCompositeDocument.CreateImage())
+            SetViewerImage(ColorCompositeDocument.CompositeHost.ExecuteComposite(QuavoFen.IQL.Operations.mcCompositeHostExecuteFlags.mcchefNone))
         Else
             Dim shown As McImage = _SeqImage
             If shown IsNot Nothing AndAlso Not UseThinSlices() Then

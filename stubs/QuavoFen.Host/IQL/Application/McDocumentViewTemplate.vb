@@ -37,9 +37,13 @@ Namespace QuavoFen.IQL.Application
             End Set
         End Property
 
-        ''' <summary>The location of the set the view shows; a change is told by ViewSetLocationChanged.</summary>
+        ''' <summary>The location of the set the view shows (until set, the set's current location); a change is told by ViewSetLocationChanged.</summary>
         Public Overridable Property ViewSetLocation As QuavoFen.IQL.Sets.McImageSetLocations
             Get
+                If _viewSetLocation Is Nothing Then
+                    Dim imgSet As QuavoFen.IQL.Sets.McImageSet = TryCast(TryCast(Me, IMcDocumentViewBase)?.Document?.Data, QuavoFen.IQL.Sets.McImageSet)
+                    If imgSet IsNot Nothing Then _viewSetLocation = imgSet.GetCurrentLocation()
+                End If
                 Return _viewSetLocation
             End Get
             Set(ByVal value As QuavoFen.IQL.Sets.McImageSetLocations)

@@ -23,7 +23,30 @@ Namespace QuavoFen.IQL.Operations
 
         Public Property BlinkRate As Double = 1.0
         Public Property BackgroundIndex As Integer = -1
+        Private _sourceImageSet As Sets.McImageSet
+
+        ''' <summary>
+        ''' A set whose channels at its current location become the sources (each from its frame,
+        ''' tinted by the channel's tint, or red, green, blue... when the channel has none).
+        ''' </summary>
         Public Property SourceImageSet As Sets.McImageSet
+            Get
+                Return _sourceImageSet
+            End Get
+            Set(ByVal value As Sets.McImageSet)
+                _sourceImageSet = value
+                If value Is Nothing Then Return
+                _sources.Clear()
+                Dim tints As Color() = {Color.Red, Color.Lime, Color.Blue, Color.Cyan, Color.Magenta, Color.Yellow}
+                For Each src As Sets.McImageSetSource In value.GetSourcesAlongDimension(value.GetCurrentLocation(), Sets.mcImageSetDimensions.McChannels)
+                    AddSource(src.Image)
+                    Dim channel As Integer = src.Location(Sets.mcImageSetDimensions.McChannels).Location
+                    Dim tint As Integer = value.ChannelAt(channel).Tint
+                    SourceColor(SourceCount - 1) = If(tint >= 0, tint, ColorTranslator.ToOle(tints(channel Mod tints.Length)))
+                    SourceStartingFrame(SourceCount - 1) = src.FrameIndex
+                Next
+            End Set
+        End Property
         Public ReadOnly Property DestLookupTables As New McLookupTables()
 
         Public Property Status(ByVal mask As mcCompositeHostStatusFlags) As mcCompositeHostStatusFlags
