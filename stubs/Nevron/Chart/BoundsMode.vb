@@ -1,8 +1,8 @@
-' Stand-in for Nevron's ways a chart fills its bounds.
+' Stand-in for Nevron.Chart.BoundsMode: how a chart takes its panel's bounds.
 Namespace Nevron.Chart
     Public Enum BoundsMode
-        None = 0
-        Stretch = 1
-        Fit = 2
+        None
+        Fit
+        Stretch
     End Enum
 End Namespace

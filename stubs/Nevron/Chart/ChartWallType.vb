@@ -1,7 +1,9 @@
-' Stand-in for Nevron's walls of a chart.
+' Stand-in for Nevron.Chart.ChartWallType: the walls of a chart.
 Namespace Nevron.Chart
     Public Enum ChartWallType
-        Back = 0
-        Floor = 1
+        Back
+        Floor
+        Left
+        Right
     End Enum
 End Namespace

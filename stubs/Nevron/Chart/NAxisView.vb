@@ -1,5 +1,5 @@
-' Stand-in for Nevron's view (shown range) of an axis.
+' Stand-in for Nevron.Chart.NAxisView: the part of the data an axis shows (the base of the views: all of it).
 Namespace Nevron.Chart
-    Public MustInherit Class NAxisView
+    Public Class NAxisView
     End Class
 End Namespace

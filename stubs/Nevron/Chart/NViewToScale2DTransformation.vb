@@ -1,25 +1,27 @@
-' Stand-in for Nevron's transformation from a point of the chart control to the values of a chart's axes.
+' Stand-in for Nevron.Chart.NViewToScale2DTransformation: maps a point of the control to the values of two axes of a chart.
+Imports System.Drawing
+Imports Nevron.GraphicsCore
+
 Namespace Nevron.Chart
     Public Class NViewToScale2DTransformation
-        Private ReadOnly _control As System.Windows.Forms.Control
         Private ReadOnly _chart As NCartesianChart
-        Private ReadOnly _x As Integer, _y As Integer
+        Private ReadOnly _x As StandardAxis
+        Private ReadOnly _y As StandardAxis
 
-        Public Sub New(ByVal context As Object, ByVal chart As NCartesianChart, ByVal xAxis As Integer, ByVal yAxis As Integer)
-            _control = TryCast(context, System.Windows.Forms.Control)
+        Public Sub New(ByVal context As Object, ByVal chart As NCartesianChart, ByVal xAxis As StandardAxis, ByVal yAxis As StandardAxis)
             _chart = chart
             _x = xAxis
             _y = yAxis
         End Sub
 
-        ''' <summary>The axis values at a point of the control; False outside the control.</summary>
-        Public Function Transform(ByVal point As Nevron.GraphicsCore.NPointF, ByRef scale As Nevron.GraphicsCore.NVector2DD) As Boolean
-            If _control Is Nothing OrElse _control.Width <= 0 OrElse _control.Height <= 0 Then Return False
-            Dim rx As Nevron.GraphicsCore.NRange1DD = _chart.Axis(CType(_x, StandardAxis)).Scale.ViewRange
-            Dim ry As Nevron.GraphicsCore.NRange1DD = _chart.Axis(CType(_y, StandardAxis)).Scale.ViewRange
-            scale.X = rx.Begin + point.X / _control.Width * (rx.End - rx.Begin)
-            scale.Y = ry.Begin + (_control.Height - point.Y) / _control.Height * (ry.End - ry.Begin)
-            Return point.X >= 0 AndAlso point.X <= _control.Width AndAlso point.Y >= 0 AndAlso point.Y <= _control.Height
+        ''' <summary>The values at the point; False before the chart was drawn.</summary>
+        Public Function Transform(ByVal point As NPointF, ByRef result As NVector2DD) As Boolean
+            Dim plot As RectangleF = _chart.MarginsArea
+            If plot.Width <= 0 OrElse plot.Height <= 0 Then Return False
+            Dim ax As NAxis = _chart.Axis(_x), ay As NAxis = _chart.Axis(_y)
+            result.X = ax.ScaleConfigurator.ValueAt((point.X - plot.Left) / plot.Width, ax.Scale.ViewRange)
+            result.Y = ay.ScaleConfigurator.ValueAt((plot.Bottom - point.Y) / plot.Height, ay.Scale.ViewRange)
+            Return True
         End Function
     End Class
 End Namespace

@@ -1,8 +1,8 @@
-' Stand-in for the host's interface of a view with a context bar: the bar and the controls
-' (ribbon bars) it shows.
+' Stand-in for the host's IMcDocumentViewContextBar: a document view that shows a context bar of controls
+' (a right click in the view opens it).
 Namespace QuavoFen.IQL.Application
     Public Interface IMcDocumentViewContextBar
-        ReadOnly Property ContextBar As McContextBar
         ReadOnly Property Controls As System.Windows.Forms.Control()
+        ReadOnly Property ContextBar As McContextBar
     End Interface
 End Namespace

@@ -119,7 +119,16 @@ Namespace QuavoFen.IQL.Application
         End Property
 
         Public Event Shutdown() Implements Interop.McApplication.Shutdown
-        Public ReadOnly Property Measurements As New McApplicationMeasurements()
+        Private ReadOnly _measurementsService As New McApplicationMeasurements()
+
+        ''' <summary>The measurements add-in (QuavoFen.Addins.Measurements.McMeasurements) once connected; before, the
+        ''' plain service that keeps the view measurements are taken on.</summary>
+        Public ReadOnly Property Measurements As Object
+            Get
+                Dim addIn As McAddIn = AddIns.Connected.FirstOrDefault(Function(a) a.ProgId = "QuavoFen.Addins.Measurements.McMeasurements")
+                Return If(addIn Is Nothing, _measurementsService, addIn.Object)
+            End Get
+        End Property
         Public ReadOnly Property Ribbon As New McRibbon()
         ''' <summary>The spatial calibration add-in of the host.</summary>
         Public ReadOnly Property SCalibration As QuavoFen.Addins.SCalibration.McSCalibration
@@ -176,7 +185,7 @@ Namespace QuavoFen.IQL.Application
 
         Private ReadOnly Property InteropMeasurements As McApplicationMeasurements Implements Interop.McApplication.Measurements
             Get
-                Return Measurements
+                Return _measurementsService
             End Get
         End Property
 
@@ -195,6 +204,8 @@ Namespace QuavoFen.IQL.Application
 
 
         Public Property Title As String = "QuavoFen"
+        ''' <summary>The application's name.</summary>
+        Public ReadOnly Property Name As String = "Application"
         Public ReadOnly Property StatusBar As New McStatusBar()
 
 
@@ -216,8 +227,8 @@ Namespace QuavoFen.IQL.Application
             End Get
         End Property
 
-        Public Function SetBusyState(Optional ByVal cursor As mcApplicationCursor = mcApplicationCursor.mcAppCursorWait) As McBusyState
-            Return New McBusyState()
+        Public Function SetBusyState(Optional ByVal cursor As mcApplicationCursor = mcApplicationCursor.mcAppCursorWait, Optional ByVal showProgress As Boolean = False) As McBusyState
+            Return New McBusyState() With {.ShowProgressMeter = showProgress}
         End Function
 
         ''' <summary>A busy state with the interop cursor (and whether it shows a progress bar).</summary>
@@ -226,6 +237,19 @@ Namespace QuavoFen.IQL.Application
         End Function
 
         Public ReadOnly Property McObjects As New McObjects()
+
+        ''' <summary>Gives the grid's column captions in the user's language: each caption that the resources hold
+        ''' under the column's key (or caption) as a string.</summary>
+        Public Sub LocalizeGrid(ByVal grid As Janus.Windows.GridEX.GridEX, ByVal resources As System.Resources.ResourceManager)
+            For Each c As Janus.Windows.GridEX.GridEXColumn In grid.RootTable.Columns
+                Dim text As String = Nothing
+                Try
+                    text = resources.GetString(c.Key)
+                Catch ex As Exception
+                End Try
+                If Not String.IsNullOrEmpty(text) Then c.Caption = text
+            Next
+        End Sub
         Public ReadOnly Property FileDialogs As New McFileDialogs()
         Public ReadOnly Property AuditTrail As New McAuditTrail()
         ''' <summary>The active document window (as the scripting interface names it).</summary>
@@ -247,7 +271,9 @@ Namespace QuavoFen.IQL.Application
 
         ''' <summary>The entry that stands for some data in the object manager (McObjects).</summary>
         Public Function McObject(ByVal data As Object) As IMcObject
-            Return McObjects.Find(data)
+            If data Is Nothing Then Return Nothing
+            ' Every object has an entry in the object manager (made at the first look-up).
+            Return If(McObjects.Find(data), McObjects.Add(data))
         End Function
 
         ''' <summary>Notices of the program's state (a command waiting for a file, failed), kept for the session.</summary>
@@ -387,13 +413,6 @@ Namespace QuavoFen.IQL.Application
             RaiseEvent SelectedDataChanged(flags)
         End Sub
 
-        ''' <summary>The application's name (its title).</summary>
-        Public ReadOnly Property Name As String
-            Get
-                Return Title
-            End Get
-        End Property
-
         ''' <summary>The states of the application.</summary>
         Public Enum ObjectState
             mcStateLoading = 0
@@ -438,6 +457,35 @@ Namespace QuavoFen.IQL.Application
             Dim handled As Boolean = False
             RaiseEvent WindowActivating(window, handled)
         End Sub
+        ''' <summary>The settings of a module's own section (the module name is the section).</summary>
+        Public Function Settings(ByVal moduleName As String) As Interop.McSettings
+            Return Settings(moduleName, moduleName)
+        End Function
+
+        ''' <summary>The data-collector providers the add-ins register (the measurement data and others).</summary>
+        Public ReadOnly Property DataProviders As New List(Of IMcDataProvider)
+
+        ''' <summary>The ThresholdTool add-in.</summary>
+        Public ReadOnly Property ThresholdTool As QuavoFen.Addins.ThresholdTool.McThresholdTool
+            Get
+                Return QuavoFen.Addins.ThresholdTool.McThresholdTool.Instance
+            End Get
+        End Property
+
+        ''' <summary>The panels (the same as Panels).</summary>
+        Public ReadOnly Property PanelsManager As McPanels
+            Get
+                Return Panels
+            End Get
+        End Property
+
+        ''' <summary>The script recorder.</summary>
+        Public ReadOnly Property Recorder As New McRecorder()
+
+        ''' <summary>A busy state with a cursor, a cancel flag and a text (as the old interface takes them).</summary>
+        Public Function SetBusyState(ByVal cursor As mcApplicationCursor, ByVal allowCancel As Boolean, Optional ByVal text As String = "") As McBusyState
+            Return New McBusyState() With {.Info = text}
+        End Function
     End Class
 
     ''' <summary>The add-ins that the application has connected, by ProgId or full class name.</summary>

@@ -48,5 +48,8 @@ Namespace QuavoFen.IQL.Engine
                 Return If(NumberOfChannels = 3, "RGB", "Gray")
             End Get
         End Property
+        ''' <summary>The intensities mapped to the ends of the type's range when an image is cast to it.</summary>
+        Public Property MinCastingLuminance As Double
+        Public Property MaxCastingLuminance As Double = 255
     End Class
 End Namespace

@@ -13,15 +13,6 @@ Namespace QuavoFen.IQL.Engine
         ''' <summary>The shared file stream: its format and attributes apply to the next Open.</summary>
         Public ReadOnly Property File As New IO.McStream()
 
-        ''' <summary>Opens an image file (PNG, TIFF, BMP, JPEG; every page a frame; raw through the "flf" format) as a new image.</summary>
-        Public Function Open(ByVal fileName As String, Optional ByVal flags As mcImageCreateFlags = 0) As McImage
-            Dim im As McImage = File.Read(fileName)
-            Add(im)
-            ' An opened image is a document of the application.
-            If QuavoFen.IQL.Application.McApplication.ThisApplication IsNot Nothing Then QuavoFen.IQL.Application.McApplication.ThisApplication.Documents.Add(im)
-            Return im
-        End Function
-
         Public Sub OnPropertyChanged(ByVal image As McImage, ByVal iProperty As Integer)
             RaiseEvent PropertyChanged(image, iProperty)
         End Sub
@@ -49,14 +40,8 @@ Namespace QuavoFen.IQL.Engine
 
         ''' <summary>The area of interest of an image changed.</summary>
         Public Event AoiChanged(ByVal Image As McImage, ByVal AoiPropertyChanged As Integer)
-        Public Event Activate(ByVal Image As McImage)
         Public Event BeforeOpen(ByVal FileName As Object, ByVal CreationFlags As Integer, ByRef Image As McImage, ByRef bCancel As Boolean)
         Public Event BeforeSave(ByVal Image As McImage, ByVal FileName As Object, ByVal bSaveAs As Boolean, ByRef bCancel As Boolean)
-
-        ''' <summary>Makes an image the active one (telling Activate).</summary>
-        Public Sub OnActivate(ByVal image As McImage)
-            RaiseEvent Activate(image)
-        End Sub
 
         ''' <summary>Asks before a file opens; returns True when a handler took it over (Image is what it opened).</summary>
         Public Function OnBeforeOpen(ByVal fileName As Object, ByRef image As McImage) As Boolean
@@ -75,5 +60,29 @@ Namespace QuavoFen.IQL.Engine
         Public Overloads Function Add(ByVal name As String, ByVal width As Integer, ByVal height As Integer, ByVal frames As Integer, ByVal type As McImageType, Optional ByVal flags As mcImageCreateFlags = 0) As McImage
             Return Add(name, width, height, frames, If(type IsNot Nothing AndAlso type.NumberOfChannels = 3, mcImageQuickTypes.mcIQTColor, mcImageQuickTypes.mcIQTGray), flags)
         End Function
+        ''' <summary>An image window became active or inactive.</summary>
+        Public Event Activate(ByVal Image As McImage)
+        Public Event Deactivate(ByVal Image As McImage)
+        ''' <summary>An image was read from or is written to a file stream (its format and tags).</summary>
+        Public Event Open(ByVal Image As McImage, ByVal Stream As Object, ByVal CreationFlags As Integer)
+        Public Event Save(ByVal Image As McImage, ByVal Stream As Object)
+        ''' <summary>An image's pixels or features changed (Frame: the frame changed, Nothing: all).</summary>
+        Public Event ImageChanged(ByVal Image As McImage, ByVal Frame As IMcFrame)
+
+        Public Sub OnActivate(ByVal image As McImage, ByVal active As Boolean)
+            If active Then RaiseEvent Activate(image) Else RaiseEvent Deactivate(image)
+        End Sub
+
+        Public Sub OnOpen(ByVal image As McImage, ByVal stream As Object, ByVal creationFlags As Integer)
+            RaiseEvent Open(image, stream, creationFlags)
+        End Sub
+
+        Public Sub OnSave(ByVal image As McImage, ByVal stream As Object)
+            RaiseEvent Save(image, stream)
+        End Sub
+
+        Public Sub OnImageChanged(ByVal image As McImage, ByVal frame As IMcFrame)
+            RaiseEvent ImageChanged(image, frame)
+        End Sub
     End Class
 End Namespace

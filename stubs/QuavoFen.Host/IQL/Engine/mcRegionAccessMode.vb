@@ -5,5 +5,7 @@ Namespace QuavoFen.IQL.Engine
         mcRegionAccessMode_RW = 3
         mcRAReadRegion = 1
         mcRACoordSizeRegion = 4
+        mcWriteRA = 2
+        mcInplaceRA = 8
     End Enum
 End Namespace
