@@ -97,6 +97,19 @@ Public Class ViewersSetTests
     End Sub
 
     <Fact>
+    Public Sub SingleSetViewSlidersDrawTheirPositions()
+        Dim view As New McSetView(_app, New SetDocument(_app, MakeFolder()))
+        Dim slider As DimensionArr = view.Controls.Find("PanelNav", True)(0).Controls.OfType(Of DimensionArr)().First()
+        Dim box As Control = slider.Controls.Find("ButtonBox", True)(0)
+        box.Size = New Size(100, 12)
+        Dim paint As Reflection.MethodInfo = GetType(Control).GetMethod("OnPaint", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Using b As New Bitmap(100, 12), g As Graphics = Graphics.FromImage(b)
+            paint.Invoke(box, New Object() {New PaintEventArgs(g, New Rectangle(0, 0, 100, 12))})
+            Assert.NotEqual(b.GetPixel(1, 6), b.GetPixel(98, 6))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub StackViewShowsEveryTimePointOfTheLocation()
         Dim doc As New SetDocument(_app, MakeFolder())
         Dim view As New McSetView3D(_app, doc)

@@ -280,6 +280,11 @@ Public Class DimensionArr
             trackMax = value - 1
             ScrollBarTrack.Maximum = trackMax
             ScrollBarTrack.FrameRange = -1
+            ' one flag per position, every position active
+            ReDim activePos(Math.Max(trackMax, 0))
+            For i As Integer = 0 To UBound(activePos)
+                activePos(i) = -1
+            Next
         End Set
     End Property
 
