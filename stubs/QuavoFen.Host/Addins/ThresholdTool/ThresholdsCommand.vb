@@ -15,11 +15,13 @@ Namespace QuavoFen.Addins.ThresholdTool
             McThresholdTool.Instance.SetClasses(im, Classes)
         End Sub
 
-        ''' <summary>Records the image's intensity ranges as a run of this command.</summary>
+        ''' <summary>Records a command that sets the image's present classes (when a script is being recorded).</summary>
         Public Shared Sub RecordThresholds(ByVal image As QuavoFen.IQL.Engine.McImage)
             Dim d As SegmentationData = McThresholdTool.Instance.GetSegmentationData(image)
             If d Is Nothing Then Return
-            Dim cmd As New ThresholdsCommand With {.Classes = New List(Of SegmentationClass)(d.Classes)}
+            Dim cmd As New ThresholdsCommand()
+            cmd.Input.Value = image
+            cmd.Classes = New List(Of SegmentationClass)(d.Classes)
             cmd.Record()
         End Sub
     End Class
