@@ -63,7 +63,8 @@ Namespace QuavoFen.Commands
                     read.Invoke(current, New Object() {value})
                     Return
                 End If
-                If Not target.PropertyType.IsValueType AndAlso target.PropertyType IsNot GetType(String) Then Return
+                ' A value of another kind of object (a view's McView for a nested command) is not the command's to take.
+                If Not target.PropertyType.IsValueType AndAlso target.PropertyType IsNot GetType(String) AndAlso target.PropertyType IsNot GetType(Object) Then Return
                 value = Microsoft.VisualBasic.CompilerServices.Conversions.ChangeType(value, target.PropertyType)
             End If
             If target.CanWrite Then
