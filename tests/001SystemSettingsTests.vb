@@ -369,7 +369,7 @@ Public Class SystemSettingsTests
         open.Execute()
         Assert.Equal(5.0, _app.Lenses("Test file lens").Magnification)
 
-        _app.Lenses.RemoveAll()
+        _app.Lenses.Remove("Test file lens")
         Dim import As New QuavoFen.Addins.SystemSettings.Commands.Import() With {.FileName = lcf}
         import.Execute()
         Dim imported As McLens = _app.Lenses("Test file lens")
