@@ -270,7 +270,8 @@ Err:
 
     ''' <summary>
     ''' This releases the cached references. The lazily filled properties rebuild theirs on next
-    ''' access, but gLocalEvents, g_DataTable and gActView stay Nothing until assigned again.
+    ''' access, but gLocalEvents, g_DataTable and gActView stay Nothing until assigned again
+    ''' (gLocalEvents by the next connection).
     ''' </summary>
     Public Sub Terminate()
 

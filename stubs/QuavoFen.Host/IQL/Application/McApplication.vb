@@ -19,6 +19,10 @@ Namespace QuavoFen.IQL.Application
             Commands.Register("View.Configure", New QuavoFen.Commands.Window.Configure())
             Dialogs.Register("Database", GetType(McAddInData.McDatabasePage), "Database")
             Commands.Register("Application.Gadgets.LocalZoom", New QuavoFen.Commands.Gadgets.LocalZoom())
+            Commands.Register("Automate.Scripting.StartRecording", New QuavoFen.Commands.Scripting.RecordingCommand(True))
+            Commands.Register("Automate.Scripting.StopRecording", New QuavoFen.Commands.Scripting.RecordingCommand(False))
+            ' The smart (learning) segmentation add-in is not here: its gadget has no panel.
+            Commands.Register("Measure.SmartSegmentation.Gadget", New QuavoFen.Commands.Gadgets.GadgetCommand())
         End Sub
 
         Public Shared ReadOnly Property ThisApplication As McApplication

@@ -632,6 +632,10 @@ Namespace QuavoFen.IQL.Engine
 
         ''' <summary>The histogram of the image (of a sample of its pixels; the stand-in counts them all).</summary>
         Public ReadOnly Property HistogramSampled As QuavoFen.IQL.Operations.McHistogram
+            Get
+                Return New QuavoFen.IQL.Operations.McHistogram(Me)
+            End Get
+        End Property
         Public ReadOnly Property Histogram As QuavoFen.IQL.Operations.McHistogram
             Get
                 Return New QuavoFen.IQL.Operations.McHistogram(Me)

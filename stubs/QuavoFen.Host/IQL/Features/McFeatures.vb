@@ -16,9 +16,12 @@ Namespace QuavoFen.IQL.Features
         Public Property Name As String = ""
         Private _type As mcFeaturesType
 
-        ''' <summary>The kind of the features (an index asks for one feature's kind; all are of one kind here).</summary>
+        ''' <summary>The kind of the features (an index asks for one feature's kind; all are of one kind here): unless set, the container's kind.</summary>
         Public Property Type(Optional ByVal index As Integer = -1) As mcFeaturesType
             Get
+                If _type = 0 AndAlso TypeOf Me Is McPoints Then Return mcFeaturesType.mcPointType
+                If _type = 0 AndAlso TypeOf Me Is McLines Then Return mcFeaturesType.mcLineType
+                If _type = 0 AndAlso TypeOf Me Is McRegions Then Return mcFeaturesType.mcRegionType
                 Return _type
             End Get
             Set(ByVal value As mcFeaturesType)
@@ -108,8 +111,9 @@ Namespace QuavoFen.IQL.Features
 
         ''' <summary>Removes a feature; with no index, all.</summary>
         Public Sub RemoveFeature(Optional ByVal index As Integer = -1)
-            If index < 0 AndAlso Filtered.Count > 0 Then
-                ' After a filter, the features it left out are removed.
+            If index < 0 AndAlso FilterRan Then
+                ' After a filter, the features it left out are removed (none when it left out none).
+                FilterRan = False
                 For Each i As Integer In Filtered.OrderByDescending(Function(x) x).ToList()
                     If i < Items.Count Then Items.RemoveAt(i) : _ids.RemoveAt(i) : RaiseEvent FeatureRemoved(Me, i)
                 Next
@@ -460,6 +464,8 @@ Namespace QuavoFen.IQL.Features
 
         ''' <summary>The indexes of the features the last filter left out (RemoveFeature() removes them).</summary>
         Friend ReadOnly Filtered As New List(Of Integer)
+        ''' <summary>Whether a filter ran since the last RemoveFeature().</summary>
+        Friend FilterRan As Boolean
     End Class
 
 End Namespace

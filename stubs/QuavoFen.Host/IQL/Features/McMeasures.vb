@@ -52,6 +52,7 @@ Namespace QuavoFen.IQL.Features
         ''' </summary>
         Public Sub Filter(Optional ByVal allInRange As Boolean = True)
             _owner.Filtered.Clear()
+            _owner.FilterRan = True
             Dim ranged As List(Of McMeasure) = _items.Where(Function(m) m.Enabled AndAlso (m.RangeMin.HasValue OrElse m.RangeMax.HasValue)).ToList()
             If ranged.Count = 0 Then Return
             For i As Integer = 0 To _owner.Count - 1

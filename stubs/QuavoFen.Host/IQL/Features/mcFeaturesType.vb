@@ -1,12 +1,14 @@
-' Stand-in for the host's mcFeaturesType enumeration (the values its callers name).
+' Stand-in for the host's mcFeaturesType enumeration (the values its callers name; they test the
+' kinds as bits of the container's type).
 Namespace QuavoFen.IQL.Features
+    <Flags>
     Public Enum mcFeaturesType
-        mcCircles = 0
-        mcLabelType = 1
+        mcPointType = 1
         mcLineType = 2
-        mcPointType = 3
         mcRegionType = 4
-        mcRegions = 5
-        mcFeatureTypeRgnEllipseExc = 6
+        mcRegions = 4
+        mcLabelType = 8
+        mcCircles = 16
+        mcFeatureTypeRgnEllipseExc = 32
     End Enum
 End Namespace

@@ -13,13 +13,22 @@ Namespace QuavoFen.Controls.Common.Vb
         Protected m_mcApplication As Interop.McApplication
         Private _tooltip As McSuperTooltip
 
+        Private _given As Boolean
+
+        ''' <summary>A new control works with the running application; the host hands it on again when it places the control.</summary>
+        Public Sub New()
+            m_mcApplication = McApplication.ThisApplication
+        End Sub
+
         Public Property Application As McApplication
             Get
                 Return TryCast(m_mcApplication, McApplication)
             End Get
             Set(ByVal value As McApplication)
-                ' ApplicationChanged is raised on a change only (the designer sets Nothing on a new control).
-                If value Is m_mcApplication Then Return
+                ' ApplicationChanged is raised on a change only, and on the first hand-over (the designer sets Nothing on a new control).
+                If value Is Nothing AndAlso Not _given Then Return
+                If value Is m_mcApplication AndAlso _given Then Return
+                _given = True
                 m_mcApplication = value
                 PassApplication(Me, value)
                 OnApplicationChanged(value)
