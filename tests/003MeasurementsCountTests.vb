@@ -59,6 +59,27 @@ Public Class MeasurementsCountTests
         Assert.Contains(_app.Panels.Keys.Select(Function(k) _app.Panels.Control(k)), Function(c) TypeOf c Is AppearanceOptionsPanel)
     End Sub
 
+    ' Job 12: options saved to an .iqo file and opened again.
+    <Fact>
+    Public Sub OptionsSaveAndOpen()
+        Dim im As McImage = OpenImage()
+        _app.Commands("Measure.Measurements.SegmentBright").Execute()
+        _app.Commands("Measure.Measurements.Count").Execute()
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "MeasurementsCountTest.iqo")
+        If IO.File.Exists(file) Then IO.File.Delete(file)
+        Dim opt As McMMOptions = DataOf(im).Options
+        opt.Segmentation.Smoothing = 3
+        Dim save As SaveOptionsCommand = CType(_app.Commands("Measure.Measurements.Options.Save").Instantiate(), SaveOptionsCommand)
+        save.FileName = file
+        save.Execute()
+        Assert.True(IO.File.Exists(file))
+        opt.Segmentation.Smoothing = 0
+        Dim open As OpenOptionsCommand = CType(_app.Commands("Measure.Measurements.Options.Open").Instantiate(), OpenOptionsCommand)
+        open.FileName = file
+        open.Execute()
+        Assert.Equal(3, DataOf(im).Options.Segmentation.Smoothing)
+    End Sub
+
     ' Job 18: a mask image of the counted objects.
     <Fact>
     Public Sub CreateMaskMakesAnImage()
@@ -85,6 +106,45 @@ Public Class MeasurementsCountTests
         Assert.NotNull(cmd.Output.Value)
     End Sub
 
+    ' Job 18: a sorted-objects image of the counted objects.
+    <Fact>
+    Public Sub CreateSortedObjectsMakesAnImage()
+        OpenImage()
+        _app.Commands("Measure.Measurements.SegmentBright").Execute()
+        _app.Commands("Measure.Measurements.Count").Execute()
+        Dim cmd As CreateSortedObjectsImageCommand = CType(_app.Commands("Measure.Measurements.Create.SortedObjects").Instantiate(), CreateSortedObjectsImageCommand)
+        cmd.Execute()
+        Assert.NotNull(cmd.Output.Value)
+    End Sub
+
+    ' Job 19: calibrating by a feature's measurement rests on the measurement catalogue (Analysis tier): without it, no calibration.
+    <Fact>
+    Public Sub CalibrateByFeatureNeedsTheAnalysisTier()
+        Dim im As McImage = OpenImage()
+        Dim add As AddCommand = CType(_app.Commands("Measure.Measurements.Add").Instantiate(), AddCommand)
+        add.Interactive = False
+        add.MeasurementType = McMeasurements.enumMMSTypes.mmtsLine
+        add.Points = New List(Of PointF) From {New PointF(10, 10), New PointF(50, 10)}
+        add.Execute()
+        Dim cmd As CalibrateByFeatureCommand = CType(_app.Commands("Measure.Measurements.CalibrateByFeature").Instantiate(), CalibrateByFeatureCommand)
+        cmd.FeatureName = DataOf(im).SubFeatures(0).Name
+        cmd.Measurement = "mLnLengthUncalib"
+        cmd.CalibratedLength = 20
+        cmd.Execute()
+        Assert.Null(cmd.Output.Value)
+        Assert.Null(im.SpatialCalibration)
+    End Sub
+
+    ' Job 8: the automatic threshold range of the image lies between its two levels.
+    <Fact>
+    Public Sub AutoThresholdRangeSplitsTheLevels()
+        Dim im As McImage = OpenImage()
+        Dim cmd As GetAutoThresholdRangeCommand = CType(_app.Commands("Measure.Measurements.GetAutoThresholdRange").Instantiate(), GetAutoThresholdRangeCommand)
+        cmd.Execute(New Object() {im, -1, True, Nothing})
+        Assert.InRange(cmd.Output.Value.start, 20, 255)
+        Assert.True(cmd.Output.Value.end >= 255)
+    End Sub
+
     ' Job 8: dark objects: the background is one object touching all borders.
     <Fact>
     Public Sub CountDarkFindsTheBackground()
@@ -92,5 +152,46 @@ Public Class MeasurementsCountTests
         _app.Commands("Measure.Measurements.SegmentDark").Execute()
         _app.Commands("Measure.Measurements.Count").Execute()
         Assert.Equal(1, DataOf(im).SubFeatures.Count)
+    End Sub
+
+    ' Job 9: the filter ranges dialog opens on the image, and OK turns the count's filters on.
+    <Fact>
+    Public Sub FilterRangesDialogOkTurnsTheFiltersOn()
+        Dim im As McImage = OpenImage()
+        _app.Commands("Measure.Measurements.SegmentBright").Execute()
+        Dim opt As McMMOptions = DataOf(im).Options
+        opt.Segmentation.ApplyFilters = False
+        Dim shown As Boolean = False
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   Dim dlg As Form = Application.OpenForms.OfType(Of EditFilterRangesDlg)().FirstOrDefault()
+                                   If dlg Is Nothing OrElse Not dlg.Visible Then Return
+                                   timer.Stop()
+                                   shown = True
+                                   Try
+                                       CType(dlg.Controls.Find("ButtonOk", True)(0), Button).PerformClick()
+                                   Finally
+                                       If dlg.Visible Then dlg.Close()
+                                   End Try
+                               End Sub
+        timer.Start()
+        _app.Commands("Measure.Measurements.EditFilterRanges").Execute()
+        timer.Dispose()
+        Assert.True(shown)
+        Assert.True(opt.Segmentation.ApplyFilters)
+    End Sub
+
+    ' Job 11: the label measurement is chosen from the measurement catalogue, which rests on the Analysis tier: without it the choice is refused.
+    <Fact>
+    Public Sub LabelMeasurementNeedsTheAnalysisTier()
+        Dim im As McImage = OpenImage()
+        _app.Commands("Measure.Measurements.SegmentBright").Execute()
+        Dim cmd As LabelMeasurementsCommand = CType(_app.Commands("Measure.ChooseLabeledMeasurements").Instantiate(), LabelMeasurementsCommand)
+        cmd.MeasurementType = MeasTypeIndex.mtiRegion
+        cmd.Measurement = New MeasEntry(eMeasures.RgnPerimeter)
+        Dim errors As Integer = _app.Errors.Count
+        cmd.Execute()
+        Assert.Equal(errors + 1, _app.Errors.Count)
+        Assert.Contains("cannot be set", _app.Errors.Last())
     End Sub
 End Class

@@ -635,7 +635,15 @@ Namespace QuavoFen.IQL.Application.Interop
 
         Public Function [Get](ByVal key As String, Optional ByVal defaultValue As Object = Nothing) As Object Implements IMcSettings.Get
             Dim v As Object = Nothing
-            Return If(_values.TryGetValue(key, v), v, defaultValue)
+            If Not _values.TryGetValue(key, v) Then Return defaultValue
+            ' A value read back from a file is text: it is read as the kind of the default.
+            If TypeOf v Is String AndAlso defaultValue IsNot Nothing AndAlso Not TypeOf defaultValue Is String Then
+                Try
+                    Return System.ComponentModel.TypeDescriptor.GetConverter(defaultValue.GetType()).ConvertFromInvariantString(CStr(v))
+                Catch ex As Exception
+                End Try
+            End If
+            Return v
         End Function
 
         Public Sub [Set](ByVal key As String, ByVal value As Object) Implements IMcSettings.Set
@@ -651,19 +659,39 @@ Namespace QuavoFen.IQL.Application.Interop
             Dim w As System.IO.StreamWriter = If(TypeOf target Is System.IO.Stream, New System.IO.StreamWriter(CType(target, System.IO.Stream), New System.Text.UTF8Encoding(False), 1024, True), New System.IO.StreamWriter(CStr(target), False))
             Using w
                 For Each kv In _values
-                    w.WriteLine(kv.Key & "=" & Convert.ToString(kv.Value, Globalization.CultureInfo.InvariantCulture).Replace(vbCr, "").Replace(vbLf, "\n"))
+                    Dim v As Object = kv.Value
+                    ' A value never set (Nothing) is not written: it reads back as the default.
+                    If v Is Nothing Then Continue For
+                    ' Arrays of numbers or texts as their items, their kind after the key.
+                    If TypeOf v Is Double() OrElse TypeOf v Is String() Then
+                        w.WriteLine(kv.Key & If(TypeOf v Is Double(), "@Double[]=", "@String[]=") & String.Join("|", CType(v, IEnumerable).Cast(Of Object)().Select(Function(x) Convert.ToString(x, Globalization.CultureInfo.InvariantCulture).Replace("|", "/"))).Replace(vbCr, "").Replace(vbLf, "\n"))
+                        Continue For
+                    End If
+                    ' Enumerations by number, colours and other values as their converter writes them.
+                    Dim text As String = If(TypeOf v Is [Enum], Convert.ToInt64(v).ToString(), If(v Is Nothing OrElse TypeOf v Is String, CStr(v), System.ComponentModel.TypeDescriptor.GetConverter(v.GetType()).ConvertToInvariantString(v)))
+                    w.WriteLine(kv.Key & "=" & If(text, "").Replace(vbCr, "").Replace(vbLf, "\n"))
                 Next
             End Using
         End Sub
 
-        ''' <summary>Reads values written by Save (from a file or a stream); values are read back as text.</summary>
+        ''' <summary>Reads values written by Save (from a file or a stream); values are read back as text (Get reads them as the kind of its default).</summary>
         Public Sub Load(ByVal source As Object)
             Dim r As System.IO.StreamReader = If(TypeOf source Is System.IO.Stream, New System.IO.StreamReader(CType(source, System.IO.Stream), System.Text.Encoding.UTF8, False, 1024, True), New System.IO.StreamReader(CStr(source)))
             Using r
                 Dim line As String = r.ReadLine()
                 While line IsNot Nothing
                     Dim i As Integer = line.IndexOf("="c)
-                    If i > 0 Then _values(line.Substring(0, i)) = line.Substring(i + 1).Replace("\n", vbLf)
+                    If i > 0 Then
+                        Dim key As String = line.Substring(0, i), text As String = line.Substring(i + 1).Replace("\n", vbLf)
+                        Dim items As String() = If(text.Length = 0, New String() {}, text.Split("|"c))
+                        If key.EndsWith("@Double[]") Then
+                            _values(key.Substring(0, key.Length - 9)) = items.Select(Function(x) Double.Parse(x, Globalization.CultureInfo.InvariantCulture)).ToArray()
+                        ElseIf key.EndsWith("@String[]") Then
+                            _values(key.Substring(0, key.Length - 9)) = items
+                        Else
+                            _values(key) = text
+                        End If
+                    End If
                     line = r.ReadLine()
                 End While
             End Using

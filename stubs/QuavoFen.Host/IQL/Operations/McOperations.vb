@@ -107,9 +107,16 @@ Namespace QuavoFen.IQL.Operations
             Apply(Nothing, vDest, Function(x, y) 255 - x)
         End Sub
 
-        ''' <summary>Sets the pixels to a constant (or to another image's).</summary>
+        ''' <summary>Sets the pixels to a constant (one per channel: red, green, blue; or to another image's).</summary>
         Public Sub Copy(Optional ByVal vSrc As Object = Nothing, Optional ByVal vDest As McImage = Nothing)
-            Apply(vSrc, vDest, Function(x, y) y)
+            Dim v As Double() = TryCast(vSrc, Double())
+            If v IsNot Nothing AndAlso v.Length >= 3 Then
+                Dim target As McImage = If(vDest, Image)
+                Dim c As Integer = Drawing.Color.FromArgb(CInt(Math.Max(0, Math.Min(255, v(0)))), CInt(Math.Max(0, Math.Min(255, v(1)))), CInt(Math.Max(0, Math.Min(255, v(2))))).ToArgb()
+                target.Frame(target.ActiveFrameIndex).Pixels = Enumerable.Repeat(c, target.Width * target.Height).ToArray()
+                Return
+            End If
+            Apply(If(v IsNot Nothing AndAlso v.Length > 0, v(0), vSrc), vDest, Function(x, y) y)
         End Sub
 
         Public Sub Add(Optional ByVal vSrc As Object = Nothing, Optional ByVal vDest As McImage = Nothing)
