@@ -18,14 +18,19 @@ Namespace QuavoFen.IQL.Capture
         Public Sub New()
             Devices = New McCaptDevices()
             Devices.Add(New McCaptDevice(Me, SimulationDeviceName, 0))
-            _active = Devices(0)
         End Sub
 
         Public ReadOnly Property Devices As McCaptDevices Implements IMcCapture.Devices
 
-        ''' <summary>The device chosen last (at first the first device; it opens when it is selected).</summary>
+        ''' <summary>
+        ''' The device chosen last (it opens when it is selected). Before one is chosen: the simulated
+        ''' camera once simulation is on (setting ("QuavoFen.Addins.Capture", "Global") EnableSimulation),
+        ''' else Nothing, as no camera is connected.
+        ''' </summary>
         Public ReadOnly Property ActiveDevice As McCaptDevice Implements IMcCapture.ActiveDevice
             Get
+                If _active Is Nothing AndAlso QuavoFen.IQL.Application.McApplication.ThisApplication IsNot Nothing AndAlso
+                    CBool(QuavoFen.IQL.Application.McApplication.ThisApplication.Settings("QuavoFen.Addins.Capture", "Global").Get("EnableSimulation", False)) Then Return Devices(0)
                 Return _active
             End Get
         End Property
