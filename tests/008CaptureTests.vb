@@ -380,4 +380,68 @@ Public Class CaptureTests
             QuavoFen.Start.Program.Shutdown(app)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub HighSpeedStreamCompletesIntoOneImageAndClosesItsStatus()
+        Dim addin As McAddInCaptureControls = Nothing
+        Dim app As McApplication = StartWithCamera(addin)
+        Dim frames As Integer
+        Try
+            Assert.True(addin.OpenDevice(-1, True))
+            frames = addin.Frames
+            addin.Frames = 4
+            addin.CaptOption("HiSpeedStream") = True
+            app.Commands("CameraMovie").Execute()
+            Dim completed As Boolean = False
+            AddHandler addin.StreamComplete, Sub(d, f) completed = True
+            Dim windows As Integer = app.Windows.Count
+            Assert.True(addin.Acquire(-1, False))
+            Assert.Single(Application.OpenForms.OfType(Of frmMultiFrameStatus)())
+            Assert.True(WaitFor(Function() completed AndAlso Not addin.IsAcquiring(-1)))
+            Assert.Empty(Application.OpenForms.OfType(Of frmMultiFrameStatus)())
+            Assert.Equal(windows + 1, app.Windows.Count)
+            Assert.Equal(4, LastWindowImage(app).FrameCount)
+        Finally
+            addin.CaptOption("HiSpeedStream") = False
+            addin.Frames = frames
+            If addin.CaptOption("Movie") Then app.Commands("CameraMovie").Execute()
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub RibbonShowsThePreviewFramesPerSecondAndZeroWhenThePreviewEnds()
+        Dim addin As McAddInCaptureControls = Nothing
+        Dim app As McApplication = StartWithCamera(addin)
+        Try
+            Assert.True(addin.OpenDevice(-1, True))
+            Dim fps As LabelItem = CType(FindItem(FindRibbon(app.MainForm).First().Items, "m_LblCameraFPS"), LabelItem)
+            app.Commands("CameraPreview").Execute()
+            Assert.True(WaitFor(Function() fps.Text.EndsWith(" FPS") AndAlso Double.Parse(fps.Text.Split(" "c)(0)) > 0, 5000), fps.Text)
+            app.Commands("CameraPreview").Execute()
+            Assert.Equal(String.Format("{0:0.00}", 0.0) & " FPS", fps.Text)
+        Finally
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ClosingThePreviewWindowTurnsThePreviewOff()
+        Dim addin As McAddInCaptureControls = Nothing
+        Dim app As McApplication = StartWithCamera(addin)
+        Try
+            ' The host makes the preview's McImageView through part 006's document controller.
+            app.AddIns("QuavoFen.Viewers.Image.McImageController").Connect = True
+            app.MainForm.Show()
+            Assert.True(addin.OpenDevice(-1, True))
+            app.Commands("CameraPreview").Execute()
+            Assert.True(addin.GetDevice(-1).IsPreviewOn)
+            Dim preview As McWindow = app.Windows.Cast(Of McWindow)().Single(Function(w) w.DocumentViews.ContainsKey("McImageView"))
+            preview.Close()
+            Assert.False(addin.GetDevice(-1).IsPreviewOn)
+            Assert.False(app.Commands("CameraPreview").Checked)
+        Finally
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
 End Class
