@@ -342,4 +342,48 @@ Public Class MicroscopyAutomationTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Job 9 (measured reference object), up to part 003's Analysis tier: Measure draws the reference
+    ''' line on the captured image through 003's AddCommand and selects it; without the tier the line's
+    ''' length is missing, so the review reports no calibration, the lens keeps none and the line stays.
+    ''' </summary>
+    <Fact>
+    Public Sub ReferenceObjectCalibrationStopsAtTheAnalysisTier()
+        Dim app As McApplication = StartWithLens("Test ref lens", 40)
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "002reference.png")
+        Using bmp As New Drawing.Bitmap(100, 100)
+            bmp.Save(file, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Dim cals As QuavoFen.Addins.SystemSettings.LensCalibrations = QuavoFen.Addins.SystemSettings.McSystemSettings.ThisAddin().LensCalibs()
+        Try
+            RunWizard(app, Sub(w)
+                               NextPage(w)
+                               NextPage(w)
+                               NextPage(w)
+                               Find(Of RadioButton)(w, "rbMeasure").Checked = True
+                               NextPage(w)
+                               Dim lenses As ComboBox = Find(Of ComboBox)(w, "cbLenses")
+                               lenses.SelectedIndex = lenses.Items.Cast(Of DevComponents.Editors.ComboItem)().ToList().FindIndex(Function(i) i.Tag Is app.Lenses("Test ref lens"))
+                               NextPage(w)
+                               CType(app.MainForm, QuavoFen.Start.MainWindow).OpenDocument(file)
+                               NextPage(w)
+                               Find(Of Button)(w, "btnMeasManual").PerformClick()
+                               Windows.Forms.Application.DoEvents()
+                               Dim md As QuavoFen.Addins.Measurements.McMMData = CType(app.McObjects("MeasurementsData", app.McObject(app.ActiveImage)), QuavoFen.Addins.Measurements.McMMData)
+                               Assert.True(w.Visible)
+                               Assert.Equal(1, md.Count)
+                               Assert.Equal("Calibration Reference", md.SelectedSubFeatures(0).Parent.Name)
+                               Find(Of QuavoFen.Controls.Common.Vb.McNumericUpDownForm)(w, "mcnMeasSize").Value = 5
+                               NextPage(w)
+                               Assert.Equal(4, Find(Of DevComponents.DotNetBar.SuperTabControl)(w, "tabsCalibrations").SelectedTabIndex)
+                               Assert.Equal("Unable to create the calibration.", Find(Of Control)(w, "lblCalReview").Text)
+                               Assert.Null(cals.GetCal(app.Lenses("Test ref lens")))
+                               Assert.Equal(1, md.Count)
+                           End Sub)
+        Finally
+            RemoveLenses(app, "Test ref lens")
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
 End Class

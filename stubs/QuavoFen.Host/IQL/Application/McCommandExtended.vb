@@ -182,8 +182,8 @@ Namespace QuavoFen.IQL.Application
             RaiseEvent SaveUndoState(commandSource, e)
         End Sub
 
-        ''' <summary>Whether the command may ask the user (dialogs, drawing on the image) while it runs.</summary>
-        Public Property Interactive As Boolean = True
+        ''' <summary>Whether the command may ask the user (dialogs, drawing on the image) while it runs; off until a caller sets it (the callers set True where they ask the user).</summary>
+        Public Property Interactive As Boolean
         ''' <summary>The namespaces that recorded script code of the command imports.</summary>
         Public Overridable ReadOnly Property [Imports] As String()
             Get
