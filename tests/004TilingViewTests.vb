@@ -383,4 +383,32 @@ Public Class TilingViewTests
         doc.Overlay.MouseUp(116, 53)
         Assert.Equal(New PointF(85, 25), At(Tile(doc, "right")))
     End Sub
+
+    <Fact>
+    Public Sub AResizedTileIsResetToTheImageSize()
+        Dim doc As McTilingDocument = TwoTilesInARow()
+        Item(Of CheckBoxItem)("cbiAllowResize").Checked = True
+        Dim right As McGraphObj = Tile(doc, "right")
+        doc.Overlay.MoveHandle(right, 5, 300, 200)
+        Item(Of ButtonItem)("biResetSize").PerformClick()
+        Dim x, y As Single
+        right.GetHandle(5, x, y)
+        Assert.Equal(New PointF(225, 125), New PointF(x, y))
+    End Sub
+
+    <Fact>
+    Public Sub ATileClickedAndDeletedOnTheCanvasIsRecordedAndRedone()
+        Dim doc As McTilingDocument = TwoTilesInARow()
+        doc.Overlay.MouseDown(150, 50)
+        doc.Overlay.MouseUp(150, 50)
+        Assert.IsType(Of SelectImage)(_app.Commands.Recorded.Last())
+        doc.Overlay.DeleteSelected()
+        Assert.IsType(Of Delete)(_app.Commands.Recorded.Last())
+        Assert.Equal(1, doc.BitmapCount)
+        doc.UndoStack.Undo()
+        Assert.Equal(2, doc.BitmapCount)
+        doc.UndoStack.Redo()
+        Assert.Equal(1, doc.BitmapCount)
+        Assert.Equal("left.png", CType(CType(doc.GetGraphObjBitmaps()(0), McGraphObj).UserData, McUserData).Image.Name)
+    End Sub
 End Class
