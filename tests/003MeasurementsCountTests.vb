@@ -86,7 +86,6 @@ Public Class MeasurementsCountTests
         OpenImage()
         _app.Commands("Measure.Measurements.SegmentBright").Execute()
         _app.Commands("Measure.Measurements.Count").Execute()
-        Dim n As Integer = _app.Images.Count
         Dim cmd As CreateMaskCommand = CType(_app.Commands("Measure.Measurements.Create.Mask").Instantiate(), CreateMaskCommand)
         cmd.Execute()
         Dim mask As McImage = cmd.Output.Value
