@@ -168,7 +168,7 @@ Public Class MainWindow
 
     ''' <summary>The document and view of an image window: the image, shown to fit; its zoom is told as view settings.</summary>
     Private Class ImageView
-        Inherits PictureBox
+        Inherits QuavoFen.IQL.Display.AxViewer.AxMcView
         Implements IMcDocument, IMcDocumentView
 
         Public Event ViewSettingsChanged As IMcDocumentView.ViewSettingsChangedEventHandler Implements IMcDocumentView.ViewSettingsChanged
@@ -178,8 +178,8 @@ Public Class MainWindow
         Public Sub New(ByVal image As QuavoFen.IQL.Engine.McImage)
             _image = image
             Dock = DockStyle.Fill
-            SizeMode = PictureBoxSizeMode.Zoom
-            Me.Image = image.Bitmap
+            AutoZoomMode = QuavoFen.IQL.Display.Viewer.mcAutoZoomMode.mcAutoZoomFill
+            SetImageToDisplay(image)
         End Sub
 
         Public ReadOnly Property Data As Object Implements IMcDocument.Data
@@ -273,7 +273,7 @@ Public Class MainWindow
         End Property
 
         Public Function GetImage(ByVal parms As Dictionary(Of String, Object)) As Image Implements IMcDocumentView.GetImage
-            Return Image
+            Return _image.Bitmap
         End Function
 
         Public Sub OnActivate(ByVal oldActive As IMcDocumentView, ByVal newActive As IMcDocumentView) Implements IMcDocumentView.OnActivate

@@ -694,6 +694,9 @@ Namespace QuavoFen.IQL.Engine
             End If
             Return f.CreateRegionAccess(Nothing, Math.Max(-1, channel), l, t, r, b, mode)
         End Function
+
+        ''' <summary>The graphic overlays made on the image: the views that show the image show them too.</summary>
+        Public ReadOnly Property GraphOverlays As New List(Of QuavoFen.IQL.Display.Overlays.McGraphOverlay)
     End Class
 
 End Namespace

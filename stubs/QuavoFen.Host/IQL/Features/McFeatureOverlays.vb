@@ -8,7 +8,18 @@ Namespace QuavoFen.IQL.Features
             If Not Contains(overlay) Then MyBase.Add(overlay)
         End Sub
 
+        ''' <summary>The overlay whose drawing tools make the container's features.</summary>
         Public Property MasterGraphOverlay As QuavoFen.IQL.Display.Overlays.McGraphOverlay
+            Get
+                Return _master
+            End Get
+            Set(ByVal value As QuavoFen.IQL.Display.Overlays.McGraphOverlay)
+                If _master IsNot Nothing Then _master.FeatureContainers.Remove(Owner)
+                _master = value
+                If value IsNot Nothing AndAlso Owner IsNot Nothing AndAlso Not value.FeatureContainers.Contains(Owner) Then value.FeatureContainers.Add(Owner)
+            End Set
+        End Property
+        Private _master As QuavoFen.IQL.Display.Overlays.McGraphOverlay
 
         Private ReadOnly _templateIds As New Dictionary(Of Boolean, Integer)
 

@@ -460,6 +460,19 @@ Namespace QuavoFen.IQL.Features
 
         ''' <summary>The indexes of the features the last filter left out (RemoveFeature() removes them).</summary>
         Friend ReadOnly Filtered As New List(Of Integer)
+
+        ''' <summary>The points of a feature that an object drawn on the master overlay makes (Nothing: not a feature of this kind).</summary>
+        Protected Friend Overridable Function DrawnPoints(ByVal o As QuavoFen.IQL.Display.Overlays.McGraphObj) As List(Of PointF)
+            Return Nothing
+        End Function
+
+        ''' <summary>An object a drawing tool made on the master overlay: a feature of this kind is added from it, shown by it.</summary>
+        Friend Sub TakeDrawnObject(ByVal ov As QuavoFen.IQL.Display.Overlays.McGraphOverlay, ByVal o As QuavoFen.IQL.Display.Overlays.McGraphObj)
+            Dim pts As List(Of PointF) = DrawnPoints(o)
+            If pts Is Nothing Then Return
+            SetFeaturePoints(Count, pts)
+            _shown(Tuple.Create(ov, _ids(Count - 1))) = o
+        End Sub
     End Class
 
 End Namespace

@@ -28,5 +28,16 @@ Namespace QuavoFen.IQL.Features
         Private Sub SetFeaturePoints2(ByVal index As Integer, ByVal points As Object) Implements IMcLines.SetFeaturePoints
             SetFeaturePoints(index, points)
         End Sub
+
+        ''' <summary>An open polyline drawn gives a line feature of its points (a dragged line: from its first to its last handle).</summary>
+        Protected Friend Overrides Function DrawnPoints(ByVal o As QuavoFen.IQL.Display.Overlays.McGraphObj) As List(Of PointF)
+            Dim p As QuavoFen.IQL.Display.Overlays.McGraphObjPoly = TryCast(o, QuavoFen.IQL.Display.Overlays.McGraphObjPoly)
+            If p Is Nothing OrElse p.Closed Then Return Nothing
+            If p.Points.Count < 2 Then
+                p.Points.Clear()
+                p.Points.AddRange({p.Near, p.Far})
+            End If
+            Return New List(Of PointF)(p.Points)
+        End Function
     End Class
 End Namespace

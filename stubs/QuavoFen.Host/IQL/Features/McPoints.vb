@@ -64,5 +64,13 @@ Namespace QuavoFen.IQL.Features
                                            End Function)
             End Get
         End Property
+
+        ''' <summary>A point object drawn gives a point feature at its centre.</summary>
+        Protected Friend Overrides Function DrawnPoints(ByVal o As QuavoFen.IQL.Display.Overlays.McGraphObj) As List(Of PointF)
+            If Not TypeOf o Is QuavoFen.IQL.Display.Overlays.McGraphObjPoint Then Return Nothing
+            Dim x, y As Single
+            o.GetCenter(x, y)
+            Return New List(Of PointF) From {New PointF(x, y)}
+        End Function
     End Class
 End Namespace

@@ -171,5 +171,24 @@ Namespace QuavoFen.IQL.Features
                 Return res
             End Get
         End Property
+
+        ''' <summary>A closed polygon, rectangle, ellipse or circle drawn gives a region of its outline.</summary>
+        Protected Friend Overrides Function DrawnPoints(ByVal o As QuavoFen.IQL.Display.Overlays.McGraphObj) As List(Of PointF)
+            Dim r As RectangleF = o.Bounds
+            If TypeOf o Is QuavoFen.IQL.Display.Overlays.McGraphObjPoly Then
+                Dim p As QuavoFen.IQL.Display.Overlays.McGraphObjPoly = CType(o, QuavoFen.IQL.Display.Overlays.McGraphObjPoly)
+                Return If(p.Closed AndAlso p.Points.Count >= 3, New List(Of PointF)(p.Points), Nothing)
+            ElseIf TypeOf o Is QuavoFen.IQL.Display.Overlays.McGraphObjEllipse Then
+                Dim pts As New List(Of PointF)
+                For i As Integer = 0 To 63
+                    Dim t As Double = 2 * Math.PI * i / 64
+                    pts.Add(New PointF(CSng(r.X + r.Width / 2 * (1 + Math.Cos(t))), CSng(r.Y + r.Height / 2 * (1 + Math.Sin(t)))))
+                Next
+                Return pts
+            ElseIf o.GetType() Is GetType(QuavoFen.IQL.Display.Overlays.McGraphObjRect) Then
+                Return New List(Of PointF) From {New PointF(r.Left, r.Top), New PointF(r.Right, r.Top), New PointF(r.Right, r.Bottom), New PointF(r.Left, r.Bottom)}
+            End If
+            Return Nothing
+        End Function
     End Class
 End Namespace

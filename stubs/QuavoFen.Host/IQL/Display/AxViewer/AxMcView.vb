@@ -96,7 +96,7 @@ Namespace QuavoFen.IQL.Display.AxViewer
                 End Using
             End If
             e.Graphics.ScaleTransform(CSng(_mag), CSng(_mag))
-            For Each ov As McGraphOverlay In Overlays
+            For Each ov As McGraphOverlay In ShownOverlays()
                 ov.Draw(e.Graphics)
             Next
         End Sub
@@ -116,8 +116,9 @@ Namespace QuavoFen.IQL.Display.AxViewer
             MyBase.OnMouseDown(e)
             Focus()
             RaiseEvent MouseDownEvent(Me, New _IMcViewEvents_MouseDownEvent With {.lMouseButton = ButtonCode(e.Button), .lMouseX = e.X, .lMouseY = e.Y})
+            RaiseViewMouse(0, ButtonCode(e.Button), 0, e.X, e.Y, False)
             Dim p As SINGLEPOINT = ToImage(e)
-            For Each ov As McGraphOverlay In Overlays
+            For Each ov As McGraphOverlay In ShownOverlays()
                 ov.MouseDown(p.x, p.y)
             Next
         End Sub
@@ -125,9 +126,10 @@ Namespace QuavoFen.IQL.Display.AxViewer
         Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
             MyBase.OnMouseMove(e)
             RaiseEvent MouseMoveEvent(Me, New _IMcViewEvents_MouseMoveEvent With {.lMouseButton = ButtonCode(e.Button), .lMouseX = e.X, .lMouseY = e.Y})
+            RaiseViewMouse(1, ButtonCode(e.Button), 0, e.X, e.Y, False)
             If e.Button = MouseButtons.None Then Return
             Dim p As SINGLEPOINT = ToImage(e)
-            For Each ov As McGraphOverlay In Overlays
+            For Each ov As McGraphOverlay In ShownOverlays()
                 ov.MouseMove(p.x, p.y)
             Next
         End Sub
@@ -136,16 +138,17 @@ Namespace QuavoFen.IQL.Display.AxViewer
             MyBase.OnMouseUp(e)
             RaiseEvent MouseUpEvent(Me, New _IMcViewEvents_MouseUpEvent(ButtonCode(e.Button), 0, e.X, e.Y, False))
             Dim p As SINGLEPOINT = ToImage(e)
-            For Each ov As McGraphOverlay In Overlays
+            For Each ov As McGraphOverlay In ShownOverlays()
                 ov.MouseUp(p.x, p.y)
             Next
+            RaiseViewMouse(2, ButtonCode(e.Button), 0, e.X, e.Y, False)
         End Sub
 
         Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
             MyBase.OnKeyDown(e)
             RaiseEvent KeyDownEvent(Me, New _IMcViewEvents_KeyDownEvent With {.lKeyCode = e.KeyCode, .lShift = CInt(e.Modifiers) >> 16})
             If e.KeyCode = Keys.Delete Then
-                For Each ov As McGraphOverlay In Overlays
+                For Each ov As McGraphOverlay In ShownOverlays()
                     ov.DeleteSelected()
                 Next
             End If
@@ -164,5 +167,12 @@ Namespace QuavoFen.IQL.Display.AxViewer
         Public Sub SetPanScroll(ByVal x As Single, ByVal y As Single)
             SetPanScroll(Point.Empty, New Point(CInt(x * _mag), CInt(y * _mag)))
         End Sub
+
+        ''' <summary>The overlays the view shows: its own and those made on the image it displays.</summary>
+        Public Function ShownOverlays() As List(Of McGraphOverlay)
+            Dim all As New List(Of McGraphOverlay)(Overlays)
+            If Display.Image IsNot Nothing Then all.AddRange(Display.Image.GraphOverlays.Where(Function(o) o.Visible AndAlso Not all.Contains(o)))
+            Return all
+        End Function
     End Class
 End Namespace

@@ -26,6 +26,7 @@ Namespace QuavoFen.IQL.Display.Overlays
             Me.Name = name
             Me.Image = image
             Views = New McOverlayViews(Me)
+            If image IsNot Nothing Then image.GraphOverlays.Add(Me)
         End Sub
 
         Public Property Name As String
@@ -198,7 +199,7 @@ Namespace QuavoFen.IQL.Display.Overlays
             o.CopyLookFrom(Template(_toolObjectClass, _toolTemplate))
             o.SetHandle(mcHandleNumber.mcHandleNearCorner, Math.Min(x0, x1), Math.Min(y0, y1), False, False)
             o.SetHandle(mcHandleNumber.mcHandleFarCorner, Math.Max(x0, x1), Math.Max(y0, y1), False, False)
-            RaiseEvent ObjectCreated(Me, o)
+            RaiseCreated(o)
             Return o
         End Function
 
@@ -212,7 +213,7 @@ Namespace QuavoFen.IQL.Display.Overlays
             o.Near = near
             o.Far = far
             o.NotifyCreationComplete()
-            RaiseEvent ObjectCreated(Me, o)
+            RaiseCreated(o)
             Return o
         End Function
 
@@ -377,7 +378,7 @@ Namespace QuavoFen.IQL.Display.Overlays
                 Case -1
                     o.SetHandle(5, x, y)
                     o.NotifyCreationComplete()
-                    RaiseEvent ObjectCreated(Me, o)
+                    RaiseCreated(o)
                 Case 0
                     If _dragged Then RaiseEvent ObjectMoved(Me, o)
                 Case Else
@@ -453,5 +454,16 @@ Namespace QuavoFen.IQL.Display.Overlays
             _picker = If(toolName = GetType(McZoomedPickerTool).FullName, New McZoomedPickerTool(), Nothing)
             Return _picker
         End Function
+
+        ''' <summary>The feature containers whose master overlay this is: they take the objects drawn on it.</summary>
+        Friend ReadOnly FeatureContainers As New List(Of QuavoFen.IQL.Features.McFeatures)
+
+        ''' <summary>A drawn object is complete: the feature containers take it, then ObjectCreated tells of it.</summary>
+        Private Sub RaiseCreated(ByVal o As McGraphObj)
+            For Each c As QuavoFen.IQL.Features.McFeatures In FeatureContainers.ToList()
+                c.TakeDrawnObject(Me, o)
+            Next
+            RaiseEvent ObjectCreated(Me, o)
+        End Sub
     End Class
 End Namespace
