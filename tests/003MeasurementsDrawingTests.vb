@@ -53,9 +53,9 @@ Public Class MeasurementsDrawingTests
     End Sub
 
     ''' <summary>The points of a measurement's feature in its container.</summary>
-    Private Function PointsOf(ByVal sf As McMMSubFeature, ByVal kind As McMeasurements.enumMMFeatures) As PointF()
+    Private Function PointsOf(ByVal sf As McMMSubFeature, Optional ByVal kind As McMeasurements.enumMMFeatures = 0) As PointF()
         Dim pts As Object = Nothing
-        Md().FeatureContainers(kind).GetFeaturePoints(sf.FeatureIndex, pts)
+        sf.GetFeatures().GetFeaturePoints(sf.FeatureIndex, pts)
         Return CType(pts, QuavoFen.IQL.ObjectManager.SINGLEPOINT()).Select(Function(p) New PointF(p.x, p.y)).ToArray()
     End Function
 
@@ -73,5 +73,105 @@ Public Class MeasurementsDrawingTests
         Dim sf As McMMSubFeature = Md().SubFeature(0)
         Assert.Equal(McMeasurements.enumMMTypes.mmttLine, sf.Parent.FeatureType)
         Assert.Equal({New PointF(10, 10), New PointF(40, 50)}, PointsOf(sf, McMeasurements.enumMMFeatures.mmfLines))
+    End Sub
+
+    ''' <summary>Runs the registered Add command for a measurement of a type through points (as a recorded script does).</summary>
+    Private Function Add(ByVal type As McMeasurements.enumMMSTypes, ByVal ParamArray pts As PointF()) As McMMSubFeature
+        Dim cmd As AddCommand = CType(_app.Commands("Measure.Measurements.Add").Instantiate(), AddCommand)
+        cmd.Interactive = False
+        cmd.MeasurementType = type
+        cmd.Points = pts.ToList()
+        cmd.Execute()
+        Assert.True(Md().SubFeature(Md().SubFeatures.Count - 1) IsNot Nothing, Md().Count & " " & Md().SubFeatures.Count & " " & String.Join(";", _app.Errors))
+        Return Md().SubFeature(Md().SubFeatures.Count - 1)
+    End Function
+
+    ' Job 3: a script names a measurement (DefineVariable) and moves its points (Modify).
+    <Fact>
+    Public Sub ScriptDefinesAndModifiesAMeasurement()
+        OpenImage()
+        Dim sf As McMMSubFeature = Add(McMeasurements.enumMMSTypes.mmtsLine, New PointF(10, 10), New PointF(40, 50))
+        Dim def As DefineVariableCommand = CType(_app.Commands("Measure.Measurements.DefineVariable").Instantiate(), DefineVariableCommand)
+        def.Input.Value = sf.Name
+        def.Execute()
+        Assert.Same(sf, def.Output.Value)
+        Dim modify As ModifyFeatureCommand = CType(_app.Commands("Measure.Measurements.Modify").Instantiate(), ModifyFeatureCommand)
+        modify.Interactive = False
+        modify.Input2.Value = sf
+        modify.FeatureName = sf.Name
+        modify.Points = New List(Of PointF) From {New PointF(20, 20), New PointF(60, 20)}
+        modify.Execute()
+        Assert.Equal(1, Md().Count)
+        Assert.Equal({New PointF(20, 20), New PointF(60, 20)}, PointsOf(sf, McMeasurements.enumMMFeatures.mmfLines))
+    End Sub
+
+    ' Job 4: the distance between the centres of two selected rectangles, as the Derived ribbon button runs it.
+    <Fact(Skip:="in progress")>
+    Public Sub DerivedDistanceBetweenTwoSelectedRegions()
+        OpenImage()
+        Add(McMeasurements.enumMMSTypes.mmtsRectangle, New PointF(10, 10), New PointF(30, 30), New PointF(0, 0))
+        Add(McMeasurements.enumMMSTypes.mmtsRectangle, New PointF(50, 40), New PointF(80, 60), New PointF(0, 0))
+        _app.Commands("Measure.Measurements.SelectAll").Execute()
+        Dim cmd As AddDerivedMeasurementCommand = CType(_app.Commands("Measure.Measurements.Derived.DistBetweenCenters").Instantiate(), AddDerivedMeasurementCommand)
+        cmd.Execute()
+        Assert.True(_app.Errors.Count = 0, String.Join(";", _app.Errors))
+        Assert.Equal(3, Md().Count)
+        Dim dist As McMMFeature = Md().Item(2)
+        Assert.Equal(McMeasurements.enumMMTypes.mmttCenterDistance, dist.FeatureType)
+        Assert.Equal({New PointF(20, 20), New PointF(65, 50)}, PointsOf(dist.SubFeature(0, False)))
+    End Sub
+
+    ' Job 5: select all, hide the selection and show it again, then delete the selection.
+    <Fact>
+    Public Sub SelectHideShowAndDeleteSelected()
+        OpenImage()
+        Dim a As McMMSubFeature = Add(McMeasurements.enumMMSTypes.mmtsLine, New PointF(10, 10), New PointF(60, 10))
+        Dim b As McMMSubFeature = Add(McMeasurements.enumMMSTypes.mmtsLine, New PointF(10, 20), New PointF(60, 70))
+        _app.Commands("Measure.Measurements.SelectAll").Execute()
+        Assert.True(a.Selected AndAlso b.Selected)
+        _app.Commands("Measure.Measurements.HideSelected").Execute()
+        Assert.False(a.Show OrElse b.Show)
+        _app.Commands("Measure.Measurements.ShowAll").Execute()
+        Assert.True(a.Show AndAlso b.Show)
+        _app.Commands("Measure.Measurements.SelectAll").Execute()
+        _app.Commands("Measure.Measurements.Delete").Execute()
+        Assert.True(_app.Errors.Count = 0, String.Join(";", _app.Errors))
+        Assert.Equal(0, Md().Count)
+    End Sub
+
+    ' Job 6: two selected rectangles grow (larger regions), then merge into one.
+    <Fact(Skip:="in progress")>
+    Public Sub GrowAndMergeSelectedRegions()
+        OpenImage()
+        Add(McMeasurements.enumMMSTypes.mmtsRectangle, New PointF(10, 10), New PointF(30, 30), New PointF(0, 0))
+        Add(McMeasurements.enumMMSTypes.mmtsRectangle, New PointF(25, 10), New PointF(45, 30), New PointF(0, 0))
+        _app.Commands("Measure.Measurements.SelectAll").Execute()
+        _app.Commands("Measure.Measurements.Grow").Execute()
+        Assert.True(_app.Errors.Count = 0, String.Join(";", _app.Errors))
+        Dim pts As PointF() = PointsOf(Md().SubFeature(0), McMeasurements.enumMMFeatures.mmfRegions)
+        Assert.True(pts.Min(Function(p) p.X) < 10 AndAlso pts.Max(Function(p) p.X) > 30, String.Join(" ", pts))
+        _app.Commands("Measure.Measurements.SelectAll").Execute()
+        _app.Commands("Measure.Measurements.Merge").Execute()
+        Assert.Equal(1, Md().Count)
+    End Sub
+
+    ' Job 7: a line added with snapping to the image moves its ends onto the square's edges (between its pixels and the background); Auto Adjust keeps them there.
+    <Fact>
+    Public Sub SnappedLineEndsMoveToTheEdges()
+        OpenImage()
+        Dim cmd As AddCommand = CType(_app.Commands("Measure.Measurements.Add").Instantiate(), AddCommand)
+        cmd.Interactive = False
+        cmd.MeasurementType = McMeasurements.enumMMSTypes.mmtsLine
+        cmd.Points = New List(Of PointF) From {New PointF(7, 20), New PointF(33, 20)}
+        cmd.SnapFeature = True
+        cmd.SnapOptions.SnapToImage = McMMOptions.mcmmSnapMethods.mcmmSnapLineEnds
+        cmd.SnapOptions.SnapRadius = 5
+        cmd.Execute()
+        Dim sf As McMMSubFeature = Md().SubFeature(0)
+        Dim pts As PointF() = PointsOf(sf, McMeasurements.enumMMFeatures.mmfLines)
+        Assert.True(_app.Errors.Count = 0, String.Join(";", _app.Errors))
+        Assert.Equal({New PointF(9.5, 20), New PointF(29.5, 20)}, pts)
+        _app.Commands("Measure.Measurements.AutoAdjust").Execute()
+        Assert.Equal(pts, PointsOf(sf, McMeasurements.enumMMFeatures.mmfLines))
     End Sub
 End Class

@@ -249,16 +249,12 @@ Imports QuavoFen.Commands.Overlays
 
     ''' <summary>
     ''' The number of subfeatures, counted as SubFeature indexes them: with IgnoreHidden only the
-    ''' non-hidden ones, with OnlyVisible only the shown ones.
+    ''' non-hidden ones, with OnlyVisible only the shown ones; ListOfSubFeatures then gives them.
     ''' </summary>
     Public ReadOnly Property SubFeatureCount(Optional ByVal IgnoreHidden As Boolean = True, Optional ByVal OnlyVisible As Boolean = False) As Integer
         Get
-            If m_LargeBlob Then Return m_SubFeatures.Count
-            Dim n As Integer = 0
-            For Each sf As McMMSubFeature In m_SubFeatures
-                If (Not IgnoreHidden OrElse Not sf.Hidden) AndAlso (Not OnlyVisible OrElse sf.Show) Then n += 1
-            Next
-            Return n
+            ' Counted as Rows counts them, which also lists them for ListOfSubFeatures.
+            Return Rows(IgnoreHidden, OnlyVisible)
         End Get
     End Property
 

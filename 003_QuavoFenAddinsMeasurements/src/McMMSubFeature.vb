@@ -48,7 +48,7 @@ Public Class McMMSubFeature
         mcmmsfCustom1 = 32
         mcmmsfCustom2 = 64
         mcmmsfArea = mcmmsfRegion
-        mcmmsfPolygon = mcmmsfRegion
+        mcmmsfPolygon = 512
         mcmmsfTriangle = 128
         mcmmsfOvalEx = 256
         mcmmsfBlob = mcmmsfRegion

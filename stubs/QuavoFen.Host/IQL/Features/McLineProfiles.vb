@@ -23,7 +23,7 @@ Namespace QuavoFen.IQL.Features
             End Get
         End Property
 
-        ''' <summary>The samples along a line (grey values of the image's active frame) and their positions.</summary>
+        ''' <summary>The samples along a line (grey values of the image's active frame, between pixel centres weighted from the nearest pixels) and their positions.</summary>
         Friend Function Sample(ByVal index As Integer, ByRef positions As List(Of System.Drawing.PointF)) As Double()
             positions = New List(Of System.Drawing.PointF)
             Dim img As QuavoFen.IQL.Engine.McImage = Lines.Image
@@ -43,12 +43,21 @@ Namespace QuavoFen.IQL.Features
                 positions.Add(New System.Drawing.PointF(CSng(x), CSng(y)))
                 Dim sum As Double = 0, cnt As Integer = 0
                 For k As Integer = -half To half
-                    Dim px As Integer = CInt(Math.Round(x + k * nx)), py As Integer = CInt(Math.Round(y + k * ny))
-                    If px >= 0 AndAlso py >= 0 AndAlso px < img.Width AndAlso py < img.Height Then sum += gray(py * img.Width + px) : cnt += 1
+                    Dim v As Double = Bilinear(gray, img.Width, img.Height, x + k * nx, y + k * ny)
+                    If Not Double.IsNaN(v) Then sum += v : cnt += 1
                 Next
                 res(i) = If(cnt = 0, 0, sum / cnt)
             Next
             Return res
+        End Function
+
+        ''' <summary>The grey level at a point between pixel centres (weighted from the four nearest pixels); NaN outside the image.</summary>
+        Private Shared Function Bilinear(ByVal gray As Single(), ByVal w As Integer, ByVal h As Integer, ByVal x As Double, ByVal y As Double) As Double
+            If x < 0 OrElse y < 0 OrElse x > w - 1 OrElse y > h - 1 Then Return Double.NaN
+            Dim x0 As Integer = Math.Min(CInt(Math.Floor(x)), w - 1), y0 As Integer = Math.Min(CInt(Math.Floor(y)), h - 1)
+            Dim x1 As Integer = Math.Min(x0 + 1, w - 1), y1 As Integer = Math.Min(y0 + 1, h - 1)
+            Dim fx As Double = x - x0, fy As Double = y - y0
+            Return (gray(y0 * w + x0) * (1 - fx) + gray(y0 * w + x1) * fx) * (1 - fy) + (gray(y1 * w + x0) * (1 - fx) + gray(y1 * w + x1) * fx) * fy
         End Function
     End Class
 End Namespace

@@ -24,7 +24,7 @@ Namespace QuavoFen.IQL.Features
             End Get
         End Property
 
-        ''' <summary>The intensity range {low, high}; an index 0 or 1 reads or writes one end.</summary>
+        ''' <summary>The intensity range {low, high} (or a DOUBLERANGE); an index 0 or 1 reads or writes one end.</summary>
         Public Property IntensityRange(Optional ByVal index As Integer = -1) As Object Implements IMcThreshold.IntensityRange
             Get
                 If index >= 0 Then Return _range(index)
@@ -33,6 +33,9 @@ Namespace QuavoFen.IQL.Features
             Set(ByVal value As Object)
                 If index >= 0 Then
                     _range(index) = CDbl(value)
+                ElseIf TypeOf value Is QuavoFen.IQL.ObjectManager.DOUBLERANGE Then
+                    Dim r As QuavoFen.IQL.ObjectManager.DOUBLERANGE = CType(value, QuavoFen.IQL.ObjectManager.DOUBLERANGE)
+                    _range = New Double() {r.start, r.end}
                 Else
                     Dim v As Double() = CType(value, IEnumerable).Cast(Of Object)().Select(Function(x) CDbl(x)).ToArray()
                     _range = New Double() {v(0), v(v.Length - 1)}
