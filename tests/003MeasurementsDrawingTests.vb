@@ -63,9 +63,9 @@ Public Class MeasurementsDrawingTests
         GetType(Control).GetMethod(what, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(v, {New MouseEventArgs(b, 1, p.X, p.Y, 0)})
     End Sub
 
-    ' Job 2: the line tool chosen by name, dragged on the image window, adds a line measurement.
+    ' Job 2: the line and rectangle tools chosen by name, dragged on the image window, add a line and a rectangle.
     <Fact>
-    Public Sub LineToolDrawsALine()
+    Public Sub LineAndRectangleToolsDrawOnTheImage()
         OpenImage()
         _app.Commands("Measure.Measurements.Tools.Line").Execute()
         Drag(New Point(10, 10), New Point(30, 30), New Point(40, 50))
@@ -73,6 +73,12 @@ Public Class MeasurementsDrawingTests
         Dim sf As McMMSubFeature = Md().SubFeature(0)
         Assert.Equal(McMeasurements.enumMMTypes.mmttLine, sf.Parent.FeatureType)
         Assert.Equal({New PointF(10, 10), New PointF(40, 50)}, PointsOf(sf, McMeasurements.enumMMFeatures.mmfLines))
+        _app.Commands("Measure.Measurements.Tools.Rectangle").Execute()
+        Drag(New Point(50, 40), New Point(80, 60))
+        Assert.Equal(2, Md().Count)
+        Dim r As McMMSubFeature = Md().SubFeature(1)
+        Assert.Equal(McMeasurements.enumMMTypes.mmttRectangle, r.Parent.FeatureType)
+        Assert.Equal({New PointF(50, 40), New PointF(80, 40), New PointF(80, 60), New PointF(50, 60)}, PointsOf(r))
     End Sub
 
     ''' <summary>Runs the registered Add command for a measurement of a type through points (as a recorded script does).</summary>
@@ -106,7 +112,7 @@ Public Class MeasurementsDrawingTests
     End Sub
 
     ' Job 4: the distance between the centres of two selected rectangles, as the Derived ribbon button runs it.
-    <Fact(Skip:="in progress")>
+    <Fact(Skip:="the derived centre distance is not added yet (CreateDerived gives no key on the stand-in's features)")>
     Public Sub DerivedDistanceBetweenTwoSelectedRegions()
         OpenImage()
         Add(McMeasurements.enumMMSTypes.mmtsRectangle, New PointF(10, 10), New PointF(30, 30), New PointF(0, 0))
@@ -140,7 +146,7 @@ Public Class MeasurementsDrawingTests
     End Sub
 
     ' Job 6: two selected rectangles grow (larger regions), then merge into one.
-    <Fact(Skip:="in progress")>
+    <Fact(Skip:="growing leaves no regions yet (the distance-map threshold of GrowOrShrinkRegions finds none on the stand-in)")>
     Public Sub GrowAndMergeSelectedRegions()
         OpenImage()
         Add(McMeasurements.enumMMSTypes.mmtsRectangle, New PointF(10, 10), New PointF(30, 30), New PointF(0, 0))
