@@ -53,14 +53,14 @@ Public Class MeasurementsDrawingTests
     End Sub
 
     ''' <summary>The points of a measurement's feature in its container.</summary>
-    Private Function PointsOf(ByVal sf As McMMSubFeature, Optional ByVal kind As McMeasurements.enumMMFeatures = 0) As PointF()
+    Private Function PointsOf(ByVal sf As McMMSubFeature) As PointF()
         Dim pts As Object = Nothing
         sf.GetFeatures().GetFeaturePoints(sf.FeatureIndex, pts)
         Return CType(pts, QuavoFen.IQL.ObjectManager.SINGLEPOINT()).Select(Function(p) New PointF(p.x, p.y)).ToArray()
     End Function
 
-    Private Shared Sub Mouse(ByVal v As Control, ByVal what As String, ByVal p As Point, ByVal b As MouseButtons)
-        GetType(Control).GetMethod(what, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(v, {New MouseEventArgs(b, 1, p.X, p.Y, 0)})
+    Private Shared Sub Mouse(ByVal v As Control, ByVal what As String, ByVal p As Point, ByVal b As MouseButtons, Optional ByVal clicks As Integer = 1)
+        GetType(Control).GetMethod(what, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(v, {New MouseEventArgs(b, clicks, p.X, p.Y, 0)})
     End Sub
 
     ' Job 2: the line and rectangle tools chosen by name, dragged on the image window, add a line and a rectangle.
@@ -72,13 +72,34 @@ Public Class MeasurementsDrawingTests
         Assert.Equal(1, Md().Count)
         Dim sf As McMMSubFeature = Md().SubFeature(0)
         Assert.Equal(McMeasurements.enumMMTypes.mmttLine, sf.Parent.FeatureType)
-        Assert.Equal({New PointF(10, 10), New PointF(40, 50)}, PointsOf(sf, McMeasurements.enumMMFeatures.mmfLines))
+        Assert.Equal({New PointF(10, 10), New PointF(40, 50)}, PointsOf(sf))
         _app.Commands("Measure.Measurements.Tools.Rectangle").Execute()
         Drag(New Point(50, 40), New Point(80, 60))
         Assert.Equal(2, Md().Count)
         Dim r As McMMSubFeature = Md().SubFeature(1)
         Assert.Equal(McMeasurements.enumMMTypes.mmttRectangle, r.Parent.FeatureType)
         Assert.Equal({New PointF(50, 40), New PointF(80, 40), New PointF(80, 60), New PointF(50, 60)}, PointsOf(r))
+    End Sub
+
+    ' Job 2: the polygon tool adds a corner with each click on the image window and ends with a double click.
+    <Fact>
+    Public Sub PolygonToolDrawsClickByClick()
+        OpenImage()
+        _app.Commands("Measure.Measurements.Tools.Polygon").Execute()
+        Dim v As AxMcView = View()
+        For Each p As Point In {New Point(10, 10), New Point(40, 10), New Point(40, 40)}
+            Mouse(v, "OnMouseDown", p, MouseButtons.Left)
+            Mouse(v, "OnMouseUp", p, MouseButtons.Left)
+        Next
+        Mouse(v, "OnMouseDown", New Point(10, 40), MouseButtons.Left)
+        Mouse(v, "OnMouseUp", New Point(10, 40), MouseButtons.Left)
+        Mouse(v, "OnMouseDown", New Point(10, 40), MouseButtons.Left, 2)
+        Mouse(v, "OnMouseDoubleClick", New Point(10, 40), MouseButtons.Left, 2)
+        Mouse(v, "OnMouseUp", New Point(10, 40), MouseButtons.Left)
+        Assert.Equal(1, Md().Count)
+        Dim sf As McMMSubFeature = Md().SubFeature(0)
+        Assert.Equal(McMeasurements.enumMMTypes.mmttPolygon, sf.Parent.FeatureType)
+        Assert.Equal({New PointF(10, 10), New PointF(40, 10), New PointF(40, 40), New PointF(10, 40)}, PointsOf(sf))
     End Sub
 
     ''' <summary>Runs the registered Add command for a measurement of a type through points (as a recorded script does).</summary>
@@ -88,7 +109,6 @@ Public Class MeasurementsDrawingTests
         cmd.MeasurementType = type
         cmd.Points = pts.ToList()
         cmd.Execute()
-        Assert.True(Md().SubFeature(Md().SubFeatures.Count - 1) IsNot Nothing, Md().Count & " " & Md().SubFeatures.Count & " " & String.Join(";", _app.Errors))
         Return Md().SubFeature(Md().SubFeatures.Count - 1)
     End Function
 
@@ -108,23 +128,22 @@ Public Class MeasurementsDrawingTests
         modify.Points = New List(Of PointF) From {New PointF(20, 20), New PointF(60, 20)}
         modify.Execute()
         Assert.Equal(1, Md().Count)
-        Assert.Equal({New PointF(20, 20), New PointF(60, 20)}, PointsOf(sf, McMeasurements.enumMMFeatures.mmfLines))
+        Assert.Equal({New PointF(20, 20), New PointF(60, 20)}, PointsOf(sf))
     End Sub
 
     ' Job 4: the distance between the centres of two selected rectangles, as the Derived ribbon button runs it.
-    <Fact(Skip:="the derived centre distance is not added yet (CreateDerived gives no key on the stand-in's features)")>
+    <Fact(Skip:="the derived feature gets no sub-feature yet: its geometry comes from the host's pick-points tool (McOvrMgr.McPickPointsTool), which has no stand-in")>
     Public Sub DerivedDistanceBetweenTwoSelectedRegions()
         OpenImage()
         Add(McMeasurements.enumMMSTypes.mmtsRectangle, New PointF(10, 10), New PointF(30, 30), New PointF(0, 0))
         Add(McMeasurements.enumMMSTypes.mmtsRectangle, New PointF(50, 40), New PointF(80, 60), New PointF(0, 0))
         _app.Commands("Measure.Measurements.SelectAll").Execute()
-        Dim cmd As AddDerivedMeasurementCommand = CType(_app.Commands("Measure.Measurements.Derived.DistBetweenCenters").Instantiate(), AddDerivedMeasurementCommand)
-        cmd.Execute()
+        _app.Commands("Measure.Measurements.Derived.DistBetweenCenters").Execute()
         Assert.True(_app.Errors.Count = 0, String.Join(";", _app.Errors))
         Assert.Equal(3, Md().Count)
         Dim dist As McMMFeature = Md().Item(2)
         Assert.Equal(McMeasurements.enumMMTypes.mmttCenterDistance, dist.FeatureType)
-        Assert.Equal({New PointF(20, 20), New PointF(65, 50)}, PointsOf(dist.SubFeature(0, False)))
+        Assert.Equal({New PointF(20, 20), New PointF(65, 50)}, PointsOf(dist.MainSubFeature))
     End Sub
 
     ' Job 5: select all, hide the selection and show it again, then delete the selection.
@@ -154,7 +173,7 @@ Public Class MeasurementsDrawingTests
         _app.Commands("Measure.Measurements.SelectAll").Execute()
         _app.Commands("Measure.Measurements.Grow").Execute()
         Assert.True(_app.Errors.Count = 0, String.Join(";", _app.Errors))
-        Dim pts As PointF() = PointsOf(Md().SubFeature(0), McMeasurements.enumMMFeatures.mmfRegions)
+        Dim pts As PointF() = PointsOf(Md().SubFeature(0))
         Assert.True(pts.Min(Function(p) p.X) < 10 AndAlso pts.Max(Function(p) p.X) > 30, String.Join(" ", pts))
         _app.Commands("Measure.Measurements.SelectAll").Execute()
         _app.Commands("Measure.Measurements.Merge").Execute()
@@ -174,10 +193,10 @@ Public Class MeasurementsDrawingTests
         cmd.SnapOptions.SnapRadius = 5
         cmd.Execute()
         Dim sf As McMMSubFeature = Md().SubFeature(0)
-        Dim pts As PointF() = PointsOf(sf, McMeasurements.enumMMFeatures.mmfLines)
+        Dim pts As PointF() = PointsOf(sf)
         Assert.True(_app.Errors.Count = 0, String.Join(";", _app.Errors))
         Assert.Equal({New PointF(9.5, 20), New PointF(29.5, 20)}, pts)
         _app.Commands("Measure.Measurements.AutoAdjust").Execute()
-        Assert.Equal(pts, PointsOf(sf, McMeasurements.enumMMFeatures.mmfLines))
+        Assert.Equal(pts, PointsOf(sf))
     End Sub
 End Class

@@ -174,5 +174,13 @@ Namespace QuavoFen.IQL.Display.AxViewer
             If Display.Image IsNot Nothing Then all.AddRange(Display.Image.GraphOverlays.Where(Function(o) o.Visible AndAlso Not all.Contains(o)))
             Return all
         End Function
+
+        Protected Overrides Sub OnMouseDoubleClick(ByVal e As MouseEventArgs)
+            MyBase.OnMouseDoubleClick(e)
+            Dim p As SINGLEPOINT = ToImage(e)
+            For Each ov As McGraphOverlay In ShownOverlays()
+                ov.DoubleClick(p.x, p.y)
+            Next
+        End Sub
     End Class
 End Namespace

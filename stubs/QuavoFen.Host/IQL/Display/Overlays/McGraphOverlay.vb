@@ -1,6 +1,6 @@
 ' Stand-in for the display's graphic overlay of an image: a named list of the graphic objects
 ' drawn over the image in its views, with the select tool (click selects, drag moves, handle drag resizes, Delete removes)
-' and drawing tools (drag draws a new object); each step raises the overlay's events.
+' and drawing tools (drag draws a new object; the polygon tool adds a corner a click and ends with a double click); each step raises the overlay's events.
 Imports System.Drawing
 Imports QuavoFen.IQL.Engine
 
@@ -322,6 +322,17 @@ Namespace QuavoFen.IQL.Display.Overlays
             End If
             _dragged = False
             _dragFrom = New PointF(x, y)
+            If Tool <> "McGraphToolSelect" AndAlso ToolClass = "McGraphObjPoly" Then
+                ' The polygon tool: each press adds a corner (a double click ends the object).
+                If _poly Is Nothing Then
+                    _poly = CType(Add(ToolClass), McGraphObjPoly)
+                    _poly.Closed = CType(Template(ToolClass), McGraphObjPoly).Closed
+                End If
+                If _poly.Points.Count = 0 OrElse _poly.Points.Last() <> New PointF(x, y) Then _poly.Points.Add(New PointF(x, y))
+                Changed()
+                _dragObj = Nothing
+                Return
+            End If
             If Tool <> "McGraphToolSelect" AndAlso ToolClass <> "" Then
                 _dragObj = Add(ToolClass)
                 _dragObj.SetHandle(1, x, y)
@@ -464,6 +475,21 @@ Namespace QuavoFen.IQL.Display.Overlays
                 c.TakeDrawnObject(Me, o)
             Next
             RaiseEvent ObjectCreated(Me, o)
+        End Sub
+
+        Private _poly As McGraphObjPoly
+
+        ''' <summary>A double click: ends the polygon (or polyline) being drawn, which is then created.</summary>
+        Public Sub DoubleClick(ByVal x As Single, ByVal y As Single)
+            Dim o As McGraphObjPoly = _poly
+            _poly = Nothing
+            If o Is Nothing Then Return
+            If o.Points.Count = 0 OrElse o.Points.Last() <> New PointF(x, y) Then o.Points.Add(New PointF(x, y))
+            Dim b As RectangleF = RectangleF.FromLTRB(o.Points.Min(Function(p) p.X), o.Points.Min(Function(p) p.Y), o.Points.Max(Function(p) p.X), o.Points.Max(Function(p) p.Y))
+            o.Near = b.Location
+            o.Far = New PointF(b.Right, b.Bottom)
+            o.NotifyCreationComplete()
+            RaiseCreated(o)
         End Sub
     End Class
 End Namespace
