@@ -466,6 +466,19 @@ Namespace QuavoFen.IQL.Features
         Friend ReadOnly Filtered As New List(Of Integer)
         ''' <summary>Whether a filter ran since the last RemoveFeature().</summary>
         Friend FilterRan As Boolean
+
+        ''' <summary>The points of a feature that an object drawn on the master overlay makes (Nothing: not a feature of this kind).</summary>
+        Protected Friend Overridable Function DrawnPoints(ByVal o As QuavoFen.IQL.Display.Overlays.McGraphObj) As List(Of PointF)
+            Return Nothing
+        End Function
+
+        ''' <summary>An object a drawing tool made on the master overlay: a feature of this kind is added from it, shown by it.</summary>
+        Friend Sub TakeDrawnObject(ByVal ov As QuavoFen.IQL.Display.Overlays.McGraphOverlay, ByVal o As QuavoFen.IQL.Display.Overlays.McGraphObj)
+            Dim pts As List(Of PointF) = DrawnPoints(o)
+            If pts Is Nothing Then Return
+            SetFeaturePoints(Count, pts)
+            _shown(Tuple.Create(ov, _ids(Count - 1))) = o
+        End Sub
     End Class
 
 End Namespace

@@ -1,0 +1,202 @@
+Imports System.Windows.Forms
+Imports QuavoFen.Addins.Measurements
+Imports QuavoFen.IQL.Application
+Imports QuavoFen.IQL.Display.AxViewer
+Imports QuavoFen.IQL.Engine
+
+''' <summary>Part 003: drawing tools, scripted and derived measurements, selection, edits and snapping, as a user runs them.</summary>
+<Collection("Program")>
+Public Class MeasurementsDrawingTests
+    Implements IDisposable
+
+    Private ReadOnly _app As McApplication = QuavoFen.Start.Program.Start()
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        QuavoFen.Start.Program.Shutdown(_app)
+    End Sub
+
+    ''' <summary>Opens a dark image with two bright squares through the main window (File > Open).</summary>
+    Private Function OpenImage() As McImage
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "MeasurementsDrawing.png")
+        Using b As New Bitmap(100, 80)
+            Using g As Graphics = Graphics.FromImage(b)
+                g.Clear(Color.FromArgb(20, 20, 20))
+                g.FillRectangle(Brushes.White, 10, 10, 20, 20)
+                g.FillRectangle(Brushes.White, 50, 40, 30, 20)
+            End Using
+            b.Save(file, Imaging.ImageFormat.Png)
+        End Using
+        CType(_app.MainForm, QuavoFen.Start.MainWindow).OpenDocument(file)
+        Return _app.Images.Last()
+    End Function
+
+    Private Function Md() As McMMData
+        Return CType(_app.McObjects("MeasurementsData", _app.McObject(_app.ActiveImage)), McMMData)
+    End Function
+
+    ''' <summary>The viewer of the active image window, at magnification 1 and unscrolled.</summary>
+    Private Function View() As AxMcView
+        Dim v As AxMcView = CType(_app.ActiveWindowEx.ImageView, AxMcView)
+        v.Magnification = 1
+        v.SetPanScroll(0, 0)
+        Return v
+    End Function
+
+    ''' <summary>Presses, drags and releases the left button on the image window's viewer (image pixels).</summary>
+    Private Sub Drag(ByVal ParamArray pts As Point())
+        Dim v As AxMcView = View()
+        Mouse(v, "OnMouseDown", pts(0), MouseButtons.Left)
+        For i As Integer = 1 To pts.Length - 1
+            Mouse(v, "OnMouseMove", pts(i), MouseButtons.Left)
+        Next
+        Mouse(v, "OnMouseUp", pts(pts.Length - 1), MouseButtons.Left)
+    End Sub
+
+    ''' <summary>The points of a measurement's feature in its container.</summary>
+    Private Function PointsOf(ByVal sf As McMMSubFeature) As PointF()
+        Dim pts As Object = Nothing
+        sf.GetFeatures().GetFeaturePoints(sf.FeatureIndex, pts)
+        Return CType(pts, QuavoFen.IQL.ObjectManager.SINGLEPOINT()).Select(Function(p) New PointF(p.x, p.y)).ToArray()
+    End Function
+
+    Private Shared Sub Mouse(ByVal v As Control, ByVal what As String, ByVal p As Point, ByVal b As MouseButtons, Optional ByVal clicks As Integer = 1)
+        GetType(Control).GetMethod(what, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(v, {New MouseEventArgs(b, clicks, p.X, p.Y, 0)})
+    End Sub
+
+    ' Job 2: the line and rectangle tools chosen by name, dragged on the image window, add a line and a rectangle.
+    <Fact>
+    Public Sub LineAndRectangleToolsDrawOnTheImage()
+        OpenImage()
+        _app.Commands("Measure.Measurements.Tools.Line").Execute()
+        Drag(New Point(10, 10), New Point(30, 30), New Point(40, 50))
+        Assert.Equal(1, Md().Count)
+        Dim sf As McMMSubFeature = Md().SubFeature(0)
+        Assert.Equal(McMeasurements.enumMMTypes.mmttLine, sf.Parent.FeatureType)
+        Assert.Equal({New PointF(10, 10), New PointF(40, 50)}, PointsOf(sf))
+        _app.Commands("Measure.Measurements.Tools.Rectangle").Execute()
+        Drag(New Point(50, 40), New Point(80, 60))
+        Assert.Equal(2, Md().Count)
+        Dim r As McMMSubFeature = Md().SubFeature(1)
+        Assert.Equal(McMeasurements.enumMMTypes.mmttRectangle, r.Parent.FeatureType)
+        Assert.Equal({New PointF(50, 40), New PointF(80, 40), New PointF(80, 60), New PointF(50, 60)}, PointsOf(r))
+    End Sub
+
+    ' Job 2: the polygon tool adds a corner with each click on the image window and ends with a double click.
+    <Fact>
+    Public Sub PolygonToolDrawsClickByClick()
+        OpenImage()
+        _app.Commands("Measure.Measurements.Tools.Polygon").Execute()
+        Dim v As AxMcView = View()
+        For Each p As Point In {New Point(10, 10), New Point(40, 10), New Point(40, 40)}
+            Mouse(v, "OnMouseDown", p, MouseButtons.Left)
+            Mouse(v, "OnMouseUp", p, MouseButtons.Left)
+        Next
+        Mouse(v, "OnMouseDown", New Point(10, 40), MouseButtons.Left)
+        Mouse(v, "OnMouseUp", New Point(10, 40), MouseButtons.Left)
+        Mouse(v, "OnMouseDown", New Point(10, 40), MouseButtons.Left, 2)
+        Mouse(v, "OnMouseDoubleClick", New Point(10, 40), MouseButtons.Left, 2)
+        Mouse(v, "OnMouseUp", New Point(10, 40), MouseButtons.Left)
+        Assert.Equal(1, Md().Count)
+        Dim sf As McMMSubFeature = Md().SubFeature(0)
+        Assert.Equal(McMeasurements.enumMMTypes.mmttPolygon, sf.Parent.FeatureType)
+        Assert.Equal({New PointF(10, 10), New PointF(40, 10), New PointF(40, 40), New PointF(10, 40)}, PointsOf(sf))
+    End Sub
+
+    ''' <summary>Runs the registered Add command for a measurement of a type through points (as a recorded script does).</summary>
+    Private Function Add(ByVal type As McMeasurements.enumMMSTypes, ByVal ParamArray pts As PointF()) As McMMSubFeature
+        Dim cmd As AddCommand = CType(_app.Commands("Measure.Measurements.Add").Instantiate(), AddCommand)
+        cmd.Interactive = False
+        cmd.MeasurementType = type
+        cmd.Points = pts.ToList()
+        cmd.Execute()
+        Return Md().SubFeature(Md().SubFeatures.Count - 1)
+    End Function
+
+    ' Job 3: a script names a measurement (DefineVariable) and moves its points (Modify).
+    <Fact>
+    Public Sub ScriptDefinesAndModifiesAMeasurement()
+        OpenImage()
+        Dim sf As McMMSubFeature = Add(McMeasurements.enumMMSTypes.mmtsLine, New PointF(10, 10), New PointF(40, 50))
+        Dim def As DefineVariableCommand = CType(_app.Commands("Measure.Measurements.DefineVariable").Instantiate(), DefineVariableCommand)
+        def.Input.Value = sf.Name
+        def.Execute()
+        Assert.Same(sf, def.Output.Value)
+        Dim modify As ModifyFeatureCommand = CType(_app.Commands("Measure.Measurements.Modify").Instantiate(), ModifyFeatureCommand)
+        modify.Interactive = False
+        modify.Input2.Value = sf
+        modify.FeatureName = sf.Name
+        modify.Points = New List(Of PointF) From {New PointF(20, 20), New PointF(60, 20)}
+        modify.Execute()
+        Assert.Equal(1, Md().Count)
+        Assert.Equal({New PointF(20, 20), New PointF(60, 20)}, PointsOf(sf))
+    End Sub
+
+    ' Job 4: the distance between the centres of two selected rectangles, as the Derived ribbon button runs it.
+    <Fact(Skip:="the derived feature gets no sub-feature yet: its geometry comes from the host's pick-points tool (McOvrMgr.McPickPointsTool), which has no stand-in")>
+    Public Sub DerivedDistanceBetweenTwoSelectedRegions()
+        OpenImage()
+        Add(McMeasurements.enumMMSTypes.mmtsRectangle, New PointF(10, 10), New PointF(30, 30), New PointF(0, 0))
+        Add(McMeasurements.enumMMSTypes.mmtsRectangle, New PointF(50, 40), New PointF(80, 60), New PointF(0, 0))
+        _app.Commands("Measure.Measurements.SelectAll").Execute()
+        _app.Commands("Measure.Measurements.Derived.DistBetweenCenters").Execute()
+        Assert.True(_app.Errors.Count = 0, String.Join(";", _app.Errors))
+        Assert.Equal(3, Md().Count)
+        Dim dist As McMMFeature = Md().Item(2)
+        Assert.Equal(McMeasurements.enumMMTypes.mmttCenterDistance, dist.FeatureType)
+        Assert.Equal({New PointF(20, 20), New PointF(65, 50)}, PointsOf(dist.MainSubFeature))
+    End Sub
+
+    ' Job 5: select all, hide the selection and show it again, then delete the selection.
+    <Fact>
+    Public Sub SelectHideShowAndDeleteSelected()
+        OpenImage()
+        Dim a As McMMSubFeature = Add(McMeasurements.enumMMSTypes.mmtsLine, New PointF(10, 10), New PointF(60, 10))
+        Dim b As McMMSubFeature = Add(McMeasurements.enumMMSTypes.mmtsLine, New PointF(10, 20), New PointF(60, 70))
+        _app.Commands("Measure.Measurements.SelectAll").Execute()
+        Assert.True(a.Selected AndAlso b.Selected)
+        _app.Commands("Measure.Measurements.HideSelected").Execute()
+        Assert.False(a.Show OrElse b.Show)
+        _app.Commands("Measure.Measurements.ShowAll").Execute()
+        Assert.True(a.Show AndAlso b.Show)
+        _app.Commands("Measure.Measurements.SelectAll").Execute()
+        _app.Commands("Measure.Measurements.Delete").Execute()
+        Assert.True(_app.Errors.Count = 0, String.Join(";", _app.Errors))
+        Assert.Equal(0, Md().Count)
+    End Sub
+
+    ' Job 6: two selected rectangles grow (larger regions), then merge into one.
+    <Fact(Skip:="growing leaves no regions yet (the distance-map threshold of GrowOrShrinkRegions finds none on the stand-in)")>
+    Public Sub GrowAndMergeSelectedRegions()
+        OpenImage()
+        Add(McMeasurements.enumMMSTypes.mmtsRectangle, New PointF(10, 10), New PointF(30, 30), New PointF(0, 0))
+        Add(McMeasurements.enumMMSTypes.mmtsRectangle, New PointF(25, 10), New PointF(45, 30), New PointF(0, 0))
+        _app.Commands("Measure.Measurements.SelectAll").Execute()
+        _app.Commands("Measure.Measurements.Grow").Execute()
+        Assert.True(_app.Errors.Count = 0, String.Join(";", _app.Errors))
+        Dim pts As PointF() = PointsOf(Md().SubFeature(0))
+        Assert.True(pts.Min(Function(p) p.X) < 10 AndAlso pts.Max(Function(p) p.X) > 30, String.Join(" ", pts))
+        _app.Commands("Measure.Measurements.SelectAll").Execute()
+        _app.Commands("Measure.Measurements.Merge").Execute()
+        Assert.Equal(1, Md().Count)
+    End Sub
+
+    ' Job 7: a line added with snapping to the image moves its ends onto the square's edges (between its pixels and the background); Auto Adjust keeps them there.
+    <Fact>
+    Public Sub SnappedLineEndsMoveToTheEdges()
+        OpenImage()
+        Dim cmd As AddCommand = CType(_app.Commands("Measure.Measurements.Add").Instantiate(), AddCommand)
+        cmd.Interactive = False
+        cmd.MeasurementType = McMeasurements.enumMMSTypes.mmtsLine
+        cmd.Points = New List(Of PointF) From {New PointF(7, 20), New PointF(33, 20)}
+        cmd.SnapFeature = True
+        cmd.SnapOptions.SnapToImage = McMMOptions.mcmmSnapMethods.mcmmSnapLineEnds
+        cmd.SnapOptions.SnapRadius = 5
+        cmd.Execute()
+        Dim sf As McMMSubFeature = Md().SubFeature(0)
+        Dim pts As PointF() = PointsOf(sf)
+        Assert.True(_app.Errors.Count = 0, String.Join(";", _app.Errors))
+        Assert.Equal({New PointF(9.5, 20), New PointF(29.5, 20)}, pts)
+        _app.Commands("Measure.Measurements.AutoAdjust").Execute()
+        Assert.Equal(pts, PointsOf(sf))
+    End Sub
+End Class
