@@ -860,8 +860,8 @@ err:
       m_MouseIsDown = True
       TooltipClear(m_ActWindow)
       ' Capture keeps mouse-up going to the view even when the button is released outside it.
-      ' ReleaseCapture in m_ActWindow_MouseUp1 ends it.
-      SetCapture(m_ActView.ClientWindowHandle)
+      ' m_ActWindow_MouseUp1 ends it (the view's own capture: user32 is not at hand).
+      m_ActView.Capture = True
       With m_Options
          SetCurAutoAdjust((.SnapToImage = McMMOptions.mcmmSnapMethods.mcmmSnapLineEnds) Or
                           (.SnapToImage = McMMOptions.mcmmSnapMethods.mcmmSnapWholeLine) Or
@@ -1258,7 +1258,7 @@ err:
       Dim md As McMMData
       Dim sfMM As McMMSubFeature
       m_MouseIsDown = False
-      ReleaseCapture()
+      If m_ActView IsNot Nothing Then m_ActView.Capture = False
       md = GetMD(Nothing, False)
 
       If Not md Is Nothing Then
