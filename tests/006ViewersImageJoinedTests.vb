@@ -58,4 +58,73 @@ Public Class ViewersImageJoinedTests
             QuavoFen.Start.Program.Shutdown(app)
         End Try
     End Sub
+
+    ''' <summary>Job 2: Save As writes the image document to a file that File > Open reads back through the controller.</summary>
+    <Fact>
+    Public Sub SaveAsWritesAFileThatFileOpenReadsAgain()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Dim saved As String = IO.Path.Combine(IO.Path.GetTempPath(), "img_" & Guid.NewGuid().ToString("N") & ".bmp")
+        Try
+            Dim main As QuavoFen.Start.MainWindow = CType(app.MainForm, QuavoFen.Start.MainWindow)
+            Dim b As New Bitmap(8, 6)
+            b.SetPixel(2, 3, Color.Red)
+            CType(main.OpenDocument(File(New McImage("dot", b))), McWindow).Document.SaveAs(saved)
+            Dim again As McWindow = CType(main.OpenDocument(saved), McWindow)
+            Assert.IsType(Of QuavoFen.Viewers.Image.McImageDocument)(again.Document)
+            Assert.Equal(Color.Red.ToArgb(), CType(again.Document.Data, McImage).Bitmaps(0).GetPixel(2, 3).ToArgb())
+        Finally
+            QuavoFen.Start.Program.Shutdown(app)
+            IO.File.Delete(saved)
+        End Try
+    End Sub
+
+    ''' <summary>Job 11: the status bar shows the opened image's size and the value of the pixel under the mouse.</summary>
+    <Fact>
+    Public Sub StatusBarReadsTheSizeAndThePixelUnderTheMouse()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Try
+            Dim b As New Bitmap(40, 30)
+            Using g As Graphics = Graphics.FromImage(b)
+                g.Clear(Color.FromArgb(77, 77, 77))
+            End Using
+            Dim w As McWindow = CType(CType(app.MainForm, QuavoFen.Start.MainWindow).OpenDocument(File(New McImage("grey", b))), McWindow)
+            Assert.Equal("40 x 30", app.StatusBar.Panes("sImageSize").Text)
+            Dim v As Control = w.ImageView
+            GetType(Control).GetMethod("OnMouseMove", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(v, {New MouseEventArgs(MouseButtons.None, 0, v.Width \ 2, v.Height \ 2, 0)})
+            Assert.Contains("77", app.StatusBar.Panes("sPixelValue").Text)
+        Finally
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    ''' <summary>Job 9: the view-options command, run by its ribbon name, moves the active window's view to the frame it names.</summary>
+    <Fact>
+    Public Sub ViewOptionsCommandSetsTheActiveWindowsFrame()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Try
+            Dim view As McSeqView = Assert.IsType(Of McSeqView)(Show(app, Sequence(3), "McSeqView").DocumentView)
+            Dim cmd As ImageViewOptionsCommand = CType(app.Commands("View.ImageView.Options"), ImageViewOptionsCommand)
+            cmd.ActiveFrameIndex = 2
+            cmd.Execute()
+            Assert.Equal(2L, view.ActiveFrameIndex)
+        Finally
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    ''' <summary>Job 12: the data adapter renders the active image document's sequence view to PNG in the ActiveFrame table.</summary>
+    <Fact>
+    Public Sub DataAdapterRendersTheViewsOfTheActiveImage()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Try
+            CType(app.MainForm, QuavoFen.Start.MainWindow).OpenDocument(File(Sequence(1)))
+            Dim ds As New System.Data.DataSet()
+            Call New DataAdapter().Fill(ds)
+            Using png As New IO.MemoryStream(CType(ds.Tables("ActiveFrame").Rows(0)("McSeqView"), Byte()))
+                Assert.Equal(Imaging.ImageFormat.Png, Image.FromStream(png).RawFormat)
+            End Using
+        Finally
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
 End Class

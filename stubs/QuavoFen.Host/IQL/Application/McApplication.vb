@@ -160,8 +160,12 @@ Namespace QuavoFen.IQL.Application
             Return GetOperator(name, Nothing)
         End Function
 
-        ''' <summary>Tells the add-ins that the application is closing.</summary>
+        Private _shutDown As Boolean
+
+        ''' <summary>Tells the add-ins that the application is closing (once: an application closes once).</summary>
         Public Sub OnShutdown()
+            If _shutDown Then Return
+            _shutDown = True
             RaiseEvent Shutdown()
         End Sub
 

@@ -108,8 +108,9 @@ Namespace QuavoFen.IQL.Application
 
         ''' <summary>
         ''' Makes the view's location the current location of its set (a view of a set without a
-        ''' location takes the set's current one) and tells the view of it (ViewSetLocationChanged),
-        ''' which then shows its document there.
+        ''' location takes the set's current one) and tells the view of a new location
+        ''' (ViewSetLocationChanged), which then shows its document there. The same location is not
+        ''' told again: the views call this from their own handlers of the change.
         ''' </summary>
         Public Overridable Sub ActivateViewLocation()
             Dim loc As QuavoFen.IQL.Sets.McImageSetLocations = ViewSetLocation
@@ -118,7 +119,7 @@ Namespace QuavoFen.IQL.Application
             If imgSet IsNot Nothing Then
                 If loc Is Nothing Then loc = imgSet.GetCurrentLocation() Else imgSet.SetCurrentLocation(loc)
             End If
-            ViewSetLocation = loc
+            If loc IsNot _viewSetLocation Then ViewSetLocation = loc
         End Sub
 
         ''' <summary>The image of the view's document (the set's image at the view's location for a set).</summary>

@@ -38,6 +38,8 @@ Namespace QuavoFen.IQL.Application
                                          If ActiveWindow Is w Then ActivateWindow(Nothing)
                                      End Sub
             AddHandler w.Activated, Sub() ActivateWindow(w)
+            ' The mouse over the window's image view is told with the window.
+            If w.ImageView IsNot Nothing Then AddHandler w.ImageView.MouseMove, Sub(b As Integer, sh As Integer, x As Integer, y As Integer, ByRef handled As Boolean) RaiseEvent MouseMove(w, b, sh, x, y, handled)
             Dim main As Form = _app.MainForm
             If main IsNot Nothing AndAlso main.IsMdiContainer Then w.MdiParent = main
             w.Show()
@@ -129,7 +131,7 @@ Namespace QuavoFen.IQL.Application
         ''' <summary>A window showing the image or view, added last or after the active window (or after the preferred site).</summary>
         Public Function Add(ByVal item As Object, Optional ByVal name As String = "", Optional ByVal activate As Boolean = True, Optional ByVal location As mcTabLocation = mcTabLocation.mcTabLocationLast) As McWindow
             Dim view As IMcDocumentView = TryCast(item, IMcDocumentView)
-            If view Is Nothing Then view = _app.Controllers.CreateDocumentView(item, "McImageView")
+            If view Is Nothing Then view = _app.Controllers.CreateDocumentView(item, "")
             Dim at As Integer = If(location = mcTabLocation.mcTabLocationAfterCurrent AndAlso ActiveWindow IsNot Nothing, _items.IndexOf(ActiveWindow) + 1, _items.Count)
             If _preferredSite IsNot Nothing Then at = _items.IndexOf(_preferredSite) + 1
             _preferredSite = Nothing

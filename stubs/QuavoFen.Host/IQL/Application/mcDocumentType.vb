@@ -1,8 +1,9 @@
-' Stand-in for the host's kinds of document data (the parts use several names for each).
+' Stand-in for the host's kinds of document data (the parts use several names for each). An image is
+' 0, the value part 006's image document gives (its DataType returns Nothing).
 Namespace QuavoFen.IQL.Application
     Public Enum mcDocumentType
-        MC_DOC_IMAGE = 1
-        Image = 1
+        MC_DOC_IMAGE = 0
+        Image = 0
         MC_DOC_IMAGESET = 2
         ImageSet = 2
         mcDTImageSet = 2
@@ -13,8 +14,8 @@ Namespace QuavoFen.IQL.Application
         mcDocumentType_BitmapFactory = 10
         mcImageDoc = 11
         mcdtImage = 12
-        mcDocTypeImage = 1
-        mcDocumentTypeImage = 1
+        mcDocTypeImage = 0
+        mcDocumentTypeImage = 0
         mcDocTypeImageSet = 2
         mcDocumentTypeImageSet = 2
     End Enum

@@ -90,11 +90,11 @@ Namespace QuavoFen.IQL.Capture
             _IsOpen = False
         End Sub
 
-        ''' <summary>An acquired image joins the engine's images and shows in a new document window of the application.</summary>
+        ''' <summary>An acquired image joins the engine's images and shows in a new document window of the application (its default view: McImageView is a capture-preview view).</summary>
         Private Shared Sub ShowNewImage(ByVal img As McImage)
             McEngine.Instance.Images.Add(img)
             Dim app As QuavoFen.IQL.Application.McApplication = QuavoFen.IQL.Application.McApplication.ThisApplication
-            If app IsNot Nothing Then app.Windows.Add(app.Controllers.CreateDocumentView(img, "McImageView"))
+            If app IsNot Nothing Then app.Windows.Add(app.Controllers.CreateDocumentView(img, ""))
         End Sub
 
         ''' <summary>A device that belongs to no capture manager (its values only).</summary>

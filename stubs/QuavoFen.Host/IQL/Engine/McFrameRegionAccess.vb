@@ -17,8 +17,9 @@ Namespace QuavoFen.IQL.Engine
 
         Public Function GetPixel(ByRef value As Object, ByVal x As Integer, ByVal y As Integer) As Integer Implements IMcRegionAccess.GetPixel
             Dim c As System.Drawing.Color = _image.Bitmaps(_frame).GetPixel(_left + x, _top + y)
+            ' One channel gives its value alone (the status bar reads it so); more give an array.
             If _image.Type.NumberOfChannels = 1 Then
-                value = New Integer() {c.R}
+                value = CInt(c.R)
                 Return 1
             End If
             value = New Integer() {c.R, c.G, c.B}

@@ -160,7 +160,7 @@ Namespace QuavoFen.IQL.Features
         End Sub
 
         ''' <summary>The bounding boxes of the regions.</summary>
-        Private ReadOnly Property Boxes2 As List(Of Rectangle) Implements IMcRegions2.Boxes
+        Public ReadOnly Property Boxes As List(Of Rectangle) Implements IMcRegions2.Boxes
             Get
                 Dim res As New List(Of Rectangle)
                 For i As Integer = 0 To Count - 1

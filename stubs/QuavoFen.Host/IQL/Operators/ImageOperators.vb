@@ -3,10 +3,9 @@ Imports QuavoFen.IQL.Engine
 
 Namespace QuavoFen.IQL.Operators
     Public NotInheritable Class ImageOperators
-        Private Shared ReadOnly _aois As New Runtime.CompilerServices.ConditionalWeakTable(Of McImage, QuavoFen.IQL.Features.McAoi)
-
-        Public Shared Function Aoi(ByVal image As McImage) As QuavoFen.IQL.Features.IMcRegions2
-            Return _aois.GetValue(image, Function(i) New QuavoFen.IQL.Features.McAoi())
+        ''' <summary>The image's area of interest (the regions of McImage.Aoi).</summary>
+        Public Shared Function Aoi(ByVal image As McImage) As QuavoFen.IQL.Features.McRegions
+            Return image.Aoi
         End Function
 
         Public Shared Function Histogram(ByVal image As McImage) As QuavoFen.IQL.Operations.McHistogram

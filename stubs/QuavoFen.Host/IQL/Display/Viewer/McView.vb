@@ -117,6 +117,13 @@ Namespace QuavoFen.IQL.Display.Viewer
             End Using
         End Sub
 
+        ''' <summary>The mouse moving over the view is told by MouseMove (view coordinates; button 1 left, 2 right).</summary>
+        Protected Overrides Sub OnMouseMove(ByVal e As System.Windows.Forms.MouseEventArgs)
+            MyBase.OnMouseMove(e)
+            Dim handled As Boolean = False
+            RaiseViewMouse(1, If(e.Button = System.Windows.Forms.MouseButtons.Left, 1, If(e.Button = System.Windows.Forms.MouseButtons.Right, 2, 0)), 0, e.X, e.Y, handled)
+        End Sub
+
         Protected Sub RaiseViewMouse(ByVal kind As Integer, ByVal button As Integer, ByVal shift As Integer, ByVal x As Integer, ByVal y As Integer, ByRef handled As Boolean)
             Select Case kind
                 Case 0
