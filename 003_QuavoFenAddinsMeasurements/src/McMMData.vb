@@ -389,7 +389,7 @@ Partial Public Class McMMData
         ' reassigned.
         If IsLargeSingleBlob() Then
             For Each mmF In m_MeasData
-                nRows = mmF.SubFeatureCount(True, True)
+                nRows = mmF.Rows(True, True)
                 m_ShownSubFeatures = mmF.ListOfSubFeatures()
                 m_ShownRows = nRows
                 m_DirtyFlags = m_DirtyFlags And Not enumSFDirtyFlags.sfdfShownRows
@@ -400,7 +400,7 @@ Partial Public Class McMMData
         m_ShownSubFeatures = New CollectionSf
         globalIdx = 0
         For Each mmF In m_MeasData
-            nFeatRows = mmF.SubFeatureCount(True, True)
+            nFeatRows = mmF.Rows(True, True)
             totalRows = totalRows + nFeatRows
             sfList = mmF.ListOfSubFeatures()
             For Each sf In sfList

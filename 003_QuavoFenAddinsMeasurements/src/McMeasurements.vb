@@ -1431,6 +1431,8 @@ err:
          End If
          m_pImages = g_pApp.Images
          m_pWindows = g_pApp.Windows
+         ' A disconnection (Terminate) released the shared events; connecting again makes them anew.
+         If gLocalEvents Is Nothing Then gLocalEvents = New LocalEvents
          mLocalEvents = gLocalEvents
          ' Stored here so that ThisAddin resolves to this instance.
          CType(AddInInst, AddIn).Object = Me

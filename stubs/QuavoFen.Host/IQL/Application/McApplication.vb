@@ -19,6 +19,9 @@ Namespace QuavoFen.IQL.Application
             Commands.Register("View.Configure", New QuavoFen.Commands.Window.Configure())
             Dialogs.Register("Database", GetType(McAddInData.McDatabasePage), "Database")
             Commands.Register("Application.Gadgets.LocalZoom", New QuavoFen.Commands.Gadgets.LocalZoom())
+            Commands.Register("Application.ShowOptions.Export", New QuavoFen.Commands.ShowOptions.Export())
+            Commands.Register("Share.Report.CreateDefault", New QuavoFen.Commands.Report.CreateDefault())
+            Commands.Register("Share.Report.SetDefault", New QuavoFen.Commands.Report.SetDefault())
         End Sub
 
         Public Shared ReadOnly Property ThisApplication As McApplication
@@ -307,6 +310,8 @@ Namespace QuavoFen.IQL.Application
         End Property
 
         Protected Overrides Sub OnActiveDocumentChanged()
+            ' The engine's active image follows the active image document.
+            If MyBase.ActiveImage IsNot Nothing Then Engine.ActiveImage = MyBase.ActiveImage
             RaiseEvent SelectedDataChanged(IMcData.DataTypes.Image)
         End Sub
 

@@ -1,5 +1,6 @@
 ' Stand-in for the host's McRibbonBar: a ribbon bar that knows the application. The control that holds it hands the
-' application over; a bar put straight into the main window takes the application itself when it gets a parent.
+' application over; a bar put straight into the main window takes the application itself when it gets a parent (a bar
+' that a designer puts into a merge container waits until the container's bars are placed).
 Imports System.Windows.Forms
 Imports DevComponents.DotNetBar
 Imports QuavoFen.IQL.Application
@@ -53,7 +54,7 @@ Namespace QuavoFen.Controls.Common.Vb
 
         Protected Overrides Sub OnParentChanged(ByVal e As EventArgs)
             MyBase.OnParentChanged(e)
-            If Parent Is Nothing OrElse TypeOf Parent Is McUserControl OrElse m_mcApplication IsNot Nothing OrElse McApplication.ThisApplication Is Nothing Then Return
+            If Parent Is Nothing OrElse TypeOf Parent Is McUserControl OrElse TypeOf Parent Is RibbonBarMergeContainer OrElse m_mcApplication IsNot Nothing OrElse McApplication.ThisApplication Is Nothing Then Return
             Application = McApplication.ThisApplication
         End Sub
 

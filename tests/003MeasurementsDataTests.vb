@@ -1,0 +1,143 @@
+Imports QuavoFen.Addins.Measurements
+Imports QuavoFen.IQL.Application
+Imports QuavoFen.IQL.Engine
+
+''' <summary>Part 003: the measurement data views (table, histogram, object window), classification and the data provider, as the start joins them.</summary>
+<Collection("Program")>
+Public Class MeasurementsDataTests
+    Implements IDisposable
+
+    Private ReadOnly _app As McApplication = QuavoFen.Start.Program.Start()
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        QuavoFen.Start.Program.Shutdown(_app)
+    End Sub
+
+    ''' <summary>Opens a grey image with two bright squares through the main window (File > Open) and measures two lines on it.</summary>
+    Private Function OpenMeasuredImage() As McMMData
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "MeasurementsDataTest.png")
+        Using b As New Bitmap(100, 80)
+            Using g As Graphics = Graphics.FromImage(b)
+                g.Clear(Color.FromArgb(20, 20, 20))
+                g.FillRectangle(Brushes.White, 10, 10, 20, 20)
+                g.FillRectangle(Brushes.White, 50, 40, 30, 20)
+            End Using
+            b.Save(file, Imaging.ImageFormat.Png)
+        End Using
+        CType(_app.MainForm, QuavoFen.Start.MainWindow).OpenDocument(file)
+        For Each pts As PointF() In {New PointF() {New PointF(10, 10), New PointF(40, 50)}, New PointF() {New PointF(60, 10), New PointF(90, 10)}}
+            Dim cmd As AddCommand = CType(_app.Commands("Measure.Measurements.Add").Instantiate(), AddCommand)
+            cmd.Interactive = False
+            cmd.MeasurementType = McMeasurements.enumMMSTypes.mmtsLine
+            cmd.Points = pts.ToList()
+            cmd.Execute()
+        Next
+        Return CType(_app.McObjects("MeasurementsData", _app.McObject(_app.ActiveImage)), McMMData)
+    End Function
+
+    ' Job 13: the data table opens from the ribbon and saves its rows as a .csv file.
+    <Fact>
+    Public Sub DataTableOpensAndSavesAsCsv()
+        OpenMeasuredImage()
+        _app.Commands("Measure.Measurements.Gadgets.DataTable").Execute()
+        Assert.IsType(Of McMMDataTable)(_app.Panels("Measurements.DataTable"))
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "MeasurementsDataTest.csv")
+        If IO.File.Exists(file) Then IO.File.Delete(file)
+        Dim save As SaveTablesCommand = CType(_app.Commands("Measure.Measurements.DataTable.Save").Instantiate(), SaveTablesCommand)
+        save.Interactive = False
+        save.FileName = file
+        save.Execute()
+        Dim lines As String() = IO.File.ReadAllLines(file)
+        Assert.Equal(3, lines.Length)
+    End Sub
+
+    ' Job 13: GetData hands back the data values, a row per measurement.
+    <Fact>
+    Public Sub GetDataGivesARowPerMeasurement()
+        OpenMeasuredImage()
+        Dim cmd As GetDataCommand = CType(_app.Commands("Measure.Measurements.DataTable.GetData").Instantiate(), GetDataCommand)
+        cmd.Execute()
+        Assert.Equal(2, cmd.Output.Value.Rows.Count)
+    End Sub
+
+    ' Job 14: the histogram opens and draws itself into a bitmap of the asked size.
+    <Fact>
+    Public Sub HistogramDrawsToABitmap()
+        OpenMeasuredImage()
+        _app.Commands("Measure.Measurements.Gadgets.Histogram").Execute()
+        Assert.IsType(Of DataHistogramDlg)(_app.Panels("Measurements.Histogram"))
+        Dim cmd As HistogramToBitmapCommand = CType(_app.Commands("Measure.Measurements.Histogram.ToBitmap").Instantiate(), HistogramToBitmapCommand)
+        cmd.BitmapSize = New Size(300, 200)
+        cmd.Execute()
+        Assert.Equal(New Size(300, 200), cmd.Output.Value.Size)
+    End Sub
+
+    ' Job 15: the object window opens from the ribbon.
+    <Fact>
+    Public Sub ObjectWindowOpens()
+        OpenMeasuredImage()
+        _app.Commands("Measure.Measurements.Gadgets.ObjectWindow").Execute()
+        Assert.IsType(Of MObjectWindow)(_app.Panels("Measurements.ObjectWindow"))
+    End Sub
+
+    ' Job 16: Apply class gives the selected measurements the active class.
+    <Fact>
+    Public Sub ApplyClassSetsTheActiveClassOnTheSelection()
+        Dim md As McMMData = OpenMeasuredImage()
+        _app.Commands("Measure.Measurements.SelectAll").Execute()
+        Dim old As Integer = md.Options.ActiveClass
+        md.Options.ActiveClass = 2
+        Try
+            _app.Commands("Measure.Measurements.ApplyClass").Execute()
+        Finally
+            md.Options.ActiveClass = old
+        End Try
+        Assert.All(md.SubFeatures.Cast(Of McMMSubFeature)(), Sub(sf) Assert.Equal(2, CInt(sf.SfClass)))
+    End Sub
+
+    ' Job 17: a learning classification recipe saved to an .lcl file and opened again.
+    <Fact>
+    Public Sub LearningClassificationSavesAndOpens()
+        Dim md As McMMData = OpenMeasuredImage()
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "MeasurementsDataTest.lcl")
+        md.LearningClassification.Accumulated = True
+        md.LearningClassification.AutoWeight = False
+        Dim save As SaveClassificationCommand = CType(_app.Commands("Measure.LearningClassification.Save").Instantiate(), SaveClassificationCommand)
+        save.Interactive = False
+        save.FileName = file
+        save.Execute()
+        md.LearningClassification.Accumulated = False
+        md.LearningClassification.AutoWeight = True
+        Dim open As LoadClassificationCommand = CType(_app.Commands("Measure.LearningClassification.Open").Instantiate(), LoadClassificationCommand)
+        open.Interactive = False
+        open.FileName = file
+        open.Execute()
+        Assert.True(md.LearningClassification.Accumulated)
+        Assert.False(md.LearningClassification.AutoWeight)
+    End Sub
+
+    ' Job 21: the data provider's adapter fills the collector's Measurements table, a row per measurement.
+    <Fact>
+    Public Sub DataAdapterFillsTheMeasurementsTable()
+        OpenMeasuredImage()
+        Dim provider As McMeasurements = _app.DataProviders.OfType(Of McMeasurements)().First()
+        Dim adapter As DataAdapter = CType(provider.DataAdapter, DataAdapter)
+        ' The collector's template: the provider's schema, without the object thumbnails.
+        Dim template As System.Data.DataSet = provider.Schema.Clone()
+        template.Tables("Measurements").Columns.Remove("ObjectView")
+        adapter("TemplateObject") = template
+        Dim ds As New System.Data.DataSet()
+        adapter.Fill(ds)
+        Assert.Equal(2, ds.Tables("Measurements").Rows.Count)
+    End Sub
+
+    ' Job 22: the measurement tools bar (which the image view shows in its context bar) joins the application when it is placed.
+    <Fact>
+    Public Sub MeasurementToolsBarJoinsTheApplicationWhenPlaced()
+        Dim bar As QuavoFen.Controls.Common.Vb.McRibbonBar = New RibbonMeasControl().RibbonMeasControls
+        Using f As New Form()
+            f.Controls.Add(bar)
+            Assert.Same(_app, bar.Application)
+        End Using
+    End Sub
+End Class
