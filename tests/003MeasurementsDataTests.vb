@@ -116,6 +116,28 @@ Public Class MeasurementsDataTests
         Assert.False(md.LearningClassification.AutoWeight)
     End Sub
 
+    ' Job 20: measurements saved with the image in a TIFF file (its tag 38124) come back when the file is opened.
+    <Fact>
+    Public Sub MeasurementsComeBackWithTheTiffFile()
+        OpenMeasuredImage()
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "MeasurementsDataTest.tif")
+        If IO.File.Exists(file) Then IO.File.Delete(file)
+        _app.ActiveWindow.Document.SaveAs(file)
+        CType(_app.MainForm, QuavoFen.Start.MainWindow).OpenDocument(file)
+        Dim md As McMMData = CType(_app.McObjects("MeasurementsData", _app.McObject(_app.ActiveImage)), McMMData)
+        Assert.Equal(2, md.Count)
+    End Sub
+
+    ' Job 20: Delete All is taken back by the image's undo.
+    <Fact>
+    Public Sub DeleteAllIsUndone()
+        Dim md As McMMData = OpenMeasuredImage()
+        _app.Commands("Measure.Measurements.DeleteAll").Execute()
+        Assert.Equal(0, md.Count)
+        md.Image.UndoStack.Undo()
+        Assert.Equal(2, md.Count)
+    End Sub
+
     ' Job 21: the data provider's adapter fills the collector's Measurements table, a row per measurement.
     <Fact>
     Public Sub DataAdapterFillsTheMeasurementsTable()

@@ -68,6 +68,11 @@ Namespace QuavoFen.IQL.Engine
             FileName = fileName
             Name = System.IO.Path.GetFileName(fileName)
             Modified = False
+            ' As the engine writes through a stream: the images' Save event lets add-ins add their tags to the file.
+            Dim stream As New QuavoFen.IQL.IO.McStream()
+            stream.Open(fileName, QuavoFen.IQL.IO.mcfmFileMode.mcfmWrite)
+            McEngine.Instance.Images.OnSave(Me, stream)
+            stream.WriteTags()
         End Sub
 
         Public Shared Function FormatOf(ByVal ext As String) As ImageFormat

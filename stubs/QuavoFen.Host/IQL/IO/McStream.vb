@@ -76,6 +76,10 @@ Namespace QuavoFen.IQL.IO
             Dim fmt As String = Format
             Format = "tif"
             If String.Equals(fmt, "flf", StringComparison.OrdinalIgnoreCase) Then Return ReadFlatFile(fileName, CStr(Attributes("Descriptor")))
+            ' The stream is then on the file read: its format and its tags.
+            Me.FileName = fileName
+            Format = Key(System.IO.Path.GetExtension(fileName))
+            _tags.Clear()
             Return Engine.McImage.Open(fileName)
         End Function
 
@@ -148,10 +152,11 @@ Namespace QuavoFen.IQL.IO
             If Not _tags.ContainsKey(tag) Then _tags(tag) = Nothing
         End Sub
 
-        ''' <summary>A tag's value: written beside the file as "&lt;file&gt;.tag&lt;id&gt;" and read from there.</summary>
+        ''' <summary>A tag's value: kept in a TIFF file itself, else written beside the file as "&lt;file&gt;.tag&lt;id&gt;" and read from there.</summary>
         Public Property TagValue(ByVal tag As mcctSTREAMTAGS) As Object
             Get
                 If _tags.ContainsKey(tag) AndAlso _tags(tag) IsNot Nothing Then Return _tags(tag)
+                If IsTiffFile Then Return If(System.IO.File.Exists(FileName), ReadTiffTag(FileName, CInt(tag)), Nothing)
                 Dim p As String = FileName & ".tag" & CInt(tag)
                 If FileName <> "" AndAlso System.IO.File.Exists(p) Then Return System.IO.File.ReadAllText(p)
                 Return Nothing
@@ -176,9 +181,99 @@ Namespace QuavoFen.IQL.IO
         ''' <summary>Writes the image to the stream's file in its format, with the tags set.</summary>
         Public Sub Write(ByVal image As Engine.McImage)
             image.SaveAs(FileName)
+            WriteTags()
+        End Sub
+
+        ''' <summary>Writes the tags set to the stream's (written) file: into a TIFF file, else beside it.</summary>
+        Public Sub WriteTags()
+            Dim tiffTags As New Dictionary(Of Integer, String)
             For Each t As KeyValuePair(Of mcctSTREAMTAGS, Object) In _tags
-                If t.Value IsNot Nothing Then System.IO.File.WriteAllText(FileName & ".tag" & CInt(t.Key), CStr(t.Value))
+                If t.Value Is Nothing Then Continue For
+                If IsTiffFile Then tiffTags(CInt(t.Key)) = CStr(t.Value) Else System.IO.File.WriteAllText(FileName & ".tag" & CInt(t.Key), CStr(t.Value))
             Next
+            If tiffTags.Count > 0 Then WriteTiffTags(FileName, tiffTags)
+        End Sub
+
+        Private ReadOnly Property IsTiffFile As Boolean
+            Get
+                Dim ext As String = Key(System.IO.Path.GetExtension(FileName))
+                Return ext = "tif" OrElse ext = "tiff"
+            End Get
+        End Property
+
+        ''' <summary>A number of size bytes at a place of the data, in the file's byte order.</summary>
+        Private Shared Function U(ByVal d As Byte(), ByVal at As Integer, ByVal size As Integer, ByVal le As Boolean) As Long
+            Dim v As Long = 0
+            For i As Integer = 0 To size - 1
+                v = v Or (CLng(d(at + i)) << (8 * If(le, i, size - 1 - i)))
+            Next
+            Return v
+        End Function
+
+        Private Shared Function Bytes(ByVal v As Long, ByVal size As Integer, ByVal le As Boolean) As Byte()
+            Dim b(size - 1) As Byte
+            For i As Integer = 0 To size - 1
+                b(i) = CByte((v >> (8 * If(le, i, size - 1 - i))) And &HFF)
+            Next
+            Return b
+        End Function
+
+        ''' <summary>The text of an ASCII tag of a TIFF file's first image directory (without its closing NUL), or Nothing.</summary>
+        Private Shared Function ReadTiffTag(ByVal file As String, ByVal tag As Integer) As String
+            Dim d As Byte() = System.IO.File.ReadAllBytes(file)
+            If d.Length < 8 OrElse Not (d(0) = &H49 OrElse d(0) = &H4D) Then Return Nothing
+            Dim le As Boolean = d(0) = &H49
+            Dim ifd As Integer = CInt(U(d, 4, 4, le))
+            For i As Integer = 0 To CInt(U(d, ifd, 2, le)) - 1
+                Dim e As Integer = ifd + 2 + i * 12
+                If U(d, e, 2, le) = tag AndAlso U(d, e + 2, 2, le) = 2 Then
+                    Dim count As Integer = CInt(U(d, e + 4, 4, le))
+                    Return System.Text.Encoding.UTF8.GetString(d, If(count <= 4, e + 8, CInt(U(d, e + 8, 4, le))), count).TrimEnd(ChrW(0))
+                End If
+            Next
+            Return Nothing
+        End Function
+
+        ''' <summary>Writes ASCII tags into a TIFF file: a new first image directory at the file's end holds the old entries and the tags (with their texts).</summary>
+        Private Shared Sub WriteTiffTags(ByVal file As String, ByVal tags As Dictionary(Of Integer, String))
+            Dim a As Byte() = System.IO.File.ReadAllBytes(file)
+            Dim le As Boolean = a(0) = &H49
+            Dim d As New List(Of Byte)(a)
+            Dim ifd As Integer = CInt(U(a, 4, 4, le))
+            Dim n As Integer = CInt(U(a, ifd, 2, le))
+            Dim entries As New SortedDictionary(Of Integer, Byte())
+            For i As Integer = 0 To n - 1
+                Dim e As Integer = ifd + 2 + i * 12
+                entries(CInt(U(a, e, 2, le))) = a.Skip(e).Take(12).ToArray()
+            Next
+            For Each t As KeyValuePair(Of Integer, String) In tags
+                Dim text As Byte() = System.Text.Encoding.UTF8.GetBytes(t.Value.TrimEnd(ChrW(0)) & ChrW(0))
+                Dim entry As New List(Of Byte)
+                entry.AddRange(Bytes(t.Key, 2, le))
+                entry.AddRange(Bytes(2, 2, le))
+                entry.AddRange(Bytes(text.Length, 4, le))
+                If text.Length <= 4 Then
+                    entry.AddRange(text)
+                    entry.AddRange(New Byte(3 - text.Length) {})
+                Else
+                    If d.Count Mod 2 = 1 Then d.Add(0)
+                    entry.AddRange(Bytes(d.Count, 4, le))
+                    d.AddRange(text)
+                End If
+                entries(t.Key) = entry.ToArray()
+            Next
+            If d.Count Mod 2 = 1 Then d.Add(0)
+            Dim newIfd As Integer = d.Count
+            d.AddRange(Bytes(entries.Count, 2, le))
+            For Each e As Byte() In entries.Values
+                d.AddRange(e)
+            Next
+            d.AddRange(Bytes(U(a, ifd + 2 + n * 12, 4, le), 4, le))
+            Dim header As Byte() = Bytes(newIfd, 4, le)
+            For i As Integer = 0 To 3
+                d(4 + i) = header(i)
+            Next
+            System.IO.File.WriteAllBytes(file, d.ToArray())
         End Sub
 
         ''' <summary>The formats that read (or write) the image or type: extensions and names; returns their number.</summary>
