@@ -60,6 +60,23 @@ Public Class MeasurementsDataTests
         Assert.Equal(2, cmd.Output.Value.Rows.Count)
     End Sub
 
+    ' Job 13: sorting the table by a column orders its saved rows.
+    <Fact>
+    Public Sub SortOrdersTheTableRows()
+        OpenMeasuredImage()
+        Dim sort As SortTableCommand = CType(_app.Commands("Measure.Measurements.DataTable.Sort").Instantiate(), SortTableCommand)
+        sort.ColumnName = "sFeatureName"
+        sort.Ascending = False
+        sort.Execute()
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "MeasurementsDataTest.txt")
+        Dim save As SaveTablesCommand = CType(_app.Commands("Measure.Measurements.DataTable.Save").Instantiate(), SaveTablesCommand)
+        save.Interactive = False
+        save.FileName = file
+        save.Execute()
+        Dim lines As String() = IO.File.ReadAllLines(file)
+        Assert.True(String.CompareOrdinal(lines(1), lines(2)) > 0, String.Join("|", lines))
+    End Sub
+
     ' Job 14: the histogram opens and draws itself into a bitmap of the asked size.
     <Fact>
     Public Sub HistogramDrawsToABitmap()
@@ -72,12 +89,12 @@ Public Class MeasurementsDataTests
         Assert.Equal(New Size(300, 200), cmd.Output.Value.Size)
     End Sub
 
-    ' Job 15: the object window opens from the ribbon.
+    ' Job 15: View on top opens the object window and puts its view above its values.
     <Fact>
-    Public Sub ObjectWindowOpens()
+    Public Sub ObjectWindowViewOnTop()
         OpenMeasuredImage()
-        _app.Commands("Measure.Measurements.Gadgets.ObjectWindow").Execute()
-        Assert.IsType(Of MObjectWindow)(_app.Panels("Measurements.ObjectWindow"))
+        _app.Commands("Measure.Measurements.ObjectWindow.ViewOnTop").Execute()
+        Assert.True(CType(_app.Panels("Measurements.ObjectWindow"), MObjectWindow).VewLocationTop)
     End Sub
 
     ' Job 16: Apply class gives the selected measurements the active class.
