@@ -89,6 +89,17 @@ Public Class MeasurementsDataTests
         Assert.Equal(New Size(300, 200), cmd.Output.Value.Size)
     End Sub
 
+    ' Job 14: the histogram options command sets the add-in's histogram options.
+    <Fact>
+    Public Sub HistogramOptionsApply()
+        OpenMeasuredImage()
+        Dim cmd As HistogramOptionsCommand = CType(_app.Commands("Measure.FalseColorRules.Gadgets.HistOptions").Instantiate(), HistogramOptionsCommand)
+        Assert.False(cmd.HistogramLogY)
+        cmd.HistogramLogY = True
+        cmd.Execute()
+        Assert.True(McMeasurements.ThisAddin.Options.HistOptions.HistogramLogY)
+    End Sub
+
     ' Job 15: View on top opens the object window and puts its view above its values.
     <Fact>
     Public Sub ObjectWindowViewOnTop()

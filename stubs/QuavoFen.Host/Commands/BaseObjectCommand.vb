@@ -123,6 +123,8 @@ Namespace QuavoFen.Commands
         ''' <summary>Takes every property's value from the object; nothing is marked to set.</summary>
         Public Sub ReadFromObject(ByVal fromObj As Object)
             If fromObj Is Nothing Then Return
+            ' The object read from is the one the command's properties are then applied to.
+            BaseObject = fromObj
             IsLoading = True
             Try
                 For Each prop As P In [Enum].GetValues(GetType(P))
