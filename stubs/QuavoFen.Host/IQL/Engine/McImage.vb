@@ -637,6 +637,10 @@ Namespace QuavoFen.IQL.Engine
 
         ''' <summary>The histogram of the image (of a sample of its pixels; the stand-in counts them all).</summary>
         Public ReadOnly Property HistogramSampled As QuavoFen.IQL.Operations.McHistogram
+            Get
+                Return New QuavoFen.IQL.Operations.McHistogram(Me)
+            End Get
+        End Property
         Public ReadOnly Property Histogram As QuavoFen.IQL.Operations.McHistogram
             Get
                 Return New QuavoFen.IQL.Operations.McHistogram(Me)
@@ -699,6 +703,9 @@ Namespace QuavoFen.IQL.Engine
             End If
             Return f.CreateRegionAccess(Nothing, Math.Max(-1, channel), l, t, r, b, mode)
         End Function
+
+        ''' <summary>The graphic overlays made on the image: the views that show the image show them too.</summary>
+        Public ReadOnly Property GraphOverlays As New List(Of QuavoFen.IQL.Display.Overlays.McGraphOverlay)
     End Class
 
 End Namespace
