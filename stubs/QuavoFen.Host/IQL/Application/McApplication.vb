@@ -19,6 +19,9 @@ Namespace QuavoFen.IQL.Application
             Commands.Register("View.Configure", New QuavoFen.Commands.Window.Configure())
             Dialogs.Register("Database", GetType(McAddInData.McDatabasePage), "Database")
             Commands.Register("Application.Gadgets.LocalZoom", New QuavoFen.Commands.Gadgets.LocalZoom())
+            Commands.Register("Application.ShowOptions.Export", New QuavoFen.Commands.ShowOptions.Export())
+            Commands.Register("Share.Report.CreateDefault", New QuavoFen.Commands.Report.CreateDefault())
+            Commands.Register("Share.Report.SetDefault", New QuavoFen.Commands.Report.SetDefault())
             Commands.Register("Automate.Scripting.StartRecording", New QuavoFen.Commands.Scripting.RecordingCommand(True))
             Commands.Register("Automate.Scripting.StopRecording", New QuavoFen.Commands.Scripting.RecordingCommand(False))
             ' The smart (learning) segmentation add-in is not here: its gadget has no panel.
@@ -315,6 +318,8 @@ Namespace QuavoFen.IQL.Application
         End Property
 
         Protected Overrides Sub OnActiveDocumentChanged()
+            ' The engine's active image follows the active image document.
+            If MyBase.ActiveImage IsNot Nothing Then Engine.ActiveImage = MyBase.ActiveImage
             RaiseEvent SelectedDataChanged(IMcData.DataTypes.Image)
         End Sub
 
