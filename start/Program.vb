@@ -13,7 +13,8 @@ Public Module Program
         "QuavoFen.AddIns.Microscopy.AutomationConfiguration.McAddInAutomationConfiguration",
         "QuavoFen.Commands.Capture.McCommands",
         "QuavoFen.Addins.TilingView.McAddInTilingView",
-        "QuavoFen.Addins.Measurements.McMeasurements"
+        "QuavoFen.Addins.Measurements.McMeasurements",
+        "QuavoFen.Viewers.Set.SetController"
     }
 
     Public Sub Main()

@@ -107,18 +107,19 @@ Namespace QuavoFen.IQL.Application
         Public Overridable Property ViewFrameIndex As Integer
 
         ''' <summary>
-        ''' Makes the view's location the current location of its set (a view of a set without a
-        ''' location takes the set's current one) and tells the view of it (ViewSetLocationChanged),
-        ''' which then shows its document there.
+        ''' Makes the view's location the current location of its set. A view of a set without a
+        ''' location takes the set's current one and is told of it (ViewSetLocationChanged); a view
+        ''' whose location stays is not told again (views answer that event by activating it).
         ''' </summary>
         Public Overridable Sub ActivateViewLocation()
-            Dim loc As QuavoFen.IQL.Sets.McImageSetLocations = ViewSetLocation
             Dim doc As IMcDocument = TryCast(Me, IMcDocumentViewBase)?.Document
             Dim imgSet As QuavoFen.IQL.Sets.McImageSet = TryCast(doc?.Data, QuavoFen.IQL.Sets.McImageSet)
-            If imgSet IsNot Nothing Then
-                If loc Is Nothing Then loc = imgSet.GetCurrentLocation() Else imgSet.SetCurrentLocation(loc)
+            If imgSet Is Nothing Then Return
+            If _viewSetLocation Is Nothing Then
+                ViewSetLocation = imgSet.GetCurrentLocation()
+            Else
+                imgSet.SetCurrentLocation(_viewSetLocation)
             End If
-            ViewSetLocation = loc
         End Sub
 
         ''' <summary>The image of the view's document (the set's image at the view's location for a set).</summary>
