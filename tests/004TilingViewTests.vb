@@ -210,6 +210,16 @@ Public Class TilingViewTests
     End Sub
 
     <Fact>
+    Public Sub TheSetResultOpensInASetWindowOfPart007()
+        TwoTilesInARow()
+        Dim result As QuavoFen.IQL.Sets.McImageSet = ResultSet("cbiResultTypeSet")
+        Dim window As McWindow = _app.Windows.Cast(Of McWindow)().Last()
+        Assert.IsType(Of QuavoFen.Viewers.Set.SetDocument)(window.Document)
+        Assert.Same(result, window.Document.Data)
+        Assert.IsAssignableFrom(Of QuavoFen.Viewers.Set.McSetLocationViewBase)(window.DocumentView)
+    End Sub
+
+    <Fact>
     Public Sub TheSetCopyResultHoldsCopiesOfTheTiles()
         Dim doc As McTilingDocument = TwoTilesInARow()
         Dim right As McImage = CType(Tile(doc, "right").UserData, McUserData).Image

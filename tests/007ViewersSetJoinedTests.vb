@@ -124,6 +124,14 @@ Public Class ViewersSetJoinedTests
     End Sub
 
     <Fact>
+    Public Sub GalleryButtonShowsTheSetInTheGalleryViewer()
+        Dim window As McWindow = _window.OpenSet(MakeImages())
+        _app.Commands("ImageSet.ConfigureView").Execute(New DevComponents.DotNetBar.ButtonItem("x") With {.CommandParameter = "McSetViewGallery"})
+        Assert.IsType(Of McSetViewGallery)(window.DocumentView)
+        Assert.IsType(Of QuavoFen.Viewers.Image.McGalleryView)(CType(window.DocumentView, IMcHasBaseDocumentView).BaseDocumentView)
+    End Sub
+
+    <Fact>
     Public Sub OpeningFitsTheDisplayLevelsOfEachChannel()
         Dim window As McWindow = _window.OpenSet(MakeImages())
         Assert.Contains("Best fit", Shown(window).UndoStack.Descriptions)

@@ -19,6 +19,15 @@ Namespace QuavoFen.IQL.Application
             Commands.Register("View.Configure", New QuavoFen.Commands.Window.Configure())
             Dialogs.Register("Database", GetType(McAddInData.McDatabasePage), "Database")
             Commands.Register("Application.Gadgets.LocalZoom", New QuavoFen.Commands.Gadgets.LocalZoom())
+            ' the frame commands of the gallery view's buttons
+            Commands.Register("Process.Frames.Paste", New QuavoFen.Commands.Image.Frames.PasteFrames())
+            Commands.Register("Process.Frames.PasteNew", New QuavoFen.Commands.Image.Frames.PasteNewFrames())
+            Commands.Register("Process.Frames.Cut", New QuavoFen.Commands.Image.Frames.CutFrames())
+            Commands.Register("Process.Frames.Copy", New QuavoFen.Commands.Image.Frames.CopyFrames())
+            Commands.Register("Process.Frames.Extract", New QuavoFen.Commands.Image.Frames.ExtractFrames())
+            Commands.Register("Process.Frames.Remove", New QuavoFen.Commands.Image.Frames.RemoveFrames())
+            Commands.Register("Process.Frames.Move", New QuavoFen.Commands.Image.Frames.MoveFrames())
+            Commands.Register("Process.Frames.ClearClipboard", New QuavoFen.Commands.Image.Frames.ClearFrameClipboard())
         End Sub
 
         Public Shared ReadOnly Property ThisApplication As McApplication

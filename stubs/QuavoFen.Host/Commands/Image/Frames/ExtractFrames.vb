@@ -5,10 +5,11 @@ Namespace QuavoFen.Commands.Image.Frames
     Public Class ExtractFrames
         Inherits FramesCommand
 
-        ''' <summary>parameters: {document, frames, ...}.</summary>
+        ''' <summary>parameters: {document, frames, ...}, or from a ribbon item {frames, ...} of the command's document.</summary>
         Public Overrides Sub Execute(ByVal parameters As Object)
             Dim p As Object() = CType(parameters, Object())
             Dim img As McImage = DocumentImage(p(0))
+            If img Is Nothing AndAlso TypeOf p(0) Is IEnumerable Then p = {InputImage(), p(0)} : img = InputImage()
             Dim frames As List(Of McFrame) = FramesOf(img, p(1))
             If img Is Nothing OrElse frames.Count = 0 Then Return
             Output = New McImage(img.Name & " (extracted)", frames.Select(Function(f) New System.Drawing.Bitmap(f.ParentImage.Bitmaps(f.FrameIndex))).ToArray())

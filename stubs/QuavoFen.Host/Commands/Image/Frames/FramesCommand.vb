@@ -49,5 +49,32 @@ Namespace QuavoFen.Commands.Image.Frames
         End Sub
 
         Public Shadows MustOverride Sub Execute(ByVal parameters As Object)
+
+        ''' <summary>Run by name or from a ribbon item: does the work with the item's CommandParameter.</summary>
+        Protected Overrides Sub OnExecuted(ByVal commandSource As DevComponents.DotNetBar.ICommandSource, ByVal e As EventArgs)
+            Execute(If(commandSource Is Nothing, Nothing, commandSource.CommandParameter))
+            MyBase.OnExecuted(commandSource, e)
+        End Sub
+
+        ''' <summary>The frame clipboard shared by Copy, Cut, Paste, Paste New and Clear Clipboard: copies of frames.</summary>
+        Protected Shared ReadOnly Clipboard As New List(Of System.Drawing.Bitmap)
+
+        ''' <summary>The image of the command's document (the application's active document when none is given).</summary>
+        Protected Function InputImage() As McImage
+            Dim app As McApplication = McApplication.ThisApplication
+            Return DocumentImage(If(Input.Value, If(app Is Nothing, Nothing, app.ActiveDocument)))
+        End Function
+
+        ''' <summary>Removes frames from their images (an image keeps its last frame).</summary>
+        Protected Shared Sub RemoveFromImages(ByVal frames As List(Of McFrame))
+            For Each grp As IGrouping(Of McImage, McFrame) In frames.GroupBy(Function(f) f.ParentImage)
+                For Each b As System.Drawing.Bitmap In grp.Select(Function(f) grp.Key.Bitmaps(f.FrameIndex)).ToList()
+                    If grp.Key.Bitmaps.Count > 1 Then grp.Key.Bitmaps.Remove(b)
+                Next
+                grp.Key.ActiveFrameIndex = Math.Min(grp.Key.ActiveFrameIndex, grp.Key.Bitmaps.Count - 1)
+                grp.Key.Modified = True
+                grp.Key.OnPropertyChanged(CInt(mcImageProperties.cModifyFrame))
+            Next
+        End Sub
     End Class
 End Namespace
