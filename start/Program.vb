@@ -14,7 +14,8 @@ Public Module Program
         "QuavoFen.Commands.Capture.McCommands",
         "QuavoFen.Addins.TilingView.McAddInTilingView",
         "QuavoFen.Addins.Measurements.McMeasurements",
-        "QuavoFen.Viewers.Image.McImageController"
+        "QuavoFen.Viewers.Image.McImageController",
+        "QuavoFen.Viewers.Set.SetController"
     }
 
     Public Sub Main()

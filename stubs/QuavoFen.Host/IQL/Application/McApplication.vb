@@ -26,6 +26,15 @@ Namespace QuavoFen.IQL.Application
             Commands.Register("Automate.Scripting.StopRecording", New QuavoFen.Commands.Scripting.RecordingCommand(False))
             ' The smart (learning) segmentation add-in is not here: its gadget has no panel.
             Commands.Register("Measure.SmartSegmentation.Gadget", New QuavoFen.Commands.Gadgets.GadgetCommand())
+            ' the frame commands of the gallery view's buttons
+            Commands.Register("Process.Frames.Paste", New QuavoFen.Commands.Image.Frames.PasteFrames())
+            Commands.Register("Process.Frames.PasteNew", New QuavoFen.Commands.Image.Frames.PasteNewFrames())
+            Commands.Register("Process.Frames.Cut", New QuavoFen.Commands.Image.Frames.CutFrames())
+            Commands.Register("Process.Frames.Copy", New QuavoFen.Commands.Image.Frames.CopyFrames())
+            Commands.Register("Process.Frames.Extract", New QuavoFen.Commands.Image.Frames.ExtractFrames())
+            Commands.Register("Process.Frames.Remove", New QuavoFen.Commands.Image.Frames.RemoveFrames())
+            Commands.Register("Process.Frames.Move", New QuavoFen.Commands.Image.Frames.MoveFrames())
+            Commands.Register("Process.Frames.ClearClipboard", New QuavoFen.Commands.Image.Frames.ClearFrameClipboard())
         End Sub
 
         Public Shared ReadOnly Property ThisApplication As McApplication
