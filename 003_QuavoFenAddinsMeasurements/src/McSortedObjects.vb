@@ -469,8 +469,8 @@ Public Class McSortedObjects
             m_DraggingSsf = ssf
             m_bDragging = True
             ' Capture keeps mouse events coming to the view so MouseUp arrives even when the
-            ' button is released outside it. MouseUp releases it.
-            SetCapture(_view.ClientWindowHandle)
+            ' button is released outside it. MouseUp releases it (the view's own capture: user32 is not at hand).
+            _view.Capture = True
             Cursor.Current = Cursors.Hand
         End If
     End Sub
@@ -505,7 +505,7 @@ Public Class McSortedObjects
 
         m_bDragging = False
 
-        ReleaseCapture()
+        _view.Capture = False
 
         Dim pt As SINGLEPOINT = MouseToImage(lMouseX, lMouseY)
 

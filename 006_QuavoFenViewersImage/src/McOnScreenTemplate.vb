@@ -362,8 +362,8 @@ Partial Public Class McOnScreenTemplate
     End Sub
 #Region "UI Dragging implementation"
     Private Sub ButtonX6_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        ' Capture keeps MouseMove arriving when the cursor moves faster than the form follows.
-        SetCapture(sender.Handle)
+        ' Capture keeps MouseMove arriving when the cursor moves faster than the form follows (the control's own capture: user32 is not at hand).
+        sender.Capture = True
         m_MouseStart = Cursor.Position
         m_BtnMouseDown = True
     End Sub
@@ -380,7 +380,7 @@ Partial Public Class McOnScreenTemplate
     End Sub
 
     Private Sub ButtonX6_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        ReleaseCapture()
+        sender.Capture = False
         ' Position is saved under the settings keyed by "TemplateWindow" and m_Name.
         TemplateSettings.Set("WindowPositionX", Me.Location.X)
         TemplateSettings.Set("WindowPositionY", Me.Location.Y)

@@ -1212,8 +1212,8 @@ Partial Public Class McSeqView
         If e.lMouseButton = mcMouseButtonConstants.mcMouseButtonLeft AndAlso m_SeqViewerType <> SeqViewerType.SingleView Then
             UpdateCrossHair(e.lMouseX, e.lMouseY)
             ' Mouse capture keeps move events coming while a crosshair drag leaves the control.
-            ' MouseUp releases it.
-            SetCapture(AxMcView.Handle)
+            ' MouseUp releases it (the view's own capture: user32 is not at hand).
+            AxMcView.Capture = True
         End If
     End Sub
 
@@ -1243,7 +1243,7 @@ Partial Public Class McSeqView
             m_mcContextBar.Show()
         End If
         Me.m_MouseDown = False
-        ReleaseCapture()
+        AxMcView.Capture = False
     End Sub
 
     Private Sub _view_PropertyChanged(ByVal sender As Object, ByVal e As _IMcViewEvents_PropertyChangedEvent) Handles AxMcView.PropertyChanged
