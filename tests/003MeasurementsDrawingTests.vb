@@ -75,7 +75,7 @@ Public Class MeasurementsDrawingTests
         Assert.Equal({New PointF(10, 10), New PointF(40, 50)}, PointsOf(sf))
         _app.Commands("Measure.Measurements.Tools.Rectangle").Execute()
         Drag(New Point(50, 40), New Point(80, 60))
-        Assert.Equal(2, Md().Count)
+        Assert.Equal(2, Md().SubFeatures.Count)
         Dim r As McMMSubFeature = Md().SubFeature(1)
         Assert.Equal(McMeasurements.enumMMTypes.mmttRectangle, r.Parent.FeatureType)
         Assert.Equal({New PointF(50, 40), New PointF(80, 40), New PointF(80, 60), New PointF(50, 60)}, PointsOf(r))
@@ -164,20 +164,22 @@ Public Class MeasurementsDrawingTests
         Assert.Equal(0, Md().Count)
     End Sub
 
-    ' Job 6: two selected rectangles grow (larger regions), then merge into one.
-    <Fact(Skip:="growing leaves no regions yet (the distance-map threshold of GrowOrShrinkRegions finds none on the stand-in)")>
+    ' Job 6: two selected rectangles grow apart (larger regions), then merge into one.
+    <Fact>
     Public Sub GrowAndMergeSelectedRegions()
         OpenImage()
         Add(McMeasurements.enumMMSTypes.mmtsRectangle, New PointF(10, 10), New PointF(30, 30), New PointF(0, 0))
-        Add(McMeasurements.enumMMSTypes.mmtsRectangle, New PointF(25, 10), New PointF(45, 30), New PointF(0, 0))
+        Add(McMeasurements.enumMMSTypes.mmtsRectangle, New PointF(34, 10), New PointF(54, 30), New PointF(0, 0))
         _app.Commands("Measure.Measurements.SelectAll").Execute()
         _app.Commands("Measure.Measurements.Grow").Execute()
         Assert.True(_app.Errors.Count = 0, String.Join(";", _app.Errors))
-        Dim pts As PointF() = PointsOf(Md().SubFeature(0))
-        Assert.True(pts.Min(Function(p) p.X) < 10 AndAlso pts.Max(Function(p) p.X) > 30, String.Join(" ", pts))
+        Assert.Equal(2, Md().SubFeatures.Count)
+        Dim pts As PointF() = Enumerable.Range(0, 2).SelectMany(Function(i) PointsOf(Md().SubFeature(i))).ToArray()
+        Assert.True(pts.Min(Function(p) p.X) < 10 AndAlso pts.Max(Function(p) p.X) > 54, String.Join(" ", pts))
         _app.Commands("Measure.Measurements.SelectAll").Execute()
         _app.Commands("Measure.Measurements.Merge").Execute()
-        Assert.Equal(1, Md().Count)
+        Assert.True(_app.Errors.Count = 0, String.Join(";", _app.Errors))
+        Assert.Equal(1, Md().SubFeatures.Count)
     End Sub
 
     ' Job 7: a line added with snapping to the image moves its ends onto the square's edges (between its pixels and the background); Auto Adjust keeps them there.

@@ -318,12 +318,20 @@ Namespace QuavoFen.IQL.Features
                 h = CInt(Items.SelectMany(Function(f) f).Max(Function(p) p.Y)) + 2
             End If
             Dim indexes As IEnumerable(Of Integer) = Enumerable.Range(0, Items.Count)
-            If selector IsNot Nothing AndAlso Not TypeOf selector Is Reflection.Missing Then
+            ' A selector -1 takes all features.
+            If selector IsNot Nothing AndAlso Not TypeOf selector Is Reflection.Missing AndAlso Not (IsNumeric(selector) AndAlso CInt(selector) = -1) Then
                 indexes = If(TypeOf selector Is IEnumerable, CType(selector, IEnumerable).Cast(Of Object)().Select(Function(x) CInt(x)), New Integer() {CInt(selector)})
+            End If
+            ' Bounds (a LONGRECT) give a mask of that area only, its left top corner at (0, 0).
+            Dim ox As Integer = 0, oy As Integer = 0
+            If TypeOf reserved1 Is QuavoFen.IQL.ObjectManager.LONGRECT Then
+                Dim r As QuavoFen.IQL.ObjectManager.LONGRECT = CType(reserved1, QuavoFen.IQL.ObjectManager.LONGRECT)
+                ox = r.left : oy = r.top : w = r.right - r.left + 1 : h = r.bottom - r.top + 1
             End If
             Dim bmp As New Bitmap(w, h)
             Using g As Graphics = Graphics.FromImage(bmp)
                 g.Clear(Color.Black)
+                g.TranslateTransform(-ox, -oy)
                 For Each i As Integer In indexes
                     If i < 0 OrElse i >= Items.Count Then Continue For
                     Dim pts As PointF() = Items(i).ToArray()

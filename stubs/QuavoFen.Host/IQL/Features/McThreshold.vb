@@ -59,7 +59,8 @@ Namespace QuavoFen.IQL.Features
             Dim lo As Double = _range(0), hi As Double = _range(1)
             Select Case AutoFindPhase
                 Case mcFindPhase.mcFindPhaseAll
-                    lo = Double.MinValue : hi = Double.MaxValue
+                    ' Every phase: all that is not the black background.
+                    lo = 0.5 : hi = Double.MaxValue
                 Case mcFindPhase.mcFindPhaseBright, mcFindPhase.mcFindPhaseDark
                     Dim t As Double = Otsu(gray)
                     If AutoFindPhase = mcFindPhase.mcFindPhaseBright Then lo = t + 1 : hi = 255 Else lo = 0 : hi = t

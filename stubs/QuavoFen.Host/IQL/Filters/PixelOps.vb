@@ -34,8 +34,8 @@ Namespace QuavoFen.IQL.Filters
             Return lab
         End Function
 
-        ''' <summary>The chamfer distance (3-4, in pixels) of each mask pixel to the background.</summary>
-        Public Function Distance(ByVal m As Boolean(), ByVal w As Integer, ByVal h As Integer) As Double()
+        ''' <summary>The chamfer distance (3-4, in pixels) of each mask pixel to the background (outside the image too, unless edgeIsBackground is False).</summary>
+        Public Function Distance(ByVal m As Boolean(), ByVal w As Integer, ByVal h As Integer, Optional ByVal edgeIsBackground As Boolean = True) As Double()
             Dim d(m.Length - 1) As Double
             Dim big As Double = 1.0E+9
             For i As Integer = 0 To m.Length - 1
@@ -51,7 +51,7 @@ Namespace QuavoFen.IQL.Filters
                         Dim sgn As Integer = If(pass = 0, -1, 1)
                         For Each o In {Tuple.Create(sgn, 0, 3.0), Tuple.Create(0, sgn, 3.0), Tuple.Create(sgn, sgn, 4.0), Tuple.Create(-sgn, sgn, 4.0)}
                             Dim nx As Integer = x + o.Item1, ny As Integer = y + o.Item2
-                            Dim v As Double = If(nx < 0 OrElse ny < 0 OrElse nx >= w OrElse ny >= h, 0, d(ny * w + nx)) + o.Item3
+                            Dim v As Double = If(nx < 0 OrElse ny < 0 OrElse nx >= w OrElse ny >= h, If(edgeIsBackground, 0, big), d(ny * w + nx)) + o.Item3
                             If v < d(i) Then d(i) = v
                         Next
                     Next

@@ -41,10 +41,10 @@ Namespace QuavoFen.IQL.Filters.Volume
             _image.SetGray(PixelOps.ToGray(m))
         End Sub
 
-        ''' <summary>A new image: each object pixel's distance to the background (in pixels, up to 255).</summary>
+        ''' <summary>A new image: each object pixel's distance to the background within the image (in pixels, up to 255).</summary>
         Public Function DistanceMap3D(Optional ByVal segValue As Object = Nothing, Optional ByVal a As Object = Nothing, Optional ByVal b As Object = Nothing, Optional ByVal c As Object = Nothing, Optional ByVal flags As Object = Nothing) As QuavoFen.IQL.Engine.McImage
             Dim res As QuavoFen.IQL.Engine.McImage = _image.Duplicate()
-            Dim d As Double() = PixelOps.Distance(PixelOps.Mask(_image), _image.Width, _image.Height)
+            Dim d As Double() = PixelOps.Distance(PixelOps.Mask(_image), _image.Width, _image.Height, False)
             res.SetGray(d)
             res.RangeMin = 0
             res.RangeMax = Math.Max(1, Math.Min(255, d.DefaultIfEmpty(0).Max()))
