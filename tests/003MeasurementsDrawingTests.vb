@@ -164,9 +164,9 @@ Public Class MeasurementsDrawingTests
         Assert.Equal(0, Md().Count)
     End Sub
 
-    ' Job 6: two selected rectangles grow apart (larger regions), then merge into one.
+    ' Job 6: two selected rectangles grow apart (larger regions); closing (grow, then shrink) fuses them across the gap.
     <Fact>
-    Public Sub GrowAndMergeSelectedRegions()
+    Public Sub GrowAndCloseSelectedRegions()
         OpenImage()
         Add(McMeasurements.enumMMSTypes.mmtsRectangle, New PointF(10, 10), New PointF(30, 30), New PointF(0, 0))
         Add(McMeasurements.enumMMSTypes.mmtsRectangle, New PointF(34, 10), New PointF(54, 30), New PointF(0, 0))
@@ -177,9 +177,11 @@ Public Class MeasurementsDrawingTests
         Dim pts As PointF() = Enumerable.Range(0, 2).SelectMany(Function(i) PointsOf(Md().SubFeature(i))).ToArray()
         Assert.True(pts.Min(Function(p) p.X) < 10 AndAlso pts.Max(Function(p) p.X) > 54, String.Join(" ", pts))
         _app.Commands("Measure.Measurements.SelectAll").Execute()
-        _app.Commands("Measure.Measurements.Merge").Execute()
+        _app.Commands("Measure.Measurements.MorphoClose").Execute()
         Assert.True(_app.Errors.Count = 0, String.Join(";", _app.Errors))
         Assert.Equal(1, Md().SubFeatures.Count)
+        pts = PointsOf(Md().SubFeature(0))
+        Assert.True(pts.Min(Function(p) p.X) = 9 AndAlso pts.Max(Function(p) p.X) = 55 AndAlso pts.Max(Function(p) p.Y) = 31, String.Join(" ", pts))
     End Sub
 
     ' Job 7: a line added with snapping to the image moves its ends onto the square's edges (between its pixels and the background); Auto Adjust keeps them there.
