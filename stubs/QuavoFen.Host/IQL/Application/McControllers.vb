@@ -63,7 +63,13 @@ Namespace QuavoFen.IQL.Application
 
         ''' <summary>The document the first controller that opens the source (a file, a folder, several files) makes.</summary>
         Public Function LoadDocument(ByVal source As Object, Optional ByVal type As String = "") As IMcDocument
-            For Each c As IMcDocumentController In Items
+            Dim ordered As IEnumerable(Of IMcDocumentController) = Items
+            If TypeOf source Is String Then
+                ' A file goes first to the controllers whose open formats name its extension (the host picks by file type).
+                Dim pattern As String = "*" & System.IO.Path.GetExtension(CStr(source)).ToLower()
+                ordered = ordered.OrderBy(Function(c) If(OpenPatterns(c).Contains(pattern), 0, 1)).ToList()
+            End If
+            For Each c As IMcDocumentController In ordered
                 Dim d As IMcDocument = c.LoadDocument(source)
                 If d IsNot Nothing Then
                     McApplication.ThisApplication.Documents.Add(d)
@@ -71,6 +77,12 @@ Namespace QuavoFen.IQL.Application
                 End If
             Next
             Return Nothing
+        End Function
+
+        Private Shared Function OpenPatterns(ByVal c As IMcDocumentController) As List(Of String)
+            Dim formats As New Dictionary(Of String, String), controls As Dictionary(Of String, Object) = Nothing
+            c.GetDocumentFormats(Nothing, IMcDocumentController.mcDocumentControllerMode.mc_document_open, formats, controls)
+            Return formats.Keys.SelectMany(Function(k) k.ToLower().Split(";"c)).ToList()
         End Function
 
         ''' <summary>The experiment the first experiment controller that opens the file makes.</summary>
