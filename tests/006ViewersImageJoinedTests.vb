@@ -127,4 +127,31 @@ Public Class ViewersImageJoinedTests
             QuavoFen.Start.Program.Shutdown(app)
         End Try
     End Sub
+
+    ''' <summary>Job 10: the docked sequence toolbar under the sequence view goes to the last frame.</summary>
+    <Fact>
+    Public Sub DockedToolbarGoesToTheLastFrame()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Try
+            Dim view As McSeqView = Assert.IsType(Of McSeqView)(Show(app, Sequence(3), "McSeqView").DocumentView)
+            Dim button As Control = view.Controls.Find("ButtonGoToEnd", True).Single()
+            ' The window is not shown, so the click is given as the button takes it (PerformClick needs a visible button).
+            GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(button, {EventArgs.Empty})
+            Assert.Equal(2L, view.ActiveFrameIndex)
+        Finally
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    ''' <summary>Job 7: the gallery view shows one thumbnail frame per frame of the image.</summary>
+    <Fact>
+    Public Sub GalleryViewShowsAThumbnailPerFrame()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Try
+            Dim view As McGalleryView = Assert.IsType(Of McGalleryView)(Show(app, Sequence(3), "McGalleryView").DocumentView)
+            Assert.Equal(3, view.Controls.Find("pFrames", True).Single().Controls.OfType(Of McGalleryViewFrame)().Count())
+        Finally
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
 End Class
