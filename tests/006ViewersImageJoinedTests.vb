@@ -78,6 +78,32 @@ Public Class ViewersImageJoinedTests
         End Try
     End Sub
 
+    ''' <summary>Job 3: with the document trail and the image signature on, Save As signs the image and writes its audit trail beside the file.</summary>
+    <Fact>
+    Public Sub SaveAsWritesTheSignedAuditTrailBesideTheFile()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Dim trail As Interop.McSettings = app.Settings("Application", "AuditTrail")
+        Dim saved As String = IO.Path.Combine(IO.Path.GetTempPath(), "img_" & Guid.NewGuid().ToString("N") & ".png")
+        Try
+            trail.Set("EnableDocumentTrail", True)
+            trail.Set("AutoImageSignature", True)
+            app.AuditTrail.Enabled = True
+            Dim w As McWindow = CType(CType(app.MainForm, QuavoFen.Start.MainWindow).OpenDocument(File(Sequence(1))), McWindow)
+            w.Document.SaveAs(saved)
+            Assert.Equal(saved, w.Document.FileName)
+            Dim entries As String = XElement.Load(saved & ".audit.xml").Value
+            Assert.Contains("Signature " & CStr(CType(w.Document.Data, McImage).Properties.Item("Signature", "AuditTrail")), entries)
+            Assert.Contains("Image saved to " & saved, entries)
+        Finally
+            trail.Set("EnableDocumentTrail", False)
+            trail.Set("AutoImageSignature", False)
+            app.AuditTrail.Enabled = False
+            QuavoFen.Start.Program.Shutdown(app)
+            IO.File.Delete(saved)
+            IO.File.Delete(saved & ".audit.xml")
+        End Try
+    End Sub
+
     ''' <summary>Job 11: the status bar shows the opened image's size and the value of the pixel under the mouse.</summary>
     <Fact>
     Public Sub StatusBarReadsTheSizeAndThePixelUnderTheMouse()

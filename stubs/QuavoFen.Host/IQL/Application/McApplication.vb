@@ -293,8 +293,12 @@ Namespace QuavoFen.IQL.Application
         ''' <summary>The entry that stands for some data in the object manager (McObjects).</summary>
         Public Function McObject(ByVal data As Object) As IMcObject
             If data Is Nothing Then Return Nothing
-            ' Every object has an entry in the object manager (made at the first look-up).
-            Return If(McObjects.Find(data), McObjects.Add(data))
+            ' Every object has an entry in the object manager (made at the first look-up); an image's holds its file.
+            Dim entry As IMcObject = McObjects.Find(data)
+            If entry IsNot Nothing Then Return entry
+            entry = McObjects.Add(data)
+            If TypeOf data Is QuavoFen.IQL.Engine.McImage Then McObjects.Attach("File", entry, QuavoFen.IQL.Operators.ImageOperators.File(CType(data, QuavoFen.IQL.Engine.McImage)))
+            Return entry
         End Function
 
         ''' <summary>Notices of the program's state (a command waiting for a file, failed), kept for the session.</summary>

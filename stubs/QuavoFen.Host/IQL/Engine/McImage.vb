@@ -68,10 +68,12 @@ Namespace QuavoFen.IQL.Engine
             FileName = fileName
             Name = System.IO.Path.GetFileName(fileName)
             Modified = False
-            ' As the engine writes through a stream: the images' Save event lets add-ins add their tags to the file.
+            File.FileName = fileName
+            ' As the engine writes through a stream: the images' Save event and the image's own let add-ins add their tags to the file.
             Dim stream As New QuavoFen.IQL.IO.McStream()
             stream.Open(fileName, QuavoFen.IQL.IO.mcfmFileMode.mcfmWrite)
             McEngine.Instance.Images.OnSave(Me, stream)
+            OnSave(stream)
             stream.WriteTags()
         End Sub
 
