@@ -104,6 +104,31 @@ Public Class ViewersImageJoinedTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Job 8: with the slicer as the default viewer of multi-frame images, a sequence's window shows McSlicerView; its
+    ''' options command moves the slicer position and its create-image button puts the centre pane's image in a new window.
+    ''' </summary>
+    <Fact>
+    Public Sub SequenceWindowShowsTheSlicerViewWhoseCommandsRun()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Dim images As Interop.McSettings = app.Settings("Application", "Images")
+        Try
+            images.Set("DefaultViewType", 2)
+            Dim view As McSlicerView = Assert.IsType(Of McSlicerView)(Show(app, Sequence(3)).DocumentView)
+            Dim options As New McSlicerViewOptionsCommand()
+            options.SlicerPosition = New QuavoFen.IQL.ObjectManager.PointL3D(1, 2, 0)
+            options.Execute()
+            Assert.Equal(0, view.SlicerPosition.z)
+            Dim count As Integer = app.Windows.Count
+            Dim create As DevComponents.DotNetBar.ButtonItem = CType(GetType(McSlicerView).GetProperty("ButtonCreateImage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(view), DevComponents.DotNetBar.ButtonItem)
+            create.PerformClick()
+            Assert.Equal(count + 1, app.Windows.Count)
+        Finally
+            images.Set("DefaultViewType", 0)
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
     ''' <summary>Job 11: the status bar shows the opened image's size and the value of the pixel under the mouse.</summary>
     <Fact>
     Public Sub StatusBarReadsTheSizeAndThePixelUnderTheMouse()

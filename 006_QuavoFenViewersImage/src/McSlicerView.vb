@@ -132,7 +132,7 @@ Partial Public Class McSlicerView
     Private m_ActiveViewer As McSeqView.SeqViewerType
 
     Private m_SlicerPosition As LONGPOINT3D
-    Private m_PanScrollZoom As PanScrollZoom
+    Private m_PanScrollZoom As New PanScrollZoom
     Private m_Composition As McSeqView.SeqViewerComposition
     Private m_AllSlices As Boolean
     Private m_SliceThickness As LONGPOINT3D
@@ -147,7 +147,7 @@ Partial Public Class McSlicerView
 
     Private Const sView3DPanel As String = "SlicerPanel"
     Private Const sView3DTab As String = "SlicerTab"
-    Private _SuperTooltip As QuavoFen.Controls.Common.Vb.SuperTooltipContainer
+    Private _SuperTooltip As New QuavoFen.Controls.Common.Vb.SuperTooltipContainer
     Private _bActivated As Boolean
 
     Private _esCCPanel As ExpandableSplitter

@@ -58,7 +58,7 @@ Namespace QuavoFen.Controls.Common.Vb
                 Return CDbl(_upDown.Minimum)
             End Get
             Set(ByVal v As Double)
-                _upDown.Minimum = CDec(v)
+                _upDown.Minimum = ToDecimal(v)
             End Set
         End Property
 
@@ -67,7 +67,7 @@ Namespace QuavoFen.Controls.Common.Vb
                 Return CDbl(_upDown.Maximum)
             End Get
             Set(ByVal v As Double)
-                _upDown.Maximum = CDec(v)
+                _upDown.Maximum = ToDecimal(v)
             End Set
         End Property
 
@@ -77,9 +77,14 @@ Namespace QuavoFen.Controls.Common.Vb
                 Return CDbl(_upDown.Value)
             End Get
             Set(ByVal v As Double)
-                _upDown.Value = Math.Min(Math.Max(CDec(v), _upDown.Minimum), _upDown.Maximum)
+                _upDown.Value = Math.Min(Math.Max(ToDecimal(v), _upDown.Minimum), _upDown.Maximum)
             End Set
         End Property
+
+        ''' <summary>A Double as a Decimal, the ends of the Decimal range where it lies beyond them (Double.MaxValue as a maximum).</summary>
+        Private Shared Function ToDecimal(ByVal v As Double) As Decimal
+            Return If(v >= CDbl(Decimal.MaxValue), Decimal.MaxValue, If(v <= CDbl(Decimal.MinValue), Decimal.MinValue, CDec(v)))
+        End Function
 
         Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
         End Sub
