@@ -163,6 +163,29 @@ Public Class ViewersImageJoinedTests
         End Try
     End Sub
 
+    ''' <summary>Job 9: the mouse over a sequence shows the on-screen toolbar, whose play button runs ImagePlayCommand on the view: it plays, and pauses on the next click.</summary>
+    <Fact>
+    Public Sub OnScreenPlayButtonRunsThePlayCommand()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Dim toolbar As Interop.McSettings = app.Settings("Application", "McSeqView")
+        Dim before As Object = toolbar.Get("SequenceToolbarType", mcseqToolbarType.mcSeqToolbarCustom)
+        Try
+            toolbar.Set("SequenceToolbarType", mcseqToolbarType.mcSeqToolbarCustom)
+            Dim view As McSeqView = Assert.IsType(Of McSeqView)(Show(app, Sequence(3), "McSeqView").DocumentView)
+            Dim onMouseMove As Reflection.MethodInfo = GetType(Control).GetMethod("OnMouseMove", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            onMouseMove.Invoke(view.ViewControl, {New MouseEventArgs(MouseButtons.None, 0, 2, 2, 0)})
+            Dim play As Control = view.OnScreenToolbar.Controls.Find("ButtonPlayFwd", True).Single()
+            Dim onClick As Reflection.MethodInfo = GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            onClick.Invoke(play, {EventArgs.Empty})
+            Assert.True(QuavoFen.Viewers.Image.Globals.IsViewPlaying(view.ViewControl, True))
+            onClick.Invoke(play, {EventArgs.Empty})
+            Assert.False(QuavoFen.Viewers.Image.Globals.IsViewPlaying(view.ViewControl, True))
+        Finally
+            toolbar.Set("SequenceToolbarType", before)
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
     ''' <summary>Job 12: the data adapter renders the active image document's sequence view to PNG in the ActiveFrame table.</summary>
     <Fact>
     Public Sub DataAdapterRendersTheViewsOfTheActiveImage()

@@ -34,9 +34,10 @@ Namespace QuavoFen.IQL.Display.Viewer
             End Set
         End Property
 
-        ''' <summary>The frame shown; -1 shows the image's active frame.</summary>
+        ''' <summary>The frame shown; set to -1, it shows the image's active frame (and reads as that frame).</summary>
         Public Property FrameToDisplay As Integer
             Get
+                If _frame < 0 AndAlso _image IsNot Nothing Then Return _image.ActiveFrameIndex
                 Return _frame
             End Get
             Set(ByVal value As Integer)
