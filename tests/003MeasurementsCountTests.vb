@@ -193,4 +193,23 @@ Public Class MeasurementsCountTests
         Assert.Equal(errors + 1, _app.Errors.Count)
         Assert.Contains("cannot be set", _app.Errors.Last())
     End Sub
+
+    ' Job 8: Count all frames counts each frame of a two-frame image (two, then three bright squares); the data collector holds each frame's rows.
+    <Fact>
+    Public Sub CountAllFramesCollectsEachFrame()
+        Dim im As McImage = OpenImage()
+        Dim b As New Bitmap(100, 80)
+        Using g As Graphics = Graphics.FromImage(b)
+            g.Clear(Color.FromArgb(20, 20, 20))
+            For i As Integer = 0 To 2
+                g.FillRectangle(Brushes.White, 10 + 30 * i, 10, 20, 20)
+            Next
+        End Using
+        im.Bitmaps.Add(b)
+        _app.Commands("Measure.Measurements.SegmentBright").Execute()
+        _app.Commands("Measure.Measurements.CountAllFrames").Execute()
+        Dim data As System.Data.DataSet = _app.DataCollector.Data
+        Dim frameOf As Func(Of System.Data.DataRow, Integer) = Function(r) CInt(data.Tables("Image").Select("ID = " & CStr(r("Image_ID")))(0)("Frame"))
+        Assert.Equal({0, 0, 1, 1, 1}, data.Tables("Measurements").Rows.Cast(Of System.Data.DataRow)().Select(frameOf))
+    End Sub
 End Class

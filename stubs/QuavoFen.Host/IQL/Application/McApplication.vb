@@ -35,6 +35,11 @@ Namespace QuavoFen.IQL.Application
             Commands.Register("Process.Frames.Remove", New QuavoFen.Commands.Image.Frames.RemoveFrames())
             Commands.Register("Process.Frames.Move", New QuavoFen.Commands.Image.Frames.MoveFrames())
             Commands.Register("Process.Frames.ClearClipboard", New QuavoFen.Commands.Image.Frames.ClearFrameClipboard())
+            ' the data collector's commands (part 003's count of all frames)
+            Commands.Register("Measure.Data.Collector.Clear", New QuavoFen.Commands.DataCollector.ClearCommand())
+            Commands.Register("Measure.Data.Collector.Measurements.Clear", New QuavoFen.Commands.DataCollector.ClearMeasurementsCommand())
+            Commands.Register("Measure.Data.Collector.Measurements.Sync", New QuavoFen.Commands.DataCollector.SyncMeasurementsCommand())
+            Commands.Register("Measure.Data.Collector.AutoCollect", New QuavoFen.Commands.DataCollector.AutoCollectCommand())
         End Sub
 
         Public Shared ReadOnly Property ThisApplication As McApplication
@@ -535,6 +540,9 @@ Namespace QuavoFen.IQL.Application
 
         ''' <summary>The host's databases (none here: Nothing; the data manager is DataManager).</summary>
         Public ReadOnly Property Databases As Object
+
+        ''' <summary>The data collector (the data collected from the data providers).</summary>
+        Public ReadOnly Property DataCollector As New QuavoFen.Commands.DataCollector.McDataCollector()
     End Class
 
     ''' <summary>The add-ins that the application has connected, by ProgId or full class name.</summary>
