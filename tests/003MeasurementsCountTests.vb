@@ -212,4 +212,25 @@ Public Class MeasurementsCountTests
         Dim frameOf As Func(Of System.Data.DataRow, Integer) = Function(r) CInt(data.Tables("Image").Select("ID = " & CStr(r("Image_ID")))(0)("Frame"))
         Assert.Equal({0, 0, 1, 1, 1}, data.Tables("Measurements").Rows.Cast(Of System.Data.DataRow)().Select(frameOf))
     End Sub
+
+    ' Job 6: two overlapping selected rectangles merge into one region that covers both.
+    <Fact>
+    Public Sub MergeJoinsOverlappingRegions()
+        Dim im As McImage = OpenImage()
+        For Each x As Single In {10, 25}
+            Dim add As AddCommand = CType(_app.Commands("Measure.Measurements.Add").Instantiate(), AddCommand)
+            add.Interactive = False
+            add.MeasurementType = McMeasurements.enumMMSTypes.mmtsRectangle
+            add.Points = New List(Of PointF) From {New PointF(x, 10), New PointF(x + 20, 30), New PointF(0, 0)}
+            add.Execute()
+        Next
+        _app.Commands("Measure.Measurements.SelectAll").Execute()
+        _app.Commands("Measure.Measurements.Merge").Execute()
+        Assert.Equal(1, DataOf(im).SubFeatures.Count)
+        Dim sf As McMMSubFeature = DataOf(im).SubFeature(0)
+        Dim pts As Object = Nothing
+        sf.GetFeatures().GetFeaturePoints(sf.FeatureIndex, pts)
+        Dim xs As Single() = CType(pts, QuavoFen.IQL.ObjectManager.SINGLEPOINT()).Select(Function(p) p.x).ToArray()
+        Assert.True(xs.Min() <= 10 AndAlso xs.Max() >= 45, String.Join(" ", xs))
+    End Sub
 End Class
