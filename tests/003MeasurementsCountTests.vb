@@ -14,8 +14,8 @@ Public Class MeasurementsCountTests
     End Sub
 
     ''' <summary>Opens a dark image with two bright squares (400 and 600 pixels) through the main window (File > Open).</summary>
-    Private Function OpenImage() As McImage
-        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "MeasurementsCountTest.png")
+    Private Function OpenImage(Optional ByVal name As String = "MeasurementsCountTest.png") As McImage
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), name)
         Using b As New Bitmap(100, 80)
             Using g As Graphics = Graphics.FromImage(b)
                 g.Clear(Color.FromArgb(20, 20, 20))
@@ -78,6 +78,16 @@ Public Class MeasurementsCountTests
         open.FileName = file
         open.Execute()
         Assert.Equal(3, DataOf(im).Options.Segmentation.Smoothing)
+    End Sub
+
+    ' Job 12: Reset options brings the options back to their defaults.
+    <Fact>
+    Public Sub OptionsResetToTheDefaults()
+        Dim im As McImage = OpenImage()
+        _app.Commands("Measure.Measurements.SegmentBright").Execute()
+        DataOf(im).Options.Segmentation.Smoothing = 3
+        _app.Commands("Measure.Measurements.Options.Reset").Execute()
+        Assert.Equal(0, DataOf(im).Options.Segmentation.Smoothing)
     End Sub
 
     ' Job 18: a mask image of the counted objects.
@@ -197,7 +207,8 @@ Public Class MeasurementsCountTests
     ' Job 8: Count all frames counts each frame of a two-frame image (two, then three bright squares); the data collector holds each frame's rows.
     <Fact>
     Public Sub CountAllFramesCollectsEachFrame()
-        Dim im As McImage = OpenImage()
+        ' A name of its own: the collector asks the provider for the image by name.
+        Dim im As McImage = OpenImage("MeasurementsCountFrames.png")
         Dim b As New Bitmap(100, 80)
         Using g As Graphics = Graphics.FromImage(b)
             g.Clear(Color.FromArgb(20, 20, 20))

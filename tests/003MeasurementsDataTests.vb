@@ -190,4 +190,24 @@ Public Class MeasurementsDataTests
             Assert.Same(_app, bar.Application)
         End Using
     End Sub
+
+    ' Job 22: the pointer resting on a measurement in the view shows its tooltip (700 ms after the view's mouse moves).
+    <Fact>
+    Public Sub HoverShowsTheMeasurementsTooltip()
+        Dim md As McMMData = OpenMeasuredImage()
+        Dim v As QuavoFen.IQL.Display.AxViewer.AxMcView = CType(_app.ActiveWindowEx.ImageView, QuavoFen.IQL.Display.AxViewer.AxMcView)
+        v.Magnification = 1
+        v.SetPanScroll(0, 0)
+        Cursor.Position = v.PointToScreen(New Point(25, 30))
+        GetType(Control).GetMethod("OnMouseMove", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(v, {New MouseEventArgs(MouseButtons.None, 0, 25, 30, 0)})
+        Dim provider As McMeasurements = _app.DataProviders.OfType(Of McMeasurements)().First()
+        Dim tip As DevComponents.DotNetBar.SuperTooltip = CType(GetType(McMeasurements).GetProperty("m_ToolTip", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(provider), DevComponents.DotNetBar.SuperTooltip)
+        Dim until As Date = Date.Now.AddSeconds(3)
+        While Not tip.IsTooltipVisible AndAlso Date.Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+        Assert.True(tip.IsTooltipVisible)
+        Assert.EndsWith(md.SubFeature(0).Name, tip.SuperTooltipInfoTable.Values.Single().HeaderText)
+    End Sub
 End Class

@@ -71,9 +71,10 @@ Namespace QuavoFen.IQL.Features
             Next
         End Sub
 
+        ''' <summary>Sets the marker of the point objects (the objects' UserData stays the callers').</summary>
         Public Sub SetPointShape(ByVal shape As Object)
-            For Each o As McGraphObj In _items
-                o.UserData = shape
+            For Each o As McGraphObjPoint In _items.OfType(Of McGraphObjPoint)()
+                o.Shape = CType(shape, mcGraphObjPointShape)
             Next
         End Sub
 

@@ -253,7 +253,7 @@ Namespace QuavoFen.IQL.Features
         ''' <summary>
         ''' The graphic objects that show the features (one index, or all) on an overlay (or on
         ''' every display overlay); each is made on the overlay the first time, spanning the
-        ''' feature's bounding box.
+        ''' feature's bounding box and tagged (UserData) with the container until a caller tags it.
         ''' </summary>
         Public Function DisplayedObjects(Optional ByVal index As Integer = -1, Optional ByVal overlay As QuavoFen.IQL.Display.Overlays.McGraphOverlay = Nothing,
                                          Optional ByVal reserved As Object = Nothing, Optional ByVal flags As Integer = 0) As McDisplayedObjects Implements IMcFeatures.DisplayedObjects
@@ -266,13 +266,13 @@ Namespace QuavoFen.IQL.Features
                     Dim o As QuavoFen.IQL.Display.Overlays.McGraphObj = Nothing
                     If Not _shown.TryGetValue(key, o) Then
                         o = ov.Add("McGraphObjRect")
+                        o.UserData = Me
                         _shown(key) = o
                     End If
                     Dim l, t, r, b As Single
                     GetFeatureBoundingBox(i, l, t, r, b)
                     o.Near = New PointF(l, t)
                     o.Far = New PointF(r, b)
-                    o.UserData = Me
                     objs.Add(o)
                 Next
             Next
