@@ -80,6 +80,20 @@ Public Class MeasurementsCountTests
         Assert.Equal(3, DataOf(im).Options.Segmentation.Smoothing)
     End Sub
 
+    ' Job 8: cleaning the left border removes the objects touching it only: a bar on the right border stays.
+    <Fact>
+    Public Sub CleanLeftBorderKeepsTheRightBordersObject()
+        Dim im As McImage = OpenImage()
+        Using g As Graphics = Graphics.FromImage(im.Bitmaps(0))
+            g.FillRectangle(Brushes.White, 0, 30, 5, 5)
+            g.FillRectangle(Brushes.White, 90, 30, 10, 5)
+        End Using
+        _app.Commands("Measure.Measurements.SegmentBright").Execute()
+        DataOf(im).Options.Segmentation.CleanBorders = QuavoFen.IQL.Features.mcRegionBorders.mcBorderLeft
+        _app.Commands("Measure.Measurements.Count").Execute()
+        Assert.Equal(3, DataOf(im).SubFeatures.Count)
+    End Sub
+
     ' Job 12: Reset options brings the options back to their defaults.
     <Fact>
     Public Sub OptionsResetToTheDefaults()

@@ -297,13 +297,14 @@ Namespace QuavoFen.IQL.Features
             Next
         End Sub
 
-        ''' <summary>Removes the features that touch the image's border (cleanBorders) or the edge of an area of interest.</summary>
-        Public Sub CleanUpBordersAndNoise(Optional ByVal aoi As McRegions = Nothing, Optional ByVal cleanBorders As Boolean = True)
-            If Not cleanBorders OrElse Image Is Nothing Then Return
+        ''' <summary>Removes the features that touch the given borders of the image (or of an area of interest).</summary>
+        Public Sub CleanUpBordersAndNoise(Optional ByVal aoi As McRegions = Nothing, Optional ByVal borders As mcRegionBorders = mcRegionBorders.mcBorderAll)
+            If borders = mcRegionBorders.mcBorderNone OrElse Image Is Nothing Then Return
             Dim l As Single = 0, t As Single = 0, r As Single = Image.Width - 1, b As Single = Image.Height - 1
             If aoi IsNot Nothing AndAlso aoi.Count > 0 Then aoi.GetFeatureBoundingBox(0, l, t, r, b)
             For i As Integer = Items.Count - 1 To 0 Step -1
-                If Items(i).Any(Function(p) p.X <= l OrElse p.Y <= t OrElse p.X >= r OrElse p.Y >= b) Then RemoveFeature(i)
+                If Items(i).Any(Function(p) (borders.HasFlag(mcRegionBorders.mcBorderLeft) AndAlso p.X <= l) OrElse (borders.HasFlag(mcRegionBorders.mcBorderTop) AndAlso p.Y <= t) OrElse
+                                    (borders.HasFlag(mcRegionBorders.mcBorderRight) AndAlso p.X >= r) OrElse (borders.HasFlag(mcRegionBorders.mcBorderBottom) AndAlso p.Y >= b)) Then RemoveFeature(i)
             Next
         End Sub
 
