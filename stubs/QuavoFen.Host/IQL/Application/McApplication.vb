@@ -398,7 +398,7 @@ Namespace QuavoFen.IQL.Application
         ''' <summary>The program's folder, ending in a separator.</summary>
         Public ReadOnly Property ExePath As String
             Get
-                Return AppDomain.CurrentDomain.BaseDirectory
+                Return AppDomain.CurrentDomain.BaseDirectory.TrimEnd(System.IO.Path.DirectorySeparatorChar) & System.IO.Path.DirectorySeparatorChar
             End Get
         End Property
 
