@@ -135,6 +135,24 @@ Public Class MicroscopyAutomationTests
         ClickButton(w, "btnNext")
     End Sub
 
+    ''' <summary>From the first page, goes on to the method page, picks the method and goes on.</summary>
+    Private Shared Sub ChooseMethod(ByVal w As ConfigurationWizard, ByVal radio As String)
+        NextPage(w)
+        NextPage(w)
+        NextPage(w)
+        Find(Of RadioButton)(w, radio).Checked = True
+        NextPage(w)
+    End Sub
+
+    ''' <summary>On the lens page, picks the lens, goes on, opens the image file (File > Open) and goes on.</summary>
+    Private Shared Sub ChooseLensAndOpen(ByVal app As McApplication, ByVal w As ConfigurationWizard, ByVal lens As String, ByVal file As String)
+        Dim lenses As ComboBox = Find(Of ComboBox)(w, "cbLenses")
+        lenses.SelectedIndex = lenses.Items.Cast(Of DevComponents.Editors.ComboItem)().ToList().FindIndex(Function(i) i.Tag Is app.Lenses(lens))
+        NextPage(w)
+        CType(app.MainForm, QuavoFen.Start.MainWindow).OpenDocument(file)
+        NextPage(w)
+    End Sub
+
     Private Shared Function Title(ByVal w As ConfigurationWizard) As String
         Return Find(Of Control)(w, "lblPageTitle").Text
     End Function
@@ -252,11 +270,7 @@ Public Class MicroscopyAutomationTests
         Dim before As Integer = app.SpatialCalibs.Count
         Try
             RunWizard(app, Sub(w)
-                               NextPage(w)
-                               NextPage(w)
-                               NextPage(w)
-                               Find(Of RadioButton)(w, "rbPredictive").Checked = True
-                               NextPage(w)
+                               ChooseMethod(w, "rbPredictive")
                                Assert.Equal(6, Tabs(w).SelectedTabIndex)
                                Dim panel As DevComponents.DotNetBar.ItemPanel = Find(Of DevComponents.DotNetBar.ItemPanel)(w, "ipLensesList")
                                For Each item As DevComponents.DotNetBar.CheckBoxItem In panel.Items
@@ -304,16 +318,8 @@ Public Class MicroscopyAutomationTests
         Dim cals As QuavoFen.Addins.SystemSettings.LensCalibrations = QuavoFen.Addins.SystemSettings.McSystemSettings.ThisAddin().LensCalibs()
         Try
             RunWizard(app, Sub(w)
-                               NextPage(w)
-                               NextPage(w)
-                               NextPage(w)
-                               Find(Of RadioButton)(w, "rbMicrometer").Checked = True
-                               NextPage(w)
-                               Dim lenses As ComboBox = Find(Of ComboBox)(w, "cbLenses")
-                               lenses.SelectedIndex = lenses.Items.Cast(Of DevComponents.Editors.ComboItem)().ToList().FindIndex(Function(i) i.Tag Is app.Lenses("Test micro lens"))
-                               NextPage(w)
-                               CType(app.MainForm, QuavoFen.Start.MainWindow).OpenDocument(file)
-                               NextPage(w)
+                               ChooseMethod(w, "rbMicrometer")
+                               ChooseLensAndOpen(app, w, "Test micro lens", file)
                                Find(Of QuavoFen.Controls.Common.Vb.McNumericUpDownForm)(w, "mcnSize").Value = 10
                                NextPage(w)
                                Dim calib As QuavoFen.IQL.Calibrations.McSpatialCalib = cals.GetCal(app.Lenses("Test micro lens"))
@@ -357,16 +363,8 @@ Public Class MicroscopyAutomationTests
         Dim cals As QuavoFen.Addins.SystemSettings.LensCalibrations = QuavoFen.Addins.SystemSettings.McSystemSettings.ThisAddin().LensCalibs()
         Try
             RunWizard(app, Sub(w)
-                               NextPage(w)
-                               NextPage(w)
-                               NextPage(w)
-                               Find(Of RadioButton)(w, "rbMeasure").Checked = True
-                               NextPage(w)
-                               Dim lenses As ComboBox = Find(Of ComboBox)(w, "cbLenses")
-                               lenses.SelectedIndex = lenses.Items.Cast(Of DevComponents.Editors.ComboItem)().ToList().FindIndex(Function(i) i.Tag Is app.Lenses("Test ref lens"))
-                               NextPage(w)
-                               CType(app.MainForm, QuavoFen.Start.MainWindow).OpenDocument(file)
-                               NextPage(w)
+                               ChooseMethod(w, "rbMeasure")
+                               ChooseLensAndOpen(app, w, "Test ref lens", file)
                                Find(Of Button)(w, "btnMeasManual").PerformClick()
                                Windows.Forms.Application.DoEvents()
                                Dim md As QuavoFen.Addins.Measurements.McMMData = CType(app.McObjects("MeasurementsData", app.McObject(app.ActiveImage)), QuavoFen.Addins.Measurements.McMMData)
