@@ -418,8 +418,9 @@ Partial Public Class McOnScreenTemplate
 			End If
 			' The fade-out starts only once the cursor is over a window other than the host handle
 			' given at construction. Polling stops so it is not restarted.
-			Dim phWnd As Int64 = WindowFromPoint(P).ToInt64()
-			If _Handle <> phWnd Then
+			' The window under the cursor is the host's while the cursor is inside the host control (user32's WindowFromPoint is not at hand).
+			Dim host As Control = Control.FromHandle(New IntPtr(_Handle))
+			If host Is Nothing OrElse Not host.RectangleToScreen(host.ClientRectangle).Contains(P) Then
 				m_MousePositionTimer.Stop()
 				Try
 					Me.SetDelayedOpacity(New OpacityTimeProfile(m_LeaveOpacity, OpacityTimeProfile.QuckTime))
