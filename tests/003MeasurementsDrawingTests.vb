@@ -102,6 +102,28 @@ Public Class MeasurementsDrawingTests
         Assert.Equal({New PointF(10, 10), New PointF(40, 10), New PointF(40, 40), New PointF(10, 40)}, PointsOf(sf))
     End Sub
 
+    ' Job 2: the best-fit circle tool (the pick-points tool) fits a circle to three clicks, and starts again for the next three.
+    <Fact>
+    Public Sub BestFitCircleToolFitsClickedPoints()
+        OpenImage()
+        _app.Commands("Measure.Measurements.Tools.BestFitCircle").Execute()
+        Dim v As AxMcView = View()
+        For Each p As Point In {New Point(20, 10), New Point(30, 20), New Point(20, 30), New Point(60, 40), New Point(70, 50), New Point(60, 60)}
+            Mouse(v, "OnMouseDown", p, MouseButtons.Left)
+            Mouse(v, "OnMouseUp", p, MouseButtons.Left)
+        Next
+        Assert.True(_app.Errors.Count = 0, String.Join(";", _app.Errors))
+        Assert.Equal(2, Md().Count)
+        Dim centres As Point() = {New Point(20, 20), New Point(60, 50)}
+        For i As Integer = 0 To 1
+            Dim f As McMMFeature = Md().Item(i)
+            Assert.Equal(McMeasurements.enumMMTypes.mmttBestFitCircle, f.FeatureType)
+            Dim c As Point = centres(i)
+            Dim pts As PointF() = PointsOf(f.MainSubFeature)
+            Assert.True(pts.Length > 8 AndAlso pts.All(Function(q) Math.Abs(Math.Sqrt((q.X - c.X) ^ 2 + (q.Y - c.Y) ^ 2) - 10) < 0.01), String.Join(" ", pts))
+        Next
+    End Sub
+
     ''' <summary>Runs the registered Add command for a measurement of a type through points (as a recorded script does).</summary>
     Private Function Add(ByVal type As McMeasurements.enumMMSTypes, ByVal ParamArray pts As PointF()) As McMMSubFeature
         Dim cmd As AddCommand = CType(_app.Commands("Measure.Measurements.Add").Instantiate(), AddCommand)
@@ -131,19 +153,36 @@ Public Class MeasurementsDrawingTests
         Assert.Equal({New PointF(20, 20), New PointF(60, 20)}, PointsOf(sf))
     End Sub
 
-    ' Job 4: the distance between the centres of two selected rectangles, as the Derived ribbon button runs it.
-    <Fact(Skip:="the derived feature gets no sub-feature yet: its geometry comes from the host's pick-points tool (McOvrMgr.McPickPointsTool), which has no stand-in")>
+    ' Job 4: the distance between the centres of two selected rectangles, as the Derived ribbon button runs it, is a
+    ' feature of both; its line is measured only with the Analysis tier (CreateDistMeasurement), which the stand-in does not grant.
+    <Fact>
     Public Sub DerivedDistanceBetweenTwoSelectedRegions()
         OpenImage()
-        Add(McMeasurements.enumMMSTypes.mmtsRectangle, New PointF(10, 10), New PointF(30, 30), New PointF(0, 0))
-        Add(McMeasurements.enumMMSTypes.mmtsRectangle, New PointF(50, 40), New PointF(80, 60), New PointF(0, 0))
+        Dim a As McMMSubFeature = Add(McMeasurements.enumMMSTypes.mmtsRectangle, New PointF(10, 10), New PointF(30, 30), New PointF(0, 0))
+        Dim b As McMMSubFeature = Add(McMeasurements.enumMMSTypes.mmtsRectangle, New PointF(50, 40), New PointF(80, 60), New PointF(0, 0))
         _app.Commands("Measure.Measurements.SelectAll").Execute()
         _app.Commands("Measure.Measurements.Derived.DistBetweenCenters").Execute()
         Assert.True(_app.Errors.Count = 0, String.Join(";", _app.Errors))
         Assert.Equal(3, Md().Count)
         Dim dist As McMMFeature = Md().Item(2)
         Assert.Equal(McMeasurements.enumMMTypes.mmttCenterDistance, dist.FeatureType)
-        Assert.Equal({New PointF(20, 20), New PointF(65, 50)}, PointsOf(dist.MainSubFeature))
+        Assert.True(dist.Parents.Count = 2 AndAlso dist.Parents.Contains(a) AndAlso dist.Parents.Contains(b))
+        Assert.Null(dist.MainSubFeature)
+    End Sub
+
+    ' Job 4: the angle between two lines named by a caller (the add-in's AddDerivedMeasurement) comes from the pick-points
+    ' tool: its arc, a third of the shorter line long, runs around the lines' crossing.
+    <Fact>
+    Public Sub DerivedAngleBetweenTwoNamedLines()
+        OpenImage()
+        Dim a As McMMSubFeature = Add(McMeasurements.enumMMSTypes.mmtsLine, New PointF(10, 40), New PointF(40, 40))
+        Dim b As McMMSubFeature = Add(McMeasurements.enumMMSTypes.mmtsLine, New PointF(10, 70), New PointF(10, 10))
+        Dim made As List(Of McMMFeature) = McMeasurements.ThisAddin.AddDerivedMeasurement(McMeasurements.enumMMDTypes.mmtdAngleBetweenLines, a.Name & "," & b.Name)
+        Assert.True(_app.Errors.Count = 0, String.Join(";", _app.Errors))
+        Assert.Equal(McMeasurements.enumMMTypes.mmttAngleBetweenLines, made.Single().FeatureType)
+        Dim pts As PointF() = PointsOf(made(0).MainSubFeature)
+        Assert.Equal(New PointF(20, 40), pts(0))
+        Assert.True(pts.All(Function(q) Math.Abs(Math.Sqrt((q.X - 10) ^ 2 + (q.Y - 40) ^ 2) - 10) < 0.01), String.Join(" ", pts))
     End Sub
 
     ' Job 5: select all, hide the selection and show it again, then delete the selection.

@@ -64,6 +64,7 @@ Namespace QuavoFen.IQL.Application
                 Case "McCompositeHost" : o = New Operations.McCompositeHost()
                 Case "McTiling" : Return New QuavoFen.IQL.Align.McTiling()
                 Case "McPatternMatching" : Return New QuavoFen.IQL.Align.McPatternMatching()
+                Case "McPickPointsTool" : Return New Display.Overlays.McPickPointsTool(Nothing)
                 Case "McHistogram" : Return New QuavoFen.IQL.Operations.McHistogram(TryCast(target, McImage))
                 Case "McRegions", "McLines", "McPoints", "McOperations", "McFilter3D", "McGeometry" : o = McEngine.Instance.CreateOperator(className, target, name)
             End Select

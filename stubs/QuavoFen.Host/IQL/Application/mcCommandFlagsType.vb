@@ -2,10 +2,10 @@
 Namespace QuavoFen.IQL.Application
     <Flags>
     Public Enum mcCommandFlagsType
-        mcfDataCmd = 1
-        mcfLineCmd = 2
-        mcfPoint = 4
-        mcfRegionCmd = 8
-        mcfToolProperties = 16
+        mcfDataCmd = 64
+        mcfLineCmd = 1024
+        mcfPoint = 524288
+        mcfRegionCmd = 4096
+        mcfToolProperties = 131072
     End Enum
 End Namespace

@@ -45,9 +45,9 @@ Namespace QuavoFen.IQL.Features
             RaiseEvent Restructured(Me, 0)
         End Sub
 
-        ''' <summary>Fills points with the feature's points (SINGLEPOINT()); returns their number.</summary>
+        ''' <summary>Fills points with the feature's points (SINGLEPOINT(); index -1: every feature's, in order); returns their number.</summary>
         Public Function GetFeaturePoints(ByVal index As Integer, ByRef points As Object) As Integer
-            Dim pts As List(Of PointF) = Items(index)
+            Dim pts As List(Of PointF) = If(index < 0, Items.SelectMany(Function(f) f).ToList(), Items(index))
             Dim arr(pts.Count - 1) As SINGLEPOINT
             For i As Integer = 0 To pts.Count - 1
                 arr(i) = New SINGLEPOINT(pts(i).X, pts(i).Y)

@@ -124,6 +124,7 @@ Namespace QuavoFen.IQL.Display.Overlays
             ToolClass = className
             _toolObjectClass = className
             _toolTemplate = templateId
+            _pickTool = If(toolName = McPickPointsTool.ProgId, New McPickPointsTool(Me), Nothing)
             Return True
         End Function
 
@@ -188,6 +189,7 @@ Namespace QuavoFen.IQL.Display.Overlays
         Public ReadOnly Property ActiveTool As IMcGraphToolServer
             Get
                 If String.IsNullOrEmpty(Tool) AndAlso String.IsNullOrEmpty(_toolObjectClass) Then Return Nothing
+                If _pickTool IsNot Nothing Then Return _pickTool
                 Return New ToolServer(Me, If(String.IsNullOrEmpty(Tool), _toolObjectClass.Replace("McGraphObj", "McGraphTool"), Tool))
             End Get
         End Property
@@ -318,6 +320,10 @@ Namespace QuavoFen.IQL.Display.Overlays
         Public Sub MouseDown(ByVal x As Single, ByVal y As Single)
             If _picker IsNot Nothing AndAlso Tool = GetType(McZoomedPickerTool).FullName Then
                 _picker.Pick(CInt(x), CInt(y))
+                Return
+            End If
+            If _pickTool IsNot Nothing Then
+                _pickTool.Click(x, y)
                 Return
             End If
             _dragged = False
@@ -481,6 +487,7 @@ Namespace QuavoFen.IQL.Display.Overlays
 
         ''' <summary>A double click: ends the polygon (or polyline) being drawn, which is then created.</summary>
         Public Sub DoubleClick(ByVal x As Single, ByVal y As Single)
+            If _pickTool IsNot Nothing Then _pickTool.DoubleClick(x, y)
             Dim o As McGraphObjPoly = _poly
             _poly = Nothing
             If o Is Nothing Then Return
@@ -490,6 +497,17 @@ Namespace QuavoFen.IQL.Display.Overlays
             o.Far = New PointF(b.Right, b.Bottom)
             o.NotifyCreationComplete()
             RaiseCreated(o)
+        End Sub
+
+        Private _pickTool As McPickPointsTool
+
+        ''' <summary>The pick-points tool has its points: it is deselected (told while it is still the active tool), then no tool is selected.</summary>
+        Friend Sub PickPointsDone(ByVal tool As McPickPointsTool)
+            RaiseEvent ToolDeselected(Me, tool, "", 0)
+            If _pickTool IsNot tool Then Return
+            _pickTool = Nothing
+            SelectTool("", "")
+            RaiseEvent ToolSelected(Me, Nothing, "", 0)
         End Sub
     End Class
 End Namespace

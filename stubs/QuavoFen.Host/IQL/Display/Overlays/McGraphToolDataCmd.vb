@@ -1,6 +1,6 @@
 ' Stand-in for the display tools' command words (McGraphToolDataCmd).
 Namespace QuavoFen.IQL.Display.Overlays
     Public Enum McGraphToolDataCmd
-        mcgtdcSetFeature = &H100
+        mcgtdcSetFeature = 0
     End Enum
 End Namespace

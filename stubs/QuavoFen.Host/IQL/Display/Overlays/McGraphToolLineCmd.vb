@@ -1,6 +1,6 @@
 ' Stand-in for the display tools' command words (McGraphToolLineCmd).
 Namespace QuavoFen.IQL.Display.Overlays
     Public Enum McGraphToolLineCmd
-        mcgtlcSetFeature = &H200
+        mcgtlcSetFeature = 0
     End Enum
 End Namespace

@@ -1,6 +1,6 @@
 ' Stand-in for the display tools' command words (McGraphToolRegionCmd).
 Namespace QuavoFen.IQL.Display.Overlays
     Public Enum McGraphToolRegionCmd
-        mcgtrcSetFeature = &H400
+        mcgtrcSetFeature = 0
     End Enum
 End Namespace

@@ -1,7 +1,7 @@
 ' Stand-in for the display tools' command words (McGraphToolToolPropertiesCmd).
 Namespace QuavoFen.IQL.Display.Overlays
     Public Enum McGraphToolToolPropertiesCmd
-        mcgtpcSetToolProperties = &H800
+        mcgtpcSetToolProperties = 0
         mcgtpcSize = &H1000
     End Enum
 End Namespace
