@@ -124,6 +124,29 @@ Public Class MeasurementsDrawingTests
         Next
     End Sub
 
+    ' Job 2: with auto-trace, the polygon tool goes from corner to clicked corner along the square's edges, not across it.
+    <Fact>
+    Public Sub AutoTracePolygonFollowsTheEdges()
+        OpenImage()
+        _app.Commands("Measure.Measurements.Tools.PolygonAuto").Execute()
+        Try
+            Dim v As AxMcView = View()
+            For Each p As Point In {New Point(10, 10), New Point(29, 29)}
+                Mouse(v, "OnMouseDown", p, MouseButtons.Left)
+                Mouse(v, "OnMouseUp", p, MouseButtons.Left)
+            Next
+            Mouse(v, "OnMouseDown", New Point(29, 29), MouseButtons.Left, 2)
+            Mouse(v, "OnMouseDoubleClick", New Point(29, 29), MouseButtons.Left, 2)
+            Mouse(v, "OnMouseUp", New Point(29, 29), MouseButtons.Left)
+            Assert.True(_app.Errors.Count = 0, String.Join(";", _app.Errors))
+            Assert.True(_app.Commands("Application.Gadgets.AutoTracingOptions").Checked)
+            Dim pts As PointF() = PointsOf(Md().SubFeature(0))
+            Assert.True(pts.Length > 10 AndAlso pts.All(Function(q) {q.X, q.Y}.Any(Function(c) (c >= 9 AndAlso c <= 10) OrElse (c >= 29 AndAlso c <= 30))), String.Join(" ", pts))
+        Finally
+            _app.Commands("Measure.Measurements.Tools.Polygon").Execute()
+        End Try
+    End Sub
+
     ''' <summary>Runs the registered Add command for a measurement of a type through points (as a recorded script does).</summary>
     Private Function Add(ByVal type As McMeasurements.enumMMSTypes, ByVal ParamArray pts As PointF()) As McMMSubFeature
         Dim cmd As AddCommand = CType(_app.Commands("Measure.Measurements.Add").Instantiate(), AddCommand)

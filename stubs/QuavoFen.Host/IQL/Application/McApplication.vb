@@ -19,6 +19,7 @@ Namespace QuavoFen.IQL.Application
             Commands.Register("View.Configure", New QuavoFen.Commands.Window.Configure())
             Dialogs.Register("Database", GetType(McAddInData.McDatabasePage), "Database")
             Commands.Register("Application.Gadgets.LocalZoom", New QuavoFen.Commands.Gadgets.LocalZoom())
+            Commands.Register("Application.Gadgets.AutoTracingOptions", New QuavoFen.Commands.Gadgets.AutoTracingOptions())
             Commands.Register("Application.ShowOptions.Export", New QuavoFen.Commands.ShowOptions.Export())
             Commands.Register("Share.Report.CreateDefault", New QuavoFen.Commands.Report.CreateDefault())
             Commands.Register("Share.Report.SetDefault", New QuavoFen.Commands.Report.SetDefault())

@@ -1,6 +1,7 @@
 ' Stand-in for the display's graphic overlay of an image: a named list of the graphic objects
 ' drawn over the image in its views, with the select tool (click selects, drag moves, handle drag resizes, Delete removes)
-' and drawing tools (drag draws a new object; the polygon tool adds a corner a click and ends with a double click); each step raises the overlay's events.
+' and drawing tools (drag draws a new object; the polygon tool adds a corner a click, along the edges with auto-trace, and ends with a double click;
+' the pick-points tool takes the clicks); each step raises the overlay's events.
 Imports System.Drawing
 Imports QuavoFen.IQL.Engine
 
@@ -244,6 +245,8 @@ Namespace QuavoFen.IQL.Display.Overlays
 
             Private _flags As Integer
             Private ReadOnly _data As New Dictionary(Of Integer, Object)
+            Private _asked As Integer
+            Private Const AutoTraceWord As Integer = -1988531967
 
             ''' <summary>Setting -1 (or a mask) selects the command; reading a mask tells which of its bits are set.</summary>
             Public Property CommandFlags(ByVal mask As Integer) As Integer Implements IMcGraphToolServer.CommandFlags
@@ -251,6 +254,8 @@ Namespace QuavoFen.IQL.Display.Overlays
                     Return _flags And mask
                 End Get
                 Set(ByVal value As Integer)
+                    ' A word with no mask asks for a tool object: the polygon tool's auto-trace helper.
+                    If mask = 0 Then _asked = value
                     _flags = (_flags And Not mask) Or (value And mask)
                 End Set
             End Property
@@ -259,6 +264,7 @@ Namespace QuavoFen.IQL.Display.Overlays
             Public Property CommandData As Object Implements IMcGraphToolServer.CommandData
                 Get
                     Dim v As Object = Nothing
+                    If _asked = AutoTraceWord AndAlso _overlay.ToolClass = "McGraphObjPoly" Then Return _overlay.AutoTrace
                     _data.TryGetValue(_flags, v)
                     Return v
                 End Get
@@ -334,7 +340,11 @@ Namespace QuavoFen.IQL.Display.Overlays
                     _poly = CType(Add(ToolClass), McGraphObjPoly)
                     _poly.Closed = CType(Template(ToolClass), McGraphObjPoly).Closed
                 End If
-                If _poly.Points.Count = 0 OrElse _poly.Points.Last() <> New PointF(x, y) Then _poly.Points.Add(New PointF(x, y))
+                If _poly.Points.Count > 0 AndAlso _poly.Points.Last() <> New PointF(x, y) AndAlso AutoTrace.Tracing AndAlso Image IsNot Nothing Then
+                    _poly.Points.AddRange(AutoTrace.Trace(Image.Bitmaps(Image.ActiveFrameIndex), _poly.Points.Last(), New PointF(x, y)))
+                ElseIf _poly.Points.Count = 0 OrElse _poly.Points.Last() <> New PointF(x, y) Then
+                    _poly.Points.Add(New PointF(x, y))
+                End If
                 Changed()
                 _dragObj = Nothing
                 Return
@@ -509,5 +519,8 @@ Namespace QuavoFen.IQL.Display.Overlays
             SelectTool("", "")
             RaiseEvent ToolSelected(Me, Nothing, "", 0)
         End Sub
+
+        ''' <summary>The polygon tool's auto-trace helper.</summary>
+        Friend ReadOnly AutoTrace As New McAutoTrace()
     End Class
 End Namespace
