@@ -128,6 +128,7 @@ Public Class MeasurementsDrawingTests
     <Fact>
     Public Sub AutoTracePolygonFollowsTheEdges()
         OpenImage()
+        Dim wasAuto As Boolean = McMeasurements.ThisAddin.Options.AutoTrace
         _app.Commands("Measure.Measurements.Tools.PolygonAuto").Execute()
         Try
             Dim v As AxMcView = View()
@@ -144,6 +145,7 @@ Public Class MeasurementsDrawingTests
             Assert.True(pts.Length > 10 AndAlso pts.All(Function(q) {q.X, q.Y}.Any(Function(c) (c >= 9 AndAlso c <= 10) OrElse (c >= 29 AndAlso c <= 30))), String.Join(" ", pts))
         Finally
             _app.Commands("Measure.Measurements.Tools.Polygon").Execute()
+            McMeasurements.ThisAddin.Options.AutoTrace = wasAuto
         End Try
     End Sub
 
@@ -184,7 +186,9 @@ Public Class MeasurementsDrawingTests
         Dim a As McMMSubFeature = Add(McMeasurements.enumMMSTypes.mmtsRectangle, New PointF(10, 10), New PointF(30, 30), New PointF(0, 0))
         Dim b As McMMSubFeature = Add(McMeasurements.enumMMSTypes.mmtsRectangle, New PointF(50, 40), New PointF(80, 60), New PointF(0, 0))
         _app.Commands("Measure.Measurements.SelectAll").Execute()
+        Dim defTool As McMeasurements.enumMMTools = Md().Options.DefRelDistTool
         _app.Commands("Measure.Measurements.Derived.DistBetweenCenters").Execute()
+        Md().Options.DefRelDistTool = defTool
         Assert.True(_app.Errors.Count = 0, String.Join(";", _app.Errors))
         Assert.Equal(3, Md().Count)
         Dim dist As McMMFeature = Md().Item(2)
