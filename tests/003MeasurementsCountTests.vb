@@ -14,8 +14,8 @@ Public Class MeasurementsCountTests
     End Sub
 
     ''' <summary>Opens a dark image with two bright squares (400 and 600 pixels) through the main window (File > Open).</summary>
-    Private Function OpenImage() As McImage
-        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "MeasurementsCountTest.png")
+    Private Function OpenImage(Optional ByVal name As String = "MeasurementsCountTest.png") As McImage
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), name)
         Using b As New Bitmap(100, 80)
             Using g As Graphics = Graphics.FromImage(b)
                 g.Clear(Color.FromArgb(20, 20, 20))
@@ -78,6 +78,30 @@ Public Class MeasurementsCountTests
         open.FileName = file
         open.Execute()
         Assert.Equal(3, DataOf(im).Options.Segmentation.Smoothing)
+    End Sub
+
+    ' Job 8: cleaning the left border removes the objects touching it only: a bar on the right border stays.
+    <Fact>
+    Public Sub CleanLeftBorderKeepsTheRightBordersObject()
+        Dim im As McImage = OpenImage()
+        Using g As Graphics = Graphics.FromImage(im.Bitmaps(0))
+            g.FillRectangle(Brushes.White, 0, 30, 5, 5)
+            g.FillRectangle(Brushes.White, 90, 30, 10, 5)
+        End Using
+        _app.Commands("Measure.Measurements.SegmentBright").Execute()
+        DataOf(im).Options.Segmentation.CleanBorders = QuavoFen.IQL.Features.mcRegionBorders.mcBorderLeft
+        _app.Commands("Measure.Measurements.Count").Execute()
+        Assert.Equal(3, DataOf(im).SubFeatures.Count)
+    End Sub
+
+    ' Job 12: Reset options brings the options back to their defaults.
+    <Fact>
+    Public Sub OptionsResetToTheDefaults()
+        Dim im As McImage = OpenImage()
+        _app.Commands("Measure.Measurements.SegmentBright").Execute()
+        DataOf(im).Options.Segmentation.Smoothing = 3
+        _app.Commands("Measure.Measurements.Options.Reset").Execute()
+        Assert.Equal(0, DataOf(im).Options.Segmentation.Smoothing)
     End Sub
 
     ' Job 18: a mask image of the counted objects.
@@ -192,5 +216,46 @@ Public Class MeasurementsCountTests
         cmd.Execute()
         Assert.Equal(errors + 1, _app.Errors.Count)
         Assert.Contains("cannot be set", _app.Errors.Last())
+    End Sub
+
+    ' Job 8: Count all frames counts each frame of a two-frame image (two, then three bright squares); the data collector holds each frame's rows.
+    <Fact>
+    Public Sub CountAllFramesCollectsEachFrame()
+        ' A name of its own: the collector asks the provider for the image by name.
+        Dim im As McImage = OpenImage("MeasurementsCountFrames.png")
+        Dim b As New Bitmap(100, 80)
+        Using g As Graphics = Graphics.FromImage(b)
+            g.Clear(Color.FromArgb(20, 20, 20))
+            For i As Integer = 0 To 2
+                g.FillRectangle(Brushes.White, 10 + 30 * i, 10, 20, 20)
+            Next
+        End Using
+        im.Bitmaps.Add(b)
+        _app.Commands("Measure.Measurements.SegmentBright").Execute()
+        _app.Commands("Measure.Measurements.CountAllFrames").Execute()
+        Dim data As System.Data.DataSet = _app.DataCollector.Data
+        Dim frameOf As Func(Of System.Data.DataRow, Integer) = Function(r) CInt(data.Tables("Image").Select("ID = " & CStr(r("Image_ID")))(0)("Frame"))
+        Assert.Equal({0, 0, 1, 1, 1}, data.Tables("Measurements").Rows.Cast(Of System.Data.DataRow)().Select(frameOf))
+    End Sub
+
+    ' Job 6: two overlapping selected rectangles merge into one region that covers both.
+    <Fact>
+    Public Sub MergeJoinsOverlappingRegions()
+        Dim im As McImage = OpenImage()
+        For Each x As Single In {10, 25}
+            Dim add As AddCommand = CType(_app.Commands("Measure.Measurements.Add").Instantiate(), AddCommand)
+            add.Interactive = False
+            add.MeasurementType = McMeasurements.enumMMSTypes.mmtsRectangle
+            add.Points = New List(Of PointF) From {New PointF(x, 10), New PointF(x + 20, 30), New PointF(0, 0)}
+            add.Execute()
+        Next
+        _app.Commands("Measure.Measurements.SelectAll").Execute()
+        _app.Commands("Measure.Measurements.Merge").Execute()
+        Assert.Equal(1, DataOf(im).SubFeatures.Count)
+        Dim sf As McMMSubFeature = DataOf(im).SubFeature(0)
+        Dim pts As Object = Nothing
+        sf.GetFeatures().GetFeaturePoints(sf.FeatureIndex, pts)
+        Dim xs As Single() = CType(pts, QuavoFen.IQL.ObjectManager.SINGLEPOINT()).Select(Function(p) p.x).ToArray()
+        Assert.True(xs.Min() <= 10 AndAlso xs.Max() >= 45, String.Join(" ", xs))
     End Sub
 End Class
