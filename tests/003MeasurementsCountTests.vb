@@ -5,33 +5,7 @@ Imports QuavoFen.IQL.Engine
 ''' <summary>Part 003: count/size, filter ranges, the count/size panel, options and created images, as the start joins them.</summary>
 <Collection("Program")>
 Public Class MeasurementsCountTests
-    Implements IDisposable
-
-    Private ReadOnly _app As McApplication = QuavoFen.Start.Program.Start()
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        QuavoFen.Start.Program.Shutdown(_app)
-    End Sub
-
-    ''' <summary>Opens a dark image with two bright squares (400 and 600 pixels) through the main window (File > Open).</summary>
-    Private Function OpenImage(Optional ByVal name As String = "MeasurementsCountTest.png") As McImage
-        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), name)
-        Using b As New Bitmap(100, 80)
-            Using g As Graphics = Graphics.FromImage(b)
-                g.Clear(Color.FromArgb(20, 20, 20))
-                g.FillRectangle(Brushes.White, 10, 10, 20, 20)
-                g.FillRectangle(Brushes.White, 50, 40, 30, 20)
-            End Using
-            b.Save(file, Imaging.ImageFormat.Png)
-        End Using
-        CType(_app.MainForm, QuavoFen.Start.MainWindow).OpenDocument(file)
-        Return _app.Images.Last()
-    End Function
-
-    ''' <summary>The measurement data the add-in attached to an image.</summary>
-    Private Function DataOf(ByVal im As McImage) As McMMData
-        Return CType(_app.McObjects("MeasurementsData", _app.McObject(im)), McMMData)
-    End Function
+    Inherits MeasurementsTestBase
 
     ' Job 8: Count thresholds the image and adds its bright objects as measurements.
     <Fact>

@@ -5,26 +5,11 @@ Imports QuavoFen.IQL.Engine
 ''' <summary>Part 003: the measurement data views (table, histogram, object window), classification and the data provider, as the start joins them.</summary>
 <Collection("Program")>
 Public Class MeasurementsDataTests
-    Implements IDisposable
-
-    Private ReadOnly _app As McApplication = QuavoFen.Start.Program.Start()
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        QuavoFen.Start.Program.Shutdown(_app)
-    End Sub
+    Inherits MeasurementsTestBase
 
     ''' <summary>Opens a grey image with two bright squares through the main window (File > Open) and measures two lines on it.</summary>
     Private Function OpenMeasuredImage() As McMMData
-        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "MeasurementsDataTest.png")
-        Using b As New Bitmap(100, 80)
-            Using g As Graphics = Graphics.FromImage(b)
-                g.Clear(Color.FromArgb(20, 20, 20))
-                g.FillRectangle(Brushes.White, 10, 10, 20, 20)
-                g.FillRectangle(Brushes.White, 50, 40, 30, 20)
-            End Using
-            b.Save(file, Imaging.ImageFormat.Png)
-        End Using
-        CType(_app.MainForm, QuavoFen.Start.MainWindow).OpenDocument(file)
+        OpenImage()
         For Each pts As PointF() In {New PointF() {New PointF(10, 10), New PointF(40, 50)}, New PointF() {New PointF(60, 10), New PointF(90, 10)}}
             Dim cmd As AddCommand = CType(_app.Commands("Measure.Measurements.Add").Instantiate(), AddCommand)
             cmd.Interactive = False
@@ -32,7 +17,7 @@ Public Class MeasurementsDataTests
             cmd.Points = pts.ToList()
             cmd.Execute()
         Next
-        Return CType(_app.McObjects("MeasurementsData", _app.McObject(_app.ActiveImage)), McMMData)
+        Return DataOf(_app.ActiveImage)
     End Function
 
     ' Job 13: the data table opens from the ribbon and saves its rows as a .csv file.

@@ -7,31 +7,10 @@ Imports QuavoFen.IQL.Engine
 ''' <summary>Part 003: drawing tools, scripted and derived measurements, selection, edits and snapping, as a user runs them.</summary>
 <Collection("Program")>
 Public Class MeasurementsDrawingTests
-    Implements IDisposable
-
-    Private ReadOnly _app As McApplication = QuavoFen.Start.Program.Start()
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        QuavoFen.Start.Program.Shutdown(_app)
-    End Sub
-
-    ''' <summary>Opens a dark image with two bright squares through the main window (File > Open).</summary>
-    Private Function OpenImage() As McImage
-        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "MeasurementsDrawing.png")
-        Using b As New Bitmap(100, 80)
-            Using g As Graphics = Graphics.FromImage(b)
-                g.Clear(Color.FromArgb(20, 20, 20))
-                g.FillRectangle(Brushes.White, 10, 10, 20, 20)
-                g.FillRectangle(Brushes.White, 50, 40, 30, 20)
-            End Using
-            b.Save(file, Imaging.ImageFormat.Png)
-        End Using
-        CType(_app.MainForm, QuavoFen.Start.MainWindow).OpenDocument(file)
-        Return _app.Images.Last()
-    End Function
+    Inherits MeasurementsTestBase
 
     Private Function Md() As McMMData
-        Return CType(_app.McObjects("MeasurementsData", _app.McObject(_app.ActiveImage)), McMMData)
+        Return DataOf(_app.ActiveImage)
     End Function
 
     ''' <summary>The viewer of the active image window, at magnification 1 and unscrolled.</summary>

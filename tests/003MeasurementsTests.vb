@@ -5,28 +5,7 @@ Imports QuavoFen.IQL.Engine
 ''' <summary>Part 003: the measurement add-in, its data on images and its commands, as the start joins them.</summary>
 <Collection("Program")>
 Public Class MeasurementsTests
-    Implements IDisposable
-
-    Private ReadOnly _app As McApplication = QuavoFen.Start.Program.Start()
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        QuavoFen.Start.Program.Shutdown(_app)
-    End Sub
-
-    ''' <summary>Opens a grey image with two bright squares through the main window (File > Open).</summary>
-    Private Function OpenImage() As McImage
-        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "MeasurementsTest.png")
-        Using b As New Bitmap(100, 80)
-            Using g As Graphics = Graphics.FromImage(b)
-                g.Clear(Color.FromArgb(20, 20, 20))
-                g.FillRectangle(Brushes.White, 10, 10, 20, 20)
-                g.FillRectangle(Brushes.White, 50, 40, 30, 20)
-            End Using
-            b.Save(file, Imaging.ImageFormat.Png)
-        End Using
-        CType(_app.MainForm, QuavoFen.Start.MainWindow).OpenDocument(file)
-        Return _app.Images.Last()
-    End Function
+    Inherits MeasurementsTestBase
 
     ''' <summary>Runs the registered Add command for a line between two points on the active image.</summary>
     Private Function AddLine(ByVal x0 As Single, ByVal y0 As Single, ByVal x1 As Single, ByVal y1 As Single) As McMMData
