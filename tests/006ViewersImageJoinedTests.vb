@@ -78,6 +78,57 @@ Public Class ViewersImageJoinedTests
         End Try
     End Sub
 
+    ''' <summary>Job 3: with the document trail and the image signature on, Save As signs the image and writes its audit trail beside the file.</summary>
+    <Fact>
+    Public Sub SaveAsWritesTheSignedAuditTrailBesideTheFile()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Dim trail As Interop.McSettings = app.Settings("Application", "AuditTrail")
+        Dim saved As String = IO.Path.Combine(IO.Path.GetTempPath(), "img_" & Guid.NewGuid().ToString("N") & ".png")
+        Try
+            trail.Set("EnableDocumentTrail", True)
+            trail.Set("AutoImageSignature", True)
+            app.AuditTrail.Enabled = True
+            Dim w As McWindow = CType(CType(app.MainForm, QuavoFen.Start.MainWindow).OpenDocument(File(Sequence(1))), McWindow)
+            w.Document.SaveAs(saved)
+            Assert.Equal(saved, w.Document.FileName)
+            Dim entries As String = XElement.Load(saved & ".audit.xml").Value
+            Assert.Contains("Signature " & CStr(CType(w.Document.Data, McImage).Properties.Item("Signature", "AuditTrail")), entries)
+            Assert.Contains("Image saved to " & saved, entries)
+        Finally
+            trail.Set("EnableDocumentTrail", False)
+            trail.Set("AutoImageSignature", False)
+            app.AuditTrail.Enabled = False
+            QuavoFen.Start.Program.Shutdown(app)
+            IO.File.Delete(saved)
+            IO.File.Delete(saved & ".audit.xml")
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Job 8: with the slicer as the default viewer of multi-frame images, a sequence's window shows McSlicerView; its
+    ''' options command moves the slicer position and its create-image button puts the centre pane's image in a new window.
+    ''' </summary>
+    <Fact>
+    Public Sub SequenceWindowShowsTheSlicerViewWhoseCommandsRun()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Dim images As Interop.McSettings = app.Settings("Application", "Images")
+        Try
+            images.Set("DefaultViewType", 2)
+            Dim view As McSlicerView = Assert.IsType(Of McSlicerView)(Show(app, Sequence(3)).DocumentView)
+            Dim options As New McSlicerViewOptionsCommand()
+            options.SlicerPosition = New QuavoFen.IQL.ObjectManager.PointL3D(1, 2, 0)
+            options.Execute()
+            Assert.Equal(0, view.SlicerPosition.z)
+            Dim count As Integer = app.Windows.Count
+            Dim create As DevComponents.DotNetBar.ButtonItem = CType(GetType(McSlicerView).GetProperty("ButtonCreateImage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(view), DevComponents.DotNetBar.ButtonItem)
+            create.PerformClick()
+            Assert.Equal(count + 1, app.Windows.Count)
+        Finally
+            images.Set("DefaultViewType", 0)
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
     ''' <summary>Job 11: the status bar shows the opened image's size and the value of the pixel under the mouse.</summary>
     <Fact>
     Public Sub StatusBarReadsTheSizeAndThePixelUnderTheMouse()
@@ -108,6 +159,29 @@ Public Class ViewersImageJoinedTests
             cmd.Execute()
             Assert.Equal(2L, view.ActiveFrameIndex)
         Finally
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    ''' <summary>Job 9: the mouse over a sequence shows the on-screen toolbar, whose play button runs ImagePlayCommand on the view: it plays, and pauses on the next click.</summary>
+    <Fact>
+    Public Sub OnScreenPlayButtonRunsThePlayCommand()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Dim toolbar As Interop.McSettings = app.Settings("Application", "McSeqView")
+        Dim before As Object = toolbar.Get("SequenceToolbarType", mcseqToolbarType.mcSeqToolbarCustom)
+        Try
+            toolbar.Set("SequenceToolbarType", mcseqToolbarType.mcSeqToolbarCustom)
+            Dim view As McSeqView = Assert.IsType(Of McSeqView)(Show(app, Sequence(3), "McSeqView").DocumentView)
+            Dim onMouseMove As Reflection.MethodInfo = GetType(Control).GetMethod("OnMouseMove", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            onMouseMove.Invoke(view.ViewControl, {New MouseEventArgs(MouseButtons.None, 0, 2, 2, 0)})
+            Dim play As Control = view.OnScreenToolbar.Controls.Find("ButtonPlayFwd", True).Single()
+            Dim onClick As Reflection.MethodInfo = GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            onClick.Invoke(play, {EventArgs.Empty})
+            Assert.True(QuavoFen.Viewers.Image.Globals.IsViewPlaying(view.ViewControl, True))
+            onClick.Invoke(play, {EventArgs.Empty})
+            Assert.False(QuavoFen.Viewers.Image.Globals.IsViewPlaying(view.ViewControl, True))
+        Finally
+            toolbar.Set("SequenceToolbarType", before)
             QuavoFen.Start.Program.Shutdown(app)
         End Try
     End Sub
