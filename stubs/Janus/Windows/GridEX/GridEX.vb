@@ -176,8 +176,23 @@ Namespace Janus.Windows.GridEX
             If e.ColumnIndex >= 0 Then RaiseEvent CellEdited(Me, New ColumnActionEventArgs(New GridEXColumn(Columns(e.ColumnIndex))))
         End Sub
 
+        ''' <summary>A check box ticked by a click or Space takes its new value at once (out of edit mode, as the
+        ''' handlers of CellValueChanged may rebind the rows).</summary>
+        Private Sub CommitCheckBox()
+            If Not IsCurrentCellInEditMode OrElse TypeOf CurrentCell IsNot DataGridViewCheckBoxCell Then Return
+            Dim value As Object = CurrentCell.EditedFormattedValue
+            CancelEdit()
+            CurrentCell.Value = value
+        End Sub
+
+        Protected Overrides Sub OnKeyUp(ByVal e As KeyEventArgs)
+            MyBase.OnKeyUp(e)
+            If e.KeyCode = Keys.Space Then CommitCheckBox()
+        End Sub
+
         Protected Overrides Sub OnCellContentClick(ByVal e As DataGridViewCellEventArgs)
             MyBase.OnCellContentClick(e)
+            CommitCheckBox()
             If e.ColumnIndex >= 0 AndAlso e.RowIndex >= 0 AndAlso TypeOf Columns(e.ColumnIndex) Is DataGridViewButtonColumn Then
                 RaiseEvent ColumnButtonClick(Me, New ColumnActionEventArgs(New GridEXColumn(Columns(e.ColumnIndex))))
             End If
