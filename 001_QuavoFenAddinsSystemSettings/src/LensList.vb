@@ -525,6 +525,7 @@ Public Class LensList
         Me.SuspendLayout()
 
         PanelExList.Visible = m_EditMode
+        Bar2.Visible = m_EditMode
         McResizeBarForm1.Visible = m_EditMode
 
         Dim listHeight As Integer = PanelExList.Height + McResizeBarForm1.Height
