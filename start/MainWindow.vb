@@ -16,7 +16,7 @@ Public Class MainWindow
         _app = app
         app.MainForm = Me
         Text = "QuavoFen"
-        Size = New Size(1200, 800)
+        Size = New Size(1200, 960)
         IsMdiContainer = True
         Dim menu As New MenuStrip()
         Dim file As New ToolStripMenuItem("&File")
