@@ -215,6 +215,9 @@ Public Class McSystemSettings
                 If My.Computer.FileSystem.FileExists(oldFilePath) Then
                     ' Overwrites any Lenses.xml already at the new location.
                     My.Computer.FileSystem.CopyFile(oldFilePath, args.NewPath(mcPathType.Settings) & "Lenses.xml", True)
+                    ' The running list takes the imported lenses, so they show now and are not written over on exit.
+                    Globals.Lenses.RemoveAll()
+                    Globals.Lenses.Open(args.NewPath(mcPathType.Settings) & "Lenses.xml")
                 End If
                 ' LensCalibrations files are copied even when Lenses.xml was absent. GetFiles
                 ' throws if the old folder is missing.
@@ -223,6 +226,8 @@ Public Class McSystemSettings
                     Dim fileName As String = IO.Path.GetFileName(oldFile)
                     My.Computer.FileSystem.CopyFile(oldFile, args.NewPath(mcPathType.Settings) & fileName, True)
                 Next
+                Globals.CameraList.Load()
+                OnLensListChanged()
 
             Catch ex As Exception
                 ' Any failure is logged and swallowed. Files copied before the failure stay
