@@ -21,6 +21,13 @@ Namespace QuavoFen.IQL.Microscopy.Info
             End Get
         End Property
 
+        ''' <summary>The lens at a position given as a Long (a grid's Int64 cell, passed late-bound).</summary>
+        Default Public ReadOnly Property Item(ByVal index As Long) As McLens
+            Get
+                Return _items(CInt(index))
+            End Get
+        End Property
+
         ''' <summary>The lens of that name, or Nothing.</summary>
         Default Public ReadOnly Property Item(ByVal name As String) As McLens
             Get
