@@ -105,6 +105,35 @@ Public Class SystemSettingsTests
         Return Find(Of Bar)(panel, bar).Items(name)
     End Function
 
+    ''' <summary>Shows the lens panel with its library ("More" checked) and returns the library grid.</summary>
+    Private Function ShowLibrary(ByRef panel As LensList) As Janus.Windows.GridEX.GridEX
+        panel = ShowLensPanel()
+        Dim more As Button = Find(Of Button)(panel, "ButtonMore")
+        If Not CType(more, ButtonX).Checked Then more.PerformClick()
+        Return Find(Of Janus.Windows.GridEX.GridEX)(panel, "GridEXData")
+    End Function
+
+    ''' <summary>Sends a control the events of a user's key press or click (their On... methods, in order).</summary>
+    Private Shared Sub Send(ByVal c As Control, ByVal args As EventArgs, ParamArray events As String())
+        For Each e As String In events
+            GetType(Control).GetMethod(e, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {args})
+        Next
+    End Sub
+
+    ''' <summary>Types the file name into the next file dialog that opens and presses its Open/Save button.</summary>
+    Private Shared Sub AnswerFileDialog(ByVal file As String)
+        Dim known As List(Of Form) = Windows.Forms.Application.OpenForms.Cast(Of Form)().ToList()
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   Dim dlg As Form = Windows.Forms.Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) Not known.Contains(f) AndAlso f.Visible)
+                                   If dlg Is Nothing Then Return
+                                   timer.Dispose()
+                                   AllControls(dlg).OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+                                   CType(dlg.AcceptButton, Button).PerformClick()
+                               End Sub
+        timer.Start()
+    End Sub
+
     Private Shared Sub SelectItem(ByVal combo As ComboBox, ByVal text As String)
         combo.SelectedIndex = combo.Items.Cast(Of Object)().ToList().FindIndex(Function(i) combo.GetItemText(i) = text)
     End Sub
@@ -225,25 +254,55 @@ Public Class SystemSettingsTests
         _app.Lenses.Open(kept)
     End Sub
 
-    ' Job 4: "More" shows the lens library, filtered by manufacturer and magnification; ticking a favourite copies it into the list.
+    ' Job 4: "More" shows the lens library's rows, filtered by manufacturer and magnification; a click on a favourite box
+    ' copies that lens into the list, Space on it takes it out again.
     <Fact>
     Public Sub LensLibraryFiltersAndCopiesAFavourite()
-        Dim panel As LensList = ShowLensPanel()
-        Dim more As Button = Find(Of Button)(panel, "ButtonMore")
-        If Not CType(more, ButtonX).Checked Then more.PerformClick()
-        Dim grid As Janus.Windows.GridEX.GridEX = Find(Of Janus.Windows.GridEX.GridEX)(panel, "GridEXData")
+        Dim panel As LensList = Nothing
+        Dim grid As Janus.Windows.GridEX.GridEX = ShowLibrary(panel)
         Assert.Equal(_app.LensLibrary.Count, grid.Rows.Count)
+        Assert.True(grid.DisplayedRowCount(False) > 2)
         SelectItem(Find(Of ComboBox)(panel, "ComboBoxExManufacturers"), "Sample Instruments")
         SelectItem(Find(Of ComboBox)(panel, "ComboBoxExMagnification"), "60")
         Assert.Equal(2, grid.Rows.Count)
         Dim name As String = CStr(grid.Rows(0).Cells("colName").Value)
         _app.Lenses.Remove(name)
-        grid.CurrentCell = grid.Rows(0).Cells("colFavorite")
-        grid.Rows(0).Cells("colFavorite").Value = True
+        Dim box As Rectangle = grid.GetCellDisplayRectangle(grid.Columns("colFavorite").Index, 0, False)
+        Send(grid, New MouseEventArgs(MouseButtons.Left, 1, box.X + box.Width \ 2, box.Y + box.Height \ 2, 0), "OnMouseDown", "OnMouseUp", "OnMouseClick")
         Dim copy As McLens = _app.Lenses(name)
         Assert.NotNull(copy)
         Assert.Equal(60.0, copy.Magnification)
+        Send(grid, New KeyEventArgs(Keys.Space), "OnKeyDown", "OnKeyUp")
+        Assert.Null(_app.Lenses(name))
+    End Sub
+
+    ' Job 4: the library's own bar shows with it: Add to list copies the selected lens, Save library and Load library
+    ' write and read the library file that the file dialog names.
+    <Fact>
+    Public Sub LensLibraryBarAddsSavesAndLoads()
+        Dim panel As LensList = Nothing
+        Dim grid As Janus.Windows.GridEX.GridEX = ShowLibrary(panel)
+        Assert.True(Find(Of Bar)(panel, "Bar2").Visible)
+        Dim name As String = CStr(grid.Rows(2).Cells("colName").Value)
         _app.Lenses.Remove(name)
+        grid.ClearSelection()
+        grid.Rows(2).Selected = True
+        CType(BarItem(panel, "Bar2", "ButtonItemFavorite").ItemControl, Button).PerformClick()
+        Assert.NotNull(_app.Lenses(name))
+        _app.Lenses.Remove(name)
+
+        Dim whole As String = Path.Combine(_temp, "library.xml")
+        AnswerFileDialog(whole)
+        CType(BarItem(panel, "Bar2", "ButtonItemSaveAll").ItemControl, Button).PerformClick()
+        Assert.Contains(name, File.ReadAllText(whole))
+        Dim one As String = Path.Combine(_temp, "one.xml")
+        File.WriteAllText(one, "<Lenses><Lens Name=""Test library lens"" Magnification=""5"" /></Lenses>")
+        AnswerFileDialog(one)
+        CType(BarItem(panel, "Bar2", "ButtonItemLoadTotal").ItemControl, Button).PerformClick()
+        Windows.Forms.Application.DoEvents()
+        Assert.Equal(1, _app.LensLibrary.Count)
+        _app.LensLibrary.RemoveAll()
+        _app.LensLibrary.Open(whole)
     End Sub
 
     ' Job 5: the lens commands of scripts create, modify, resolve, activate and delete lenses; SetSystemLens keeps the
@@ -407,18 +466,24 @@ Public Class SystemSettingsTests
         Assert.Null(read.ActiveCameraLens)
     End Sub
 
-    ' Job 11: a settings import from an older version offers "Lenses" and copies Lenses.xml and the lens calibrations.
+    ' Job 11: a settings import from an older version offers "Lenses", copies Lenses.xml and the lens calibrations, and
+    ' the program goes on with them, now and after it closes.
     <Fact>
-    Public Sub SettingsImportCopiesTheLensFiles()
+    Public Sub SettingsImportCopiesTheLensFilesAndUsesThem()
+        Dim kept As String = Path.Combine(_temp, "kept.xml")
+        _app.Lenses.Save(kept)
         Dim old As String = Path.Combine(_temp, "old")
         Directory.CreateDirectory(old)
-        File.WriteAllText(Path.Combine(old, "Lenses.xml"), "<Lenses />")
-        File.WriteAllText(Path.Combine(old, "LensCalibrationsTest cam.txt"), "a,b")
+        File.WriteAllText(Path.Combine(old, "Lenses.xml"), "<Lenses><Lens Name=""Test imported lens"" Magnification=""7"" /></Lenses>")
+        File.WriteAllText(Path.Combine(old, "LensCalibrations.txt"), "Test imported lens,ActiveCameraLensName")
         Dim categories As List(Of String) = _app.ImportSettingsFrom(old)
         Assert.Contains("Lenses", categories)
-        Dim copied As String = Path.Combine(_app.Path(mcPathType.Settings), "LensCalibrationsTest cam.txt")
-        Assert.Equal("a,b", File.ReadAllText(copied))
-        Assert.Equal("<Lenses />", File.ReadAllText(Path.Combine(_app.Path(mcPathType.Settings), "Lenses.xml")))
-        File.Delete(copied)
+        Assert.Equal(1, _app.Lenses.Count)
+        Assert.Same(_app.Lenses("Test imported lens"), LensCals.ActiveCameraLens)
+        QuavoFen.Start.Program.Shutdown(_app)
+        Assert.Contains("Test imported lens", File.ReadAllText(Path.Combine(_app.Path(mcPathType.mcUserInfoPath), "Lenses.xml")))
+        Assert.Contains("Test imported lens,ActiveCameraLensName", File.ReadAllText(Path.Combine(_app.Path(mcPathType.mcPathTypeCalibrations), "LensCalibrations.txt")))
+        _app.AddIns("QuavoFen.Addins.SystemSettings.McSystemSettings").Connect = True
+        _app.Lenses.Open(kept)
     End Sub
 End Class
