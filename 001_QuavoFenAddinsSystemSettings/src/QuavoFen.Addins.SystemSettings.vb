@@ -227,7 +227,7 @@ Public Class McSystemSettings
                     My.Computer.FileSystem.CopyFile(oldFile, args.NewPath(mcPathType.Settings) & fileName, True)
                 Next
                 Globals.CameraList.Load()
-                OnLensListChanged()
+                RaiseEvent ActiveCameraChanged()
 
             Catch ex As Exception
                 ' Any failure is logged and swallowed. Files copied before the failure stay
