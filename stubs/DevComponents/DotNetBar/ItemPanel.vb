@@ -1,11 +1,11 @@
 ' Stand-in for DevComponents.DotNetBar.ItemPanel: a list of items; clicking one selects it and
-' raises ItemClick.
+' raises ItemClick. The list shows only while it holds items, so the controls put into the panel show.
 Namespace DevComponents.DotNetBar
     Public Class ItemPanel
         Inherits System.Windows.Forms.Panel
 
         Public Event ItemClick As System.EventHandler
-        Private ReadOnly _list As New System.Windows.Forms.ListBox With {.Dock = System.Windows.Forms.DockStyle.Fill, .IntegralHeight = False}
+        Private ReadOnly _list As New System.Windows.Forms.ListBox With {.Dock = System.Windows.Forms.DockStyle.Fill, .IntegralHeight = False, .Visible = False}
 
         Public Sub New()
             Controls.Add(_list)
@@ -15,6 +15,7 @@ Namespace DevComponents.DotNetBar
                                                    End Sub
             AddHandler Items.Changed, Sub()
                                           _list.Items.Clear()
+                                          _list.Visible = Items.Count > 0
                                           For Each i As BaseItem In Items
                                               _list.Items.Add(i.Text)
                                           Next
