@@ -9,9 +9,9 @@ Public Class ConfigureCommand
 
     Protected Overrides Sub OnExecuted(ByVal commandSource As DevComponents.DotNetBar.ICommandSource, ByVal e As EventArgs)
         MyBase.OnExecuted(commandSource, e)
-        Using wizard As New ConfigurationWizard()
-            wizard.ShowDialog(McApplication.ThisApplication.MainForm)
-        End Using
+        ' Not modal: the wizard hides itself while the user works on the image window.
+        Dim wizard As New ConfigurationWizard()
+        wizard.Show(McApplication.ThisApplication.MainForm)
     End Sub
 
 End Class
