@@ -3,14 +3,16 @@ Imports System.Xml.Linq
 
 ''' <summary>
 ''' The known camera setups: every camera seen so far, with the name and the enabled state the
-''' user gave it, kept in CaptureDevices.xml in the current-settings folder. Building it marks
-''' which of the known cameras are present now and adds the new ones.
+''' user gave it, kept in CaptureDevices.xml in the current-settings folder. Each count marks
+''' which of the known cameras are present now (the add-in's device list, refilled as devices
+''' change) and adds the new ones.
 ''' </summary>
 Public Class CaptDeviceSetupList
     Public Const cFileName As String = "CaptureDevices.xml"
 
     Private ReadOnly m_Elements As New List(Of CaptureDeviceListElement)
     Private ReadOnly m_FilePath As String
+    Private ReadOnly m_CurrentDevices As IEnumerable
 
     ''' <summary>The setups saved in the folder, joined with the devices present now (CaptureDeviceInfo).</summary>
     Public Sub New(ByVal sFolder As String, ByVal CurrentDevices As IEnumerable)
@@ -21,8 +23,13 @@ Public Class CaptDeviceSetupList
                                                                  .Enabled = CBool(If(e.@Enabled, "True"))})
             Next
         End If
-        If CurrentDevices Is Nothing Then Return
-        For Each info As CaptureDeviceInfo In CurrentDevices
+        m_CurrentDevices = CurrentDevices
+    End Sub
+
+    Public Function GetCount() As Integer
+        If m_CurrentDevices Is Nothing Then Return m_Elements.Count
+        m_Elements.ForEach(Sub(x) x.Available = False)
+        For Each info As CaptureDeviceInfo In m_CurrentDevices
             Dim elem As CaptureDeviceListElement = m_Elements.FirstOrDefault(Function(x) x.DeviceName = info.DeviceName AndAlso x.CameraName = info.CameraName)
             If elem Is Nothing Then
                 elem = New CaptureDeviceListElement With {.DeviceName = info.DeviceName, .CameraName = info.CameraName, .Name = info.ExtendedName}
@@ -30,9 +37,6 @@ Public Class CaptDeviceSetupList
             End If
             elem.Available = True
         Next
-    End Sub
-
-    Public Function GetCount() As Integer
         Return m_Elements.Count
     End Function
 
