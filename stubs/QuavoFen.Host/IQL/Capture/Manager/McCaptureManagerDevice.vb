@@ -214,14 +214,16 @@ Namespace QuavoFen.IQL.Capture.Manager
             img.Bitmaps(0).Save(file, If(FileFormat.StartsWith("tif"), Imaging.ImageFormat.Tiff, Imaging.ImageFormat.Png))
         End Sub
 
-        ''' <summary>Stops a running snap, movie or stream; nothing completes.</summary>
+        ''' <summary>Stops a running snap, movie or stream (nothing completes), or else a live preview.</summary>
         Public Function CancelAcquire() As Boolean Implements IMcCaptureManagerDevice2.CancelAcquire
             Select Case _work
                 Case Work.Snap
                     If _waitingSnap Is Nothing Then CaptureDevice.EndSnap(True)
                     _waitingSnap = Nothing
                 Case Work.Movie, Work.TimedMovie, Work.Disk : CaptureDevice.EndStream(_frames, True)
-                Case Else : Return True
+                Case Else
+                    CaptureDevice.EndPreview()
+                    Return True
             End Select
             _work = Work.None
             _frames = Nothing
