@@ -247,6 +247,8 @@ Partial Public Class ConfigurationWizard
 				' Leaving the summary sets the button text back to Finish.
 				btnFinishCancel.Text = My.Resources.sFinish
 		End Select
+		' A failed validation refuses only a forward move; Back always leaves the page.
+		If e.NewValue.Tag < lOldIndex Then e.Cancel = False
 		' Leaving a disabled page is always refused, whatever its validation returned.
 		If Not m_aEnabled(lOldIndex) Then
 			e.Cancel = True
