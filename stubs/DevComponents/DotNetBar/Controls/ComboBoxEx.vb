@@ -51,5 +51,14 @@ Namespace DevComponents.DotNetBar.Controls
             End Set
         End Property
         Public Property IsStandalone As Boolean = True
+
+        ''' <summary>
+        ''' Removing an item moves the selection without SelectedIndexChanged, as the real control does
+        ''' (Mono's item list sets SelectedIndex before it removes the item).
+        ''' </summary>
+        Protected Overrides Sub OnSelectedIndexChanged(ByVal e As EventArgs)
+            If New Diagnostics.StackTrace().GetFrames().Any(Function(f) f.GetMethod().Name = "RemoveAt" AndAlso f.GetMethod().DeclaringType Is GetType(ObjectCollection)) Then Return
+            MyBase.OnSelectedIndexChanged(e)
+        End Sub
     End Class
 End Namespace
