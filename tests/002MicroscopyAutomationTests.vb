@@ -68,28 +68,19 @@ Public Class MicroscopyAutomationTests
 
     ''' <summary>
     ''' Clicks the Configure button of the hardware configuration ribbon group in the main window and
-    ''' drives the wizard it opens (modal) with the action, then closes it if the action did not.
+    ''' drives the wizard it shows (not modal) with the action, then closes it if the action did not.
     ''' </summary>
     Private Shared Sub RunWizard(ByVal app As McApplication, ByVal drive As Action(Of ConfigurationWizard))
-        Dim failure As Exception = Nothing
-        Dim timer As New Timer With {.Interval = 50}
-        AddHandler timer.Tick, Sub()
-                                   Dim wizard As ConfigurationWizard = Windows.Forms.Application.OpenForms.OfType(Of ConfigurationWizard)().FirstOrDefault()
-                                   If wizard Is Nothing OrElse Not wizard.Visible Then Return
-                                   timer.Stop()
-                                   Try
-                                       drive(wizard)
-                                   Catch ex As Exception
-                                       failure = ex
-                                   End Try
-                                   If wizard.Visible Then wizard.Close()
-                               End Sub
-        timer.Start()
         Dim ribbon As XYZHardwareConfigurationRibbon = FindAll(Of XYZHardwareConfigurationRibbon)(app.MainForm).Single()
         Dim group As DevComponents.DotNetBar.RibbonBar = CType(ribbon.Controls("HardwareConfigurationRibbonGroup"), DevComponents.DotNetBar.RibbonBar)
         group.Items("Configure").PerformClick()
-        timer.Dispose()
-        If failure IsNot Nothing Then Throw New Exception("Driving the wizard failed", failure)
+        Dim wizard As ConfigurationWizard = Windows.Forms.Application.OpenForms.OfType(Of ConfigurationWizard)().Single()
+        Try
+            Assert.True(wizard.Visible)
+            drive(wizard)
+        Finally
+            If Not wizard.IsDisposed Then wizard.Close()
+        End Try
     End Sub
 
     Private Shared Function FindAll(Of T As Control)(ByVal parent As Control) As List(Of T)
@@ -121,6 +112,10 @@ Public Class MicroscopyAutomationTests
             Dim result As DialogResult = DialogResult.None
             RunWizard(app, Sub(w)
                                Assert.Equal(0, Tabs(w).SelectedTabIndex)
+                               ' The pages show and take the mouse: nothing of the panel that holds them lies over Next.
+                               Dim panel As Control = Find(Of Control)(w, "ItemPanelParent")
+                               Dim nextButton As Button = Find(Of Button)(w, "btnNext")
+                               Assert.True(panel.GetChildAtPoint(panel.PointToClient(nextButton.PointToScreen(New Drawing.Point(5, 5)))).Contains(nextButton))
                                Assert.Equal("Welcome", Find(Of Control)(w, "lblPageTitle").Text)
                                ClickButton(w, "btnFinishCancel")
                                result = w.DialogResult
@@ -178,27 +173,55 @@ Public Class MicroscopyAutomationTests
 
     Private Shared _calibsAtStart As New List(Of QuavoFen.IQL.Calibrations.McSpatialCalib)
 
-    ''' <summary>Job 2: with no camera the welcome page offers the camera simulation; Yes turns it on and Next goes on to the cameras.</summary>
+    ''' <summary>Job 2: with no camera the welcome page offers the camera simulation; Yes turns it on, the cameras page lists the simulated camera and Next goes on.</summary>
     <Fact>
     Public Sub WelcomeWithoutCameraOffersSimulation()
         Dim app As McApplication = QuavoFen.Start.Program.Start()
         Try
             app.Settings("QuavoFen.Addins.Capture", "Global").Set("EnableSimulation", False)
             RunWizard(app, Sub(w)
-                               ' Next asks, and the page change asks again (the wizard's camera list is read once, when it opens).
-                               Globals.Answers.Enqueue(MsgBoxResult.Yes)
                                Globals.Answers.Enqueue(MsgBoxResult.Yes)
                                NextPage(w)
                                Assert.Equal("No camera was found. Turn on camera simulation?", Globals.Messages.Last())
+                               Assert.Empty(Globals.Answers)
                                Assert.True(CBool(app.Settings("QuavoFen.Addins.Capture", "Global").Get("EnableSimulation", False)))
-                               Assert.Equal(1, Tabs(w).SelectedTabIndex)
                                Assert.Equal("Cameras", Title(w))
+                               Assert.Equal("Capture Simulation", Find(Of ListView)(w, "lvCameras").Items(0).SubItems(1).Text)
+                               NextPage(w)
+                               Assert.Equal(4, Tabs(w).SelectedTabIndex)
                            End Sub)
         Finally
             Globals.Answers.Clear()
             QuavoFen.Start.Program.Shutdown(app)
         End Try
     End Sub
+
+    ''' <summary>Job 2: Next on the welcome page cancels a running capture: the live preview stops.</summary>
+    <Fact>
+    Public Sub NextOnWelcomeStopsTheLivePreview()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Try
+            app.Settings("QuavoFen.Addins.Capture", "Global").Set("EnableSimulation", True)
+            app.Commands("Capture.OpenDevice").Execute()
+            Dim preview As QuavoFen.Commands.Capture.Preview = CType(app.Commands("Capture.Preview"), QuavoFen.Commands.Capture.Preview)
+            preview.PreviewOn = True
+            preview.Execute()
+            Assert.Equal(QuavoFen.Commands.Capture.InquireStatus.CaptureStatus.Previewing, CaptureStatus(app))
+            RunWizard(app, Sub(w)
+                               NextPage(w)
+                               Assert.Equal("Cameras", Title(w))
+                               Assert.Equal(QuavoFen.Commands.Capture.InquireStatus.CaptureStatus.Idle, CaptureStatus(app))
+                           End Sub)
+        Finally
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    Private Shared Function CaptureStatus(ByVal app As McApplication) As QuavoFen.Commands.Capture.InquireStatus.CaptureStatus
+        Dim cmd As QuavoFen.Commands.Capture.InquireStatus = CType(app.Commands("Capture.InquireStatus").Instantiate(), QuavoFen.Commands.Capture.InquireStatus)
+        cmd.Execute()
+        Return cmd.Output.Value
+    End Function
 
     ''' <summary>Job 3: the cameras page shows part 008's camera list with the simulated camera; renaming it is counted for the summary.</summary>
     <Fact>
@@ -256,6 +279,26 @@ Public Class MicroscopyAutomationTests
                            End Sub)
         Finally
             RemoveLenses(app, "Test method lens")
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    ''' <summary>Job 9: Back from the first calibration step goes back to the method page, with no calibration made; Next comes back to the steps.</summary>
+    <Fact>
+    Public Sub BackFromTheCalibrationStepGoesBackAPage()
+        Dim app As McApplication = StartWithLens("Test back lens", 10)
+        Try
+            RunWizard(app, Sub(w)
+                               ChooseMethod(w, "rbMicrometer")
+                               Assert.Equal(6, Tabs(w).SelectedTabIndex)
+                               ClickButton(w, "btnBack")
+                               Assert.Equal(5, Tabs(w).SelectedTabIndex)
+                               NextPage(w)
+                               Assert.Equal(6, Tabs(w).SelectedTabIndex)
+                               Assert.Equal(0, Find(Of DevComponents.DotNetBar.SuperTabControl)(w, "tabsCalibrations").SelectedTabIndex)
+                           End Sub)
+        Finally
+            RemoveLenses(app, "Test back lens")
             QuavoFen.Start.Program.Shutdown(app)
         End Try
     End Sub
@@ -349,6 +392,53 @@ Public Class MicroscopyAutomationTests
     End Sub
 
     ''' <summary>
+    ''' Job 9 (micrometer) with the shipped lenses: the user's micrometer image (dark 3-pixel lines
+    ''' every 25 pixels, 10 um apart), opened at the capture step, calibrates the 40x lens at
+    ''' 0.4 um/pixel; "Continue with next lens" starts again with the 10x lens; Back from the summary
+    ''' returns to the steps.
+    ''' </summary>
+    <Fact>
+    Public Sub MicrometerOfTheShippedLensThenTheNextLens()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        app.Settings("QuavoFen.Addins.Capture", "Global").Set("EnableSimulation", True)
+        _calibsAtStart = app.SpatialCalibs.ToList()
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "002micrometer25.png")
+        Using bmp As New Drawing.Bitmap(400, 120)
+            For x As Integer = 0 To 399
+                For y As Integer = 0 To 119
+                    bmp.SetPixel(x, y, If(x Mod 25 < 3, Drawing.Color.FromArgb(30, 30, 30), Drawing.Color.White))
+                Next
+            Next
+            bmp.Save(file, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Dim cals As QuavoFen.Addins.SystemSettings.LensCalibrations = QuavoFen.Addins.SystemSettings.McSystemSettings.ThisAddin().LensCalibs()
+        Dim lens40 As QuavoFen.IQL.Microscopy.Info.McLens = app.Lenses("40x Plan Fluor")
+        Try
+            RunWizard(app, Sub(w)
+                               ChooseMethod(w, "rbMicrometer")
+                               ChooseLensAndOpen(app, w, "40x Plan Fluor", file)
+                               Find(Of QuavoFen.Controls.Common.Vb.McNumericUpDownForm)(w, "mcnSize").Value = 10
+                               NextPage(w)
+                               Assert.Equal(0.4, cals.GetCal(lens40).PixelSizeX, 3)
+                               Find(Of RadioButton)(w, "rbContinueLens").Checked = True
+                               NextPage(w)
+                               Dim steps As DevComponents.DotNetBar.SuperTabControl = Find(Of DevComponents.DotNetBar.SuperTabControl)(w, "tabsCalibrations")
+                               Assert.Equal(0, steps.SelectedTabIndex)
+                               Dim lenses As ComboBox = Find(Of ComboBox)(w, "cbLenses")
+                               Assert.Same(app.Lenses("10x Plan Achromat"), CType(lenses.SelectedItem, DevComponents.Editors.ComboItem).Tag)
+                               ClickButton(w, "btnFinishCancel")
+                               Assert.Equal("Summary", Title(w))
+                               ClickButton(w, "btnBack")
+                               Assert.Equal(6, Tabs(w).SelectedTabIndex)
+                           End Sub)
+        Finally
+            cals.SetCal(lens40, Nothing)
+            RemoveLenses(app)
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Job 9 (measured reference object), up to part 003's Analysis tier: Measure draws the reference
     ''' line on the captured image through 003's AddCommand and selects it; without the tier the line's
     ''' length is missing, so the review reports no calibration, the lens keeps none and the line stays.
@@ -365,10 +455,14 @@ Public Class MicroscopyAutomationTests
             RunWizard(app, Sub(w)
                                ChooseMethod(w, "rbMeasure")
                                ChooseLensAndOpen(app, w, "Test ref lens", file)
+                               Dim lines As Func(Of Integer) = Function() If(CType(app.McObjects("MeasurementsData", app.McObject(app.ActiveImage)), QuavoFen.Addins.Measurements.McMMData)?.Count, 0)
+                               Dim shown As New List(Of String)
+                               AddHandler w.VisibleChanged, Sub() shown.Add(w.Visible & " " & lines())
                                Find(Of Button)(w, "btnMeasManual").PerformClick()
                                Windows.Forms.Application.DoEvents()
+                               ' Hidden while the line is drawn on the image window, shown again after.
+                               Assert.Equal({"False 0", "True 1"}, shown)
                                Dim md As QuavoFen.Addins.Measurements.McMMData = CType(app.McObjects("MeasurementsData", app.McObject(app.ActiveImage)), QuavoFen.Addins.Measurements.McMMData)
-                               Assert.True(w.Visible)
                                Assert.Equal(1, md.Count)
                                Assert.Equal("Calibration Reference", md.SelectedSubFeatures(0).Parent.Name)
                                Find(Of QuavoFen.Controls.Common.Vb.McNumericUpDownForm)(w, "mcnMeasSize").Value = 5
