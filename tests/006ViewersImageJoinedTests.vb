@@ -217,15 +217,30 @@ Public Class ViewersImageJoinedTests
         End Try
     End Sub
 
-    ''' <summary>Job 7: the gallery view shows one thumbnail frame per frame of the image.</summary>
+    ''' <summary>Job 7: the gallery shows a thumbnail per frame; a click on one selects its frame, and the ribbon's Remove takes it out of the image and the gallery.</summary>
     <Fact>
-    Public Sub GalleryViewShowsAThumbnailPerFrame()
+    Public Sub GalleryViewShowsAThumbnailPerFrameAndRemovesTheClickedOne()
         Dim app As McApplication = QuavoFen.Start.Program.Start()
         Try
-            Dim view As McGalleryView = Assert.IsType(Of McGalleryView)(Show(app, Sequence(3), "McGalleryView").DocumentView)
-            Assert.Equal(3, view.Controls.Find("pFrames", True).Single().Controls.OfType(Of McGalleryViewFrame)().Count())
+            app.MainForm.Show()
+            Dim img As McImage = Sequence(4)
+            Dim view As McGalleryView = Assert.IsType(Of McGalleryView)(Show(app, img, "McGalleryView").DocumentView)
+            Dim frames As Control = view.Controls.Find("pFrames", True).Single()
+            Assert.Equal(4, frames.Controls.OfType(Of McGalleryViewFrame)().Count())
+            Assert.IsType(Of McGalleryViewFrame)(frames.GetChildAtPoint(New Point(5, 5), GetChildAtPointSkip.Invisible))
+            Dim third As Control = frames.Controls.OfType(Of McGalleryViewFrame)().ElementAt(2).Controls.Find("m_axMcView", True).Single()
+            GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(third, {New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0)})
+            Assert.Equal(2, view.ActiveFrame.FrameIndex)
+            Descendants(app.Ribbon).OfType(Of Button)().First(Function(b) b.Text = "Remove").PerformClick()
+            Assert.Equal(3, img.FrameCount)
+            Assert.Equal(3, frames.Controls.OfType(Of McGalleryViewFrame)().Count())
         Finally
+            app.MainForm.Close()
             QuavoFen.Start.Program.Shutdown(app)
         End Try
     End Sub
+
+    Private Shared Function Descendants(ByVal c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(Descendants(x)))
+    End Function
 End Class

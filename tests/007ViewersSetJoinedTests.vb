@@ -128,7 +128,8 @@ Public Class ViewersSetJoinedTests
         Dim window As McWindow = _window.OpenSet(MakeImages())
         _app.Commands("ImageSet.ConfigureView").Execute(New DevComponents.DotNetBar.ButtonItem("x") With {.CommandParameter = "McSetViewGallery"})
         Assert.IsType(Of McSetViewGallery)(window.DocumentView)
-        Assert.IsType(Of QuavoFen.Viewers.Image.McGalleryView)(CType(window.DocumentView, IMcHasBaseDocumentView).BaseDocumentView)
+        Dim gallery As Control = Assert.IsType(Of QuavoFen.Viewers.Image.McGalleryView)(CType(window.DocumentView, IMcHasBaseDocumentView).BaseDocumentView)
+        Assert.Equal(3, gallery.Controls.Find("pFrames", True).Single().Controls.OfType(Of QuavoFen.Viewers.Image.McGalleryViewFrame)().Count())
     End Sub
 
     <Fact>

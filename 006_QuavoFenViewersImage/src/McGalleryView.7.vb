@@ -326,7 +326,7 @@ Partial Public Class McGalleryView
 		If m_rControl.SelectedRibbonTabItem IsNot rbmcView.RibbonTabItem And m_rControl.SelectedRibbonTabItem IsNot rbmcEdit.RibbonTabItem Then m_sLastTab = m_rControl.SelectedRibbonTabItem.Name
 	End Sub
 
-	Private Sub m_mcImages_PropertyChanged(ByVal Image As IQL.Engine.McImage, ByVal [Property] As Integer)
+	Private Sub m_mcImages_PropertyChanged(ByVal Image As IQL.Engine.McImage, ByVal [Property] As Integer) Handles m_mcImages.PropertyChanged
 		If Not m_bInit Then
 			' The view reacts to changes on its own image or on any image that belongs to its
 			' image set.

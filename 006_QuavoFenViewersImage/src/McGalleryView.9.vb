@@ -7,8 +7,8 @@ Partial Public Class McGalleryView
     ''' Rebuilds the list of frames shown. On init the image (or set) comes from the document, and
     ''' its size, first date and frame count are read. The list keeps the frames in the range
     ''' (1-based, when ShowRange is on) and, with ShowEvery, every n-th of them from the range
-    ''' start. For a set with a dimension chosen the frames are those along it at the current
-    ''' location. The active frame stays the image's active frame, and the selection keeps only
+    ''' start. For a set the frames are those along the dimension chosen (the set's active one
+    ''' when "Active" is chosen) at the current location. The active frame stays the image's active frame, and the selection keeps only
     ''' frames still shown.
     ''' </summary>
     Private Sub SetFrames(ByVal bInit As Boolean)
@@ -23,8 +23,8 @@ Partial Public Class McGalleryView
         End If
 
         Dim all As New List(Of McFrame)
-        If m_mcImageSet IsNot Nothing AndAlso m_mcDimension <> mcImageSetDimensions.None Then
-            For Each src As McImageSetSource In m_mcImageSet.GetSourcesAlongDimension(m_mcImageSet.GetCurrentLocation(), m_mcDimension, -1)
+        If m_mcImageSet IsNot Nothing Then
+            For Each src As McImageSetSource In m_mcImageSet.GetSourcesAlongDimension(m_mcImageSet.GetCurrentLocation(), If(m_mcDimension = mcImageSetDimensions.None, m_mcImageSet.ActiveDimension, m_mcDimension), -1)
                 If src.Image IsNot Nothing Then all.Add(src.Image.Frame(src.FrameIndex))
             Next
         ElseIf m_mcImage IsNot Nothing Then

@@ -1,5 +1,6 @@
 ' Stand-in for the PowerPacks shape container: a control over its parent that draws its shapes and
-' covers only where a visible shape is (elsewhere the controls beneath get the mouse).
+' covers only where a visible shape is (elsewhere the controls beneath get the mouse); with no
+' visible shape it is hidden, as Mono draws it over the whole parent whatever its region.
 Namespace Microsoft.VisualBasic.PowerPacks
     Public Class ShapeContainer
         Inherits UserControl
@@ -18,6 +19,7 @@ Namespace Microsoft.VisualBasic.PowerPacks
                 If s.Visible Then region.Union(s.GetBounds())
             Next
             Me.Region = region
+            Visible = Shapes.Any(Function(s) s.Visible)
             Invalidate()
         End Sub
 

@@ -8,13 +8,15 @@ Namespace DevComponents.DotNetBar
 
         Public Property ColorSchemeStyle As eDotNetBarStyle
         Public Property RibbonTabText As String = ""
-        Public ReadOnly Property RibbonTabItem As New RibbonTabItem()
+        ''' <summary>The tab of the merged bars (Nothing while not merged).</summary>
+        Public ReadOnly Property RibbonTabItem As RibbonTabItem
         Public Property Style As New ElementStyle()
         Public Property StyleMouseDown As New ElementStyle()
         Public Property StyleMouseOver As New ElementStyle()
 
         ''' <summary>Moves the ribbon bars into a new tab of the ribbon and selects it.</summary>
         Public Sub MergeRibbonBars(ByVal ribbon As RibbonControl)
+            _RibbonTabItem = New RibbonTabItem()
             RibbonTabItem.Text = RibbonTabText
             For Each bar As Control In Controls.OfType(Of RibbonBar)().Reverse().ToList()
                 RibbonTabItem.Panel.Controls.Add(bar)
@@ -25,11 +27,13 @@ Namespace DevComponents.DotNetBar
 
         ''' <summary>Takes the tab out of the ribbon and the bars back.</summary>
         Public Sub RemoveMergedRibbonBars(ByVal ribbon As RibbonControl)
+            If RibbonTabItem Is Nothing Then Return
             ribbon.Items.Remove(RibbonTabItem)
             If ribbon.SelectedRibbonTabItem Is RibbonTabItem Then ribbon.SelectFirstVisibleRibbonTab()
             For Each bar As Control In RibbonTabItem.Panel.Controls.OfType(Of Control)().ToList()
                 Controls.Add(bar)
             Next
+            _RibbonTabItem = Nothing
         End Sub
         Public Property CanvasColor As System.Drawing.Color
         ''' <summary>The tab group of the ribbon the merged tab joins.</summary>

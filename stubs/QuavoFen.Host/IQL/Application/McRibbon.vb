@@ -61,13 +61,15 @@ Namespace QuavoFen.IQL.Application
             End Get
         End Property
 
-        ''' <summary>Merges a view's ribbon bars as a tab after the named one.</summary>
+        ''' <summary>Merges a view's ribbon bars as a tab (shown and selected) after the named one.</summary>
         Public Sub MergeRibbonBars(ByVal container As DevComponents.DotNetBar.RibbonBarMergeContainer, ByVal afterTab As String)
             _merged(container) = afterTab
+            container.MergeRibbonBars(Me)
         End Sub
 
         Public Sub RemoveMergedRibbonBars(ByVal container As DevComponents.DotNetBar.RibbonBarMergeContainer)
             _merged.Remove(container)
+            container.RemoveMergedRibbonBars(Me)
         End Sub
 
         ''' <summary>The merged ribbon bars (and the tab each follows).</summary>

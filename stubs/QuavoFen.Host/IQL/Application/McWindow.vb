@@ -102,6 +102,8 @@ Namespace QuavoFen.IQL.Application
                 c.Dock = DockStyle.Fill
                 Controls.Add(c)
             End If
+            ' The view that takes the active window's place is the active view.
+            If McApplication.ThisApplication IsNot Nothing AndAlso McApplication.ThisApplication.Windows.ActiveWindow Is Me Then view.OnActivate(Nothing, view)
         End Sub
 
         ' The host window's own events (in place of the form's): deactivation and the mouse on its image view.

@@ -610,10 +610,11 @@ Namespace QuavoFen.IQL.Engine
         ''' <summary>How many property changes the image told of (a document compares it to know of changes).</summary>
         Public Property PropertyChangeCount As Integer
 
-        ''' <summary>Tells of a change of a property.</summary>
+        ''' <summary>Tells of a change of a property (also through the engine's McImages.PropertyChanged).</summary>
         Public Sub OnPropertyChanged(ByVal [property] As Integer)
             PropertyChangeCount += 1
             RaiseEvent PropertyChanged(Me, [property])
+            McEngine.Instance.Images.OnPropertyChanged(Me, [property])
         End Sub
 
         ''' <summary>Tells of a save to a stream.</summary>

@@ -47,9 +47,10 @@ Namespace QuavoFen.IQL.Display.Viewer
             End Set
         End Property
 
-        ''' <summary>What the display shows: the background and the active frame of the image, magnified.</summary>
+        ''' <summary>What the display shows: the background and its view's frame to display (else the image's active frame), magnified.</summary>
         Public Function Render() As System.Drawing.Bitmap
-            Dim frame As System.Drawing.Bitmap = If(Image Is Nothing OrElse Image.FrameCount = 0, Nothing, Image.Bitmaps(Math.Min(Image.ActiveFrameIndex, Image.FrameCount - 1)))
+            Dim shown As Integer = If(TypeOf _view Is McView, CType(_view, McView).FrameToDisplay, If(Image Is Nothing, 0, Image.ActiveFrameIndex))
+            Dim frame As System.Drawing.Bitmap = If(Image Is Nothing OrElse Image.FrameCount = 0, Nothing, Image.Bitmaps(Math.Max(0, Math.Min(shown, Image.FrameCount - 1))))
             Dim w As Integer = If(frame Is Nothing, 1, Math.Max(1, CInt(frame.Width * Magnification)))
             Dim h As Integer = If(frame Is Nothing, 1, Math.Max(1, CInt(frame.Height * Magnification)))
             Dim b As New System.Drawing.Bitmap(w, h)
