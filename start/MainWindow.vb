@@ -52,7 +52,7 @@ Public Class MainWindow
             End If
         Next
         For Each d As XElement In root.Elements("dialog")
-            _app.Dialogs.Register(d.@name, McAddIn.FindType(d.@type), d.@label)
+            If d.@modeless = "true" Then _app.Dialogs.RegisterModeless(d.@name, McAddIn.FindType(d.@type), d.@label) Else _app.Dialogs.Register(d.@name, McAddIn.FindType(d.@type), d.@label)
         Next
         For Each p As XElement In root.Elements("panel")
             _app.Commands.Register(p.@name, New ShowPanelCommand(Me, p.@type, p.@label))

@@ -202,17 +202,46 @@ Public Class ViewersImageJoinedTests
         End Try
     End Sub
 
-    ''' <summary>Job 10: the docked sequence toolbar under the sequence view goes to the last frame.</summary>
+    ''' <summary>Job 10: the docked sequence toolbar under the sequence view lays its go-to-end button inside its panel; a click there shows the last frame.</summary>
     <Fact>
     Public Sub DockedToolbarGoesToTheLastFrame()
         Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Dim toolbar As Interop.McSettings = app.Settings("Application", "McSeqView")
+        Dim before As Object = toolbar.Get("SequenceToolbarType", mcseqToolbarType.mcSeqToolbarCustom)
         Try
-            Dim view As McSeqView = Assert.IsType(Of McSeqView)(Show(app, Sequence(3), "McSeqView").DocumentView)
-            Dim button As Control = view.Controls.Find("ButtonGoToEnd", True).Single()
-            ' The window is not shown, so the click is given as the button takes it (PerformClick needs a visible button).
-            GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(button, {EventArgs.Empty})
+            toolbar.Set("SequenceToolbarType", mcseqToolbarType.mcSeqToolbarPanel)
+            app.MainForm.Show()
+            Dim w As McWindow = Show(app, Sequence(3), "McSeqView")
+            w.Width = 640
+            Dim view As McSeqView = Assert.IsType(Of McSeqView)(w.DocumentView)
+            Dim panel As Control = view.Controls.Find("PanelBottomDecoration", True).Single()
+            Dim button As Button = CType(view.Controls.Find("ButtonGoToEnd", True).Single(), Button)
+            Assert.True(panel.RectangleToScreen(panel.ClientRectangle).Contains(button.RectangleToScreen(button.ClientRectangle)), button.Bounds.ToString())
+            button.PerformClick()
             Assert.Equal(2L, view.ActiveFrameIndex)
         Finally
+            toolbar.Set("SequenceToolbarType", before)
+            app.MainForm.Close()
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    ''' <summary>Job 10: with the advanced toolbar chosen, the sequence view shows the registered "AdvSeqToolbar" dialog with its toolbar page.</summary>
+    <Fact>
+    Public Sub AdvancedToolbarOpensItsDialog()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Dim toolbar As Interop.McSettings = app.Settings("Application", "McSeqView")
+        Dim before As Object = toolbar.Get("SequenceToolbarType", mcseqToolbarType.mcSeqToolbarCustom)
+        Dim dialog As McCommandDialog = Nothing
+        Try
+            Dim view As McSeqView = Assert.IsType(Of McSeqView)(Show(app, Sequence(3), "McSeqView").DocumentView)
+            view.ToolbarType = mcseqToolbarType.mcSeqToolbarAdvanced
+            dialog = Assert.IsType(Of McCommandDialog)(app.Dialogs("AdvSeqToolbar"))
+            Assert.True(dialog.Visible)
+            Assert.IsType(Of SeqToolbarDialog)(dialog.Pages(0).Control)
+        Finally
+            If dialog IsNot Nothing Then dialog.Hide()
+            toolbar.Set("SequenceToolbarType", before)
             QuavoFen.Start.Program.Shutdown(app)
         End Try
     End Sub

@@ -10,7 +10,8 @@ Partial Class McOnScreenTemplate
                 components.Dispose()
             End If
         Finally
-            Cleanup()
+            ' A finalizer (disposing False) leaves the form alone: Cleanup closes it.
+            If disposing Then Cleanup()
             MyBase.Dispose(disposing)
         End Try
 	End Sub
