@@ -106,7 +106,7 @@ Public Class ViewersImageJoinedTests
 
     ''' <summary>
     ''' Job 8: with the slicer as the default viewer of multi-frame images, a sequence's window shows McSlicerView; its
-    ''' options command moves the slicer position and its create-image button puts the centre pane's image in a new window.
+    ''' options command moves the slicer position and its create-image button puts the centre pane's slice (one frame) in a new window.
     ''' </summary>
     <Fact>
     Public Sub SequenceWindowShowsTheSlicerViewWhoseCommandsRun()
@@ -123,6 +123,9 @@ Public Class ViewersImageJoinedTests
             Dim create As DevComponents.DotNetBar.ButtonItem = CType(GetType(McSlicerView).GetProperty("ButtonCreateImage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(view), DevComponents.DotNetBar.ButtonItem)
             create.PerformClick()
             Assert.Equal(count + 1, app.Windows.Count)
+            Dim made As McImage = CType(app.Windows.ActiveWindow.Document.Data, McImage)
+            Assert.Equal(1, made.FrameCount)
+            Assert.Equal(New Size(8, 6), New Size(made.Width, made.Height))
         Finally
             images.Set("DefaultViewType", 0)
             QuavoFen.Start.Program.Shutdown(app)

@@ -1442,7 +1442,8 @@ Partial Public Class McSeqView
         If _imageSet IsNot Nothing Then
             Return _imageSet
         End If
-        Dim duplicate As McImage = Me.AxMcView.ImageToDisplay
+        Dim shown As McImage = Me.AxMcView.ImageToDisplay
+        Dim duplicate As McImage = shown.CopyToNewImage({0, 0, shown.Width, shown.Height}, shown.Name, frameList:={Me.AxMcView.FrameToDisplay})
         If bVisible Then
             _application.Windows.Add(duplicate)
         End If
