@@ -189,14 +189,14 @@ Public Class ViewersImageJoinedTests
         End Try
     End Sub
 
-    ''' <summary>Job 12: the data adapter renders the active image document's sequence view to PNG in the ActiveFrame table.</summary>
+    ''' <summary>Job 12: the image document's data provider gives the part's data adapter, which renders the active image's sequence view to PNG in the ActiveFrame table.</summary>
     <Fact>
     Public Sub DataAdapterRendersTheViewsOfTheActiveImage()
         Dim app As McApplication = QuavoFen.Start.Program.Start()
         Try
-            CType(app.MainForm, QuavoFen.Start.MainWindow).OpenDocument(File(Sequence(1)))
+            Dim w As McWindow = CType(CType(app.MainForm, QuavoFen.Start.MainWindow).OpenDocument(File(Sequence(1))), McWindow)
             Dim ds As New System.Data.DataSet()
-            Call New DataAdapter().Fill(ds)
+            Assert.IsType(Of DataAdapter)(w.Document.DataProvider.DataAdapter).Fill(ds)
             Using png As New IO.MemoryStream(CType(ds.Tables("ActiveFrame").Rows(0)("McSeqView"), Byte()))
                 Assert.Equal(Imaging.ImageFormat.Png, Image.FromStream(png).RawFormat)
             End Using

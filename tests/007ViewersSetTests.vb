@@ -82,7 +82,7 @@ Public Class ViewersSetTests
     Public Sub DataProviderNamesTheImageSet()
         Dim doc As New SetDocument(_app, MakeFolder())
         Assert.Equal("Image set", doc.DataProvider.DisplayName)
-        Assert.Null(doc.DataProvider.DataAdapter)
+        Assert.IsType(Of QuavoFen.Viewers.Image.DataAdapter)(doc.DataProvider.DataAdapter)
     End Sub
 
     <Fact>

@@ -35,7 +35,7 @@ Public Class McImageDocumentDataProvider
         Get
             ' The assembly part is needed because without it Type.GetType searches only the
             ' calling assembly and mscorlib.
-            Return "QuavoFen.Data.DataPool.McDataAdapterMcImage, QuavoFen.Data.DataPool"
+            Return "QuavoFen.Viewers.Image.DataAdapter, QuavoFen.Viewers.Image"
         End Get
     End Property
 

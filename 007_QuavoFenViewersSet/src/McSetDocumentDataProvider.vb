@@ -36,7 +36,7 @@ Public Class McSetDocumentDataProvider
         Get
             ' The name includes the assembly, so Type.GetType can find the type outside this
             ' assembly without a compile-time reference.
-            Return "QuavoFen.Data.DataPool.McDataAdapterMcImageSet, QuavoFen.Data.DataPool"
+            Return "QuavoFen.Viewers.Image.DataAdapter, QuavoFen.Viewers.Image"
         End Get
     End Property
 
