@@ -302,6 +302,11 @@ Public Class MainWindow
             Text = label
         End Sub
 
+        ''' <summary>A button bound to an instance runs this one: there is one panel to show.</summary>
+        Public Overrides Function Instantiate() As McCommand
+            Return Me
+        End Function
+
         Protected Overrides Sub OnExecuted(ByVal commandSource As DevComponents.DotNetBar.ICommandSource, ByVal e As EventArgs)
             Dim made As Boolean = _panel Is Nothing
             If made Then _panel = CType(Activator.CreateInstance(McAddIn.FindType(_type)), Control)

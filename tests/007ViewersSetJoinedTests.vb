@@ -65,7 +65,7 @@ Public Class ViewersSetJoinedTests
     End Sub
 
     <Fact>
-    Public Sub RgbChannelsShowAsOneColourCompositeThatTheColourButtonTurnsOff()
+    Public Sub RgbChannelsShowAsOneColourCompositeWhosePanelHidesAChannelAndTheColourButtonTurnsOff()
         Dim files As String() = MakeImages()
         For Each f As String In files
             Using b As New Bitmap(4, 3)
@@ -79,6 +79,11 @@ Public Class ViewersSetJoinedTests
         Assert.True(CType(CType(window.DocumentView, IMcHasBaseDocumentView).BaseDocumentView, McDocumentViewTemplate).ColorCompositeView)
         Dim shown As Color = CType(window.DocumentView.Control, QuavoFen.IQL.Display.Viewer.McView).ImageToDisplay.Bitmaps(0).GetPixel(1, 1)
         Assert.True(shown.R > 0 AndAlso shown.G > 0 AndAlso shown.B = 0, shown.ToString())
+        Dim composite As QuavoFen.Viewers.Image.McColorCompositePanel = CType(CType(window.DocumentView.Control, Control).Parent.Controls.Find("_mcCCPanel", True).Single(), QuavoFen.Viewers.Image.McColorCompositePanel)
+        Assert.Equal(2, composite.Document.Images.Count)
+        Dim eye As Control = composite.Controls.Find("pbVisible" & composite.Document.Images.Keys.First().Name, True).Single()
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(eye, {EventArgs.Empty})
+        Assert.Equal(0, CType(window.DocumentView.Control, QuavoFen.IQL.Display.Viewer.McView).ImageToDisplay.Bitmaps(0).GetPixel(1, 1).R)
         CType(Panel(window).Controls.Find("ButtonColor", True)(0), Button).PerformClick()
         Assert.Equal("cells_w1_t1.png", CType(window.DocumentView.Control, QuavoFen.IQL.Display.Viewer.McView).ImageToDisplay.Name)
     End Sub

@@ -47,6 +47,18 @@ Partial Public Class McColorCompositeDocument
     End Sub
 
     ''' <summary>
+    ''' The host took a set's channels as its sources: the document lists those images, each with
+    ''' the settings the host holds for it.
+    ''' </summary>
+    Friend Sub TakeHostSources()
+        m_dcImages.Clear()
+        For i As Integer = 0 To m_mcCompositeHost.SourceCount - 1
+            Dim image As McImage = CType(m_mcCompositeHost.Sources(i)(0), McImage)
+            m_dcImages.Add(image, GetInfoFromHost(i, image))
+        Next
+    End Sub
+
+    ''' <summary>
     ''' The view is closing: pending updates stop and the composite lets go of its images.
     ''' </summary>
     Public Sub OnClose() Implements IMcDocument.OnClose

@@ -27,7 +27,8 @@ Partial Public Class McSeqView
     ''' (composed) set and the viewer shows the composite.
     ''' </summary>
     Private Sub SetCompositionImage(Optional ByVal bFramesChanged As Boolean = False)
-        If Me.ColorCompositeView AndAlso IsMultichannelSet() Then
+        m_bCompositeView = Me.ColorCompositeView AndAlso IsMultichannelSet()
+        If m_bCompositeView Then
             Dim mapFrameRange As MappedFrameRangeClass = Nothing
             Dim srcSet As McImageSet = LocalImageSet(mapFrameRange)
             _mappedFrameRange = mapFrameRange
@@ -40,9 +41,10 @@ Partial Public Class McSeqView
                     shownSet = composed
                 End If
             End If
-            ' The composite host takes the set's channels as its sources (the document's own
-            ' image list stays empty for a set), so the viewer shows the host's composite.
+            ' The composite host takes the set's channels as its sources and the document lists
+            ' them (for its panel), so the viewer shows the host's composite.
             ColorCompositeDocument.CompositeHost.SourceImageSet = shownSet
+            ColorCompositeDocument.TakeHostSources()
             SetViewerImage(ColorCompositeDocument.CompositeHost.ExecuteComposite(QuavoFen.IQL.Operations.mcCompositeHostExecuteFlags.mcchefNone))
         Else
             Dim shown As McImage = _SeqImage

@@ -17,6 +17,9 @@ Namespace QuavoFen.IQL.Application
             ' the host's own commands that the parts run by name
             Commands.Register("Adjust.ImageSet.ExtractDimension", New QuavoFen.Commands.ImageSet.ExtractDimension())
             Commands.Register("View.Configure", New QuavoFen.Commands.Window.Configure())
+            For Each action As String In {"AddAll", "Add", "Delete", "DeleteAll", "Apply"}
+                Commands.Register("Adjust.ColorComposite." & action, New QuavoFen.Commands.ColorComposite.ColorCompositeCommand With {.Action = action})
+            Next
             Dialogs.Register("Database", GetType(McAddInData.McDatabasePage), "Database")
             Commands.Register("Application.Gadgets.LocalZoom", New QuavoFen.Commands.Gadgets.LocalZoom())
             Commands.Register("Application.Gadgets.AutoTracingOptions", New QuavoFen.Commands.Gadgets.AutoTracingOptions())

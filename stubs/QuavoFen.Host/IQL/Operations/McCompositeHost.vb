@@ -1,5 +1,6 @@
 ' Stand-in for the engine's colour-composite operator: source images, each with a tint, a display
-' lookup table, an XY offset, a starting frame and a binning correction, added into one RGB image.
+' lookup table, an XY offset, a starting frame and a binning correction, added into one RGB image;
+' with auto-execute on, the composite shown is composed again when the sources' settings change.
 Imports System.Drawing
 Imports QuavoFen.IQL.Engine
 Imports QuavoFen.IQL.ObjectManager
@@ -55,8 +56,18 @@ Namespace QuavoFen.IQL.Operations
             End Get
             Set(ByVal value As mcCompositeHostStatusFlags)
                 _status = (_status And Not mask) Or (value And mask)
+                ' Executing again with auto-execute on composes the last composite anew in place.
+                If _composite IsNot Nothing AndAlso _sources.Count > 0 AndAlso (value And mask And mcCompositeHostStatusFlags.mcchsfOKToExecute) <> 0 AndAlso (_status And mcCompositeHostStatusFlags.mcchsfAutoExecute) <> 0 Then
+                    Dim frames As List(Of Bitmap) = Compose()
+                    _composite.Bitmaps.Clear()
+                    _composite.Bitmaps.AddRange(frames)
+                    _composite.SignalImageChanged()
+                End If
             End Set
         End Property
+
+        ''' <summary>The last composite made (the one shown), kept up to date while auto-executing.</summary>
+        Private _composite As McImage
 
         Public ReadOnly Property SourceCount As Integer
             Get
@@ -152,14 +163,20 @@ Namespace QuavoFen.IQL.Operations
             variableSize = _sources.Select(Function(s) s.Image.Width).Distinct().Count() > 1
         End Sub
 
+        ''' <summary>A new composite of the sources (kept as the one shown).</summary>
+        Public Function ExecuteComposite(ByVal flags As mcCompositeHostExecuteFlags) As McImage
+            If _sources.Count = 0 Then Return Nothing
+            _composite = New McImage("Composite", Compose().ToArray())
+            Return _composite
+        End Function
+
         ''' <summary>
-        ''' Adds the visible sources into a new RGB image: each pixel's grey value through the
+        ''' Adds the visible sources into RGB frames: each pixel's grey value through the
         ''' source's lookup table, times its tint, shifted by its offset, then through the
         ''' destination's lookup table.
         ''' </summary>
-        Public Function ExecuteComposite(ByVal flags As mcCompositeHostExecuteFlags) As McImage
+        Private Function Compose() As List(Of Bitmap)
             Dim shown As List(Of Source) = _sources.Where(Function(s) (s.Status And (mcCompositeHostSourceStatusFlags.mcchssfShowAsDisabled Or mcCompositeHostSourceStatusFlags.mcchssfMissing)) = 0).ToList()
-            If _sources.Count = 0 Then Return Nothing
             Dim w As Integer = _sources.Max(Function(s) s.Image.Width), h As Integer = _sources.Max(Function(s) s.Image.Height)
             Dim frames As Integer = Math.Max(1, _sources.Max(Function(s) s.Image.FrameCount - s.StartingFrame))
             Dim result As New List(Of Bitmap)
@@ -195,7 +212,7 @@ Namespace QuavoFen.IQL.Operations
                 Next
                 result.Add(bmp)
             Next
-            Return New McImage("Composite", result.ToArray())
+            Return result
         End Function
         ''' <summary>The frames of the source set the composite maps (-1 when all are mapped).</summary>
         Public Property MappedFrameSelector As Object = -1
@@ -208,9 +225,8 @@ Namespace QuavoFen.IQL.Operations
         ''' <summary>The composite image of a frame (made now; the stand-in keeps no cache).</summary>
         Public Function CachedCompositeImage(ByVal index As Integer, ByVal flags As mcCachedCompositeImageFlags, ByVal rect As Object) As McImage
             If SourceCount = 0 Then Return Nothing
-            Dim all As McImage = ExecuteComposite(0)
-            If all Is Nothing OrElse all.FrameCount = 0 Then Return Nothing
-            Return New McImage(all.Name, New Bitmap(all.Bitmaps(Math.Max(0, Math.Min(index, all.FrameCount - 1)))))
+            Dim all As List(Of Bitmap) = Compose()
+            Return New McImage("Composite", all(Math.Max(0, Math.Min(index, all.Count - 1))))
         End Function
     End Class
 

@@ -12,7 +12,7 @@ Namespace QuavoFen.IQL.Display.Viewer
 
         Public Shadows Event PropertyChanged(ByVal lPropertyDispID As mcViewPropertyDispID)
 
-        Private _image As McImage
+        Private WithEvents _image As McImage
         Private _frame As Integer = -1
 
         Public Sub New()
@@ -33,6 +33,11 @@ Namespace QuavoFen.IQL.Display.Viewer
                 OnPropertyChanged(mcViewPropertyDispID.mcViewPropImageToDisplay)
             End Set
         End Property
+
+        ''' <summary>A change of the image's pixels redraws the view (when told on the view's thread).</summary>
+        Private Sub _image_ImageChanged(ByVal image As McImage, ByVal frame As McFrame) Handles _image.ImageChanged
+            If Not InvokeRequired Then Invalidate()
+        End Sub
 
         ''' <summary>The frame shown; set to -1, it shows the image's active frame (and reads as that frame).</summary>
         Public Property FrameToDisplay As Integer
