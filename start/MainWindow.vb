@@ -52,7 +52,7 @@ Public Class MainWindow
             End If
         Next
         For Each d As XElement In root.Elements("dialog")
-            _app.Dialogs.Register(d.@name, McAddIn.FindType(d.@type), d.@label)
+            If d.@modeless = "true" Then _app.Dialogs.RegisterModeless(d.@name, McAddIn.FindType(d.@type), d.@label) Else _app.Dialogs.Register(d.@name, McAddIn.FindType(d.@type), d.@label)
         Next
         For Each p As XElement In root.Elements("panel")
             _app.Commands.Register(p.@name, New ShowPanelCommand(Me, p.@type, p.@label))
@@ -301,6 +301,11 @@ Public Class MainWindow
             _type = type
             Text = label
         End Sub
+
+        ''' <summary>A button bound to an instance runs this one: there is one panel to show.</summary>
+        Public Overrides Function Instantiate() As McCommand
+            Return Me
+        End Function
 
         Protected Overrides Sub OnExecuted(ByVal commandSource As DevComponents.DotNetBar.ICommandSource, ByVal e As EventArgs)
             Dim made As Boolean = _panel Is Nothing

@@ -106,7 +106,7 @@ Public Class ViewersImageJoinedTests
 
     ''' <summary>
     ''' Job 8: with the slicer as the default viewer of multi-frame images, a sequence's window shows McSlicerView; its
-    ''' options command moves the slicer position and its create-image button puts the centre pane's image in a new window.
+    ''' options command moves the slicer position and its create-image button puts the centre pane's slice (one frame) in a new window.
     ''' </summary>
     <Fact>
     Public Sub SequenceWindowShowsTheSlicerViewWhoseCommandsRun()
@@ -123,6 +123,9 @@ Public Class ViewersImageJoinedTests
             Dim create As DevComponents.DotNetBar.ButtonItem = CType(GetType(McSlicerView).GetProperty("ButtonCreateImage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(view), DevComponents.DotNetBar.ButtonItem)
             create.PerformClick()
             Assert.Equal(count + 1, app.Windows.Count)
+            Dim made As McImage = CType(app.Windows.ActiveWindow.Document.Data, McImage)
+            Assert.Equal(1, made.FrameCount)
+            Assert.Equal(New Size(8, 6), New Size(made.Width, made.Height))
         Finally
             images.Set("DefaultViewType", 0)
             QuavoFen.Start.Program.Shutdown(app)
@@ -186,14 +189,14 @@ Public Class ViewersImageJoinedTests
         End Try
     End Sub
 
-    ''' <summary>Job 12: the data adapter renders the active image document's sequence view to PNG in the ActiveFrame table.</summary>
+    ''' <summary>Job 12: the image document's data provider gives the part's data adapter, which renders the active image's sequence view to PNG in the ActiveFrame table.</summary>
     <Fact>
     Public Sub DataAdapterRendersTheViewsOfTheActiveImage()
         Dim app As McApplication = QuavoFen.Start.Program.Start()
         Try
-            CType(app.MainForm, QuavoFen.Start.MainWindow).OpenDocument(File(Sequence(1)))
+            Dim w As McWindow = CType(CType(app.MainForm, QuavoFen.Start.MainWindow).OpenDocument(File(Sequence(1))), McWindow)
             Dim ds As New System.Data.DataSet()
-            Call New DataAdapter().Fill(ds)
+            Assert.IsType(Of DataAdapter)(w.Document.DataProvider.DataAdapter).Fill(ds)
             Using png As New IO.MemoryStream(CType(ds.Tables("ActiveFrame").Rows(0)("McSeqView"), Byte()))
                 Assert.Equal(Imaging.ImageFormat.Png, Image.FromStream(png).RawFormat)
             End Using
@@ -202,30 +205,74 @@ Public Class ViewersImageJoinedTests
         End Try
     End Sub
 
-    ''' <summary>Job 10: the docked sequence toolbar under the sequence view goes to the last frame.</summary>
+    ''' <summary>Job 10: the docked sequence toolbar under the sequence view lays its go-to-end button inside its panel; a click there shows the last frame.</summary>
     <Fact>
     Public Sub DockedToolbarGoesToTheLastFrame()
         Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Dim toolbar As Interop.McSettings = app.Settings("Application", "McSeqView")
+        Dim before As Object = toolbar.Get("SequenceToolbarType", mcseqToolbarType.mcSeqToolbarCustom)
         Try
-            Dim view As McSeqView = Assert.IsType(Of McSeqView)(Show(app, Sequence(3), "McSeqView").DocumentView)
-            Dim button As Control = view.Controls.Find("ButtonGoToEnd", True).Single()
-            ' The window is not shown, so the click is given as the button takes it (PerformClick needs a visible button).
-            GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(button, {EventArgs.Empty})
+            toolbar.Set("SequenceToolbarType", mcseqToolbarType.mcSeqToolbarPanel)
+            app.MainForm.Show()
+            Dim w As McWindow = Show(app, Sequence(3), "McSeqView")
+            w.Width = 640
+            Dim view As McSeqView = Assert.IsType(Of McSeqView)(w.DocumentView)
+            Dim panel As Control = view.Controls.Find("PanelBottomDecoration", True).Single()
+            Dim button As Button = CType(view.Controls.Find("ButtonGoToEnd", True).Single(), Button)
+            Assert.True(panel.RectangleToScreen(panel.ClientRectangle).Contains(button.RectangleToScreen(button.ClientRectangle)), button.Bounds.ToString())
+            button.PerformClick()
             Assert.Equal(2L, view.ActiveFrameIndex)
         Finally
+            toolbar.Set("SequenceToolbarType", before)
+            app.MainForm.Close()
             QuavoFen.Start.Program.Shutdown(app)
         End Try
     End Sub
 
-    ''' <summary>Job 7: the gallery view shows one thumbnail frame per frame of the image.</summary>
+    ''' <summary>Job 10: with the advanced toolbar chosen, the sequence view shows the registered "AdvSeqToolbar" dialog with its toolbar page.</summary>
     <Fact>
-    Public Sub GalleryViewShowsAThumbnailPerFrame()
+    Public Sub AdvancedToolbarOpensItsDialog()
         Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Dim toolbar As Interop.McSettings = app.Settings("Application", "McSeqView")
+        Dim before As Object = toolbar.Get("SequenceToolbarType", mcseqToolbarType.mcSeqToolbarCustom)
+        Dim dialog As McCommandDialog = Nothing
         Try
-            Dim view As McGalleryView = Assert.IsType(Of McGalleryView)(Show(app, Sequence(3), "McGalleryView").DocumentView)
-            Assert.Equal(3, view.Controls.Find("pFrames", True).Single().Controls.OfType(Of McGalleryViewFrame)().Count())
+            Dim view As McSeqView = Assert.IsType(Of McSeqView)(Show(app, Sequence(3), "McSeqView").DocumentView)
+            view.ToolbarType = mcseqToolbarType.mcSeqToolbarAdvanced
+            dialog = Assert.IsType(Of McCommandDialog)(app.Dialogs("AdvSeqToolbar"))
+            Assert.True(dialog.Visible)
+            Assert.IsType(Of SeqToolbarDialog)(dialog.Pages(0).Control)
         Finally
+            If dialog IsNot Nothing Then dialog.Hide()
+            toolbar.Set("SequenceToolbarType", before)
             QuavoFen.Start.Program.Shutdown(app)
         End Try
     End Sub
+
+    ''' <summary>Job 7: the gallery shows a thumbnail per frame; a click on one selects its frame, and the ribbon's Remove takes it out of the image and the gallery.</summary>
+    <Fact>
+    Public Sub GalleryViewShowsAThumbnailPerFrameAndRemovesTheClickedOne()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Try
+            app.MainForm.Show()
+            Dim img As McImage = Sequence(4)
+            Dim view As McGalleryView = Assert.IsType(Of McGalleryView)(Show(app, img, "McGalleryView").DocumentView)
+            Dim frames As Control = view.Controls.Find("pFrames", True).Single()
+            Assert.Equal(4, frames.Controls.OfType(Of McGalleryViewFrame)().Count())
+            Assert.IsType(Of McGalleryViewFrame)(frames.GetChildAtPoint(New Point(5, 5), GetChildAtPointSkip.Invisible))
+            Dim third As Control = frames.Controls.OfType(Of McGalleryViewFrame)().ElementAt(2).Controls.Find("m_axMcView", True).Single()
+            GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(third, {New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0)})
+            Assert.Equal(2, view.ActiveFrame.FrameIndex)
+            Descendants(app.Ribbon).OfType(Of Button)().First(Function(b) b.Text = "Remove").PerformClick()
+            Assert.Equal(3, img.FrameCount)
+            Assert.Equal(3, frames.Controls.OfType(Of McGalleryViewFrame)().Count())
+        Finally
+            app.MainForm.Close()
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    Private Shared Function Descendants(ByVal c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(Descendants(x)))
+    End Function
 End Class
