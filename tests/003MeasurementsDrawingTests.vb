@@ -248,4 +248,54 @@ Public Class MeasurementsDrawingTests
         _app.Commands("Measure.Measurements.AutoAdjust").Execute()
         Assert.Equal(pts, PointsOf(sf))
     End Sub
+
+    ' Job 4: a derived measurement with nothing selected ends in the code's own message, not an exception.
+    <Fact>
+    Public Sub DerivedWithNothingSelectedTellsTheUser()
+        OpenImage()
+        QuavoFen.IQL.Application.Globals.Messages.Clear()
+        _app.Commands("Measure.Measurements.Derived.DistBetweenCenters").Execute()
+        Assert.Contains(QuavoFen.IQL.Application.Globals.Messages, Function(m) m.StartsWith("No objects are selected"))
+    End Sub
+
+    ' Job 6: Split selected cuts two touching discs counted as one object at their waist; a line drawn with the
+    ' Split tool across a rectangle cuts it in two with Apply.
+    <Fact>
+    Public Sub SplitCutsTouchingDiscsAndAlongALine()
+        Dim im As McImage = OpenImage()
+        Using g As Graphics = Graphics.FromImage(im.Bitmaps(0))
+            g.Clear(Color.Black)
+            g.FillEllipse(Brushes.White, 10, 20, 40, 40)
+            g.FillEllipse(Brushes.White, 44, 20, 40, 40)
+        End Using
+        _app.Commands("Measure.Measurements.SegmentBright").Execute()
+        _app.Commands("Measure.Measurements.Count").Execute()
+        Assert.Equal(1, Md().SubFeatures.Count)
+        _app.Commands("Measure.Measurements.SelectAll").Execute()
+        _app.Commands("Measure.Measurements.Split.Selected").Execute()
+        Assert.Equal(2, Md().SubFeatures.Count)
+        _app.Commands("Measure.Measurements.DeleteAll").Execute()
+        Add(McMeasurements.enumMMSTypes.mmtsRectangle, New PointF(10, 10), New PointF(50, 30), New PointF(0, 0))
+        _app.Commands("Measure.Measurements.Tools.SplitTool").Execute()
+        Drag(New Point(30, 5), New Point(30, 20), New Point(30, 35))
+        _app.Commands("Measure.Measurements.Split.Apply").Execute()
+        Assert.True(_app.Errors.Count = 0, String.Join(";", _app.Errors))
+        Assert.Equal(2, Md().SubFeatures.Count)
+    End Sub
+
+    ' Job 6: a selected rectangle dragged with the Select tool, then moved by the Move command, takes its points along.
+    <Fact>
+    Public Sub MovingARectangleMovesItsPoints()
+        OpenImage()
+        Dim r As McMMSubFeature = Add(McMeasurements.enumMMSTypes.mmtsRectangle, New PointF(10, 10), New PointF(30, 30), New PointF(0, 0))
+        _app.Commands("Measure.Measurements.Tools.Select").Execute()
+        Drag(New Point(20, 20), New Point(25, 22), New Point(30, 25))
+        Assert.Equal(New PointF(20, 15), PointsOf(Md().SubFeature(0))(0))
+        Dim mv As MoveSelectedObjectsCommand = CType(_app.Commands("Measure.Measurements.Move").Instantiate(), MoveSelectedObjectsCommand)
+        mv.Cx = -5
+        mv.Cy = 5
+        mv.Execute()
+        Assert.True(_app.Errors.Count = 0, String.Join(";", _app.Errors))
+        Assert.Equal(New PointF(15, 20), PointsOf(Md().SubFeature(0))(0))
+    End Sub
 End Class

@@ -415,6 +415,10 @@ Partial Public Class McMMData
         ' to more than one selection.
         m_EnabledTools(McMeasurements.enumMMTypesButtons.mmtMerge) = bIsActive AndAlso (count(YCellArea) > 1)
         m_EnabledTools(McMeasurements.enumMMTypesButtons.mmtWatershed) = (Not m_mcSplitLines Is Nothing) AndAlso (m_mcSplitLines.Count > 0)
+        ' The derived measurements pair objects of the selection (distances) or take each (points).
+        m_EnabledTools(McMeasurements.enumMMTypesButtons.mmtDistBetweenCenters) = bIsActive
+        m_EnabledTools(McMeasurements.enumMMTypesButtons.mmtMinDist) = bIsActive
+        m_EnabledTools(McMeasurements.enumMMTypesButtons.mmtMaxDist) = bIsActive
 
         bIsActive = selectedCount > 0
         m_EnabledTools(McMeasurements.enumMMTypesButtons.mmtDelete) = bIsActive
@@ -423,6 +427,10 @@ Partial Public Class McMMData
         m_EnabledTools(McMeasurements.enumMMTypesButtons.mmtPushApart) = bIsActive
         m_EnabledTools(McMeasurements.enumMMTypesButtons.mmtInFill) = bIsActive
         m_EnabledTools(McMeasurements.enumMMTypesButtons.mmtInFillObj) = bIsActive
+        m_EnabledTools(McMeasurements.enumMMTypesButtons.mmtFirstPt) = bIsActive
+        m_EnabledTools(McMeasurements.enumMMTypesButtons.mmtLastPt) = bIsActive
+        m_EnabledTools(McMeasurements.enumMMTypesButtons.mmtCenterPt) = bIsActive
+        m_EnabledTools(McMeasurements.enumMMTypesButtons.mmtIncrementalDistance) = bIsActive
 
         ' Only the tool-button bit is cleared. Other dirty bits remain for their own consumers.
         m_DirtyFlags = CType((m_DirtyFlags And (Not enumSFDirtyFlags.sfdfToolButtons)), enumSFDirtyFlags)

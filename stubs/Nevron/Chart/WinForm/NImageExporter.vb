@@ -17,10 +17,10 @@ Namespace Nevron.Chart.WinForm
         End Sub
 
         Public Sub CopyToClipboard(ByVal format As NImageFormat)
-            Using bmp As New Bitmap(Math.Max(1, _control.Width), Math.Max(1, _control.Height))
-                RenderToBitmap(bmp, False)
-                System.Windows.Forms.Clipboard.SetImage(bmp)
-            End Using
+            ' The clipboard keeps the bitmap it is handed (Mono reads it when pasted), so it is not disposed here.
+            Dim bmp As New Bitmap(Math.Max(1, _control.Width), Math.Max(1, _control.Height))
+            RenderToBitmap(bmp, False)
+            System.Windows.Forms.Clipboard.SetImage(bmp)
         End Sub
     End Class
 End Namespace

@@ -57,12 +57,12 @@ Namespace QuavoFen.IQL.Features
         End Function
 
         ''' <summary>
-        ''' Sets the points of a feature; an index at Count (or past it) adds one. Points may be
+        ''' Sets the points of a feature; an index at Count (or past it), or -1, adds one. Points may be
         ''' SINGLEPOINT values, PointF values or a Single array of x, y pairs.
         ''' </summary>
         Public Sub SetFeaturePoints(ByVal index As Integer, ByVal points As Object)
             Dim pts As List(Of PointF) = ToPoints(points)
-            If index >= Items.Count Then
+            If index < 0 OrElse index >= Items.Count Then
                 Items.Add(pts)
                 _ids.Add(_nextId)
                 _nextId += 1
@@ -267,6 +267,8 @@ Namespace QuavoFen.IQL.Features
                     If Not _shown.TryGetValue(key, o) Then
                         o = ov.Add("McGraphObjRect")
                         o.UserData = Me
+                        Dim id As Integer = _ids(i)
+                        o.Follower = Sub(dx, dy) If SelectorFromID(id) >= 0 Then Items(SelectorFromID(id)) = Items(SelectorFromID(id)).Select(Function(p) New PointF(p.X + dx, p.Y + dy)).ToList()
                         _shown(key) = o
                     End If
                     Dim l, t, r, b As Single

@@ -134,9 +134,13 @@ Namespace QuavoFen.IQL.Display.Overlays
             _overlay?.Changed()
         End Sub
 
+        ''' <summary>What a move of the object also moves (by dx, dy): the feature it shows, as the engine's displayed features follow their objects.</summary>
+        Friend Property Follower As Action(Of Single, Single)
+
         ''' <summary>Moves the object so that its top-left corner is at x, y.</summary>
         Public Sub SetPosition(ByVal x As Single, ByVal y As Single, Optional ByVal snap As Boolean = False, Optional ByVal notify As Boolean = False)
             Dim w As Single = R - L, h As Single = B - T
+            If Follower IsNot Nothing Then Follower.Invoke(x - L, y - T)
             L = x : T = y : R = x + w : B = y + h
             _overlay?.Changed()
         End Sub

@@ -381,6 +381,7 @@ Namespace QuavoFen.IQL.Display.Overlays
 
         Public Sub MouseMove(ByVal x As Single, ByVal y As Single)
             If _dragObj Is Nothing Then Return
+            If Not _dragged AndAlso _dragHandle = 0 Then RaiseEvent MoveSelected(Me, _dragObj, 1)
             _dragged = True
             Select Case _dragHandle
                 Case -1
@@ -407,7 +408,7 @@ Namespace QuavoFen.IQL.Display.Overlays
                     o.NotifyCreationComplete()
                     RaiseCreated(o)
                 Case 0
-                    If _dragged Then RaiseEvent ObjectMoved(Me, o)
+                    If _dragged Then RaiseEvent ObjectMoved(Me, o) : RaiseEvent MoveSelected(Me, o, 0)
                 Case Else
                     If _dragged Then RaiseEvent ObjectHandleMoved(Me, o, _dragHandle)
             End Select
@@ -432,14 +433,17 @@ Namespace QuavoFen.IQL.Display.Overlays
             SetEnumFilter(what, className, -1)
         End Sub
 
-        ''' <summary>Moves the selected objects by dx, dy.</summary>
+        ''' <summary>Moves the selected objects by dx, dy (telling of it with MoveSelected before and after, as a drag does).</summary>
         Public Sub MoveSelectedObjects(ByVal dx As Single, ByVal dy As Single, Optional ByVal snap As Boolean = False, Optional ByVal notify As Boolean = False)
+            Dim first As McGraphObj = Objects.FirstOrDefault(Function(x) x.Selected)
+            If first IsNot Nothing Then RaiseEvent MoveSelected(Me, first, 1)
             For Each o As McGraphObj In Objects.Where(Function(x) x.Selected).ToList()
                 Dim x0 As Single, y0 As Single
                 o.GetPosition(x0, y0)
                 o.SetPosition(x0 + dx, y0 + dy, snap, notify)
             Next
             Changed()
+            If first IsNot Nothing Then RaiseEvent MoveSelected(Me, first, 0)
         End Sub
 
         ''' <summary>The n-th selected object.</summary>
