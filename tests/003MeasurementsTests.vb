@@ -74,4 +74,28 @@ Public Class MeasurementsTests
         open.Execute()
         Assert.Equal(2, md.Count)
     End Sub
+
+    ' Job 20: a legacy .tag file of three points opens as three point measurements at its places.
+    <Fact>
+    Public Sub LegacyTagFileOpensItsPoints()
+        OpenImage()
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "MeasurementsTest.tag")
+        Using w As New IO.BinaryWriter(IO.File.Create(file))
+            w.Write(Text.Encoding.ASCII.GetBytes("Manual Tag Version 3.0")) : w.Write(CByte(0)) : w.Write(CShort(3))
+            For Each p As Point In {New Point(10, 20), New Point(30, 40), New Point(50, 60)}
+                w.Write(CShort(p.X)) : w.Write(CShort(p.Y)) : w.Write(CShort(0))
+                w.Write(0.0F) : w.Write(0.0F) : w.Write(0.0F) : w.Write(0.0F)
+            Next
+            w.Write(CShort(0))
+        End Using
+        Dim open As OpenMeasurementsCommand = CType(_app.Commands("Measure.Measurements.Open").Instantiate(), OpenMeasurementsCommand)
+        open.Interactive = False
+        open.FileName = file
+        open.Execute()
+        Dim md As McMMData = DataOf(_app.ActiveImage)
+        Assert.Equal(3, md.Count)
+        Dim pts As Object = Nothing
+        md.SubFeature(2).GetFeatures().GetFeaturePoints(md.SubFeature(2).FeatureIndex, pts)
+        Assert.Equal(50.0F, CType(pts, QuavoFen.IQL.ObjectManager.SINGLEPOINT())(0).x)
+    End Sub
 End Class

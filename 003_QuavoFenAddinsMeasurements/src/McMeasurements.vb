@@ -192,7 +192,7 @@ Public Class McMeasurements
       mmtsBestFitArc = 25
       mmtsEllipse = 32
       mmtsRectangle
-      mmstPoint = 1
+      mmstPoint = mmtsManualTag ' a legacy .tag file's point is a manual tag
    End Enum
    Public Enum enumMMSelTypes
       mcmmsfAddWithReset = 0 'Reset the current selection prior executing the add command
