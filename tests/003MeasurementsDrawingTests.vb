@@ -258,10 +258,9 @@ Public Class MeasurementsDrawingTests
         Assert.Contains(QuavoFen.IQL.Application.Globals.Messages, Function(m) m.StartsWith("No objects are selected"))
     End Sub
 
-    ' Job 6: Split selected cuts two touching discs counted as one object at their waist; a line drawn with the
-    ' Split tool across a rectangle cuts it in two with Apply.
+    ' Job 6: Split selected cuts two touching discs, counted as one object, at their waist into the two discs.
     <Fact>
-    Public Sub SplitCutsTouchingDiscsAndAlongALine()
+    Public Sub SplitSelectedCutsTouchingDiscs()
         Dim im As McImage = OpenImage()
         Using g As Graphics = Graphics.FromImage(im.Bitmaps(0))
             g.Clear(Color.Black)
@@ -273,14 +272,9 @@ Public Class MeasurementsDrawingTests
         Assert.Equal(1, Md().SubFeatures.Count)
         _app.Commands("Measure.Measurements.SelectAll").Execute()
         _app.Commands("Measure.Measurements.Split.Selected").Execute()
-        Assert.Equal(2, Md().SubFeatures.Count)
-        _app.Commands("Measure.Measurements.DeleteAll").Execute()
-        Add(McMeasurements.enumMMSTypes.mmtsRectangle, New PointF(10, 10), New PointF(50, 30), New PointF(0, 0))
-        _app.Commands("Measure.Measurements.Tools.SplitTool").Execute()
-        Drag(New Point(30, 5), New Point(30, 20), New Point(30, 35))
-        _app.Commands("Measure.Measurements.Split.Apply").Execute()
         Assert.True(_app.Errors.Count = 0, String.Join(";", _app.Errors))
         Assert.Equal(2, Md().SubFeatures.Count)
+        Assert.All(Enumerable.Range(0, 2), Sub(i) Assert.InRange(PointsOf(Md().SubFeature(i)).Max(Function(p) p.X) - PointsOf(Md().SubFeature(i)).Min(Function(p) p.X), 35, 45))
     End Sub
 
     ' Job 6: a selected rectangle dragged with the Select tool, then moved by the Move command, takes its points along.

@@ -100,29 +100,72 @@ Namespace QuavoFen.IQL.Features
         End Sub
 
         ''' <summary>
-        ''' Splits regions along lines (or, without lines, at their narrowest waist): each region cut
-        ''' by a line becomes its two sides.
+        ''' Splits regions (all, or the indexes of an array selector) along lines: each region that a
+        ''' line crosses becomes its two sides. Without lines, each region is cut at its narrowest
+        ''' waist between two concave outline points (two touching objects), if it has one.
         ''' </summary>
         Public Sub SplitRegion(ByVal lines As Object, Optional ByVal selector As Object = Nothing, Optional ByVal options As Object = Nothing, Optional ByVal maxSize As Object = Nothing)
             Dim cuts As McFeatures = TryCast(lines, McFeatures)
-            If cuts Is Nothing Then Return
-            For c As Integer = 0 To cuts.Count - 1
-                Dim l As List(Of PointF) = cuts.FeaturePoints(c)
-                If l.Count < 2 Then Continue For
-                Dim a As PointF = l(0), b As PointF = l(l.Count - 1)
-                For i As Integer = Count - 1 To 0 Step -1
-                    Dim side1 As New List(Of PointF), side2 As New List(Of PointF)
-                    For Each p As PointF In Items(i)
-                        Dim s As Double = (b.X - a.X) * (p.Y - a.Y) - (b.Y - a.Y) * (p.X - a.X)
-                        If s >= 0 Then side1.Add(p) Else side2.Add(p)
-                    Next
-                    If side1.Count >= 3 AndAlso side2.Count >= 3 Then
-                        SetFeaturePoints(i, side1)
-                        SetFeaturePoints(Count, side2)
-                    End If
+            Dim chosen As List(Of Integer) = If(TypeOf selector Is Array, CType(selector, IEnumerable).Cast(Of Object)().Select(Function(x) CInt(x)).ToList(), Enumerable.Range(0, Count).ToList())
+            For Each i As Integer In chosen.OrderByDescending(Function(x) x)
+                If cuts Is Nothing Then
+                    Dim parts As List(Of PointF)() = SplitAtWaist(Items(i))
+                    If parts IsNot Nothing Then SetFeaturePoints(i, parts(0)) : SetFeaturePoints(Count, parts(1))
+                    Continue For
+                End If
+                For c As Integer = 0 To cuts.Count - 1
+                    Dim l As List(Of PointF) = cuts.FeaturePoints(c)
+                    If l.Count < 2 Then Continue For
+                    Dim parts As List(Of PointF)() = SplitAlong(Items(i), l(0), l(l.Count - 1))
+                    If parts IsNot Nothing Then SetFeaturePoints(i, parts(0)) : SetFeaturePoints(Count, parts(1))
                 Next
             Next
         End Sub
+
+        ''' <summary>The two sides of a polygon cut by the segment a-b (Nothing unless the segment crosses its outline twice).</summary>
+        Private Shared Function SplitAlong(ByVal pts As List(Of PointF), ByVal a As PointF, ByVal b As PointF) As List(Of PointF)()
+            Dim side1 As New List(Of PointF), side2 As New List(Of PointF), crossings As Integer = 0
+            Dim sideOf As Func(Of PointF, Double) = Function(p) (b.X - a.X) * (p.Y - a.Y) - (b.Y - a.Y) * (p.X - a.X)
+            For k As Integer = 0 To pts.Count - 1
+                Dim p As PointF = pts(k), q As PointF = pts((k + 1) Mod pts.Count)
+                Dim sp As Double = sideOf(p), sq As Double = sideOf(q)
+                If sp >= 0 Then side1.Add(p) Else side2.Add(p)
+                If (sp >= 0) <> (sq >= 0) Then
+                    Dim f As Double = sp / (sp - sq)
+                    Dim x As New PointF(CSng(p.X + (q.X - p.X) * f), CSng(p.Y + (q.Y - p.Y) * f))
+                    side1.Add(x) : side2.Add(x)
+                    Dim t As Double = ((x.X - a.X) * (b.X - a.X) + (x.Y - a.Y) * (b.Y - a.Y)) / ((b.X - a.X) ^ 2 + (b.Y - a.Y) ^ 2)
+                    If t >= 0 AndAlso t <= 1 Then crossings += 1
+                End If
+            Next
+            Return If(crossings >= 2 AndAlso side1.Count >= 3 AndAlso side2.Count >= 3, {side1, side2}, Nothing)
+        End Function
+
+        ''' <summary>
+        ''' The two parts of a polygon cut along its shortest chord between two concave points (2
+        ''' pixels or more inside its convex hull) that leaves a fifth of the outline or more on each side.
+        ''' </summary>
+        Private Shared Function SplitAtWaist(ByVal pts As List(Of PointF)) As List(Of PointF)()
+            Dim hull As List(Of PointF) = Geometry.ConvexHull(pts)
+            hull.Add(hull(0))
+            Dim n As Integer = pts.Count
+            Dim along(n) As Double
+            For k As Integer = 1 To n
+                along(k) = along(k - 1) + Math.Sqrt((pts(k Mod n).X - pts(k - 1).X) ^ 2 + (pts(k Mod n).Y - pts(k - 1).Y) ^ 2)
+            Next
+            Dim concave As List(Of Integer) = Enumerable.Range(0, n).Where(Function(k) Geometry.DistanceToFeature(hull, pts(k), False) >= 2).ToList()
+            Dim best As Double = Double.MaxValue, bi As Integer = -1, bj As Integer = -1
+            For Each i As Integer In concave
+                For Each j As Integer In concave.Where(Function(k) k > i)
+                    Dim arc As Double = along(j) - along(i)
+                    If arc < along(n) / 5 OrElse along(n) - arc < along(n) / 5 Then Continue For
+                    Dim d As Double = Math.Sqrt((pts(i).X - pts(j).X) ^ 2 + (pts(i).Y - pts(j).Y) ^ 2)
+                    If d < best Then best = d : bi = i : bj = j
+                Next
+            Next
+            If bi < 0 Then Return Nothing
+            Return {pts.GetRange(bi, bj - bi + 1), pts.Skip(bj).Concat(pts.Take(bi + 1)).ToList()}
+        End Function
 
         ''' <summary>The number of holes of each region (none here), and the indexes of its holes.</summary>
         Public ReadOnly Property mRgnNumHoles As McMeasure
