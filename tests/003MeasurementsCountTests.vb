@@ -232,4 +232,23 @@ Public Class MeasurementsCountTests
         Dim xs As Single() = CType(pts, QuavoFen.IQL.ObjectManager.SINGLEPOINT()).Select(Function(p) p.x).ToArray()
         Assert.True(xs.Min() <= 10 AndAlso xs.Max() >= 45, String.Join(" ", xs))
     End Sub
+
+    ' Job 8: Manual opens the threshold tool's window; the range set there is what Count counts within (the
+    ' 600-pixel square is brighter than the 400-pixel one, and a range above the dimmer one finds it alone).
+    <Fact>
+    Public Sub ManualThresholdCountsWithinTheRangeSet()
+        Dim im As McImage = OpenImage()
+        Using g As Graphics = Graphics.FromImage(im.Bitmaps(0))
+            g.FillRectangle(New SolidBrush(Color.FromArgb(150, 150, 150)), 10, 10, 20, 20)
+        End Using
+        _app.Commands("Measure.Measurements.SegmentManual").Execute()
+        Dim window As Form = Application.OpenForms.Cast(Of Form)().Single(Function(f) f.Text = "Threshold" AndAlso f.Visible)
+        CType(window.Controls("High"), NumericUpDown).Value = 255
+        CType(window.Controls("Low"), NumericUpDown).Value = 200
+        _app.Commands("Measure.Measurements.Count").Execute()
+        Assert.Equal(1, DataOf(im).SubFeatures.Count)
+        Dim l, t, r, b As Single
+        DataOf(im).SubFeature(0).GetFeatures().GetFeatureBoundingBox(DataOf(im).SubFeature(0).FeatureIndex, l, t, r, b)
+        Assert.Equal(50.0F, l)
+    End Sub
 End Class

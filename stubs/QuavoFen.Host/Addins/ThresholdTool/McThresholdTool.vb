@@ -1,6 +1,6 @@
 ' Stand-in for the host's ThresholdTool add-in: the intensity range tool of the count/size panel.
 ' It keeps the segmentation classes (intensity ranges) of each image; AutoThreshold sets one class
-' from Otsu's threshold of the image (dark or bright objects).
+' from Otsu's threshold of the image (dark or bright objects); its window sets the first class's range.
 Namespace QuavoFen.Addins.ThresholdTool
     Public Class McThresholdTool
         Public Shared ReadOnly Property Instance As New McThresholdTool()
@@ -46,14 +46,48 @@ Namespace QuavoFen.Addins.ThresholdTool
             Dim range As Double() = If(darkObjects, New Double() {0, t}, New Double() {t + 1, 255})
             Dim d As SegmentationData = GetSegmentationData(image, True)
             d.Classes(0).Thresholds = range
+            If _window IsNot Nothing Then ShowRange()
         End Sub
 
+        Private _window As System.Windows.Forms.Form
+
+        ''' <summary>The tool's window, shown without taking the activation from the image window.</summary>
+        Private Class ToolWindow
+            Inherits System.Windows.Forms.Form
+            Protected Overrides ReadOnly Property ShowWithoutActivation As Boolean
+                Get
+                    Return True
+                End Get
+            End Property
+        End Class
+        Private _image As QuavoFen.IQL.Engine.McImage
+
+        ''' <summary>Shows the tool's window: the low and high end (Low, High) of the active image's first range, which the user sets.</summary>
         Public Sub Show(Optional ByVal style As Object = Nothing)
             Visible = True
+            _image = QuavoFen.IQL.Application.McApplication.ThisApplication.ActiveImage
+            If _window Is Nothing OrElse _window.IsDisposed Then
+                _window = New ToolWindow With {.Text = "Threshold", .FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow, .ShowInTaskbar = False, .ClientSize = New System.Drawing.Size(200, 60)}
+                AddHandler QuavoFen.IQL.Application.McApplication.ThisApplication.Shutdown, AddressOf Hide
+                For Each name As String In {"Low", "High"}
+                    Dim box As New System.Windows.Forms.NumericUpDown With {.Name = name, .Maximum = 65535, .Left = If(name = "Low", 10, 105), .Top = 20, .Width = 85}
+                    AddHandler box.ValueChanged, Sub() GetSegmentationData(_image, True).Classes(0).Thresholds = {CDbl(CType(_window.Controls("Low"), System.Windows.Forms.NumericUpDown).Value), CDbl(CType(_window.Controls("High"), System.Windows.Forms.NumericUpDown).Value)}
+                    _window.Controls.Add(box)
+                Next
+            End If
+            ShowRange()
+            _window.Show()
+        End Sub
+
+        Private Sub ShowRange()
+            Dim range As Double() = GetSegmentationData(_image, True).Classes(0).Thresholds
+            CType(_window.Controls("Low"), System.Windows.Forms.NumericUpDown).Value = CDec(range(0))
+            CType(_window.Controls("High"), System.Windows.Forms.NumericUpDown).Value = CDec(range(range.Length - 1))
         End Sub
 
         Public Sub Hide()
             Visible = False
+            If _window IsNot Nothing Then _window.Close()
         End Sub
 
         ''' <summary>Writes the image's ranges to settings ("Thresholds" = low;high|...).</summary>

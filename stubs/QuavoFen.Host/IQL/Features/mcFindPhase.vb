@@ -15,7 +15,7 @@ Namespace QuavoFen.IQL.Features
         mcFindPhaseManual = 65536
         mcFindPhaseMax = 11
         mcFindPhaseMin = 12
-        mcFindPhaseMultipleThresholds = 13
+        mcFindPhaseMultipleThresholds = 65536 ' the ranges of the threshold tool's classes, as the manual range
         mcFindPhaseNone = 14
         mcFindPhaseUndefined = 15
         mcFindPhaseUseIntensityRange = 65536
