@@ -251,4 +251,39 @@ Public Class MeasurementsCountTests
         DataOf(im).SubFeature(0).GetFeatures().GetFeatureBoundingBox(DataOf(im).SubFeature(0).FeatureIndex, l, t, r, b)
         Assert.Equal(50.0F, l)
     End Sub
+
+    ''' <summary>A Friend or Private item (WithEvents property) of a form or control, as its designer names it.</summary>
+    Private Shared Function ItemOf(ByVal owner As Object, ByVal name As String) As DevComponents.DotNetBar.BaseItem
+        Return CType(owner.GetType().GetProperty(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(owner), DevComponents.DotNetBar.BaseItem)
+    End Function
+
+    ' Job 17: the Count/Size panel's Learning (once counted) opens the learning classification form: its classes grid takes a class
+    ' added with Add class, with its pick, delete and reset buttons; the recipe's file filter is one a file dialog takes.
+    <Fact>
+    Public Sub LearningFormOpensAndAddsAClass()
+        OpenImage()
+        _app.Commands("Measure.Measurements.SegmentBright").Execute()
+        _app.Commands("Measure.Measurements.Count").Execute()
+        _app.Commands("Measure.Measurements.CountSize").Execute()
+        Dim panel As CountSizeDlg = CType(_app.MainForm, QuavoFen.Start.MainWindow).SideDock.Controls.OfType(Of CountSizeDlg)().Single()
+        Dim grid As Janus.Windows.GridEX.GridEX = Nothing
+        Dim timer As New Timer With {.Interval = 200}
+        AddHandler timer.Tick, Sub()
+                                   Dim f As LearningClassifyForm = Application.OpenForms.OfType(Of LearningClassifyForm)().FirstOrDefault()
+                                   If f Is Nothing OrElse Not f.Visible Then Return
+                                   timer.Stop()
+                                   ItemOf(f, "ButtonItemAddClass").PerformClick()
+                                   grid = CType(f.Controls.Find("GridEXClasses", True)(0), Janus.Windows.GridEX.GridEX)
+                                   f.DialogResult = DialogResult.Cancel
+                               End Sub
+        timer.Start()
+        ItemOf(panel, "ButtonItemLearningClassification").PerformClick()
+        timer.Dispose()
+        Assert.True(_app.Errors.Count = 0, String.Join(";", _app.Errors))
+        Assert.Equal(1, grid.RowCount)
+        Assert.True({"cClassName", "cClassColor", "cPickSelected", "cDelete", "cReset"}.All(Function(k) grid.RootTable.Columns.Contains(k)))
+        Using dlg As New OpenFileDialog()
+            dlg.Filter = New LoadClassificationCommand().Filter
+        End Using
+    End Sub
 End Class

@@ -40,7 +40,23 @@ Namespace Janus.Windows.GridEX
         Public Property BackgroundImageDrawMode As BackgroundImageDrawMode
         Public Property CellToolTip As CellToolTip
         Public Property ColumnSetHeaders As InheritableBoolean
+        Private _layout As GridEXLayout
+        ''' <summary>The designer's layout: the columns of its LayoutString's RootTable (Key, Caption; a button column where ButtonStyle is given).</summary>
         Public Property DesignTimeLayout As GridEXLayout
+            Get
+                Return _layout
+            End Get
+            Set(ByVal value As GridEXLayout)
+                _layout = value
+                If value Is Nothing OrElse value.LayoutString = "" Then Return
+                For Each c As Xml.Linq.XElement In Xml.Linq.XElement.Parse(value.LayoutString).Element("RootTable").Element("Columns").Elements()
+                    Dim col As DataGridViewColumn = If(c.Element("ButtonStyle") Is Nothing, New DataGridViewTextBoxColumn(), New DataGridViewButtonColumn())
+                    col.Name = c.Element("Key").Value
+                    col.HeaderText = CStr(c.Element("Caption"))
+                    Columns.Add(col)
+                Next
+            End Set
+        End Property
         Public Property GroupByBoxVisible As Boolean
         Public Property NewRowPosition As NewRowPosition
         Public Property VisualStyle As VisualStyle
