@@ -16,13 +16,25 @@ Public Class MeasurementsCountTests
         Assert.Equal(2, DataOf(im).SubFeatures.Count)
     End Sub
 
-    ' Job 10: the Count/Size panel opens from the ribbon.
+    ' Job 10: the Count/Size panel opens from the ribbon; a click on its Measurements button shows the measurement
+    ' list filter, one on its class palette options the histogram ranges.
     <Fact>
-    Public Sub CountSizePanelOpens()
+    Public Sub CountSizePanelOpensAndShowsTheListFilterAndRanges()
         OpenImage()
         _app.Commands("Measure.Measurements.CountSize").Execute()
         Dim main As QuavoFen.Start.MainWindow = CType(_app.MainForm, QuavoFen.Start.MainWindow)
-        Assert.Contains(main.SideDock.Controls.Cast(Of Control)(), Function(c) TypeOf c Is CountSizeDlg)
+        Dim panel As CountSizeDlg = main.SideDock.Controls.OfType(Of CountSizeDlg)().Single()
+        For Each shown As KeyValuePair(Of String, Control) In {New KeyValuePair(Of String, Control)("ButtonMeasurements", panel.MeasurementsListFilter1),
+                                                               New KeyValuePair(Of String, Control)("ButtonItemClassPaletteOptions", Nothing)}
+            Dim b As DevComponents.DotNetBar.ButtonItem = CType(ItemOf(panel, shown.Key), DevComponents.DotNetBar.ButtonItem)
+            GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(b.ItemControl, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+            Dim c As Control = If(shown.Value, b.SubItems(0).ItemControl)
+            Try
+                Assert.True(c.Visible AndAlso c.Width > 0 AndAlso TypeOf c.TopLevelControl Is ToolStripDropDown AndAlso b.Expanded, shown.Key)
+            Finally
+                b.ClosePopup()
+            End Try
+        Next
     End Sub
 
     ' Job 12: the Options gadget opens the appearance options panel.
@@ -252,9 +264,9 @@ Public Class MeasurementsCountTests
         Assert.Equal(50.0F, l)
     End Sub
 
-    ''' <summary>A Friend or Private item (WithEvents property) of a form or control, as its designer names it.</summary>
+    ''' <summary>An item (WithEvents property, Friend or Private too) of a form or control, as its designer names it.</summary>
     Private Shared Function ItemOf(ByVal owner As Object, ByVal name As String) As DevComponents.DotNetBar.BaseItem
-        Return CType(owner.GetType().GetProperty(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(owner), DevComponents.DotNetBar.BaseItem)
+        Return CType(owner.GetType().GetProperty(name, Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(owner), DevComponents.DotNetBar.BaseItem)
     End Function
 
     ' Job 17: the Count/Size panel's Learning (once counted) opens the learning classification form: its classes grid takes a class

@@ -33,8 +33,31 @@ Namespace DevComponents.DotNetBar
         Private _checked As Boolean
 
         Protected Overrides Function CreateItemControl() As Control
-            Return New Button With {.AutoSize = True, .TextImageRelation = TextImageRelation.ImageBeforeText}
+            Dim b As New Button With {.AutoSize = True, .TextImageRelation = TextImageRelation.ImageBeforeText}
+            AddHandler b.MouseUp, Sub(s, e) If AutoExpandOnClick AndAlso SubItems.Count > 0 Then ShowSubItems()
+            Return b
         End Function
+
+        Private _dropDown As ToolStripDropDown
+
+        ''' <summary>A click of the user on a button that expands: its sub-items show in a drop-down under it (and go back into the button when it closes).</summary>
+        Private Sub ShowSubItems()
+            Popup()
+            Dim panel As New FlowLayoutPanel With {.AutoSize = True, .FlowDirection = FlowDirection.TopDown, .WrapContents = False}
+            For Each i As BaseItem In SubItems
+                panel.Controls.Add(i.ItemControl)
+            Next
+            panel.Size = panel.PreferredSize
+            _dropDown = New ToolStripDropDown()
+            _dropDown.Items.Add(New ToolStripControlHost(panel))
+            AddHandler _dropDown.Closed, Sub(s, e)
+                                             For Each i As BaseItem In SubItems
+                                                 ItemControl.Controls.Add(i.ItemControl)
+                                             Next
+                                             ClosePopup()
+                                         End Sub
+            _dropDown.Show(ItemControl, New Point(0, ItemControl.Height))
+        End Sub
 
         Public Property Checked As Boolean
             Get
@@ -100,6 +123,7 @@ Namespace DevComponents.DotNetBar
         End Sub
 
         Public Sub ClosePopup()
+            If _dropDown IsNot Nothing AndAlso _dropDown.Visible Then _dropDown.Close()
             If Not Expanded Then Return
             Expanded = False
             RaiseEvent PopupClose(Me, EventArgs.Empty)
