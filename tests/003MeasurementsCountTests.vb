@@ -16,13 +16,25 @@ Public Class MeasurementsCountTests
         Assert.Equal(2, DataOf(im).SubFeatures.Count)
     End Sub
 
-    ' Job 10: the Count/Size panel opens from the ribbon.
+    ' Job 10: the Count/Size panel opens from the ribbon; a click on its Measurements button shows the measurement
+    ' list filter, one on its class palette options the histogram ranges.
     <Fact>
-    Public Sub CountSizePanelOpens()
+    Public Sub CountSizePanelOpensAndShowsTheListFilterAndRanges()
         OpenImage()
         _app.Commands("Measure.Measurements.CountSize").Execute()
         Dim main As QuavoFen.Start.MainWindow = CType(_app.MainForm, QuavoFen.Start.MainWindow)
-        Assert.Contains(main.SideDock.Controls.Cast(Of Control)(), Function(c) TypeOf c Is CountSizeDlg)
+        Dim panel As CountSizeDlg = main.SideDock.Controls.OfType(Of CountSizeDlg)().Single()
+        For Each shown As KeyValuePair(Of String, Control) In {New KeyValuePair(Of String, Control)("ButtonMeasurements", panel.MeasurementsListFilter1),
+                                                               New KeyValuePair(Of String, Control)("ButtonItemClassPaletteOptions", Nothing)}
+            Dim b As DevComponents.DotNetBar.ButtonItem = CType(ItemOf(panel, shown.Key), DevComponents.DotNetBar.ButtonItem)
+            GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(b.ItemControl, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+            Dim c As Control = If(shown.Value, b.SubItems(0).ItemControl)
+            Try
+                Assert.True(c.Visible AndAlso c.Width > 0 AndAlso TypeOf c.TopLevelControl Is ToolStripDropDown AndAlso b.Expanded, shown.Key)
+            Finally
+                b.ClosePopup()
+            End Try
+        Next
     End Sub
 
     ' Job 12: the Options gadget opens the appearance options panel.
@@ -231,5 +243,59 @@ Public Class MeasurementsCountTests
         sf.GetFeatures().GetFeaturePoints(sf.FeatureIndex, pts)
         Dim xs As Single() = CType(pts, QuavoFen.IQL.ObjectManager.SINGLEPOINT()).Select(Function(p) p.x).ToArray()
         Assert.True(xs.Min() <= 10 AndAlso xs.Max() >= 45, String.Join(" ", xs))
+    End Sub
+
+    ' Job 8: Manual opens the threshold tool's window; the range set there is what Count counts within (the
+    ' 600-pixel square is brighter than the 400-pixel one, and a range above the dimmer one finds it alone).
+    <Fact>
+    Public Sub ManualThresholdCountsWithinTheRangeSet()
+        Dim im As McImage = OpenImage()
+        Using g As Graphics = Graphics.FromImage(im.Bitmaps(0))
+            g.FillRectangle(New SolidBrush(Color.FromArgb(150, 150, 150)), 10, 10, 20, 20)
+        End Using
+        _app.Commands("Measure.Measurements.SegmentManual").Execute()
+        Dim window As Form = Application.OpenForms.Cast(Of Form)().Single(Function(f) f.Text = "Threshold" AndAlso f.Visible)
+        CType(window.Controls("High"), NumericUpDown).Value = 255
+        CType(window.Controls("Low"), NumericUpDown).Value = 200
+        _app.Commands("Measure.Measurements.Count").Execute()
+        Assert.Equal(1, DataOf(im).SubFeatures.Count)
+        Dim l, t, r, b As Single
+        DataOf(im).SubFeature(0).GetFeatures().GetFeatureBoundingBox(DataOf(im).SubFeature(0).FeatureIndex, l, t, r, b)
+        Assert.Equal(50.0F, l)
+    End Sub
+
+    ''' <summary>An item (WithEvents property, Friend or Private too) of a form or control, as its designer names it.</summary>
+    Private Shared Function ItemOf(ByVal owner As Object, ByVal name As String) As DevComponents.DotNetBar.BaseItem
+        Return CType(owner.GetType().GetProperty(name, Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(owner), DevComponents.DotNetBar.BaseItem)
+    End Function
+
+    ' Job 17: the Count/Size panel's Learning (once counted) opens the learning classification form: its classes grid takes a class
+    ' added with Add class, with its pick, delete and reset buttons; the recipe's file filter is one a file dialog takes.
+    <Fact>
+    Public Sub LearningFormOpensAndAddsAClass()
+        OpenImage()
+        _app.Commands("Measure.Measurements.SegmentBright").Execute()
+        _app.Commands("Measure.Measurements.Count").Execute()
+        _app.Commands("Measure.Measurements.CountSize").Execute()
+        Dim panel As CountSizeDlg = CType(_app.MainForm, QuavoFen.Start.MainWindow).SideDock.Controls.OfType(Of CountSizeDlg)().Single()
+        Dim grid As Janus.Windows.GridEX.GridEX = Nothing
+        Dim timer As New Timer With {.Interval = 200}
+        AddHandler timer.Tick, Sub()
+                                   Dim f As LearningClassifyForm = Application.OpenForms.OfType(Of LearningClassifyForm)().FirstOrDefault()
+                                   If f Is Nothing OrElse Not f.Visible Then Return
+                                   timer.Stop()
+                                   ItemOf(f, "ButtonItemAddClass").PerformClick()
+                                   grid = CType(f.Controls.Find("GridEXClasses", True)(0), Janus.Windows.GridEX.GridEX)
+                                   f.DialogResult = DialogResult.Cancel
+                               End Sub
+        timer.Start()
+        ItemOf(panel, "ButtonItemLearningClassification").PerformClick()
+        timer.Dispose()
+        Assert.True(_app.Errors.Count = 0, String.Join(";", _app.Errors))
+        Assert.Equal(1, grid.RowCount)
+        Assert.True({"cClassName", "cClassColor", "cPickSelected", "cDelete", "cReset"}.All(Function(k) grid.RootTable.Columns.Contains(k)))
+        Using dlg As New OpenFileDialog()
+            dlg.Filter = New LoadClassificationCommand().Filter
+        End Using
     End Sub
 End Class
