@@ -230,13 +230,24 @@ Public Class CommandsCaptureTests
     End Sub
 
     <Fact>
-    Public Sub RibbonRegionButtonWritesTheFrameRegionOnItsSecondPress()
+    Public Sub RibbonRegionButtonWritesTheFrameRegionOnItsSecondPressAndEscapeCancels()
         Dim app As McApplication = StartWithSimulation()
+        app.MainForm.Show()
         Dim region As PreviewRegionSelection = CType(app.Commands("Capture.PreviewRegionSelection"), PreviewRegionSelection)
         region.Execute()
+        ' The region's message filter sees the program's messages while it is drawn.
+        For i As Integer = 1 To 20 : Windows.Forms.Application.DoEvents() : Next
         CType(Device().CreatePreviewOverlay(), McGraphOverlay).DrawWithTool(100, 50, 299, 149)
         region.Execute()
         Assert.Equal(New Integer() {100, 50, 299, 149}, CType(Attr(mcCaptAttrIDs.mcCaptAttrFrameRegion).Value, Integer()))
+        ' Escape cancels a region drawn: the next press starts a new one instead of writing it.
+        Dim escape As Windows.Forms.Message = Windows.Forms.Message.Create(IntPtr.Zero, &H100, New IntPtr(Windows.Forms.Keys.Escape), IntPtr.Zero)
+        region.Execute()
+        CType(Device().CreatePreviewOverlay(), McGraphOverlay).DrawWithTool(10, 10, 59, 59)
+        region.PreFilterMessage(escape)
+        region.Execute()
+        Assert.Equal(New Integer() {100, 50, 299, 149}, CType(Attr(mcCaptAttrIDs.mcCaptAttrFrameRegion).Value, Integer()))
+        region.PreFilterMessage(escape)
         Finish(app)
     End Sub
 

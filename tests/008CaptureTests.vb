@@ -376,6 +376,7 @@ Public Class CaptureTests
             Assert.Empty(Application.OpenForms.OfType(Of frmMultiFrameStatus)())
             Assert.InRange(LastWindowImage(app).FrameCount, 1, 5)
         Finally
+            For Each f As Form In Application.OpenForms.OfType(Of frmMultiFrameStatus)().ToList() : f.Close() : Next
             If addin.CaptOption("Movie") Then app.Commands("CameraMovie").Execute()
             QuavoFen.Start.Program.Shutdown(app)
         End Try

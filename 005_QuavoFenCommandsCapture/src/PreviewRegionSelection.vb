@@ -358,11 +358,11 @@ Public Class PreviewRegionSelection
         ' Only acts while a selection is in progress.
         If Not m_bSettingRegion Then Return False
 
-        ' The high bit of GetAsyncKeyState means Escape is down now. It is tested on every
-        ' message, not only on key messages. The range &H201 to &H209 covers the mouse button
+        ' Escape's key-down message (&H100, user32's GetAsyncKeyState is not at hand) cancels.
+        ' The range &H201 to &H209 covers the mouse button
         ' messages. &H202 (left button up) is left out, so clicks are judged on button down or
         ' move.
-        If (GetAsyncKeyState(Keys.Escape) And &H8000) <> 0 Then
+        If m.Msg = &H100 AndAlso m.WParam.ToInt32() = Keys.Escape Then
             CancelRegionSelection()
         ElseIf m.Msg >= &H201 AndAlso m.Msg <= &H209 AndAlso m.Msg <> &H202 AndAlso m_PreviewView IsNot Nothing Then
             ' on mouse events (move/down) other than the mouseup event, check if mouse position is outside of the canvas window or the command completion control
