@@ -28,6 +28,8 @@ Public Module Program
     ''' <summary>Creates the application, connects the add-ins and builds the main window.</summary>
     Public Function Start() As McApplication
         Dim app As New McApplication()
+        ' The program folder's Images folder, as the host's install makes it (part 008's default save folder).
+        IO.Directory.CreateDirectory(app.Path & "Images")
         Dim custom As Array = New Object() {}
         For Each name As String In AddInNames
             app.AddIns(name).Connect = True

@@ -141,15 +141,14 @@ Public Class CaptureTests
     End Sub
 
     <Fact>
-    Public Sub SnapsAreSavedToFilesWithUniqueNames()
+    Public Sub SnapsAreSavedToTheDefaultFolderWithUniqueNames()
+        Dim folder As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Images")
+        If IO.Directory.Exists(folder) Then IO.Directory.Delete(folder, True)
         Dim addin As McAddInCaptureControls = Nothing
         Dim app As McApplication = StartWithCamera(addin)
-        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "p008snaps" & Guid.NewGuid().ToString("N"))
-        IO.Directory.CreateDirectory(folder)
         Try
             Assert.True(addin.OpenDevice(-1, True))
             addin.CaptOption("AcquireFile") = True
-            addin.FilePath = folder & IO.Path.DirectorySeparatorChar
             addin.FileFormat = "png"
             For n As Integer = 1 To 2
                 Dim done As Boolean = False

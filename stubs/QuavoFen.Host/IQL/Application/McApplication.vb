@@ -85,7 +85,7 @@ Namespace QuavoFen.IQL.Application
                         System.IO.Directory.CreateDirectory(dir)
                         Return dir & System.IO.Path.DirectorySeparatorChar
                 End Select
-                Return AppDomain.CurrentDomain.BaseDirectory
+                Return AppDomain.CurrentDomain.BaseDirectory.TrimEnd(System.IO.Path.DirectorySeparatorChar) & System.IO.Path.DirectorySeparatorChar
             End Get
         End Property
 
