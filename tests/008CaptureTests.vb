@@ -222,6 +222,29 @@ Public Class CaptureTests
     End Sub
 
     <Fact>
+    Public Sub OptionsOpensTheCameraDialogWhoseOkChangesTheCamera()
+        Dim addin As McAddInCaptureControls = Nothing
+        Dim app As McApplication = StartWithCamera(addin)
+        ' The user types 50 into the dialog's exposure and presses OK.
+        Dim user As New Timer With {.Interval = 100}
+        AddHandler user.Tick, Sub()
+                                  For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(d) d.Modal).ToList()
+                                      Find(Of NumericUpDown)(f, "Exposure").Value = 50
+                                      Find(Of Button)(f, "OK").PerformClick()
+                                  Next
+                              End Sub
+        Try
+            Assert.True(addin.OpenDevice(-1, True))
+            user.Start()
+            app.Commands("CameraOptions").Execute()
+            Assert.Equal(50.0, Exposure(addin))
+        Finally
+            user.Stop()
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub PanelWithoutCameraOffersSimulationAndTheButtonTurnsItOn()
         Dim app As McApplication = QuavoFen.Start.Program.Start()
         Try

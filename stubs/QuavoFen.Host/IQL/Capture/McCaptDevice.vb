@@ -47,6 +47,7 @@ Namespace QuavoFen.IQL.Capture
                 .Add(New McCaptDevAttribute(Me, CType(200, mcCaptAttrIDs), "Preview FPS", 0.0, supportPvw:=False) With {.IsCommand = True})
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrShowCaptureConfigureDialog, "Configure", 0, supportPvw:=False) With {.IsCommand = True})
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrShowCaptureDialog, "Capture Options", 0, supportPvw:=False) With {.IsCommand = True})
+                .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrShowOptionsDlg, "Options", 0, supportPvw:=False) With {.IsCommand = True})
             End With
         End Sub
 
@@ -112,7 +113,7 @@ Namespace QuavoFen.IQL.Capture
             If prop <> mcCaptDevAttributeProp.mcCaptDevAttributePropValue Then Return
             If attr.AttrID = mcCaptAttrIDs.mcCaptAttrAutoExpCmd AndAlso CInt(attr.Value) <> 0 Then AutoExpose()
             If attr.AttrID = mcCaptAttrIDs.mcCaptAttrWhiteBalCmd AndAlso CInt(attr.Value) <> 0 Then WhiteBalance()
-            If (attr.AttrID = mcCaptAttrIDs.mcCaptAttrShowCaptureConfigureDialog OrElse attr.AttrID = mcCaptAttrIDs.mcCaptAttrShowCaptureDialog) AndAlso CInt(attr.Value) <> 0 Then ShowDriverDialog(attr.Name)
+            If (attr.AttrID = mcCaptAttrIDs.mcCaptAttrShowCaptureConfigureDialog OrElse attr.AttrID = mcCaptAttrIDs.mcCaptAttrShowCaptureDialog OrElse attr.AttrID = mcCaptAttrIDs.mcCaptAttrShowOptionsDlg) AndAlso CInt(attr.Value) <> 0 Then ShowDriverDialog(attr.Name)
         End Sub
 
         Private Function Num(ByVal id As mcCaptAttrIDs, ByVal preview As Boolean) As Double
