@@ -256,6 +256,9 @@ Public Class CaptureTests
             Assert.Equal("No Camera Found", Find(Of Label)(panel, "lxMessage").Text)
             Find(Of Button)(panel, "bxEnableSimulation").PerformClick()
             Assert.Equal(1, addin.CurrentDevicesInfo.Count)
+            panel = CType(app.Panels.Control("Simulation"), McCapturePanel)
+            Assert.False(Find(Of Label)(panel, "lxMessage").Visible)
+            Assert.True(Find(Of Control)(panel, "btnLive").Visible)
         Finally
             QuavoFen.Start.Program.Shutdown(app)
         End Try

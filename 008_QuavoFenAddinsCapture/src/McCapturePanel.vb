@@ -229,11 +229,16 @@ Public Class McCapturePanel
 
     ''' <summary>
     ''' Writes the flag to the module's "Global" settings, the same store read when deciding whether
-    ''' to offer this button. The button hides itself so it cannot be clicked again.
+    ''' to offer this button. The button hides itself so it cannot be clicked again, and the
+    ''' camera's panel replaces this one.
     ''' </summary>
     Private Sub bxEnableSimulation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bxEnableSimulation.Click
         CType(m_mcApplication.Settings(My.Resources._sModule, "Global"), Interop.IMcSettings).Set("EnableSimulation", True)
         bxEnableSimulation.Visible = False
+        ' The camera is listed now, so its panel is opened anew in place of this one.
+        Dim mcCaptureControl As McAddInCaptureControls = m_mcApplication.AddIns.ItemObject("QuavoFen.Addins.Capture.McAddInCaptureControls")
+        mcCaptureControl.LoadAllCaptControlPanels(-1, False, True)
+        mcCaptureControl.LoadAllCaptControlPanels(-1, False, False)
     End Sub
 
     ''' <summary>
