@@ -141,15 +141,14 @@ Public Class CaptureTests
     End Sub
 
     <Fact>
-    Public Sub SnapsAreSavedToFilesWithUniqueNames()
+    Public Sub SnapsAreSavedToTheDefaultFolderWithUniqueNames()
+        Dim folder As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Images")
+        If IO.Directory.Exists(folder) Then IO.Directory.Delete(folder, True)
         Dim addin As McAddInCaptureControls = Nothing
         Dim app As McApplication = StartWithCamera(addin)
-        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "p008snaps" & Guid.NewGuid().ToString("N"))
-        IO.Directory.CreateDirectory(folder)
         Try
             Assert.True(addin.OpenDevice(-1, True))
             addin.CaptOption("AcquireFile") = True
-            addin.FilePath = folder & IO.Path.DirectorySeparatorChar
             addin.FileFormat = "png"
             For n As Integer = 1 To 2
                 Dim done As Boolean = False
@@ -223,6 +222,29 @@ Public Class CaptureTests
     End Sub
 
     <Fact>
+    Public Sub OptionsOpensTheCameraDialogWhoseOkChangesTheCamera()
+        Dim addin As McAddInCaptureControls = Nothing
+        Dim app As McApplication = StartWithCamera(addin)
+        ' The user types 50 into the dialog's exposure and presses OK.
+        Dim user As New Timer With {.Interval = 100}
+        AddHandler user.Tick, Sub()
+                                  For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(d) d.Modal).ToList()
+                                      Find(Of NumericUpDown)(f, "Exposure").Value = 50
+                                      Find(Of Button)(f, "OK").PerformClick()
+                                  Next
+                              End Sub
+        Try
+            Assert.True(addin.OpenDevice(-1, True))
+            user.Start()
+            app.Commands("CameraOptions").Execute()
+            Assert.Equal(50.0, Exposure(addin))
+        Finally
+            user.Stop()
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub PanelWithoutCameraOffersSimulationAndTheButtonTurnsItOn()
         Dim app As McApplication = QuavoFen.Start.Program.Start()
         Try
@@ -234,6 +256,9 @@ Public Class CaptureTests
             Assert.Equal("No Camera Found", Find(Of Label)(panel, "lxMessage").Text)
             Find(Of Button)(panel, "bxEnableSimulation").PerformClick()
             Assert.Equal(1, addin.CurrentDevicesInfo.Count)
+            panel = CType(app.Panels.Control("Simulation"), McCapturePanel)
+            Assert.False(Find(Of Label)(panel, "lxMessage").Visible)
+            Assert.True(Find(Of Control)(panel, "btnLive").Visible)
         Finally
             QuavoFen.Start.Program.Shutdown(app)
         End Try
@@ -376,6 +401,7 @@ Public Class CaptureTests
             Assert.Empty(Application.OpenForms.OfType(Of frmMultiFrameStatus)())
             Assert.InRange(LastWindowImage(app).FrameCount, 1, 5)
         Finally
+            For Each f As Form In Application.OpenForms.OfType(Of frmMultiFrameStatus)().ToList() : f.Close() : Next
             If addin.CaptOption("Movie") Then app.Commands("CameraMovie").Execute()
             QuavoFen.Start.Program.Shutdown(app)
         End Try
