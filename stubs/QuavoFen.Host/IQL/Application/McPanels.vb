@@ -1,5 +1,5 @@
 ' Stand-in for the host's docked panels: controls by key, shown in the main window's side dock
-' (Container); a control that is an McUserControlPanel is handed the application as it is added.
+' (Container); a control that is an McUserControlPanel is handed the application as it is added, and shown there it is expanded.
 Imports System.Windows.Forms
 
 Namespace QuavoFen.IQL.Application
@@ -42,6 +42,7 @@ Namespace QuavoFen.IQL.Application
             control.Text = title
             _items(key) = control
             Dim panel As QuavoFen.Controls.Common.Vb.McUserControlPanel = TryCast(control, QuavoFen.Controls.Common.Vb.McUserControlPanel)
+            If panel IsNot Nothing AndAlso Container IsNot Nothing Then panel.Expanded = True
             If panel IsNot Nothing Then panel.Attach(_app, key, userParams)
             If Container IsNot Nothing Then
                 control.Dock = DockStyle.Fill
