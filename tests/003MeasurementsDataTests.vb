@@ -93,6 +93,15 @@ Public Class MeasurementsDataTests
         Assert.True(CType(_app.Panels("Measurements.ObjectWindow"), MObjectWindow).VewLocationTop)
     End Sub
 
+    ' Job 15: the object window, opened from the ribbon into the side dock, shows the last measurement's data table (its rows, the chosen measurements, rest on the Analysis tier).
+    <Fact>
+    Public Sub ObjectWindowShowsTheLastObject()
+        OpenMeasuredImage()
+        _app.Commands("Measure.Measurements.Gadgets.ObjectWindow").Execute()
+        Dim grid As Control = _app.Panels("Measurements.ObjectWindow").Controls.Find("GridEXObjectData", True).Single()
+        Assert.IsType(Of System.Data.DataTable)(CType(grid, DataGridView).DataSource)
+    End Sub
+
     ' Job 16: Apply class gives the selected measurements the active class.
     <Fact>
     Public Sub ApplyClassSetsTheActiveClassOnTheSelection()
@@ -141,14 +150,17 @@ Public Class MeasurementsDataTests
         Assert.Equal(2, md.Count)
     End Sub
 
-    ' Job 20: Delete All is taken back by the image's undo.
+    ' Job 20: Delete All is taken back by Edit > Undo (the active document's undo) and done again by Redo.
     <Fact>
     Public Sub DeleteAllIsUndone()
         Dim md As McMMData = OpenMeasuredImage()
         _app.Commands("Measure.Measurements.DeleteAll").Execute()
         Assert.Equal(0, md.Count)
-        md.Image.UndoStack.Undo()
+        Dim edit As ToolStripMenuItem = _app.MainForm.MainMenuStrip.Items.OfType(Of ToolStripMenuItem)().Single(Function(m) m.Text = "&Edit")
+        edit.DropDownItems(0).PerformClick()
         Assert.Equal(2, md.Count)
+        edit.DropDownItems(1).PerformClick()
+        Assert.Equal(0, md.Count)
     End Sub
 
     ' Job 21: the data provider's adapter fills the collector's Measurements table, a row per measurement.
