@@ -28,7 +28,12 @@ Public Class MainWindow
         file.DropDownItems.Add("&Import Settings...", Nothing, AddressOf ImportSettingsClick)
         file.DropDownItems.Add("E&xit", Nothing, Sub() Close())
         menu.Items.Add(file)
+        Dim edit As New ToolStripMenuItem("&Edit")
+        edit.DropDownItems.Add("&Undo", Nothing, Sub() If _app.ActiveWindow IsNot Nothing Then _app.ActiveWindow.Document.UndoStack.Undo())
+        edit.DropDownItems.Add("&Redo", Nothing, Sub() If _app.ActiveWindow IsNot Nothing Then _app.ActiveWindow.Document.UndoStack.Redo())
+        menu.Items.Add(edit)
         Controls.Add(SideDock)
+        Controls.Add(app.StatusBar)
         Controls.Add(app.Ribbon)
         Controls.Add(Tabs)
         app.Panels.Container = SideDock
@@ -62,7 +67,7 @@ Public Class MainWindow
             If page Is Nothing Then
                 page = New TabPage(t.@label)
                 _app.Ribbon.Items(t.@label).Visible = True
-                page.Controls.Add(New FlowLayoutPanel With {.Dock = DockStyle.Fill, .WrapContents = False})
+                page.Controls.Add(New FlowLayoutPanel With {.Dock = DockStyle.Fill, .WrapContents = False, .AutoScroll = True})
                 Tabs.TabPages.Add(page)
             End If
             For Each g As XElement In t.Elements("group")

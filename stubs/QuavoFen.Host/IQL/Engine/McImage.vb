@@ -107,7 +107,18 @@ Namespace QuavoFen.IQL.Engine
                 _modified = value
             End Set
         End Property
+        ''' <summary>The frame shown; a change is announced through McImages.PropertyChanged (mcIActiveFrameIndex).</summary>
         Public Property ActiveFrameIndex As Integer
+            Get
+                Return _activeFrameIndex
+            End Get
+            Set(ByVal value As Integer)
+                If value = _activeFrameIndex Then Return
+                _activeFrameIndex = value
+                McEngine.Instance.Images.OnPropertyChanged(Me, mcImageLibPropertyIDs.mcIActiveFrameIndex)
+            End Set
+        End Property
+        Private _activeFrameIndex As Integer
 
         ''' <summary>The title shown for the image (its Name until set).</summary>
         Public Property DisplayName As String Implements IMcImage.DisplayName
