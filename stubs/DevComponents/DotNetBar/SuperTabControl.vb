@@ -88,6 +88,12 @@ Namespace DevComponents.DotNetBar
             Next
         End Sub
 
+        ''' <summary>Pages attached to their tabs after the tabs were added show (only the selected one) once the control is made.</summary>
+        Protected Overrides Sub OnCreateControl()
+            MyBase.OnCreateControl()
+            ShowSelectedPage()
+        End Sub
+
         Protected Overrides Sub OnControlAdded(ByVal e As ControlEventArgs)
             MyBase.OnControlAdded(e)
             ShowSelectedPage()
