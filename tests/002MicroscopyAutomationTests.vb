@@ -112,7 +112,9 @@ Public Class MicroscopyAutomationTests
             Dim result As DialogResult = DialogResult.None
             RunWizard(app, Sub(w)
                                Assert.Equal(0, Tabs(w).SelectedTabIndex)
-                               ' The pages show and take the mouse: nothing of the panel that holds them lies over Next.
+                               ' Only the welcome page shows, and the pages take the mouse: nothing of the panel that holds them lies over Next.
+                               Assert.True(Find(Of Control)(w, "tcpWelcome").Visible)
+                               Assert.False(Find(Of Control)(w, "tcpCameras").Visible)
                                Dim panel As Control = Find(Of Control)(w, "ItemPanelParent")
                                Dim nextButton As Button = Find(Of Button)(w, "btnNext")
                                Assert.True(panel.GetChildAtPoint(panel.PointToClient(nextButton.PointToScreen(New Drawing.Point(5, 5)))).Contains(nextButton))
