@@ -53,8 +53,8 @@ Namespace DevComponents.DotNetBar.Controls
         Public Property IsStandalone As Boolean = True
 
         ''' <summary>
-        ''' Removing an item moves the selection without SelectedIndexChanged, as the real control does
-        ''' (Mono's item list sets SelectedIndex before it removes the item).
+        ''' Removing an item raises no SelectedIndexChanged, as with the real control (Mono's item list
+        ''' sets SelectedIndex before it removes the item, which would raise it).
         ''' </summary>
         Protected Overrides Sub OnSelectedIndexChanged(ByVal e As EventArgs)
             If New Diagnostics.StackTrace().GetFrames().Any(Function(f) f.GetMethod().Name = "RemoveAt" AndAlso f.GetMethod().DeclaringType Is GetType(ObjectCollection)) Then Return
