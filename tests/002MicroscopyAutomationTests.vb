@@ -178,24 +178,29 @@ Public Class MicroscopyAutomationTests
 
     Private Shared _calibsAtStart As New List(Of QuavoFen.IQL.Calibrations.McSpatialCalib)
 
-    ''' <summary>Job 2: with no camera the welcome page offers the camera simulation; Yes turns it on and Next goes on to the cameras.</summary>
+    ''' <summary>Job 2: with no camera the welcome page asks the user to turn on the camera simulation; Yes turns it on and Next goes on to the cameras.</summary>
     <Fact>
     Public Sub WelcomeWithoutCameraOffersSimulation()
         Dim app As McApplication = QuavoFen.Start.Program.Start()
         Try
             app.Settings("QuavoFen.Addins.Capture", "Global").Set("EnableSimulation", False)
             RunWizard(app, Sub(w)
-                               ' Next asks, and the page change asks again (the wizard's camera list is read once, when it opens).
-                               Globals.Answers.Enqueue(MsgBoxResult.Yes)
-                               Globals.Answers.Enqueue(MsgBoxResult.Yes)
+                               ' Next asks, and the page change asks again (the wizard's camera list is read once, when it opens):
+                               ' the user clicks Yes on each message box.
+                               Dim user As New Timer With {.Interval = 50}
+                               AddHandler user.Tick, Sub()
+                                                         Dim box As Form = Windows.Forms.Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso f IsNot w)
+                                                         If box IsNot Nothing Then FindAll(Of Button)(box).Single(Function(b) b.Text.Replace("&", "") = "Yes").PerformClick()
+                                                     End Sub
+                               user.Start()
                                NextPage(w)
+                               user.Dispose()
                                Assert.Equal("No camera was found. Turn on camera simulation?", Globals.Messages.Last())
                                Assert.True(CBool(app.Settings("QuavoFen.Addins.Capture", "Global").Get("EnableSimulation", False)))
                                Assert.Equal(1, Tabs(w).SelectedTabIndex)
                                Assert.Equal("Cameras", Title(w))
                            End Sub)
         Finally
-            Globals.Answers.Clear()
             QuavoFen.Start.Program.Shutdown(app)
         End Try
     End Sub
