@@ -182,10 +182,16 @@ Public Class MicroscopyAutomationTests
         Try
             app.Settings("QuavoFen.Addins.Capture", "Global").Set("EnableSimulation", False)
             RunWizard(app, Sub(w)
-                               Globals.Answers.Enqueue(MsgBoxResult.Yes)
+                               ' The user clicks Yes on the message box that Next shows.
+                               Dim user As New Timer With {.Interval = 50}
+                               AddHandler user.Tick, Sub()
+                                                         Dim box As Form = Windows.Forms.Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso f IsNot w)
+                                                         If box IsNot Nothing Then FindAll(Of Button)(box).Single(Function(b) b.Text.Replace("&", "") = "Yes").PerformClick()
+                                                     End Sub
+                               user.Start()
                                NextPage(w)
+                               user.Dispose()
                                Assert.Equal("No camera was found. Turn on camera simulation?", Globals.Messages.Last())
-                               Assert.Empty(Globals.Answers)
                                Assert.True(CBool(app.Settings("QuavoFen.Addins.Capture", "Global").Get("EnableSimulation", False)))
                                Assert.Equal("Cameras", Title(w))
                                Assert.Equal("Capture Simulation", Find(Of ListView)(w, "lvCameras").Items(0).SubItems(1).Text)
@@ -193,7 +199,6 @@ Public Class MicroscopyAutomationTests
                                Assert.Equal(4, Tabs(w).SelectedTabIndex)
                            End Sub)
         Finally
-            Globals.Answers.Clear()
             QuavoFen.Start.Program.Shutdown(app)
         End Try
     End Sub
