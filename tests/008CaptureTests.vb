@@ -245,6 +245,32 @@ Public Class CaptureTests
     End Sub
 
     <Fact>
+    Public Sub CapturePanelRegionsSetTheNextSnapsSize()
+        Dim addin As McAddInCaptureControls = Nothing
+        Dim app As McApplication = StartWithCamera(addin)
+        Try
+            Assert.True(addin.OpenDevice(-1, True))
+            app.Commands("CameraSettings").Execute()
+            Dim panel As McCapturePanel = app.Panels.Keys.Select(Function(k) app.Panels.Control(k)).OfType(Of McCapturePanel)().Single()
+            Dim regions As Control = Find(Of ctlCaptRegions)(panel, "mcRegions")
+            Dim nud As Func(Of String, QuavoFen.Controls.Common.Vb.McNumericUpDownForm) = Function(n) Find(Of QuavoFen.Controls.Common.Vb.McNumericUpDownForm)(regions, n)
+            Assert.Equal(640.0, nud("nudROIWidth").Value)
+            nud("nudROILeft").Value = 10
+            nud("nudROITop").Value = 20
+            nud("nudROIWidth").Value = 200
+            nud("nudROIHeight").Value = 120
+            Dim region As McCaptDevAttribute = addin.GetDevice(-1).Attributes(mcCaptAttrIDs.mcCaptAttrFrameRegion)
+            Assert.True(WaitFor(Function() CType(region.Value, Integer())(2) = 209 AndAlso CType(region.Value, Integer())(3) = 139), String.Join(",", CType(region.Value, Integer())))
+            Dim windows As Integer = app.Windows.Count
+            app.Commands("CameraSnap").Execute()
+            Assert.True(WaitFor(Function() app.Windows.Count = windows + 1 AndAlso Not addin.IsAcquiring(-1)))
+            Assert.Equal(New Drawing.Size(200, 120), New Drawing.Size(LastWindowImage(app).Width, LastWindowImage(app).Height))
+        Finally
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub PanelWithoutCameraOffersSimulationAndTheButtonTurnsItOn()
         Dim app As McApplication = QuavoFen.Start.Program.Start()
         Try

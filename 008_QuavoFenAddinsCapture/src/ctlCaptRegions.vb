@@ -57,6 +57,7 @@ Partial Public Class ctlCaptRegions
 
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
+        AddHandler WaitTimer.Tick, AddressOf ControlsDelayedSet
     End Sub
 
     Public Overrides Sub Refresh()
