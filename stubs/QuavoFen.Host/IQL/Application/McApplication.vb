@@ -17,7 +17,7 @@ Namespace QuavoFen.IQL.Application
             ' the host's own commands that the parts run by name
             Commands.Register("Adjust.ImageSet.ExtractDimension", New QuavoFen.Commands.ImageSet.ExtractDimension())
             Commands.Register("View.Configure", New QuavoFen.Commands.Window.Configure())
-            For Each action As String In {"AddAll", "Add", "Delete", "DeleteAll", "Apply"}
+            For Each action As String In {"AddAll", "Add", "Delete", "DeleteAll", "Apply", "SetColor", "SetOffset", "SetBinning", "ResetOffset", "ResetBinning", "SetBackground"}
                 Commands.Register("Adjust.ColorComposite." & action, New QuavoFen.Commands.ColorComposite.ColorCompositeCommand With {.Action = action})
             Next
             Dialogs.Register("Database", GetType(McAddInData.McDatabasePage), "Database")
