@@ -8,8 +8,8 @@ Partial Public Class McGalleryView
     ''' its size, first date and frame count are read. The list keeps the frames in the range
     ''' (1-based, when ShowRange is on) and, with ShowEvery, every n-th of them from the range
     ''' start. For a set the frames are those along the dimension chosen (the set's active one
-    ''' when "Active" is chosen) at the current location. The active frame stays the image's active frame, and the selection keeps only
-    ''' frames still shown.
+    ''' when "Active" is chosen) at the current location. The active frame stays the image's
+    ''' active frame, and the selection keeps only frames still shown.
     ''' </summary>
     Private Sub SetFrames(ByVal bInit As Boolean)
         If bInit OrElse (m_mcImage Is Nothing AndAlso m_mcImageSet Is Nothing) Then
