@@ -116,7 +116,7 @@ Public Class MainWindow
     End Sub
 
     Private Sub OpenClick(ByVal sender As Object, ByVal e As EventArgs)
-        Using dlg As New OpenFileDialog With {.Filter = "Images|*.png;*.tif;*.tiff;*.bmp;*.jpg;*.jpeg|All files|*.*"}
+        Using dlg As New OpenFileDialog With {.Filter = "Images|*.png;*.tif;*.tiff;*.bmp;*.jpg;*.jpeg;*.ipraw|All files|*.*"}
             If dlg.ShowDialog(Me) = DialogResult.OK Then OpenDocument(dlg.FileName)
         End Using
     End Sub
@@ -128,6 +128,8 @@ Public Class MainWindow
     ''' </summary>
     Public Function OpenDocument(ByVal fileName As String) As Form
         Dim doc As IMcDocument = _app.Controllers.LoadDocument(fileName)
+        ' A controller that declines the file (its user cancelled) opens nothing: the start's own window is for a program without one.
+        If doc Is Nothing AndAlso _app.Controllers.Items.Any() Then Return Nothing
         If doc IsNot Nothing Then
             Dim docWindow As McWindow = _app.Windows.Add(doc)
             docWindow.Text = IO.Path.GetFileName(fileName)

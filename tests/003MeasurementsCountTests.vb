@@ -78,7 +78,7 @@ Public Class MeasurementsCountTests
         Assert.Equal(0, DataOf(im).Options.Segmentation.Smoothing)
     End Sub
 
-    ' Job 18: a mask image of the counted objects.
+    ' Job 18: a mask image of the counted objects, shown in a window of its own among the open images.
     <Fact>
     Public Sub CreateMaskMakesAnImage()
         OpenImage()
@@ -90,6 +90,8 @@ Public Class MeasurementsCountTests
         Assert.NotNull(mask)
         Dim b As Bitmap = mask.Bitmaps(0)
         Assert.NotEqual(b.GetPixel(20, 20).ToArgb(), b.GetPixel(5, 5).ToArgb())
+        Assert.Contains(mask, _app.Images)
+        Assert.NotNull(_app.Windows(mask))
     End Sub
 
     ' Job 18: a Voronoi map of the counted objects.

@@ -91,6 +91,7 @@ Public Class ViewersImageJoinedTests
             Dim w As McWindow = CType(CType(app.MainForm, QuavoFen.Start.MainWindow).OpenDocument(File(Sequence(1))), McWindow)
             w.Document.SaveAs(saved)
             Assert.Equal(saved, w.Document.FileName)
+            Assert.Equal(saved, CType(w.Document.Data, McImage).FileName)
             Dim entries As String = XElement.Load(saved & ".audit.xml").Value
             Assert.Contains("Signature " & CStr(CType(w.Document.Data, McImage).Properties.Item("Signature", "AuditTrail")), entries)
             Assert.Contains("Image saved to " & saved, entries)
@@ -226,6 +227,71 @@ Public Class ViewersImageJoinedTests
             Assert.Equal(3, view.Controls.Find("pFrames", True).Single().Controls.OfType(Of McGalleryViewFrame)().Count())
         Finally
             QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    ''' <summary>Job 2: File > Save As asks for a name (the part's own prompt), writes all 4 frames of a TIFF there, and File > Save then writes to that file.</summary>
+    <Fact>
+    Public Sub SaveAsFromTheMenuAsksForANameAndKeepsEveryFrame()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Dim original As String = IO.Path.Combine(IO.Path.GetTempPath(), "seq_" & Guid.NewGuid().ToString("N") & ".tif")
+        Dim saved As String = IO.Path.ChangeExtension(original, ".copy.tif")
+        Dim user As New Timer With {.Interval = 200}
+        AddHandler user.Tick, Sub()
+                                  Dim dlg As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Text = "Save As" AndAlso f.Visible)
+                                  If dlg Is Nothing Then Return
+                                  user.Stop()
+                                  Dim all As Func(Of Control, IEnumerable(Of Control)) = Function(c) c.Controls.Cast(Of Control)().SelectMany(Function(k) {k}.Concat(all(k)))
+                                  all(dlg).OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = saved
+                                  all(dlg).OfType(Of Button)().First(Function(b) b.Text = "Save").PerformClick()
+                              End Sub
+        Try
+            Sequence(4).SaveAs(original)
+            Dim main As QuavoFen.Start.MainWindow = CType(app.MainForm, QuavoFen.Start.MainWindow)
+            Dim w As McWindow = CType(main.OpenDocument(original), McWindow)
+            Dim file As ToolStripMenuItem = CType(main.MainMenuStrip.Items(0), ToolStripMenuItem)
+            user.Start()
+            file.DropDownItems.Cast(Of ToolStripItem)().First(Function(i) i.Text = "Save &As...").PerformClick()
+            Assert.Equal(4, McImage.Open(saved).FrameCount)
+            Assert.Equal(saved, w.Document.FileName)
+            Assert.Equal(saved, CType(w.Document.Data, McImage).FileName)
+            Dim before As Date = IO.File.GetLastWriteTimeUtc(original)
+            file.DropDownItems.Cast(Of ToolStripItem)().First(Function(i) i.Text = "&Save").PerformClick()
+            Assert.Equal(before, IO.File.GetLastWriteTimeUtc(original))
+        Finally
+            user.Dispose()
+            QuavoFen.Start.Program.Shutdown(app)
+            IO.File.Delete(original)
+            IO.File.Delete(saved)
+        End Try
+    End Sub
+
+    ''' <summary>Job 1: Cancel on the raw-data question opens nothing and the program goes on; a raw stream file (.ipraw) opens with its frames.</summary>
+    <Fact>
+    Public Sub RawFilesOpenOrAreDeclined()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Dim unknown As String = IO.Path.Combine(IO.Path.GetTempPath(), "raw_" & Guid.NewGuid().ToString("N") & ".xyz")
+        Dim stream As String = IO.Path.ChangeExtension(unknown, ".ipraw")
+        Dim user As New Timer With {.Interval = 200}
+        AddHandler user.Tick, Sub()
+                                  Dim dlg As LoadRawData = Application.OpenForms.OfType(Of LoadRawData)().FirstOrDefault()
+                                  If dlg Is Nothing Then Return
+                                  user.Stop()
+                                  dlg.CancelButton.PerformClick()
+                              End Sub
+        Try
+            IO.File.WriteAllBytes(unknown, New Byte(63) {})
+            Dim main As QuavoFen.Start.MainWindow = CType(app.MainForm, QuavoFen.Start.MainWindow)
+            user.Start()
+            Assert.Null(main.OpenDocument(unknown))
+            McRawStream.Write(stream, Sequence(3).Bitmaps)
+            Dim w As McWindow = CType(main.OpenDocument(stream), McWindow)
+            Assert.Equal(3L, Assert.IsType(Of McSeqView)(w.DocumentView).FrameCount)
+        Finally
+            user.Dispose()
+            QuavoFen.Start.Program.Shutdown(app)
+            IO.File.Delete(unknown)
+            IO.File.Delete(stream)
         End Try
     End Sub
 End Class

@@ -189,6 +189,7 @@ Namespace QuavoFen.IQL.Application
             If _shutDown Then Return
             _shutDown = True
             RaiseEvent Shutdown()
+            Images.ForgetProgramHandlers()
         End Sub
 
         ''' <summary>The text in the user's language (the stand-in has one language: the text itself).</summary>

@@ -47,25 +47,41 @@ Namespace QuavoFen.IQL.Engine
 
         ''' <summary>Writes the image to a file; the extension picks the format (a multi-frame TIFF keeps every frame).</summary>
         Public Sub SaveAs(ByVal fileName As String)
+            ' As the engine: the images' BeforeSave is told first, and a handler that takes the save over (an empty name: it asks for one) ends it here.
+            If McEngine.Instance.Images.OnBeforeSave(Me, fileName, True) Then Return
             ' Paths written for Windows ("\") name the same file here (the image writer does not map them).
             If System.IO.Path.DirectorySeparatorChar <> "\"c Then fileName = fileName.Replace("\"c, System.IO.Path.DirectorySeparatorChar)
             Dim ext As String = System.IO.Path.GetExtension(fileName).ToLowerInvariant()
             If (ext = ".tif" OrElse ext = ".tiff") AndAlso _frames.Count > 1 Then
-                Dim codec As ImageCodecInfo = ImageCodecInfo.GetImageEncoders().First(Function(c) c.FormatID = ImageFormat.Tiff.Guid)
-                Using ps As New EncoderParameters(1)
-                    ps.Param(0) = New EncoderParameter(Encoder.SaveFlag, CLng(EncoderValue.MultiFrame))
-                    _frames(0).Save(fileName, codec, ps)
-                    ps.Param(0) = New EncoderParameter(Encoder.SaveFlag, CLng(EncoderValue.FrameDimensionPage))
-                    For i As Integer = 1 To _frames.Count - 1
-                        _frames(0).SaveAdd(_frames(i), ps)
+                ' libgdiplus writes no multi-page TIFF: LibTiff.NET writes each frame as an RGB page.
+                Using t As BitMiracle.LibTiff.Classic.Tiff = BitMiracle.LibTiff.Classic.Tiff.Open(fileName, "w")
+                    For i As Integer = 0 To _frames.Count - 1
+                        Dim w As Integer = _frames(i).Width, h As Integer = _frames(i).Height
+                        Dim px As Integer() = Frame(i).Pixels
+                        t.SetField(BitMiracle.LibTiff.Classic.TiffTag.IMAGEWIDTH, w)
+                        t.SetField(BitMiracle.LibTiff.Classic.TiffTag.IMAGELENGTH, h)
+                        t.SetField(BitMiracle.LibTiff.Classic.TiffTag.SAMPLESPERPIXEL, 3)
+                        t.SetField(BitMiracle.LibTiff.Classic.TiffTag.BITSPERSAMPLE, 8)
+                        t.SetField(BitMiracle.LibTiff.Classic.TiffTag.PHOTOMETRIC, BitMiracle.LibTiff.Classic.Photometric.RGB)
+                        t.SetField(BitMiracle.LibTiff.Classic.TiffTag.PLANARCONFIG, BitMiracle.LibTiff.Classic.PlanarConfig.CONTIG)
+                        t.SetField(BitMiracle.LibTiff.Classic.TiffTag.ROWSPERSTRIP, h)
+                        t.SetField(BitMiracle.LibTiff.Classic.TiffTag.SUBFILETYPE, BitMiracle.LibTiff.Classic.FileType.PAGE)
+                        t.SetField(BitMiracle.LibTiff.Classic.TiffTag.PAGENUMBER, i, _frames.Count)
+                        For y As Integer = 0 To h - 1
+                            Dim row(w * 3 - 1) As Byte
+                            For x As Integer = 0 To w - 1
+                                Dim c As Integer = px(y * w + x)
+                                row(3 * x) = CByte((c >> 16) And 255) : row(3 * x + 1) = CByte((c >> 8) And 255) : row(3 * x + 2) = CByte(c And 255)
+                            Next
+                            t.WriteScanline(row, y)
+                        Next
+                        t.WriteDirectory()
                     Next
-                    ps.Param(0) = New EncoderParameter(Encoder.SaveFlag, CLng(EncoderValue.Flush))
-                    _frames(0).SaveAdd(ps)
                 End Using
             Else
                 _frames(ActiveFrameIndex).Save(fileName, FormatOf(ext))
             End If
-            FileName = fileName
+            Me.FileName = fileName
             Name = System.IO.Path.GetFileName(fileName)
             Modified = False
             File.FileName = fileName
@@ -321,9 +337,29 @@ Namespace QuavoFen.IQL.Engine
         End Property
         Private _collection As McImages
 
-        ''' <summary>The overlay of annotations drawn over the image.</summary>
-        Public Property AnnotationOverlay As QuavoFen.IQL.Display.Overlays.McGraphOverlay
+        ''' <summary>The overlay of annotations drawn over the image (made on first use).</summary>
+        Public ReadOnly Property AnnotationOverlay As QuavoFen.IQL.Display.Overlays.McGraphOverlay
+            Get
+                If _annotations Is Nothing Then _annotations = New QuavoFen.IQL.Display.Overlays.McGraphOverlay("AnnotationOverlay", Me)
+                Return _annotations
+            End Get
+        End Property
+        Private _annotations As QuavoFen.IQL.Display.Overlays.McGraphOverlay
+
+        ''' <summary>Whether the image is shown: made visible, it joins the open images, and the change is told through McImages.PropertyChanged (the image controller opens its window), unless a window shows it already.</summary>
         Public Property Visible As Boolean
+            Get
+                Return _visible
+            End Get
+            Set(ByVal value As Boolean)
+                If _visible = value Then Return
+                _visible = value
+                If value AndAlso McApplication.ThisApplication IsNot Nothing AndAlso McApplication.ThisApplication.Windows(Me) IsNot Nothing Then Return
+                If value Then Collection = McEngine.Instance.Images
+                McEngine.Instance.Images.OnPropertyChanged(Me, Interop.IMcEngine3.Attributes.mc_ImageVisibility)
+            End Set
+        End Property
+        Private _visible As Boolean
 
         ''' <summary>An image from frames of ARGB pixels, row by row.</summary>
         Public Sub New(ByVal name As String, ByVal width As Integer, ByVal height As Integer, ByVal frames As IEnumerable(Of Integer()))

@@ -18,6 +18,12 @@ Namespace QuavoFen.IQL.Engine
             RaiseEvent PropertyChanged(image, iProperty)
         End Sub
 
+        ''' <summary>Forgets the handlers of PropertyChanged and BeforeSave when the program that joined them shuts down (the engine is one per process; the next program's add-ins join their own).</summary>
+        Friend Sub ForgetProgramHandlers()
+            PropertyChangedEvent = Nothing
+            BeforeSaveEvent = Nothing
+        End Sub
+
         ''' <summary>Adds a new black image of the size, frames and quick type (grey or colour).</summary>
         Public Overloads Function Add(ByVal name As String, ByVal width As Integer, ByVal height As Integer, ByVal frames As Integer, ByVal quickType As mcImageQuickTypes, Optional ByVal flags As mcImageCreateFlags = 0) As McImage
             Dim im As New McImage() With {.Name = name}

@@ -68,10 +68,15 @@ Namespace QuavoFen.IQL.IO
         Public Function GetAllFileFormats(ByVal mode As mcfmFileMode, ByRef extensions As Object, ByRef descriptions As Object) As Integer
             extensions = _extensions.Clone()
             descriptions = _descriptions.Clone()
-            Return _extensions.Length
+            ' The capture's raw stream files (.ipraw) are read, not written.
+            If mode = mcfmFileMode.mcfmRead Then
+                extensions = _extensions.Concat({"*.ipraw"}).ToArray()
+                descriptions = _descriptions.Concat({"Raw stream (*.ipraw)"}).ToArray()
+            End If
+            Return CType(extensions, String()).Length
         End Function
 
-        ''' <summary>Reads an image: as the raw descriptor says for "flf", else as an image file.</summary>
+        ''' <summary>Reads an image: as the raw descriptor says for "flf", a raw stream file (.ipraw), else as an image file.</summary>
         Public Function Read(ByVal fileName As String) As Engine.McImage
             Dim fmt As String = Format
             Format = "tif"
@@ -80,6 +85,11 @@ Namespace QuavoFen.IQL.IO
             Me.FileName = fileName
             Format = Key(System.IO.Path.GetExtension(fileName))
             _tags.Clear()
+            If Format = "ipraw" Then
+                Dim raw As Engine.McImage = QuavoFen.IQL.Application.McRawStream.Read(fileName)
+                raw.Name = System.IO.Path.GetFileName(fileName)
+                Return raw
+            End If
             Return Engine.McImage.Open(fileName)
         End Function
 
