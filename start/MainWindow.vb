@@ -76,10 +76,20 @@ Public Class MainWindow
                             Dim parameter As String = i.@parameter
                             Dim toggle As String = i.@toggle
                             Dim b As New Button With {.Text = i.@label, .AutoSize = True, .Name = name}
+                            ' The button follows its command's Enabled, as a ribbon item bound to the command does.
+                            Dim bound As McCommand = _app.Commands(name)
+                            If bound IsNot Nothing Then AddHandler bound.EnabledChanged, Sub() b.Enabled = bound.Enabled
                             AddHandler b.Click, Sub()
                                                     Dim cmd As McCommand = _app.Commands(name)
                                                     If toggle IsNot Nothing Then CallByName(cmd, toggle, CallType.Let, Not CBool(CallByName(cmd, toggle, CallType.Get)))
+                                                    ' As a user's click: the command's own Interactive parameter is on for the run, and what the run leaves in its parameters (a file name chosen) is not kept for the next click.
+                                                    Dim kept As List(Of Reflection.PropertyInfo) = cmd.GetType().GetProperties().Where(Function(p) p.CanWrite AndAlso p.IsDefined(GetType(CommandParameterAttribute), True)).ToList()
+                                                    Dim values As List(Of Object) = kept.Select(Function(p) p.GetValue(cmd)).ToList()
+                                                    If kept.Any(Function(p) p.Name = "Interactive") Then CallByName(cmd, "Interactive", CallType.Let, True)
                                                     cmd.Execute(If(parameter Is Nothing, Nothing, New DevComponents.DotNetBar.ButtonItem(name) With {.CommandParameter = parameter}))
+                                                    For k As Integer = 0 To kept.Count - 1
+                                                        kept(k).SetValue(cmd, values(k))
+                                                    Next
                                                 End Sub
                             items.Controls.Add(b)
                         Case "control"

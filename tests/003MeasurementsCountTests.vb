@@ -109,6 +109,34 @@ Public Class MeasurementsCountTests
         view.ContextBar.Close(True)
     End Sub
 
+    ' Job 20: the ribbon's Save measurements asks for a file at every click (the first click's name is not kept).
+    <Fact>
+    Public Sub SaveMeasurementsAsksForAFileAtEveryClick()
+        OpenImage()
+        _app.Commands("Measure.Measurements.SegmentBright").Execute()
+        _app.Commands("Measure.Measurements.Count").Execute()
+        Dim files As New List(Of String)
+        Dim user As New Timer With {.Interval = 200}
+        AddHandler user.Tick, Sub()
+                                  Dim dlg As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Text = "Save As" AndAlso f.Visible)
+                                  If dlg Is Nothing Then Return
+                                  user.Stop()
+                                  files.Add(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".iqm"))
+                                  Dim all As Func(Of Control, IEnumerable(Of Control)) = Function(c) c.Controls.Cast(Of Control)().SelectMany(Function(k) {k}.Concat(all(k)))
+                                  all(dlg).OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = files.Last()
+                                  all(dlg).OfType(Of Button)().First(Function(b) b.Text = "Save").PerformClick()
+                              End Sub
+        Dim button As Control = _app.MainForm.Controls.Find("Measure.Measurements.Save", True).Single()
+        For i As Integer = 1 To 2
+            user.Start()
+            GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(button, {EventArgs.Empty})
+        Next
+        user.Dispose()
+        Assert.Equal(2, files.Count)
+        Assert.All(files, Sub(f) Assert.True(IO.File.Exists(f)))
+        files.ForEach(Sub(f) IO.File.Delete(f))
+    End Sub
+
     ' Job 18: a Voronoi map of the counted objects.
     <Fact>
     Public Sub CreateVoronoiMakesAnImage()

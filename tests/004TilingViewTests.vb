@@ -74,6 +74,14 @@ Public Class TilingViewTests
         Return New PointF(x, y)
     End Function
 
+    ' Job 5: on a tiling without tiles the ribbon's Auto stitching is disabled, as the view's own Auto button is.
+    <Fact>
+    Public Sub AutoStitchingIsDisabledOnAnEmptyTiling()
+        NewTiling()
+        Assert.False(Item(Of ButtonItem)("biAuto").Enabled)
+        Assert.False(_app.MainForm.Controls.Find("TilingView.AutoStitching", True).Single().Enabled)
+    End Sub
+
     <Fact>
     Public Sub TwoImagesAreAddedArrangedStitchedAndGiveTheSceneInAWindow()
         OpenTile(New Rectangle(0, 0, 100, 100), "left")

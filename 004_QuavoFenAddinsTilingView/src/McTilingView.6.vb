@@ -251,6 +251,8 @@ Partial Public Class McTilingView
         ' Auto stays enabled while a stitching order is pending, even though bCanResult is False
         ' then.
         biAuto.Enabled = bCanResult Or m_mcTilingDocument.WaitingStitchingOrder
+        ' The ribbon's Auto stitching command (the add-in's markup) is enabled as this button is.
+        m_mcApplication.Commands.Enable("TilingView.AutoStitching", biAuto.Enabled)
         biROIMode.Enabled = bCanAlign
         biROIDel.Enabled = m_mcTilingDocument.ROIRect IsNot Nothing
         biResult.Enabled = bCanResult
