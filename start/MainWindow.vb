@@ -81,10 +81,20 @@ Public Class MainWindow
                             Dim parameter As String = i.@parameter
                             Dim toggle As String = i.@toggle
                             Dim b As New Button With {.Text = i.@label, .AutoSize = True, .Name = name}
+                            ' The button follows its command's Enabled, as a ribbon item bound to the command does.
+                            Dim bound As McCommand = _app.Commands(name)
+                            If bound IsNot Nothing Then AddHandler bound.EnabledChanged, Sub() b.Enabled = bound.Enabled
                             AddHandler b.Click, Sub()
                                                     Dim cmd As McCommand = _app.Commands(name)
                                                     If toggle IsNot Nothing Then CallByName(cmd, toggle, CallType.Let, Not CBool(CallByName(cmd, toggle, CallType.Get)))
+                                                    ' As a user's click: the command's own Interactive parameter is on for the run, and what the run leaves in its parameters (a file name chosen) is not kept for the next click.
+                                                    Dim kept As List(Of Reflection.PropertyInfo) = cmd.GetType().GetProperties().Where(Function(p) p.CanWrite AndAlso p.IsDefined(GetType(CommandParameterAttribute), True)).ToList()
+                                                    Dim values As List(Of Object) = kept.Select(Function(p) p.GetValue(cmd)).ToList()
+                                                    If kept.Any(Function(p) p.Name = "Interactive") Then CallByName(cmd, "Interactive", CallType.Let, True)
                                                     cmd.Execute(If(parameter Is Nothing, Nothing, New DevComponents.DotNetBar.ButtonItem(name) With {.CommandParameter = parameter}))
+                                                    For k As Integer = 0 To kept.Count - 1
+                                                        kept(k).SetValue(cmd, values(k))
+                                                    Next
                                                 End Sub
                             items.Controls.Add(b)
                         Case "control"
@@ -121,7 +131,7 @@ Public Class MainWindow
     End Sub
 
     Private Sub OpenClick(ByVal sender As Object, ByVal e As EventArgs)
-        Using dlg As New OpenFileDialog With {.Filter = "Images|*.png;*.tif;*.tiff;*.bmp;*.jpg;*.jpeg|All files|*.*"}
+        Using dlg As New OpenFileDialog With {.Filter = "Images|*.png;*.tif;*.tiff;*.bmp;*.jpg;*.jpeg;*.ipraw|All files|*.*"}
             If dlg.ShowDialog(Me) = DialogResult.OK Then OpenDocument(dlg.FileName)
         End Using
     End Sub
@@ -133,6 +143,8 @@ Public Class MainWindow
     ''' </summary>
     Public Function OpenDocument(ByVal fileName As String) As Form
         Dim doc As IMcDocument = _app.Controllers.LoadDocument(fileName)
+        ' A controller that declines the file (its user cancelled) opens nothing: the start's own window is for a program without one.
+        If doc Is Nothing AndAlso _app.Controllers.Items.Any() Then Return Nothing
         If doc IsNot Nothing Then
             Dim docWindow As McWindow = _app.Windows.Add(doc)
             docWindow.Text = IO.Path.GetFileName(fileName)

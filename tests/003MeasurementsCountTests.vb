@@ -90,7 +90,7 @@ Public Class MeasurementsCountTests
         Assert.Equal(0, DataOf(im).Options.Segmentation.Smoothing)
     End Sub
 
-    ' Job 18: a mask image of the counted objects.
+    ' Job 18: a mask image of the counted objects, shown in a window of its own among the open images.
     <Fact>
     Public Sub CreateMaskMakesAnImage()
         OpenImage()
@@ -102,6 +102,51 @@ Public Class MeasurementsCountTests
         Assert.NotNull(mask)
         Dim b As Bitmap = mask.Bitmaps(0)
         Assert.NotEqual(b.GetPixel(20, 20).ToArgb(), b.GetPixel(5, 5).ToArgb())
+        Assert.Contains(mask, _app.Images)
+        Assert.NotNull(_app.Windows(mask))
+    End Sub
+
+    ' Job 22: a right-click on the image window, with the select tool on counted objects, shows 006's context bar with the measurement tools bar.
+    <Fact>
+    Public Sub RightClickShowsTheMeasurementToolsBar()
+        Dim im As McImage = OpenImage()
+        _app.Commands("Measure.Measurements.SegmentBright").Execute()
+        _app.Commands("Measure.Measurements.Count").Execute()
+        _app.Commands("Measure.Measurements.Tools.Select").Execute()
+        Dim view As QuavoFen.Viewers.Image.McSeqView = CType(_app.Windows(im).DocumentView, QuavoFen.Viewers.Image.McSeqView)
+        For Each e As String In {"OnMouseDown", "OnMouseUp"}
+            GetType(Control).GetMethod(e, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(_app.Windows(im).ImageView, {New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0)})
+        Next
+        Assert.Contains(view.ContextBar.Controls, Function(c) c.Name = "m_RibbonMeasControls")
+        view.ContextBar.Close(True)
+    End Sub
+
+    ' Job 20: the ribbon's Save measurements asks for a file at every click (the first click's name is not kept).
+    <Fact>
+    Public Sub SaveMeasurementsAsksForAFileAtEveryClick()
+        OpenImage()
+        _app.Commands("Measure.Measurements.SegmentBright").Execute()
+        _app.Commands("Measure.Measurements.Count").Execute()
+        Dim files As New List(Of String)
+        Dim user As New Timer With {.Interval = 200}
+        AddHandler user.Tick, Sub()
+                                  Dim dlg As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Text = "Save As" AndAlso f.Visible)
+                                  If dlg Is Nothing Then Return
+                                  user.Stop()
+                                  files.Add(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".iqm"))
+                                  Dim all As Func(Of Control, IEnumerable(Of Control)) = Function(c) c.Controls.Cast(Of Control)().SelectMany(Function(k) {k}.Concat(all(k)))
+                                  all(dlg).OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = files.Last()
+                                  all(dlg).OfType(Of Button)().First(Function(b) b.Text = "Save").PerformClick()
+                              End Sub
+        Dim button As Control = _app.MainForm.Controls.Find("Measure.Measurements.Save", True).Single()
+        For i As Integer = 1 To 2
+            user.Start()
+            GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(button, {EventArgs.Empty})
+        Next
+        user.Dispose()
+        Assert.Equal(2, files.Count)
+        Assert.All(files, Sub(f) Assert.True(IO.File.Exists(f)))
+        files.ForEach(Sub(f) IO.File.Delete(f))
     End Sub
 
     ' Job 18: a Voronoi map of the counted objects.
