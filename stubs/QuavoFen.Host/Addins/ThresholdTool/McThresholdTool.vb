@@ -46,7 +46,7 @@ Namespace QuavoFen.Addins.ThresholdTool
             Dim range As Double() = If(darkObjects, New Double() {0, t}, New Double() {t + 1, 255})
             Dim d As SegmentationData = GetSegmentationData(image, True)
             d.Classes(0).Thresholds = range
-            If _window IsNot Nothing Then ShowRange()
+            If _window IsNot Nothing AndAlso _window.Visible AndAlso image Is _image Then ShowRange()
         End Sub
 
         Private _window As System.Windows.Forms.Form
