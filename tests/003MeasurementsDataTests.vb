@@ -195,4 +195,15 @@ Public Class MeasurementsDataTests
         Assert.True(tip.IsTooltipVisible)
         Assert.EndsWith(md.SubFeature(0).Name, tip.SuperTooltipInfoTable.Values.Single().HeaderText)
     End Sub
+
+    ' Job 14: the histogram's Copy leaves its picture on the clipboard for reading (Mono serializes it as it is read, which
+    ' threw while the picture handed over was disposed).
+    <Fact>
+    Public Sub HistogramCopyLeavesAPictureToRead()
+        OpenMeasuredImage()
+        _app.Commands("Measure.Measurements.Gadgets.Histogram").Execute()
+        _app.Commands("Measure.FalseColorRules.Gadgets.Histogram.CopyToClipboard").Execute()
+        Assert.True(Clipboard.ContainsImage())
+        Assert.Null(Record.Exception(Sub() Clipboard.GetImage()))
+    End Sub
 End Class
