@@ -292,4 +292,22 @@ Public Class MeasurementsDrawingTests
         Assert.True(_app.Errors.Count = 0, String.Join(";", _app.Errors))
         Assert.Equal(New PointF(15, 20), PointsOf(Md().SubFeature(0))(0))
     End Sub
+
+    ' Job 6: a line drawn with the Split tool across a rectangle (a click, then a double click) cuts it in two with Apply.
+    <Fact>
+    Public Sub SplitToolLineCutsARectangle()
+        OpenImage()
+        Add(McMeasurements.enumMMSTypes.mmtsRectangle, New PointF(10, 10), New PointF(50, 30), New PointF(0, 0))
+        _app.Commands("Measure.Measurements.Tools.SplitTool").Execute()
+        Dim v As AxMcView = View()
+        Mouse(v, "OnMouseDown", New Point(30, 5), MouseButtons.Left)
+        Mouse(v, "OnMouseUp", New Point(30, 5), MouseButtons.Left)
+        Mouse(v, "OnMouseDown", New Point(30, 35), MouseButtons.Left, 2)
+        Mouse(v, "OnMouseDoubleClick", New Point(30, 35), MouseButtons.Left, 2)
+        Mouse(v, "OnMouseUp", New Point(30, 35), MouseButtons.Left)
+        _app.Commands("Measure.Measurements.Split.Apply").Execute()
+        Assert.True(_app.Errors.Count = 0, String.Join(";", _app.Errors))
+        Assert.Equal(2, Md().SubFeatures.Count)
+        Assert.Equal(30.0F, PointsOf(Md().SubFeature(0)).Max(Function(p) p.X))
+    End Sub
 End Class

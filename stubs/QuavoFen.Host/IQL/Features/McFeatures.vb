@@ -127,6 +127,13 @@ Namespace QuavoFen.IQL.Features
             End If
         End Sub
 
+        ''' <summary>Removes the features at the indexes of an array.</summary>
+        Public Sub RemoveFeature(ByVal indexes As Array)
+            For Each i As Integer In indexes.Cast(Of Object)().Select(Function(x) CInt(x)).OrderByDescending(Function(x) x).ToList()
+                RemoveFeature(i)
+            Next
+        End Sub
+
         ''' <summary>The lasting identifier of the feature at an index.</summary>
         Public ReadOnly Property Identifier(ByVal index As Integer) As Integer
             Get
@@ -282,7 +289,7 @@ Namespace QuavoFen.IQL.Features
         End Function
 
         ''' <summary>The overlay that shows the features on the views added to it.</summary>
-        Public ReadOnly Property AutoDisplayOverlay As New QuavoFen.IQL.Display.Overlays.McGraphOverlay("AutoDisplay")
+        Public ReadOnly Property AutoDisplayOverlay As New QuavoFen.IQL.Display.Overlays.McGraphOverlay("AutoDisplay") With {.AutoDisplayOf = Me}
 
         ''' <summary>Access to the pixels of the features' image (its active frame, the whole image).</summary>
         Public Function AccessMaskedImageData() As QuavoFen.IQL.Engine.McRegionAccess Implements IMcFeatures.AccessMaskedImageData

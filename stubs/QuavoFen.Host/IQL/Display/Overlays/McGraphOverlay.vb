@@ -120,7 +120,15 @@ Namespace QuavoFen.IQL.Display.Overlays
         End Sub
 
         ''' <summary>Chooses the tool: "McGraphToolSelect", or a drawing tool for a class of object.</summary>
+        ''' <summary>The features whose auto-display overlay this is: a drawing tool chosen on it puts it on their image, and what is drawn on it becomes their features.</summary>
+        Friend Property AutoDisplayOf As QuavoFen.IQL.Features.McFeatures
+
         Public Function SelectTool(ByVal toolName As String, Optional ByVal className As String = "", Optional ByVal templateId As Integer = 0) As Boolean
+            If className <> "" AndAlso AutoDisplayOf IsNot Nothing AndAlso _Image Is Nothing AndAlso AutoDisplayOf.Image IsNot Nothing Then
+                _Image = AutoDisplayOf.Image
+                _Image.GraphOverlays.Add(Me)
+                FeatureContainers.Add(AutoDisplayOf)
+            End If
             Tool = toolName
             ToolClass = className
             _toolObjectClass = className
