@@ -271,6 +271,30 @@ Public Class CaptureTests
     End Sub
 
     <Fact>
+    Public Sub DateTimeStampShowsOnThePreviewAndOnTheSnapInTheChosenFormat()
+        Dim addin As McAddInCaptureControls = Nothing
+        Dim app As McApplication = StartWithCamera(addin)
+        Dim texts As Func(Of QuavoFen.IQL.Engine.McImage, String) = Function(img) String.Join("|", img.GraphOverlays.SelectMany(Function(o) o).Select(Function(g) g.Text))
+        Try
+            app.AddIns("QuavoFen.Viewers.Image.McImageController").Connect = True
+            app.MainForm.Show()
+            Assert.True(addin.OpenDevice(-1, True))
+            addin.SelectedDateTimeFormat = 10
+            app.Commands("CameraDateTimeStamp").Execute()
+            app.Commands("CameraPreview").Execute()
+            Dim preview As QuavoFen.IQL.Engine.McImage = addin.GetDevice(-1).PreviewImage
+            Assert.True(WaitFor(Function() texts(preview).Contains(Now.ToString("yyyy")), 5000), texts(preview))
+            Dim windows As Integer = app.Windows.Count
+            app.Commands("CameraSnap").Execute()
+            Assert.True(WaitFor(Function() app.Windows.Count = windows + 1 AndAlso Not addin.IsAcquiring(-1)))
+            Assert.Contains(Now.ToString("y"), texts(LastWindowImage(app)))
+        Finally
+            If addin.CaptOption("DateTimeStamp") Then app.Commands("CameraDateTimeStamp").Execute()
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub PanelWithoutCameraOffersSimulationAndTheButtonTurnsItOn()
         Dim app As McApplication = QuavoFen.Start.Program.Start()
         Try

@@ -429,7 +429,17 @@ Partial Public Class McAddInCaptureControls
 
 #Region "Date/Time text overlay related"
 
+    ''' <summary>
+    ''' Stamps the snap just made (m_CaptureImage) as the preview shows the stamp: part 006's
+    ''' active data overlay on the snap window's viewer writes the frame's time with the stamp's
+    ''' settings, and is let go, leaving the text on the image.
+    ''' </summary>
     Private Sub DateTimeStampCreate()
+        Dim app As QuavoFen.IQL.Application.McApplication = CType(m_App, QuavoFen.IQL.Application.McApplication)
+        DateTimeRefreshAppearance()
+        Dim snapWin As McWindow = app.Windows.Item(CObj(m_CaptureImage))
+        Dim stamp As New QuavoFen.Viewers.Image.McActiveDataOverlay(app, CType(snapWin.DocumentView.Control, QuavoFen.IQL.Display.Viewer.McView))
+        stamp.Clear()
     End Sub
 
     Private Sub StartStopTimer(ByVal bStartTimer As Boolean)
@@ -461,8 +471,22 @@ Partial Public Class McAddInCaptureControls
         m_App.Settings("Capture", "ActiveOverlay").Set("DateTimeStamp_Visible", m_bDateTimeStamp)
     End Sub
 
+    ''' <summary>
+    ''' Publishes the stamp's look and format (as the date/time options control does) to the
+    ''' settings that the active data overlays of the preview and the snaps follow.
+    ''' </summary>
     Private Sub DateTimeRefreshAppearance()
-
+        With m_App.Settings("Capture", "ActiveOverlay")
+            .Set("DateTimeStamp_FontName", m_DateTimeFontName)
+            .Set("DateTimeStamp_FontBold", m_DateTimeFontBold)
+            .Set("DateTimeStamp_FontItalic", m_DateTimeFontItalic)
+            .Set("DateTimeStamp_TextColor", m_DateTimeTextColor)
+            .Set("DateTimeStamp_DateTimeAutoText", m_bDateTimeAutoTextSize)
+            .Set("DateTimeStamp_DateTimeAutoTextSize", m_dDateTimeAutoTextSize)
+            .Set("DateTimeStamp_DateTimeTextSize", m_DateTimeTextSize)
+            .Set("DateTimeStamp_DateTimeTextPosition", New String() {"TL", "TR", "BL", "BR"}(m_DateTimeTextPosition))
+            .Set("DateTimeStamp_DateTimeTextFormat", DateTimeFormats(m_SelectedDateTimeFormat))
+        End With
     End Sub
 
     Public ReadOnly Property DateTimeFormats() As Object

@@ -140,6 +140,7 @@ Partial Public Class McAddInCaptureControls
             End Try
         End If
 
+        m_CaptureImage = status.SnapImage
         If m_bDateTimeStamp Then
             DateTimeStampCreate()
         End If

@@ -148,6 +148,7 @@ Partial Public Class McAddInCaptureControls
         End If
 
 
+        m_CaptureImage = CaptureDeviceStatus1.SnapImage
         If m_bDateTimeStamp Then DateTimeStampCreate()
 
         Try

@@ -7,7 +7,8 @@ Imports QuavoFen.IQL.Engine
 Namespace QuavoFen.Controls.Common.Vb
     Public Module Common
         Public Function FormatTime(ByVal time As DateTime) As String
-            Return time.ToString("yyyy-MM-dd HH:mm:ss.fff")
+            ' In the time format that the user chose for the date/time stamp.
+            Return time.ToString(CStr(QuavoFen.IQL.Application.McApplication.ThisApplication.Settings("Capture", "ActiveOverlay").Get("DateTimeStamp_DateTimeTextFormat", "yyyy-MM-dd HH:mm:ss.fff")))
         End Function
 
         ''' <summary>A thumbnail (at most 64 pixels a side) of a frame of the image (-1: the active frame).</summary>
