@@ -254,6 +254,7 @@ Public Class MeasurementsDrawingTests
     Public Sub DerivedWithNothingSelectedTellsTheUser()
         OpenImage()
         QuavoFen.IQL.Application.Globals.Messages.Clear()
+        QuavoFen.IQL.Application.Globals.Answers.Enqueue(MsgBoxResult.Ok)
         _app.Commands("Measure.Measurements.Derived.DistBetweenCenters").Execute()
         Assert.Contains(QuavoFen.IQL.Application.Globals.Messages, Function(m) m.StartsWith("No objects are selected"))
     End Sub

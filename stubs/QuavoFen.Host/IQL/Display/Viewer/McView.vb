@@ -58,9 +58,12 @@ Namespace QuavoFen.IQL.Display.Viewer
             RaiseEvent PropertyChanged(id)
         End Sub
 
+        ''' <summary>Shows that frame of the image (a gallery's thumbnail), leaving the image's active frame as it is.</summary>
         Public Sub SetImageToDisplay(ByVal image As McImage, Optional ByVal frame As Integer = -1)
             ImageToDisplay = image
-            FrameToDisplay = frame
+            _frame = frame
+            Invalidate()
+            OnPropertyChanged(mcViewPropertyDispID.mcViewPropFrameToDisplay)
         End Sub
 
         ''' <summary>The display behind the view (what it shows).</summary>
