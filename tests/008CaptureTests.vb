@@ -100,6 +100,31 @@ Public Class CaptureTests
     End Sub
 
     <Fact>
+    Public Sub LiveButtonArrowOpensTheCameraListWhereTheUserChoosesTheCamera()
+        Dim addin As McAddInCaptureControls = Nothing
+        Dim app As McApplication = StartWithCamera(addin)
+        Try
+            app.MainForm.Show()
+            Dim cameras As ButtonItem = CType(FindItem(FindRibbon(app.MainForm).First().Items, "m_BtnCameras"), ButtonItem)
+            Dim live As Control = cameras.ItemControl
+            Dim camera As Control = cameras.SubItems.First(Function(i) i.Text = "Simulation").ItemControl
+            Assert.False(live.ClientRectangle.IntersectsWith(camera.Bounds))
+            For Each e As String In {"OnMouseDown", "OnMouseUp"}
+                GetType(Control).GetMethod(e, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(live, {New MouseEventArgs(MouseButtons.Left, 1, live.Width - 4, live.Height \ 2, 0)})
+            Next
+            Try
+                Assert.True(camera.Visible AndAlso TypeOf camera.TopLevelControl Is ToolStripDropDown)
+                CType(camera, Button).PerformClick()
+                Assert.True(CType(addin.CurrentDevicesInfo(0), CaptureDeviceInfo).ActiveDevice)
+            Finally
+                cameras.ClosePopup()
+            End Try
+        Finally
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub LivePreviewTogglesAndSnapPutsANamedImageInAWindow()
         Dim addin As McAddInCaptureControls = Nothing
         Dim app As McApplication = StartWithCamera(addin)

@@ -1,4 +1,5 @@
-' Stand-in for DevComponents.DotNetBar.ButtonItem: a bar button (a Button), checkable; a click runs its command.
+' Stand-in for DevComponents.DotNetBar.ButtonItem: a bar button (a Button), checkable; a click runs its command, a click
+' on its arrow (or on it, when it expands on click) shows its sub-items in a drop-down.
 Imports System.Drawing
 Imports System.Windows.Forms
 
@@ -34,13 +35,27 @@ Namespace DevComponents.DotNetBar
 
         Protected Overrides Function CreateItemControl() As Control
             Dim b As New Button With {.AutoSize = True, .TextImageRelation = TextImageRelation.ImageBeforeText}
-            AddHandler b.MouseUp, Sub(s, e) If AutoExpandOnClick AndAlso SubItems.Count > 0 Then ShowSubItems()
+            ' Sub-items wait out of sight (not at 0,0 in the button); a button with sub-items has a drop-down arrow at its right edge.
+            AddHandler b.ControlAdded, Sub(s, e)
+                                           e.Control.Location = New Point(-10000, 0)
+                                           b.Padding = New Padding(0, 0, ArrowWidth, 0)
+                                       End Sub
+            AddHandler b.Paint, Sub(s, e) If SubItems.Count > 0 Then e.Graphics.FillPolygon(SystemBrushes.ControlText, {New Point(b.Width - 10, b.Height \ 2 - 1), New Point(b.Width - 4, b.Height \ 2 - 1), New Point(b.Width - 7, b.Height \ 2 + 2)})
+            AddHandler b.MouseDown, Sub(s, e) _arrowPressed = SubItems.Count > 0 AndAlso e.X >= b.Width - ArrowWidth
+            AddHandler b.MouseUp, Sub(s, e)
+                                      If (_arrowPressed OrElse AutoExpandOnClick) AndAlso SubItems.Count > 0 Then ShowSubItems()
+                                      _arrowPressed = False
+                                  End Sub
             Return b
         End Function
 
+        Private Const ArrowWidth As Integer = 12
+        ''' <summary>The mouse went down on the drop-down arrow: its click shows the sub-items and does not run the button.</summary>
+        Private _arrowPressed As Boolean
+
         Private _dropDown As ToolStripDropDown
 
-        ''' <summary>A click of the user on a button that expands: its sub-items show in a drop-down under it (and go back into the button when it closes).</summary>
+        ''' <summary>A click of the user on a button that expands (or on its arrow): its sub-items show in a drop-down under it (and go back into the button when it closes).</summary>
         Private Sub ShowSubItems()
             Popup()
             Dim panel As New FlowLayoutPanel With {.AutoSize = True, .FlowDirection = FlowDirection.TopDown, .WrapContents = False}
@@ -111,6 +126,7 @@ Namespace DevComponents.DotNetBar
         Public Property AutoCheckOnClick As Boolean
 
         Protected Overrides Sub OnClick()
+            If _arrowPressed Then Return
             If AutoCheckOnClick Then Checked = Not Checked
             MyBase.OnClick()
         End Sub
