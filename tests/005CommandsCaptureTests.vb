@@ -192,22 +192,26 @@ Public Class CommandsCaptureTests
         Dim app As McApplication = StartWithSimulation()
         Dim hdr As HDRCapture = CType(app.Commands("Capture.HDRCapture").Instantiate(), HDRCapture)
         hdr.SetExpMethod = HDRCaptureSetExpMethod.LowHighExposure
-        ' The user confirms the low exposure, turns it up to 8x on the live preview and confirms the high one.
-        Dim prompts As Integer = 0
+        ' The user confirms the low exposure, turns it up to 8x in the capture panel the prompt opened and confirms the high one.
+        Dim prompts As New List(Of HDRCaptureBalloon), ticks As Integer = 0
         Dim user As New Windows.Forms.Timer With {.Interval = 100}
         AddHandler user.Tick, Sub()
                                   For Each f As HDRCaptureBalloon In Windows.Forms.Application.OpenForms.OfType(Of HDRCaptureBalloon).Where(Function(b) b.Visible).ToList()
-                                      prompts += 1
-                                      If prompts = 2 Then Attr(mcCaptAttrIDs.mcCaptAttrExposure).PvwValue = 160.0
-                                      CType(f.Controls.Find("btnOk", True)(0), Windows.Forms.Button).PerformClick()
+                                      If Not prompts.Contains(f) Then prompts.Add(f) : ticks = 0
+                                      If prompts.Count = 2 AndAlso ticks = 0 Then CType(app.Panels.Control("Simulation").Controls.Find("nudExpTime", True)(0), QuavoFen.Controls.Common.Vb.McNumericUpDownForm).Value = 160
+                                      ticks += 1
+                                      If prompts.Count = 1 OrElse CDbl(Attr(mcCaptAttrIDs.mcCaptAttrExposure).PvwValue) = 160.0 OrElse ticks > 100 Then CType(f.Controls.Find("btnOk", True)(0), Windows.Forms.Button).PerformClick()
                                   Next
                               End Sub
+        Dim exposures As New List(Of Double)
+        AddHandler Common.GetCaptureManager().SnapComplete, Sub(d) exposures.Add(CDbl(Attr(mcCaptAttrIDs.mcCaptAttrExposure).Value))
         user.Start()
         hdr.Execute()
         user.Stop()
-        Assert.Equal(2, prompts)
+        Assert.Equal(2, prompts.Count)
         ' Capture.ControlPanel opened the camera's panel through part 008's CameraLoadControlPanel.
         Assert.IsAssignableFrom(Of QuavoFen.Addins.Capture.McCapturePanel)(app.Panels.Control("Simulation"))
+        Assert.Equal(New Double() {20.0, 40.0, 80.0}, exposures)
         Assert.StartsWith("HDR Acquire", hdr.Output.Value.DisplayName)
         ' The camera's exposure is put back after the bracket of 20, 40 and 80 ms.
         Assert.Equal(20.0, CDbl(Attr(mcCaptAttrIDs.mcCaptAttrExposure).Value), 3)

@@ -441,7 +441,7 @@ Namespace QuavoFen.IQL.Application
         ''' <summary>The application's capture manager (the host's "CaptureManager" operator), made when first asked for.</summary>
         Public ReadOnly Property CaptureManager As QuavoFen.IQL.Capture.Manager.McCaptureManager
             Get
-                If _captureManager Is Nothing Then _captureManager = New QuavoFen.IQL.Capture.Manager.McCaptureManager()
+                If _captureManager Is Nothing Then _captureManager = New QuavoFen.IQL.Capture.Manager.McCaptureManager(Capture)
                 Return _captureManager
             End Get
         End Property

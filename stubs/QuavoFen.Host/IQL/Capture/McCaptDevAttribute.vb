@@ -45,6 +45,7 @@ Namespace QuavoFen.IQL.Capture
         Public ReadOnly Property Min As Object Implements IMcCaptDevAttribute2.Min
         Public ReadOnly Property Max As Object Implements IMcCaptDevAttribute2.Max
         Public ReadOnly Property [Step] As Object Implements IMcCaptDevAttribute2.Step
+        ''' <summary>Preview and acquisition values locked together: setting either sets both.</summary>
         Public Property Lock As Boolean Implements IMcCaptDevAttribute2.Lock
         ''' <summary>A command or a reading of the device (not a setting): settings files leave it out.</summary>
         Public Property IsCommand As Boolean
@@ -93,7 +94,7 @@ Namespace QuavoFen.IQL.Capture
             End Get
             Set(ByVal v As Object)
                 _value = Clip(v)
-                If Not SupportPvw Then _pvwValue = CopyOf(_value)
+                If Not SupportPvw OrElse Lock Then _pvwValue = CopyOf(_value)
                 _device.OnAttributeChanged(Me, mcCaptDevAttributeProp.mcCaptDevAttributePropValue)
             End Set
         End Property
@@ -105,7 +106,7 @@ Namespace QuavoFen.IQL.Capture
             End Get
             Set(ByVal v As Object)
                 _pvwValue = Clip(v)
-                If Not SupportPvw Then _value = CopyOf(_pvwValue)
+                If Not SupportPvw OrElse Lock Then _value = CopyOf(_pvwValue)
                 _device.OnAttributeChanged(Me, mcCaptDevAttributeProp.mcCaptDevAttributePropPvwValue)
             End Set
         End Property

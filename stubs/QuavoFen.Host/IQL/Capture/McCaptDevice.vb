@@ -98,6 +98,15 @@ Namespace QuavoFen.IQL.Capture
             If app IsNot Nothing Then app.Windows.Add(app.Controllers.CreateDocumentView(img, ""))
         End Sub
 
+        ''' <summary>
+        ''' The camera of twin for another capture manager: one set of attribute values for both, whose
+        ''' changes (and the commands written to them) twin's capture manager hears.
+        ''' </summary>
+        Friend Sub New(ByVal capture As McCapture, ByVal twin As McCaptDevice)
+            Me.New(capture, twin.DevName, twin.Source)
+            _Attributes = twin.Attributes
+        End Sub
+
         ''' <summary>A device that belongs to no capture manager (its values only).</summary>
         Public Sub New()
             Me.New(Nothing, "", 0)

@@ -20,6 +20,14 @@ Namespace QuavoFen.IQL.Capture
             Devices.Add(New McCaptDevice(Me, SimulationDeviceName, 0))
         End Sub
 
+        ''' <summary>Another capture manager of the cameras of twin: the same devices, with their attribute values.</summary>
+        Friend Sub New(ByVal twin As McCapture)
+            Devices = New McCaptDevices()
+            For Each d As McCaptDevice In twin.Devices
+                Devices.Add(New McCaptDevice(Me, d))
+            Next
+        End Sub
+
         Public ReadOnly Property Devices As McCaptDevices Implements IMcCapture.Devices
 
         ''' <summary>

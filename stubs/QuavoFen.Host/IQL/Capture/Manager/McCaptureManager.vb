@@ -10,12 +10,14 @@ Namespace QuavoFen.IQL.Capture.Manager
         Public Event CaptureProgress(ByVal CaptDevice As IMcCaptureManagerDevice2, ByVal Progress As mcCaptureProgress, ByVal TimeValue As Double, ByVal FrameValue As Integer, ByVal Param As Object)
 
         ''' <summary>
-        ''' The manager's own devices: the capture add-in handles every completion of the
-        ''' application's McCapture itself (it ends each snap), so the manager does not share them.
+        ''' The manager's own device objects: the capture add-in handles every completion of the
+        ''' application's McCapture itself (it ends each snap), so the manager does not share them;
+        ''' they are the same cameras, though, with the same attribute values (exposure, ...).
         ''' </summary>
-        Private WithEvents _capture As New McCapture()
+        Private WithEvents _capture As McCapture
 
-        Public Sub New()
+        Public Sub New(ByVal appCapture As McCapture)
+            _capture = New McCapture(appCapture)
             For Each d As McCaptDevice In _capture.Devices
                 CaptureDevices.Add(New McCaptureManagerDevice(Me, d))
             Next
