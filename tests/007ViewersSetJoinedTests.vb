@@ -172,4 +172,14 @@ Public Class ViewersSetJoinedTests
         Assert.Equal(2, experiment.Documents.Length)
         Assert.All(experiment.Documents, Sub(d) Assert.IsType(Of SetDocument)(d))
     End Sub
+
+    <Fact>
+    Public Sub DataProviderAdapterFillsTheSetWindowsViewAsPng()
+        Dim window As McWindow = _window.OpenSet(MakeImages())
+        Dim ds As New System.Data.DataSet()
+        window.Document.DataProvider.DataAdapter.Fill(ds)
+        Using png As New Bitmap(New MemoryStream(CType(ds.Tables("Image").Rows(0)("McSetLocationViewBase"), Byte())))
+            Assert.Equal(Color.FromArgb(110, 110, 110), png.GetPixel(png.Width \ 2, png.Height \ 2))
+        End Using
+    End Sub
 End Class

@@ -385,8 +385,8 @@ Public Class DataAdapter : Inherits Dictionary(Of String, Object) : Implements S
         Dim returnValue As Integer = 0
         Dim mc = McApplication.ThisApplication
         Dim d = mc.ActiveDocument
-        ' Only image documents produce output; anything else leaves the dataset untouched.
-        If d Is Nothing OrElse Not TypeOf d Is McImageDocument Then
+        ' Only image and image set documents produce output; anything else leaves the dataset untouched.
+        If d Is Nothing OrElse Not (TypeOf d Is McImageDocument OrElse TypeOf d.Data Is Sets.McImageSet) Then
             Return 0
         End If
         Dim ignorelist = My.Settings.DataAdapterViewClassIgnore
