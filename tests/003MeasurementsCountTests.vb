@@ -343,4 +343,52 @@ Public Class MeasurementsCountTests
             dlg.Filter = New LoadClassificationCommand().Filter
         End Using
     End Sub
+
+    ' Job 17: a class is taught in the learning form: its row's pick button hides the form while the host's prompt waits for
+    ' the user, who clicks a counted object on the image and ends with OK; the form comes back and the class holds that object.
+    <Fact>
+    Public Sub LearningFormTeachesAClassByAClickOnAnObject()
+        Dim im As McImage = OpenImage()
+        _app.Commands("Measure.Measurements.SegmentBright").Execute()
+        _app.Commands("Measure.Measurements.Count").Execute()
+        _app.Commands("Measure.Measurements.CountSize").Execute()
+        Dim panel As CountSizeDlg = CType(_app.MainForm, QuavoFen.Start.MainWindow).SideDock.Controls.OfType(Of CountSizeDlg)().Single()
+        Dim view As QuavoFen.IQL.Display.AxViewer.AxMcView = CType(_app.Windows(im).ImageView, QuavoFen.IQL.Display.AxViewer.AxMcView)
+        Dim steps As New List(Of String)
+        Dim timer As New Timer With {.Interval = 200}
+        AddHandler timer.Tick, Sub()
+                                   Dim f As LearningClassifyForm = Application.OpenForms.OfType(Of LearningClassifyForm)().FirstOrDefault()
+                                   Dim prompt As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Name = "InteractivePrompt" AndAlso x.Visible)
+                                   If prompt IsNot Nothing AndAlso steps.Count = 1 Then
+                                       steps.Add(prompt.Text)
+                                       Dim z As Object = Nothing
+                                       view.MapImageToZoomed({60, 50}, z, True, 0)
+                                       For Each e As String In {"OnMouseDown", "OnMouseUp"}
+                                           GetType(Control).GetMethod(e, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(view, {New MouseEventArgs(MouseButtons.Left, 1, z(0), z(1), 0)})
+                                       Next
+                                       CType(prompt.Controls("OK"), Button).PerformClick()
+                                   ElseIf f IsNot Nothing AndAlso f.Visible AndAlso steps.Count = 0 Then
+                                       steps.Add("form")
+                                       ItemOf(f, "ButtonItemAddClass").PerformClick()
+                                       Dim grid As Janus.Windows.GridEX.GridEX = CType(f.Controls.Find("GridEXClasses", True)(0), Janus.Windows.GridEX.GridEX)
+                                       grid.Row = 0
+                                       GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {New DataGridViewCellEventArgs(grid.Columns("cPickSelected").Index, 0)})
+                                   ElseIf (f IsNot Nothing AndAlso f.Visible AndAlso steps.Count = 2) OrElse steps.Count > 100 Then
+                                       timer.Stop()
+                                       steps.Add("form again")
+                                       If f IsNot Nothing Then f.DialogResult = DialogResult.Cancel
+                                       If prompt IsNot Nothing Then prompt.Close()
+                                   End If
+                               End Sub
+        timer.Start()
+        ItemOf(panel, "ButtonItemLearningClassification").PerformClick()
+        timer.Dispose()
+        Assert.True(_app.Errors.Count = 0, String.Join(";", _app.Errors))
+        Assert.Equal({"form", "Select objects", "form again"}, steps)
+        Dim md As McMMData = DataOf(im)
+        Dim picked As McMMSubFeature = md.SubFeature(md.LearningClassification.Classes(0).ObjectIndices.Single())
+        Dim l, t, r, b As Single
+        picked.GetFeatures().GetFeatureBoundingBox(picked.FeatureIndex, l, t, r, b)
+        Assert.Equal(50.0F, l)
+    End Sub
 End Class

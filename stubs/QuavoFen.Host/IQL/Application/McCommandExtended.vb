@@ -72,6 +72,31 @@ Namespace QuavoFen.IQL.Application
         ''' <summary>Runs the command with the inputs set (the scripting entry).</summary>
         Public Overridable Overloads Sub Run()
             Execute()
+            If IsInteractive AndAlso FilterInput Then WaitForUser()
+        End Sub
+
+        ''' <summary>A command that takes the user's picks on the image (FilterInput) waits, as the host's does, with its Text
+        ''' and Prompt in a small window that leaves the image usable, until the user's OK there; closing that window (Cancel, or
+        ''' the program's end) before OK throws.</summary>
+        Private Sub WaitForUser()
+            Dim f As New System.Windows.Forms.Form With {.Text = Text, .Name = "InteractivePrompt", .Width = 360, .Height = 130, .TopMost = True, .ShowInTaskbar = False}
+            Dim ok As New System.Windows.Forms.Button With {.Name = "OK", .Text = "OK", .Dock = System.Windows.Forms.DockStyle.Right}
+            Dim cancel As New System.Windows.Forms.Button With {.Name = "Cancel", .Text = "Cancel", .Dock = System.Windows.Forms.DockStyle.Right}
+            f.Controls.Add(New System.Windows.Forms.Label With {.Text = Prompt, .Dock = System.Windows.Forms.DockStyle.Fill})
+            f.Controls.Add(cancel)
+            f.Controls.Add(ok)
+            AddHandler ok.Click, Sub() IsInteracting = False
+            AddHandler cancel.Click, Sub() f.Close()
+            IsInteracting = True
+            f.Show(McApplication.ThisApplication.MainForm)
+            While IsInteracting AndAlso f.Visible
+                System.Windows.Forms.Application.DoEvents()
+                System.Threading.Thread.Sleep(10)
+            End While
+            Dim cancelled As Boolean = IsInteracting
+            IsInteracting = False
+            f.Dispose()
+            If cancelled Then Throw New OperationCanceledException(Prompt)
         End Sub
 
         ''' <summary>Called by the Run overloads before they set the inputs.</summary>

@@ -72,7 +72,9 @@ Namespace QuavoFen.IQL.Display.Overlays
         mcGraphObjStyleHandleMinX = 1073741831
         mcGraphObjStyleHandleMinY = 1073741832
         mcGraphObjStyleHandleRotate = 1073741833
-        mcGraphObjStyleHandlesVisible = 1073741834
+        ' Part 003 clears these three on counted objects and sets Unpickable back to make an object pickable:
+        ' they name the handles, reshape and select bits (as numbers they held the visible and select bits too).
+        mcGraphObjStyleHandlesVisible = 128
         mcGraphObjStyleLabel = 1073741835
         mcGraphObjStyleLabelAsSelect = 1073741836
         mcGraphObjStyleLabelText = 1073741837
@@ -80,10 +82,10 @@ Namespace QuavoFen.IQL.Display.Overlays
         mcGraphObjStyleMoveY = 1073741843
         mcGraphObjStyleNull = 1073741845
         mcGraphObjStylePen = 1073741846
-        mcGraphObjStyleReshapable = 1073741847
+        mcGraphObjStyleReshapable = &H400000000L
         mcGraphObjStyleSizeable = 1073741851
         mcGraphObjStyleUnlocked = 1073741854
-        mcGraphObjStyleUnpickable = 1073741855
+        mcGraphObjStyleUnpickable = 8
         mcgosBorderStyle = 1073741865
         mcGraphObjStyleHidden = &H80000
     End Enum
