@@ -356,10 +356,15 @@ Public Class MeasurementsCountTests
         Dim view As QuavoFen.IQL.Display.AxViewer.AxMcView = CType(_app.Windows(im).ImageView, QuavoFen.IQL.Display.AxViewer.AxMcView)
         Dim steps As New List(Of String)
         Dim timer As New Timer With {.Interval = 200}
+        Dim ticks As Integer = 0
         AddHandler timer.Tick, Sub()
+                                   ticks += 1
                                    Dim f As LearningClassifyForm = Application.OpenForms.OfType(Of LearningClassifyForm)().FirstOrDefault()
                                    Dim prompt As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Name = "InteractivePrompt" AndAlso x.Visible)
-                                   If prompt IsNot Nothing AndAlso steps.Count = 1 Then
+                                   If ticks > 300 Then
+                                       If prompt IsNot Nothing Then prompt.Close()
+                                       If f IsNot Nothing AndAlso f.Visible Then f.DialogResult = DialogResult.Cancel
+                                   ElseIf prompt IsNot Nothing AndAlso steps.Count = 1 Then
                                        steps.Add(prompt.Text)
                                        Dim z As Object = Nothing
                                        view.MapImageToZoomed({60, 50}, z, True, 0)
@@ -373,11 +378,9 @@ Public Class MeasurementsCountTests
                                        Dim grid As Janus.Windows.GridEX.GridEX = CType(f.Controls.Find("GridEXClasses", True)(0), Janus.Windows.GridEX.GridEX)
                                        grid.Row = 0
                                        GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {New DataGridViewCellEventArgs(grid.Columns("cPickSelected").Index, 0)})
-                                   ElseIf (f IsNot Nothing AndAlso f.Visible AndAlso steps.Count = 2) OrElse steps.Count > 100 Then
-                                       timer.Stop()
+                                   ElseIf f IsNot Nothing AndAlso f.Visible AndAlso steps.Count = 2 Then
                                        steps.Add("form again")
-                                       If f IsNot Nothing Then f.DialogResult = DialogResult.Cancel
-                                       If prompt IsNot Nothing Then prompt.Close()
+                                       f.DialogResult = DialogResult.Cancel
                                    End If
                                End Sub
         timer.Start()
