@@ -756,6 +756,13 @@ Namespace QuavoFen.IQL.Engine
 
         ''' <summary>The graphic overlays made on the image: the views that show the image show them too.</summary>
         Public ReadOnly Property GraphOverlays As New List(Of QuavoFen.IQL.Display.Overlays.McGraphOverlay)
+
+        ''' <summary>Told when an overlay made on the image changes, so that the views showing the image redraw it.</summary>
+        Friend Event OverlayChanged(ByVal Image As McImage)
+
+        Friend Sub OnOverlayChanged()
+            RaiseEvent OverlayChanged(Me)
+        End Sub
     End Class
 
 End Namespace

@@ -299,8 +299,9 @@ Namespace QuavoFen.IQL.Display.Overlays
             RaiseEvent ObjectAboutToBeDeleted(Me, o)
         End Sub
 
-        ''' <summary>Redraws the views.</summary>
+        ''' <summary>Redraws the views, and those of the image it is made on.</summary>
         Friend Sub Changed()
+            _Image?.OnOverlayChanged()
             For Each v As Object In Views
                 TryCast(v, System.Windows.Forms.Control)?.Invalidate()
             Next

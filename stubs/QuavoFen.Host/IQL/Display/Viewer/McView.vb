@@ -39,6 +39,10 @@ Namespace QuavoFen.IQL.Display.Viewer
             If Not InvokeRequired Then Invalidate()
         End Sub
 
+        Private Sub _image_OverlayChanged(ByVal image As McImage) Handles _image.OverlayChanged
+            If Not InvokeRequired Then Invalidate()
+        End Sub
+
         ''' <summary>The frame shown; set to -1, it shows the image's active frame (and reads as that frame).</summary>
         Public Property FrameToDisplay As Integer
             Get
