@@ -190,6 +190,27 @@ Public Class ViewersImageJoinedTests
         End Try
     End Sub
 
+    ''' <summary>Job 10: the program exits without an error: at exit the finalizer of a toolbar still open leaves the form and its view alone (closing it there, with the display gone, ended the process with ObjectDisposedException).</summary>
+    <Fact>
+    Public Sub OnScreenToolbarFinalizerLeavesTheFormAlone()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Dim toolbar As Interop.McSettings = app.Settings("Application", "McSeqView")
+        Dim before As Object = toolbar.Get("SequenceToolbarType", mcseqToolbarType.mcSeqToolbarCustom)
+        Try
+            toolbar.Set("SequenceToolbarType", mcseqToolbarType.mcSeqToolbarCustom)
+            app.MainForm.Show()
+            Dim view As McSeqView = Assert.IsType(Of McSeqView)(Show(app, Sequence(3), "McSeqView").DocumentView)
+            GetType(Control).GetMethod("OnMouseMove", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(view.ViewControl, {New MouseEventArgs(MouseButtons.None, 0, 2, 2, 0)})
+            Dim form As Form = view.OnScreenToolbar
+            GetType(Object).GetMethod("Finalize", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, Nothing)
+            Assert.Same(form, view.OnScreenToolbar)
+        Finally
+            toolbar.Set("SequenceToolbarType", before)
+            app.MainForm.Close()
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
     ''' <summary>Job 12: the image document's data provider gives the part's data adapter, which renders the active image's sequence view to PNG in the ActiveFrame table.</summary>
     <Fact>
     Public Sub DataAdapterRendersTheViewsOfTheActiveImage()
