@@ -37,6 +37,17 @@ Public Class MeasurementsCountTests
         Next
     End Sub
 
+    ' Job 10: with the Count/Size panel open, a Count run from the ribbon enables the panel's classification buttons.
+    <Fact>
+    Public Sub CountEnablesThePanelsClassification()
+        OpenImage()
+        _app.Commands("Measure.Measurements.CountSize").Execute()
+        Dim panel As CountSizeDlg = CType(_app.MainForm, QuavoFen.Start.MainWindow).SideDock.Controls.OfType(Of CountSizeDlg)().Single()
+        _app.Commands("Measure.Measurements.SegmentBright").Execute()
+        _app.Commands("Measure.Measurements.Count").Execute()
+        Assert.True(ItemOf(panel, "ButtonItemLearningClassification").Enabled)
+    End Sub
+
     ' Job 12: the Options gadget opens the appearance options panel.
     <Fact>
     Public Sub OptionsGadgetOpens()

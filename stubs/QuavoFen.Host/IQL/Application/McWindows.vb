@@ -159,7 +159,7 @@ Namespace QuavoFen.IQL.Application
             Return True
         End Function
 
-        ''' <summary>Opens a window on the document with the named view (or the best the controllers give) and activates it.</summary>
+        ''' <summary>Opens a window on the document with the named view (or the best the controllers give) and activates it; its image is then visible.</summary>
         Public Function Add(ByVal document As IMcDocument, Optional ByVal view As String = "", Optional ByVal activate As Boolean = True, Optional ByVal location As mcTabLocation = mcTabLocation.mcDefault) As McWindow
             Dim v As IMcDocumentView = Nothing
             For Each c As IMcDocumentController In _app.AddIns.Connected.Select(Function(a) TryCast(a.Object, IMcDocumentController)).Where(Function(x) x IsNot Nothing).OrderByDescending(Function(x) x.Priority)
@@ -168,6 +168,7 @@ Namespace QuavoFen.IQL.Application
             Next
             If v Is Nothing Then v = _app.Controllers.CreateDocumentView(document.Data, view)
             Dim w As McWindow = Add(v, document)
+            If w.Image IsNot Nothing Then w.Image.Visible = True
             AddHandler w.FormClosed, Sub() Closed(w)
             Return w
         End Function
