@@ -43,7 +43,6 @@ Public Class MeasurementsCountTests
         OpenImage()
         _app.Commands("Measure.Measurements.CountSize").Execute()
         Dim panel As CountSizeDlg = CType(_app.MainForm, QuavoFen.Start.MainWindow).SideDock.Controls.OfType(Of CountSizeDlg)().Single()
-        _app.Commands("Measure.Measurements.SegmentBright").Execute()
         _app.Commands("Measure.Measurements.Count").Execute()
         Assert.True(ItemOf(panel, "ButtonItemLearningClassification").Enabled)
     End Sub
