@@ -10,7 +10,7 @@ Public Class MainWindow
 
     Private ReadOnly _app As McApplication
     Public ReadOnly Tabs As New TabControl With {.Dock = DockStyle.Top, .Height = 180}
-    Public ReadOnly SideDock As New Panel With {.Dock = DockStyle.Right, .Width = 440, .Visible = False}
+    Public ReadOnly SideDock As New Panel With {.Dock = DockStyle.Right, .Width = 480, .Visible = False}
 
     Public Sub New(ByVal app As McApplication)
         _app = app
