@@ -167,7 +167,7 @@ Public Class ViewersImageJoinedTests
         End Try
     End Sub
 
-    ''' <summary>Job 9: the mouse over a sequence shows the on-screen toolbar, whose play button runs ImagePlayCommand on the view: it plays, and pauses on the next click.</summary>
+    ''' <summary>Job 9: the mouse over a sequence shows the on-screen toolbar (its buttons in a row), whose play button runs ImagePlayCommand on the view: it plays, and pauses on the next click.</summary>
     <Fact>
     Public Sub OnScreenPlayButtonRunsThePlayCommand()
         Dim app As McApplication = QuavoFen.Start.Program.Start()
@@ -179,6 +179,10 @@ Public Class ViewersImageJoinedTests
             Dim onMouseMove As Reflection.MethodInfo = GetType(Control).GetMethod("OnMouseMove", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
             onMouseMove.Invoke(view.ViewControl, {New MouseEventArgs(MouseButtons.None, 0, 2, 2, 0)})
             Dim play As Control = view.OnScreenToolbar.Controls.Find("ButtonPlayFwd", True).Single()
+            Dim stepFwd As Control = view.OnScreenToolbar.Controls.Find("ButtonStepFwd", True).Single()
+            Assert.True(view.OnScreenToolbar.ClientRectangle.Contains(play.Bounds) AndAlso play.Top = stepFwd.Top, "the play and step buttons lie in a row on the toolbar")
+            ' The mouse over the frame slider shows that frame's tooltip (it threw, and the main window went).
+            onMouseMove.Invoke(view.OnScreenToolbar.Controls.Find("HScrollBarFrames", True).Single(), {New MouseEventArgs(MouseButtons.None, 0, 5, 5, 0)})
             Dim onClick As Reflection.MethodInfo = GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
             onClick.Invoke(play, {EventArgs.Empty})
             Assert.True(QuavoFen.Viewers.Image.Globals.IsViewPlaying(view.ViewControl, True))

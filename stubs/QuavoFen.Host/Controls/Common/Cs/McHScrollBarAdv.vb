@@ -38,14 +38,14 @@ Namespace QuavoFen.Controls.Common.Cs
             SelectFrames(ranges.ToArray())
         End Sub
 
-        ''' <summary>The mouse moved over a position of the bar (e.NewValue): the toolbars show that frame's tooltip.</summary>
+        ''' <summary>The mouse moved over a position of the bar (e.NewValue; e.OldValue 0, not a step arrow's -1 or 1): the toolbars show that frame's tooltip.</summary>
         Public Event MouseMoveOverIndex(ByVal sender As Object, ByVal e As ScrollEventArgs)
 
         Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
             MyBase.OnMouseMove(e)
             If Width <= 0 Then Return
             Dim pos As Integer = Minimum + CInt(Math.Round((Maximum - Minimum) * Math.Max(0, e.X) / Math.Max(1, Width - 1)))
-            RaiseEvent MouseMoveOverIndex(Me, New ScrollEventArgs(ScrollEventType.ThumbTrack, Math.Min(Maximum, pos)))
+            RaiseEvent MouseMoveOverIndex(Me, New ScrollEventArgs(ScrollEventType.ThumbTrack, 0, Math.Min(Maximum, pos)))
         End Sub
     End Class
 End Namespace
