@@ -252,6 +252,7 @@ Public Class CommandsCaptureTests
         region.Execute()
         Assert.Equal(New Integer() {100, 50, 299, 149}, CType(Attr(mcCaptAttrIDs.mcCaptAttrFrameRegion).Value, Integer()))
         region.PreFilterMessage(escape)
+        app.MainForm.Close()
         Finish(app)
     End Sub
 

@@ -120,6 +120,7 @@ Public Class CaptureTests
                 cameras.ClosePopup()
             End Try
         Finally
+            app.MainForm.Close()
             QuavoFen.Start.Program.Shutdown(app)
         End Try
     End Sub
@@ -315,6 +316,7 @@ Public Class CaptureTests
             Assert.Contains(Now.ToString("y"), texts(LastWindowImage(app)))
         Finally
             If addin.CaptOption("DateTimeStamp") Then app.Commands("CameraDateTimeStamp").Execute()
+            app.MainForm.Close()
             QuavoFen.Start.Program.Shutdown(app)
         End Try
     End Sub
@@ -335,6 +337,7 @@ Public Class CaptureTests
             Assert.False(Find(Of Label)(panel, "lxMessage").Visible)
             Assert.True(Find(Of Control)(panel, "btnLive").Visible)
         Finally
+            app.MainForm.Close()
             QuavoFen.Start.Program.Shutdown(app)
         End Try
     End Sub
@@ -542,6 +545,7 @@ Public Class CaptureTests
             Assert.False(addin.GetDevice(-1).IsPreviewOn)
             Assert.False(app.Commands("CameraPreview").Checked)
         Finally
+            app.MainForm.Close()
             QuavoFen.Start.Program.Shutdown(app)
         End Try
     End Sub
