@@ -43,6 +43,7 @@ Namespace DevComponents.DotNetBar
             If AutoCheckOnClick Then Checked = Not Checked
             MyBase.OnClick(e)
             If Command IsNot Nothing Then Command.Execute(Nothing)
+            If AutoExpandOnClick AndAlso SubItems.Count > 0 Then ShowPopup()
         End Sub
 
         Public Property ThemeAware As Boolean
@@ -50,6 +51,7 @@ Namespace DevComponents.DotNetBar
         ''' <summary>Shows the button's sub-items (their controls) in a drop-down at a screen point.</summary>
         Public Sub Popup(ByVal screenPoint As System.Drawing.Point)
             Dim menu As New System.Windows.Forms.ToolStripDropDown()
+            AddHandler menu.Closed, Sub() ClosePopup()
             For Each i As BaseItem In SubItems
                 AddPopupItem(menu, i)
             Next
