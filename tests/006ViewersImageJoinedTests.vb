@@ -167,7 +167,7 @@ Public Class ViewersImageJoinedTests
         End Try
     End Sub
 
-    ''' <summary>Job 9: the mouse over a sequence shows the on-screen toolbar (its buttons in a row), whose play button runs ImagePlayCommand on the view: it plays, and pauses on the next click.</summary>
+    ''' <summary>Job 9: the mouse over a sequence shows the on-screen toolbar (its buttons in a row), whose play button runs ImagePlayCommand on the view: it plays, and pauses on the next click; its Options button drops down the sequence options until a click elsewhere.</summary>
     <Fact>
     Public Sub OnScreenPlayButtonRunsThePlayCommand()
         Dim app As McApplication = QuavoFen.Start.Program.Start()
@@ -188,6 +188,15 @@ Public Class ViewersImageJoinedTests
             Assert.True(QuavoFen.Viewers.Image.Globals.IsViewPlaying(view.ViewControl, True))
             onClick.Invoke(play, {EventArgs.Empty})
             Assert.False(QuavoFen.Viewers.Image.Globals.IsViewPlaying(view.ViewControl, True))
+            ' Options drops down the options, tied to the view (its end box shows frame 3); a click elsewhere closes them (PopupClose) and the toolbar follows the mouse again.
+            Dim onScreen As McOnScreenSeqToolbar = CType(view.OnScreenToolbar, McOnScreenSeqToolbar)
+            onClick.Invoke(view.OnScreenToolbar.Controls.Find("ButtonOptions", True).Single(), {EventArgs.Empty})
+            Dim options As SeqOptions = CType(GetType(McOnScreenSeqToolbar).GetProperty("rbSeqOptions", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(onScreen), SeqOptions)
+            Dim dropDown As ToolStripDropDown = Assert.IsAssignableFrom(Of ToolStripDropDown)(options.Parent)
+            Assert.True(options.Visible AndAlso Not onScreen.CheckMousePosition)
+            Assert.Equal(3.0, CType(options.Controls.Find("tbSeqEnd", True).Single(), QuavoFen.Controls.Common.Vb.McNumericUpDownForm).Value)
+            dropDown.Close(ToolStripDropDownCloseReason.AppClicked)
+            Assert.True(Not options.Visible AndAlso onScreen.CheckMousePosition)
         Finally
             toolbar.Set("SequenceToolbarType", before)
             QuavoFen.Start.Program.Shutdown(app)
