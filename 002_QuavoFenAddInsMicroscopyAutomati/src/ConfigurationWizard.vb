@@ -291,6 +291,8 @@ Partial Public Class ConfigurationWizard
 	''' </summary>
 	''' ----------------------------------------------------------------------------
 	Private Sub btnBack_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnBack.Click
+	Dim lStep As Integer = 1
+
 		If m_bInCalibrations Then
 			Dim lCalIndex As Integer = tabsCalibrations.SelectedTabIndex - 1
 			If lCalIndex >= 0 Then
@@ -308,7 +310,12 @@ Partial Public Class ConfigurationWizard
 			End If
 			m_bInCalibrations = False
 		End If
-		tabsWizard.SelectedTabIndex = tabsWizard.SelectedTabIndex - 1
+		' Without microscopy, hardware and options are hidden, so lenses jumps back three pages to
+		' cameras.
+		If Not m_bSupportsMicroscopy And tabsWizard.SelectedTabIndex = 4 Then
+			lStep = 3
+		End If
+		tabsWizard.SelectedTabIndex = tabsWizard.SelectedTabIndex - lStep
 	End Sub
 
 	''' ----------------------------------------------------------------------------
