@@ -271,6 +271,25 @@ Public Class MicroscopyAutomationTests
         End Try
     End Sub
 
+    ''' <summary>Job 7: without the Microscopy tier, Back from the lenses page skips the hidden hardware pages back to the cameras page.</summary>
+    <Fact>
+    Public Sub BackFromTheLensesSkipsTheHardwarePages()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Try
+            app.Settings("QuavoFen.Addins.Capture", "Global").Set("EnableSimulation", True)
+            RunWizard(app, Sub(w)
+                               NextPage(w)
+                               NextPage(w)
+                               Assert.Equal(4, Tabs(w).SelectedTabIndex)
+                               ClickButton(w, "btnBack")
+                               Assert.Equal(1, Tabs(w).SelectedTabIndex)
+                               Assert.Equal("Cameras", Title(w))
+                           End Sub)
+        Finally
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
     ''' <summary>Job 8: the method page offers micrometer, predictive and reference object; stage movement needs the Microscopy tier and stays hidden.</summary>
     <Fact>
     Public Sub MethodPageHidesStageMovementWithoutMicroscopy()
