@@ -6,14 +6,15 @@ Partial Public Class McSeqView
 
     ''' <summary>
     ''' Puts an image into the viewer (Nothing empties it), at the cross position's frame for a
-    ''' projection pane and at the image's active frame otherwise.
+    ''' slicer pane (the slicer moves a pane's frame through SetMarkerPosition) and at the image's
+    ''' active frame otherwise.
     ''' </summary>
     Private Sub SetViewerImage(ByVal image As McImage)
         If image Is Nothing Then
             AxMcView.SetImageToDisplay(Nothing)
             Return
         End If
-        If m_SeqViewerType = SeqViewerType.Right OrElse m_SeqViewerType = SeqViewerType.Bottom Then
+        If m_SeqViewerType <> SeqViewerType.SingleView Then
             AxMcView.SetImageToDisplay(image, Math.Max(0, Math.Min(image.FrameCount - 1, m_CrossPosition.z)))
         Else
             AxMcView.SetImageToDisplay(image)
