@@ -133,6 +133,24 @@ Public Class ViewersImageJoinedTests
         End Try
     End Sub
 
+    ''' <summary>The slicer's Z box moves the centre pane to that slice (not the image's active frame), and Create image copies it.</summary>
+    <Fact>
+    Public Sub SlicerZBoxShowsThatSliceInTheCentrePane()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Dim images As Interop.McSettings = app.Settings("Application", "Images")
+        Try
+            images.Set("DefaultViewType", 2)
+            Dim view As McSlicerView = Assert.IsType(Of McSlicerView)(Show(app, Sequence(3)).DocumentView)
+            Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            CType(GetType(McSlicerView).GetProperty("McNumericZ", flags).GetValue(view), QuavoFen.Controls.Common.Vb.McNumericUpDownForm).Value = 3
+            CType(GetType(McSlicerView).GetProperty("ButtonCreateImage", flags).GetValue(view), DevComponents.DotNetBar.ButtonItem).PerformClick()
+            Assert.Equal(Color.FromArgb(80, 80, 80).ToArgb(), CType(app.Windows.ActiveWindow.Document.Data, McImage).Bitmaps(0).GetPixel(4, 3).ToArgb())
+        Finally
+            images.Set("DefaultViewType", 0)
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
     ''' <summary>Job 11: the status bar shows the opened image's size and the value of the pixel under the mouse.</summary>
     <Fact>
     Public Sub StatusBarReadsTheSizeAndThePixelUnderTheMouse()
