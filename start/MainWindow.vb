@@ -87,13 +87,13 @@ Public Class MainWindow
                             AddHandler b.Click, Sub()
                                                     Dim cmd As McCommand = _app.Commands(name)
                                                     If toggle IsNot Nothing Then CallByName(cmd, toggle, CallType.Let, Not CBool(CallByName(cmd, toggle, CallType.Get)))
-                                                    ' As a user's click: the command's own Interactive parameter is on for the run, and what the run leaves in its parameters (a file name chosen) is not kept for the next click.
+                                                    ' As a user's click: the command's own Interactive parameter is on for the run, and what the run leaves in its parameters (a file name chosen) is not kept for the next click; a parameter the run left alone is not set (an unset one reads the device).
                                                     Dim kept As List(Of Reflection.PropertyInfo) = cmd.GetType().GetProperties().Where(Function(p) p.CanWrite AndAlso p.IsDefined(GetType(CommandParameterAttribute), True)).ToList()
                                                     Dim values As List(Of Object) = kept.Select(Function(p) p.GetValue(cmd)).ToList()
                                                     If kept.Any(Function(p) p.Name = "Interactive") Then CallByName(cmd, "Interactive", CallType.Let, True)
                                                     cmd.Execute(If(parameter Is Nothing, Nothing, New DevComponents.DotNetBar.ButtonItem(name) With {.CommandParameter = parameter}))
                                                     For k As Integer = 0 To kept.Count - 1
-                                                        kept(k).SetValue(cmd, values(k))
+                                                        If Not Object.Equals(kept(k).GetValue(cmd), values(k)) Then kept(k).SetValue(cmd, values(k))
                                                     Next
                                                 End Sub
                             items.Controls.Add(b)

@@ -161,6 +161,35 @@ Public Class CommandsCaptureTests
         Finish(app)
     End Sub
 
+    ' A ribbon click leaves the command's settings unset: each Snap and Record takes the camera's exposure and frame count of that moment.
+    <Fact>
+    Public Sub RibbonSnapAndRecordTakeTheCamerasSettingsAtEveryClick()
+        Dim app As McApplication = StartWithSimulation()
+        Dim click As Func(Of String, CaptureCommand) = Function(name)
+                                                            GetType(Windows.Forms.Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(app.MainForm.Controls.Find(name, True).Single(), {EventArgs.Empty})
+                                                            Dim cmd As CaptureCommand = CType(app.Commands(name), CaptureCommand)
+                                                            WaitFor(Function() cmd.Status = McCommand.TaskStatus.Completed)
+                                                            Return cmd
+                                                        End Function
+        Dim means As New List(Of Double)
+        For Each exposure As Double In {8.0, 16.0}
+            Attr(mcCaptAttrIDs.mcCaptAttrExposure).Value = exposure
+            means.Add(MeanLevel(click("Capture.Acquire").Output.Value))
+        Next
+        Assert.Equal(2.0, means(1) / means(0), 1)
+        ' A script sets the frame count (Capture.Settings) before each movie: fast, slow, then streamed to disk.
+        Device().FilePath = IO.Path.Combine(IO.Path.GetTempPath(), "p005-" & Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
+        For Each movie As Integer() In {New Integer() {5, 1, 0}, New Integer() {3, 0, 0}, New Integer() {4, 1, 1}}
+            Dim settings As Settings = CType(app.Commands("Capture.Settings").Instantiate(), Settings)
+            settings.FastMovieFrames = movie(0)
+            settings.Execute()
+            Device().FastMovieCapture = movie(1) = 1
+            Device().StreamToDisk = movie(2) = 1
+            Assert.Equal(movie(0), click("Capture.Record").Output.Value.FrameCount)
+        Next
+        Finish(app)
+    End Sub
+
     <Fact>
     Public Sub CancelStopsARunningSnap()
         Dim app As McApplication = StartWithSimulation()
