@@ -240,7 +240,7 @@ Public Class ViewersImageJoinedTests
         End Try
     End Sub
 
-    ''' <summary>Job 10: the docked sequence toolbar under the sequence view lays its go-to-end button inside its panel; a click there shows the last frame.</summary>
+    ''' <summary>Job 10: the docked sequence toolbar under the sequence view lays its go-to-end button inside its panel; a click there shows the last frame, and the step buttons step one frame back and forth from it.</summary>
     <Fact>
     Public Sub DockedToolbarGoesToTheLastFrame()
         Dim app As McApplication = QuavoFen.Start.Program.Start()
@@ -256,6 +256,10 @@ Public Class ViewersImageJoinedTests
             Dim button As Button = CType(view.Controls.Find("ButtonGoToEnd", True).Single(), Button)
             Assert.True(panel.RectangleToScreen(panel.ClientRectangle).Contains(button.RectangleToScreen(button.ClientRectangle)), button.Bounds.ToString())
             button.PerformClick()
+            Assert.Equal(2L, view.ActiveFrameIndex)
+            CType(view.Controls.Find("ButtonStepBack", True).Single(), Button).PerformClick()
+            Assert.Equal(1L, view.ActiveFrameIndex)
+            CType(view.Controls.Find("ButtonStepFwd", True).Single(), Button).PerformClick()
             Assert.Equal(2L, view.ActiveFrameIndex)
         Finally
             toolbar.Set("SequenceToolbarType", before)

@@ -66,10 +66,10 @@ Namespace QuavoFen.IQL.Display.AxViewer
             OnPropertyChanged(id)
         End Sub
 
-        ''' <summary>Tells of a change both as the viewer object (McView) and as the control.</summary>
+        ''' <summary>Tells of a change as the control (first: its view's frame follows there), then as the viewer object (McView).</summary>
         Protected Overrides Sub OnPropertyChanged(ByVal id As mcViewPropertyDispID)
-            MyBase.OnPropertyChanged(id)
             RaiseEvent PropertyChanged(Me, New _IMcViewEvents_PropertyChangedEvent With {.lPropertyDispID = id})
+            MyBase.OnPropertyChanged(id)
         End Sub
 
         ''' <summary>A point of the control in image coordinates.</summary>

@@ -10,7 +10,7 @@ Namespace QuavoFen.IQL.Display.Viewer
         McView_ZOOMMAGNIFICATION = 7
         VIEW_PROP_SEQUENCE_ACTIVE_FRAME_TIME = 8
         VIEW_PROP_SEQUENCE_FRAME_RANGE = 9
-        mcViewPropertyDispIDFrameToDisplay = 10
+        mcViewPropertyDispIDFrameToDisplay = 2
         mcViewPropertyDispIDSequenceFrameTo = 11
         mcViewPropertyImage = 1
         mcViewPropertyMagnification = 3
