@@ -268,7 +268,7 @@ Public Class ViewersImageJoinedTests
         End Try
     End Sub
 
-    ''' <summary>Job 10: with the advanced toolbar chosen, the sequence view shows the registered "AdvSeqToolbar" dialog with its toolbar page.</summary>
+    ''' <summary>Job 10: with the advanced toolbar chosen, the sequence view shows the registered "AdvSeqToolbar" dialog with its toolbar page: its buttons lie in a row inside their panels and move the frame, its label follows, and its time line has a bar per frame.</summary>
     <Fact>
     Public Sub AdvancedToolbarOpensItsDialog()
         Dim app As McApplication = QuavoFen.Start.Program.Start()
@@ -280,7 +280,22 @@ Public Class ViewersImageJoinedTests
             view.ToolbarType = mcseqToolbarType.mcSeqToolbarAdvanced
             dialog = Assert.IsType(Of McCommandDialog)(app.Dialogs("AdvSeqToolbar"))
             Assert.True(dialog.Visible)
-            Assert.IsType(Of SeqToolbarDialog)(dialog.Pages(0).Control)
+            Dim page As SeqToolbarDialog = Assert.IsType(Of SeqToolbarDialog)(dialog.Pages(0).Control)
+            Dim stepFwd As Button = CType(page.Controls.Find("ButtonStepFwd", True).Single(), Button)
+            Dim toEnd As Button = CType(page.Controls.Find("ButtonGoToEnd", True).Single(), Button)
+            Dim c As Control = toEnd
+            Do While c IsNot page
+                Assert.True(c.Parent.ClientRectangle.Contains(c.Bounds), c.Name & " " & c.Bounds.ToString())
+                c = c.Parent
+            Loop
+            Assert.Equal(stepFwd.Top, toEnd.Top)
+            stepFwd.PerformClick()
+            Assert.Equal(1L, view.ActiveFrameIndex)
+            toEnd.PerformClick()
+            Assert.Equal(2L, view.ActiveFrameIndex)
+            Assert.Equal(" 3/3", page.Controls.Find("LabelXActiveFrame", True).Single().Text)
+            Dim chart As Nevron.Chart.WinForm.NChartControl = CType(page.Controls.Find("chartTmeLine", True).Single(), Nevron.Chart.WinForm.NChartControl)
+            Assert.Equal(3, CType(chart.Charts(0).Series(0), Nevron.Chart.NBarSeries).XValues.Count)
         Finally
             If dialog IsNot Nothing Then dialog.Hide()
             toolbar.Set("SequenceToolbarType", before)

@@ -24,7 +24,7 @@ Namespace QuavoFen.IQL.Application
             {McPreferredColors.Background, SystemColors.Window}, {McPreferredColors.Text, SystemColors.WindowText}, {McPreferredColors.Selection, SystemColors.Highlight},
             {McPreferredColors.mcForeground, SystemColors.ControlText}, {McPreferredColors.DisplayActiveSubFeature, Color.Yellow},
             {McPreferredColors.mcBackground, SystemColors.Window}, {McPreferredColors.mcFirstColorForBorderGradient, SystemColors.Control},
-            {McPreferredColors.mcSecondColorForBorderGradient, SystemColors.ControlLight}}
+            {McPreferredColors.mcSecondColorForBorderGradient, SystemColors.ControlLight}, {McPreferredColors.Timeline, SystemColors.ControlLight}, {McPreferredColors.SliderAxis, SystemColors.ControlText}}
 
         Public Sub SetPreferredColor(ByVal part As McPreferredColors, ByVal c As Color)
             PreferredColors(part) = c

@@ -1,6 +1,6 @@
 ' Stand-in for the host's modeless command dialog (a tool window such as the advanced sequence
-' toolbar): it shows its page without blocking, can be hidden and shown again, and hands out its
-' page (Pages(0).Control).
+' toolbar): it shows its page without blocking (handing the application to it), can be hidden and shown
+' again, and hands out its page (Pages(0).Control).
 Imports System.Windows.Forms
 
 Namespace QuavoFen.IQL.Application
@@ -18,6 +18,8 @@ Namespace QuavoFen.IQL.Application
             If _window Is Nothing OrElse _window.IsDisposed Then
                 _window = New Form With {.Text = Title, .AutoSize = True, .AutoSizeMode = AutoSizeMode.GrowAndShrink, .FormBorderStyle = FormBorderStyle.SizableToolWindow, .ShowInTaskbar = False}
                 _window.Controls.Add(CType(Control, Control))
+                ' The host hands the application to the page it places (its colours, panels).
+                If TypeOf Control Is QuavoFen.Controls.Common.Vb.McUserControl Then CType(Control, QuavoFen.Controls.Common.Vb.McUserControl).Application = Application
                 AddHandler _window.FormClosing, Sub(s, e)
                                                     e.Cancel = True
                                                     _window.Hide()

@@ -54,6 +54,7 @@ Namespace QuavoFen.IQL.Display.Viewer
                 If _image IsNot Nothing AndAlso value >= 0 AndAlso value < _image.FrameCount Then _image.ActiveFrameIndex = value
                 Invalidate()
                 OnPropertyChanged(mcViewPropertyDispID.mcViewPropFrameToDisplay)
+                OnPropertyChanged(mcViewPropertyDispID.VIEW_PROP_SEQUENCE_ACTIVE_FRAME_TIME)
             End Set
         End Property
 
@@ -270,7 +271,6 @@ Namespace QuavoFen.IQL.Display.Viewer
             Dim pos As Integer = frames.IndexOf(_image.ActiveFrameIndex)
             If pos < 0 Then pos = 0 Else pos = ((pos + steps) Mod frames.Count + frames.Count) Mod frames.Count
             FrameToDisplay = frames(pos)
-            OnPropertyChanged(mcViewPropertyDispID.VIEW_PROP_SEQUENCE_ACTIVE_FRAME_TIME)
         End Sub
 
         Private Sub Play(ByVal direction As McSequenceDirection)
