@@ -258,7 +258,7 @@ Public Class ViewersImageJoinedTests
         End Try
     End Sub
 
-    ''' <summary>Job 10: the docked sequence toolbar under the sequence view lays its go-to-end button inside its panel; a click there shows the last frame.</summary>
+    ''' <summary>Job 10: the docked sequence toolbar under the sequence view lays its go-to-end button inside its panel; a click there shows the last frame, and the step buttons step one frame back and forth from it.</summary>
     <Fact>
     Public Sub DockedToolbarGoesToTheLastFrame()
         Dim app As McApplication = QuavoFen.Start.Program.Start()
@@ -275,6 +275,10 @@ Public Class ViewersImageJoinedTests
             Assert.True(panel.RectangleToScreen(panel.ClientRectangle).Contains(button.RectangleToScreen(button.ClientRectangle)), button.Bounds.ToString())
             button.PerformClick()
             Assert.Equal(2L, view.ActiveFrameIndex)
+            CType(view.Controls.Find("ButtonStepBack", True).Single(), Button).PerformClick()
+            Assert.Equal(1L, view.ActiveFrameIndex)
+            CType(view.Controls.Find("ButtonStepFwd", True).Single(), Button).PerformClick()
+            Assert.Equal(2L, view.ActiveFrameIndex)
         Finally
             toolbar.Set("SequenceToolbarType", before)
             app.MainForm.Close()
@@ -282,7 +286,7 @@ Public Class ViewersImageJoinedTests
         End Try
     End Sub
 
-    ''' <summary>Job 10: with the advanced toolbar chosen, the sequence view shows the registered "AdvSeqToolbar" dialog with its toolbar page.</summary>
+    ''' <summary>Job 10: with the advanced toolbar chosen, the sequence view shows the registered "AdvSeqToolbar" dialog with its toolbar page: its buttons lie in a row inside their panels and move the frame, its label follows, and its time line has a bar per frame.</summary>
     <Fact>
     Public Sub AdvancedToolbarOpensItsDialog()
         Dim app As McApplication = QuavoFen.Start.Program.Start()
@@ -294,7 +298,22 @@ Public Class ViewersImageJoinedTests
             view.ToolbarType = mcseqToolbarType.mcSeqToolbarAdvanced
             dialog = Assert.IsType(Of McCommandDialog)(app.Dialogs("AdvSeqToolbar"))
             Assert.True(dialog.Visible)
-            Assert.IsType(Of SeqToolbarDialog)(dialog.Pages(0).Control)
+            Dim page As SeqToolbarDialog = Assert.IsType(Of SeqToolbarDialog)(dialog.Pages(0).Control)
+            Dim stepFwd As Button = CType(page.Controls.Find("ButtonStepFwd", True).Single(), Button)
+            Dim toEnd As Button = CType(page.Controls.Find("ButtonGoToEnd", True).Single(), Button)
+            Dim c As Control = toEnd
+            Do While c IsNot page
+                Assert.True(c.Parent.ClientRectangle.Contains(c.Bounds), c.Name & " " & c.Bounds.ToString())
+                c = c.Parent
+            Loop
+            Assert.Equal(stepFwd.Top, toEnd.Top)
+            stepFwd.PerformClick()
+            Assert.Equal(1L, view.ActiveFrameIndex)
+            toEnd.PerformClick()
+            Assert.Equal(2L, view.ActiveFrameIndex)
+            Assert.Equal(" 3/3", page.Controls.Find("LabelXActiveFrame", True).Single().Text)
+            Dim chart As Nevron.Chart.WinForm.NChartControl = CType(page.Controls.Find("chartTmeLine", True).Single(), Nevron.Chart.WinForm.NChartControl)
+            Assert.Equal(3, CType(chart.Charts(0).Series(0), Nevron.Chart.NBarSeries).XValues.Count)
         Finally
             If dialog IsNot Nothing Then dialog.Hide()
             toolbar.Set("SequenceToolbarType", before)
