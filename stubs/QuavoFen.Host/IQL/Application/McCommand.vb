@@ -91,8 +91,15 @@ Namespace QuavoFen.IQL.Application
             Return True
         End Function
 
-        ''' <summary>Runs the command with a parameter, as a ribbon item with that CommandParameter would.</summary>
+        ''' <summary>Runs the command with a parameter, as a ribbon item with that CommandParameter would; a dictionary's
+        ''' values first set the command's properties (an input argument's value) of their names.</summary>
         Public Overloads Sub Execute(ByVal parameter As Object)
+            For Each kv As KeyValuePair(Of String, Object) In If(TryCast(parameter, IDictionary(Of String, Object)), New Dictionary(Of String, Object))
+                Dim p As Reflection.PropertyInfo = Me.GetType().GetProperties().FirstOrDefault(Function(x) x.Name = kv.Key AndAlso x.GetIndexParameters().Length = 0)
+                If p Is Nothing Then Continue For
+                Dim arg As McCommandInputArgument = TryCast(p.GetValue(Me, Nothing), McCommandInputArgument)
+                If arg IsNot Nothing Then arg.Value = kv.Value Else p.SetValue(Me, CTypeDynamic(kv.Value, p.PropertyType), Nothing)
+            Next
             Dim source As DevComponents.DotNetBar.ICommandSource = TryCast(parameter, DevComponents.DotNetBar.ICommandSource)
             If source Is Nothing Then source = New ParameterSource With {.Command = Me, .CommandParameter = parameter}
             Execute(source)
