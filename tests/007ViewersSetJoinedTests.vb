@@ -153,7 +153,7 @@ Public Class ViewersSetJoinedTests
     <Fact>
     Public Sub ViewOptionsCommandMovesTheActiveSetWindow()
         Dim window As McWindow = _window.OpenSet(MakeImages())
-        Dim cmd As ImageSetViewOptionsCommand = CType(_app.Commands("ImageSet.ViewOptions").Instantiate(), ImageSetViewOptionsCommand)
+        Dim cmd As ImageSetViewOptionsCommand = CType(_app.Commands("View.ImageSetView.Options").Instantiate(), ImageSetViewOptionsCommand)
         Dim loc As New McImageSetLocationsClass()
         loc.Add(mcImageSetDimensions.McTimePoints, 1)
         cmd.ViewLocation = loc
