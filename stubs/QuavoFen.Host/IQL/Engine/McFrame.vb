@@ -25,7 +25,7 @@ Namespace QuavoFen.IQL.Engine
             End Set
         End Property
 
-        Public ReadOnly Property Properties As New McProperties()
+        Public Property Properties As New McProperties()
         Public Property XPosition As Double Implements IMcFrame.XPosition
         Public Property YPosition As Double Implements IMcFrame.YPosition
         Public Property ZPosition As Double Implements IMcFrame.ZPosition

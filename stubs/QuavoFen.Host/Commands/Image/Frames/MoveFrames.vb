@@ -19,11 +19,16 @@ Namespace QuavoFen.Commands.Image.Frames
             Dim moving As List(Of Bitmap) = FramesOf(img, p(0)).Where(Function(f) f.ParentImage Is img).Select(Function(f) img.Bitmaps(f.FrameIndex)).ToList()
             If moving.Count = 0 Then Return
             Dim target As Bitmap = If(refFrame Is Nothing, Nothing, img.Bitmaps(refFrame.FrameIndex))
+            ' A frame's properties go with its pixels.
+            Dim before As List(Of Bitmap) = img.Bitmaps.ToList(), props As List(Of McProperties) = img.Frames().Select(Function(f) f.Properties).ToList()
             For Each b As Bitmap In moving
                 img.Bitmaps.Remove(b)
             Next
             Dim at As Integer = If(target Is Nothing OrElse moving.Contains(target), img.Bitmaps.Count, img.Bitmaps.IndexOf(target) + If(after, 1, 0))
             img.Bitmaps.InsertRange(at, moving)
+            For i As Integer = 0 To img.FrameCount - 1
+                img.Frame(i).Properties = props(before.IndexOf(img.Bitmaps(i)))
+            Next
             img.Modified = True
             img.OnPropertyChanged(CInt(mcImageProperties.cModifyFrame))
         End Sub
