@@ -284,7 +284,7 @@ Public Class ViewersImageJoinedTests
         End Try
     End Sub
 
-    ''' <summary>Job 7: the gallery shows a thumbnail per frame; a click on one selects its frame, and the ribbon's Remove takes it out of the image and the gallery.</summary>
+    ''' <summary>Job 7: the gallery shows a thumbnail per frame; a click on one selects its frame and shows it (the image's active frame), and the ribbon's Remove takes it out of the image and the gallery.</summary>
     <Fact>
     Public Sub GalleryViewShowsAThumbnailPerFrameAndRemovesTheClickedOne()
         Dim app As McApplication = QuavoFen.Start.Program.Start()
@@ -298,9 +298,35 @@ Public Class ViewersImageJoinedTests
             Dim third As Control = frames.Controls.OfType(Of McGalleryViewFrame)().ElementAt(2).Controls.Find("m_axMcView", True).Single()
             GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(third, {New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0)})
             Assert.Equal(2, view.ActiveFrame.FrameIndex)
+            Assert.Equal(2, img.ActiveFrameIndex)
             Descendants(app.Ribbon).OfType(Of Button)().First(Function(b) b.Text = "Remove").PerformClick()
             Assert.Equal(3, img.FrameCount)
             Assert.Equal(3, frames.Controls.OfType(Of McGalleryViewFrame)().Count())
+        Finally
+            app.MainForm.Close()
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    ''' <summary>Job 7: the ribbon's Right moves the clicked frame one place on, where it stays selected, and Left moves it back.</summary>
+    <Fact>
+    Public Sub GalleryRightAndLeftMoveTheSelectedFrame()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Try
+            app.MainForm.Show()
+            Dim img As McImage = Sequence(4)
+            Dim first As Bitmap = img.Bitmaps(0)
+            Dim view As McGalleryView = Assert.IsType(Of McGalleryView)(Show(app, img, "McGalleryView").DocumentView)
+            Dim thumb As Control = view.Controls.Find("pFrames", True).Single().Controls.OfType(Of McGalleryViewFrame)().First().Controls.Find("m_axMcView", True).Single()
+            GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(thumb, {New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0)})
+            Descendants(app.Ribbon).OfType(Of Button)().First(Function(b) b.Text = "Right").PerformClick()
+            Assert.Same(first, img.Bitmaps(1))
+            Assert.Equal(1, Assert.IsType(Of McFrame)(Assert.Single(view.SelectedFrames)).FrameIndex)
+            Dim left As Button = Descendants(app.Ribbon).OfType(Of Button)().First(Function(b) b.Text = "Left")
+            Assert.True(left.Enabled)
+            left.PerformClick()
+            Assert.Same(first, img.Bitmaps(0))
+            Assert.Equal(0, view.ActiveFrame.FrameIndex)
         Finally
             app.MainForm.Close()
             QuavoFen.Start.Program.Shutdown(app)

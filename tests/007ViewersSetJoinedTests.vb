@@ -138,6 +138,16 @@ Public Class ViewersSetJoinedTests
     End Sub
 
     <Fact>
+    Public Sub GalleryClickShowsThatSetImage()
+        Dim window As McWindow = _window.OpenSet(MakeImages())
+        _app.Commands("ImageSet.ConfigureView").Execute(New DevComponents.DotNetBar.ButtonItem("x") With {.CommandParameter = "McSetViewGallery"})
+        Dim gallery As Control = CType(CType(window.DocumentView, IMcHasBaseDocumentView).BaseDocumentView, Control)
+        Dim third As Control = gallery.Controls.Find("pFrames", True).Single().Controls.OfType(Of QuavoFen.Viewers.Image.McGalleryViewFrame)().ElementAt(2).Controls.Find("m_axMcView", True).Single()
+        GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(third, {New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0)})
+        Assert.Equal("cells_w1_t3.png", Shown(window).Name)
+    End Sub
+
+    <Fact>
     Public Sub OpeningFitsTheDisplayLevelsOfEachChannel()
         Dim window As McWindow = _window.OpenSet(MakeImages())
         Assert.Contains("Best fit", Shown(window).UndoStack.Descriptions)
