@@ -1,6 +1,6 @@
 ' Stand-in for the host's "View.Configure" command: shows the window's document in a view of
 ' another class (a class of that name made with the application and the document, else the
-' view that the document's controller makes under that name).
+' view that the document's controller makes under that name; a class that neither makes leaves the window as it is).
 Imports QuavoFen.IQL.Application
 
 Namespace QuavoFen.Commands.Window
@@ -25,7 +25,7 @@ Namespace QuavoFen.Commands.Window
                 Dim ctor As Reflection.ConstructorInfo = t.GetConstructors().FirstOrDefault(Function(c) c.GetParameters().Length = 2 AndAlso c.GetParameters()(1).ParameterType.IsInstanceOfType(doc))
                 If ctor IsNot Nothing Then view = CType(ctor.Invoke(New Object() {app, doc}), IMcDocumentView)
             End If
-            If view Is Nothing Then view = app.Controllers.CreateDocumentView(doc, DocumentViewClass)
+            If view Is Nothing Then view = app.Controllers.Items.Select(Function(c) c.CreateDocumentView(doc, DocumentViewClass)).FirstOrDefault(Function(v) v IsNot Nothing)
             If view IsNot Nothing Then window.SetDocumentView(view)
         End Sub
     End Class
