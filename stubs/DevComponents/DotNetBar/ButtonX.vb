@@ -48,14 +48,28 @@ Namespace DevComponents.DotNetBar
 
         Public Property ThemeAware As Boolean
 
-        ''' <summary>Shows the button's sub-items (their controls) in a drop-down at a screen point.</summary>
+        ''' <summary>The button's one drop-down, made on first use (in the button's font, so its controls keep their size) and disposed with the button.</summary>
+        Private _dropDown As System.Windows.Forms.ToolStripDropDown
+
+        ''' <summary>Shows the button's sub-items (their controls) in its drop-down at a screen point, or above the button where the screen ends below.</summary>
         Public Sub Popup(ByVal screenPoint As System.Drawing.Point)
-            Dim menu As New System.Windows.Forms.ToolStripDropDown()
-            AddHandler menu.Closed, Sub() ClosePopup()
-            For Each i As BaseItem In SubItems
-                AddPopupItem(menu, i)
-            Next
-            If menu.Items.Count > 0 Then menu.Show(screenPoint)
+            If _dropDown Is Nothing Then
+                _dropDown = New System.Windows.Forms.ToolStripDropDown With {.Font = Font}
+                AddHandler _dropDown.Closed, Sub() ClosePopup()
+                For Each i As BaseItem In SubItems
+                    AddPopupItem(_dropDown, i)
+                Next
+            End If
+            If _dropDown.Items.Count = 0 Then Return
+            _dropDown.PerformLayout()
+            Dim area As System.Drawing.Rectangle = System.Windows.Forms.Screen.GetWorkingArea(screenPoint)
+            If screenPoint.Y + _dropDown.Height > area.Bottom Then screenPoint.Y -= Height + _dropDown.Height
+            _dropDown.Show(screenPoint)
+        End Sub
+
+        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+            If disposing AndAlso _dropDown IsNot Nothing Then _dropDown.Dispose()
+            MyBase.Dispose(disposing)
         End Sub
 
         Private Shared Sub AddPopupItem(ByVal menu As System.Windows.Forms.ToolStripDropDown, ByVal item As BaseItem)
