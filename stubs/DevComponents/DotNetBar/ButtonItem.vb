@@ -53,25 +53,31 @@ Namespace DevComponents.DotNetBar
         ''' <summary>The mouse went down on the drop-down arrow: its click shows the sub-items and does not run the button.</summary>
         Private _arrowPressed As Boolean
 
+        ''' <summary>The button's one drop-down (made on first use in the button's font, so its items keep their size; disposed with the button).</summary>
         Private _dropDown As ToolStripDropDown
 
-        ''' <summary>A click of the user on a button that expands (or on its arrow): its sub-items show in a drop-down under it (and go back into the button when it closes).</summary>
+        ''' <summary>A click of the user on a button that expands (or on its arrow): its sub-items show in a drop-down under it, or above it where the screen ends below (and go back into the button when it closes).</summary>
         Private Sub ShowSubItems()
             Popup()
-            Dim panel As New FlowLayoutPanel With {.AutoSize = True, .FlowDirection = FlowDirection.TopDown, .WrapContents = False}
+            If _dropDown Is Nothing Then
+                _dropDown = New ToolStripDropDown With {.Font = ItemControl.Font}
+                _dropDown.Items.Add(New ToolStripControlHost(New FlowLayoutPanel With {.AutoSize = True, .FlowDirection = FlowDirection.TopDown, .WrapContents = False}))
+                AddHandler _dropDown.Closed, Sub(s, e)
+                                                 For Each i As BaseItem In SubItems
+                                                     ItemControl.Controls.Add(i.ItemControl)
+                                                 Next
+                                                 ClosePopup()
+                                             End Sub
+                AddHandler ItemControl.Disposed, Sub(s, e) _dropDown.Dispose()
+            End If
+            Dim panel As Control = CType(_dropDown.Items(0), ToolStripControlHost).Control
             For Each i As BaseItem In SubItems
                 panel.Controls.Add(i.ItemControl)
             Next
             panel.Size = panel.PreferredSize
-            _dropDown = New ToolStripDropDown()
-            _dropDown.Items.Add(New ToolStripControlHost(panel))
-            AddHandler _dropDown.Closed, Sub(s, e)
-                                             For Each i As BaseItem In SubItems
-                                                 ItemControl.Controls.Add(i.ItemControl)
-                                             Next
-                                             ClosePopup()
-                                         End Sub
-            _dropDown.Show(ItemControl, New Point(0, ItemControl.Height))
+            _dropDown.PerformLayout()
+            Dim below As Boolean = ItemControl.PointToScreen(New Point(0, ItemControl.Height + _dropDown.Height)).Y <= Screen.GetWorkingArea(ItemControl).Bottom
+            _dropDown.Show(ItemControl, New Point(0, If(below, ItemControl.Height, -_dropDown.Height)))
         End Sub
 
         Public Property Checked As Boolean
