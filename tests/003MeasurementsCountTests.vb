@@ -37,6 +37,34 @@ Public Class MeasurementsCountTests
         Next
     End Sub
 
+    ' Job 10: the Count/Size panel's Count arrow drops down its items in full, in the panel's font (in the drop-down's
+    ' larger font they ran past its edge); opened again it is the same drop-down, which goes with the panel.
+    <Fact>
+    Public Sub CountSizePanelsCountDropDownShowsItsItemsInFull()
+        OpenImage()
+        _app.Commands("Measure.Measurements.CountSize").Execute()
+        Dim panel As CountSizeDlg = CType(_app.MainForm, QuavoFen.Start.MainWindow).SideDock.Controls.OfType(Of CountSizeDlg)().Single()
+        Dim count As DevComponents.DotNetBar.ButtonItem = CType(ItemOf(panel, "ButtonItemCount2"), DevComponents.DotNetBar.ButtonItem)
+        Dim openDropDown As Func(Of Control) = Function()
+                                                   Dim arrow As New MouseEventArgs(MouseButtons.Left, 1, count.ItemControl.Width - 5, 5, 0)
+                                                   For Each press As String In {"OnMouseDown", "OnMouseUp"}
+                                                       GetType(Control).GetMethod(press, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(count.ItemControl, {arrow})
+                                                   Next
+                                                   Return count.SubItems(0).ItemControl.Parent
+                                               End Function
+        Dim items As Control = openDropDown()
+        Dim dropDown As ToolStripDropDown = Assert.IsAssignableFrom(Of ToolStripDropDown)(items.Parent)
+        Assert.True(dropDown.ClientRectangle.Contains(items.Bounds))
+        For Each i As DevComponents.DotNetBar.BaseItem In count.SubItems
+            Assert.True(items.ClientRectangle.Contains(i.ItemControl.Bounds), i.Text & " " & i.ItemControl.Bounds.ToString() & " in " & items.Size.ToString())
+        Next
+        count.ClosePopup()
+        Assert.Same(dropDown, openDropDown().Parent)
+        count.ClosePopup()
+        panel.Dispose()
+        Assert.True(dropDown.IsDisposed)
+    End Sub
+
     ' Job 10: with the Count/Size panel open, a Count run from the ribbon enables the panel's classification buttons.
     <Fact>
     Public Sub CountEnablesThePanelsClassification()

@@ -203,6 +203,38 @@ Public Class ViewersImageJoinedTests
         End Try
     End Sub
 
+    ''' <summary>Job 9: with the on-screen toolbar at the screen's bottom, its Options drop-down opens above the button, on the screen, in the toolbar's font (the drop-down's larger font grew the options past its edge); opened again it is the same drop-down, and it goes with the toolbar (left behind, its finalizer ended the program at exit).</summary>
+    <Fact>
+    Public Sub OnScreenOptionsDropDownFitsOnTheScreenAndGoesWithTheToolbar()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Dim toolbar As Interop.McSettings = app.Settings("Application", "McSeqView")
+        Dim before As Object = toolbar.Get("SequenceToolbarType", mcseqToolbarType.mcSeqToolbarCustom)
+        Try
+            toolbar.Set("SequenceToolbarType", mcseqToolbarType.mcSeqToolbarCustom)
+            Dim view As McSeqView = Assert.IsType(Of McSeqView)(Show(app, Sequence(3), "McSeqView").DocumentView)
+            GetType(Control).GetMethod("OnMouseMove", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(view.ViewControl, {New MouseEventArgs(MouseButtons.None, 0, 2, 2, 0)})
+            Dim onScreen As McOnScreenSeqToolbar = CType(view.OnScreenToolbar, McOnScreenSeqToolbar)
+            Dim area As Rectangle = Screen.GetWorkingArea(onScreen)
+            onScreen.Location = New Point(area.Left, area.Bottom - onScreen.Height)
+            Dim button As Control = onScreen.Controls.Find("ButtonOptions", True).Single()
+            Dim onClick As Reflection.MethodInfo = GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            onClick.Invoke(button, {EventArgs.Empty})
+            Dim options As SeqOptions = CType(GetType(McOnScreenSeqToolbar).GetProperty("rbSeqOptions", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(onScreen), SeqOptions)
+            Dim dropDown As ToolStripDropDown = Assert.IsAssignableFrom(Of ToolStripDropDown)(options.Parent)
+            Assert.True(area.Contains(dropDown.Bounds) AndAlso dropDown.Bottom <= button.PointToScreen(Point.Empty).Y, dropDown.Bounds.ToString())
+            Assert.Equal(button.Font, options.Font)
+            dropDown.Close(ToolStripDropDownCloseReason.Keyboard)
+            onClick.Invoke(button, {EventArgs.Empty})
+            Assert.Same(dropDown, options.Parent)
+            dropDown.Close(ToolStripDropDownCloseReason.Keyboard)
+            onScreen.Close()
+            Assert.True(dropDown.IsDisposed AndAlso options.IsDisposed)
+        Finally
+            toolbar.Set("SequenceToolbarType", before)
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
     ''' <summary>Job 10: the program exits without an error: at exit the finalizer of a toolbar still open leaves the form and its view alone (closing it there, with the display gone, ended the process with ObjectDisposedException).</summary>
     <Fact>
     Public Sub OnScreenToolbarFinalizerLeavesTheFormAlone()
