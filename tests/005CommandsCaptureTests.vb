@@ -273,6 +273,25 @@ Public Class CommandsCaptureTests
         Finish(app)
     End Sub
 
+    ''' <summary>Job 8: the ribbon's Auto Exposure (enabled: the simulated camera has auto exposure) on a bright live preview brings the next snap near mid grey.</summary>
+    <Fact>
+    Public Sub RibbonAutoExposureOnABrightPreviewBringsTheSnapToMidGrey()
+        Dim app As McApplication = StartWithSimulation()
+        Attr(mcCaptAttrIDs.mcCaptAttrExposure).Value = 200.0
+        Attr(mcCaptAttrIDs.mcCaptAttrExposure).PvwValue = 200.0
+        Dim preview As Preview = CType(app.Commands("Capture.Preview"), Preview)
+        preview.PreviewOn = True
+        preview.Execute()
+        Dim button As Windows.Forms.Control = app.MainForm.Controls.Find("Capture.AutoExposure", True).Single()
+        Assert.True(button.Enabled)
+        GetType(Windows.Forms.Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(button, {EventArgs.Empty})
+        Dim acquire As Acquire = CType(app.Commands("Capture.Acquire"), Acquire)
+        acquire.Execute()
+        WaitFor(Function() acquire.Status = McCommand.TaskStatus.Completed)
+        Assert.InRange(MeanLevel(acquire.Output.Value), 118.0, 138.0)
+        Finish(app)
+    End Sub
+
     <Fact>
     Public Sub DevicesCloseOpenAndReset()
         Dim app As McApplication = StartWithSimulation()

@@ -42,6 +42,7 @@ Namespace QuavoFen.IQL.Capture
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrBitsPerPixel, "BitDepth", 0, 0, 0, 1, New Object() {8}, New String() {"8 bit"}, False, 12))
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrFrameRegion, "Region", New Integer() {0, 0, FullWidth - 1, FullHeight - 1}, New Integer() {0, 0, 0, 0}, New Integer() {FullWidth - 1, FullHeight - 1, FullWidth - 1, FullHeight - 1}, 1, supportPvw:=False))
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrWhiteBalance, "WhiteBalance", New Double() {1.0, 1.0, 1.0}, New Double() {0.1, 0.1, 0.1}, New Double() {4.0, 4.0, 4.0}, 0.01, supportPvw:=False))
+                .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrAutoExposure, "AutoExposureCalc", 0, supportPvw:=False) With {.IsCommand = True})
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrAutoExpCmd, "AutoExposure", 0, supportPvw:=False) With {.IsCommand = True})
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrWhiteBalCmd, "WhiteBalanceCmd", 0, supportPvw:=False) With {.IsCommand = True})
                 .Add(New McCaptDevAttribute(Me, CType(200, mcCaptAttrIDs), "Preview FPS", 0.0, supportPvw:=False) With {.IsCommand = True})
@@ -120,7 +121,7 @@ Namespace QuavoFen.IQL.Capture
             If _capture IsNot Nothing Then _capture.OnAttributeChanged(Me, attr, CInt(prop))
             ' The command attributes run when they are set to a command (not 0).
             If prop <> mcCaptDevAttributeProp.mcCaptDevAttributePropValue Then Return
-            If attr.AttrID = mcCaptAttrIDs.mcCaptAttrAutoExpCmd AndAlso CInt(attr.Value) <> 0 Then AutoExpose()
+            If (attr.AttrID = mcCaptAttrIDs.mcCaptAttrAutoExpCmd OrElse attr.AttrID = mcCaptAttrIDs.mcCaptAttrAutoExposure) AndAlso CInt(attr.Value) <> 0 Then AutoExpose()
             If attr.AttrID = mcCaptAttrIDs.mcCaptAttrWhiteBalCmd AndAlso CInt(attr.Value) <> 0 Then WhiteBalance()
             If (attr.AttrID = mcCaptAttrIDs.mcCaptAttrShowCaptureConfigureDialog OrElse attr.AttrID = mcCaptAttrIDs.mcCaptAttrShowCaptureDialog OrElse attr.AttrID = mcCaptAttrIDs.mcCaptAttrShowOptionsDlg) AndAlso CInt(attr.Value) <> 0 Then ShowDriverDialog(attr.Name)
         End Sub
@@ -183,11 +184,17 @@ Namespace QuavoFen.IQL.Capture
             Return New Double() {sum(0) / n, sum(1) / n, sum(2) / n}
         End Function
 
-        ''' <summary>Auto exposure: the exposure that brings the mean level of a frame to mid grey (128).</summary>
+        ''' <summary>
+        ''' Auto exposure: the exposure that brings the mean level of a frame to mid grey (128),
+        ''' measured again until it is there (a clipped frame reads darker than it is exposed).
+        ''' </summary>
         Private Sub AutoExpose()
-            Dim level As Double = MeanLevels(MakeFrame(False))(1)
             Dim exposure As McCaptDevAttribute = Attributes(mcCaptAttrIDs.mcCaptAttrExposure)
-            exposure.Value = CDbl(exposure.Value) * 128.0 / Math.Max(1.0, level)
+            For i As Integer = 1 To 10
+                Dim level As Double = MeanLevels(MakeFrame(False))(1)
+                If Math.Abs(level - 128.0) < 2.0 Then Exit For
+                exposure.Value = CDbl(exposure.Value) * 128.0 / Math.Max(1.0, level)
+            Next
         End Sub
 
         ''' <summary>White balance: gains that make the mean red and blue levels of a frame equal the green one.</summary>
