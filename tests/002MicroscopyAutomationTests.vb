@@ -224,6 +224,26 @@ Public Class MicroscopyAutomationTests
         End Try
     End Sub
 
+    ''' <summary>Job 2: the camera is one for parts 005 and 008: Next on the welcome page sees the live preview started by the Cameras tab's Live (part 008) and stops it.</summary>
+    <Fact>
+    Public Sub NextOnWelcomeStopsTheCamerasTabLivePreview()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Try
+            app.Settings("QuavoFen.Addins.Capture", "Global").Set("EnableSimulation", True)
+            Dim addin As QuavoFen.Addins.Capture.McAddInCaptureControls = CType(app.AddIns.ItemObject("QuavoFen.Addins.Capture.McAddInCaptureControls"), QuavoFen.Addins.Capture.McAddInCaptureControls)
+            Assert.True(addin.OpenDevice(-1, True))
+            app.Commands("CameraPreview").Execute()
+            Assert.True(addin.GetDevice(-1).IsPreviewOn)
+            RunWizard(app, Sub(w)
+                               NextPage(w)
+                               Assert.Equal("Cameras", Title(w))
+                               Assert.False(addin.GetDevice(-1).IsPreviewOn)
+                           End Sub)
+        Finally
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
     Private Shared Function CaptureStatus(ByVal app As McApplication) As QuavoFen.Commands.Capture.InquireStatus.CaptureStatus
         Dim cmd As QuavoFen.Commands.Capture.InquireStatus = CType(app.Commands("Capture.InquireStatus").Instantiate(), QuavoFen.Commands.Capture.InquireStatus)
         cmd.Execute()

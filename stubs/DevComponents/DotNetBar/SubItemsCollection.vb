@@ -12,8 +12,10 @@ Namespace DevComponents.DotNetBar
             _ownerItem = owner
         End Sub
 
+        ''' <summary>The items of a bar control: as in DotNetBar, a container item of the bar's own holds them (their parent).</summary>
         Public Sub New(ByVal owner As Control)
             _ownerControl = owner
+            _ownerItem = New BaseItem()
         End Sub
 
         ''' <summary>Raised after an item is added, removed or replaced, or the collection is cleared.</summary>

@@ -99,15 +99,6 @@ Namespace QuavoFen.IQL.Capture
             If app IsNot Nothing Then app.Windows.Add(app.Controllers.CreateDocumentView(img, ""))
         End Sub
 
-        ''' <summary>
-        ''' The camera of twin for another capture manager: one set of attribute values for both, whose
-        ''' changes (and the commands written to them) twin's capture manager hears.
-        ''' </summary>
-        Friend Sub New(ByVal capture As McCapture, ByVal twin As McCaptDevice)
-            Me.New(capture, twin.DevName, twin.Source)
-            _Attributes = twin.Attributes
-        End Sub
-
         ''' <summary>A device that belongs to no capture manager (its values only).</summary>
         Public Sub New()
             Me.New(Nothing, "", 0)
@@ -252,6 +243,7 @@ Namespace QuavoFen.IQL.Capture
             StopTimer(_previewTimer)
             If Not _IsPreviewOn Then Return
             _IsPreviewOn = False
+            Attributes("Preview FPS").Value = 0.0
             _capture.OnAfterPreview(Me, _previewWindow, _previewType)
         End Sub
 
@@ -261,6 +253,11 @@ Namespace QuavoFen.IQL.Capture
         ''' for a sequence that the caller builds).
         ''' </summary>
         Public Sub BeginSnap(Optional ByVal ImageFlags As Object = Nothing, Optional ByVal Param As Object = Nothing) Implements IMcCaptDevice2.BeginSnap
+            BeginSnap(_capture, ImageFlags, Param)
+        End Sub
+
+        ''' <summary>A snap of the camera whose end capture (the capture manager that started it) is told of.</summary>
+        Friend Sub BeginSnap(ByVal capture As McCapture, ByVal ImageFlags As Object, ByVal Param As Object)
             If Not IsOpen Then Throw New InvalidOperationException(DevName & " is not open")
             StopTimer(_snapTimer)
             _snapImage = Nothing
@@ -268,7 +265,7 @@ Namespace QuavoFen.IQL.Capture
             _snapTimer = StartTimer(ExposureMs(False), Sub()
                                                            StopTimer(_snapTimer)
                                                            _snapImage = MakeFrame(False)
-                                                           _capture.OnSnapComplete(Me)
+                                                           capture.OnSnapComplete(Me)
                                                        End Sub)
         End Sub
 
@@ -287,21 +284,33 @@ Namespace QuavoFen.IQL.Capture
 
         ''' <summary>Starts a stream: one frame per exposure time into the buffer (StreamFrame each), StreamComplete when it is full.</summary>
         Public Sub BeginStream(ByVal Frames As McCaptFrames, Optional ByVal ImageFlags As Object = Nothing, Optional ByVal Param As Object = Nothing) Implements IMcCaptDevice2.BeginStream
+            BeginStream(_capture, Frames)
+        End Sub
+
+        ''' <summary>A stream of the camera whose frames and end capture (the capture manager that started it) is told of.</summary>
+        Friend Sub BeginStream(ByVal capture As McCapture, ByVal Frames As McCaptFrames)
             If Not IsOpen Then Throw New InvalidOperationException(DevName & " is not open")
             StopTimer(_streamTimer)
             _streamFrames = Frames
-            _streamTimer = StartTimer(ExposureMs(False), AddressOf StreamTick)
+            _streamTimer = StartTimer(ExposureMs(False), Sub() StreamTick(capture))
         End Sub
 
-        Private Sub StreamTick()
+        ''' <summary>A snap or stream of the camera runs, whichever capture manager started it.</summary>
+        Friend ReadOnly Property IsAcquiring As Boolean
+            Get
+                Return _snapTimer IsNot Nothing OrElse _streamTimer IsNot Nothing
+            End Get
+        End Property
+
+        Private Sub StreamTick(ByVal capture As McCapture)
             Dim frames As McCaptFrames = _streamFrames
             If frames Is Nothing Then Return
             Dim f As New McCaptFrame(frames.Count, MakeFrame(False))
             frames.Add(f)
-            _capture.OnStreamFrame(Me, f)
+            capture.OnStreamFrame(Me, f)
             If frames.Count >= frames.Requested Then
                 StopTimer(_streamTimer)
-                _capture.OnStreamComplete(Me, frames)
+                capture.OnStreamComplete(Me, frames)
             End If
         End Sub
 

@@ -20,12 +20,9 @@ Namespace QuavoFen.IQL.Capture
             Devices.Add(New McCaptDevice(Me, SimulationDeviceName, 0))
         End Sub
 
-        ''' <summary>Another capture manager of the cameras of twin: the same devices, with their attribute values.</summary>
+        ''' <summary>Another capture manager of the cameras of twin: the same devices (one camera each), telling only of the snaps and streams started through it.</summary>
         Friend Sub New(ByVal twin As McCapture)
-            Devices = New McCaptDevices()
-            For Each d As McCaptDevice In twin.Devices
-                Devices.Add(New McCaptDevice(Me, d))
-            Next
+            Devices = twin.Devices
         End Sub
 
         Public ReadOnly Property Devices As McCaptDevices Implements IMcCapture.Devices

@@ -10,11 +10,11 @@ Namespace QuavoFen.IQL.Capture.Manager
         Public Event CaptureProgress(ByVal CaptDevice As IMcCaptureManagerDevice2, ByVal Progress As mcCaptureProgress, ByVal TimeValue As Double, ByVal FrameValue As Integer, ByVal Param As Object)
 
         ''' <summary>
-        ''' The manager's own device objects: the capture add-in handles every completion of the
-        ''' application's McCapture itself (it ends each snap), so the manager does not share them;
-        ''' they are the same cameras, though, with the same attribute values (exposure, ...).
+        ''' The application's cameras (the same device objects), through a McCapture of the manager's
+        ''' own: the capture add-in handles every completion of the application's McCapture itself
+        ''' (it ends each snap), so the snaps and streams started by the manager are told to this one.
         ''' </summary>
-        Private WithEvents _capture As McCapture
+        Friend WithEvents _capture As McCapture
 
         Public Sub New(ByVal appCapture As McCapture)
             _capture = New McCapture(appCapture)

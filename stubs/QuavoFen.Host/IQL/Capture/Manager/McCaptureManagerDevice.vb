@@ -45,9 +45,11 @@ Namespace QuavoFen.IQL.Capture.Manager
 
         Friend ReadOnly Property Status As mcCaptureStatusCodes
             Get
-                If CaptureDevice.IsPreviewOn AndAlso _work <> Work.None Then Return mcCaptureStatusCodes.mccscCapturePreviewingAndAcquiring
+                ' A snap or stream of the camera that another caller (part 008) started is an acquisition too.
+                Dim work As Work = If(_work = Work.None AndAlso CaptureDevice.IsAcquiring, Work.Snap, _work)
+                If CaptureDevice.IsPreviewOn AndAlso work <> Work.None Then Return mcCaptureStatusCodes.mccscCapturePreviewingAndAcquiring
                 If CaptureDevice.IsPreviewOn Then Return mcCaptureStatusCodes.mccscCapturePreviewing
-                Select Case _work
+                Select Case work
                     Case Work.Snap : Return mcCaptureStatusCodes.mccscAcquiring
                     Case Work.Movie, Work.TimedMovie : Return mcCaptureStatusCodes.mccscRecordingMovie
                     Case Work.Disk : Return mcCaptureStatusCodes.mccscStreamingMovie
@@ -106,13 +108,13 @@ Namespace QuavoFen.IQL.Capture.Manager
             If MovieCapture Then
                 _work = If(FastMovieCapture, Work.Movie, Work.TimedMovie)
                 _frames = CaptureDevice.CreateFrames(mcCaptFrameType.mcCaptFrameTypeCaptured, 0, Math.Max(1, MovieCaptureFrames))
-                CaptureDevice.BeginStream(_frames)
+                CaptureDevice.BeginStream(_manager._capture, _frames)
             Else
                 _work = Work.Snap
                 If CInt(CaptureDevice.Attributes(mcCaptAttrIDs.mccafThresholdEnabled).Value) <> 0 Then
                     _waitingSnap = Tuple.Create(Flags, Param)
                 Else
-                    CaptureDevice.BeginSnap(Flags, Param)
+                    CaptureDevice.BeginSnap(_manager._capture, Flags, Param)
                 End If
             End If
             If bWait Then WaitIdle()
@@ -128,7 +130,7 @@ Namespace QuavoFen.IQL.Capture.Manager
             If String.IsNullOrEmpty(_diskFile) Then _diskFile = FilePath & FormattedImageName(True) & ".ipraw"
             _work = Work.Disk
             _frames = CaptureDevice.CreateFrames(mcCaptFrameType.mcCaptFrameTypeCaptured, 0, Math.Max(1, MovieCaptureFrames))
-            CaptureDevice.BeginStream(_frames)
+            CaptureDevice.BeginStream(_manager._capture, _frames)
             If bWait Then WaitIdle()
             Return _error
         End Function
@@ -214,7 +216,7 @@ Namespace QuavoFen.IQL.Capture.Manager
             img.Bitmaps(0).Save(file, If(FileFormat.StartsWith("tif"), Imaging.ImageFormat.Tiff, Imaging.ImageFormat.Png))
         End Sub
 
-        ''' <summary>Stops a running snap, movie or stream (nothing completes), or else a live preview.</summary>
+        ''' <summary>Stops a running snap, movie or stream of the camera (nothing completes), or else its live preview.</summary>
         Public Function CancelAcquire() As Boolean Implements IMcCaptureManagerDevice2.CancelAcquire
             Select Case _work
                 Case Work.Snap
@@ -222,8 +224,9 @@ Namespace QuavoFen.IQL.Capture.Manager
                     _waitingSnap = Nothing
                 Case Work.Movie, Work.TimedMovie, Work.Disk : CaptureDevice.EndStream(_frames, True)
                 Case Else
-                    CaptureDevice.EndPreview()
-                    Return True
+                    If Not CaptureDevice.IsAcquiring Then CaptureDevice.EndPreview() : Return True
+                    CaptureDevice.EndSnap(True)
+                    CaptureDevice.EndStream(Nothing, True)
             End Select
             _work = Work.None
             _frames = Nothing
@@ -355,7 +358,7 @@ Namespace QuavoFen.IQL.Capture.Manager
             If _waitingSnap Is Nothing Then Return
             Dim w As Tuple(Of mcImageCreateFlags, Object) = _waitingSnap
             _waitingSnap = Nothing
-            CaptureDevice.BeginSnap(w.Item1, w.Item2)
+            CaptureDevice.BeginSnap(_manager._capture, w.Item1, w.Item2)
         End Sub
         Public Property StreamPreviewToolbar As IMcCaptStreamDiskToolbar Implements IMcCaptureManagerDevice2.StreamPreviewToolbar
     End Class
