@@ -285,6 +285,9 @@ Public Class CommandsCaptureTests
         Dim button As Windows.Forms.Control = app.MainForm.Controls.Find("Capture.AutoExposure", True).Single()
         Assert.True(button.Enabled)
         GetType(Windows.Forms.Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(button, {EventArgs.Empty})
+        ' The preview stops first: a snap beside it hands its zoom to the next image view that part 006 builds (another test's).
+        preview.PreviewOn = False
+        preview.Execute()
         Dim acquire As Acquire = CType(app.Commands("Capture.Acquire"), Acquire)
         acquire.Execute()
         WaitFor(Function() acquire.Status = McCommand.TaskStatus.Completed)
@@ -295,6 +298,9 @@ Public Class CommandsCaptureTests
     <Fact>
     Public Sub DevicesCloseOpenAndReset()
         Dim app As McApplication = StartWithSimulation()
+        ' Part 008 opened the one camera as simulation came on, so the part's count (of the devices it opened) has not counted it: reopened here, it does.
+        app.Commands("Capture.CloseDevice").Execute()
+        app.Commands("Capture.OpenDevice").Execute()
         Dim count As GetDeviceCount = CType(app.Commands("Capture.GetDeviceCount").Instantiate(), GetDeviceCount)
         count.Execute()
         Dim opened As Integer = count.Output.Value
