@@ -42,6 +42,7 @@ Namespace QuavoFen.IQL.Capture
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrBitsPerPixel, "BitDepth", 0, 0, 0, 1, New Object() {8}, New String() {"8 bit"}, False, 12))
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrFrameRegion, "Region", New Integer() {0, 0, FullWidth - 1, FullHeight - 1}, New Integer() {0, 0, 0, 0}, New Integer() {FullWidth - 1, FullHeight - 1, FullWidth - 1, FullHeight - 1}, 1, supportPvw:=False))
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrWhiteBalance, "WhiteBalance", New Double() {1.0, 1.0, 1.0}, New Double() {0.1, 0.1, 0.1}, New Double() {4.0, 4.0, 4.0}, 0.01, supportPvw:=False))
+                .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrAutoExposure, "AutoExposureCalc", 0, supportPvw:=False) With {.IsCommand = True})
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrAutoExpCmd, "AutoExposure", 0, supportPvw:=False) With {.IsCommand = True})
                 .Add(New McCaptDevAttribute(Me, mcCaptAttrIDs.mcCaptAttrWhiteBalCmd, "WhiteBalanceCmd", 0, supportPvw:=False) With {.IsCommand = True})
                 .Add(New McCaptDevAttribute(Me, CType(200, mcCaptAttrIDs), "Preview FPS", 0.0, supportPvw:=False) With {.IsCommand = True})
@@ -98,15 +99,6 @@ Namespace QuavoFen.IQL.Capture
             If app IsNot Nothing Then app.Windows.Add(app.Controllers.CreateDocumentView(img, ""))
         End Sub
 
-        ''' <summary>
-        ''' The camera of twin for another capture manager: one set of attribute values for both, whose
-        ''' changes (and the commands written to them) twin's capture manager hears.
-        ''' </summary>
-        Friend Sub New(ByVal capture As McCapture, ByVal twin As McCaptDevice)
-            Me.New(capture, twin.DevName, twin.Source)
-            _Attributes = twin.Attributes
-        End Sub
-
         ''' <summary>A device that belongs to no capture manager (its values only).</summary>
         Public Sub New()
             Me.New(Nothing, "", 0)
@@ -120,7 +112,7 @@ Namespace QuavoFen.IQL.Capture
             If _capture IsNot Nothing Then _capture.OnAttributeChanged(Me, attr, CInt(prop))
             ' The command attributes run when they are set to a command (not 0).
             If prop <> mcCaptDevAttributeProp.mcCaptDevAttributePropValue Then Return
-            If attr.AttrID = mcCaptAttrIDs.mcCaptAttrAutoExpCmd AndAlso CInt(attr.Value) <> 0 Then AutoExpose()
+            If (attr.AttrID = mcCaptAttrIDs.mcCaptAttrAutoExpCmd OrElse attr.AttrID = mcCaptAttrIDs.mcCaptAttrAutoExposure) AndAlso CInt(attr.Value) <> 0 Then AutoExpose()
             If attr.AttrID = mcCaptAttrIDs.mcCaptAttrWhiteBalCmd AndAlso CInt(attr.Value) <> 0 Then WhiteBalance()
             If (attr.AttrID = mcCaptAttrIDs.mcCaptAttrShowCaptureConfigureDialog OrElse attr.AttrID = mcCaptAttrIDs.mcCaptAttrShowCaptureDialog OrElse attr.AttrID = mcCaptAttrIDs.mcCaptAttrShowOptionsDlg) AndAlso CInt(attr.Value) <> 0 Then ShowDriverDialog(attr.Name)
         End Sub
@@ -183,11 +175,17 @@ Namespace QuavoFen.IQL.Capture
             Return New Double() {sum(0) / n, sum(1) / n, sum(2) / n}
         End Function
 
-        ''' <summary>Auto exposure: the exposure that brings the mean level of a frame to mid grey (128).</summary>
+        ''' <summary>
+        ''' Auto exposure: the exposure that brings the mean level of a frame to mid grey (128),
+        ''' measured again until it is there (a clipped frame reads darker than it is exposed).
+        ''' </summary>
         Private Sub AutoExpose()
-            Dim level As Double = MeanLevels(MakeFrame(False))(1)
             Dim exposure As McCaptDevAttribute = Attributes(mcCaptAttrIDs.mcCaptAttrExposure)
-            exposure.Value = CDbl(exposure.Value) * 128.0 / Math.Max(1.0, level)
+            For i As Integer = 1 To 10
+                Dim level As Double = MeanLevels(MakeFrame(False))(1)
+                If Math.Abs(level - 128.0) < 2.0 Then Exit For
+                exposure.Value = CDbl(exposure.Value) * 128.0 / Math.Max(1.0, level)
+            Next
         End Sub
 
         ''' <summary>White balance: gains that make the mean red and blue levels of a frame equal the green one.</summary>
@@ -245,6 +243,7 @@ Namespace QuavoFen.IQL.Capture
             StopTimer(_previewTimer)
             If Not _IsPreviewOn Then Return
             _IsPreviewOn = False
+            Attributes("Preview FPS").Value = 0.0
             _capture.OnAfterPreview(Me, _previewWindow, _previewType)
         End Sub
 
@@ -254,6 +253,11 @@ Namespace QuavoFen.IQL.Capture
         ''' for a sequence that the caller builds).
         ''' </summary>
         Public Sub BeginSnap(Optional ByVal ImageFlags As Object = Nothing, Optional ByVal Param As Object = Nothing) Implements IMcCaptDevice2.BeginSnap
+            BeginSnap(_capture, ImageFlags, Param)
+        End Sub
+
+        ''' <summary>A snap of the camera whose end capture (the capture manager that started it) is told of.</summary>
+        Friend Sub BeginSnap(ByVal capture As McCapture, ByVal ImageFlags As Object, ByVal Param As Object)
             If Not IsOpen Then Throw New InvalidOperationException(DevName & " is not open")
             StopTimer(_snapTimer)
             _snapImage = Nothing
@@ -261,7 +265,7 @@ Namespace QuavoFen.IQL.Capture
             _snapTimer = StartTimer(ExposureMs(False), Sub()
                                                            StopTimer(_snapTimer)
                                                            _snapImage = MakeFrame(False)
-                                                           _capture.OnSnapComplete(Me)
+                                                           capture.OnSnapComplete(Me)
                                                        End Sub)
         End Sub
 
@@ -280,21 +284,33 @@ Namespace QuavoFen.IQL.Capture
 
         ''' <summary>Starts a stream: one frame per exposure time into the buffer (StreamFrame each), StreamComplete when it is full.</summary>
         Public Sub BeginStream(ByVal Frames As McCaptFrames, Optional ByVal ImageFlags As Object = Nothing, Optional ByVal Param As Object = Nothing) Implements IMcCaptDevice2.BeginStream
+            BeginStream(_capture, Frames)
+        End Sub
+
+        ''' <summary>A stream of the camera whose frames and end capture (the capture manager that started it) is told of.</summary>
+        Friend Sub BeginStream(ByVal capture As McCapture, ByVal Frames As McCaptFrames)
             If Not IsOpen Then Throw New InvalidOperationException(DevName & " is not open")
             StopTimer(_streamTimer)
             _streamFrames = Frames
-            _streamTimer = StartTimer(ExposureMs(False), AddressOf StreamTick)
+            _streamTimer = StartTimer(ExposureMs(False), Sub() StreamTick(capture))
         End Sub
 
-        Private Sub StreamTick()
+        ''' <summary>A snap or stream of the camera runs, whichever capture manager started it.</summary>
+        Friend ReadOnly Property IsAcquiring As Boolean
+            Get
+                Return _snapTimer IsNot Nothing OrElse _streamTimer IsNot Nothing
+            End Get
+        End Property
+
+        Private Sub StreamTick(ByVal capture As McCapture)
             Dim frames As McCaptFrames = _streamFrames
             If frames Is Nothing Then Return
             Dim f As New McCaptFrame(frames.Count, MakeFrame(False))
             frames.Add(f)
-            _capture.OnStreamFrame(Me, f)
+            capture.OnStreamFrame(Me, f)
             If frames.Count >= frames.Requested Then
                 StopTimer(_streamTimer)
-                _capture.OnStreamComplete(Me, frames)
+                capture.OnStreamComplete(Me, frames)
             End If
         End Sub
 
