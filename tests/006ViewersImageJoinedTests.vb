@@ -318,7 +318,7 @@ Public Class ViewersImageJoinedTests
         End Try
     End Sub
 
-    ''' <summary>Job 10: with the advanced toolbar chosen, the sequence view shows the registered "AdvSeqToolbar" dialog with its toolbar page: its buttons lie in a row inside their panels and move the frame, its label follows, and its time line has a bar per frame.</summary>
+    ''' <summary>Job 10: the advanced toolbar chosen from the on-screen toolbar's drop-down (the arrow of its move button), the sequence view shows the registered "AdvSeqToolbar" dialog with its toolbar page: its buttons lie in a row inside their panels and move the frame, its label follows, and its time line has a bar per frame; its own drop-down's decoration item docks the toolbar.</summary>
     <Fact>
     Public Sub AdvancedToolbarOpensItsDialog()
         Dim app As McApplication = QuavoFen.Start.Program.Start()
@@ -326,8 +326,18 @@ Public Class ViewersImageJoinedTests
         Dim before As Object = toolbar.Get("SequenceToolbarType", mcseqToolbarType.mcSeqToolbarCustom)
         Dim dialog As McCommandDialog = Nothing
         Try
+            toolbar.Set("SequenceToolbarType", mcseqToolbarType.mcSeqToolbarCustom)
             Dim view As McSeqView = Assert.IsType(Of McSeqView)(Show(app, Sequence(3), "McSeqView").DocumentView)
-            view.ToolbarType = mcseqToolbarType.mcSeqToolbarAdvanced
+            Dim nonPublic As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            GetType(Control).GetMethod("OnMouseMove", nonPublic).Invoke(view.ViewControl, {New MouseEventArgs(MouseButtons.None, 0, 2, 2, 0)})
+            ' A click on the arrow of a toolbar's move button, then on an item of its drop-down.
+            Dim choose As Action(Of Control, Integer) = Sub(toolbarControl, item)
+                                                            Dim move As Control = toolbarControl.Controls.Find("ButtonXMoveToRibbon", True).Single()
+                                                            GetType(Control).GetMethod("OnMouseDown", nonPublic).Invoke(move, {New MouseEventArgs(MouseButtons.Left, 1, move.Width - 3, 5, 0)})
+                                                            GetType(Control).GetMethod("OnClick", nonPublic).Invoke(move, {EventArgs.Empty})
+                                                            CType(GetType(DevComponents.DotNetBar.ButtonX).GetField("_dropDown", nonPublic).GetValue(move), ToolStripDropDown).Items(item).PerformClick()
+                                                        End Sub
+            choose(view.OnScreenToolbar, 1)
             dialog = Assert.IsType(Of McCommandDialog)(app.Dialogs("AdvSeqToolbar"))
             Assert.True(dialog.Visible)
             Dim page As SeqToolbarDialog = Assert.IsType(Of SeqToolbarDialog)(dialog.Pages(0).Control)
@@ -346,6 +356,10 @@ Public Class ViewersImageJoinedTests
             Assert.Equal(" 3/3", page.Controls.Find("LabelXActiveFrame", True).Single().Text)
             Dim chart As Nevron.Chart.WinForm.NChartControl = CType(page.Controls.Find("chartTmeLine", True).Single(), Nevron.Chart.WinForm.NChartControl)
             Assert.Equal(3, CType(chart.Charts(0).Series(0), Nevron.Chart.NBarSeries).XValues.Count)
+            ' The dialog's decoration item docks the toolbar below the view, in the dialog's place.
+            choose(page, 1)
+            Assert.Equal(mcseqToolbarType.mcSeqToolbarPanel, view.ToolbarType)
+            Assert.False(dialog.Visible)
         Finally
             If dialog IsNot Nothing Then dialog.Hide()
             toolbar.Set("SequenceToolbarType", before)

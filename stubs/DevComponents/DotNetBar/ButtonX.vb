@@ -1,4 +1,5 @@
-' Stand-in for DevComponents.DotNetBar.ButtonX: a button that can stay checked (AutoCheckOnClick toggles it before Click).
+' Stand-in for DevComponents.DotNetBar.ButtonX: a button that can stay checked (AutoCheckOnClick toggles it before Click); one with
+' sub-items shows them in a drop-down on a click (AutoExpandOnClick) or on a click on the arrow at its right edge.
 Imports System.Drawing
 
 Namespace DevComponents.DotNetBar
@@ -39,7 +40,25 @@ Namespace DevComponents.DotNetBar
             RaiseEvent CheckedChanged(Me, e)
         End Sub
 
+        ''' <summary>The mouse went down on the drop-down arrow that a button with sub-items has at its right edge: its click shows the sub-items and does not run the button.</summary>
+        Private _arrowPressed As Boolean
+
+        Protected Overrides Sub OnMouseDown(ByVal e As System.Windows.Forms.MouseEventArgs)
+            _arrowPressed = SubItems.Count > 0 AndAlso Not AutoExpandOnClick AndAlso e.X >= Width - 10
+            MyBase.OnMouseDown(e)
+        End Sub
+
+        Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
+            MyBase.OnPaint(e)
+            If SubItems.Count > 0 AndAlso Not AutoExpandOnClick Then e.Graphics.FillPolygon(SystemBrushes.ControlText, {New Point(Width - 9, Height \ 2 - 1), New Point(Width - 3, Height \ 2 - 1), New Point(Width - 6, Height \ 2 + 2)})
+        End Sub
+
         Protected Overrides Sub OnClick(ByVal e As EventArgs)
+            If _arrowPressed Then
+                _arrowPressed = False
+                ShowPopup()
+                Return
+            End If
             If AutoCheckOnClick Then Checked = Not Checked
             MyBase.OnClick(e)
             If Command IsNot Nothing Then Command.Execute(Nothing)

@@ -17,7 +17,7 @@ Namespace QuavoFen.IQL.Application
         mcstbAdvancedToolbar = 3
         MC_SEQ_MOVABLE_TOOLBARENHANCED = 3
         mcseqToolbarAdvSeq4 = 3
-        mcseqToolbarAdvSeq3 = 4
+        mcseqToolbarAdvSeq3 = 2
         mcseqToolbarToStream = 5
         mcseqToolbarToStreamAdvanced = 6
         mcseqToolbarToStreamDocked = 7
