@@ -185,7 +185,7 @@ Public Class ViewersImageJoinedTests
         End Try
     End Sub
 
-    ''' <summary>Job 9: the mouse over a sequence shows the on-screen toolbar (its buttons in a row), whose play button runs ImagePlayCommand on the view: it plays, and pauses on the next click; its Options button drops down the sequence options until a click elsewhere.</summary>
+    ''' <summary>Job 9: the mouse over a sequence shows the on-screen toolbar (its buttons in a row), whose play button runs ImagePlayCommand on the view: it plays, and pauses on the next click; its Options button drops down the sequence options, where they fit on the screen, until a click elsewhere.</summary>
     <Fact>
     Public Sub OnScreenPlayButtonRunsThePlayCommand()
         Dim app As McApplication = QuavoFen.Start.Program.Start()
@@ -207,41 +207,20 @@ Public Class ViewersImageJoinedTests
             onClick.Invoke(play, {EventArgs.Empty})
             Assert.False(QuavoFen.Viewers.Image.Globals.IsViewPlaying(view.ViewControl, True))
             ' Options drops down the options, tied to the view (its end box shows frame 3); a click elsewhere closes them (PopupClose) and the toolbar follows the mouse again.
-            Dim onScreen As McOnScreenSeqToolbar = CType(view.OnScreenToolbar, McOnScreenSeqToolbar)
-            onClick.Invoke(view.OnScreenToolbar.Controls.Find("ButtonOptions", True).Single(), {EventArgs.Empty})
-            Dim options As SeqOptions = CType(GetType(McOnScreenSeqToolbar).GetProperty("rbSeqOptions", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(onScreen), SeqOptions)
-            Dim dropDown As ToolStripDropDown = Assert.IsAssignableFrom(Of ToolStripDropDown)(options.Parent)
-            Assert.True(options.Visible AndAlso Not onScreen.CheckMousePosition)
-            Assert.Equal(3.0, CType(options.Controls.Find("tbSeqEnd", True).Single(), QuavoFen.Controls.Common.Vb.McNumericUpDownForm).Value)
-            dropDown.Close(ToolStripDropDownCloseReason.AppClicked)
-            Assert.True(Not options.Visible AndAlso onScreen.CheckMousePosition)
-        Finally
-            toolbar.Set("SequenceToolbarType", before)
-            QuavoFen.Start.Program.Shutdown(app)
-        End Try
-    End Sub
-
-    ''' <summary>Job 9: with the on-screen toolbar at the screen's bottom, its Options drop-down opens above the button, on the screen, in the toolbar's font (the drop-down's larger font grew the options past its edge); opened again it is the same drop-down, and it goes with the toolbar (left behind, its finalizer ended the program at exit).</summary>
-    <Fact>
-    Public Sub OnScreenOptionsDropDownFitsOnTheScreenAndGoesWithTheToolbar()
-        Dim app As McApplication = QuavoFen.Start.Program.Start()
-        Dim toolbar As Interop.McSettings = app.Settings("Application", "McSeqView")
-        Dim before As Object = toolbar.Get("SequenceToolbarType", mcseqToolbarType.mcSeqToolbarCustom)
-        Try
-            toolbar.Set("SequenceToolbarType", mcseqToolbarType.mcSeqToolbarCustom)
-            Dim view As McSeqView = Assert.IsType(Of McSeqView)(Show(app, Sequence(3), "McSeqView").DocumentView)
-            GetType(Control).GetMethod("OnMouseMove", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(view.ViewControl, {New MouseEventArgs(MouseButtons.None, 0, 2, 2, 0)})
+            ' With the toolbar at the screen's bottom they open above the button, on the screen, in the toolbar's font (the drop-down's larger font grew them past its edge); opened again it is the same drop-down, and it goes with the toolbar (left behind, its finalizer ended the program at exit).
             Dim onScreen As McOnScreenSeqToolbar = CType(view.OnScreenToolbar, McOnScreenSeqToolbar)
             Dim area As Rectangle = Screen.GetWorkingArea(onScreen)
             onScreen.Location = New Point(area.Left, area.Bottom - onScreen.Height)
             Dim button As Control = onScreen.Controls.Find("ButtonOptions", True).Single()
-            Dim onClick As Reflection.MethodInfo = GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
             onClick.Invoke(button, {EventArgs.Empty})
             Dim options As SeqOptions = CType(GetType(McOnScreenSeqToolbar).GetProperty("rbSeqOptions", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(onScreen), SeqOptions)
             Dim dropDown As ToolStripDropDown = Assert.IsAssignableFrom(Of ToolStripDropDown)(options.Parent)
+            Assert.True(options.Visible AndAlso Not onScreen.CheckMousePosition)
+            Assert.Equal(3.0, CType(options.Controls.Find("tbSeqEnd", True).Single(), QuavoFen.Controls.Common.Vb.McNumericUpDownForm).Value)
             Assert.True(area.Contains(dropDown.Bounds) AndAlso dropDown.Bottom <= button.PointToScreen(Point.Empty).Y, dropDown.Bounds.ToString())
             Assert.Equal(button.Font, options.Font)
-            dropDown.Close(ToolStripDropDownCloseReason.Keyboard)
+            dropDown.Close(ToolStripDropDownCloseReason.AppClicked)
+            Assert.True(Not options.Visible AndAlso onScreen.CheckMousePosition)
             onClick.Invoke(button, {EventArgs.Empty})
             Assert.Same(dropDown, options.Parent)
             dropDown.Close(ToolStripDropDownCloseReason.Keyboard)
