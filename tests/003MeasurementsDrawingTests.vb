@@ -209,6 +209,25 @@ Public Class MeasurementsDrawingTests
         Assert.Equal(0, Md().Count)
     End Sub
 
+    ' Job 5: with the Select tool, a click on one counted object then on another leaves the second alone selected
+    ' (the overlay's ObjectDeselected unselects the first), and Delete then removes it only.
+    <Fact>
+    Public Sub ClickOnAnotherObjectDeselectsTheFirst()
+        OpenImage()
+        _app.Commands("Measure.Measurements.SegmentBright").Execute()
+        _app.Commands("Measure.Measurements.Count").Execute()
+        _app.Commands("Measure.Measurements.Tools.Select").Execute()
+        Drag(New Point(20, 20))
+        Drag(New Point(60, 50))
+        Assert.Equal({False, True}, Enumerable.Range(0, 2).Select(Function(i) Md().SubFeature(i).Selected))
+        _app.Commands("Measure.Measurements.Delete").Execute()
+        Assert.True(_app.Errors.Count = 0, String.Join(";", _app.Errors))
+        Assert.Equal(1, Md().SubFeatures.Count)
+        Dim l, t, r, b As Single
+        Md().SubFeature(0).GetFeatures().GetFeatureBoundingBox(Md().SubFeature(0).FeatureIndex, l, t, r, b)
+        Assert.Equal(10.0F, l)
+    End Sub
+
     ' Job 6: two selected rectangles grow apart (larger regions); closing (grow, then shrink) fuses them across the gap.
     <Fact>
     Public Sub GrowAndCloseSelectedRegions()

@@ -423,7 +423,7 @@ CatchAll:
         End Get
     End Property
 
-    Private Sub oMeasOverlay_ObjectAboutToBeDeleted(ByVal Overlay As QuavoFen.IQL.Display.Overlays.McGraphOverlay, ByVal Object_Renamed As QuavoFen.IQL.Display.Overlays.McGraphObj)
+    Private Sub oMeasOverlay_ObjectAboutToBeDeleted(ByVal Overlay As QuavoFen.IQL.Display.Overlays.McGraphOverlay, ByVal Object_Renamed As QuavoFen.IQL.Display.Overlays.McGraphObj) Handles oMeasOverlay.ObjectAboutToBeDeleted
         Dim oSubFeat As McMMSubFeature = modGlobals.SubFeatureFromDisplObj(Object_Renamed, -1, -1)
 
         On Error GoTo CatchAll
@@ -633,7 +633,7 @@ CatchAll:
 CatchAll:
         g_pApp.ShowError("Error in procedure ExportMeas of Class Module McMeasurements ", Err(), "", 0, 0)
     End Sub
-    Private Sub oMeasOverlay_ObjectDeselected(ByVal Overlay As QuavoFen.IQL.Display.Overlays.McGraphOverlay, ByVal Object_Renamed As QuavoFen.IQL.Display.Overlays.McGraphObj, ByVal SelectedIndex As Integer)
+    Private Sub oMeasOverlay_ObjectDeselected(ByVal Overlay As QuavoFen.IQL.Display.Overlays.McGraphOverlay, ByVal Object_Renamed As QuavoFen.IQL.Display.Overlays.McGraphObj, ByVal SelectedIndex As Integer) Handles oMeasOverlay.ObjectDeselected
         On Error GoTo CatchAll
 
         ' The flag guards against re-entry while this handler changes selection state itself.

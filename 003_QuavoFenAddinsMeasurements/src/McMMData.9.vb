@@ -443,11 +443,11 @@ Partial Public Class McMMData
         End If
     End Sub
 
-    Private Sub oMeasOverlay_ObjectHandleDragged(ByVal Overlay As QuavoFen.IQL.Display.Overlays.McGraphOverlay, ByVal [Object] As QuavoFen.IQL.Display.Overlays.McGraphObj, ByVal Handle As Integer)
+    Private Sub oMeasOverlay_ObjectHandleDragged(ByVal Overlay As QuavoFen.IQL.Display.Overlays.McGraphOverlay, ByVal [Object] As QuavoFen.IQL.Display.Overlays.McGraphObj, ByVal Handle As Integer) Handles oMeasOverlay.ObjectHandleDragged
         UpdateLabelIfNecessary([Object])
     End Sub
 
-    Private Sub oMeasOverlay_ObjectDragged(ByVal Overlay As QuavoFen.IQL.Display.Overlays.McGraphOverlay, ByVal [Object] As QuavoFen.IQL.Display.Overlays.McGraphObj)
+    Private Sub oMeasOverlay_ObjectDragged(ByVal Overlay As QuavoFen.IQL.Display.Overlays.McGraphOverlay, ByVal [Object] As QuavoFen.IQL.Display.Overlays.McGraphObj) Handles oMeasOverlay.ObjectDragged
         UpdateLabelIfNecessary([Object])
     End Sub
 
