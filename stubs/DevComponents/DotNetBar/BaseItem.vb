@@ -92,7 +92,7 @@ Namespace DevComponents.DotNetBar
             End Set
         End Property
 
-        Public Property Width As Integer
+        Public Overridable Property Width As Integer
             Get
                 Return ItemControl.Width
             End Get

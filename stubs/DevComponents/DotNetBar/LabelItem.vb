@@ -36,5 +36,18 @@ Namespace DevComponents.DotNetBar
                 ItemControl.Height = value
             End Set
         End Property
+
+        ''' <summary>The label's width; 0 sizes the label to its text (keeping its height).</summary>
+        Public Overrides Property Width As Integer
+            Get
+                Return ItemControl.Width
+            End Get
+            Set(ByVal value As Integer)
+                Dim l As Label = CType(ItemControl, Label)
+                l.MinimumSize = New Size(0, If(value = 0, l.Height, 0))
+                l.AutoSize = value = 0
+                If value > 0 Then l.Width = value
+            End Set
+        End Property
     End Class
 End Namespace
