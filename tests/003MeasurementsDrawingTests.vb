@@ -210,7 +210,7 @@ Public Class MeasurementsDrawingTests
     End Sub
 
     ' Job 5: with the Select tool, a click on one counted object then on another leaves the second alone selected
-    ' (the overlay's ObjectDeselected unselects the first), and Delete then removes it only.
+    ' (the overlay's ObjectDeselected unselects the first), and Delete then removes it and its outline only.
     <Fact>
     Public Sub ClickOnAnotherObjectDeselectsTheFirst()
         OpenImage()
@@ -223,6 +223,7 @@ Public Class MeasurementsDrawingTests
         _app.Commands("Measure.Measurements.Delete").Execute()
         Assert.True(_app.Errors.Count = 0, String.Join(";", _app.Errors))
         Assert.Equal(1, Md().SubFeatures.Count)
+        Assert.Equal(1, Md().Overlay.Count)
         Dim l, t, r, b As Single
         Md().SubFeature(0).GetFeatures().GetFeatureBoundingBox(Md().SubFeature(0).FeatureIndex, l, t, r, b)
         Assert.Equal(10.0F, l)

@@ -121,10 +121,21 @@ Namespace QuavoFen.IQL.Features
             ElseIf index < 0 Then
                 Reset()
             ElseIf index < Items.Count Then
+                Unshow(_ids(index))
                 Items.RemoveAt(index)
                 _ids.RemoveAt(index)
                 RaiseEvent FeatureRemoved(Me, index)
             End If
+        End Sub
+
+        ''' <summary>Takes the graphic objects that show a removed feature off their overlays, with no event (no user deleted them).</summary>
+        Private Sub Unshow(ByVal id As Integer)
+            For Each key In _shown.Keys.Where(Function(k) k.Item2 = id).ToList()
+                key.Item1.Objects.Remove(_shown(key))
+                _shown(key)._overlay = Nothing
+                _shown.Remove(key)
+                key.Item1.Changed()
+            Next
         End Sub
 
         ''' <summary>Removes the features at the indexes of an array.</summary>
