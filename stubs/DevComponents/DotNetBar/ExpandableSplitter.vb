@@ -48,5 +48,18 @@ Namespace DevComponents.DotNetBar
             MyBase.OnDoubleClick(e)
             Expanded = Not Expanded
         End Sub
+
+        ''' <summary>Moved to the top or bottom (or back to a side), the splitter keeps its thickness (Mono's splitter kept its height, and
+        ''' covered the space the other controls dock in).</summary>
+        Public Overrides Property Dock As System.Windows.Forms.DockStyle
+            Get
+                Return MyBase.Dock
+            End Get
+            Set(ByVal value As System.Windows.Forms.DockStyle)
+                Dim thickness As Integer = Math.Min(Width, Height)
+                MyBase.Dock = value
+                If value = System.Windows.Forms.DockStyle.Top OrElse value = System.Windows.Forms.DockStyle.Bottom Then Height = thickness Else Width = thickness
+            End Set
+        End Property
     End Class
 End Namespace
