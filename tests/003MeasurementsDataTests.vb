@@ -85,12 +85,16 @@ Public Class MeasurementsDataTests
         Assert.True(McMeasurements.ThisAddin.Options.HistOptions.HistogramLogY)
     End Sub
 
-    ' Job 15: View on top opens the object window and puts its view above its values.
+    ' Job 15: the object window's View On Top button puts its view above its values, which stay in view below it.
     <Fact>
     Public Sub ObjectWindowViewOnTop()
         OpenMeasuredImage()
-        _app.Commands("Measure.Measurements.ObjectWindow.ViewOnTop").Execute()
-        Assert.True(CType(_app.Panels("Measurements.ObjectWindow"), MObjectWindow).VewLocationTop)
+        _app.Commands("Measure.Measurements.Gadgets.ObjectWindow").Execute()
+        Dim ow As MObjectWindow = CType(_app.Panels("Measurements.ObjectWindow"), MObjectWindow)
+        CType(ow.Controls.Find("RibbonBar1", True).Single(), DevComponents.DotNetBar.Bar).Items("ButtonItemViewOnTop").PerformClick()
+        Assert.True(ow.VewLocationTop)
+        Dim grid As Control = ow.Controls.Find("GridEXObjectData", True).Single()
+        Assert.True(grid.Top >= ow.Controls.Find("PanelEx1", True).Single().Bottom AndAlso grid.Height > 0, grid.Bounds.ToString())
     End Sub
 
     ' Job 15: the object window, opened from the ribbon into the side dock, shows the last measurement's data table (its rows, the chosen measurements, rest on the Analysis tier).
