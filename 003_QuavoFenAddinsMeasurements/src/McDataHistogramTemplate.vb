@@ -1577,10 +1577,10 @@ NextIndex:
 
     ''' <summary>
     ''' A resize changes the margin area that callout arrows are sized from, so the limits are
-    ''' stored and redrawn.
+    ''' stored and redrawn. Before the panel is initialised there is no chart to redraw.
     ''' </summary>
     Private Sub chtHisto_Resize(sender As Object, e As EventArgs) Handles chtHisto.Resize
-        If m_IgnoreUpdate Then
+        If m_IgnoreUpdate OrElse m_nChart Is Nothing Then
             Exit Sub
         End If
         UpdateFilterRange()
