@@ -36,6 +36,18 @@ Public Class MeasurementsDataTests
         Assert.Equal(3, lines.Length)
     End Sub
 
+    ' Job 13: the data table's grid fills the panel under its bar, a row per measurement (its .resx lays them out).
+    <Fact>
+    Public Sub DataTableGridFillsThePanelUnderItsBar()
+        Dim md As McMMData = OpenMeasuredImage()
+        _app.Commands("Measure.Measurements.Gadgets.DataTable").Execute()
+        Dim table As McMMDataTable = CType(_app.Panels("Measurements.DataTable"), McMMDataTable)
+        Dim area As Control = table.GridEXData.Parent
+        Assert.Equal(New Rectangle(0, table.RibbonBarDTToolbar.Bottom, table.ClientSize.Width, table.ClientSize.Height - table.RibbonBarDTToolbar.Bottom), area.Bounds)
+        Assert.Equal(area.ClientRectangle, table.GridEXData.Bounds)
+        Assert.Equal(md.Count, CType(table.GridEXData, DataGridView).Rows.Count)
+    End Sub
+
     ' Job 13: GetData hands back the data values, a row per measurement.
     <Fact>
     Public Sub GetDataGivesARowPerMeasurement()
