@@ -75,12 +75,19 @@ Public Class MeasurementsCountTests
         Assert.True(ItemOf(panel, "ButtonItemLearningClassification").Enabled)
     End Sub
 
-    ' Job 12: the Options gadget opens the appearance options panel.
+    ' Job 12: the Options gadget opens the appearance options panel, its groups one under another (they lay over each
+    ' other at 0,0, the spacer labels over the class name, Set and Add Class).
     <Fact>
     Public Sub OptionsGadgetOpens()
         OpenImage()
+        _app.MainForm.Show()
         _app.Commands("Measure.Measurements.Gadgets.Options").Execute()
-        Assert.Contains(_app.Panels.Keys.Select(Function(k) _app.Panels.Control(k)), Function(c) TypeOf c Is AppearanceOptionsPanel)
+        Dim panel As AppearanceOptionsPanel = _app.Panels.Keys.Select(Function(k) _app.Panels.Control(k)).OfType(Of AppearanceOptionsPanel)().Single()
+        Dim shown As Control() = panel.Controls("PanelEx1").Controls.Cast(Of Control)().Where(Function(c) c.Visible).ToArray()
+        Assert.NotEmpty(shown)
+        For Each c As Control In shown
+            Assert.DoesNotContain(shown, Function(o) o IsNot c AndAlso o.Bounds.IntersectsWith(c.Bounds))
+        Next
     End Sub
 
     ' Job 12: options saved to an .iqo file and opened again.
