@@ -12,8 +12,8 @@ Namespace QuavoFen.IQL.Application
         mc_doc_Measurement = 5
         mcdtColorComposite = 6
         mcDocumentType_BitmapFactory = 10
-        mcImageDoc = 11
-        mcdtImage = 12
+        mcImageDoc = 0
+        mcdtImage = 0
         mcDocTypeImage = 0
         mcDocumentTypeImage = 0
         mcDocTypeImageSet = 2
