@@ -65,7 +65,8 @@ Public Class MeasurementsCountTests
         Assert.True(dropDown.IsDisposed)
     End Sub
 
-    ' Job 10: with the Count/Size panel open, a Count run from the ribbon enables the panel's classification buttons.
+    ' Job 10: with the Count/Size panel open, a Count run from the ribbon enables the panel's classification buttons,
+    ' and the Voronoi and sorted-image buttons whose drop-downs hold those images' options.
     <Fact>
     Public Sub CountEnablesThePanelsClassification()
         OpenImage()
@@ -73,6 +74,8 @@ Public Class MeasurementsCountTests
         Dim panel As CountSizeDlg = CType(_app.MainForm, QuavoFen.Start.MainWindow).SideDock.Controls.OfType(Of CountSizeDlg)().Single()
         _app.Commands("Measure.Measurements.Count").Execute()
         Assert.True(ItemOf(panel, "ButtonItemLearningClassification").Enabled)
+        Dim imageCreate As DevComponents.DotNetBar.RibbonBar = CType(panel.Controls.Find("RibbonBarImageCreate", True)(0), DevComponents.DotNetBar.RibbonBar)
+        Assert.True(imageCreate.Items("ButtonItemVoronoi").Enabled AndAlso imageCreate.Items("ButtonItemCreateSortedImage").Enabled)
     End Sub
 
     ' Job 12: the Options gadget opens the appearance options panel.
