@@ -61,7 +61,9 @@ Namespace DevComponents.DotNetBar
             Popup()
             If _dropDown Is Nothing Then
                 _dropDown = New ToolStripDropDown With {.Font = ItemControl.Font}
-                _dropDown.Items.Add(New ToolStripControlHost(New FlowLayoutPanel With {.AutoSize = True, .FlowDirection = FlowDirection.TopDown, .WrapContents = False}))
+                ' The items' panel is sized at each opening, not auto-sized: shrinking as its items went back into the button, it was moved in the
+                ' closed drop-down, and Mono told that place back after the next opening (a blank top left, the items shifted and cut off).
+                _dropDown.Items.Add(New ToolStripControlHost(New FlowLayoutPanel With {.FlowDirection = FlowDirection.TopDown, .WrapContents = False}))
                 AddHandler _dropDown.Closed, Sub(s, e)
                                                  For Each i As BaseItem In SubItems
                                                      ItemControl.Controls.Add(i.ItemControl)
@@ -134,6 +136,8 @@ Namespace DevComponents.DotNetBar
         Protected Overrides Sub OnClick()
             If _arrowPressed Then Return
             If AutoCheckOnClick Then Checked = Not Checked
+            ' A pick in a drop-down closes it, unless the item stays open on a click.
+            If AutoCollapseOnClick AndAlso TypeOf Parent Is ButtonItem Then CType(Parent, ButtonItem).ClosePopup()
             MyBase.OnClick()
         End Sub
 
