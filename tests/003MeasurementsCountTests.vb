@@ -38,7 +38,9 @@ Public Class MeasurementsCountTests
     End Sub
 
     ' Job 10: the Count/Size panel's Count arrow drops down its items in full, in the panel's font (in the drop-down's
-    ' larger font they ran past its edge); opened again it is the same drop-down, which goes with the panel.
+    ' larger font they ran past its edge); closed, its items' panel stays in place (moved in the closed drop-down, it was
+    ' shown there at the next opening, shifted and cut off); opened again it is the same drop-down, which a pick closes
+    ' (it stayed open) and which goes with the panel.
     <Fact>
     Public Sub CountSizePanelsCountDropDownShowsItsItemsInFull()
         OpenImage()
@@ -58,9 +60,12 @@ Public Class MeasurementsCountTests
         For Each i As DevComponents.DotNetBar.BaseItem In count.SubItems
             Assert.True(items.ClientRectangle.Contains(i.ItemControl.Bounds), i.Text & " " & i.ItemControl.Bounds.ToString() & " in " & items.Size.ToString())
         Next
+        Dim place As Rectangle = items.Bounds
         count.ClosePopup()
+        Assert.Equal(place, items.Bounds)
         Assert.Same(dropDown, openDropDown().Parent)
-        count.ClosePopup()
+        count.SubItems(0).PerformClick()
+        Assert.False(dropDown.Visible)
         panel.Dispose()
         Assert.True(dropDown.IsDisposed)
     End Sub
