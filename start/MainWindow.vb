@@ -32,6 +32,9 @@ Public Class MainWindow
         edit.DropDownItems.Add("&Undo", Nothing, Sub() If _app.ActiveWindow IsNot Nothing Then _app.ActiveWindow.Document.UndoStack.Undo())
         edit.DropDownItems.Add("&Redo", Nothing, Sub() If _app.ActiveWindow IsNot Nothing Then _app.ActiveWindow.Document.UndoStack.Redo())
         menu.Items.Add(edit)
+        ' Mono's menu items leave their drop-downs undisposed: they go with the window (File's, painted for Exit, was left behind at exit).
+        AddHandler Disposed, Sub() file.DropDown.Dispose()
+        AddHandler Disposed, Sub() edit.DropDown.Dispose()
         Controls.Add(SideDock)
         Controls.Add(app.StatusBar)
         Controls.Add(app.Ribbon)
