@@ -88,6 +88,12 @@ Namespace DevComponents.DotNetBar
 
         Protected Overrides Sub Dispose(ByVal disposing As Boolean)
             If disposing AndAlso _dropDown IsNot Nothing Then _dropDown.Dispose()
+            ' The sub-items' own controls, which no parent holds (a hosted control shown in the drop-down went with it), go with the button too.
+            If disposing Then
+                For Each i As BaseItem In SubItems
+                    i.ItemControl.Dispose()
+                Next
+            End If
             MyBase.Dispose(disposing)
         End Sub
 
