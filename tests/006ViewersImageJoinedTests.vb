@@ -170,6 +170,27 @@ Public Class ViewersImageJoinedTests
         End Try
     End Sub
 
+    ''' <summary>The status bar's 200% preset zooms a gallery window (the host's ZoomPanScroll took only a view, and threw on the window the status bar hands it): its thumbnails grow and the status bar reads 200%.</summary>
+    <Fact>
+    Public Sub StatusBarZoomPresetZoomsAGalleryWindow()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Dim images As Interop.McSettings = app.Settings("Application", "Images")
+        Try
+            images.Set("DefaultViewType", 1)
+            Dim view As McGalleryView = Assert.IsType(Of McGalleryView)(Show(app, Sequence(4)).DocumentView)
+            Dim zoom As DevComponents.DotNetBar.ButtonItem = CType(app.StatusBar.Items("m_biZoom"), DevComponents.DotNetBar.ButtonItem)
+            Dim thumbWidth As Func(Of Integer) = Function() view.Controls.Find("pFrames", True).Single().Controls.OfType(Of McGalleryViewFrame)().First().Width
+            zoom.SubItems("biZoom100").PerformClick()
+            Dim width As Integer = thumbWidth()
+            zoom.SubItems("biZoom200").PerformClick()
+            Assert.Equal("200%", zoom.Text)
+            Assert.True(thumbWidth() > width)
+        Finally
+            images.Set("DefaultViewType", 0)
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
     ''' <summary>Job 9: the view-options command, run by its ribbon name, moves the active window's view to the frame it names.</summary>
     <Fact>
     Public Sub ViewOptionsCommandSetsTheActiveWindowsFrame()

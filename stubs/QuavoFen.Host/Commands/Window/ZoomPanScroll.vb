@@ -1,4 +1,4 @@
-' Stand-in for the host's Window.ZoomPanScroll command: the zoom and pan of a view, to record and replay.
+' Stand-in for the host's Window.ZoomPanScroll command: the zoom and pan of a view (or of a window's view), to record and replay.
 Imports QuavoFen.IQL.Application
 
 Namespace QuavoFen.Commands.Window
@@ -11,6 +11,10 @@ Namespace QuavoFen.Commands.Window
 
         Public Shared Function Create(ByVal view As IMcDocumentView, ByVal settings As ViewSettingsChangedEventArgs) As ZoomPanScroll
             Return New ZoomPanScroll With {.View = view, .Settings = settings}
+        End Function
+
+        Public Shared Function Create(ByVal window As McWindow, ByVal settings As ViewSettingsChangedEventArgs) As ZoomPanScroll
+            Return Create(window.DocumentView, settings)
         End Function
 
         Private Sub ZoomPanScroll_Executed(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Executed
