@@ -158,6 +158,10 @@ Public Class CommandsCaptureTests
         Assert.True(record.Success, record.ErrorString)
         Assert.Equal(3, record.Output.Value.FrameCount)
         Assert.Single(IO.Directory.GetFiles(Device().FilePath, "*.ipraw"))
+        ' The stream's window shows the image read back, its document.
+        Dim stream As McWindow = app.Windows.ToList().Single(Function(w) w.Text.StartsWith("Stream"))
+        Assert.Same(record.Output.Value, stream.Document.Data)
+        Assert.Same(record.Output.Value, stream.Image)
         Finish(app)
     End Sub
 
@@ -281,6 +285,26 @@ Public Class CommandsCaptureTests
         region.Execute()
         Assert.Equal(New Integer() {100, 50, 299, 149}, CType(Attr(mcCaptAttrIDs.mcCaptAttrFrameRegion).Value, Integer()))
         region.PreFilterMessage(escape)
+        app.MainForm.Close()
+        Finish(app)
+    End Sub
+
+    ''' <summary>With only the live preview open, its image is its window's document and the status bar shows its zoom; the 200% preset shows it at twice its size (the viewer told its changes under ids that the views and the region did not listen for).</summary>
+    <Fact>
+    Public Sub StatusBarZoomsTheLivePreviewAndItsRegionKeepsItsPlace()
+        Dim app As McApplication = StartWithSimulation()
+        app.MainForm.Show()
+        Dim region As PreviewRegionSelection = CType(app.Commands("Capture.PreviewRegionSelection"), PreviewRegionSelection)
+        region.Execute()
+        Dim win As McWindow = app.Windows.Item(CObj(Device().PreviewView))
+        Assert.Same(Device().PreviewView.ImageToDisplay, win.DocumentView.Document.Data)
+        Assert.Same(win.DocumentView.Document, win.Document)
+        Dim zoom As DevComponents.DotNetBar.ButtonItem = CType(app.StatusBar.Items("m_biZoom"), DevComponents.DotNetBar.ButtonItem)
+        Assert.True(zoom.Visible)
+        zoom.SubItems("biZoom200").PerformClick()
+        Assert.Equal(2.0, Device().PreviewView.Magnification)
+        Assert.Equal("200%", zoom.Text)
+        region.PreFilterMessage(Windows.Forms.Message.Create(IntPtr.Zero, &H100, New IntPtr(Windows.Forms.Keys.Escape), IntPtr.Zero))
         app.MainForm.Close()
         Finish(app)
     End Sub

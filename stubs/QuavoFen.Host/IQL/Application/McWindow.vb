@@ -16,6 +16,9 @@ Namespace QuavoFen.IQL.Application
                 c.Dock = DockStyle.Fill
                 Controls.Add(c)
             End If
+            ' A view that takes a document of the image it is handed (part 006's McImageView) makes it the window's.
+            Dim viewer As QuavoFen.IQL.Display.Viewer.McView = TryCast(view.Control, QuavoFen.IQL.Display.Viewer.McView)
+            If viewer IsNot Nothing Then AddHandler viewer.PropertyChanged, Sub(id) If id = QuavoFen.IQL.Display.Viewer.mcViewPropertyDispID.mcViewPropImageToDisplay AndAlso view.Document IsNot Nothing Then Document = view.Document
         End Sub
 
         Public ReadOnly Property DocumentView As IMcDocumentView
@@ -46,8 +49,20 @@ Namespace QuavoFen.IQL.Application
         ''' <summary>The icon kind the window shows (image, live preview, stream).</summary>
         Public Property IconFlags As mcIconFlags
 
-        ''' <summary>The class of the view shown (its key in DocumentViews).</summary>
+        Private _viewClass As String
+
+        ''' <summary>The class of the view shown (its key in DocumentViews); set after the view shown was taken out of DocumentViews (part 005 at the end of a stream), the window shows its document in a view of that class.</summary>
         Public Property DocumentViewClass As String
+            Get
+                Return _viewClass
+            End Get
+            Set(ByVal value As String)
+                _viewClass = value
+                If Document Is Nothing OrElse DocumentViews.ContainsValue(DocumentView) Then Return
+                Dim view As IMcDocumentView = McApplication.ThisApplication.Controllers.CreateDocumentView(Document, value)
+                If view IsNot Nothing Then SetDocumentView(view)
+            End Set
+        End Property
 
         ''' <summary>The image viewer of the window.</summary>
         Public ReadOnly Property ImageView As QuavoFen.IQL.Display.Viewer.McView Implements Interop.IMcWindow.View
@@ -93,7 +108,8 @@ Namespace QuavoFen.IQL.Application
             If _DocumentView IsNot Nothing Then
                 Dim old As Control = If(TryCast(_DocumentView, Control), TryCast(_DocumentView.Control, Control))
                 If old IsNot Nothing Then Controls.Remove(old)
-                _DocumentView.OnClose()
+                ' A view taken out of DocumentViews is closed by whoever took it out.
+                If DocumentViews.ContainsValue(_DocumentView) Then _DocumentView.OnClose()
             End If
             _DocumentView = view
             DocumentViews(view.GetType().Name) = view
