@@ -17,6 +17,8 @@ Namespace QuavoFen.IQL.Application
             ' the host's own commands that the parts run by name
             Commands.Register("Adjust.ImageSet.ExtractDimension", New QuavoFen.Commands.ImageSet.ExtractDimension())
             Commands.Register("View.Configure", New QuavoFen.Commands.Window.Configure())
+            ' the view class's own Configure command, which part 006's McImageView checks as it is activated with a document
+            Commands.Register("View.Configure.McSeqView", New QuavoFen.Commands.Window.Configure With {.DocumentViewClass = "McSeqView"})
             For Each action As String In {"AddAll", "Add", "Delete", "DeleteAll", "Apply", "SetColor", "SetOffset", "SetBinning", "ResetOffset", "ResetBinning", "SetBackground"}
                 Commands.Register("Adjust.ColorComposite." & action, New QuavoFen.Commands.ColorComposite.ColorCompositeCommand With {.Action = action})
             Next
