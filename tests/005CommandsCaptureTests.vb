@@ -289,7 +289,7 @@ Public Class CommandsCaptureTests
         Finish(app)
     End Sub
 
-    ''' <summary>With only the live preview open, its image is its window's document and the status bar shows its zoom; the 200% preset shows it at twice its size (the viewer told its changes under ids that the views and the region did not listen for).</summary>
+    ''' <summary>With only the live preview open, its image is its window's document and the status bar shows its zoom; the 200% preset shows it at twice its size, and a region drawn on it keeps its coordinates (its label; the viewer told its changes under ids that the views and the region did not listen for).</summary>
     <Fact>
     Public Sub StatusBarZoomsTheLivePreviewAndItsRegionKeepsItsPlace()
         Dim app As McApplication = StartWithSimulation()
@@ -301,9 +301,12 @@ Public Class CommandsCaptureTests
         Assert.Same(win.DocumentView.Document, win.Document)
         Dim zoom As DevComponents.DotNetBar.ButtonItem = CType(app.StatusBar.Items("m_biZoom"), DevComponents.DotNetBar.ButtonItem)
         Assert.True(zoom.Visible)
+        Dim rect As McGraphObj = CType(Device().CreatePreviewOverlay(), McGraphOverlay).DrawWithTool(100, 50, 299, 149)
+        Dim drawn As String = rect.LabelObject.Text
         zoom.SubItems("biZoom200").PerformClick()
         Assert.Equal(2.0, Device().PreviewView.Magnification)
         Assert.Equal("200%", zoom.Text)
+        Assert.Equal(drawn, rect.LabelObject.Text)
         region.PreFilterMessage(Windows.Forms.Message.Create(IntPtr.Zero, &H100, New IntPtr(Windows.Forms.Keys.Escape), IntPtr.Zero))
         app.MainForm.Close()
         Finish(app)

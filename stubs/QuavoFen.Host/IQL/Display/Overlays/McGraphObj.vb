@@ -106,8 +106,19 @@ Namespace QuavoFen.IQL.Display.Overlays
             End Get
         End Property
 
-        ''' <summary>Handle 1 is the top-left corner, then clockwise: 3 top-right, 5 bottom-right, 7 bottom-left; even handles are edges.</summary>
+        ''' <summary>
+        ''' Handle 1 is the top-left corner, then clockwise: 3 top-right, 5 bottom-right, 7 bottom-left; even handles are edges.
+        ''' An object that does not zoom with the image (ZoomWithImage False) gives and takes its handles at their distance
+        ''' from its top-left corner in view pixels, that is times the magnification of its overlay's view.
+        ''' </summary>
         Public Sub GetHandle(ByVal handle As Integer, ByRef x As Single, ByRef y As Single)
+            GetImageHandle(handle, x, y)
+            Dim m As Double = ExtentScale()
+            x = CSng(L + (x - L) * m) : y = CSng(T + (y - T) * m)
+        End Sub
+
+        ''' <summary>A handle in image pixels (as the overlay's own tools work).</summary>
+        Friend Sub GetImageHandle(ByVal handle As Integer, ByRef x As Single, ByRef y As Single)
             Select Case handle
                 Case 1 : x = L : y = T
                 Case 2 : x = (L + R) / 2 : y = T
@@ -121,6 +132,16 @@ Namespace QuavoFen.IQL.Display.Overlays
         End Sub
 
         Public Sub SetHandle(ByVal handle As Integer, ByVal x As Single, ByVal y As Single, Optional ByVal snap As Boolean = False, Optional ByVal notify As Boolean = False) Implements IMcGraphObj2.SetHandle
+            PlaceHandle(handle, x, y, ExtentScale())
+        End Sub
+
+        Friend Sub SetImageHandle(ByVal handle As Integer, ByVal x As Single, ByVal y As Single)
+            PlaceHandle(handle, x, y, 1)
+        End Sub
+
+        ''' <summary>Sets a handle given at m times its distance from the top-left corner.</summary>
+        Private Sub PlaceHandle(ByVal handle As Integer, ByVal x As Single, ByVal y As Single, ByVal m As Double)
+            R = CSng(L + (R - L) * m) : B = CSng(T + (B - T) * m)
             Select Case handle
                 Case 1 : L = x : T = y
                 Case 2 : T = y
@@ -131,8 +152,15 @@ Namespace QuavoFen.IQL.Display.Overlays
                 Case 7 : L = x : B = y
                 Case Else : L = x
             End Select
+            R = CSng(L + (R - L) / m) : B = CSng(T + (B - T) / m)
             _overlay?.Changed()
         End Sub
+
+        ''' <summary>The view pixels a pixel of the object's extent takes as its handles give it: 1 for an object that zooms with the image.</summary>
+        Private Function ExtentScale() As Double
+            Dim view As QuavoFen.IQL.Display.Viewer.McView = If(ZoomWithImage OrElse _overlay Is Nothing, Nothing, _overlay.Views.OfType(Of QuavoFen.IQL.Display.Viewer.McView)().FirstOrDefault())
+            Return If(view Is Nothing OrElse view.Magnification <= 0, 1, view.Magnification)
+        End Function
 
         ''' <summary>What a move of the object also moves (by dx, dy): the feature it shows, as the engine's displayed features follow their objects.</summary>
         Friend Property Follower As Action(Of Single, Single)

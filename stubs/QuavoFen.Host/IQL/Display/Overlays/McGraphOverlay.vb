@@ -172,7 +172,7 @@ Namespace QuavoFen.IQL.Display.Overlays
 
         ''' <summary>Moves a handle of an object (as a user drags it) and tells of it.</summary>
         Public Sub MoveHandle(ByVal o As McGraphObj, ByVal handle As Integer, ByVal x As Single, ByVal y As Single)
-            o.SetHandle(handle, x, y, True, False)
+            o.SetImageHandle(handle, x, y)
             RaiseEvent ObjectHandleMoved(Me, o, handle)
         End Sub
 
@@ -208,8 +208,8 @@ Namespace QuavoFen.IQL.Display.Overlays
             If String.IsNullOrEmpty(_toolObjectClass) Then Return Nothing
             Dim o As McGraphObj = Add(_toolObjectClass)
             o.CopyLookFrom(Template(_toolObjectClass, _toolTemplate))
-            o.SetHandle(mcHandleNumber.mcHandleNearCorner, Math.Min(x0, x1), Math.Min(y0, y1), False, False)
-            o.SetHandle(mcHandleNumber.mcHandleFarCorner, Math.Max(x0, x1), Math.Max(y0, y1), False, False)
+            o.SetImageHandle(mcHandleNumber.mcHandleNearCorner, Math.Min(x0, x1), Math.Min(y0, y1))
+            o.SetImageHandle(mcHandleNumber.mcHandleFarCorner, Math.Max(x0, x1), Math.Max(y0, y1))
             RaiseCreated(o)
             Return o
         End Function
@@ -360,8 +360,9 @@ Namespace QuavoFen.IQL.Display.Overlays
             End If
             If Tool <> "McGraphToolSelect" AndAlso ToolClass <> "" Then
                 _dragObj = Add(ToolClass)
-                _dragObj.SetHandle(1, x, y)
-                _dragObj.SetHandle(5, x, y)
+                _dragObj.CopyLookFrom(Template(ToolClass))
+                _dragObj.SetImageHandle(1, x, y)
+                _dragObj.SetImageHandle(5, x, y)
                 _dragHandle = -1
                 Return
             End If
@@ -369,7 +370,7 @@ Namespace QuavoFen.IQL.Display.Overlays
             For Each o As McGraphObj In Objects.Where(Function(s) s.Selected AndAlso s.Style(mcGraphObjStyle.mcGOCanBeResized) <> 0)
                 For h As Integer = 1 To 8
                     Dim hx, hy As Single
-                    o.GetHandle(h, hx, hy)
+                    o.GetImageHandle(h, hx, hy)
                     If Math.Abs(hx - x) <= 3 AndAlso Math.Abs(hy - y) <= 3 Then
                         _dragObj = o
                         _dragHandle = h
@@ -394,7 +395,7 @@ Namespace QuavoFen.IQL.Display.Overlays
             _dragged = True
             Select Case _dragHandle
                 Case -1
-                    _dragObj.SetHandle(5, x, y)
+                    _dragObj.SetImageHandle(5, x, y)
                 Case 0
                     Dim l, t, r, b As Single
                     _dragObj.GetBounds(l, t, r, b)
@@ -402,7 +403,7 @@ Namespace QuavoFen.IQL.Display.Overlays
                     _dragFrom = New PointF(x, y)
                     RaiseEvent ObjectDragged(Me, _dragObj)
                 Case Else
-                    _dragObj.SetHandle(_dragHandle, x, y)
+                    _dragObj.SetImageHandle(_dragHandle, x, y)
                     RaiseEvent ObjectHandleDragged(Me, _dragObj, _dragHandle)
             End Select
         End Sub
@@ -413,7 +414,7 @@ Namespace QuavoFen.IQL.Display.Overlays
             If o Is Nothing Then Return
             Select Case _dragHandle
                 Case -1
-                    o.SetHandle(5, x, y)
+                    o.SetImageHandle(5, x, y)
                     o.NotifyCreationComplete()
                     RaiseCreated(o)
                 Case 0
