@@ -91,6 +91,10 @@ Public Class CommandsCaptureTests
         Assert.Equal(InquireStatus.CaptureStatus.Previewing, Status(app))
         Dim win As McWindow = app.Windows.Item(CObj(Device().PreviewView))
         Assert.Equal("Live Preview", win.Image.DisplayName)
+        ' Each new frame is told to the preview window's viewer, which redraws (it showed the first frame only).
+        Dim told As Boolean = False
+        AddHandler win.Image.ImageChanged, Sub(i, f) told = True
+        WaitFor(Function() told)
         Dim settings As Settings = CType(app.Commands("Capture.Settings").Instantiate(), Settings)
         settings.DynamicAutoRange = True
         settings.Execute()

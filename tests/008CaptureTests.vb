@@ -135,6 +135,10 @@ Public Class CaptureTests
             addin.CaptOption("NumberSuffix") = True
             app.Commands("CameraPreview").Execute()
             Assert.True(addin.GetDevice(-1).IsPreviewOn)
+            ' Each new frame is told to the preview window's viewer, which redraws (it showed the first frame only).
+            Dim told As Boolean = False
+            AddHandler addin.GetDevice(-1).PreviewImage.ImageChanged, Sub(i, f) told = True
+            Assert.True(WaitFor(Function() told, 3000))
             Dim windows As Integer = app.Windows.Count
             app.Commands("CameraSnap").Execute()
             Assert.True(WaitFor(Function() app.Windows.Count = windows + 1 AndAlso Not addin.IsAcquiring(-1)))

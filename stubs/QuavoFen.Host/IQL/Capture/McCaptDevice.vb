@@ -214,7 +214,7 @@ Namespace QuavoFen.IQL.Capture
             Return t
         End Function
 
-        ''' <summary>Starts the live preview: a frame at the preview values every exposure time (at least 30 ms), into PreviewImage.</summary>
+        ''' <summary>Starts the live preview: a frame at the preview values every exposure time (at least 30 ms), into PreviewImage, which tells of it (ImageChanged).</summary>
         Public Sub BeginPreview(ByVal PreviewWindow As Object, ByVal PreviewType As Object) Implements IMcCaptDevice2.BeginPreview
             If Not IsOpen Then Throw New InvalidOperationException(DevName & " is not open")
             _capture.OnBeforePreview(Me, PreviewWindow, CType(CInt(If(PreviewType, 0)), mcCaptPreviewWinType))
@@ -234,6 +234,7 @@ Namespace QuavoFen.IQL.Capture
         Private Sub PreviewTick()
             If SuspendPreview = mcCaptPvwSuspendCmd.mcCaptPvwSuspendCmdDraw OrElse SuspendPreview = mcCaptPvwSuspendCmd.mcCaptPvwSnapShot Then Return
             _PreviewImage.Bitmaps(0) = MakeFrame(True).Bitmaps(0)
+            _PreviewImage.SignalImageChanged(0)
             _previewFrames += 1
             Attributes("Preview FPS").Value = PreviewFps
             _previewTimer.Interval = Math.Max(30, ExposureMs(True))
