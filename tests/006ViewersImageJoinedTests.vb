@@ -191,6 +191,27 @@ Public Class ViewersImageJoinedTests
         End Try
     End Sub
 
+    ''' <summary>The status bar's 50% then 200% presets show the opened image's top-left part at twice its size, as 200% alone does (the viewer kept the view's centre, past the image at 50%, and showed none of it); Scale to best fit then fits the whole image, the pane reading its percentage.</summary>
+    <Fact>
+    Public Sub StatusBarZoomPresetsInARowKeepTheImageAndBestFitFitsIt()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Try
+            Dim w As McWindow = CType(CType(app.MainForm, QuavoFen.Start.MainWindow).OpenDocument(File(New McImage("big", New Bitmap(400, 300)))), McWindow)
+            w.Size = New Size(1000, 700)
+            Dim v As QuavoFen.IQL.Display.Viewer.McView = CType(w.DocumentView, McSeqView).ViewControl
+            Dim zoom As DevComponents.DotNetBar.ButtonItem = CType(app.StatusBar.Items("m_biZoom"), DevComponents.DotNetBar.ButtonItem)
+            Dim fit As Double = v.Magnification
+            zoom.SubItems("biZoom50").PerformClick()
+            zoom.SubItems("biZoom200").PerformClick()
+            Assert.Equal(New Double() {2.0, 0, 0}, New Double() {v.Magnification, v.Pan, v.Scroll})
+            zoom.SubItems("McImageStatusBarm_biZoomBestFit").PerformClick()
+            Assert.Equal(fit, v.Magnification)
+            Assert.Equal("Zoom " & CInt(fit * 100) & "%", zoom.Text)
+        Finally
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
     ''' <summary>Job 9: the view-options command, run by its ribbon name, moves the active window's view to the frame it names.</summary>
     <Fact>
     Public Sub ViewOptionsCommandSetsTheActiveWindowsFrame()

@@ -110,9 +110,10 @@ Namespace QuavoFen.IQL.Display.Viewer
             End Set
         End Property
 
-        ''' <summary>Zooms so that the whole image fits the view.</summary>
+        ''' <summary>Zooms so that the whole image fits the view, from its top left corner.</summary>
         Protected Sub ZoomToFit()
             If _image Is Nothing OrElse _image.Width <= 0 OrElse _image.Height <= 0 OrElse Width <= 0 OrElse Height <= 0 Then Return
+            _pan = 0 : _scroll = 0 : OnPanScrollChanged()
             Magnification = Math.Min(Width / _image.Width, Height / _image.Height)
         End Sub
 
@@ -179,11 +180,11 @@ Namespace QuavoFen.IQL.Display.Viewer
             Invalidate()
         End Sub
 
-        ''' <summary>Zooms to a magnification, keeping the image point at the view's centre there.</summary>
+        ''' <summary>Zooms to a magnification, keeping the image point at the centre of the image's part that the view shows there.</summary>
         Public Sub SetCenteredMagnification(ByVal magnification As Double, Optional ByVal center As mcImagePtToCenter = mcImagePtToCenter.mcImagePtToCenterCurrent)
             If magnification <= 0 Then Return
             Dim old As Double = Me.Magnification
-            Dim cx As Double = _pan + Width / 2 / old, cy As Double = _scroll + Height / 2 / old
+            Dim cx As Double = _pan + Math.Min(Width, ZoomedImageWidth - _pan * old) / 2 / old, cy As Double = _scroll + Math.Min(Height, ZoomedImageHeight - _scroll * old) / 2 / old
             AutoZoomMode = mcAutoZoomMode.mcAutoZoomDisabled
             Me.Magnification = magnification
             _pan = CInt(Math.Max(0, cx - Width / 2 / magnification))

@@ -14,7 +14,7 @@ Namespace QuavoFen.IQL.Display.Viewer
         ToCurrentBounds = 16
         mcAutoZoomModeNoScaleUpFit = 32
         mcAutoZoomModeDontScaleActiveImageToFit = 64
-        mcAutoZoomModeMask = 255
+        mcAutoZoomModeMask = 3
         mcAutoZoomModeFill = 2
         mcAutoZoomModeSquare = 128
     End Enum
