@@ -159,7 +159,6 @@ Namespace QuavoFen.IQL.Display.AxViewer
             RaiseEvent Deactivate(Me, New _IMcViewEvents_DeactivateEvent())
         End Sub
 
-        Public Property EnableScrollBars As Boolean = True
         ''' <summary>True shows the image's active frame as it changes.</summary>
         Public Property TrackActiveFrame As Boolean
 

@@ -18,6 +18,8 @@ Namespace QuavoFen.IQL.Display.Viewer
         Public Sub New()
             Display = New McDisplay(Me)
             DoubleBuffered = True
+            Controls.Add(_hBar)
+            Controls.Add(_vBar)
         End Sub
 
         ''' <summary>The image shown; one that fills the view (AutoZoomMode) is zoomed to fit it.</summary>
@@ -90,6 +92,7 @@ Namespace QuavoFen.IQL.Display.Viewer
             Set(ByVal value As Double)
                 If value <= 0 OrElse value = Display.Magnification Then Return
                 Display.Magnification = value
+                ShowScrollBars()
                 Invalidate()
                 OnPropertyChanged(mcViewPropertyDispID.mcViewDispIDMagnification)
             End Set
@@ -119,6 +122,7 @@ Namespace QuavoFen.IQL.Display.Viewer
 
         Protected Overrides Sub OnResize(ByVal e As EventArgs)
             MyBase.OnResize(e)
+            ShowScrollBars()
             If (_zoomMode And (mcAutoZoomMode.mcAutoZoomFill Or mcAutoZoomMode.mcAutoZoomEnabled)) <> 0 Then ZoomToFit()
         End Sub
 
@@ -177,7 +181,34 @@ Namespace QuavoFen.IQL.Display.Viewer
         End Property
 
         Protected Overridable Sub OnPanScrollChanged()
+            ShowScrollBars()
             Invalidate()
+        End Sub
+
+        ' The scroll bars that reach the rest of an image zoomed past the view (unless EnableScrollBars is False).
+        Private WithEvents _hBar As New System.Windows.Forms.HScrollBar With {.Dock = System.Windows.Forms.DockStyle.Bottom, .Visible = False}
+        Private WithEvents _vBar As New System.Windows.Forms.VScrollBar With {.Dock = System.Windows.Forms.DockStyle.Right, .Visible = False}
+
+        ''' <summary>Shows a scroll bar where the zoomed image passes the view, at the pan or scroll, the part shown a page.</summary>
+        Private Sub ShowScrollBars()
+            _hBar.Visible = EnableScrollBars AndAlso ZoomedImageWidth > Width
+            _vBar.Visible = EnableScrollBars AndAlso ZoomedImageHeight > Height
+            If _hBar.Visible Then SetScrollBar(_hBar, _image.Width, Width - If(_vBar.Visible, _vBar.Width, 0), _pan)
+            If _vBar.Visible Then SetScrollBar(_vBar, _image.Height, Height - If(_hBar.Visible, _hBar.Height, 0), _scroll)
+        End Sub
+
+        Private Sub SetScrollBar(ByVal bar As System.Windows.Forms.ScrollBar, ByVal size As Integer, ByVal shown As Integer, ByVal at As Integer)
+            bar.Maximum = size - 1
+            bar.LargeChange = Math.Max(1, CInt(shown / Magnification))
+            bar.Value = Math.Max(0, Math.Min(at, size - 1))
+        End Sub
+
+        Private Sub _hBar_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles _hBar.Scroll
+            Pan = e.NewValue
+        End Sub
+
+        Private Sub _vBar_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles _vBar.Scroll
+            Scroll = e.NewValue
         End Sub
 
         ''' <summary>Zooms to a magnification, keeping the image point at the centre of the image's part that the view shows there.</summary>
