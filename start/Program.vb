@@ -21,8 +21,9 @@ Public Module Program
     Public Sub Main()
         Windows.Forms.Application.EnableVisualStyles()
         Dim app As McApplication = Start()
+        ' As the main window closes, while it still holds the add-ins' controls (a closed main window is disposed).
+        AddHandler app.MainForm.FormClosed, Sub() Shutdown(app)
         Windows.Forms.Application.Run(app.MainForm)
-        Shutdown(app)
     End Sub
 
     ''' <summary>Creates the application, connects the add-ins and builds the main window.</summary>

@@ -1,4 +1,6 @@
-' Stand-in for the host's spatial calibration add-in (SCalibration): calibration names and descriptions.
+' Stand-in for the host's spatial calibration add-in (SCalibration): calibration names and descriptions; it keeps
+' the host's spatial calibrations across runs in the calibrations folder (Calibrations.iqc, as SaveAll writes it).
+Imports QuavoFen.IQL.Application
 Imports QuavoFen.IQL.Calibrations
 
 Namespace QuavoFen.Addins.SCalibration
@@ -37,11 +39,23 @@ Namespace QuavoFen.Addins.SCalibration
         Public Sub OnAddInsUpdate(ByRef custom As Array) Implements Extensibility.IDTExtensibility2.OnAddInsUpdate
         End Sub
 
-        ''' <summary>The stand-in's calibrations live in the engine from the start, so there is nothing to set up.</summary>
+        ''' <summary>The file in the host's calibrations folder that keeps the calibrations between runs.</summary>
+        Private Shared Function CalibrationsFile() As String
+            Return McApplication.ThisApplication.Path(mcPathType.mcPathTypeCalibrations) & "Calibrations.iqc"
+        End Function
+
+        ''' <summary>Opens the calibrations kept by the last run (a calibration whose name is here already stays as it is).</summary>
         Public Sub OnStartupComplete(ByRef custom As Array) Implements Extensibility.IDTExtensibility2.OnStartupComplete
+            If IO.File.Exists(CalibrationsFile()) Then
+                Dim open As New Commands.Open With {.FileName = CalibrationsFile()}
+                open.Execute()
+            End If
         End Sub
 
+        ''' <summary>Keeps every calibration for the next run (the host tells it as it shuts down).</summary>
         Public Sub OnBeginShutdown(ByRef custom As Array) Implements Extensibility.IDTExtensibility2.OnBeginShutdown
+            Dim save As New Commands.SaveAll With {.FileName = CalibrationsFile()}
+            save.Execute()
         End Sub
 
         ''' <summary>How many times a calibration marker (scale bar) was put on the active image.</summary>

@@ -46,6 +46,8 @@ Namespace QuavoFen.IQL.Application
             Commands.Register("Measure.Data.Collector.Measurements.Clear", New QuavoFen.Commands.DataCollector.ClearMeasurementsCommand())
             Commands.Register("Measure.Data.Collector.Measurements.Sync", New QuavoFen.Commands.DataCollector.SyncMeasurementsCommand())
             Commands.Register("Measure.Data.Collector.AutoCollect", New QuavoFen.Commands.DataCollector.AutoCollectCommand())
+            ' The host's SCalibration add-in starts before the parts: the calibrations kept by the last run are there.
+            SCalibration.OnStartupComplete(Nothing)
         End Sub
 
         Public Shared ReadOnly Property ThisApplication As McApplication
@@ -189,11 +191,12 @@ Namespace QuavoFen.IQL.Application
 
         Private _shutDown As Boolean
 
-        ''' <summary>Tells the add-ins that the application is closing (once: an application closes once).</summary>
+        ''' <summary>Tells the add-ins, and the host's SCalibration add-in, that the application is closing (once: an application closes once).</summary>
         Public Sub OnShutdown()
             If _shutDown Then Return
             _shutDown = True
             RaiseEvent Shutdown()
+            SCalibration.OnBeginShutdown(Nothing)
             Images.ForgetProgramHandlers()
         End Sub
 

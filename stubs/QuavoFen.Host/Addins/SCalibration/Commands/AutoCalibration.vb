@@ -1,6 +1,6 @@
 ' Stand-in for the SCalibration add-in's automatic calibration from a stage micrometer: the spacing of the
 ' micrometer's lines in the active image (the period of its column profile) and the known distance between
-' lines give the pixel size; the new calibration is added to the application's calibrations.
+' lines give the pixel size; the new calibration (by pixel size, a lens calibration) is added to the application's calibrations.
 Imports QuavoFen.IQL.Application
 Imports QuavoFen.IQL.Calibrations
 
@@ -21,7 +21,8 @@ Namespace QuavoFen.Addins.SCalibration.Commands
             If img Is Nothing OrElse Distance <= 0 Then Return
             Dim period As Double = LinePeriod(img.Bitmaps(0))
             If period <= 0 Then Return
-            Dim calib As New McSpatialCalib With {.Name = CalibrationName, .Unit = Units, .PixelSizeX = Distance / period, .PixelSizeY = Distance / period}
+            Dim calib As New McSpatialCalib With {.Name = CalibrationName, .Unit = Units, .PixelSizeX = Distance / period, .PixelSizeY = Distance / period,
+                .Flags = mccfCalibFlags.mccfID_PIXELSIZECAL}
             McApplication.ThisApplication.SpatialCalibs.Add(calib)
             Output.Value = calib
         End Sub

@@ -1,6 +1,6 @@
 ' Stand-in for the SCalibration add-in's predictive calibration: the pixel size of each lens (and zoom)
 ' from the camera's pixel size and the magnifications of the lens, the coupler and the zoom; the new
-' calibrations are added to the application's calibrations.
+' calibrations (by pixel size, lens calibrations) are added to the application's calibrations.
 Imports QuavoFen.IQL.Application
 Imports QuavoFen.IQL.Calibrations
 
@@ -26,7 +26,8 @@ Namespace QuavoFen.Addins.SCalibration.Calibration.Spatial
                 If lens Is Nothing OrElse lens.Magnification <= 0 Then Continue For
                 For Each zoom As Double In Zooms
                     Dim size As Double = PixelSize / (lens.Magnification * CouplerZoom * zoom) / MicronsPerUnit(Units)
-                    Dim calib As New McSpatialCalib With {.Name = name & Suffix & If(Zooms.Length > 1, String.Format(" {0}x", zoom), ""), .Unit = Units, .PixelSizeX = size, .PixelSizeY = size}
+                    Dim calib As New McSpatialCalib With {.Name = name & Suffix & If(Zooms.Length > 1, String.Format(" {0}x", zoom), ""), .Unit = Units, .PixelSizeX = size, .PixelSizeY = size,
+                        .Flags = mccfCalibFlags.mccfID_PIXELSIZECAL}
                     app.SpatialCalibs.Add(calib)
                     list.Add(calib)
                 Next
