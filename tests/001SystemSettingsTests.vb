@@ -436,8 +436,8 @@ Public Class SystemSettingsTests
         Assert.Same(cal, LensCals.GetCal(imported))
     End Sub
 
-    ' Job 10: the lens calibrations of the camera are saved to LensCalibrations.txt and read back; without the capture
-    ' tier there is one camera, "", whatever camera is named.
+    ' Job 10: the lens calibrations of the camera are saved to LensCalibrations.txt and read back after a restart, with
+    ' the calibrations that the host kept; without the capture tier there is one camera, "", whatever camera is named.
     <Fact>
     Public Sub LensCalibrationsAreSavedPerCameraAndReadBack()
         Dim lens As McLens = NewLens("Test camera lens", 4)
@@ -447,9 +447,13 @@ Public Class SystemSettingsTests
         QuavoFen.Start.Program.Shutdown(_app)
         Dim saved As String = File.ReadAllText(Path.Combine(_app.Path(mcPathType.mcPathTypeCalibrations), "LensCalibrations.txt"))
         Assert.Contains("Test camera lens,Test camera calibration", saved)
+        ' A new start holds no calibration of this run until the host's SCalibration add-in starts.
+        _app.SpatialCalibs.Remove(cal)
+        _app.SCalibration.OnStartupComplete(Nothing)
         Dim read As New LensCalibrations()
         read.Load("")
-        Assert.Same(cal, read.GetCal(lens))
+        Assert.Equal("Test camera calibration", read.GetCal(lens).Name)
+        Assert.Equal(2.5, read.GetCal(lens).PixelSizeX)
         _app.AddIns("QuavoFen.Addins.SystemSettings.McSystemSettings").Connect = True
     End Sub
 

@@ -175,6 +175,15 @@ Public Class MicroscopyAutomationTests
 
     Private Shared _calibsAtStart As New List(Of QuavoFen.IQL.Calibrations.McSpatialCalib)
 
+    ''' <summary>Shows the lens in the lens panel (Microscopy > Lenses...) and returns the panel's calibration list.</summary>
+    Private Shared Function LensPanelCalibrations(ByVal app As McApplication, ByVal lens As String) As ComboBox
+        app.Commands("Application.Gadgets.Lenses").Execute()
+        Dim panel As QuavoFen.Addins.SystemSettings.LensList = FindAll(Of QuavoFen.Addins.SystemSettings.LensList)(app.MainForm).Single()
+        Dim lenses As ComboBox = Find(Of ComboBox)(panel, "ComboBoxExLenses")
+        lenses.SelectedIndex = lenses.Items.Cast(Of Object)().ToList().FindIndex(Function(i) lenses.GetItemText(i) = lens)
+        Return Find(Of ComboBox)(panel, "ComboBoxExSpatial")
+    End Function
+
     ''' <summary>Job 2: with no camera the welcome page offers the camera simulation; Yes turns it on, the cameras page lists the simulated camera and Next goes on.</summary>
     <Fact>
     Public Sub WelcomeWithoutCameraOffersSimulation()
@@ -351,7 +360,7 @@ Public Class MicroscopyAutomationTests
 
     ''' <summary>
     ''' Jobs 9 (predictive), 10 and 11: the checked lens gets a predictive calibration (camera pixel
-    ''' size over lens and coupler magnification), and the summary counts the lenses and calibrations.
+    ''' size over lens and coupler magnification), which the lens panel offers, and the summary counts the lenses and calibrations.
     ''' </summary>
     <Fact>
     Public Sub PredictiveCalibrationForTheCheckedLens()
@@ -378,6 +387,9 @@ Public Class MicroscopyAutomationTests
                                NextPage(w)
                                Assert.Equal("Summary", Title(w))
                            End Sub)
+            ' The lens panel offers the new calibration for a lens.
+            Dim offered As ComboBox = LensPanelCalibrations(app, "Test pred lens")
+            Assert.Contains(app.SpatialCalibs.Cast(Of QuavoFen.IQL.Calibrations.McSpatialCalib)().Last().Name, offered.Items.Cast(Of Object)().Select(Function(i) offered.GetItemText(i)))
         Finally
             RemoveLenses(app, "Test pred lens")
             QuavoFen.Start.Program.Shutdown(app)
@@ -387,8 +399,8 @@ Public Class MicroscopyAutomationTests
     ''' <summary>
     ''' Jobs 9 (micrometer), 10 and 11: the stage micrometer's image (lines 20 pixels apart, 10 um)
     ''' calibrates the lens at 0.5 um/pixel and the calibration is assigned to it; a derived
-    ''' calibration follows for a lens of half the magnification (1 um/pixel), and the summary counts
-    ''' both calibrated lenses.
+    ''' calibration follows for a lens of half the magnification (1 um/pixel), the summary counts
+    ''' both calibrated lenses, and the lens panel shows the lens with its micrometer calibration.
     ''' </summary>
     <Fact>
     Public Sub MicrometerCalibrationThenDerivedAndSummary()
@@ -405,13 +417,14 @@ Public Class MicroscopyAutomationTests
             bmp.Save(file, Drawing.Imaging.ImageFormat.Png)
         End Using
         Dim cals As QuavoFen.Addins.SystemSettings.LensCalibrations = QuavoFen.Addins.SystemSettings.McSystemSettings.ThisAddin().LensCalibs()
+        Dim calib As QuavoFen.IQL.Calibrations.McSpatialCalib = Nothing
         Try
             RunWizard(app, Sub(w)
                                ChooseMethod(w, "rbMicrometer")
                                ChooseLensAndOpen(app, w, "Test micro lens", file)
                                Find(Of QuavoFen.Controls.Common.Vb.McNumericUpDownForm)(w, "mcnSize").Value = 10
                                NextPage(w)
-                               Dim calib As QuavoFen.IQL.Calibrations.McSpatialCalib = cals.GetCal(app.Lenses("Test micro lens"))
+                               calib = cals.GetCal(app.Lenses("Test micro lens"))
                                Assert.NotNull(calib)
                                Assert.Equal(0.5, calib.PixelSizeX, 3)
 
@@ -431,6 +444,8 @@ Public Class MicroscopyAutomationTests
                                Assert.Contains(String.Format("Lenses: {0}, calibrated: {1}", app.Lenses.Count, calibrated), lines)
                                Assert.Contains(String.Format("Spatial calibrations: {0}", app.SpatialCalibs.Count), lines)
                            End Sub)
+            ' After the wizard the lens panel shows the lens with its micrometer calibration.
+            Assert.Equal(calib.Name, LensPanelCalibrations(app, "Test micro lens").Text)
         Finally
             RemoveLenses(app, "Test micro lens", "Test half lens")
             QuavoFen.Start.Program.Shutdown(app)
