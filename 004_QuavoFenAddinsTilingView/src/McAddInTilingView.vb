@@ -205,6 +205,7 @@ Public Class McUserData
         ud.m_sY1 = m_sY1
         ud.m_sX5 = m_sX5
         ud.m_sY5 = m_sY5
+        ud.m_OffsetInfo = m_OffsetInfo
         Return ud
     End Function
 

@@ -179,6 +179,7 @@ Partial Public Class McTilingDocument
         If (mcFrm.IsZPositionValid) Then
             sText &= vbCrLf & String.Format(sZFormat, mcFrm.ZPosition.ToStringEx(-1, False, True, True))
         End If
+        sText &= CType(mcBitmap.UserData, McUserData).OffsetInfo
         mcFrm = Nothing
         ' With transparency on, the tile joins the shared group. Deletion ungroups it before
         ' removal.

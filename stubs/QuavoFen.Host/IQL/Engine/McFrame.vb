@@ -58,6 +58,7 @@ Namespace QuavoFen.IQL.Engine
                 Next
                 b.UnlockBits(d)
                 ParentImage.Bitmaps(FrameIndex) = b
+                ParentImage.OnDisplayChanged()
             End Set
         End Property
 

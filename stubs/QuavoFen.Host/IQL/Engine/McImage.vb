@@ -166,7 +166,7 @@ Namespace QuavoFen.IQL.Engine
         End Property
 
         Public ReadOnly Property Properties As New McProperties()
-        Public ReadOnly Property LookupTable As New McLookupTable()
+        Public ReadOnly Property LookupTable As New McLookupTable() With {.Owner = Me}
         Public Property RangeMin As Double
         Public Property RangeMax As Double = 255
         Private _spatial As Calibrations.McSpatialCalib
@@ -762,6 +762,13 @@ Namespace QuavoFen.IQL.Engine
 
         Friend Sub OnOverlayChanged()
             RaiseEvent OverlayChanged(Me)
+        End Sub
+
+        ''' <summary>Told when a frame's pixels or the lookup table change, so that the bitmap objects showing the image redraw it.</summary>
+        Friend Event DisplayChanged(ByVal Image As McImage)
+
+        Friend Sub OnDisplayChanged()
+            RaiseEvent DisplayChanged(Me)
         End Sub
     End Class
 

@@ -14,6 +14,7 @@ Namespace QuavoFen.IQL.Engine
         Public Property DisplayTint As Integer = -1 Implements IMcLookupTablesEx.DisplayTint
 
         Private _map As Byte()
+        Friend Owner As McImage
 
         ''' <summary>Builds the 256-entry map from the current settings.</summary>
         Public Sub Realize()
@@ -26,6 +27,7 @@ Namespace QuavoFen.IQL.Engine
                 m(v) = CByte(Math.Min(255, Math.Max(0, Math.Round(t * 255))))
             Next
             _map = m
+            Owner?.OnDisplayChanged()
         End Sub
 
         ''' <summary>The display value of a grey value.</summary>

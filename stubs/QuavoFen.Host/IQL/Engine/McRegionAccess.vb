@@ -6,16 +6,18 @@ Namespace QuavoFen.IQL.Engine
         Public ReadOnly Property Frame As McFrame
         Public ReadOnly Property Bounds As Rectangle
         Private ReadOnly _gray As Single()
+        Private ReadOnly _width As Integer
 
         Friend Sub New(ByVal frame As McFrame, ByVal bounds As Rectangle)
             Me.Frame = frame
             Me.Bounds = bounds
             _gray = frame.GrayValues()
+            _width = frame.ParentImage.Width
         End Sub
 
         ''' <summary>The grey value at a point of the region.</summary>
         Public Function Gray(ByVal x As Integer, ByVal y As Integer) As Single
-            Return _gray((Bounds.Top + y) * Frame.ParentImage.Width + Bounds.Left + x)
+            Return _gray((_Bounds.Top + y) * _width + _Bounds.Left + x)
         End Function
 
         ''' <summary>A new one-frame image holding a copy of the region.</summary>

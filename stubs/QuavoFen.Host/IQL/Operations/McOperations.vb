@@ -12,8 +12,9 @@ Namespace QuavoFen.IQL.Operations
             Dim w As Integer = f0.ParentImage.Width, h As Integer = f0.ParentImage.Height
             Dim acc(w * h * 3 - 1) As Double
             For Each f As McFrame In frames
+                Dim fp As Integer() = f.Pixels
                 For i As Integer = 0 To w * h - 1
-                    Dim c As Integer = f.Pixels(i)
+                    Dim c As Integer = fp(i)
                     acc(i * 3) += (c >> 16) And 255 : acc(i * 3 + 1) += (c >> 8) And 255 : acc(i * 3 + 2) += c And 255
                 Next
             Next

@@ -11,16 +11,24 @@ Namespace QuavoFen.IQL.Display.Overlays
         Public ReadOnly Property FrameIndex As Integer
         Public Property ShowRectangle As Boolean = True
         Private _bitmap As Bitmap
+        Private WithEvents _shown As McImage
 
         ''' <summary>Shows the frame of the image; a new object takes the image's size.</summary>
         Public Sub SetBitmap(ByVal image As McImage, ByVal frame As Integer, Optional ByVal options As McGraphObjBitmapOptions = 0, Optional ByVal a As Object = Nothing, Optional ByVal b As Object = Nothing)
             _Image = image
             _FrameIndex = Math.Max(0, frame)
             _bitmap = Nothing
+            _shown = image
             If R = L AndAlso B = T Then
                 R = L + image.Width
                 B = T + image.Height
             End If
+            Overlay?.Changed()
+        End Sub
+
+        ''' <summary>A change of the image's pixels or lookup table redraws the object.</summary>
+        Private Sub _shown_DisplayChanged(ByVal image As McImage) Handles _shown.DisplayChanged
+            _bitmap = Nothing
             Overlay?.Changed()
         End Sub
 

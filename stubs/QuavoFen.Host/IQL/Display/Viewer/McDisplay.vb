@@ -44,6 +44,7 @@ Namespace QuavoFen.IQL.Display.Viewer
             End Get
             Set(ByVal value As Integer)
                 _fill(which) = value
+                _view?.Invalidate()
             End Set
         End Property
 
