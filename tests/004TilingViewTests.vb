@@ -68,6 +68,15 @@ Public Class TilingViewTests
         Return CType(found, T)
     End Function
 
+    ''' <summary>What the tiling window's view shows, as a hash of its drawn pixels.</summary>
+    Private Function Shown(ByVal doc As McTilingDocument) As String
+        Dim view As Object = CType(_app.Windows(doc).DocumentView, McTilingView).Control
+        Using b As Bitmap = CType(view, QuavoFen.IQL.Display.AxViewer.AxMcView).Display.ToBitmap(), ms As New IO.MemoryStream()
+            b.Save(ms, Imaging.ImageFormat.Png)
+            Return Convert.ToBase64String(Security.Cryptography.MD5.Create().ComputeHash(ms.ToArray()))
+        End Using
+    End Function
+
     Private Shared Function TopLeft(ByVal doc As McTilingDocument, ByVal index As Integer) As PointF
         Dim x, y As Single
         CType(doc.GetGraphObjBitmaps()(index), McGraphObj).GetHandle(1, x, y)
@@ -294,10 +303,10 @@ Public Class TilingViewTests
 
     <Fact>
     Public Sub ShadingCorrectionFlattensTheTilesAndBestFitSetsTheirDisplayRange()
-        Dim shaded As New Bitmap(100, 100)
-        For y As Integer = 0 To 99
-            For x As Integer = 0 To 99
-                shaded.SetPixel(x, y, Color.FromArgb(100 + x, 100 + x, 100 + x))
+        Dim shaded As New Bitmap(250, 250)
+        For y As Integer = 0 To 249
+            For x As Integer = 0 To 249
+                shaded.SetPixel(x, y, Color.FromArgb(100 + x \ 2, 100 + x \ 2, 100 + x \ 2))
             Next
         Next
         Dim files As New List(Of String)
@@ -309,11 +318,17 @@ Public Class TilingViewTests
         Dim img As McImage = _app.Images.Last()
         Dim doc As McTilingDocument = NewTiling()
         Item(Of ButtonItem)("biAddAll").PerformClick()
+        Dim before As String = Shown(doc)
+        Dim took As Diagnostics.Stopwatch = Diagnostics.Stopwatch.StartNew()
         Item(Of ButtonItem)("biCorrect").PerformClick()
-        Assert.InRange(CInt(img.Frame(0).GetPixel(99, 50).R) - img.Frame(0).GetPixel(0, 50).R, -2, 2)
+        Assert.InRange(took.Elapsed.TotalSeconds, 0, 10)
+        Assert.InRange(CInt(img.Frame(0).GetPixel(249, 50).R) - img.Frame(0).GetPixel(0, 50).R, -2, 2)
+        Dim corrected As String = Shown(doc)
+        Assert.NotEqual(before, corrected)
 
         Item(Of ButtonItem)("biBestFit").PerformClick()
         Assert.NotEqual(255.0, img.LookupTable.WhiteLevel)
+        Assert.NotEqual(corrected, Shown(doc))
     End Sub
 
     <Fact>
@@ -381,20 +396,22 @@ Public Class TilingViewTests
         Item(Of ButtonItem)("biAddAll").PerformClick()
         Item(Of ButtonItem)("biRow").PerformClick()
         Item(Of QuavoFen.Controls.Common.Vb.McUpDownItem)("udColumns").Value = 2
+        Dim before As String = Shown(doc)
         Item(Of ButtonItem)("biNormalize").PerformClick()
         Assert.InRange(CInt(images(0).Frame(0).GetPixel(50, 50).R) - images(1).Frame(0).GetPixel(50, 50).R, -3, 3)
+        Assert.NotEqual(before, Shown(doc))
     End Sub
 
     <Fact>
-    Public Sub ATileHeldStillWhileDraggedIsMatchedToTheTileItOverlaps()
+    Public Sub ATileDraggedNearItsPlaceIsMatchedToTheTileItOverlaps()
         Dim doc As McTilingDocument = TwoTilesInARow()
         Item(Of ButtonItem)("biPatternMatching").PerformClick()
         Assert.Equal(McStitchingMode.mcstPatternMatching, doc.StitchingMode)
         doc.Overlay.MouseDown(150, 50)
         doc.Overlay.MouseMove(116, 53)
-        ' The user holds the tile still: the delayed match runs, its result comes from another thread.
-        Dim until As Date = Now.AddSeconds(20)
-        While Now < until AndAlso Not doc.Overlay.Cast(Of McGraphObj)().Any(Function(o) TypeOf o.UserData Is McGraphObj)
+        ' The user stops a moment before the release: the delayed match runs, its result comes from another thread.
+        Dim until As Date = Now.AddSeconds(0.6)
+        While Now < until
             Application.DoEvents()
             Threading.Thread.Sleep(20)
         End While
@@ -417,14 +434,21 @@ Public Class TilingViewTests
     <Fact>
     Public Sub ATileClickedAndDeletedOnTheCanvasIsRecordedAndRedone()
         Dim doc As McTilingDocument = TwoTilesInARow()
+        Item(Of ButtonItem)("biAuto").PerformClick()
+        Item(Of ButtonItem)("biBestFit").PerformClick()
+        Dim label As String = Tile(doc, "right").LabelObject.Text
+        Assert.Contains("Offset", label)
         doc.Overlay.MouseDown(150, 50)
         doc.Overlay.MouseUp(150, 50)
+        Dim before As String = Shown(doc)
         Assert.IsType(Of SelectImage)(_app.Commands.Recorded.Last())
         doc.Overlay.DeleteSelected()
         Assert.IsType(Of Delete)(_app.Commands.Recorded.Last())
         Assert.Equal(1, doc.BitmapCount)
         doc.UndoStack.Undo()
         Assert.Equal(2, doc.BitmapCount)
+        Assert.Equal(label, Tile(doc, "right").LabelObject.Text)
+        Assert.Equal(before, Shown(doc))
         doc.UndoStack.Redo()
         Assert.Equal(1, doc.BitmapCount)
         Assert.Equal("left.png", CType(CType(doc.GetGraphObjBitmaps()(0), McGraphObj).UserData, McUserData).Image.Name)
