@@ -338,6 +338,20 @@ Public Class TilingViewTests
         Assert.True(doc.GetGraphObjBitmaps().Cast(Of McGraphObjBitmap)().All(Function(b) b.ShowRectangle))
         Item(Of ButtonItem)("biBold").PerformClick()
         Assert.True(doc.Font.Bold)
+        ' A new background colour repaints the whole view.
+        _app.MainForm.Show()
+        Application.DoEvents()
+        Dim view As Control = CType(CType(_app.Windows(doc).DocumentView, McTilingView).Control, Control)
+        Item(Of ColorPickerDropDown)("cpBackground").SelectedColor = Color.Blue
+        Dim until As Date = Now.AddSeconds(1)
+        While Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+        Using shot As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(shot)
+            g.CopyFromScreen(view.PointToScreen(New Point(view.Width - 3, view.Height - 3)), Point.Empty, New Size(1, 1))
+            Assert.Equal(Color.Blue.ToArgb(), shot.GetPixel(0, 0).ToArgb())
+        End Using
         Drag(doc, New PointF(150, 50), New PointF(150, 50))
         Item(Of ButtonItem)("biDel").PerformClick()
         Assert.Equal(1, doc.BitmapCount)
