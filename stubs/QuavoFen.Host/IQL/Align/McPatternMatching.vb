@@ -17,9 +17,17 @@ Namespace QuavoFen.IQL.Align
             Dim tw As Integer = target.Bounds.Width, th As Integer = target.Bounds.Height
             If pw < 2 OrElse ph < 2 Then Return Nothing
             ' The pattern may lie partly outside the target; at least a third of it must cover it.
+            ' Every other place first, then the neighbours of the best of them.
             Dim best As Double = -2, bx, by As Integer
-            For y As Integer = -ph \ 2 To th - ph \ 2
-                For x As Integer = -pw \ 2 To tw - pw \ 2
+            For y As Integer = -ph \ 2 To th - ph \ 2 Step 2
+                For x As Integer = -pw \ 2 To tw - pw \ 2 Step 2
+                    Dim c As Double = Ncc(AddressOf target.Gray, tw, th, AddressOf pattern.Gray, pw, ph, x, y, pw * ph \ 3)
+                    If c > best Then best = c : bx = x : by = y
+                Next
+            Next
+            Dim cx As Integer = bx, cy As Integer = by
+            For y As Integer = cy - 1 To cy + 1
+                For x As Integer = cx - 1 To cx + 1
                     Dim c As Double = Ncc(AddressOf target.Gray, tw, th, AddressOf pattern.Gray, pw, ph, x, y, pw * ph \ 3)
                     If c > best Then best = c : bx = x : by = y
                 Next
