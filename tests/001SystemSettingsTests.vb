@@ -254,12 +254,13 @@ Public Class SystemSettingsTests
         _app.Lenses.Open(kept)
     End Sub
 
-    ' Job 4: "More" shows the lens library's rows, filtered by manufacturer and magnification; a click on a favourite box
+    ' Job 4: "More" shows the lens library's rows under their captions from its first opening, filtered by manufacturer and magnification; a click on a favourite box
     ' copies that lens into the list, Space on it takes it out again.
     <Fact>
     Public Sub LensLibraryFiltersAndCopiesAFavourite()
         Dim panel As LensList = Nothing
         Dim grid As Janus.Windows.GridEX.GridEX = ShowLibrary(panel)
+        Assert.Equal("Manufacturer", grid.Columns("colManufacturer").HeaderText)
         Assert.Equal(_app.LensLibrary.Count, grid.Rows.Count)
         Assert.True(grid.DisplayedRowCount(False) > 2)
         SelectItem(Find(Of ComboBox)(panel, "ComboBoxExManufacturers"), "Sample Instruments")

@@ -87,6 +87,8 @@ Namespace Janus.Windows.GridEX
 
         ''' <summary>Makes the columns from the data source.</summary>
         Public Sub RetrieveStructure()
+            ' Mono's DataGridView makes its bound columns anew as its handle is made: made first, the columns made here stay.
+            If Not IsHandleCreated Then CreateHandle()
             AutoGenerateColumns = True
             Dim ds As Object = DataSource
             DataSource = Nothing
