@@ -67,13 +67,14 @@ Namespace DevComponents.DotNetBar
 
         Public Property ThemeAware As Boolean
 
-        ''' <summary>The button's one drop-down, made on first use (in the button's font, so its controls keep their size) and disposed with the button.</summary>
+        ''' <summary>The button's one drop-down, made on first use (in the button's font, so its controls keep their size) and disposed with the button;
+        ''' a menu's, since Mono's plain drop-down is sized without the room that its items' texts are drawn in.</summary>
         Private _dropDown As System.Windows.Forms.ToolStripDropDown
 
         ''' <summary>Shows the button's sub-items (their controls) in its drop-down at a screen point, or above the button where the screen ends below.</summary>
         Public Sub Popup(ByVal screenPoint As System.Drawing.Point)
             If _dropDown Is Nothing Then
-                _dropDown = New System.Windows.Forms.ToolStripDropDown With {.Font = Font}
+                _dropDown = New System.Windows.Forms.ToolStripDropDownMenu With {.Font = Font, .ShowImageMargin = False}
                 AddHandler _dropDown.Closed, Sub() ClosePopup()
                 For Each i As BaseItem In SubItems
                     AddPopupItem(_dropDown, i)
