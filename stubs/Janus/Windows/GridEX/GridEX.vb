@@ -87,12 +87,14 @@ Namespace Janus.Windows.GridEX
 
         ''' <summary>Makes the columns from the data source.</summary>
         Public Sub RetrieveStructure()
-            ' Mono's DataGridView makes its bound columns anew as its handle is made: made first, the columns made here stay.
+            ' Mono's DataGridView makes its bound columns anew as its handle is made: made first, the columns made here stay
+            ' (with a handle, binding the source again clears the data member, which is set back after it).
             If Not IsHandleCreated Then CreateHandle()
             AutoGenerateColumns = True
-            Dim ds As Object = DataSource
+            Dim ds As Object = DataSource, member As String = DataMember
             DataSource = Nothing
             DataSource = ds
+            DataMember = member
             Dim table As DataTable = If(TryCast(ds, DataView)?.Table, TryCast(ds, DataTable))
             If table IsNot Nothing Then
                 For Each c As DataGridViewColumn In Columns
