@@ -92,6 +92,8 @@ Public Class MainWindow
                                                     If toggle IsNot Nothing Then CallByName(cmd, toggle, CallType.Let, Not CBool(CallByName(cmd, toggle, CallType.Get)))
                                                     ' As a user's click: the command's own Interactive parameter is on for the run, and what the run leaves in its parameters (a file name chosen) is not kept for the next click; a parameter the run left alone is not set (an unset one reads the device).
                                                     Dim kept As List(Of Reflection.PropertyInfo) = cmd.GetType().GetProperties().Where(Function(p) p.CanWrite AndAlso p.IsDefined(GetType(CommandParameterAttribute), True)).ToList()
+                                                    ' The ribbon hands the command the button that started it (part 005's region takes a click on it as its completion, not as a cancel).
+                                                    If kept.Any(Function(p) p.Name = "CompletionControlObject") Then CallByName(cmd, "CompletionControlObject", CallType.Let, b)
                                                     Dim values As List(Of Object) = kept.Select(Function(p) p.GetValue(cmd)).ToList()
                                                     If kept.Any(Function(p) p.Name = "Interactive") Then CallByName(cmd, "Interactive", CallType.Let, True)
                                                     cmd.Execute(If(parameter Is Nothing, Nothing, New DevComponents.DotNetBar.ButtonItem(name) With {.CommandParameter = parameter}))

@@ -266,16 +266,31 @@ Public Class CommandsCaptureTests
         Finish(app)
     End Sub
 
+    ''' <summary>The Region button starts a region, which is seen on the dark preview (its stripes); a press on the button (the mouse on it, outside the preview) writes it, as the ribbon hands the button to the command.</summary>
     <Fact>
     Public Sub RibbonRegionButtonWritesTheFrameRegionOnItsSecondPressAndEscapeCancels()
         Dim app As McApplication = StartWithSimulation()
         app.MainForm.Show()
         Dim region As PreviewRegionSelection = CType(app.Commands("Capture.PreviewRegionSelection"), PreviewRegionSelection)
-        region.Execute()
+        Dim button As Windows.Forms.Button = CType(app.MainForm.Controls.Find("Capture.PreviewRegionSelection", True).Single(), Windows.Forms.Button)
+        CType(app.MainForm, QuavoFen.Start.MainWindow).Tabs.SelectedTab = CType(button.Parent.Parent.Parent.Parent, Windows.Forms.TabPage)
+        button.PerformClick()
         ' The region's message filter sees the program's messages while it is drawn.
         For i As Integer = 1 To 20 : Windows.Forms.Application.DoEvents() : Next
-        CType(Device().CreatePreviewOverlay(), McGraphOverlay).DrawWithTool(100, 50, 299, 149)
-        region.Execute()
+        Dim overlay As McGraphOverlay = CType(Device().CreatePreviewOverlay(), McGraphOverlay)
+        overlay.DrawWithTool(100, 50, 299, 149)
+        Using bmp As New Drawing.Bitmap(320, 160), g As Drawing.Graphics = Drawing.Graphics.FromImage(bmp)
+            g.Clear(Drawing.Color.Black)
+            overlay.Draw(g)
+            Assert.True(Enumerable.Range(110, 180).Count(Function(x) bmp.GetPixel(x, 100).G > 0) > 20)
+        End Using
+        ' The mouse pressed on the Region button, where the screen shows it.
+        Dim onButton As Drawing.Point = button.PointToScreen(New Drawing.Point(button.Width \ 2, button.Height \ 2))
+        app.MainForm.Location -= New Drawing.Size(onButton.X - 40, onButton.Y - 40)
+        For i As Integer = 1 To 20 : Windows.Forms.Application.DoEvents() : Next
+        Windows.Forms.Cursor.Position = button.PointToScreen(New Drawing.Point(button.Width \ 2, button.Height \ 2))
+        region.PreFilterMessage(Windows.Forms.Message.Create(button.Handle, &H201, IntPtr.Zero, IntPtr.Zero))
+        button.PerformClick()
         Assert.Equal(New Integer() {100, 50, 299, 149}, CType(Attr(mcCaptAttrIDs.mcCaptAttrFrameRegion).Value, Integer()))
         ' Escape cancels a region drawn: the next press starts a new one instead of writing it.
         Dim escape As Windows.Forms.Message = Windows.Forms.Message.Create(IntPtr.Zero, &H100, New IntPtr(Windows.Forms.Keys.Escape), IntPtr.Zero)

@@ -314,6 +314,21 @@ Public Class CaptureTests
             app.Commands("CameraSnap").Execute()
             Assert.True(WaitFor(Function() app.Windows.Count = windows + 1 AndAlso Not addin.IsAcquiring(-1)))
             Assert.Contains(Now.ToString("y"), texts(LastWindowImage(app)))
+            ' The snap's window shows the stamp's text, in its colour (green on the grey frame).
+            Dim snapWindow As McWindow = app.Windows.Cast(Of McWindow).Last()
+            snapWindow.Size = New Drawing.Size(680, 540)
+            Application.DoEvents()
+            Dim shown As Control = CType(snapWindow.DocumentView, Control).Controls(0)
+            Using bmp As New Drawing.Bitmap(shown.Width, shown.Height)
+                shown.DrawToBitmap(bmp, New Drawing.Rectangle(0, 0, shown.Width, shown.Height))
+                Dim green As Integer = 0
+                For y As Integer = 0 To bmp.Height - 1
+                    For x As Integer = 0 To bmp.Width - 1
+                        If bmp.GetPixel(x, y).G > bmp.GetPixel(x, y).R + 100 Then green += 1
+                    Next
+                Next
+                Assert.True(green > 20, green.ToString())
+            End Using
         Finally
             If addin.CaptOption("DateTimeStamp") Then app.Commands("CameraDateTimeStamp").Execute()
             app.MainForm.Close()

@@ -1,5 +1,5 @@
 ' Stand-in for the host's default document view: a control showing the image of an McView (its
-' active frame), refreshed as the view's image changes and while its pixels change (a live preview).
+' active frame) with the image's graphic overlays, refreshed as the view's image changes and while its pixels change (a live preview).
 Imports System.Windows.Forms
 
 Namespace QuavoFen.IQL.Application
@@ -15,6 +15,7 @@ Namespace QuavoFen.IQL.Application
             Controls.Add(_box)
             AddHandler view.PropertyChanged, Sub(id) RefreshImage()
             AddHandler _timer.Tick, Sub() RefreshImage()
+            AddHandler _box.Paint, AddressOf PaintOverlays
             _timer.Start()
             RefreshImage()
         End Sub
@@ -33,6 +34,18 @@ Namespace QuavoFen.IQL.Application
             Dim bmp As Drawing.Image = Nothing
             If img IsNot Nothing AndAlso img.FrameCount > 0 Then bmp = img.Bitmaps(Math.Max(0, Math.Min(img.FrameCount - 1, img.ActiveFrameIndex)))
             If _box.Image IsNot bmp Then _box.Image = bmp Else _box.Invalidate()
+        End Sub
+
+        ''' <summary>Draws the image's graphic overlays (a snap's date/time stamp) over it, where the box shows it (zoomed to fit, centred).</summary>
+        Private Sub PaintOverlays(ByVal sender As Object, ByVal e As PaintEventArgs)
+            Dim img As QuavoFen.IQL.Engine.McImage = View.ImageToDisplay
+            If img Is Nothing OrElse img.Width = 0 OrElse img.Height = 0 Then Return
+            Dim zoom As Single = CSng(Math.Min(_box.Width / img.Width, _box.Height / img.Height))
+            e.Graphics.TranslateTransform((_box.Width - img.Width * zoom) / 2, (_box.Height - img.Height * zoom) / 2)
+            e.Graphics.ScaleTransform(zoom, zoom)
+            For Each ov As QuavoFen.IQL.Display.Overlays.McGraphOverlay In img.GraphOverlays.Where(Function(o) o.Visible)
+                ov.Draw(e.Graphics)
+            Next
         End Sub
 
         Public Event ViewSettingsChanged As IMcDocumentView.ViewSettingsChangedEventHandler Implements IMcDocumentView.ViewSettingsChanged

@@ -223,6 +223,10 @@ Namespace QuavoFen.IQL.Display.Overlays
                 Using br As New SolidBrush(Color.FromArgb(CInt(255 * Opacity / 100), ColorTranslator.FromOle(FillColor)))
                     g.FillRectangle(br, r)
                 End Using
+            ElseIf FillStyle = mcGraphObjFillStyle.mcGraphObjFillPatStripes Then
+                Using br As New Drawing2D.HatchBrush(Drawing2D.HatchStyle.WideUpwardDiagonal, Color.FromArgb(CInt(255 * Opacity / 100), ColorTranslator.FromOle(FillColor)), Color.Transparent)
+                    g.FillRectangle(br, r)
+                End Using
             End If
             Using p As New Pen(ColorTranslator.FromOle(BorderColor), BorderWidth)
                 g.DrawRectangle(p, r.X, r.Y, r.Width, r.Height)

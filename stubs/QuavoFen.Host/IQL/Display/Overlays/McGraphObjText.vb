@@ -17,6 +17,15 @@ Namespace QuavoFen.IQL.Display.Overlays
             End Using
         End Sub
 
+        ''' <summary>Draws the object's box, then its text in its font (as GetSize measures it) and colour.</summary>
+        Friend Overrides Sub Draw(ByVal g As Drawing.Graphics)
+            MyBase.Draw(g)
+            Dim f As stdole.Font = CType(Font, stdole.Font)
+            Using font As New Drawing.Font(f.Name, CSng(Math.Max(1D, f.Size)), Drawing.GraphicsUnit.Pixel), br As New Drawing.SolidBrush(Drawing.ColorTranslator.FromOle(TextColor))
+                g.DrawString(If(Text, ""), font, br, Bounds.Location)
+            End Using
+        End Sub
+
         Private Property FontDisp As stdole.IFontDisp Implements IMcGraphObjText2.Font
             Get
                 Return TryCast(Font, stdole.IFontDisp)

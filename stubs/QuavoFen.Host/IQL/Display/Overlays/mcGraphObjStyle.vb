@@ -67,11 +67,12 @@ Namespace QuavoFen.IQL.Display.Overlays
         mcGSNothing = 524288
         mcGraphObjStyleDestroyOnDeselect = 16777216
         mcGraphObjStyleFilled = 268435456
-        mcGraphObjStyleHandleMaxX = 1073741829
-        mcGraphObjStyleHandleMaxY = 1073741830
-        mcGraphObjStyleHandleMinX = 1073741831
-        mcGraphObjStyleHandleMinY = 1073741832
-        mcGraphObjStyleHandleRotate = 1073741833
+        ' Bits of their own: part 005 clears them from its preview region's style (as numbers they held the visible bit, so the region was not drawn).
+        mcGraphObjStyleHandleMaxX = &H80000000000L
+        mcGraphObjStyleHandleMaxY = &H100000000000L
+        mcGraphObjStyleHandleMinX = &H200000000000L
+        mcGraphObjStyleHandleMinY = &H400000000000L
+        mcGraphObjStyleHandleRotate = &H800000000000L
         ' Part 003 clears these three on counted objects and sets Unpickable back to make an object pickable:
         ' they name the handles, reshape and select bits (as numbers they held the visible and select bits too).
         mcGraphObjStyleHandlesVisible = 128
