@@ -234,6 +234,7 @@ Namespace QuavoFen.IQL.Capture
         Private Sub PreviewTick()
             If SuspendPreview = mcCaptPvwSuspendCmd.mcCaptPvwSuspendCmdDraw OrElse SuspendPreview = mcCaptPvwSuspendCmd.mcCaptPvwSnapShot Then Return
             _PreviewImage.Bitmaps(0) = MakeFrame(True).Bitmaps(0)
+            _PreviewImage.Frame(0).Date = DateTime.UtcNow
             _PreviewImage.SignalImageChanged(0)
             _previewFrames += 1
             Attributes("Preview FPS").Value = PreviewFps
