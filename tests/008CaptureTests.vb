@@ -62,6 +62,17 @@ Public Class CaptureTests
         Return Enumerable.Range(0, b.Width).Average(Function(x) CDbl(b.GetPixel(x, 0).G))
     End Function
 
+    ''' <summary>Fails unless each visible control of the section lies inside it and none covers another.</summary>
+    Private Shared Sub AssertRowsApart(ByVal section As Control)
+        Dim shown As List(Of Control) = section.Controls.Cast(Of Control).Where(Function(c) c.Visible).ToList()
+        For Each c As Control In shown
+            Assert.True(section.ClientRectangle.Contains(c.Bounds), section.Name & ": " & c.Name & " " & c.Bounds.ToString() & " outside " & section.ClientRectangle.ToString())
+            For Each other As Control In shown.Where(Function(o) o IsNot c)
+                Assert.False(c.Bounds.IntersectsWith(other.Bounds), section.Name & ": " & c.Name & " covers " & other.Name)
+            Next
+        Next
+    End Sub
+
     Private Shared Function LastWindowImage(ByVal app As McApplication) As QuavoFen.IQL.Engine.McImage
         Return CType(app.Windows.Cast(Of McWindow).Last().DocumentView.Control, QuavoFen.IQL.Display.Viewer.McView).ImageToDisplay
     End Function
@@ -278,8 +289,12 @@ Public Class CaptureTests
             Assert.True(addin.OpenDevice(-1, True))
             app.Commands("CameraSettings").Execute()
             Dim panel As McCapturePanel = app.Panels.Keys.Select(Function(k) app.Panels.Control(k)).OfType(Of McCapturePanel)().Single()
+            app.MainForm.Show()
+            Find(Of Button)(panel, "bxRegions").PerformClick()
             Dim regions As Control = Find(Of ctlCaptRegions)(panel, "mcRegions")
             Dim nud As Func(Of String, QuavoFen.Controls.Common.Vb.McNumericUpDownForm) = Function(n) Find(Of QuavoFen.Controls.Common.Vb.McNumericUpDownForm)(regions, n)
+            AssertRowsApart(regions)
+            AssertRowsApart(Find(Of TableLayoutPanel)(regions, "tlPanel"))
             Assert.Equal(640.0, nud("nudROIWidth").Value)
             nud("nudROILeft").Value = 10
             nud("nudROITop").Value = 20
@@ -292,6 +307,61 @@ Public Class CaptureTests
             Assert.True(WaitFor(Function() app.Windows.Count = windows + 1 AndAlso Not addin.IsAcquiring(-1)))
             Assert.Equal(New Drawing.Size(200, 120), New Drawing.Size(LastWindowImage(app).Width, LastWindowImage(app).Height))
         Finally
+            app.MainForm.Close()
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CapturePanelBinningAndBitDepthOfferTheCamerasChoicesAndTwoByTwoHalvesTheNextSnap()
+        Dim addin As McAddInCaptureControls = Nothing
+        Dim app As McApplication = StartWithCamera(addin)
+        Try
+            Assert.True(addin.OpenDevice(-1, True))
+            app.Commands("CameraSettings").Execute()
+            Dim panel As McCapturePanel = app.Panels.Keys.Select(Function(k) app.Panels.Control(k)).OfType(Of McCapturePanel)().Single()
+            app.MainForm.Show()
+            Dim main As Control = Find(Of ctlCaptMainControl)(panel, "mcMainControl")
+            Dim binning As ComboBox = Find(Of ComboBox)(main, "cmbBinning")
+            Dim bitDepth As ComboBox = Find(Of ComboBox)(main, "cmbBitDepth")
+            Assert.Equal({"1 x 1", "2 x 2", "3 x 3", "4 x 4", "Edit..."}, binning.Items.Cast(Of Object).Select(Function(i) binning.GetItemText(i)))
+            Assert.Equal({"8 bit"}, bitDepth.Items.Cast(Of Object).Select(Function(i) bitDepth.GetItemText(i)))
+            ' The chosen entries are seen: no label lies over them.
+            AssertRowsApart(main)
+            binning.SelectedIndex = 1
+            Dim windows As Integer = app.Windows.Count
+            app.Commands("CameraSnap").Execute()
+            Assert.True(WaitFor(Function() app.Windows.Count = windows + 1 AndAlso Not addin.IsAcquiring(-1)))
+            Assert.Equal(New Drawing.Size(320, 240), New Drawing.Size(LastWindowImage(app).Width, LastWindowImage(app).Height))
+        Finally
+            app.MainForm.Close()
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CapturePanelExposureAndGainRowsShowLabelValueAndControlApart()
+        Dim addin As McAddInCaptureControls = Nothing
+        Dim app As McApplication = StartWithCamera(addin)
+        Try
+            Assert.True(addin.OpenDevice(-1, True))
+            app.Commands("CameraSettings").Execute()
+            app.MainForm.Show()
+            Application.DoEvents()
+            Dim panel As McCapturePanel = app.Panels.Keys.Select(Function(k) app.Panels.Control(k)).OfType(Of McCapturePanel)().Single()
+            Dim main As Control = Find(Of ctlCaptMainControl)(panel, "mcMainControl")
+            AssertRowsApart(main)
+            Assert.Equal(20.0, Find(Of QuavoFen.Controls.Common.Vb.McNumericUpDownForm)(main, "nudExpTime").Value)
+            Assert.Equal("ms", Find(Of ComboBox)(main, "cmbExpTimeUnits").Text)
+            Dim enhance As Control = Find(Of ctlCaptAdvEnhance)(panel, "mcAdvEnhance")
+            AssertRowsApart(enhance)
+            Dim gain As ctlCaptSliderGroup = enhance.Controls.OfType(Of ctlCaptSliderGroup)().Single()
+            AssertRowsApart(gain)
+            Dim slider As Control = Find(Of Control)(gain, "sldControl")
+            Assert.Equal("Gain", slider.Controls.OfType(Of Label)().Single(Function(l) l.Visible).Text)
+            Assert.Equal(1.0, Find(Of QuavoFen.Controls.Common.Vb.McNumericUpDownForm)(gain, "nudControl").Value)
+        Finally
+            app.MainForm.Close()
             QuavoFen.Start.Program.Shutdown(app)
         End Try
     End Sub
@@ -463,7 +533,14 @@ Public Class CaptureTests
         Try
             Assert.True(addin.OpenDevice(-1, True))
             addin.Frames = 6
-            addin.Timed = DateTime.Parse("00:00:01")
+            app.Commands("CameraSettings").Execute()
+            Dim panel As McCapturePanel = app.Panels.Keys.Select(Function(k) app.Panels.Control(k)).OfType(Of McCapturePanel)().Single()
+            app.MainForm.Show()
+            Find(Of Button)(panel, "bxTimeLapse").PerformClick()
+            Dim interval As TableLayoutPanel = Find(Of TableLayoutPanel)(Find(Of ctlCaptTimedAcq)(panel, "mcTimeLapse"), "tlPanel")
+            AssertRowsApart(interval)
+            Find(Of QuavoFen.Controls.Common.Vb.McNumericUpDownForm)(interval, "McNumUpDnSecs").Value = 2
+            Assert.True(WaitFor(Function() addin.Timed.Second = 2, 5000))
             app.Commands("CameraMovie").Execute()
             ' The time-lapse runs its own message loop inside Acquire; Cancel is clicked from there.
             Dim clickCancel As New Timer With {.Interval = 1500}
@@ -481,6 +558,7 @@ Public Class CaptureTests
         Finally
             For Each f As Form In Application.OpenForms.OfType(Of frmMultiFrameStatus)().ToList() : f.Close() : Next
             If addin.CaptOption("Movie") Then app.Commands("CameraMovie").Execute()
+            app.MainForm.Close()
             QuavoFen.Start.Program.Shutdown(app)
         End Try
     End Sub

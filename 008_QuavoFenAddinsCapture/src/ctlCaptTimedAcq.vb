@@ -30,6 +30,7 @@ Public Class ctlCaptTimedAcq
 
         'This call is required by the Windows Form Designer.
         InitializeComponent()
+        AddHandler WaitTimer.Tick, AddressOf TimeDelayedSet
     End Sub
 
     Private WithEvents m_CaptControls As McAddInCaptureControls
