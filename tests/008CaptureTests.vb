@@ -542,8 +542,10 @@ Public Class CaptureTests
             Find(Of QuavoFen.Controls.Common.Vb.McNumericUpDownForm)(interval, "McNumUpDnSecs").Value = 2
             Assert.True(WaitFor(Function() addin.Timed.Second = 2, 5000))
             app.Commands("CameraMovie").Execute()
-            ' The time-lapse runs its own message loop inside Acquire; Cancel is clicked from there.
-            Dim clickCancel As New Timer With {.Interval = 1500}
+            ' With the date/time stamp on, the frames after the first (no window of their own) are snapped too.
+            app.Commands("CameraDateTimeStamp").Execute()
+            ' The time-lapse runs its own message loop inside Acquire; Cancel is clicked from there, after the second frame.
+            Dim clickCancel As New Timer With {.Interval = 3000}
             AddHandler clickCancel.Tick, Sub()
                                              Dim status As frmMultiFrameStatus = Application.OpenForms.OfType(Of frmMultiFrameStatus)().FirstOrDefault()
                                              If status Is Nothing Then Return
@@ -557,6 +559,7 @@ Public Class CaptureTests
             Assert.InRange(LastWindowImage(app).FrameCount, 1, 5)
         Finally
             For Each f As Form In Application.OpenForms.OfType(Of frmMultiFrameStatus)().ToList() : f.Close() : Next
+            If addin.CaptOption("DateTimeStamp") Then app.Commands("CameraDateTimeStamp").Execute()
             If addin.CaptOption("Movie") Then app.Commands("CameraMovie").Execute()
             app.MainForm.Close()
             QuavoFen.Start.Program.Shutdown(app)

@@ -438,6 +438,8 @@ Partial Public Class McAddInCaptureControls
         Dim app As QuavoFen.IQL.Application.McApplication = CType(m_App, QuavoFen.IQL.Application.McApplication)
         DateTimeRefreshAppearance()
         Dim snapWin As McWindow = app.Windows.Item(CObj(m_CaptureImage))
+        ' A time-lapse frame after the first goes into the sequence and has no window of its own.
+        If snapWin Is Nothing Then Return
         Dim stamp As New QuavoFen.Viewers.Image.McActiveDataOverlay(app, CType(snapWin.DocumentView.Control, QuavoFen.IQL.Display.Viewer.McView))
         stamp.Clear()
     End Sub
