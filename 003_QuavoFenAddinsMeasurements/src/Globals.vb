@@ -85,7 +85,7 @@ Public Module Globals
         NewCount = Data
         NewDOH = Data
         Tools = ToolButtons
-        NewActiveFeature = Selection
+        NewActiveFeature = Data Or Selection
         ActiveClass = 1 << 10
         eApplication = 1 << 11
         ePropertiesDialogBox = 1 << 12

@@ -148,6 +148,17 @@ Namespace DevComponents.DotNetBar
             Expanded = True
         End Sub
 
+        ''' <summary>True while the popup is open; set off (as BaseItem.CollapseAll does), it closes the drop-down.</summary>
+        Public Overrides Property Expanded As Boolean
+            Get
+                Return MyBase.Expanded
+            End Get
+            Set(ByVal value As Boolean)
+                If Not value AndAlso _dropDown IsNot Nothing AndAlso _dropDown.Visible Then _dropDown.Close()
+                MyBase.Expanded = value
+            End Set
+        End Property
+
         Public Sub ClosePopup()
             If _dropDown IsNot Nothing AndAlso _dropDown.Visible Then _dropDown.Close()
             If Not Expanded Then Return

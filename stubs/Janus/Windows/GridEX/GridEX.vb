@@ -88,9 +88,9 @@ Namespace Janus.Windows.GridEX
         ''' <summary>Makes the columns from the data source.</summary>
         Public Sub RetrieveStructure()
             AutoGenerateColumns = True
-            Dim ds As Object = DataSource
+            Dim ds As Object = DataSource, member As String = DataMember
             DataSource = Nothing
-            DataSource = ds
+            SetDataBinding(ds, member)
             Dim table As DataTable = If(TryCast(ds, DataView)?.Table, TryCast(ds, DataTable))
             If table IsNot Nothing Then
                 For Each c As DataGridViewColumn In Columns
@@ -266,10 +266,10 @@ Namespace Janus.Windows.GridEX
             End Set
         End Property
 
-        ''' <summary>Binds the grid to a data source (a table, a view or a data set with the member's table).</summary>
+        ''' <summary>Binds the grid to a data source (a table, a view or a data set with the member's table); the member is set after the source, as Mono's grid empties it for a new source.</summary>
         Public Sub SetDataBinding(ByVal dataSource As Object, ByVal dataMember As String)
-            MyBase.DataMember = If(dataMember, "")
             MyBase.DataSource = dataSource
+            MyBase.DataMember = If(dataMember, "")
         End Sub
 
         ''' <summary>Adds an unbound row of values and returns it.</summary>

@@ -40,6 +40,7 @@ Namespace QuavoFen.IQL.Features
         Public Event Restructured(ByVal FeaturesObject As IMcFeatures, ByVal FeatureCount As Integer)
 
         Public Overridable Sub Reset()
+            _ids.ForEach(AddressOf Unshow)
             Items.Clear()
             _ids.Clear()
             RaiseEvent Restructured(Me, 0)
@@ -115,7 +116,7 @@ Namespace QuavoFen.IQL.Features
                 ' After a filter, the features it left out are removed (none when it left out none).
                 FilterRan = False
                 For Each i As Integer In Filtered.OrderByDescending(Function(x) x).ToList()
-                    If i < Items.Count Then Items.RemoveAt(i) : _ids.RemoveAt(i) : RaiseEvent FeatureRemoved(Me, i)
+                    If i < Items.Count Then Unshow(_ids(i)) : Items.RemoveAt(i) : _ids.RemoveAt(i) : RaiseEvent FeatureRemoved(Me, i)
                 Next
                 Filtered.Clear()
             ElseIf index < 0 Then

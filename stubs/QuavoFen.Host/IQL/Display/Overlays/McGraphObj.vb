@@ -229,6 +229,19 @@ Namespace QuavoFen.IQL.Display.Overlays
             End Using
         End Sub
 
+        ''' <summary>Draws a selected object's eight handles: white squares of 6 view pixels edged in black.</summary>
+        Friend Sub DrawHandles(ByVal g As Graphics)
+            Dim s As Single = 6 / g.Transform.Elements(0)
+            Using p As New Pen(Color.Black, s / 6)
+                For h As Integer = 1 To 8
+                    Dim x, y As Single
+                    GetImageHandle(h, x, y)
+                    g.FillRectangle(Brushes.White, x - s / 2, y - s / 2, s, s)
+                    g.DrawRectangle(p, x - s / 2, y - s / 2, s, s)
+                Next
+            End Using
+        End Sub
+
         Friend Sub DrawLabel(ByVal g As Graphics)
             If _label Is Nothing OrElse String.IsNullOrEmpty(_label.Text) OrElse Style(mcGraphObjStyle.mcObjInvisible) <> 0 Then Return
             Using f As Font = If(QuavoFen.Utilities.Interop.McCOMFontSupport.GetFont(TryCast(_label.Font, stdole.IFontDisp)), New Font("Arial", 10)), br As New SolidBrush(ColorTranslator.FromOle(_label.TextColor))

@@ -31,7 +31,17 @@ Namespace QuavoFen.IQL.Display.Overlays
         End Sub
 
         Public Property Name As String
-        Public Property Visible As Boolean = True
+        Private _visible As Boolean = True
+        ''' <summary>Whether the views draw the overlay; a change redraws them.</summary>
+        Public Property Visible As Boolean
+            Get
+                Return _visible
+            End Get
+            Set(ByVal value As Boolean)
+                _visible = value
+                Changed()
+            End Set
+        End Property
         Public ReadOnly Property Image As McImage
         ''' <summary>The views (viewer controls) that show the overlay.</summary>
         Public ReadOnly Property Views As McOverlayViews
@@ -307,10 +317,11 @@ Namespace QuavoFen.IQL.Display.Overlays
             Next
         End Sub
 
-        ''' <summary>Draws the objects, bottom first, then their labels.</summary>
+        ''' <summary>Draws the objects, bottom first (a selected one with its handles), then their labels.</summary>
         Public Sub Draw(ByVal g As Graphics)
             For Each o As McGraphObj In Objects.ToList()
                 If o.Style(mcGraphObjStyle.mcObjVisible) <> 0 Then o.Draw(g)
+                If o.Selected AndAlso o.Style(mcGraphObjStyle.mcObjVisible) <> 0 Then o.DrawHandles(g)
             Next
             For Each o As McGraphObj In Objects.ToList()
                 o.DrawLabel(g)

@@ -2,21 +2,21 @@
 ' viewer has one id under all its names (as in dispid and ViewProperties), and no two properties share one.
 Namespace QuavoFen.IQL.Display.Viewer
     Public Enum mcViewPropertyDispID
-        mcViewPropImageToDisplay = 1
-        mcViewPropFrameToDisplay = 2
+        mcViewPropImageToDisplay = 6511
+        mcViewPropFrameToDisplay = 6513
         mcViewPropZoom = 12
         mcViewPropPan = 13
-        McView_IMAGETODISPLAY = 1
+        McView_IMAGETODISPLAY = 6511
         McView_SCROLL = 14
         McView_ZOOMMAGNIFICATION = 12
         VIEW_PROP_SEQUENCE_ACTIVE_FRAME_TIME = 8
         VIEW_PROP_SEQUENCE_FRAME_RANGE = 9
-        mcViewPropertyDispIDFrameToDisplay = 2
+        mcViewPropertyDispIDFrameToDisplay = 6513
         mcViewPropertyDispIDSequenceFrameTo = 11
-        mcViewPropertyImage = 1
+        mcViewPropertyImage = 6511
         mcViewPropertyMagnification = 12
         mcviewProps_AutoZoomMode = 10
-        mcviewProps_FrameToDisplay = 2
+        mcviewProps_FrameToDisplay = 6513
         mcviewProps_MagnificationValue = 12
         mcViewDispIDAutoZoomMode = 10
         mcViewDispIDMagnification = 12
