@@ -17,7 +17,7 @@ Public Class MeasurementsCountTests
     End Sub
 
     ' Job 10: the Count/Size panel opens from the ribbon; a click on its Measurements button shows the measurement
-    ' list filter, one on its class palette options the histogram ranges.
+    ' list filter, whose close button closes it (it stayed open), one on its class palette options the histogram ranges.
     <Fact>
     Public Sub CountSizePanelOpensAndShowsTheListFilterAndRanges()
         OpenImage()
@@ -31,6 +31,12 @@ Public Class MeasurementsCountTests
             Dim c As Control = If(shown.Value, b.SubItems(0).ItemControl)
             Try
                 Assert.True(c.Visible AndAlso c.Width > 0 AndAlso TypeOf c.TopLevelControl Is ToolStripDropDown AndAlso b.Expanded, shown.Key)
+                If shown.Value IsNot Nothing Then
+                    ' The list filter's captions say what they are for, and its close button (top right) closes the drop-down.
+                    Assert.DoesNotContain(ShownTexts(c), AddressOf IsAName)
+                    CType(c.Controls.Find("ButtonX1", True).Single(), Button).PerformClick()
+                    Assert.False(c.TopLevelControl.Visible OrElse b.Expanded)
+                End If
             Finally
                 b.ClosePopup()
             End Try
@@ -84,7 +90,8 @@ Public Class MeasurementsCountTests
     End Sub
 
     ' Job 12: the Options gadget opens the appearance options panel, its groups one under another (they lay over each
-    ' other at 0,0, the spacer labels over the class name, Set and Add Class).
+    ' other at 0,0, the spacer labels over the class name, Set and Add Class), captioned by what they are for (its rows
+    ' read "Item", its sub-panels and font buttons their class and control names).
     <Fact>
     Public Sub OptionsGadgetOpens()
         OpenImage()
@@ -96,7 +103,21 @@ Public Class MeasurementsCountTests
         For Each c As Control In shown
             Assert.DoesNotContain(shown, Function(o) o IsNot c AndAlso o.Bounds.IntersectsWith(c.Bounds))
         Next
+        Assert.DoesNotContain(ShownTexts(panel), AddressOf IsAName)
     End Sub
+
+    ''' <summary>The captions that a control and those in sight under it show: buttons, labels, group and sub-panel titles.</summary>
+    Private Shared Function ShownTexts(ByVal c As Control) As IEnumerable(Of String)
+        Dim inSight As Control() = c.Controls.Cast(Of Control)().Where(Function(x) x.Visible AndAlso c.ClientRectangle.IntersectsWith(x.Bounds)).ToArray()
+        Dim own As String() = If(TypeOf c Is ButtonBase OrElse TypeOf c Is Label OrElse TypeOf c Is DevComponents.DotNetBar.Controls.GroupPanel OrElse
+                                 TypeOf c Is QuavoFen.Controls.Common.Vb.McSubPanelExpandable, {c.Text}, {})
+        Return own.Concat(inSight.SelectMany(AddressOf ShownTexts))
+    End Function
+
+    ''' <summary>A caption made of a control's name: "Item", or a class or control name in words ("Mc Sub Panel ...", "Button Lbl Shadow").</summary>
+    Private Shared Function IsAName(ByVal text As String) As Boolean
+        Return text = "Item" OrElse text.StartsWith("Mc ") OrElse text.StartsWith("Button ")
+    End Function
 
     ' Job 12: options saved to an .iqo file and opened again.
     <Fact>
@@ -261,13 +282,18 @@ Public Class MeasurementsCountTests
         Assert.Equal(1, DataOf(im).SubFeatures.Count)
     End Sub
 
-    ' Job 9: the filter ranges dialog opens on the image, and OK turns the count's filters on.
+    ' Job 9: the filter ranges dialog opens on the image, and OK turns the count's filters on; the outlines, hidden while
+    ' it is open, are drawn again on the whole view as it closes (only where the dialog lay until something repainted).
     <Fact>
     Public Sub FilterRangesDialogOkTurnsTheFiltersOn()
         Dim im As McImage = OpenImage()
         _app.Commands("Measure.Measurements.SegmentBright").Execute()
+        _app.Commands("Measure.Measurements.Count").Execute()
+        _app.MainForm.Show()
         Dim opt As McMMOptions = DataOf(im).Options
         opt.Segmentation.ApplyFilters = False
+        Dim redrawn As Boolean = False
+        AddHandler _app.ActiveWindowEx.ImageView.Invalidated, Sub() redrawn = True
         Dim shown As Boolean = False
         Dim timer As New Timer With {.Interval = 100}
         AddHandler timer.Tick, Sub()
@@ -280,12 +306,14 @@ Public Class MeasurementsCountTests
                                    Finally
                                        If dlg.Visible Then dlg.Close()
                                    End Try
+                                   redrawn = False
                                End Sub
         timer.Start()
         _app.Commands("Measure.Measurements.EditFilterRanges").Execute()
         timer.Dispose()
         Assert.True(shown)
         Assert.True(opt.Segmentation.ApplyFilters)
+        Assert.True(redrawn)
     End Sub
 
     ' Job 11: the label measurement is chosen from the measurement catalogue, which rests on the Analysis tier: without it the choice is refused.
@@ -320,6 +348,38 @@ Public Class MeasurementsCountTests
         Dim data As System.Data.DataSet = _app.DataCollector.Data
         Dim frameOf As Func(Of System.Data.DataRow, Integer) = Function(r) CInt(data.Tables("Image").Select("ID = " & CStr(r("Image_ID")))(0)("Frame"))
         Assert.Equal({0, 0, 1, 1, 1}, data.Tables("Measurements").Rows.Cast(Of System.Data.DataRow)().Select(frameOf))
+    End Sub
+
+    ' Jobs 8 and 13: stepping a two-frame image's window to its second frame measures again (the view's frame id, 6513,
+    ' reaches the add-in, which fills the data table anew), and a Count there leaves that frame's outlines alone on the
+    ' image (the first frame's stayed) and its rows in the open data table (it went blank).
+    <Fact>
+    Public Sub CountOnTheSecondFrameReplacesTheFirstFramesObjects()
+        Dim im As McImage = OpenImage()
+        Dim b As New Bitmap(100, 80)
+        Using g As Graphics = Graphics.FromImage(b)
+            g.Clear(Color.FromArgb(20, 20, 20))
+            For i As Integer = 0 To 2
+                g.FillRectangle(Brushes.White, 10 + 30 * i, 50, 20, 20)
+            Next
+        End Using
+        im.Bitmaps.Add(b)
+        _app.MainForm.Show()
+        _app.Commands("Measure.Measurements.Gadgets.DataTable").Execute()
+        Dim table As McMMDataTable = CType(_app.Panels("Measurements.DataTable"), McMMDataTable)
+        _app.Commands("Measure.Measurements.SegmentBright").Execute()
+        _app.Commands("Measure.Measurements.Count").Execute()
+        Dim filled As System.Data.DataSet = table.BoundDataSet()
+        CType(_app.ActiveWindowEx.ImageView, QuavoFen.IQL.Display.Viewer.McView).FrameToDisplay = 1
+        Dim until As Date = Date.Now.AddSeconds(3)
+        While table.BoundDataSet() Is filled AndAlso Date.Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+        Assert.NotSame(filled, table.BoundDataSet())
+        _app.Commands("Measure.Measurements.Count").Execute()
+        Assert.Equal(3, DataOf(im).Overlay.Count)
+        Assert.Equal(3, CType(table.GridEXData, DataGridView).Rows.Count)
     End Sub
 
     ' Job 6: two overlapping selected rectangles merge into one region that covers both.

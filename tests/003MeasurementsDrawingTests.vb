@@ -210,20 +210,33 @@ Public Class MeasurementsDrawingTests
     End Sub
 
     ' Job 5: with the Select tool, a click on one counted object then on another leaves the second alone selected
-    ' (the overlay's ObjectDeselected unselects the first), and Delete then removes it and its outline only.
+    ' (the overlay's ObjectDeselected unselects the first) and drawn with its handles (a selected object looked like the
+    ' others), and Delete then removes it and its outline only; the open data table keeps the row left (the grid bound
+    ' anew lost its table and went blank) and the object window no longer shows the deleted object.
     <Fact>
     Public Sub ClickOnAnotherObjectDeselectsTheFirst()
         OpenImage()
+        _app.MainForm.Show()
         _app.Commands("Measure.Measurements.SegmentBright").Execute()
         _app.Commands("Measure.Measurements.Count").Execute()
+        _app.Commands("Measure.Measurements.Gadgets.DataTable").Execute()
+        _app.Commands("Measure.Measurements.Gadgets.ObjectWindow").Execute()
         _app.Commands("Measure.Measurements.Tools.Select").Execute()
         Drag(New Point(20, 20))
         Drag(New Point(60, 50))
         Assert.Equal({False, True}, Enumerable.Range(0, 2).Select(Function(i) Md().SubFeature(i).Selected))
+        ' A handle (white) sits over the second object's top-left corner (50, 40); the first's (10, 10) has none.
+        Using shot As New Bitmap(100, 80)
+            View().DrawToBitmap(shot, New Rectangle(0, 0, 100, 80))
+            Assert.Equal({True, False}, {New Point(48, 38), New Point(8, 8)}.Select(Function(p) shot.GetPixel(p.X, p.Y).GetBrightness() > 0.9))
+        End Using
         _app.Commands("Measure.Measurements.Delete").Execute()
         Assert.True(_app.Errors.Count = 0, String.Join(";", _app.Errors))
         Assert.Equal(1, Md().SubFeatures.Count)
         Assert.Equal(1, Md().Overlay.Count)
+        Assert.Equal(1, CType(CType(_app.Panels("Measurements.DataTable"), McMMDataTable).GridEXData, DataGridView).Rows.Count)
+        Dim objectBar As DevComponents.DotNetBar.Bar = CType(_app.Panels("Measurements.ObjectWindow").Controls.Find("RibbonBar1", True).Single(), DevComponents.DotNetBar.Bar)
+        Assert.Equal(Md().SubFeature(0).Name, objectBar.Items("LabelItemObjName").Text)
         Dim l, t, r, b As Single
         Md().SubFeature(0).GetFeatures().GetFeatureBoundingBox(Md().SubFeature(0).FeatureIndex, l, t, r, b)
         Assert.Equal(10.0F, l)
