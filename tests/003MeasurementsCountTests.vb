@@ -114,9 +114,9 @@ Public Class MeasurementsCountTests
         Return own.Concat(inSight.SelectMany(AddressOf ShownTexts))
     End Function
 
-    ''' <summary>A caption made of a control's name: "Item", or a class or control name in words ("Mc Sub Panel ...", "Button Lbl Shadow").</summary>
+    ''' <summary>A caption made of a control's name: "Item", or a class or control name in words ("Mc Sub Panel ...", "Button Lbl Shadow", "OK Button").</summary>
     Private Shared Function IsAName(ByVal text As String) As Boolean
-        Return text = "Item" OrElse text.StartsWith("Mc ") OrElse text.StartsWith("Button ")
+        Return text = "Item" OrElse text.StartsWith("Mc ") OrElse text.Contains("Button")
     End Function
 
     ' Job 12: options saved to an .iqo file and opened again.
@@ -427,7 +427,8 @@ Public Class MeasurementsCountTests
         Return CType(owner.GetType().GetProperty(name, Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(owner), DevComponents.DotNetBar.BaseItem)
     End Function
 
-    ' Job 17: the Count/Size panel's Learning (once counted) opens the learning classification form: its classes grid takes a class
+    ' Job 17: the Count/Size panel's Learning (once counted) opens the learning classification form, its groups and buttons
+    ' captioned by what they are for (they read "Item", "OK Button"): its classes grid takes a class
     ' added with Add class, with its pick, delete and reset buttons; the recipe's file filter is one a file dialog takes.
     <Fact>
     Public Sub LearningFormOpensAndAddsAClass()
@@ -437,11 +438,13 @@ Public Class MeasurementsCountTests
         _app.Commands("Measure.Measurements.CountSize").Execute()
         Dim panel As CountSizeDlg = CType(_app.MainForm, QuavoFen.Start.MainWindow).SideDock.Controls.OfType(Of CountSizeDlg)().Single()
         Dim grid As Janus.Windows.GridEX.GridEX = Nothing
+        Dim captions As String() = Nothing
         Dim timer As New Timer With {.Interval = 200}
         AddHandler timer.Tick, Sub()
                                    Dim f As LearningClassifyForm = Application.OpenForms.OfType(Of LearningClassifyForm)().FirstOrDefault()
                                    If f Is Nothing OrElse Not f.Visible Then Return
                                    timer.Stop()
+                                   captions = ShownTexts(f).ToArray()
                                    ItemOf(f, "ButtonItemAddClass").PerformClick()
                                    grid = CType(f.Controls.Find("GridEXClasses", True)(0), Janus.Windows.GridEX.GridEX)
                                    f.DialogResult = DialogResult.Cancel
@@ -452,6 +455,7 @@ Public Class MeasurementsCountTests
         Assert.True(_app.Errors.Count = 0, String.Join(";", _app.Errors))
         Assert.Equal(1, grid.RowCount)
         Assert.True({"cClassName", "cClassColor", "cPickSelected", "cDelete", "cReset"}.All(Function(k) grid.RootTable.Columns.Contains(k)))
+        Assert.DoesNotContain(captions, AddressOf IsAName)
         Using dlg As New OpenFileDialog()
             dlg.Filter = New LoadClassificationCommand().Filter
         End Using
