@@ -767,6 +767,8 @@ Partial Public Class McSetLocationViewBase
 
             Me.Controls.Remove(_mcImageViewBase)
             _mcImageViewBase.OnClose()
+            ' Taken out of this control, the viewer goes with it.
+            CType(_mcImageViewBase, Control).Dispose()
             _mcImageViewBase = Nothing
         End If
     End Sub

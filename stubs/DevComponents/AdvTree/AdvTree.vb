@@ -91,10 +91,18 @@ Namespace DevComponents.AdvTree
             If _updating > 0 Then Return
             If _selected IsNot Nothing AndAlso _selected.TreeControl IsNot Me Then _selected = Nothing
             SuspendLayout()
+            Dim dropped As New Dictionary(Of Node, Panel)(_rows)
             Controls.Clear()
             _rows.Clear()
             Dim y As Integer = 0
             AddRows(Nodes, 0, y)
+            ' The dropped rows go with the labels and boxes they made; a cell's hosted control is its node's.
+            For Each kv As KeyValuePair(Of Node, Panel) In dropped
+                For Each c As Cell In kv.Key.Cells
+                    If c.HostedControl IsNot Nothing Then kv.Value.Controls.Remove(c.HostedControl)
+                Next
+                kv.Value.Dispose()
+            Next
             ResumeLayout()
         End Sub
 

@@ -25,14 +25,16 @@ Namespace DevComponents.DotNetBar
             ribbon.SelectedRibbonTabItem = RibbonTabItem
         End Sub
 
-        ''' <summary>Takes the tab out of the ribbon and the bars back.</summary>
+        ''' <summary>Takes the tab out of the ribbon and the bars back (disposing the tab's panel).</summary>
         Public Sub RemoveMergedRibbonBars(ByVal ribbon As RibbonControl)
             If RibbonTabItem Is Nothing Then Return
             ribbon.Items.Remove(RibbonTabItem)
             If ribbon.SelectedRibbonTabItem Is RibbonTabItem Then ribbon.SelectFirstVisibleRibbonTab()
-            For Each bar As Control In RibbonTabItem.Panel.Controls.OfType(Of Control)().ToList()
+            ' Back in the order they were taken (the next merge takes them reversed again); the tab's panel, dropped, goes.
+            For Each bar As Control In RibbonTabItem.Panel.Controls.OfType(Of Control)().Reverse().ToList()
                 Controls.Add(bar)
             Next
+            RibbonTabItem.Panel.Dispose()
             _RibbonTabItem = Nothing
         End Sub
         Public Property CanvasColor As System.Drawing.Color

@@ -27,6 +27,8 @@ Namespace DevComponents.DotNetBar
                 _selected = value
                 Controls.Clear()
                 If value IsNot Nothing Then Controls.Add(value.Panel)
+                ' The band is as tall as the tab's tallest bar, with room for the panel's scroll bar.
+                Height = Math.Max(110, If(value Is Nothing, 0, value.Panel.PreferredSize.Height + SystemInformation.HorizontalScrollBarHeight))
                 RaiseEvent SelectedRibbonTabChanged(Me, EventArgs.Empty)
             End Set
         End Property

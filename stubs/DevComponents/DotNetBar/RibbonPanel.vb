@@ -8,6 +8,8 @@ Namespace DevComponents.DotNetBar
         Public Sub New()
             Dock = DockStyle.Fill
             WrapContents = False
+            ' Bars past the ribbon's right edge are reached by scrolling.
+            AutoScroll = True
         End Sub
 
         Public Sub LayoutRibbons()

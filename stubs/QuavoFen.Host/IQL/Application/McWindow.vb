@@ -108,8 +108,12 @@ Namespace QuavoFen.IQL.Application
             If _DocumentView IsNot Nothing Then
                 Dim old As Control = If(TryCast(_DocumentView, Control), TryCast(_DocumentView.Control, Control))
                 If old IsNot Nothing Then Controls.Remove(old)
-                ' A view taken out of DocumentViews is closed by whoever took it out.
-                If DocumentViews.ContainsValue(_DocumentView) Then _DocumentView.OnClose()
+                ' A view taken out of DocumentViews is closed by whoever took it out; the window's own goes: out of DocumentViews, closed and disposed.
+                If DocumentViews.ContainsValue(_DocumentView) Then
+                    DocumentViews.Remove(DocumentViews.First(Function(kv) kv.Value Is _DocumentView).Key)
+                    _DocumentView.OnClose()
+                    If old IsNot Nothing Then old.Dispose()
+                End If
             End If
             _DocumentView = view
             DocumentViews(view.GetType().Name) = view
