@@ -49,6 +49,8 @@ Namespace QuavoFen.IQL.Application
             Set(ByVal value As QuavoFen.IQL.Sets.McImageSetLocations)
                 Dim old As QuavoFen.IQL.Sets.McImageSetLocations = _viewSetLocation
                 _viewSetLocation = value
+                ' The set is at the view's location when the view is told (its channels' composite is made there).
+                If value IsNot Nothing Then ActivateViewLocation()
                 RaiseEvent ViewSetLocationChanged(value, old)
             End Set
         End Property

@@ -190,7 +190,7 @@ Namespace QuavoFen.IQL.Sets
             Return If(_sources.Count = 0, 0, _sources.Max(Function(x) If(x.Image Is Nothing, 0, x.Image.FrameCount)))
         End Function
 
-        ''' <summary>The channels in order, one for each channel index (named by its first image unless named).</summary>
+        ''' <summary>The channels in order, one for each channel index (named by its first image's channel tag, or that image, unless named).</summary>
         Public ReadOnly Property Channels As McImageSetChannels
             Get
                 Dim c As New McImageSetChannels()
@@ -199,7 +199,9 @@ Namespace QuavoFen.IQL.Sets
                     Dim ch As McImageSetImageChannel = ChannelAt(i)
                     If ch.Name = "" Then
                         Dim s As McImageSetSource = _sources.FirstOrDefault(Function(x) x.Position(mcImageSetDimensions.McImageSetChannels) = i)
-                        If s IsNot Nothing AndAlso s.Image IsNot Nothing Then ch.Name = s.Image.Name
+                        ' by its channel tag (cells_w1_t1.png: w1), not by the one file of the channel that comes first
+                        Dim tag As String = If(s Is Nothing OrElse s.Image Is Nothing, "", System.Text.RegularExpressions.Regex.Match(s.Image.Name, "(?<=_)[wc]\d+(?=[_.]|$)", System.Text.RegularExpressions.RegexOptions.IgnoreCase).Value)
+                        If s IsNot Nothing AndAlso s.Image IsNot Nothing Then ch.Name = If(tag = "", s.Image.Name, tag)
                     End If
                     c.Add(ch)
                 Next
