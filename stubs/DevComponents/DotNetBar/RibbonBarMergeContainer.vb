@@ -37,6 +37,15 @@ Namespace DevComponents.DotNetBar
             RibbonTabItem.Panel.Dispose()
             _RibbonTabItem = Nothing
         End Sub
+        ''' <summary>Disposed while merged (its view's window went first), the container takes its bars in the ribbon's tab along.</summary>
+        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+            If disposing AndAlso RibbonTabItem IsNot Nothing Then
+                For Each bar As Control In RibbonTabItem.Panel.Controls.OfType(Of Control)().ToList()
+                    bar.Dispose()
+                Next
+            End If
+            MyBase.Dispose(disposing)
+        End Sub
         Public Property CanvasColor As System.Drawing.Color
         ''' <summary>The tab group of the ribbon the merged tab joins.</summary>
         Public Property MergeRibbonGroupName As String = ""
