@@ -1077,8 +1077,9 @@ Public Class McColorCompositePanel
         pbVisible.Tag = Nothing
         RemoveHandler pbVisible.Click, AddressOf pbVisible_Click
         RemoveSuperToolTip(pbVisible)
-        ' The node is detached from pbVisible before the node is disposed.
+        ' The node is detached from pbVisible before the node is disposed; taken out of the tree, pbVisible goes.
         node.HostedControl = Nothing
+        pbVisible.Dispose()
 
         cellImage.Images.Image = Nothing
         node.Cells.Remove(cellImage)
@@ -1098,6 +1099,7 @@ Public Class McColorCompositePanel
         RemoveSuperToolTip(cpbColor)
         cellColor.HostedControl = Nothing
         node.Cells.Remove(cellColor)
+        cpbColor.Dispose()
 
         nodeColorTools.HostedControl = Nothing
         mcColorTools.Cleanup()
