@@ -148,6 +148,27 @@ Public Class TilingViewTests
         Assert.Equal(2, doc.BitmapCount)
     End Sub
 
+    ' Job 1: the view's bar, in the ribbon band of the main window at its opening size, shows every group whole and
+    ' scrolls to each, in the designer's order at every activation; the tab's panel goes with the tab.
+    <Fact>
+    Public Sub TheTilingBarShowsEveryGroupWholeInOneOrderAtEachActivation()
+        _app.MainForm.Show()
+        NewTiling()
+        Dim tiling As McWindow = _app.ActiveWindow
+        Dim order As String() = {"rbEdit", "rbAlign", "rbStitching", "rbCorrect", "rbDisplay", "rbResult", "rbOptions", "rbFont"}
+        Dim panel As RibbonPanel = _app.Ribbon.SelectedRibbonTabItem.Panel
+        Assert.Equal(order, panel.Controls.OfType(Of RibbonBar)().Select(Function(b) b.Name))
+        For Each bar As RibbonBar In panel.Controls.OfType(Of RibbonBar)()
+            panel.ScrollControlIntoView(bar)
+            Assert.True(panel.ClientRectangle.Contains(bar.Bounds), bar.Name & " " & bar.Bounds.ToString() & " in " & panel.ClientRectangle.ToString())
+        Next
+        OpenTile(New Rectangle(0, 0, 100, 100), "other")
+        Assert.True(panel.IsDisposed)
+        _app.Windows.ActivateWindow(tiling)
+        Assert.Equal(order, _app.Ribbon.SelectedRibbonTabItem.Panel.Controls.OfType(Of RibbonBar)().Select(Function(b) b.Name))
+        _app.MainForm.Close()
+    End Sub
+
     <Fact>
     Public Sub AnImageChosenInTheAddMenuBecomesATile()
         Dim img As McImage = OpenTile(New Rectangle(0, 0, 100, 100), "left")

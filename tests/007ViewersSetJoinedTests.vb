@@ -95,6 +95,34 @@ Public Class ViewersSetJoinedTests
         Assert.Equal("cells_w1_t3.png", Shown(window).Name)
     End Sub
 
+    ' Job 5: in the Sequence view of an RGB set (a colour composite) each T step shows that time point and the channel
+    ' slider names its channel (w1, not a file of it); a view switch (Frame) keeps the sliders and the picture.
+    <Fact>
+    Public Sub SequenceViewShowsEachTimePointOfItsSliderAndTheFrameViewKeepsIt()
+        Dim files As String() = MakeImages()
+        For Each f As String In files
+            Dim t As Integer = CInt(f.Substring(f.Length - 5, 1))
+            Using b As New Bitmap(4, 3)
+                Using g As Graphics = Graphics.FromImage(b)
+                    g.Clear(Color.FromArgb(200, 100, 50))
+                End Using
+                b.SetPixel(1, 1, Color.FromArgb(t * 60, t * 40, t * 20))
+                b.Save(f)
+            End Using
+        Next
+        Dim window As McWindow = _window.OpenSet(files)
+        Dim picture As Func(Of Color) = Function() CType(window.DocumentView.Control, QuavoFen.IQL.Display.Viewer.McView).ImageToDisplay.Bitmaps(0).GetPixel(1, 1)
+        _app.Commands("ImageSet.ConfigureView").Execute(New DevComponents.DotNetBar.ButtonItem("x") With {.CommandParameter = "McSetViewSequence"})
+        Dim first As Color = picture()
+        Sliders(window).First(Function(s) s.DimensionType = mcImageSetDimensions.McTimePoints).TrackValue = 2
+        Dim stepped As Color = picture()
+        Assert.NotEqual(first, stepped)
+        Assert.Equal("w1", Sliders(window).First(Function(s) s.DimensionType = mcImageSetDimensions.McChannels).Metadata)
+        _app.Commands("ImageSet.ConfigureView").Execute(New DevComponents.DotNetBar.ButtonItem("x") With {.CommandParameter = "McSetViewFrame"})
+        Assert.Equal(2, Sliders(window).First(Function(s) s.DimensionType = mcImageSetDimensions.McTimePoints).TrackValue)
+        Assert.Equal(stepped, picture())
+    End Sub
+
     <Fact>
     Public Sub PlayStepsThroughTheActiveDimension()
         Dim window As McWindow = _window.OpenSet(MakeImages())
@@ -124,8 +152,12 @@ Public Class ViewersSetJoinedTests
     <Fact>
     Public Sub RibbonButtonSwitchesTheWindowToAnotherSetView()
         Dim window As McWindow = _window.OpenSet(MakeImages())
+        Dim old As McSetLocationViewBase = CType(window.DocumentView, McSetLocationViewBase)
+        Dim viewer As Control = CType(old.BaseDocumentView, Control)
         _app.Commands("ImageSet.ConfigureView").Execute(New DevComponents.DotNetBar.ButtonItem("x") With {.CommandParameter = "McSetView"})
         Assert.IsType(Of McSetView)(window.DocumentView)
+        ' The view taken out of the window goes, with its viewer (left undisposed, they were finalized after the display at exit).
+        Assert.True(old.IsDisposed AndAlso viewer.IsDisposed)
     End Sub
 
     <Fact>
