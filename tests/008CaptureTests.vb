@@ -73,6 +73,25 @@ Public Class CaptureTests
         Next
     End Sub
 
+    ''' <summary>The capture panel, shown as Cameras > Settings shows it.</summary>
+    Private Shared Function ShowCapturePanel(ByVal app As McApplication) As McCapturePanel
+        app.Commands("CameraSettings").Execute()
+        Return app.Panels.Keys.Select(Function(k) app.Panels.Control(k)).OfType(Of McCapturePanel)().Single()
+    End Function
+
+    ''' <summary>Snaps as the Cameras bar's Snap does; waits for the snap's window.</summary>
+    Private Shared Sub SnapToWindow(ByVal app As McApplication, ByVal addin As McAddInCaptureControls)
+        Dim windows As Integer = app.Windows.Count
+        app.Commands("CameraSnap").Execute()
+        Assert.True(WaitFor(Function() app.Windows.Count = windows + 1 AndAlso Not addin.IsAcquiring(-1)))
+    End Sub
+
+    ''' <summary>The size of the image that a snap shows in its window.</summary>
+    Private Shared Function SnapSize(ByVal app As McApplication, ByVal addin As McAddInCaptureControls) As Drawing.Size
+        SnapToWindow(app, addin)
+        Return New Drawing.Size(LastWindowImage(app).Width, LastWindowImage(app).Height)
+    End Function
+
     Private Shared Function LastWindowImage(ByVal app As McApplication) As QuavoFen.IQL.Engine.McImage
         Return CType(app.Windows.Cast(Of McWindow).Last().DocumentView.Control, QuavoFen.IQL.Display.Viewer.McView).ImageToDisplay
     End Function
@@ -150,9 +169,7 @@ Public Class CaptureTests
             Dim told As Boolean = False
             AddHandler addin.GetDevice(-1).PreviewImage.ImageChanged, Sub(i, f) told = True
             Assert.True(WaitFor(Function() told, 3000))
-            Dim windows As Integer = app.Windows.Count
-            app.Commands("CameraSnap").Execute()
-            Assert.True(WaitFor(Function() app.Windows.Count = windows + 1 AndAlso Not addin.IsAcquiring(-1)))
+            SnapToWindow(app, addin)
             Assert.StartsWith(addin.AutoNamePrefix, LastWindowImage(app).Name)
             app.Commands("CameraPreview").Execute()
             Assert.False(addin.GetDevice(-1).IsPreviewOn)
@@ -249,8 +266,7 @@ Public Class CaptureTests
         Dim app As McApplication = StartWithCamera(addin)
         Try
             Assert.True(addin.OpenDevice(-1, True))
-            app.Commands("CameraSettings").Execute()
-            Dim panel As McCapturePanel = app.Panels.Keys.Select(Function(k) app.Panels.Control(k)).OfType(Of McCapturePanel)().Single()
+            Dim panel As McCapturePanel = ShowCapturePanel(app)
             Dim target As Double = If(Exposure(addin) > 15.0, 10.0, 30.0)
             Dim before As Double = RowLevel(addin.GetDevice(-1).MakeFrame(False).Bitmaps(0))
             Find(Of QuavoFen.Controls.Common.Vb.McNumericUpDownForm)(panel, "nudExpTime").Value = CDec(target)
@@ -291,8 +307,7 @@ Public Class CaptureTests
         Dim app As McApplication = StartWithCamera(addin)
         Try
             Assert.True(addin.OpenDevice(-1, True))
-            app.Commands("CameraSettings").Execute()
-            Dim panel As McCapturePanel = app.Panels.Keys.Select(Function(k) app.Panels.Control(k)).OfType(Of McCapturePanel)().Single()
+            Dim panel As McCapturePanel = ShowCapturePanel(app)
             app.MainForm.Show()
             Find(Of Button)(panel, "bxRegions").PerformClick()
             Dim regions As Control = Find(Of ctlCaptRegions)(panel, "mcRegions")
@@ -306,10 +321,7 @@ Public Class CaptureTests
             nud("nudROIHeight").Value = 120
             Dim region As McCaptDevAttribute = addin.GetDevice(-1).Attributes(mcCaptAttrIDs.mcCaptAttrFrameRegion)
             Assert.True(WaitFor(Function() CType(region.Value, Integer())(2) = 209 AndAlso CType(region.Value, Integer())(3) = 139), String.Join(",", CType(region.Value, Integer())))
-            Dim windows As Integer = app.Windows.Count
-            app.Commands("CameraSnap").Execute()
-            Assert.True(WaitFor(Function() app.Windows.Count = windows + 1 AndAlso Not addin.IsAcquiring(-1)))
-            Assert.Equal(New Drawing.Size(200, 120), New Drawing.Size(LastWindowImage(app).Width, LastWindowImage(app).Height))
+            Assert.Equal(New Drawing.Size(200, 120), SnapSize(app, addin))
         Finally
             app.MainForm.Close()
             QuavoFen.Start.Program.Shutdown(app)
@@ -322,8 +334,7 @@ Public Class CaptureTests
         Dim app As McApplication = StartWithCamera(addin)
         Try
             Assert.True(addin.OpenDevice(-1, True))
-            app.Commands("CameraSettings").Execute()
-            Dim panel As McCapturePanel = app.Panels.Keys.Select(Function(k) app.Panels.Control(k)).OfType(Of McCapturePanel)().Single()
+            Dim panel As McCapturePanel = ShowCapturePanel(app)
             app.MainForm.Show()
             Dim main As Control = Find(Of ctlCaptMainControl)(panel, "mcMainControl")
             Dim binning As ComboBox = Find(Of ComboBox)(main, "cmbBinning")
@@ -333,10 +344,7 @@ Public Class CaptureTests
             ' The chosen entries are seen: no label lies over them.
             AssertRowsApart(main)
             binning.SelectedIndex = 1
-            Dim windows As Integer = app.Windows.Count
-            app.Commands("CameraSnap").Execute()
-            Assert.True(WaitFor(Function() app.Windows.Count = windows + 1 AndAlso Not addin.IsAcquiring(-1)))
-            Assert.Equal(New Drawing.Size(320, 240), New Drawing.Size(LastWindowImage(app).Width, LastWindowImage(app).Height))
+            Assert.Equal(New Drawing.Size(320, 240), SnapSize(app, addin))
         Finally
             app.MainForm.Close()
             QuavoFen.Start.Program.Shutdown(app)
@@ -384,9 +392,7 @@ Public Class CaptureTests
             app.Commands("CameraPreview").Execute()
             Dim preview As QuavoFen.IQL.Engine.McImage = addin.GetDevice(-1).PreviewImage
             Assert.True(WaitFor(Function() texts(preview).Contains(Now.ToString("yyyy")), 5000), texts(preview))
-            Dim windows As Integer = app.Windows.Count
-            app.Commands("CameraSnap").Execute()
-            Assert.True(WaitFor(Function() app.Windows.Count = windows + 1 AndAlso Not addin.IsAcquiring(-1)))
+            SnapToWindow(app, addin)
             Assert.Contains(Now.ToString("y"), texts(LastWindowImage(app)))
             ' The snap's window shows the stamp's text, in its colour (green on the grey frame).
             Dim snapWindow As McWindow = app.Windows.Cast(Of McWindow).Last()
@@ -477,8 +483,7 @@ Public Class CaptureTests
         Dim record As McAddInData.McDataNode = Nothing
         Try
             Assert.True(addin.OpenDevice(-1, True))
-            app.Commands("CameraSettings").Execute()
-            Dim panel As McCapturePanel = app.Panels.Keys.Select(Function(k) app.Panels.Control(k)).OfType(Of McCapturePanel)().Single()
+            Dim panel As McCapturePanel = ShowCapturePanel(app)
             Find(Of CheckBox)(panel, "chkSaveToDB").Checked = True
             Dim target As McAddInData.McDataNode = app.DataManager.TargetDataNodes.Current.Node
             Dim count As Integer = target.Children.Count
@@ -552,8 +557,7 @@ Public Class CaptureTests
         Try
             Assert.True(addin.OpenDevice(-1, True))
             addin.Frames = 6
-            app.Commands("CameraSettings").Execute()
-            Dim panel As McCapturePanel = app.Panels.Keys.Select(Function(k) app.Panels.Control(k)).OfType(Of McCapturePanel)().Single()
+            Dim panel As McCapturePanel = ShowCapturePanel(app)
             app.MainForm.Show()
             Find(Of Button)(panel, "bxTimeLapse").PerformClick()
             Dim interval As TableLayoutPanel = Find(Of TableLayoutPanel)(Find(Of ctlCaptTimedAcq)(panel, "mcTimeLapse"), "tlPanel")
