@@ -171,6 +171,22 @@ Public Class SystemSettingsTests
         Assert.Equal(_app.Dyes("FITC").Tint, im.LookupTable.DisplayTint)
     End Sub
 
+    ' Job 2: a lens applied with its calibration: the status bar names the calibration with its unit.
+    <Fact>
+    Public Sub AppliedLensCalibrationShowsItsUnitInTheStatusBar()
+        Dim lens As McLens = NewLens("Test unit lens", 40)
+        Dim cal As McSpatialCalib = NewCalib("Test unit calibration", 0.4)
+        cal.Unit = mcSpatialUnit.mcUnitMicrometer
+        LensCals.SetCal(lens, cal)
+        OpenImage(True)
+        Dim lenses As ComboBoxItem = CType(RibbonItem("ItemContainerLens", "ComboBoxItemLenses"), ComboBoxItem)
+        lenses.Expanded = True
+        lenses.Expanded = False
+        SelectItem(CType(lenses.ItemControl, ComboBox), "Test unit lens")
+        CType(RibbonItem("ItemContainerLens", "ButtonItemApplyLens").ItemControl, Button).PerformClick()
+        Assert.Equal("µm (Test unit calibration)", _app.StatusBar.Panes("sSCalib").Text)
+    End Sub
+
     ' Job 2: the calibration picker sets the system calibration; the zoom row shows the effective magnification;
     ' the option buttons open the calibration, lens and dye panels.
     <Fact>
@@ -455,6 +471,24 @@ Public Class SystemSettingsTests
         read.Load("")
         Assert.Equal("Test camera calibration", read.GetCal(lens).Name)
         Assert.Equal(2.5, read.GetCal(lens).PixelSizeX)
+        _app.AddIns("QuavoFen.Addins.SystemSettings.McSystemSettings").Connect = True
+    End Sub
+
+    ' Job 10: a lens calibrated again under the same name (the wizard's Back, then a new calibration) has the second
+    ' after a restart, though the host kept both.
+    <Fact>
+    Public Sub ALensCalibratedTwiceKeepsTheSecondAfterARestart()
+        Dim lens As McLens = NewLens("Test twice lens", 40)
+        LensCals.SetCal(lens, NewCalib("Test twice", 0.8))
+        LensCals.SetCal(lens, NewCalib("Test twice", 0.4))
+        QuavoFen.Start.Program.Shutdown(_app)
+        For Each c As McSpatialCalib In _app.SpatialCalibs.Where(Function(x) x.Name = "Test twice").ToList()
+            _app.SpatialCalibs.Remove(c)
+        Next
+        _app.SCalibration.OnStartupComplete(Nothing)
+        Dim read As New LensCalibrations()
+        read.Load("")
+        Assert.Equal(0.4, read.GetCal(lens).PixelSizeX)
         _app.AddIns("QuavoFen.Addins.SystemSettings.McSystemSettings").Connect = True
     End Sub
 

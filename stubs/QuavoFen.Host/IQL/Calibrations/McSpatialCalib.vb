@@ -69,7 +69,19 @@ Namespace QuavoFen.IQL.Calibrations
         End Property
 
         Public Property UnitName As String = ""
-        Public Property UnitAbbrev As String = ""
+        Private _unitAbbrev As String = ""
+        ''' <summary>The abbreviation given, or else that of the unit (pix for pixels).</summary>
+        Public Property UnitAbbrev As String
+            Get
+                If _unitAbbrev <> "" OrElse _unit = mcSpatialUnit.mcSpatialUnitUserDefined Then Return _unitAbbrev
+                If _unit = mcSpatialUnit.mcSpatialUnitMicron OrElse _unit = mcSpatialUnit.um Then Return "µm"
+                If _unit < mcSpatialUnit.mcUnitNanometer OrElse _unit > mcSpatialUnit.mcUnitMil Then Return "pix"
+                Return "nm µm mm cm m km in ft yd mi mil".Split(" "c)(_unit - mcSpatialUnit.mcUnitNanometer)
+            End Get
+            Set(ByVal value As String)
+                _unitAbbrev = value
+            End Set
+        End Property
         Public Property ConversionFactor As Double = 1
         Public Property AngularOffset As Double
         Public Property PixelOriginX As Double
@@ -79,7 +91,7 @@ Namespace QuavoFen.IQL.Calibrations
 
         Public Function ToXml() As XElement
             Return New XElement("SpatialCalibration", New XAttribute("Name", Name), New XAttribute("PixelSizeX", PixelSizeX), New XAttribute("PixelSizeY", PixelSizeY),
-                                New XAttribute("Unit", CInt(Unit)), New XAttribute("UnitName", UnitName), New XAttribute("UnitAbbrev", UnitAbbrev),
+                                New XAttribute("Unit", CInt(Unit)), New XAttribute("UnitName", UnitName), New XAttribute("UnitAbbrev", _unitAbbrev),
                                 New XAttribute("ConversionFactor", ConversionFactor), New XAttribute("AngularOffset", AngularOffset),
                                 New XAttribute("PixelOriginX", PixelOriginX), New XAttribute("PixelOriginY", PixelOriginY), New XAttribute("Flags", Flags))
         End Function
