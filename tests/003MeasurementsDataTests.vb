@@ -48,6 +48,19 @@ Public Class MeasurementsDataTests
         Assert.Equal(md.Count, CType(table.GridEXData, DataGridView).Rows.Count)
     End Sub
 
+    ' Job 13: the data table's headers are its columns' captions (the grid binds the data set with the values table as its member).
+    <Fact>
+    Public Sub DataTableHeadersAreTheColumnsCaptions()
+        OpenMeasuredImage()
+        _app.Commands("Measure.Measurements.Gadgets.DataTable").Execute()
+        Dim grid As DataGridView = CType(_app.Panels("Measurements.DataTable"), McMMDataTable).GridEXData
+        Dim values As DataTable = CType(grid.DataSource, DataSet).Tables(grid.DataMember)
+        For Each c As DataGridViewColumn In grid.Columns
+            Assert.Equal(values.Columns(c.DataPropertyName).Caption, c.HeaderText)
+        Next
+        Assert.Equal("Feature name", grid.Columns.Cast(Of DataGridViewColumn).Single(Function(c) c.DataPropertyName = "sFeatureName").HeaderText)
+    End Sub
+
     ' Job 13: GetData hands back the data values, a row per measurement.
     <Fact>
     Public Sub GetDataGivesARowPerMeasurement()

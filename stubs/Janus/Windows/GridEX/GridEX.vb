@@ -94,7 +94,7 @@ Namespace Janus.Windows.GridEX
             Dim ds As Object = DataSource, member As String = DataMember
             DataSource = Nothing
             SetDataBinding(ds, member)
-            Dim table As DataTable = If(TryCast(ds, DataView)?.Table, TryCast(ds, DataTable))
+            Dim table As DataTable = If(TryCast(ds, DataView)?.Table, If(TryCast(ds, DataTable), TryCast(ds, DataSet)?.Tables(member)))
             If table IsNot Nothing Then
                 For Each c As DataGridViewColumn In Columns
                     If table.Columns.Contains(c.DataPropertyName) Then c.HeaderText = table.Columns(c.DataPropertyName).Caption
