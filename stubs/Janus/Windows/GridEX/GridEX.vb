@@ -41,7 +41,7 @@ Namespace Janus.Windows.GridEX
         Public Property CellToolTip As CellToolTip
         Public Property ColumnSetHeaders As InheritableBoolean
         Private _layout As GridEXLayout
-        ''' <summary>The designer's layout: the columns of its LayoutString's RootTable (Key, Caption; a button column where ButtonStyle is given).</summary>
+        ''' <summary>The designer's layout: the columns of its LayoutString's RootTable (Key, Caption; a button column where ButtonStyle is given, its buttons reading its ButtonText).</summary>
         Public Property DesignTimeLayout As GridEXLayout
             Get
                 Return _layout
@@ -50,7 +50,8 @@ Namespace Janus.Windows.GridEX
                 _layout = value
                 If value Is Nothing OrElse value.LayoutString = "" Then Return
                 For Each c As Xml.Linq.XElement In Xml.Linq.XElement.Parse(value.LayoutString).Element("RootTable").Element("Columns").Elements()
-                    Dim col As DataGridViewColumn = If(c.Element("ButtonStyle") Is Nothing, New DataGridViewTextBoxColumn(), New DataGridViewButtonColumn())
+                    Dim col As DataGridViewColumn = If(c.Element("ButtonStyle") Is Nothing, New DataGridViewTextBoxColumn(),
+                        New DataGridViewButtonColumn With {.Text = CStr(c.Element("ButtonText")), .UseColumnTextForButtonValue = c.Element("ButtonText") IsNot Nothing})
                     col.Name = c.Element("Key").Value
                     col.HeaderText = CStr(c.Element("Caption"))
                     Columns.Add(col)
