@@ -83,10 +83,24 @@ Public Class MainWindow
                             Dim name As String = i.@command
                             Dim parameter As String = i.@parameter
                             Dim toggle As String = i.@toggle
-                            Dim b As New Button With {.Text = i.@label, .AutoSize = True, .Name = name}
+                            Dim group As String = i.@optionGroup
+                            Dim b As ButtonBase = If(group Is Nothing, New Button(), New CheckBox With {.Appearance = Appearance.Button, .AutoCheck = False})
+                            b.Text = i.@label : b.AutoSize = True : b.Name = name
                             ' The button follows its command's Enabled, as a ribbon item bound to the command does.
                             Dim bound As McCommand = _app.Commands(name)
                             If bound IsNot Nothing Then AddHandler bound.EnabledChanged, Sub() b.Enabled = bound.Enabled
+                            ' A button of an option group shows its command's check; a command checked unchecks the others of its group.
+                            If bound IsNot Nothing AndAlso group IsNot Nothing Then
+                                _optionGroups(bound) = group
+                                AddHandler bound.CheckedChanged, Sub()
+                                                                     CType(b, CheckBox).Checked = bound.Checked
+                                                                     If bound.Checked Then
+                                                                         For Each other As McCommand In _optionGroups.Keys.Where(Function(c) c IsNot bound AndAlso _optionGroups(c) = group).ToList()
+                                                                             other.Checked = False
+                                                                         Next
+                                                                     End If
+                                                                 End Sub
+                            End If
                             AddHandler b.Click, Sub()
                                                     Dim cmd As McCommand = _app.Commands(name)
                                                     If toggle IsNot Nothing Then CallByName(cmd, toggle, CallType.Let, Not CBool(CallByName(cmd, toggle, CallType.Get)))
@@ -110,6 +124,19 @@ Public Class MainWindow
             Next
         Next
     End Sub
+
+    ''' <summary>The option group of each command bound to a button of one (optionGroup in the markup).</summary>
+    Private ReadOnly _optionGroups As New Dictionary(Of McCommand, String)
+
+    ''' <summary>
+    ''' The host's own markup: the Image tab's buttons that show the active window in another of part 006's views,
+    ''' by the host's "View.Configure." &amp; view class commands, the one of the window's view checked.
+    ''' </summary>
+    Public Const HostRibbon As String = "<ribbon><tab label=""Image""><group label=""Image View"">" &
+        "<button label=""Sequence"" command=""View.Configure.McSeqView"" optionGroup=""View""/>" &
+        "<button label=""Gallery"" command=""View.Configure.McGalleryView"" optionGroup=""View""/>" &
+        "<button label=""Slicer"" command=""View.Configure.McSlicerView"" optionGroup=""View""/>" &
+        "</group></tab></ribbon>"
 
     ''' <summary>
     ''' Sets the command's properties named by the markup's other attributes (Tool="Line"): enums

@@ -43,6 +43,7 @@ Public Module Program
             Dim ribbon As IRibbonExtensibility = TryCast(app.AddIns.ItemObject(name), IRibbonExtensibility)
             If ribbon IsNot Nothing Then window.AddRibbon(ribbon.GetCustomUI(name), ribbon)
         Next
+        window.AddRibbon(MainWindow.HostRibbon)
         app.OnAfterInitialize(True)
         Return app
     End Function

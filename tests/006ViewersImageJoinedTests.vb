@@ -437,6 +437,34 @@ Public Class ViewersImageJoinedTests
         End Try
     End Sub
 
+    ''' <summary>The Image tab's view buttons run the host's View.Configure commands on the active window: Gallery shows a thumbnail per frame, Slicer the slicer, Sequence the sequence view again; the checked button is the window's view's.</summary>
+    <Fact>
+    Public Sub ImageTabViewButtonsShowTheWindowInThatViewAndCheckIt()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Try
+            app.MainForm.Show()
+            Dim w As McWindow = Show(app, Sequence(4))
+            Dim tabs As Control = CType(app.MainForm, QuavoFen.Start.MainWindow).Tabs
+            Dim button As Func(Of String, CheckBox) = Function(view) Descendants(tabs).OfType(Of CheckBox)().Single(Function(b) b.Name = "View.Configure." & view)
+            Dim click As Action(Of String) = Sub(view) GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(button(view), {EventArgs.Empty})
+            Dim checkedView As Func(Of String) = Function() Descendants(tabs).OfType(Of CheckBox)().Single(Function(b) b.Checked AndAlso b.Name.StartsWith("View.Configure.")).Name
+            Assert.Equal("View.Configure.McSeqView", checkedView())
+            click("McGalleryView")
+            Dim gallery As McGalleryView = Assert.IsType(Of McGalleryView)(w.DocumentView)
+            Assert.Equal(4, gallery.Controls.Find("pFrames", True).Single().Controls.OfType(Of McGalleryViewFrame)().Count())
+            Assert.Equal("View.Configure.McGalleryView", checkedView())
+            click("McSlicerView")
+            Assert.IsType(Of McSlicerView)(w.DocumentView)
+            Assert.Equal("View.Configure.McSlicerView", checkedView())
+            click("McSeqView")
+            Assert.IsType(Of McSeqView)(w.DocumentView)
+            Assert.Equal("View.Configure.McSeqView", checkedView())
+        Finally
+            app.MainForm.Close()
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
     Private Shared Function Descendants(ByVal c As Control) As IEnumerable(Of Control)
         Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(Descendants(x)))
     End Function

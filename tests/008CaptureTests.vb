@@ -178,6 +178,38 @@ Public Class CaptureTests
         End Try
     End Sub
 
+    ''' <summary>File > Save As on a snap's window (the host's image document) asks for a name and writes the snap there, as File > Open reads it back.</summary>
+    <Fact>
+    Public Sub SnapSaveAsFromTheMenuAsksForANameAndWritesTheSnap()
+        Dim addin As McAddInCaptureControls = Nothing
+        Dim app As McApplication = StartWithCamera(addin)
+        Dim saved As String = IO.Path.Combine(IO.Path.GetTempPath(), "snap_" & Guid.NewGuid().ToString("N") & ".tif")
+        Dim user As New Timer With {.Interval = 200}
+        AddHandler user.Tick, Sub()
+                                  Dim dlg As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Text = "Save As" AndAlso f.Visible)
+                                  If dlg Is Nothing Then Return
+                                  user.Stop()
+                                  Dim all As Func(Of Control, IEnumerable(Of Control)) = Function(c) c.Controls.Cast(Of Control)().SelectMany(Function(k) {k}.Concat(all(k)))
+                                  all(dlg).OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = saved
+                                  all(dlg).OfType(Of Button)().First(Function(b) b.Text = "Save").PerformClick()
+                              End Sub
+        Try
+            Assert.True(addin.OpenDevice(-1, True))
+            SnapToWindow(app, addin)
+            Assert.IsType(Of McImageDocument)(app.ActiveWindow.Document)
+            Dim snap As QuavoFen.IQL.Engine.McImage = LastWindowImage(app)
+            Dim main As QuavoFen.Start.MainWindow = CType(app.MainForm, QuavoFen.Start.MainWindow)
+            user.Start()
+            CType(main.MainMenuStrip.Items(0), ToolStripMenuItem).DropDownItems.Cast(Of ToolStripItem)().First(Function(i) i.Text = "Save &As...").PerformClick()
+            Dim opened As McWindow = CType(main.OpenDocument(saved), McWindow)
+            Assert.Equal(snap.Frame(0).Pixels, CType(opened.Document.Data, QuavoFen.IQL.Engine.McImage).Frame(0).Pixels)
+        Finally
+            user.Dispose()
+            QuavoFen.Start.Program.Shutdown(app)
+            IO.File.Delete(saved)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub TimeLapseAcquiresTheFramesIntoOneSequence()
         Dim addin As McAddInCaptureControls = Nothing

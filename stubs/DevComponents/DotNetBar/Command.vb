@@ -13,7 +13,6 @@ Namespace DevComponents.DotNetBar
 
         Public Property Name As String = ""
         Public Property Text As String = ""
-        Public Property Checked As Boolean
         Public Property Image As System.Drawing.Image
 
         Public Sub Execute()
@@ -41,6 +40,21 @@ Namespace DevComponents.DotNetBar
                 If _enabled = value Then Return
                 _enabled = value
                 RaiseEvent EnabledChanged(Me, System.EventArgs.Empty)
+            End Set
+        End Property
+
+        ''' <summary>Raised when Checked changes, so that the items bound to the command follow it.</summary>
+        Public Event CheckedChanged As System.EventHandler
+
+        Private _checked As Boolean
+        Public Property Checked As Boolean
+            Get
+                Return _checked
+            End Get
+            Set(ByVal value As Boolean)
+                If _checked = value Then Return
+                _checked = value
+                RaiseEvent CheckedChanged(Me, System.EventArgs.Empty)
             End Set
         End Property
 

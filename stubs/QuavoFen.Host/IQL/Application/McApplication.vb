@@ -17,8 +17,10 @@ Namespace QuavoFen.IQL.Application
             ' the host's own commands that the parts run by name
             Commands.Register("Adjust.ImageSet.ExtractDimension", New QuavoFen.Commands.ImageSet.ExtractDimension())
             Commands.Register("View.Configure", New QuavoFen.Commands.Window.Configure())
-            ' the view class's own Configure command, which part 006's McImageView checks as it is activated with a document
-            Commands.Register("View.Configure.McSeqView", New QuavoFen.Commands.Window.Configure With {.DocumentViewClass = "McSeqView"})
+            ' each view class's own Configure command (part 006's sequence, gallery and slicer views), which part 006 checks for the active window's view
+            For Each viewClass As String In {"McSeqView", "McGalleryView", "McSlicerView"}
+                Commands.Register("View.Configure." & viewClass, New QuavoFen.Commands.Window.Configure With {.DocumentViewClass = viewClass})
+            Next
             For Each action As String In {"AddAll", "Add", "Delete", "DeleteAll", "Apply", "SetColor", "SetOffset", "SetBinning", "ResetOffset", "ResetBinning", "SetBackground"}
                 Commands.Register("Adjust.ColorComposite." & action, New QuavoFen.Commands.ColorComposite.ColorCompositeCommand With {.Action = action})
             Next

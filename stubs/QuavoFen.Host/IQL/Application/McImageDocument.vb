@@ -97,8 +97,9 @@ Namespace QuavoFen.IQL.Application
         End Sub
 
         Public Sub SaveAs(Optional ByVal filename As String = "") Implements IMcDocument.SaveAs
-            If String.IsNullOrEmpty(filename) Then Return
+            ' As the engine's save: with no name, the images' BeforeSave handler (part 006's controller) asks for one and saves under it.
             Image.SaveAs(filename)
+            If String.IsNullOrEmpty(filename) Then Return
             Image.FileName = filename
             Image.Modified = False
         End Sub

@@ -11,6 +11,7 @@ Namespace QuavoFen.IQL.Application
             Document = If(TryCast(view, IMcDocument), If(view.Document, McImageDocument.Of(view)))
             Text = title
             DocumentViews(view.GetType().Name) = view
+            _viewClass = view.GetType().Name
             Dim c As Control = If(TryCast(view, Control), TryCast(view.Control, Control))
             If c IsNot Nothing Then
                 c.Dock = DockStyle.Fill
@@ -117,6 +118,7 @@ Namespace QuavoFen.IQL.Application
             End If
             _DocumentView = view
             DocumentViews(view.GetType().Name) = view
+            _viewClass = view.GetType().Name
             Dim c As Control = If(TryCast(view, Control), TryCast(view.Control, Control))
             If c IsNot Nothing Then
                 c.Dock = DockStyle.Fill

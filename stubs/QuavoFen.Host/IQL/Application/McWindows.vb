@@ -137,7 +137,6 @@ Namespace QuavoFen.IQL.Application
             _preferredSite = Nothing
             Dim previous As McWindow = ActiveWindow
             Dim w As McWindow = Add(view)
-            w.DocumentViewClass = "McImageView"
             If w.Image IsNot Nothing Then w.Image.Visible = True
             _items.Remove(w)
             _items.Insert(Math.Max(0, Math.Min(at, _items.Count)), w)
