@@ -437,7 +437,7 @@ Public Class ViewersImageJoinedTests
         End Try
     End Sub
 
-    ''' <summary>The Image tab's view buttons run the host's View.Configure commands on the active window: Gallery shows a thumbnail per frame, Slicer the slicer, Sequence the sequence view again; the checked button is the window's view's.</summary>
+    ''' <summary>The Image tab's view buttons run the host's View.Configure commands on the active window: Gallery shows a thumbnail per frame, Slicer the slicer's panes, Sequence the sequence view again; the checked button is the window's view's.</summary>
     <Fact>
     Public Sub ImageTabViewButtonsShowTheWindowInThatViewAndCheckIt()
         Dim app As McApplication = QuavoFen.Start.Program.Start()
@@ -454,7 +454,10 @@ Public Class ViewersImageJoinedTests
             Assert.Equal(4, gallery.Controls.Find("pFrames", True).Single().Controls.OfType(Of McGalleryViewFrame)().Count())
             Assert.Equal("View.Configure.McGalleryView", checkedView())
             click("McSlicerView")
-            Assert.IsType(Of McSlicerView)(w.DocumentView)
+            Dim slicer As McSlicerView = Assert.IsType(Of McSlicerView)(w.DocumentView)
+            ' its centre, right and bottom panes lie side by side, none empty or over another
+            Dim panes As List(Of Rectangle) = {"McSeqViewCenter", "McSeqViewRight", "McSeqViewBottom"}.Select(Function(n) slicer.Controls.Find(n, True).Single()).Select(Function(c) c.RectangleToScreen(c.ClientRectangle)).ToList()
+            Assert.All(panes, Sub(r) Assert.False(r.IsEmpty OrElse panes.Any(Function(o) o <> r AndAlso o.IntersectsWith(r)), r.ToString()))
             Assert.Equal("View.Configure.McSlicerView", checkedView())
             click("McSeqView")
             Assert.IsType(Of McSeqView)(w.DocumentView)
