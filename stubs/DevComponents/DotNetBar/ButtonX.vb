@@ -50,6 +50,9 @@ Namespace DevComponents.DotNetBar
 
         Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
             MyBase.OnPaint(e)
+            ' Mono's button draws its text only inside its face less 4 px on each side, so none on a button lower than that and a line (the
+            ' capture panel's 16 px section headers): the stand-in draws it there itself.
+            If Text <> "" AndAlso ClientSize.Height - 8 < Font.Height Then System.Windows.Forms.TextRenderer.DrawText(e.Graphics, Text, Font, ClientRectangle, If(Enabled, ForeColor, SystemColors.GrayText), System.Windows.Forms.TextFormatFlags.HorizontalCenter Or System.Windows.Forms.TextFormatFlags.VerticalCenter Or System.Windows.Forms.TextFormatFlags.SingleLine Or System.Windows.Forms.TextFormatFlags.EndEllipsis)
             If SubItems.Count > 0 AndAlso Not AutoExpandOnClick Then e.Graphics.FillPolygon(SystemBrushes.ControlText, {New Point(Width - 9, Height \ 2 - 1), New Point(Width - 3, Height \ 2 - 1), New Point(Width - 6, Height \ 2 + 2)})
         End Sub
 
