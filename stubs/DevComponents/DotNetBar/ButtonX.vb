@@ -110,6 +110,13 @@ Namespace DevComponents.DotNetBar
                 For Each i As BaseItem In item.SubItems
                     AddPopupItem(menu, i)
                 Next
+            ElseIf Not TypeOf item.ItemControl Is System.Windows.Forms.ButtonBase AndAlso Not TypeOf item.ItemControl Is System.Windows.Forms.Label Then
+                ' An item that holds a value (a list, a number box) shows its own control, a list after its caption.
+                Dim row As New System.Windows.Forms.FlowLayoutPanel With {.AutoSize = True, .WrapContents = False}
+                Dim combo As ComboBoxItem = TryCast(item, ComboBoxItem)
+                If combo IsNot Nothing AndAlso combo.Caption <> "" Then row.Controls.Add(New System.Windows.Forms.Label With {.Text = combo.Caption, .AutoSize = True, .Anchor = System.Windows.Forms.AnchorStyles.Left})
+                row.Controls.Add(item.ItemControl)
+                menu.Items.Add(New System.Windows.Forms.ToolStripControlHost(row))
             Else
                 Dim t As New System.Windows.Forms.ToolStripMenuItem(item.Text)
                 AddHandler t.Click, Sub() item.RaiseClick()
