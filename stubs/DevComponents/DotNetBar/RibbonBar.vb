@@ -1,4 +1,4 @@
-' Stand-in for DevComponents.DotNetBar.RibbonBar: a ribbon group that lays out its items (rows stacked when vertical).
+' Stand-in for DevComponents.DotNetBar.RibbonBar: a ribbon group that lays out its items (rows stacked when vertical), in a ribbon with its title under them.
 Imports System.Windows.Forms
 
 Namespace DevComponents.DotNetBar
@@ -31,9 +31,39 @@ Namespace DevComponents.DotNetBar
                 Return Padding.Top
             End Get
             Set(ByVal value As Integer)
-                Padding = New Padding(value)
+                Padding = New Padding(value, value, value, value + _titleHeight)
             End Set
         End Property
+
+        ''' <summary>The height of the title's strip under the items: in a ribbon (a ribbon panel) a bar with TitleVisible shows its Text
+        ''' there, as a ribbon group does; elsewhere (a dialog's bar) none.</summary>
+        Private _titleHeight As Integer
+
+        Private Sub LayTitle()
+            Dim shown As Boolean = TitleVisible AndAlso Text <> "" AndAlso TypeOf Parent Is RibbonPanel
+            Dim h As Integer = If(shown, Font.Height + 4, 0)
+            MinimumSize = If(shown, New System.Drawing.Size(TextRenderer.MeasureText(Text, Font).Width + 8, 0), System.Drawing.Size.Empty)
+            If h = _titleHeight Then Return
+            Padding = New Padding(Padding.Left, Padding.Top, Padding.Right, Padding.Bottom - _titleHeight + h)
+            _titleHeight = h
+            Invalidate()
+        End Sub
+
+        Protected Overrides Sub OnParentChanged(ByVal e As EventArgs)
+            LayTitle()
+            MyBase.OnParentChanged(e)
+        End Sub
+
+        Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
+            LayTitle()
+            Invalidate()
+            MyBase.OnTextChanged(e)
+        End Sub
+
+        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+            MyBase.OnPaint(e)
+            If _titleHeight > 0 Then TextRenderer.DrawText(e.Graphics, Text, Font, New System.Drawing.Rectangle(0, Height - _titleHeight, Width, _titleHeight), ForeColor, TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter Or TextFormatFlags.SingleLine Or TextFormatFlags.EndEllipsis)
+        End Sub
 
         Public Property LayoutOrientation As eOrientation
             Get

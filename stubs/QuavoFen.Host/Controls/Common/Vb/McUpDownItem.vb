@@ -62,7 +62,10 @@ Namespace QuavoFen.Controls.Common.Vb
 
         Protected Overrides Function CreateItemControl() As Control
             Dim p As New FlowLayoutPanel With {.AutoSize = True, .WrapContents = False}
-            p.Controls.Add(New Label With {.Text = Text, .AutoSize = True})
+            Dim caption As New Label With {.Text = Text, .AutoSize = True, .Anchor = AnchorStyles.Left}
+            ' The label shows the item's Text, which the parts set after the designer made the control (the item gives its control its Text).
+            AddHandler p.TextChanged, Sub() caption.Text = p.Text
+            p.Controls.Add(caption)
             Dim t As New TextBox With {.Width = Math.Max(40, TextBoxWidth), .Text = If(Double.IsNaN(Value), "", Value.ToString())}
             _box = t
             AddHandler t.Validated, Sub()
