@@ -185,11 +185,20 @@ Public Class ViewersSetJoinedTests
         Assert.Contains("Best fit", Shown(window).UndoStack.Descriptions)
     End Sub
 
+    ''' <summary>The Options drop-down shows the play rate box and the loop list under their captions; the list chosen there sets what playback does at the end.</summary>
     <Fact>
-    Public Sub OptionsDropDownHoldsThePlaybackOptions()
+    Public Sub OptionsDropDownShowsThePlayRateAndTheLoopListThatSetsTheEndOfPlayback()
         Dim window As McWindow = _window.OpenSet(MakeImages())
         Dim options As DevComponents.DotNetBar.ButtonX = CType(Panel(window).Controls.Find("ButtonOptions", True)(0), DevComponents.DotNetBar.ButtonX)
-        Assert.IsType(Of SetOptions)(CType(options.SubItems(0), DevComponents.DotNetBar.ControlContainerItem).Control)
+        options.ShowPopup()
+        Dim items As DevComponents.DotNetBar.SubItemsCollection = options.SubItems(1).SubItems
+        Assert.True(items(0).ItemControl.Visible)
+        Assert.Equal("Play rate (fps)", items(0).ItemControl.Controls(0).Text)
+        Dim loopList As Control = items(1).ItemControl
+        Assert.True(loopList.Visible)
+        Assert.Equal("At the end", loopList.Parent.Controls(0).Text)
+        CType(loopList, ComboBox).SelectedIndex = 2
+        Assert.Equal(2, CInt(_app.Settings("Application", "Images").Get("SetLoopType", -1)))
     End Sub
 
     <Fact>
