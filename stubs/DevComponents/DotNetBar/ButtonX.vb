@@ -50,6 +50,9 @@ Namespace DevComponents.DotNetBar
 
         Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
             MyBase.OnPaint(e)
+            ' Mono's button draws its text only inside its face less 4 px on each side, so none on a button lower than that and a line (the
+            ' capture panel's 16 px section headers): the stand-in draws it there itself.
+            If Text <> "" AndAlso ClientSize.Height - 8 < Font.Height Then System.Windows.Forms.TextRenderer.DrawText(e.Graphics, Text, Font, ClientRectangle, If(Enabled, ForeColor, SystemColors.GrayText), System.Windows.Forms.TextFormatFlags.HorizontalCenter Or System.Windows.Forms.TextFormatFlags.VerticalCenter Or System.Windows.Forms.TextFormatFlags.SingleLine Or System.Windows.Forms.TextFormatFlags.EndEllipsis)
             If SubItems.Count > 0 AndAlso Not AutoExpandOnClick Then e.Graphics.FillPolygon(SystemBrushes.ControlText, {New Point(Width - 9, Height \ 2 - 1), New Point(Width - 3, Height \ 2 - 1), New Point(Width - 6, Height \ 2 + 2)})
         End Sub
 
@@ -107,6 +110,13 @@ Namespace DevComponents.DotNetBar
                 For Each i As BaseItem In item.SubItems
                     AddPopupItem(menu, i)
                 Next
+            ElseIf Not TypeOf item.ItemControl Is System.Windows.Forms.ButtonBase AndAlso Not TypeOf item.ItemControl Is System.Windows.Forms.Label Then
+                ' An item that holds a value (a list, a number box) shows its own control, a list after its caption.
+                Dim row As New System.Windows.Forms.FlowLayoutPanel With {.AutoSize = True, .WrapContents = False}
+                Dim combo As ComboBoxItem = TryCast(item, ComboBoxItem)
+                If combo IsNot Nothing AndAlso combo.Caption <> "" Then row.Controls.Add(New System.Windows.Forms.Label With {.Text = combo.Caption, .AutoSize = True, .Anchor = System.Windows.Forms.AnchorStyles.Left})
+                row.Controls.Add(item.ItemControl)
+                menu.Items.Add(New System.Windows.Forms.ToolStripControlHost(row))
             Else
                 Dim t As New System.Windows.Forms.ToolStripMenuItem(item.Text)
                 AddHandler t.Click, Sub() item.RaiseClick()
