@@ -88,6 +88,29 @@ Public Class ViewersSetJoinedTests
         Assert.Equal("cells_w1_t1.png", CType(window.DocumentView.Control, QuavoFen.IQL.Display.Viewer.McView).ImageToDisplay.Name)
     End Sub
 
+    ' Issue 39: after a T step the composite panel lists that time point's channels (it kept the first ones, and a click
+    ' on one's visibility box ended the program), and the box hides that channel in the picture.
+    <Fact>
+    Public Sub CompositePanelFollowsATStepAndItsVisibilityBoxHidesAChannel()
+        Dim files As String() = MakeImages()
+        For Each f As String In files
+            Using b As New Bitmap(4, 3)
+                Using g As Graphics = Graphics.FromImage(b)
+                    g.Clear(Color.FromArgb(200, 100, 50))
+                End Using
+                b.Save(f)
+            End Using
+        Next
+        Dim window As McWindow = _window.OpenSet(files)
+        Sliders(window).First(Function(s) s.DimensionType = mcImageSetDimensions.McTimePoints).TrackValue = 1
+        Dim composite As Control = CType(window.DocumentView.Control, Control).Parent.Controls.Find("_mcCCPanel", True).Single()
+        Assert.Empty(composite.Controls.Find("pbVisiblecells_w1_t1.png", True))
+        Assert.Single(composite.Controls.Find("pbVisiblecells_w2_t2.png", True))
+        Dim eye As Control = composite.Controls.Find("pbVisiblecells_w1_t2.png", True).Single()
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(eye, {EventArgs.Empty})
+        Assert.Equal(0, CType(window.DocumentView.Control, QuavoFen.IQL.Display.Viewer.McView).ImageToDisplay.Bitmaps(0).GetPixel(1, 1).R)
+    End Sub
+
     <Fact>
     Public Sub SliderMovesTheWindowThroughTheSet()
         Dim window As McWindow = _window.OpenSet(MakeImages())

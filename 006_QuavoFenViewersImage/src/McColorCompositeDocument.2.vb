@@ -48,14 +48,18 @@ Partial Public Class McColorCompositeDocument
 
     ''' <summary>
     ''' The host took a set's channels as its sources: the document lists those images, each with
-    ''' the settings the host holds for it.
+    ''' the settings the host holds for it, telling of the emptied and refilled list as its panel follows it.
     ''' </summary>
     Friend Sub TakeHostSources()
         m_dcImages.Clear()
+        RaiseEvent ImagesCleared(Me)
+        Dim added As New ArrayList
         For i As Integer = 0 To m_mcCompositeHost.SourceCount - 1
             Dim image As McImage = CType(m_mcCompositeHost.Sources(i)(0), McImage)
             m_dcImages.Add(image, GetInfoFromHost(i, image))
+            added.Add(image)
         Next
+        RaiseEvent ImagesAdded(Me, added)
     End Sub
 
     ''' <summary>

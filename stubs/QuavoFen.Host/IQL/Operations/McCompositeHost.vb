@@ -28,14 +28,15 @@ Namespace QuavoFen.IQL.Operations
 
         ''' <summary>
         ''' A set whose channels at its current location become the sources (each from its frame,
-        ''' tinted by the channel's tint, or red, green, blue... when the channel has none).
+        ''' tinted by the channel's tint, or red, green, blue... when the channel has none); while it
+        ''' is set, AddSource and RemoveSource leave the sources to it.
         ''' </summary>
         Public Property SourceImageSet As Sets.McImageSet
             Get
                 Return _sourceImageSet
             End Get
             Set(ByVal value As Sets.McImageSet)
-                _sourceImageSet = value
+                _sourceImageSet = Nothing
                 If value Is Nothing Then Return
                 _sources.Clear()
                 Dim tints As Color() = {Color.Red, Color.Lime, Color.Blue, Color.Cyan, Color.Magenta, Color.Yellow}
@@ -46,6 +47,7 @@ Namespace QuavoFen.IQL.Operations
                     SourceColor(SourceCount - 1) = If(tint >= 0, tint, ColorTranslator.ToOle(tints(channel Mod tints.Length)))
                     SourceStartingFrame(SourceCount - 1) = src.FrameIndex
                 Next
+                _sourceImageSet = value
             End Set
         End Property
         Public ReadOnly Property DestLookupTables As New McLookupTables()
@@ -84,6 +86,7 @@ Namespace QuavoFen.IQL.Operations
         End Property
 
         Public Sub AddSource(ByVal image As McImage)
+            If _sourceImageSet IsNot Nothing Then Return
             Dim s As New Source With {.Image = image}
             s.Luts(0).BlackLevel = image.LookupTable.BlackLevel
             s.Luts(0).WhiteLevel = image.LookupTable.WhiteLevel
@@ -92,6 +95,7 @@ Namespace QuavoFen.IQL.Operations
 
         ''' <summary>Removes a source; -1 removes them all.</summary>
         Public Sub RemoveSource(ByVal index As Integer)
+            If _sourceImageSet IsNot Nothing Then Return
             If index < 0 Then _sources.Clear() Else _sources.RemoveAt(index)
         End Sub
 
