@@ -44,6 +44,19 @@ Public Class ViewersSetJoinedTests
         Return files.ToArray()
     End Function
 
+    Private Function MakeColourImages() As String()
+        Dim files As String() = MakeImages()
+        For Each f As String In files
+            Using b As New Bitmap(4, 3)
+                Using g As Graphics = Graphics.FromImage(b)
+                    g.Clear(Color.FromArgb(200, 100, 50))
+                End Using
+                b.Save(f)
+            End Using
+        Next
+        Return files
+    End Function
+
     Private Shared Function Panel(ByVal window As McWindow) As SetNavPanel
         Return CType(window.DocumentView, Control).Controls.OfType(Of SetNavPanel)().Single()
     End Function
@@ -92,16 +105,7 @@ Public Class ViewersSetJoinedTests
     ' on one's visibility box ended the program), and the box hides that channel in the picture.
     <Fact>
     Public Sub CompositePanelFollowsATStepAndItsVisibilityBoxHidesAChannel()
-        Dim files As String() = MakeImages()
-        For Each f As String In files
-            Using b As New Bitmap(4, 3)
-                Using g As Graphics = Graphics.FromImage(b)
-                    g.Clear(Color.FromArgb(200, 100, 50))
-                End Using
-                b.Save(f)
-            End Using
-        Next
-        Dim window As McWindow = _window.OpenSet(files)
+        Dim window As McWindow = _window.OpenSet(MakeColourImages())
         Sliders(window).First(Function(s) s.DimensionType = mcImageSetDimensions.McTimePoints).TrackValue = 1
         Dim composite As Control = CType(window.DocumentView.Control, Control).Parent.Controls.Find("_mcCCPanel", True).Single()
         Assert.Empty(composite.Controls.Find("pbVisiblecells_w1_t1.png", True))
@@ -109,6 +113,15 @@ Public Class ViewersSetJoinedTests
         Dim eye As Control = composite.Controls.Find("pbVisiblecells_w1_t2.png", True).Single()
         GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(eye, {EventArgs.Empty})
         Assert.Equal(0, CType(window.DocumentView.Control, QuavoFen.IQL.Display.Viewer.McView).ImageToDisplay.Bitmaps(0).GetPixel(1, 1).R)
+    End Sub
+
+    ' Issue 39: a set window at its opening size shows its image beside the composite panel (the panel took the window's
+    ' whole width, and the status bar read Zoom 0%).
+    <Fact>
+    Public Sub SetWindowShowsItsImageBesideTheCompositePanelAtItsOpeningSize()
+        Dim window As McWindow = _window.OpenSet(MakeColourImages())
+        Dim viewer As QuavoFen.IQL.Display.Viewer.McView = CType(window.DocumentView.Control, QuavoFen.IQL.Display.Viewer.McView)
+        Assert.True(viewer.Width > 0 AndAlso viewer.Magnification > 0, viewer.Width & " px at " & viewer.Magnification)
     End Sub
 
     <Fact>

@@ -10,6 +10,9 @@ Namespace QuavoFen.IQL.Application
             DocumentView = view
             Document = If(TryCast(view, IMcDocument), If(view.Document, McImageDocument.Of(view)))
             Text = title
+            ' A document window opens with room for its image beside a docked panel of its view (at the form's default size,
+            ' 300 x 300, a set window's colour composite panel, 296 px with its splitter, left the image none: Zoom 0%).
+            Size = New System.Drawing.Size(640, 480)
             DocumentViews(view.GetType().Name) = view
             Dim c As Control = If(TryCast(view, Control), TryCast(view.Control, Control))
             If c IsNot Nothing Then
