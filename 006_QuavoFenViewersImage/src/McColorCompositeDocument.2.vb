@@ -48,7 +48,8 @@ Partial Public Class McColorCompositeDocument
 
     ''' <summary>
     ''' The host took a set's channels as its sources: the document lists those images, each with
-    ''' the settings the host holds for it, telling of the emptied and refilled list as its panel follows it.
+    ''' the settings the host holds for it, and tells of the list emptied and refilled (ImagesCleared, ImagesAdded), as its
+    ''' panel follows them.
     ''' </summary>
     Friend Sub TakeHostSources()
         m_dcImages.Clear()
