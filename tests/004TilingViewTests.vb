@@ -323,7 +323,7 @@ Public Class TilingViewTests
     End Sub
 
     <Fact>
-    Public Sub ShadingCorrectionFlattensTheTilesAndBestFitSetsTheirDisplayRange()
+    Public Sub ShadingCorrectionFlattensTheTiles()
         Dim shaded As New Bitmap(250, 250)
         For y As Integer = 0 To 249
             For x As Integer = 0 To 249
@@ -344,12 +344,34 @@ Public Class TilingViewTests
         Item(Of ButtonItem)("biCorrect").PerformClick()
         Assert.InRange(took.Elapsed.TotalSeconds, 0, 10)
         Assert.InRange(CInt(img.Frame(0).GetPixel(249, 50).R) - img.Frame(0).GetPixel(0, 50).R, -2, 2)
-        Dim corrected As String = Shown(doc)
-        Assert.NotEqual(before, corrected)
+        Assert.NotEqual(before, Shown(doc))
+    End Sub
 
+    ' Job 1 (issue 40): Best fit spreads the tiles' greys (60 to 200 in steps, the darkest and brightest narrow) from near
+    ' black to near white, each step a grey of its own, and Reset restores them.
+    <Fact>
+    Public Sub BestFitSpreadsTheTilesGreysOverTheDisplayAndResetRestoresThem()
+        Dim steps As New Bitmap(160, 100)
+        For y As Integer = 0 To 99
+            For x As Integer = 0 To 159
+                Dim v As Integer = 60 + 20 * If(x < 5, 0, If(x >= 155, 7, 1 + (x - 5) \ 25))
+                steps.SetPixel(x, y, Color.FromArgb(v, v, v))
+            Next
+        Next
+        For Each n As String In {"stepsA", "stepsB"}
+            steps.Save(IO.Path.Combine(IO.Path.GetTempPath(), n & ".png"), Imaging.ImageFormat.Png)
+            CType(_app.MainForm, QuavoFen.Start.MainWindow).OpenDocument(IO.Path.Combine(IO.Path.GetTempPath(), n & ".png"))
+        Next
+        Dim lut As McLookupTable = _app.Images.Last().LookupTable
+        NewTiling()
+        Item(Of ButtonItem)("biAddAll").PerformClick()
         Item(Of ButtonItem)("biBestFit").PerformClick()
-        Assert.NotEqual(255.0, img.LookupTable.WhiteLevel)
-        Assert.NotEqual(corrected, Shown(doc))
+        Dim shown As Integer() = Enumerable.Range(0, 8).Select(Function(k) CInt(lut.Map(60 + 20 * k))).ToArray()
+        Assert.InRange(shown(0), 0, 30)
+        Assert.InRange(shown(7), 225, 255)
+        Assert.True(Enumerable.Range(1, 7).All(Function(k) shown(k) > shown(k - 1)), String.Join(" ", shown))
+        Item(Of ButtonItem)("biResetLUT").PerformClick()
+        Assert.Equal(New Byte() {60, 200}, New Byte() {lut.Map(60), lut.Map(200)})
     End Sub
 
     <Fact>

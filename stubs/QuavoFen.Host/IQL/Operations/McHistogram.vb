@@ -132,20 +132,21 @@ Namespace QuavoFen.IQL.Operations
         End Property
 
         ''' <summary>
-        ''' The intensities below and above a middle value at which the histogram falls to half of
-        ''' its largest bin on each side (a fitted peak's extent), as {low, high}.
+        ''' The intensities at which the histogram's content, counted from the dark end, reaches
+        ''' mid * (1 - BestFitBalance) and mid * (1 + BestFitBalance) percent of its pixels (the
+        ''' best-fit command's Low and High percentages), as {low, high}.
         ''' </summary>
         Public Function BestFitRange(ByVal mid As Double, ByVal channel As Integer) As Object Implements IMcHistogram2.BestFitRange
-            Dim m As Integer = CInt(Math.Max(0, Math.Min(255, mid)))
-            Dim peak As Double = Enumerable.Range(0, 256).Max(Function(b) Values(b, channel))
-            Dim lo As Integer = m, hi As Integer = m
-            While lo > 0 AndAlso Values(lo, channel) >= peak / 2
-                lo -= 1
-            End While
-            While hi < 255 AndAlso Values(hi, channel) >= peak / 2
-                hi += 1
-            End While
-            Return New Double() {lo, hi}
+            Dim total As Double = Enumerable.Range(0, 256).Sum(Function(b) Values(b, channel))
+            Dim level As Func(Of Double, Double) = Function(pct)
+                                                       Dim sum As Double = 0
+                                                       For b As Integer = 0 To 255
+                                                           sum += Values(b, channel)
+                                                           If sum > 0 AndAlso sum >= total * Math.Min(100, pct) / 100 Then Return b
+                                                       Next
+                                                       Return 255
+                                                   End Function
+            Return New Double() {level(mid * (1 - BestFitBalance)), level(mid * (1 + BestFitBalance))}
         End Function
 
         Public Sub SetThresholdParameters(ByVal method As Object, ByVal multiplier As Object, ByVal p1 As Double, ByVal p2 As Double, ByVal p3 As Double) Implements IMcHistogram2.SetThresholdParameters
