@@ -178,6 +178,29 @@ Public Class TilingViewTests
         _app.MainForm.Close()
     End Sub
 
+    ' Job 2 (issue 40): each click back from an image window activates the tiling window (the view's bar and the status
+    ' bar's values), also when a ribbon button had the focus as the tiling window was left.
+    <Fact>
+    Public Sub EveryReturnFromAnImageWindowShowsTheTilingBarAndStatus()
+        _app.MainForm.Show()
+        Dim image As McWindow = _app.Windows(OpenTile(New Rectangle(0, 0, 100, 100), "left"))
+        NewTiling()
+        Dim tiling As McWindow = _app.ActiveWindow
+        Dim zoom As BaseItem = _app.StatusBar.Items("m_biZoom")
+        Dim tilingZoom As String = zoom.Text
+        For i As Integer = 1 To 5
+            _app.MainForm.ActiveControl = _app.MainForm.Controls.Find("TilingView.AutoStitching", True).Single()
+            image.Activate()
+            Dim imageZoom As String = zoom.Text
+            tiling.Activate()
+            Assert.Same(tiling, _app.ActiveWindow)
+            Assert.NotEmpty(_app.Ribbon.SelectedRibbonTabItem.Panel.Controls.OfType(Of RibbonBar)())
+            Assert.NotEqual(imageZoom, zoom.Text)
+            Assert.Equal(tilingZoom, zoom.Text)
+        Next
+        _app.MainForm.Close()
+    End Sub
+
     <Fact>
     Public Sub AnImageChosenInTheAddMenuBecomesATile()
         Dim img As McImage = OpenTile(New Rectangle(0, 0, 100, 100), "left")

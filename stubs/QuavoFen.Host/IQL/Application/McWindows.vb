@@ -37,7 +37,10 @@ Namespace QuavoFen.IQL.Application
                                          _items.Remove(w)
                                          If ActiveWindow Is w Then ActivateWindow(Nothing)
                                      End Sub
+            ' Mono's MDI raises Activated again only after a Deactivate, which it leaves out when the main window's focus was
+            ' elsewhere (on a ribbon button) as the window was left; the focus it gives the window it activates comes each time.
             AddHandler w.Activated, Sub() ActivateWindow(w)
+            AddHandler w.GotFocus, Sub() ActivateWindow(w)
             ' The mouse over the window's image view is told with the window.
             If w.ImageView IsNot Nothing Then AddHandler w.ImageView.MouseMove, Sub(b As Integer, sh As Integer, x As Integer, y As Integer, ByRef handled As Boolean) RaiseEvent MouseMove(w, b, sh, x, y, handled)
             Dim main As Form = _app.MainForm
