@@ -500,6 +500,40 @@ Public Class MicroscopyAutomationTests
     End Sub
 
     ''' <summary>
+    ''' Job 9 (micrometer), the line spacing typed as a user types it: 5 typed over the selected
+    ''' spacing (lines 25 pixels apart) calibrates the lens at 0.2 um/pixel.
+    ''' </summary>
+    <Fact>
+    Public Sub MicrometerTakesTheSpacingTypedOverTheSelection()
+        Dim app As McApplication = StartWithLens("Test typed lens", 40)
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "002typed25.png")
+        Using bmp As New Drawing.Bitmap(400, 120)
+            For x As Integer = 0 To 399
+                For y As Integer = 0 To 119
+                    bmp.SetPixel(x, y, If(x Mod 25 < 3, Drawing.Color.Black, Drawing.Color.White))
+                Next
+            Next
+            bmp.Save(file, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Dim cals As QuavoFen.Addins.SystemSettings.LensCalibrations = QuavoFen.Addins.SystemSettings.McSystemSettings.ThisAddin().LensCalibs()
+        Try
+            RunWizard(app, Sub(w)
+                               ChooseMethod(w, "rbMicrometer")
+                               ChooseLensAndOpen(app, w, "Test typed lens", file)
+                               Dim box As TextBox = FindAll(Of TextBox)(Find(Of Control)(w, "mcnSize")).Single()
+                               box.Focus()
+                               box.SelectAll()
+                               box.SelectedText = "5"
+                               NextPage(w)
+                               Assert.Equal(0.2, cals.GetCal(app.Lenses("Test typed lens")).PixelSizeX, 3)
+                           End Sub)
+        Finally
+            RemoveLenses(app, "Test typed lens")
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Job 9 (measured reference object), up to part 003's Analysis tier: Measure draws the reference
     ''' line on the captured image through 003's AddCommand and selects it; without the tier the line's
     ''' length is missing, so the review reports no calibration, the lens keeps none and the line stays.

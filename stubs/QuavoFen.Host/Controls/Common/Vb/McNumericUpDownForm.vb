@@ -8,7 +8,7 @@ Namespace QuavoFen.Controls.Common.Vb
 
         Public Event ValueChanged As EventHandler
 
-        Private ReadOnly _upDown As New NumericUpDown With {.Dock = DockStyle.Fill}
+        Private ReadOnly _upDown As New SpinBox With {.Dock = DockStyle.Fill}
 
         Public Sub New()
             Height = _upDown.PreferredHeight
@@ -85,6 +85,16 @@ Namespace QuavoFen.Controls.Common.Vb
         Private Shared Function ToDecimal(ByVal v As Double) As Decimal
             Return If(v >= CDbl(Decimal.MaxValue), Decimal.MaxValue, If(v <= CDbl(Decimal.MinValue), Decimal.MinValue, CDec(v)))
         End Function
+
+        ''' <summary>The spin box. Mono's UpdateEditText leaves ChangingText set when the text it writes is the one already shown, so the next typed change (a number typed over a selection) was not taken as the user's and Value kept the old number.</summary>
+        Private Class SpinBox
+            Inherits NumericUpDown
+
+            Protected Overrides Sub UpdateEditText()
+                MyBase.UpdateEditText()
+                ChangingText = False
+            End Sub
+        End Class
 
         Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
         End Sub
