@@ -129,6 +129,20 @@ Public Class CaptureTests
         End Try
     End Sub
 
+    ''' <summary>Issue 39 job 5: the Cameras bar's Snap button, whose own text is left empty, reads the text that the bar gives its "CameraSnap" command once the camera is on.</summary>
+    <Fact>
+    Public Sub SnapButtonReadsItsCommandsText()
+        Dim addin As McAddInCaptureControls = Nothing
+        Dim app As McApplication = StartWithCamera(addin)
+        Try
+            Dim snap As BaseItem = FindItem(FindRibbon(app.MainForm).First().Items, "m_BtnCameraSnap")
+            Assert.NotEqual("", snap.Text)
+            Assert.Equal(app.Commands("CameraSnap").Text, snap.Text)
+        Finally
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub LiveButtonArrowOpensTheCameraListWhereTheUserChoosesTheCamera()
         Dim addin As McAddInCaptureControls = Nothing

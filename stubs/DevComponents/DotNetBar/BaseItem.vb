@@ -119,23 +119,37 @@ Namespace DevComponents.DotNetBar
             End Set
         End Property
 
-        ''' <summary>The command that a click runs; the item is enabled while the command is.</summary>
+        ''' <summary>The command that a click runs; the item is enabled while the command is, and follows its text.</summary>
         Public Property Command As Command Implements ICommandSource.Command
             Get
                 Return _command
             End Get
             Set(ByVal value As Command)
-                If _command IsNot Nothing Then RemoveHandler _command.EnabledChanged, AddressOf CommandEnabledChanged
+                If _command IsNot Nothing Then
+                    RemoveHandler _command.EnabledChanged, AddressOf CommandEnabledChanged
+                    RemoveHandler _command.Changed, AddressOf CommandChanged
+                End If
                 _command = value
                 If _command IsNot Nothing Then
                     AddHandler _command.EnabledChanged, AddressOf CommandEnabledChanged
+                    AddHandler _command.Changed, AddressOf CommandChanged
                     Enabled = _command.Enabled
+                    OnCommandChanged()
                 End If
             End Set
         End Property
 
         Private Sub CommandEnabledChanged(ByVal sender As Object, ByVal e As EventArgs)
             Enabled = _command.Enabled
+        End Sub
+
+        Private Sub CommandChanged(ByVal sender As Object, ByVal e As EventArgs)
+            OnCommandChanged()
+        End Sub
+
+        ''' <summary>The item takes its command's text, when the command has one (a button also takes its Checked).</summary>
+        Protected Overridable Sub OnCommandChanged()
+            If _command.Text <> "" Then Text = _command.Text
         End Sub
 
         Public Sub RecalcSize()

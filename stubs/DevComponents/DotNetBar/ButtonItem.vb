@@ -94,6 +94,11 @@ Namespace DevComponents.DotNetBar
             End Set
         End Property
 
+        Protected Overrides Sub OnCommandChanged()
+            MyBase.OnCommandChanged()
+            Checked = Command.Checked
+        End Sub
+
         Public Property ImageFixedSize As Size
             Get
                 Return _fixedSize

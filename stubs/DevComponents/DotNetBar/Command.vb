@@ -12,8 +12,6 @@ Namespace DevComponents.DotNetBar
         Public Event Executed As System.EventHandler
 
         Public Property Name As String = ""
-        Public Property Text As String = ""
-        Public Property Checked As Boolean
         Public Property Image As System.Drawing.Image
 
         Public Sub Execute()
@@ -41,6 +39,33 @@ Namespace DevComponents.DotNetBar
                 If _enabled = value Then Return
                 _enabled = value
                 RaiseEvent EnabledChanged(Me, System.EventArgs.Empty)
+            End Set
+        End Property
+
+        ''' <summary>Raised when Text or Checked changes, so that the items bound to the command follow it.</summary>
+        Public Event Changed As System.EventHandler
+
+        Private _text As String = ""
+        Public Property Text As String
+            Get
+                Return _text
+            End Get
+            Set(ByVal value As String)
+                If _text = value Then Return
+                _text = value
+                RaiseEvent Changed(Me, System.EventArgs.Empty)
+            End Set
+        End Property
+
+        Private _checked As Boolean
+        Public Property Checked As Boolean
+            Get
+                Return _checked
+            End Get
+            Set(ByVal value As Boolean)
+                If _checked = value Then Return
+                _checked = value
+                RaiseEvent Changed(Me, System.EventArgs.Empty)
             End Set
         End Property
 
