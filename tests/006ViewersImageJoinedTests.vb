@@ -339,6 +339,42 @@ Public Class ViewersImageJoinedTests
         End Try
     End Sub
 
+    ''' <summary>Issue 39 job 6: the pointer resting on an icon-only button of the docked toolbar shows its tooltip (though no window manager makes the main window active), which says what the button does: the step buttons' their frame, the play button's its play (with no "DefName" title).</summary>
+    <Fact>
+    Public Sub DockedToolbarIconButtonsShowTheirTooltipsUnderThePointer()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Dim toolbar As Interop.McSettings = app.Settings("Application", "McSeqView")
+        Dim before As Object = toolbar.Get("SequenceToolbarType", mcseqToolbarType.mcSeqToolbarCustom)
+        Try
+            toolbar.Set("SequenceToolbarType", mcseqToolbarType.mcSeqToolbarPanel)
+            app.MainForm.Show()
+            Dim w As McWindow = Show(app, Sequence(3), "McSeqView")
+            w.Width = 640
+            Dim view As McSeqView = Assert.IsType(Of McSeqView)(w.DocumentView)
+            Dim decoration As SeqToolbarDecoration = CType(view.Controls.Find("SeqToolbarDecoration1", True).Single(), SeqToolbarDecoration)
+            Dim tip As DevComponents.DotNetBar.SuperTooltip = decoration._SuperTooltip.SuperTooltip
+            Dim shown As New List(Of String)
+            AddHandler tip.BeforeTooltipDisplay, Sub(s, e) shown.Add(e.TooltipInfo.HeaderText & "|" & e.TooltipInfo.BodyText)
+            For Each name As String In {"ButtonStepBack", "ButtonPlayFwd", "ButtonStepFwd"}
+                Dim b As Control = decoration.Controls.Find(name, True).Single()
+                Cursor.Position = b.PointToScreen(New Point(b.Width \ 2, b.Height \ 2))
+                Application.DoEvents()
+                tip.HideTooltip()
+                GetType(Control).GetMethod("OnMouseEnter", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(b, {EventArgs.Empty})
+                Dim until As DateTime = DateTime.Now.AddSeconds(3)
+                While Not tip.IsTooltipVisible AndAlso DateTime.Now < until
+                    Application.DoEvents()
+                End While
+                Assert.True(tip.IsTooltipVisible, name)
+            Next
+            Assert.Equal({"|Previous frame", "|Play forward", "|Next frame"}, shown)
+        Finally
+            toolbar.Set("SequenceToolbarType", before)
+            app.MainForm.Close()
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
     ''' <summary>Job 10: the advanced toolbar chosen from the on-screen toolbar's drop-down (the arrow of its move button), the sequence view shows the registered "AdvSeqToolbar" dialog with its toolbar page: its buttons lie in a row inside their panels and move the frame, its label follows, and its time line has a bar per frame; its own drop-down's decoration item docks the toolbar.</summary>
     <Fact>
     Public Sub AdvancedToolbarOpensItsDialog()

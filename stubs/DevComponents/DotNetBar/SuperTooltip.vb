@@ -10,7 +10,8 @@ Namespace DevComponents.DotNetBar
 
         Public Property MaximumWidth As Integer
         Public Property LicenseKey As String
-        Private ReadOnly _tip As New ToolTip()
+        ' Shown whether or not the form is active: Mono knows the active form only from a window manager.
+        Private WithEvents _tip As New ToolTip() With {.ShowAlways = True}
         Private ReadOnly _infos As New Dictionary(Of Object, SuperTooltipInfo)
 
         Public Function GetSuperTooltip(ByVal item As Object) As SuperTooltipInfo
@@ -35,9 +36,9 @@ Namespace DevComponents.DotNetBar
             RaiseEvent BeforeTooltipDisplay(Me, ea)
             If ea.Cancel Then Return
             Dim body As String = Regex.Replace(info.BodyText.Replace("<br/>", vbLf), "<[^>]+>", "").Replace("&lt;", "<").Replace("&gt;", ">")
-            _tip.ToolTipTitle = info.HeaderText
-            _tip.SetToolTip(ctl, body)
-            _visible = True
+            ' A tooltip of a header only shows the header as its text.
+            _tip.ToolTipTitle = If(body = "", "", info.HeaderText)
+            _tip.SetToolTip(ctl, If(body = "", info.HeaderText, body))
         End Sub
 
         Public Property IgnoreFormActiveState As Boolean
@@ -53,6 +54,12 @@ Namespace DevComponents.DotNetBar
         End Sub
 
         Private _visible As Boolean
+
+        ''' <summary>The tooltip is visible once it has popped up (after the hover delay).</summary>
+        Private Sub TipShown(ByVal sender As Object, ByVal e As PopupEventArgs) Handles _tip.Popup
+            _visible = True
+        End Sub
+
         Public Property CheckTooltipPosition As Boolean = True
         Public Property PositionBelowControl As Boolean = True
 

@@ -7,15 +7,17 @@ Namespace QuavoFen.Controls.Common.Vb
 
         Public ReadOnly Property SuperTooltip As New DevComponents.DotNetBar.SuperTooltip()
 
+        ''' <summary>Gives an item or control a tooltip; the title "DefName" stands for none.</summary>
         Public Sub AddSuperTooltip(ByVal item As Object, ByVal title As String, ByVal image As System.Drawing.Image, ByVal body As String, ByVal footer As String)
-            _items(item) = New SuperTooltipInfo(title, footer, body, image, Nothing, eTooltipColor.Default)
+            _items(item) = New SuperTooltipInfo(If(title = "DefName", "", title), footer, body, image, Nothing, eTooltipColor.Default)
             SuperTooltip.SetSuperTooltip(item, _items(item))
         End Sub
 
-        ''' <summary>Gives every item of the tree that has none a tooltip from its text and plain tooltip.</summary>
+        ''' <summary>Gives every item of the tree, and every button under a control, that has none a tooltip from its text and plain tooltip.</summary>
         Public Sub AddSuperTooltipToTree(ByVal root As Object, ByVal recursive As Boolean, ByVal moduleName As String)
             Dim items As IEnumerable(Of BaseItem)
             If TypeOf root Is System.Windows.Forms.Control Then
+                AddButtonTooltips(CType(root, System.Windows.Forms.Control), recursive)
                 items = CType(root, System.Windows.Forms.Control).Controls.OfType(Of RibbonBar)().SelectMany(Function(b) b.Items)
             Else
                 items = CType(root, BaseItem).SubItems
@@ -23,6 +25,14 @@ Namespace QuavoFen.Controls.Common.Vb
             For Each i As BaseItem In items.ToList()
                 If Not _items.ContainsKey(i) AndAlso Not String.IsNullOrEmpty(i.Tooltip) Then AddSuperTooltip(i, i.Text, Nothing, i.Tooltip, "")
                 If recursive Then AddSuperTooltipToTree(i, True, moduleName)
+            Next
+        End Sub
+
+        Private Sub AddButtonTooltips(ByVal parent As System.Windows.Forms.Control, ByVal recursive As Boolean)
+            For Each c As System.Windows.Forms.Control In parent.Controls
+                Dim b As ButtonX = TryCast(c, ButtonX)
+                If b IsNot Nothing AndAlso Not _items.ContainsKey(b) AndAlso Not String.IsNullOrEmpty(b.Tooltip) Then AddSuperTooltip(b, b.Text, Nothing, b.Tooltip, "")
+                If recursive Then AddButtonTooltips(c, True)
             Next
         End Sub
 
