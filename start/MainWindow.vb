@@ -92,7 +92,7 @@ Public Class MainWindow
                             ' A button of an option group shows its command's check; a command checked unchecks the others of its group.
                             If bound IsNot Nothing AndAlso group IsNot Nothing Then
                                 _optionGroups(bound) = group
-                                AddHandler bound.CheckedChanged, Sub()
+                                AddHandler bound.Changed, Sub()
                                                                      CType(b, CheckBox).Checked = bound.Checked
                                                                      If bound.Checked Then
                                                                          For Each other As McCommand In _optionGroups.Keys.Where(Function(c) c IsNot bound AndAlso _optionGroups(c) = group).ToList()
