@@ -776,7 +776,7 @@ Imports QuavoFen.IQL.Capture
 		End If
 
 	End Sub
-	Private Sub AppAfterInitialize(ByVal Starting As Boolean)
+	Private Sub AppAfterInitialize(ByVal Starting As Boolean) Handles m_App.AfterInitialize
 		InitSettings()
 	End Sub
 	Private Sub m_App_SettingChanged(ByVal [Module] As String, ByVal Section As String, ByVal Key As String, ByVal Value As Object) Handles m_App.SettingChanged
