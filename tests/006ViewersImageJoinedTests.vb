@@ -314,15 +314,7 @@ Public Class ViewersImageJoinedTests
     ''' <summary>Job 10: the docked sequence toolbar under the sequence view lays its go-to-end button inside its panel; a click there shows the last frame, and the step buttons step one frame back and forth from it.</summary>
     <Fact>
     Public Sub DockedToolbarGoesToTheLastFrame()
-        Dim app As McApplication = QuavoFen.Start.Program.Start()
-        Dim toolbar As Interop.McSettings = app.Settings("Application", "McSeqView")
-        Dim before As Object = toolbar.Get("SequenceToolbarType", mcseqToolbarType.mcSeqToolbarCustom)
-        Try
-            toolbar.Set("SequenceToolbarType", mcseqToolbarType.mcSeqToolbarPanel)
-            app.MainForm.Show()
-            Dim w As McWindow = Show(app, Sequence(3), "McSeqView")
-            w.Width = 640
-            Dim view As McSeqView = Assert.IsType(Of McSeqView)(w.DocumentView)
+        WithDockedToolbar(Sub(view)
             Dim panel As Control = view.Controls.Find("PanelBottomDecoration", True).Single()
             Dim button As Button = CType(view.Controls.Find("ButtonGoToEnd", True).Single(), Button)
             Assert.True(panel.RectangleToScreen(panel.ClientRectangle).Contains(button.RectangleToScreen(button.ClientRectangle)), button.Bounds.ToString())
@@ -332,6 +324,34 @@ Public Class ViewersImageJoinedTests
             Assert.Equal(1L, view.ActiveFrameIndex)
             CType(view.Controls.Find("ButtonStepFwd", True).Single(), Button).PerformClick()
             Assert.Equal(2L, view.ActiveFrameIndex)
+        End Sub)
+    End Sub
+
+    ''' <summary>A timer that, once started, answers the next Save As dialog with the given name, as a user types it and clicks Save.</summary>
+    Friend Shared Function AnswerSaveAs(ByVal saved As String) As Timer
+        Dim user As New Timer With {.Interval = 200}
+        AddHandler user.Tick, Sub()
+                                  Dim dlg As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Text = "Save As" AndAlso f.Visible)
+                                  If dlg Is Nothing Then Return
+                                  user.Stop()
+                                  Dim all As Func(Of Control, IEnumerable(Of Control)) = Function(c) c.Controls.Cast(Of Control)().SelectMany(Function(k) {k}.Concat(all(k)))
+                                  all(dlg).OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = saved
+                                  all(dlg).OfType(Of Button)().First(Function(b) b.Text = "Save").PerformClick()
+                              End Sub
+        Return user
+    End Function
+
+    ''' <summary>Starts the program with the docked sequence toolbar and shows a 3-frame sequence in a 640 px window.</summary>
+    Private Sub WithDockedToolbar(ByVal check As Action(Of McSeqView))
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Dim toolbar As Interop.McSettings = app.Settings("Application", "McSeqView")
+        Dim before As Object = toolbar.Get("SequenceToolbarType", mcseqToolbarType.mcSeqToolbarCustom)
+        Try
+            toolbar.Set("SequenceToolbarType", mcseqToolbarType.mcSeqToolbarPanel)
+            app.MainForm.Show()
+            Dim w As McWindow = Show(app, Sequence(3), "McSeqView")
+            w.Width = 640
+            check(Assert.IsType(Of McSeqView)(w.DocumentView))
         Finally
             toolbar.Set("SequenceToolbarType", before)
             app.MainForm.Close()
@@ -342,15 +362,7 @@ Public Class ViewersImageJoinedTests
     ''' <summary>Issue 39 job 6: the pointer resting on an icon-only button of the docked toolbar shows its tooltip (though no window manager makes the main window active), which says what the button does: the step buttons' their frame, the play button's its play (with no "DefName" title).</summary>
     <Fact>
     Public Sub DockedToolbarIconButtonsShowTheirTooltipsUnderThePointer()
-        Dim app As McApplication = QuavoFen.Start.Program.Start()
-        Dim toolbar As Interop.McSettings = app.Settings("Application", "McSeqView")
-        Dim before As Object = toolbar.Get("SequenceToolbarType", mcseqToolbarType.mcSeqToolbarCustom)
-        Try
-            toolbar.Set("SequenceToolbarType", mcseqToolbarType.mcSeqToolbarPanel)
-            app.MainForm.Show()
-            Dim w As McWindow = Show(app, Sequence(3), "McSeqView")
-            w.Width = 640
-            Dim view As McSeqView = Assert.IsType(Of McSeqView)(w.DocumentView)
+        WithDockedToolbar(Sub(view)
             Dim decoration As SeqToolbarDecoration = CType(view.Controls.Find("SeqToolbarDecoration1", True).Single(), SeqToolbarDecoration)
             Dim tip As DevComponents.DotNetBar.SuperTooltip = decoration._SuperTooltip.SuperTooltip
             Dim shown As New List(Of String)
@@ -368,11 +380,7 @@ Public Class ViewersImageJoinedTests
                 Assert.True(tip.IsTooltipVisible, name)
             Next
             Assert.Equal({"|Previous frame", "|Play forward", "|Next frame"}, shown)
-        Finally
-            toolbar.Set("SequenceToolbarType", before)
-            app.MainForm.Close()
-            QuavoFen.Start.Program.Shutdown(app)
-        End Try
+        End Sub)
     End Sub
 
     ''' <summary>Job 10: the advanced toolbar chosen from the on-screen toolbar's drop-down (the arrow of its move button), the sequence view shows the registered "AdvSeqToolbar" dialog with its toolbar page: its buttons lie in a row inside their panels and move the frame, its label follows, and its time line has a bar per frame; its own drop-down's decoration item docks the toolbar.</summary>
@@ -514,15 +522,7 @@ Public Class ViewersImageJoinedTests
         Dim app As McApplication = QuavoFen.Start.Program.Start()
         Dim original As String = IO.Path.Combine(IO.Path.GetTempPath(), "seq_" & Guid.NewGuid().ToString("N") & ".tif")
         Dim saved As String = IO.Path.ChangeExtension(original, ".copy.tif")
-        Dim user As New Timer With {.Interval = 200}
-        AddHandler user.Tick, Sub()
-                                  Dim dlg As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Text = "Save As" AndAlso f.Visible)
-                                  If dlg Is Nothing Then Return
-                                  user.Stop()
-                                  Dim all As Func(Of Control, IEnumerable(Of Control)) = Function(c) c.Controls.Cast(Of Control)().SelectMany(Function(k) {k}.Concat(all(k)))
-                                  all(dlg).OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = saved
-                                  all(dlg).OfType(Of Button)().First(Function(b) b.Text = "Save").PerformClick()
-                              End Sub
+        Dim user As Timer = AnswerSaveAs(saved)
         Try
             Sequence(4).SaveAs(original)
             Dim main As QuavoFen.Start.MainWindow = CType(app.MainForm, QuavoFen.Start.MainWindow)

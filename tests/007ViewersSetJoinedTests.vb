@@ -79,16 +79,7 @@ Public Class ViewersSetJoinedTests
 
     <Fact>
     Public Sub RgbChannelsShowAsOneColourCompositeWhosePanelHidesAChannelAndTheColourButtonTurnsOff()
-        Dim files As String() = MakeImages()
-        For Each f As String In files
-            Using b As New Bitmap(4, 3)
-                Using g As Graphics = Graphics.FromImage(b)
-                    g.Clear(Color.FromArgb(200, 100, 50))
-                End Using
-                b.Save(f)
-            End Using
-        Next
-        Dim window As McWindow = _window.OpenSet(files)
+        Dim window As McWindow = _window.OpenSet(MakeColourImages())
         Assert.True(CType(CType(window.DocumentView, IMcHasBaseDocumentView).BaseDocumentView, McDocumentViewTemplate).ColorCompositeView)
         Dim shown As Color = CType(window.DocumentView.Control, QuavoFen.IQL.Display.Viewer.McView).ImageToDisplay.Bitmaps(0).GetPixel(1, 1)
         Assert.True(shown.R > 0 AndAlso shown.G > 0 AndAlso shown.B = 0, shown.ToString())

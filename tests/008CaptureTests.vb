@@ -198,15 +198,7 @@ Public Class CaptureTests
         Dim addin As McAddInCaptureControls = Nothing
         Dim app As McApplication = StartWithCamera(addin)
         Dim saved As String = IO.Path.Combine(IO.Path.GetTempPath(), "snap_" & Guid.NewGuid().ToString("N") & ".tif")
-        Dim user As New Timer With {.Interval = 200}
-        AddHandler user.Tick, Sub()
-                                  Dim dlg As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Text = "Save As" AndAlso f.Visible)
-                                  If dlg Is Nothing Then Return
-                                  user.Stop()
-                                  Dim all As Func(Of Control, IEnumerable(Of Control)) = Function(c) c.Controls.Cast(Of Control)().SelectMany(Function(k) {k}.Concat(all(k)))
-                                  all(dlg).OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = saved
-                                  all(dlg).OfType(Of Button)().First(Function(b) b.Text = "Save").PerformClick()
-                              End Sub
+        Dim user As Timer = ViewersImageJoinedTests.AnswerSaveAs(saved)
         Try
             Assert.True(addin.OpenDevice(-1, True))
             SnapToWindow(app, addin)
