@@ -671,6 +671,29 @@ Public Class CaptureTests
         End Try
     End Sub
 
+    ''' <summary>Issue 45: preview frames slower than the preview's interval leave the message queue idle between them, so a DoEvents returns after one frame (it never returned on a slow machine; here the tenth frame suspends the preview's drawing).</summary>
+    <Fact>
+    Public Sub SlowPreviewFramesLetDoEventsReturn()
+        Dim addin As McAddInCaptureControls = Nothing
+        Dim app As McApplication = StartWithCamera(addin)
+        Try
+            Assert.True(addin.OpenDevice(-1, True))
+            app.Commands("CameraPreview").Execute()
+            Dim device As McCaptDevice = addin.GetDevice(-1)
+            Dim frames As Integer = 0
+            AddHandler device.PreviewImage.ImageChanged, Sub(i, f)
+                                                             frames += 1
+                                                             Threading.Thread.Sleep(50)
+                                                             If frames = 10 Then device.SuspendPreview = mcCaptPvwSuspendCmd.mcCaptPvwSuspendCmdDraw
+                                                         End Sub
+            Threading.Thread.Sleep(100)
+            Application.DoEvents()
+            Assert.Equal(1, frames)
+        Finally
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub ClosingThePreviewWindowTurnsThePreviewOff()
         Dim addin As McAddInCaptureControls = Nothing

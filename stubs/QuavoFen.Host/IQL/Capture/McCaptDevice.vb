@@ -25,6 +25,7 @@ Namespace QuavoFen.IQL.Capture
         Private _previewType As mcCaptPreviewWinType
         Private _previewFrames As Integer
         Private _previewStart As DateTime
+        Private _previewDue As DateTime
 
         Friend Sub New(ByVal capture As McCapture, ByVal name As String, ByVal source As Integer)
             _capture = capture
@@ -231,17 +232,27 @@ Namespace QuavoFen.IQL.Capture
             _previewTimer = StartTimer(Math.Max(30, ExposureMs(True)), AddressOf PreviewTick)
         End Sub
 
+        ''' <summary>A preview frame. The timer then waits for the message queue to be idle (Application.Idle) and for the rest of the interval, so frames slower than the interval never keep the queue busy.</summary>
         Private Sub PreviewTick()
+            _previewTimer.Stop()
+            _previewDue = DateTime.Now.AddMilliseconds(Math.Max(30, ExposureMs(True)))
+            AddHandler System.Windows.Forms.Application.Idle, AddressOf PreviewIdle
             If SuspendPreview = mcCaptPvwSuspendCmd.mcCaptPvwSuspendCmdDraw OrElse SuspendPreview = mcCaptPvwSuspendCmd.mcCaptPvwSnapShot Then Return
             _PreviewImage.Bitmaps(0) = MakeFrame(True).Bitmaps(0)
             _PreviewImage.Frame(0).Date = DateTime.UtcNow
             _PreviewImage.SignalImageChanged(0)
             _previewFrames += 1
             Attributes("Preview FPS").Value = PreviewFps
-            _previewTimer.Interval = Math.Max(30, ExposureMs(True))
+        End Sub
+
+        Private Sub PreviewIdle(ByVal sender As Object, ByVal e As EventArgs)
+            RemoveHandler System.Windows.Forms.Application.Idle, AddressOf PreviewIdle
+            _previewTimer.Interval = Math.Max(1, CInt((_previewDue - DateTime.Now).TotalMilliseconds))
+            _previewTimer.Start()
         End Sub
 
         Public Sub EndPreview() Implements IMcCaptDevice2.EndPreview
+            RemoveHandler System.Windows.Forms.Application.Idle, AddressOf PreviewIdle
             StopTimer(_previewTimer)
             If Not _IsPreviewOn Then Return
             _IsPreviewOn = False
