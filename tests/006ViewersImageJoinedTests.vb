@@ -311,7 +311,7 @@ Public Class ViewersImageJoinedTests
         End Try
     End Sub
 
-    ''' <summary>Job 10: the docked sequence toolbar under the sequence view lays its go-to-end button inside its panel; a click there shows the last frame, and the step buttons step one frame back and forth from it.</summary>
+    ''' <summary>Job 10: the docked sequence toolbar under the sequence view lays its go-to-end button inside its panel; a click there shows the last frame, and the step buttons step one frame back and forth from it; its Options button drops down the sequence options.</summary>
     <Fact>
     Public Sub DockedToolbarGoesToTheLastFrame()
         WithDockedToolbar(Sub(view)
@@ -324,6 +324,12 @@ Public Class ViewersImageJoinedTests
             Assert.Equal(1L, view.ActiveFrameIndex)
             CType(view.Controls.Find("ButtonStepFwd", True).Single(), Button).PerformClick()
             Assert.Equal(2L, view.ActiveFrameIndex)
+            ' Its Options button drops down the sequence options.
+            Dim options As Button = CType(view.Controls.Find("ButtonOptions", True).Single(), Button)
+            options.PerformClick()
+            Dim dropDown As ToolStripDropDown = CType(GetType(DevComponents.DotNetBar.ButtonX).GetField("_dropDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(options), ToolStripDropDown)
+            Assert.True(Descendants(dropDown).OfType(Of SeqOptions)().Single().Visible)
+            dropDown.Close()
         End Sub)
     End Sub
 
@@ -359,7 +365,7 @@ Public Class ViewersImageJoinedTests
         End Try
     End Sub
 
-    ''' <summary>Issue 39 job 6: the pointer resting on an icon-only button of the docked toolbar shows its tooltip (though no window manager makes the main window active), which says what the button does: the step buttons' their frame, the play button's its play (with no "DefName" title).</summary>
+    ''' <summary>Issue 39 job 6: the pointer resting on an icon-only button of the docked toolbar shows its tooltip (though no window manager makes the main window active), which says what the button does: the first, step and last buttons' their frame, the play button's its play (with no "DefName" title).</summary>
     <Fact>
     Public Sub DockedToolbarIconButtonsShowTheirTooltipsUnderThePointer()
         WithDockedToolbar(Sub(view)
@@ -367,7 +373,7 @@ Public Class ViewersImageJoinedTests
             Dim tip As DevComponents.DotNetBar.SuperTooltip = decoration._SuperTooltip.SuperTooltip
             Dim shown As New List(Of String)
             AddHandler tip.BeforeTooltipDisplay, Sub(s, e) shown.Add(e.TooltipInfo.HeaderText & "|" & e.TooltipInfo.BodyText)
-            For Each name As String In {"ButtonStepBack", "ButtonPlayFwd", "ButtonStepFwd"}
+            For Each name As String In {"ButtonGoToBeginning", "ButtonStepBack", "ButtonPlayFwd", "ButtonStepFwd", "ButtonGoToEnd"}
                 Dim b As Control = decoration.Controls.Find(name, True).Single()
                 Cursor.Position = b.PointToScreen(New Point(b.Width \ 2, b.Height \ 2))
                 Application.DoEvents()
@@ -379,11 +385,11 @@ Public Class ViewersImageJoinedTests
                 End While
                 Assert.True(tip.IsTooltipVisible, name)
             Next
-            Assert.Equal({"|Previous frame", "|Play forward", "|Next frame"}, shown)
+            Assert.Equal({"|First frame", "|Previous frame", "|Play forward", "|Next frame", "|Last frame"}, shown)
         End Sub)
     End Sub
 
-    ''' <summary>Job 10: the advanced toolbar chosen from the on-screen toolbar's drop-down (the arrow of its move button), the sequence view shows the registered "AdvSeqToolbar" dialog with its toolbar page: its buttons lie in a row inside their panels and move the frame, its label follows, and its time line has a bar per frame; its own drop-down's decoration item docks the toolbar.</summary>
+    ''' <summary>Job 10: the advanced toolbar chosen from the on-screen toolbar's drop-down (the arrow of its move button), the sequence view shows the registered "AdvSeqToolbar" dialog with its toolbar page: its buttons lie in a row inside their panels and move the frame, its label follows, and its time line has a bar per frame; its Options drop-down shows Set start, Set end and Frames/s each beside its box, and Set start at frame 2 and Set end at frame 3 (the drop-down open, bound to the view) keep playback within them, as the boxes read; its own drop-down's decoration item docks the toolbar.</summary>
     <Fact>
     Public Sub AdvancedToolbarOpensItsDialog()
         Dim app As McApplication = QuavoFen.Start.Program.Start()
@@ -392,7 +398,7 @@ Public Class ViewersImageJoinedTests
         Dim dialog As McCommandDialog = Nothing
         Try
             toolbar.Set("SequenceToolbarType", mcseqToolbarType.mcSeqToolbarCustom)
-            Dim view As McSeqView = Assert.IsType(Of McSeqView)(Show(app, Sequence(3), "McSeqView").DocumentView)
+            Dim view As McSeqView = Assert.IsType(Of McSeqView)(Show(app, Sequence(4), "McSeqView").DocumentView)
             Dim nonPublic As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
             GetType(Control).GetMethod("OnMouseMove", nonPublic).Invoke(view.ViewControl, {New MouseEventArgs(MouseButtons.None, 0, 2, 2, 0)})
             ' A click on the arrow of a toolbar's move button, then on an item of its drop-down.
@@ -417,10 +423,37 @@ Public Class ViewersImageJoinedTests
             stepFwd.PerformClick()
             Assert.Equal(1L, view.ActiveFrameIndex)
             toEnd.PerformClick()
-            Assert.Equal(2L, view.ActiveFrameIndex)
-            Assert.Equal(" 3/3", page.Controls.Find("LabelXActiveFrame", True).Single().Text)
+            Assert.Equal(3L, view.ActiveFrameIndex)
+            Assert.Equal(" 4/4", page.Controls.Find("LabelXActiveFrame", True).Single().Text)
             Dim chart As Nevron.Chart.WinForm.NChartControl = CType(page.Controls.Find("chartTmeLine", True).Single(), Nevron.Chart.WinForm.NChartControl)
-            Assert.Equal(3, CType(chart.Charts(0).Series(0), Nevron.Chart.NBarSeries).XValues.Count)
+            Assert.Equal(4, CType(chart.Charts(0).Series(0), Nevron.Chart.NBarSeries).XValues.Count)
+            ' Options drops down a row each for Set start, Set end and Frames/s, each beside its box; a Set button leaves it open (bound to the view).
+            Dim options As Button = CType(page.Controls.Find("ButtonOptions", True).Single(), Button)
+            Dim dropDown As ToolStripDropDown = Nothing
+            Dim setAt As Action(Of Integer, String) = Sub(frame, caption)
+                                                          view.ActiveFrameIndex = frame
+                                                          options.PerformClick()
+                                                          dropDown = CType(GetType(DevComponents.DotNetBar.ButtonX).GetField("_dropDown", nonPublic).GetValue(options), ToolStripDropDown)
+                                                          Descendants(dropDown).OfType(Of Button)().Single(Function(b) b.Text = caption).PerformClick()
+                                                      End Sub
+            setAt(1, "Set start")
+            dropDown.Close()
+            setAt(2, "Set end")
+            Dim box As Func(Of String, QuavoFen.Controls.Common.Vb.McNumericUpDownForm) = Function(n) CType(dropDown.Controls.Find(n, True).Single(), QuavoFen.Controls.Common.Vb.McNumericUpDownForm)
+            Dim above As Integer = 0
+            For Each row As String() In {({"Set start", "tbSeqStart"}), ({"Set end", "tbSeqEnd"}), ({"Frames/s", "tbSeqRate"})}
+                Dim label As Control = Descendants(dropDown).Single(Function(k) k.Text = row(0))
+                Dim caption As Rectangle = label.RectangleToScreen(label.ClientRectangle)
+                Dim number As Rectangle = box(row(1)).RectangleToScreen(box(row(1)).ClientRectangle)
+                Assert.True(caption.Top >= above AndAlso number.Left >= caption.Right AndAlso number.Top < caption.Bottom AndAlso caption.Top < number.Bottom, row(0) & caption.ToString() & number.ToString())
+                above = Math.Max(caption.Bottom, number.Bottom)
+            Next
+            Assert.Equal({2.0, 3.0}, {box("tbSeqStart").Value, box("tbSeqEnd").Value})
+            box("tbSeqRate").Value = 2
+            Assert.Equal(2.0, view.ViewControl.SequenceFrameRate)
+            dropDown.Close()
+            view.ViewControl.SequenceStepForward()
+            Assert.Equal(1L, view.ActiveFrameIndex)
             ' The dialog's decoration item docks the toolbar below the view, in the dialog's place.
             choose(page, 1)
             Assert.Equal(mcseqToolbarType.mcSeqToolbarPanel, view.ToolbarType)

@@ -212,7 +212,7 @@ Public Class ViewersSetJoinedTests
         Assert.Contains("Best fit", Shown(window).UndoStack.Descriptions)
     End Sub
 
-    ''' <summary>The Options drop-down shows the play rate box and the loop list under their captions; the list chosen there sets what playback does at the end.</summary>
+    ''' <summary>The Options drop-down shows the play rate box and the loop list under their captions; a rate typed there with Enter is taken; the list chosen there sets what playback does at the end.</summary>
     <Fact>
     Public Sub OptionsDropDownShowsThePlayRateAndTheLoopListThatSetsTheEndOfPlayback()
         Dim window As McWindow = _window.OpenSet(MakeImages())
@@ -221,6 +221,10 @@ Public Class ViewersSetJoinedTests
         Dim items As DevComponents.DotNetBar.SubItemsCollection = options.SubItems(1).SubItems
         Assert.True(items(0).ItemControl.Visible)
         Assert.Equal("Play rate (fps)", items(0).ItemControl.Controls(0).Text)
+        Dim rate As Control = items(0).ItemControl.Controls(1)
+        rate.Text = "2"
+        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(rate, {New KeyEventArgs(Keys.Enter)})
+        Assert.Equal(2.0, CDbl(_app.Settings("Application", "Images").Get("SetFrameRate", 0)))
         Dim loopList As Control = items(1).ItemControl
         Assert.True(loopList.Visible)
         Assert.Equal("At the end", loopList.Parent.Controls(0).Text)

@@ -105,7 +105,14 @@ Namespace DevComponents.DotNetBar
             If Not item.Visible Then Return
             If TypeOf item Is ControlContainerItem Then
                 Dim c As System.Windows.Forms.Control = CType(item, ControlContainerItem).Control
-                If c IsNot Nothing Then menu.Items.Add(New System.Windows.Forms.ToolStripControlHost(c))
+                If c IsNot Nothing Then menu.Items.Add(HostOf(c))
+            ElseIf TypeOf item Is ItemContainer AndAlso CType(item, ItemContainer).LayoutOrientation = eOrientation.Horizontal AndAlso item.SubItems.Count > 0 Then
+                ' A row of items (a button or label beside its box) is one row of their own controls: a button there runs in place, the drop-down open.
+                Dim row As New System.Windows.Forms.FlowLayoutPanel With {.AutoSize = True, .WrapContents = False}
+                For Each i As BaseItem In item.SubItems
+                    If i.Visible Then row.Controls.Add(If(TryCast(i, ControlContainerItem)?.Control, i.ItemControl))
+                Next
+                menu.Items.Add(HostOf(row))
             ElseIf TypeOf item Is ItemContainer AndAlso item.SubItems.Count > 0 Then
                 For Each i As BaseItem In item.SubItems
                     AddPopupItem(menu, i)
@@ -123,6 +130,13 @@ Namespace DevComponents.DotNetBar
                 menu.Items.Add(t)
             End If
         End Sub
+
+        ''' <summary>A drop-down row of a control, taken out of the control that held it: Mono gives a hosted control its new parent only as the drop-down shows,
+        ''' and till then the old parent's layout moved it back (the rows' controls piled up at the drop-down's top, leaving blank rows).</summary>
+        Private Shared Function HostOf(ByVal c As System.Windows.Forms.Control) As System.Windows.Forms.ToolStripControlHost
+            If c.Parent IsNot Nothing Then c.Parent.Controls.Remove(c)
+            Return New System.Windows.Forms.ToolStripControlHost(c) With {.ControlAlign = ContentAlignment.MiddleLeft}
+        End Function
 
         Public Event PopupShowing As EventHandler
         Public Event PopupOpen As EventHandler

@@ -24,6 +24,9 @@ Namespace QuavoFen.IQL.Application
                                                     e.Cancel = True
                                                     _window.Hide()
                                                 End Sub
+                ' Closing only hides it: it goes with the application (left behind, its controls, the sequence toolbar's Options drop-down among them, were
+                ' finalized after the display was gone, a fatal error at File > Exit).
+                AddHandler Application.Shutdown, Sub() _window.Dispose()
             End If
             _window.Show()
         End Sub

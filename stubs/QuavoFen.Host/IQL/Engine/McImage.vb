@@ -223,7 +223,18 @@ Namespace QuavoFen.IQL.Engine
             End Get
         End Property
         Public Property UseActiveFrameRange As Boolean Implements IMcImage.UseActiveFrameRange
+        ''' <summary>The frames in use, as their indices (an array, as its readers index it); a range (LONGRANGE) or an array of ranges is kept as the indices it spans.</summary>
         Public Property ActiveFrameRange As Object Implements IMcImage.ActiveFrameRange
+            Get
+                Return _activeFrameRange
+            End Get
+            Set(ByVal value As Object)
+                Dim ranges As ObjectManager.LONGRANGE() = If(TypeOf value Is ObjectManager.LONGRANGE, {CType(value, ObjectManager.LONGRANGE)}, TryCast(value, ObjectManager.LONGRANGE()))
+                If ranges IsNot Nothing Then value = ranges.SelectMany(Function(r) Enumerable.Range(Math.Min(r.start, r.end), Math.Abs(r.end - r.start) + 1)).ToArray()
+                _activeFrameRange = value
+            End Set
+        End Property
+        Private _activeFrameRange As Object
         ''' <summary>Counts the changes of the pixels of all frames.</summary>
         Public Property AllFramesUpdateCount As Integer
         Private _type As McImageType

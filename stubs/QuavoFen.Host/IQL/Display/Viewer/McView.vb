@@ -259,7 +259,7 @@ Namespace QuavoFen.IQL.Display.Viewer
             End Set
         End Property
 
-        ''' <summary>The frames played: -1 for all, or the frame indices (an array) to play through.</summary>
+        ''' <summary>The frames played: -1 for all, a range (LONGRANGE), or the frame indices or ranges (an array) to play through.</summary>
         Public Property SequenceFrameRange As Object
             Get
                 Return _frameRange
@@ -280,8 +280,9 @@ Namespace QuavoFen.IQL.Display.Viewer
         Private Function PlayedFrames() As List(Of Integer)
             Dim n As Integer = If(_image Is Nothing, 0, _image.FrameCount)
             Dim frames As New List(Of Integer)
-            If TypeOf _frameRange Is Array Then
-                For Each f As Object In CType(_frameRange, Array)
+            Dim range As Object = If(TypeOf _frameRange Is QuavoFen.IQL.ObjectManager.LONGRANGE, {_frameRange}, _frameRange)
+            If TypeOf range Is Array Then
+                For Each f As Object In CType(range, Array)
                     If TypeOf f Is QuavoFen.IQL.ObjectManager.LONGRANGE Then
                         Dim r As QuavoFen.IQL.ObjectManager.LONGRANGE = CType(f, QuavoFen.IQL.ObjectManager.LONGRANGE)
                         For i As Integer = CInt(r.start) To CInt(r.end)
