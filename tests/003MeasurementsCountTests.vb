@@ -180,19 +180,23 @@ Public Class MeasurementsCountTests
         Assert.NotNull(_app.Windows(mask))
     End Sub
 
-    ' Job 22: a right-click on the image window, with the select tool on counted objects, shows 006's context bar with the measurement tools bar.
+    ' Job 22: a right-click on the image window, with the select tool on counted objects, shows 006's context bar with the
+    ' measurement tools bar; with the Line tool too, and it adds no line (the viewer handed the right button to the tool).
     <Fact>
     Public Sub RightClickShowsTheMeasurementToolsBar()
         Dim im As McImage = OpenImage()
         _app.Commands("Measure.Measurements.SegmentBright").Execute()
         _app.Commands("Measure.Measurements.Count").Execute()
-        _app.Commands("Measure.Measurements.Tools.Select").Execute()
         Dim view As QuavoFen.Viewers.Image.McSeqView = CType(_app.Windows(im).DocumentView, QuavoFen.Viewers.Image.McSeqView)
-        For Each e As String In {"OnMouseDown", "OnMouseUp"}
-            GetType(Control).GetMethod(e, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(_app.Windows(im).ImageView, {New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0)})
+        For Each tool As String In {"Select", "Line"}
+            _app.Commands("Measure.Measurements.Tools." & tool).Execute()
+            For Each e As String In {"OnMouseDown", "OnMouseUp"}
+                GetType(Control).GetMethod(e, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(_app.Windows(im).ImageView, {New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0)})
+            Next
+            Assert.Contains(view.ContextBar.Controls, Function(c) c.Name = "m_RibbonMeasControls")
+            view.ContextBar.Close(True)
         Next
-        Assert.Contains(view.ContextBar.Controls, Function(c) c.Name = "m_RibbonMeasControls")
-        view.ContextBar.Close(True)
+        Assert.Equal(2, DataOf(im).SubFeatures.Count)
     End Sub
 
     ' Job 20: the ribbon's Save measurements asks for a file at every click (the first click's name is not kept).

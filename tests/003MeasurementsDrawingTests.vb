@@ -42,7 +42,8 @@ Public Class MeasurementsDrawingTests
         GetType(Control).GetMethod(what, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(v, {New MouseEventArgs(b, clicks, p.X, p.Y, 0)})
     End Sub
 
-    ' Job 2: the line and rectangle tools chosen by name, dragged on the image window, add a line and a rectangle.
+    ' Job 2: the line and rectangle tools chosen by name, dragged on the image window, add a line and a rectangle; a manual
+    ' tag clicked there adds a point and shows a mark round it (a point object was drawn as its bounds, which have no size).
     <Fact>
     Public Sub LineAndRectangleToolsDrawOnTheImage()
         OpenImage()
@@ -58,6 +59,13 @@ Public Class MeasurementsDrawingTests
         Dim r As McMMSubFeature = Md().SubFeature(1)
         Assert.Equal(McMeasurements.enumMMTypes.mmttRectangle, r.Parent.FeatureType)
         Assert.Equal({New PointF(50, 40), New PointF(80, 40), New PointF(80, 60), New PointF(50, 60)}, PointsOf(r))
+        _app.Commands("Measure.Measurements.Tools.ManualTag").Execute()
+        Drag(New Point(85, 20))
+        Assert.Equal(3, Md().SubFeatures.Count)
+        Using shot As New Bitmap(100, 80)
+            View().DrawToBitmap(shot, New Rectangle(0, 0, 100, 80))
+            Assert.True(Enumerable.Range(79, 13).Count(Function(x) shot.GetPixel(x, 20) <> shot.GetPixel(95, 5)) >= 2)
+        End Using
     End Sub
 
     ' Job 2: the polygon tool adds a corner with each click on the image window and ends with a double click.
@@ -191,12 +199,18 @@ Public Class MeasurementsDrawingTests
         Assert.True(pts.All(Function(q) Math.Abs(Math.Sqrt((q.X - 10) ^ 2 + (q.Y - 40) ^ 2) - 10) < 0.01), String.Join(" ", pts))
     End Sub
 
-    ' Job 5: select all, hide the selection and show it again, then delete the selection.
+    ' Job 5: with the Select tool a click on the horizontal line selects it, and so does a box dragged round it (its bounds
+    ' have no height: neither reached it); select all, hide the selection and show it again, then delete the selection.
     <Fact>
     Public Sub SelectHideShowAndDeleteSelected()
         OpenImage()
         Dim a As McMMSubFeature = Add(McMeasurements.enumMMSTypes.mmtsLine, New PointF(10, 10), New PointF(60, 10))
         Dim b As McMMSubFeature = Add(McMeasurements.enumMMSTypes.mmtsLine, New PointF(10, 20), New PointF(60, 70))
+        _app.Commands("Measure.Measurements.Tools.Select").Execute()
+        Drag(New Point(30, 11))
+        Assert.Equal({True, False}, {a.Selected, b.Selected})
+        Drag(New Point(5, 5), New Point(65, 15))
+        Assert.Equal({True, False}, {a.Selected, b.Selected})
         _app.Commands("Measure.Measurements.SelectAll").Execute()
         Assert.True(a.Selected AndAlso b.Selected)
         _app.Commands("Measure.Measurements.HideSelected").Execute()
@@ -212,7 +226,8 @@ Public Class MeasurementsDrawingTests
     ' Job 5: with the Select tool, a click on one counted object then on another leaves the second alone selected
     ' (the overlay's ObjectDeselected unselects the first) and drawn with its handles (a selected object looked like the
     ' others), and Delete then removes it and its outline only; the open data table keeps the row left (the grid bound
-    ' anew lost its table and went blank) and the object window no longer shows the deleted object.
+    ' anew lost its table and went blank) and the object window no longer shows the deleted object. A right-click shows the
+    ' on-image bar, which the pointer enters (its fade timers were never made: the program ended).
     <Fact>
     Public Sub ClickOnAnotherObjectDeselectsTheFirst()
         OpenImage()
@@ -230,6 +245,11 @@ Public Class MeasurementsDrawingTests
             View().DrawToBitmap(shot, New Rectangle(0, 0, 100, 80))
             Assert.Equal({True, False}, {New Point(48, 38), New Point(8, 8)}.Select(Function(p) shot.GetPixel(p.X, p.Y).GetBrightness() > 0.9))
         End Using
+        Mouse(View(), "OnMouseDown", New Point(60, 50), MouseButtons.Right)
+        Mouse(View(), "OnMouseUp", New Point(60, 50), MouseButtons.Right)
+        Dim bar As QuavoFen.IQL.Application.McContextBar = CType(_app.ActiveWindowEx.DocumentView, QuavoFen.Viewers.Image.McSeqView).ContextBar
+        Mouse(bar.Controls.Single(Function(c) c.Name = "RibbonBarMain"), "OnMouseEnter", Point.Empty, MouseButtons.None)
+        bar.Close(True)
         _app.Commands("Measure.Measurements.Delete").Execute()
         Assert.True(_app.Errors.Count = 0, String.Join(";", _app.Errors))
         Assert.Equal(1, Md().SubFeatures.Count)

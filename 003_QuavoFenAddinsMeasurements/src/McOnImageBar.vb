@@ -45,8 +45,8 @@ Public Class McOnImageBar
     Private Shared ReadOnly SWP_NOOWNERZORDER As UInt32 = Convert.ToUInt32(&H200)
     Private Shared ReadOnly SWP_NOSENDCHANGING As UInt32 = Convert.ToUInt32(&H400)
 
-    Private WithEvents m_MousePositionTimer As System.Windows.Forms.Timer
-    Private WithEvents m_OpacityTimer As System.Windows.Forms.Timer
+    Private WithEvents m_MousePositionTimer As New System.Windows.Forms.Timer
+    Private WithEvents m_OpacityTimer As New System.Windows.Forms.Timer
 
     Private Sub AddToAllSubitems(ByVal p As DevComponents.DotNetBar.BaseItem)
         Dim t As DevComponents.DotNetBar.BaseItem

@@ -1,6 +1,7 @@
 ' Stand-in for the display's viewer control (AxMcView): draws the active frame of the image to
 ' display and the graphic overlays attached to it, zoomed and scrolled over the display's
-' background, and passes the mouse and the Delete key to the overlays' tools in image coordinates.
+' background, and passes the left mouse button and the Delete key to the overlays' tools in image coordinates (the
+' right button is the view's own: its context bar).
 Imports System.Drawing
 Imports System.Windows.Forms
 Imports QuavoFen.IQL.Display.Overlays
@@ -117,6 +118,7 @@ Namespace QuavoFen.IQL.Display.AxViewer
             Focus()
             RaiseEvent MouseDownEvent(Me, New _IMcViewEvents_MouseDownEvent With {.lMouseButton = ButtonCode(e.Button), .lMouseX = e.X, .lMouseY = e.Y})
             RaiseViewMouse(0, ButtonCode(e.Button), 0, e.X, e.Y, False)
+            If e.Button <> MouseButtons.Left Then Return
             Dim p As SINGLEPOINT = ToImage(e)
             For Each ov As McGraphOverlay In ShownOverlays()
                 ov.MouseDown(p.x, p.y)
@@ -127,7 +129,7 @@ Namespace QuavoFen.IQL.Display.AxViewer
             MyBase.OnMouseMove(e)
             RaiseEvent MouseMoveEvent(Me, New _IMcViewEvents_MouseMoveEvent With {.lMouseButton = ButtonCode(e.Button), .lMouseX = e.X, .lMouseY = e.Y})
             RaiseViewMouse(1, ButtonCode(e.Button), 0, e.X, e.Y, False)
-            If e.Button = MouseButtons.None Then Return
+            If e.Button <> MouseButtons.Left Then Return
             Dim p As SINGLEPOINT = ToImage(e)
             For Each ov As McGraphOverlay In ShownOverlays()
                 ov.MouseMove(p.x, p.y)
@@ -139,7 +141,7 @@ Namespace QuavoFen.IQL.Display.AxViewer
             RaiseEvent MouseUpEvent(Me, New _IMcViewEvents_MouseUpEvent(ButtonCode(e.Button), 0, e.X, e.Y, False))
             Dim p As SINGLEPOINT = ToImage(e)
             For Each ov As McGraphOverlay In ShownOverlays()
-                ov.MouseUp(p.x, p.y)
+                If e.Button = MouseButtons.Left Then ov.MouseUp(p.x, p.y)
             Next
             RaiseViewMouse(2, ButtonCode(e.Button), 0, e.X, e.Y, False)
         End Sub
@@ -176,6 +178,7 @@ Namespace QuavoFen.IQL.Display.AxViewer
 
         Protected Overrides Sub OnMouseDoubleClick(ByVal e As MouseEventArgs)
             MyBase.OnMouseDoubleClick(e)
+            If e.Button <> MouseButtons.Left Then Return
             Dim p As SINGLEPOINT = ToImage(e)
             For Each ov As McGraphOverlay In ShownOverlays()
                 ov.DoubleClick(p.x, p.y)

@@ -1,5 +1,6 @@
 ' Stand-in for the display's graphic overlay of an image: a named list of the graphic objects
-' drawn over the image in its views, with the select tool (click selects, drag moves, handle drag resizes, Delete removes)
+' drawn over the image in its views, with the select tool (click selects, drag moves, handle drag resizes, a box dragged
+' from a free spot selects the objects inside it, Delete removes)
 ' and drawing tools (drag draws a new object; the polygon tool adds a corner a click, along the edges with auto-trace, and ends with a double click;
 ' the pick-points tool takes the clicks); each step raises the overlay's events.
 Imports System.Drawing
@@ -326,6 +327,7 @@ Namespace QuavoFen.IQL.Display.Overlays
             For Each o As McGraphObj In Objects.ToList()
                 o.DrawLabel(g)
             Next
+            If _boxing Then g.DrawRectangle(Pens.White, Box.X, Box.Y, Box.Width, Box.Height)
         End Sub
 
 #Region "User interaction (image coordinates)"
@@ -333,12 +335,20 @@ Namespace QuavoFen.IQL.Display.Overlays
         Private _dragHandle As Integer
         Private _dragFrom As PointF
         Private _dragged As Boolean
+        ''' <summary>The select tool's box: dragged from _dragFrom (a spot off every object) to _boxTo.</summary>
+        Private _boxing As Boolean, _boxTo As PointF
 
-        ''' <summary>The top object at a point.</summary>
+        Private ReadOnly Property Box As RectangleF
+            Get
+                Return RectangleF.FromLTRB(Math.Min(_dragFrom.X, _boxTo.X), Math.Min(_dragFrom.Y, _boxTo.Y), Math.Max(_dragFrom.X, _boxTo.X), Math.Max(_dragFrom.Y, _boxTo.Y))
+            End Get
+        End Property
+
+        ''' <summary>The top object at a point (its bounds within 3 pixels: a horizontal line or a point has no height).</summary>
         Public Function HitTest(ByVal x As Single, ByVal y As Single) As McGraphObj
             For i As Integer = Objects.Count - 1 To 0 Step -1
                 Dim o As McGraphObj = Objects(i)
-                If Not TypeOf o Is McGraphObjGroup AndAlso o.Style(mcGraphObjStyle.mcObjVisible) <> 0 AndAlso o.Bounds.Contains(x, y) Then Return o
+                If Not TypeOf o Is McGraphObjGroup AndAlso o.Style(mcGraphObjStyle.mcObjVisible) <> 0 AndAlso o.Intersects(x - 3, y - 3, x + 3, y + 3) Then Return o
             Next
             Return Nothing
         End Function
@@ -354,6 +364,8 @@ Namespace QuavoFen.IQL.Display.Overlays
             End If
             _dragged = False
             _dragFrom = New PointF(x, y)
+            _boxTo = _dragFrom
+            _boxing = False
             If Tool <> "McGraphToolSelect" AndAlso ToolClass = "McGraphObjPoly" Then
                 ' The polygon tool: each press adds a corner (a double click ends the object).
                 If _poly Is Nothing Then
@@ -398,9 +410,11 @@ Namespace QuavoFen.IQL.Display.Overlays
             If hit IsNot Nothing Then hit.Selected = True
             _dragObj = If(hit IsNot Nothing AndAlso hit.Style(mcGraphObjStyle.mcGOCanBeMoved) <> 0, hit, Nothing)
             _dragHandle = 0
+            _boxing = hit Is Nothing
         End Sub
 
         Public Sub MouseMove(ByVal x As Single, ByVal y As Single)
+            If _boxing Then _boxTo = New PointF(x, y) : Changed()
             If _dragObj Is Nothing Then Return
             If Not _dragged AndAlso _dragHandle = 0 Then RaiseEvent MoveSelected(Me, _dragObj, 1)
             _dragged = True
@@ -420,6 +434,13 @@ Namespace QuavoFen.IQL.Display.Overlays
         End Sub
 
         Public Sub MouseUp(ByVal x As Single, ByVal y As Single)
+            If _boxing AndAlso _boxTo <> _dragFrom Then
+                For Each s As McGraphObj In Objects.Where(Function(b) Not TypeOf b Is McGraphObjGroup AndAlso b.Style(mcGraphObjStyle.mcObjVisible) <> 0 AndAlso b.Style(mcGraphObjStyle.mcGOCanBeSelected) <> 0 AndAlso Box.Contains(b.Bounds)).ToList()
+                    s.Selected = True
+                Next
+                Changed()
+            End If
+            _boxing = False
             Dim o As McGraphObj = _dragObj
             _dragObj = Nothing
             If o Is Nothing Then Return
