@@ -185,6 +185,9 @@ Public Class SystemSettingsTests
         SelectItem(CType(lenses.ItemControl, ComboBox), "Test unit lens")
         CType(RibbonItem("ItemContainerLens", "ButtonItemApplyLens").ItemControl, Button).PerformClick()
         Assert.Equal("µm (Test unit calibration)", _app.StatusBar.Panes("sSCalib").Text)
+        ' The pane is as wide as its whole text.
+        Dim pane As Label = CType(_app.StatusBar.Panes("sSCalib").ItemControl, Label)
+        Assert.True(pane.Width >= pane.PreferredWidth)
     End Sub
 
     ' Job 2: the calibration picker sets the system calibration; the zoom row shows the effective magnification;

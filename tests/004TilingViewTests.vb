@@ -179,24 +179,54 @@ Public Class TilingViewTests
     End Sub
 
     ' Job 2 (issue 40): each click back from an image window activates the tiling window (the view's bar and the status
-    ' bar's values), also when a ribbon button had the focus as the tiling window was left.
+    ' bar's values), also when a ribbon button had the focus as the tiling window was left; and (issue 44) when the pointer
+    ' rested on a tile between, whose tooltip shows beside the pointer, sized to its text, and goes as the pointer leaves.
     <Fact>
     Public Sub EveryReturnFromAnImageWindowShowsTheTilingBarAndStatus()
+        ' The pointer starts off the windows: X tells the views of moves at its first place as windows are raised.
+        Windows.Forms.Cursor.Position = Point.Empty
         _app.MainForm.Show()
         Dim image As McWindow = _app.Windows(OpenTile(New Rectangle(0, 0, 100, 100), "left"))
-        NewTiling()
-        Dim tiling As McWindow = _app.ActiveWindow
-        Dim zoom As BaseItem = _app.StatusBar.Items("m_biZoom")
-        Dim tilingZoom As String = zoom.Text
+        Dim tilings As New List(Of McWindow)
+        For Each zoom As Double In {2, 1}
+            NewTiling()
+            Item(Of ButtonItem)("biAddAll").PerformClick()
+            CType(CType(_app.ActiveWindow.DocumentView, McTilingView).Control, QuavoFen.IQL.Display.AxViewer.AxMcView).Magnification = zoom
+            tilings.Add(_app.ActiveWindow)
+        Next
+        Dim zooms As New List(Of String)
+        For Each w As McWindow In tilings
+            w.Activate()
+            zooms.Add(_app.StatusBar.Items("m_biZoom").Text)
+        Next
+        Dim tip As Form = Nothing
         For i As Integer = 1 To 5
+            Dim tiling As McWindow = tilings(i Mod 2)
+            ' The pointer rests on the tile's centre (kept there as the band's height settles).
+            Dim view As QuavoFen.IQL.Display.AxViewer.AxMcView = CType(CType(_app.ActiveWindow.DocumentView, McTilingView).Control, QuavoFen.IQL.Display.AxViewer.AxMcView)
+            Dim centre As PointF = TopLeft(CType(_app.ActiveDocument, McTilingDocument), 0) + New SizeF(50, 50)
+            Dim until As Date = Date.Now.AddSeconds(3)
+            Do
+                Windows.Forms.Cursor.Position = view.PointToScreen(New Point(CInt((centre.X - view.Pan) * view.Magnification), CInt((centre.Y - view.Scroll) * view.Magnification)))
+                Windows.Forms.Application.DoEvents()
+                tip = Windows.Forms.Application.OpenForms.OfType(Of SuperTooltipControl)().FirstOrDefault(Function(f) f.Visible)
+            Loop Until tip IsNot Nothing OrElse Date.Now > until
+            Assert.True(tip IsNot Nothing AndAlso tip.Left = Windows.Forms.Cursor.Position.X AndAlso tip.Top > Windows.Forms.Cursor.Position.Y AndAlso tip.Top < Windows.Forms.Cursor.Position.Y + 40, "the tooltip beside the pointer")
+            Assert.Equal(tip.PreferredSize, tip.Size)
+            Windows.Forms.Cursor.Position = _app.MainForm.PointToScreen(Point.Empty)
+            until = Date.Now.AddSeconds(1)
+            Do
+                Windows.Forms.Application.DoEvents()
+            Loop Until Not tip.Visible OrElse Date.Now > until
+            Assert.False(tip.Visible)
             _app.MainForm.ActiveControl = _app.MainForm.Controls.Find("TilingView.AutoStitching", True).Single()
             image.Activate()
-            Dim imageZoom As String = zoom.Text
+            Dim imageZoom As String = _app.StatusBar.Items("m_biZoom").Text
             tiling.Activate()
             Assert.Same(tiling, _app.ActiveWindow)
             Assert.NotEmpty(_app.Ribbon.SelectedRibbonTabItem.Panel.Controls.OfType(Of RibbonBar)())
-            Assert.NotEqual(imageZoom, zoom.Text)
-            Assert.Equal(tilingZoom, zoom.Text)
+            Assert.NotEqual(imageZoom, _app.StatusBar.Items("m_biZoom").Text)
+            Assert.Equal(zooms(i Mod 2), _app.StatusBar.Items("m_biZoom").Text)
         Next
         _app.MainForm.Close()
     End Sub
@@ -305,7 +335,10 @@ Public Class TilingViewTests
         Item(Of ButtonItem)("biAddAll").PerformClick()
         Item(Of ButtonItem)("biRow").PerformClick()
         Item(Of QuavoFen.Controls.Common.Vb.McUpDownItem)("udColumns").Value = 2
-        Item(Of QuavoFen.Controls.Common.Vb.McUpDownItem)("udGapX").Value = -50
+        ' The gap typed in its box with Enter.
+        Dim gap As Control = Item(Of QuavoFen.Controls.Common.Vb.McUpDownItem)("udGapX").ItemControl.Controls(1)
+        gap.Text = "-50"
+        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(gap, {New KeyEventArgs(Keys.Enter)})
         Item(Of ButtonItem)("biResult").Popup()
         Dim blending As ComboBoxItem = Item(Of ComboBoxItem)("cbiBlending")
         blending.SelectedItem = blending.Items(1)

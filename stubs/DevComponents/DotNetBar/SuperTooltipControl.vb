@@ -11,6 +11,8 @@ Namespace DevComponents.DotNetBar
             ShowInTaskbar = False
             TopMost = True
             AutoSize = True
+            AutoSizeMode = AutoSizeMode.GrowAndShrink
+            StartPosition = FormStartPosition.Manual
         End Sub
 
         Public Property MinimumTooltipSize As Size
@@ -19,10 +21,17 @@ Namespace DevComponents.DotNetBar
         Public Sub ShowTooltip(ByVal info As SuperTooltipInfo, ByVal x As Integer, ByVal y As Integer, ByVal activate As Boolean)
             Me.Info = info
             Controls.Clear()
-            Controls.Add(New Label With {.AutoSize = True, .Text = info.HeaderText & vbCrLf & info.BodyText, .Image = info.BodyImage, .ImageAlign = ContentAlignment.TopLeft})
+            ' The image at the left, the header and body beside it; the window is as large as they are.
+            Dim image As Image = info.BodyImage
+            If image IsNot Nothing Then Controls.Add(New PictureBox With {.Image = image, .Size = image.Size})
+            Controls.Add(New Label With {.AutoSize = True, .Text = info.HeaderText & vbCrLf & info.BodyText, .Left = If(image Is Nothing, 0, image.Width + 4)})
             MinimumSize = MinimumTooltipSize
-            Location = New Point(x, y)
+            ' Below the pointer's arrow, so that the pointer stays over what it rests on.
+            Location = New Point(x, y + SystemInformation.CursorSize.Height)
+            ' Shown without the focus, which Mono gives every enabled form it shows: the window that had it keeps it.
+            Enabled = False
             Show()
+            Enabled = True
         End Sub
     End Class
 End Namespace

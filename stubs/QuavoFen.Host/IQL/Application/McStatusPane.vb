@@ -8,7 +8,6 @@ Namespace QuavoFen.IQL.Application
         Public Property TooltipText As String
         Public Property Flags As Interop.mcStatusPaneFlags
         Public Property AutoSize As Boolean
-        Public Property Width As Integer
 
         Protected Overrides Function CreateItemControl() As System.Windows.Forms.Control
             Dim c As System.Windows.Forms.Control = MyBase.CreateItemControl()

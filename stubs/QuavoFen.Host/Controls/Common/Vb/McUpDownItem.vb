@@ -68,10 +68,13 @@ Namespace QuavoFen.Controls.Common.Vb
             p.Controls.Add(caption)
             Dim t As New TextBox With {.Width = Math.Max(40, TextBoxWidth), .Text = If(Double.IsNaN(Value), "", Value.ToString())}
             _box = t
-            AddHandler t.Validated, Sub()
-                                        Dim d As Double
-                                        If Double.TryParse(t.Text, d) Then Value = CSng(Math.Max(Minimum, Math.Min(Maximum, d)))
-                                    End Sub
+            ' The typed number is taken as the box is left (Tab) or on Enter.
+            Dim take As EventHandler = Sub()
+                                           Dim d As Double
+                                           If Double.TryParse(t.Text, d) Then Value = CSng(Math.Max(Minimum, Math.Min(Maximum, d)))
+                                       End Sub
+            AddHandler t.Validated, take
+            AddHandler t.KeyDown, Sub(s, e) If e.KeyCode = Keys.Enter Then take(s, e)
             p.Controls.Add(t)
             Return p
         End Function
