@@ -357,7 +357,13 @@ Public Class MainWindow
         End Function
 
         Protected Overrides Sub OnExecuted(ByVal commandSource As DevComponents.DotNetBar.ICommandSource, ByVal e As EventArgs)
-            Dim made As Boolean = _panel Is Nothing
+            ' A host panel open under the command's name (its add-in may have put another there) is brought to the front.
+            Dim open As Control = _window._app.Panels.Control(Name)
+            If open IsNot Nothing Then
+                _window._app.Panels.ActiveControl = open
+                Return
+            End If
+            Dim made As Boolean = _panel Is Nothing OrElse TypeOf _panel Is QuavoFen.Controls.Common.Vb.McUserControlPanel
             If made Then _panel = CType(Activator.CreateInstance(McAddIn.FindType(_type)), Control)
             If made AndAlso TypeOf _panel Is QuavoFen.Controls.Common.Vb.McUserControlPanel Then
                 ' A host panel joins the application's panels under the command's name, which attaches it.

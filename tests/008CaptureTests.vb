@@ -469,6 +469,10 @@ Public Class CaptureTests
             panel = CType(app.Panels.Control("Simulation"), McCapturePanel)
             Assert.False(Find(Of Label)(panel, "lxMessage").Visible)
             Assert.True(Find(Of Control)(panel, "btnLive").Visible)
+            ' (issue 48) A second and a third click keep the camera's working panel in front.
+            app.Commands("Simulation").Execute()
+            app.Commands("Simulation").Execute()
+            Assert.Same(panel, CType(app.MainForm, QuavoFen.Start.MainWindow).SideDock.Controls(0))
         Finally
             app.MainForm.Close()
             QuavoFen.Start.Program.Shutdown(app)
