@@ -186,6 +186,8 @@ Public Class TilingViewTests
         ' The pointer starts off the windows: X tells the views of moves at its first place as windows are raised.
         Windows.Forms.Cursor.Position = Point.Empty
         _app.MainForm.Show()
+        ' (issue 48) The window opened first is not the one returned to: Mono's selection of the next control activates it.
+        OpenTile(New Rectangle(60, 0, 100, 100), "first")
         Dim image As McWindow = _app.Windows(OpenTile(New Rectangle(0, 0, 100, 100), "left"))
         Dim tilings As New List(Of McWindow)
         For Each zoom As Double In {2, 1}
@@ -219,8 +221,11 @@ Public Class TilingViewTests
                 Windows.Forms.Application.DoEvents()
             Loop Until Not tip.Visible OrElse Date.Now > until
             Assert.False(tip.Visible)
-            _app.MainForm.ActiveControl = _app.MainForm.Controls.Find("TilingView.AutoStitching", True).Single()
+            ' (issue 48) Or a button of the view's own bar, which leaves the ribbon with the window, to the window of a tile.
+            _app.MainForm.ActiveControl = If(i Mod 2 = 0, _app.MainForm.Controls.Find("TilingView.AutoStitching", True).Single(), Item(Of ButtonItem)("biRow").ItemControl)
             image.Activate()
+            Assert.Same(image, _app.MainForm.ActiveMdiChild)
+            Assert.Same(image, _app.ActiveWindow)
             Dim imageZoom As String = _app.StatusBar.Items("m_biZoom").Text
             tiling.Activate()
             Assert.Same(tiling, _app.ActiveWindow)

@@ -1,9 +1,11 @@
 ' Stand-in for DevComponents.DotNetBar.RibbonControl: the ribbon of tabs; the selected tab's bars are shown.
+' A container, it keeps the record of its own control used last: a band taken away while a document window has the
+' focus then moves it nowhere (Mono would select the main window's next control, activating its first document window).
 Imports System.Windows.Forms
 
 Namespace DevComponents.DotNetBar
     Public Class RibbonControl
-        Inherits Panel
+        Inherits ContainerControl
 
         Public Sub New()
             Dock = DockStyle.Top
