@@ -338,7 +338,7 @@ Public Class MainWindow
         End Sub
     End Class
 
-    ''' <summary>The command behind a markup panel: shows the panel's control, made once.</summary>
+    ''' <summary>The command behind a markup panel: shows the panel's control, made once (a host panel: whenever none is open under its name).</summary>
     Private Class ShowPanelCommand
         Inherits McCommand
         Private ReadOnly _window As MainWindow
