@@ -489,7 +489,7 @@ Public Class ViewersImageJoinedTests
         End Try
     End Sub
 
-    ''' <summary>Job 7: the ribbon's Right moves the clicked frame one place on, where it stays selected, and Left moves it back.</summary>
+    ''' <summary>Job 7: with no frame selected the ribbon's Left and Right are disabled; Right moves the clicked frame one place on, where it stays selected, and Left moves it back.</summary>
     <Fact>
     Public Sub GalleryRightAndLeftMoveTheSelectedFrame()
         Dim app As McApplication = QuavoFen.Start.Program.Start()
@@ -499,6 +499,7 @@ Public Class ViewersImageJoinedTests
             Dim first As Bitmap = img.Bitmaps(0)
             Dim view As McGalleryView = Assert.IsType(Of McGalleryView)(Show(app, img, "McGalleryView").DocumentView)
             Dim thumb As Control = view.Controls.Find("pFrames", True).Single().Controls.OfType(Of McGalleryViewFrame)().First().Controls.Find("m_axMcView", True).Single()
+            Assert.DoesNotContain(Descendants(app.Ribbon).OfType(Of Button)(), Function(b) (b.Text = "Left" OrElse b.Text = "Right") AndAlso b.Enabled)
             GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(thumb, {New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0)})
             Descendants(app.Ribbon).OfType(Of Button)().First(Function(b) b.Text = "Right").PerformClick()
             Assert.Same(first, img.Bitmaps(1))

@@ -429,11 +429,11 @@ Partial Public Class McGalleryView
 
         biCBAddBlank.Enabled = pFrames.AllowDrop
 
-        ' Moving left or right is disabled once the selection already holds the first or last
-        ' frame.
-        biLeft.Enabled = ((m_alFrames.Count > 0) AndAlso (Not m_alSelectedFrames.Contains(m_alFrames(0))))
+        ' Moving left or right needs a selected frame, and is disabled once the selection already
+        ' holds the first or last frame.
+        biLeft.Enabled = ((m_alSelectedFrames.Count > 0) AndAlso (m_alFrames.Count > 0) AndAlso (Not m_alSelectedFrames.Contains(m_alFrames(0))))
         biCBLeft.Enabled = biLeft.Enabled And pFrames.AllowDrop
-        biRight.Enabled = ((m_alFrames.Count > 0) AndAlso (Not m_alSelectedFrames.Contains(m_alFrames(m_alFrames.Count - 1))))
+        biRight.Enabled = ((m_alSelectedFrames.Count > 0) AndAlso (m_alFrames.Count > 0) AndAlso (Not m_alSelectedFrames.Contains(m_alFrames(m_alFrames.Count - 1))))
         biCBRight.Enabled = biRight.Enabled And pFrames.AllowDrop
 
         biZoom.Text = String.Format(My.Resources.sZoomFormat, m_ViewSettings.MagnificationValue)
