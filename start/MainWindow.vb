@@ -42,6 +42,9 @@ Public Class MainWindow
         app.Panels.Container = SideDock
         Controls.Add(menu)
         MainMenuStrip = menu
+        ' Mono's document area puts the window it brings to the front right under its shown scroll bar, which it stacks under
+        ' the windows as it adds one or its size grip: the window went behind the others. It stacks them again in its order.
+        AddHandler Controls.OfType(Of MdiClient)().First().Layout, Sub(s, e) GetType(Control).GetMethod("UpdateChildrenZOrder", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(s, Nothing)
     End Sub
 
     ''' <summary>

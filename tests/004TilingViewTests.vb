@@ -71,9 +71,28 @@ Public Class TilingViewTests
     ''' <summary>What the tiling window's view shows, as a hash of its drawn pixels.</summary>
     Private Function Shown(ByVal doc As McTilingDocument) As String
         Dim view As Object = CType(_app.Windows(doc).DocumentView, McTilingView).Control
-        Using b As Bitmap = CType(view, QuavoFen.IQL.Display.AxViewer.AxMcView).Display.ToBitmap(), ms As New IO.MemoryStream()
+        Using b As Bitmap = CType(view, QuavoFen.IQL.Display.AxViewer.AxMcView).Display.ToBitmap()
+            Return Hash(b)
+        End Using
+    End Function
+
+    Private Shared Function Hash(ByVal b As Bitmap) As String
+        Using ms As New IO.MemoryStream()
             b.Save(ms, Imaging.ImageFormat.Png)
             Return Convert.ToBase64String(Security.Cryptography.MD5.Create().ComputeHash(ms.ToArray()))
+        End Using
+    End Function
+
+    ''' <summary>What the screen shows where a window's view is, once painted, as a hash: a window in front shows there instead.</summary>
+    Private Shared Function OnScreen(ByVal w As Form) As String
+        For i As Integer = 1 To 20
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Next
+        Dim r As Rectangle = w.RectangleToScreen(w.ClientRectangle)
+        Using b As New Bitmap(r.Width, r.Height), g As Graphics = Graphics.FromImage(b)
+            g.CopyFromScreen(r.Location, Point.Empty, r.Size)
+            Return Hash(b)
         End Using
     End Function
 
@@ -189,6 +208,7 @@ Public Class TilingViewTests
         ' (issue 48) The window opened first is not the one returned to: Mono's selection of the next control activates it.
         OpenTile(New Rectangle(60, 0, 100, 100), "first")
         Dim image As McWindow = _app.Windows(OpenTile(New Rectangle(0, 0, 100, 100), "left"))
+        Dim imageShown As String = OnScreen(image)
         Dim tilings As New List(Of McWindow)
         For Each zoom As Double In {2, 1}
             NewTiling()
@@ -223,9 +243,13 @@ Public Class TilingViewTests
             Assert.False(tip.Visible)
             ' (issue 48) Or a button of the view's own bar, which leaves the ribbon with the window, to the window of a tile.
             _app.MainForm.ActiveControl = If(i Mod 2 = 0, _app.MainForm.Controls.Find("TilingView.AutoStitching", True).Single(), Item(Of ButtonItem)("biRow").ItemControl)
+            ' (issue 51) Or with a tiling window dragged aside past the area's corner, as the area shows its scroll bars.
+            tilings(0).Top = tilings(0).Parent.ClientSize.Height - 300
+            tilings(0).Left = tilings(0).Parent.ClientSize.Width - 300
             image.Activate()
             Assert.Same(image, _app.MainForm.ActiveMdiChild)
             Assert.Same(image, _app.ActiveWindow)
+            Assert.Equal(imageShown, OnScreen(image))
             Dim imageZoom As String = _app.StatusBar.Items("m_biZoom").Text
             tiling.Activate()
             Assert.Same(tiling, _app.ActiveWindow)
