@@ -364,4 +364,17 @@ Public Class MeasurementsDrawingTests
         Assert.Equal(2, Md().SubFeatures.Count)
         Assert.Equal(30.0F, PointsOf(Md().SubFeature(0)).Max(Function(p) p.X))
     End Sub
+
+    ' Issue 51: after the Image tab's Gallery then Sequence, a line dragged on the new view is measured and the status bar's
+    ' X/Y follows the mouse (the host stand-in told neither of the view put in the active window's place).
+    <Fact>
+    Public Sub LineDrawsAndStatusBarFollowsTheMouseAfterAViewSwitch()
+        OpenImage()
+        _app.Commands("View.Configure.McGalleryView").Execute()
+        _app.Commands("View.Configure.McSeqView").Execute()
+        _app.Commands("Measure.Measurements.Tools.Line").Execute()
+        Drag(New Point(10, 10), New Point(40, 50))
+        Assert.Equal(1, Md().Count)
+        Assert.Equal("X:   40 Y:   50", _app.StatusBar.Panes("sCursorPosition").Text)
+    End Sub
 End Class

@@ -127,6 +127,7 @@ Namespace QuavoFen.IQL.Application
                 c.Dock = DockStyle.Fill
                 Controls.Add(c)
             End If
+            If McApplication.ThisApplication IsNot Nothing Then McApplication.ThisApplication.Windows.ViewShown(Me)
             ' The view that takes the active window's place is the active view.
             If McApplication.ThisApplication IsNot Nothing AndAlso McApplication.ThisApplication.Windows.ActiveWindow Is Me Then view.OnActivate(Nothing, view)
         End Sub

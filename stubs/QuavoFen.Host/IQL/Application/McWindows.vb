@@ -41,8 +41,7 @@ Namespace QuavoFen.IQL.Application
             ' elsewhere (on a ribbon button) as the window was left; the focus it gives the window it activates comes each time.
             AddHandler w.Activated, Sub() ActivateWindow(w)
             AddHandler w.GotFocus, Sub() ActivateWindow(w)
-            ' The mouse over the window's image view is told with the window.
-            If w.ImageView IsNot Nothing Then AddHandler w.ImageView.MouseMove, Sub(b As Integer, sh As Integer, x As Integer, y As Integer, ByRef handled As Boolean) RaiseEvent MouseMove(w, b, sh, x, y, handled)
+            ViewShown(w)
             Dim main As Form = _app.MainForm
             If main IsNot Nothing AndAlso main.IsMdiContainer Then w.MdiParent = main
             w.Show()
@@ -75,6 +74,13 @@ Namespace QuavoFen.IQL.Application
         End Sub
 
         Private _previous As McWindow
+
+        ''' <summary>A window shows a view (as it is added, or in place of its view: McWindow.SetDocumentView): the mouse over its image view is told with the window, and an active window's new view is told as its activation is.</summary>
+        Friend Sub ViewShown(ByVal w As McWindow)
+            If w.ImageView IsNot Nothing Then AddHandler w.ImageView.MouseMove, Sub(b As Integer, sh As Integer, x As Integer, y As Integer, ByRef handled As Boolean) RaiseEvent MouseMove(w, b, sh, x, y, handled)
+            Dim done As Boolean
+            If w Is _ActiveWindow Then RaiseEvent Activating(w, done) : RaiseEvent Activate(w, done)
+        End Sub
 
         ''' <summary>The window whose title is this name (Nothing when there is none).</summary>
         Default Public ReadOnly Property Item(ByVal name As String, Optional ByVal index As Integer = -1) As McWindow
