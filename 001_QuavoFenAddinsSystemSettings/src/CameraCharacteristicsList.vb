@@ -131,7 +131,9 @@ Public Class CameraCharacteristicsList
             ActiveCamera = c
             Return
         End If
-        If ActiveCamera Is Nothing Then
+        If ActiveCamera IsNot Nothing AndAlso ContainsKey(ActiveCamera.CameraName) Then
+            ActiveCamera = Me(ActiveCamera.CameraName)
+        Else
             For Each cc As CameraCharacteristics In Values
                 ActiveCamera = cc
                 Return
@@ -167,7 +169,7 @@ Public Class CameraCharacteristicsList
             Else
                 ' Only the active selection changed, so the entries and their calibrations are
                 ' kept.
-                If activeDevice IsNot ActiveCamera.CameraInfo Then
+                If activeDevice IsNot Nothing AndAlso activeDevice.Information.ExtendedName <> ActiveCamera.CameraName Then
                     SetActiveCamera()
                     Return True
                 End If
