@@ -171,16 +171,20 @@ Public Class [Export]
             LensCals("").Save(lcalsFile, False)
 
             'Package results in new zip file 
-            Dim zip As New ZipFile()
-            ' An empty directory path places each entry at the root of the zip.
-            zip.AddFile(lensFile, "")
-            zip.AddFile(calsFile, "")
-            zip.AddFile(lcalsFile, "")
-            zip.Save(FileName)
-            ' Remove temp files
-            File.Delete(lensFile)
-            File.Delete(calsFile)
-            File.Delete(lcalsFile)
+            Try
+                Using zip As New ZipFile()
+                    ' An empty directory path places each entry at the root of the zip.
+                    zip.AddFile(lensFile, "")
+                    zip.AddFile(calsFile, "")
+                    zip.AddFile(lcalsFile, "")
+                    zip.Save(FileName)
+                End Using
+            Finally
+                ' Remove temp files
+                File.Delete(lensFile)
+                File.Delete(calsFile)
+                File.Delete(lcalsFile)
+            End Try
             '  End of command execution code
         End If
     End Sub
