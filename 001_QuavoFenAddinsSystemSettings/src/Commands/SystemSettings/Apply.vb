@@ -57,9 +57,8 @@ Namespace Commands.SystemSettings
             End If
             'if no active calibration or active lens, set default calibration for this camera
             If Not IsCalibrated Then
-                ' This fallback always uses the system camera calibration, even when CameraName
-                ' names another camera.
-                SCalibration.SetSpatialCalibrationWithBinning(img, Globals.LensCals("").SystemCameraCalib)
+                ' This fallback uses the default calibration of the camera named by CameraName.
+                SCalibration.SetSpatialCalibrationWithBinning(img, Globals.LensCals(CameraName).SystemCameraCalib)
             End If
             ' Only single-channel images are tinted, and the dye is always taken from the system
             ' camera.
