@@ -168,7 +168,9 @@ Friend Module Globals
                 im = New Bitmap(32, 32)
                 Dim g As Graphics = Graphics.FromImage(im)
                 With g
-                    .FillRectangle(New SolidBrush(col), New Rectangle(4, 4, 24, 24))
+                    Using br As New SolidBrush(col)
+                        .FillRectangle(br, New Rectangle(4, 4, 24, 24))
+                    End Using
                 End With
                 g.Dispose()
             End If
@@ -191,7 +193,9 @@ Friend Module Globals
             Dim g As Graphics = Graphics.FromImage(m_img)
             With g
                 ' This is a 22x7 colour stripe across the 32x32 lens image, starting at (5, 8).
-                .FillRectangle(New SolidBrush(col), New Rectangle(5, 8, 22, 7))
+                Using br As New SolidBrush(col)
+                    .FillRectangle(br, New Rectangle(5, 8, 22, 7))
+                End Using
             End With
             g.Dispose()
         End If
