@@ -1011,7 +1011,7 @@ Public Class LensList
                 cmd.Name = ComboBoxExLenses.Text
 
                 ' Change name in list
-                If (m_LastSCalListIndex > 1 AndAlso m_LastSCalListIndex < ComboBoxExLenses.Items.Count) Then
+                If (m_LastSCalListIndex > 0 AndAlso m_LastSCalListIndex < ComboBoxExLenses.Items.Count) Then
                     ComboBoxExLenses.Items.Item(m_LastSCalListIndex).Text = m_tLens.Name
                 End If
                 bDirty = True
