@@ -64,6 +64,8 @@ Public Class McSystemSettings
         ' edits made during the session are kept.
         Globals.Lenses.Save(Globals.GetDefaultLensFileName(False))
         Globals.Dyes.Save(Globals.GetDefaultDyesFileName(False))
+        RemoveHandler McApplication.ThisApplication.BeforeImportSettings, AddressOf BeforeImportSettings
+        RemoveHandler McApplication.ThisApplication.ImportSettings, AddressOf ImportSettings
         _thisAddin = Nothing
         ' Setting the WithEvents field to Nothing detaches the Close handler.
         l_SpatialCalibs = Nothing
@@ -81,7 +83,7 @@ Public Class McSystemSettings
     End Function
 
     Public Function GetLensIcon(ByVal lens As McLens, Optional ByVal bSmall As Boolean = True) As Bitmap
-        Return Globals.GetLensIcon(lens, True)
+        Return Globals.GetLensIcon(lens, bSmall)
     End Function
 
     'Sent when Active Lens is activated
