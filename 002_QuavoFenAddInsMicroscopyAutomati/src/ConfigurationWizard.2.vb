@@ -245,7 +245,7 @@ Partial Public Class ConfigurationWizard
     ''' component does not change the controller's own check box.
     ''' </summary>
     Private Sub atControllers_AfterCheck(ByVal sender As Object, ByVal e As DevComponents.AdvTree.AdvTreeCellEventArgs) Handles atControllers.AfterCheck
-        Dim node As DevComponents.AdvTree.Node = atControllers.SelectedNode
+        Dim node As DevComponents.AdvTree.Node = e.Cell.Parent
         Dim bHasChildNodes As Boolean = node.HasChildNodes
         Dim bChecked As Boolean = node.Checked
         If bHasChildNodes Then
@@ -333,9 +333,10 @@ Partial Public Class ConfigurationWizard
         Dim theController As McAutoController = DirectCast(theSelNode.Tag, McAutoController)
         If theController Is Nothing Then Exit Sub
 
-        Dim oOptions As New frmSerialPortOptions
-        oOptions.AutoAttributes = theController.Attributes
-        oOptions.ShowDialog()
+        Using oOptions As New frmSerialPortOptions
+            oOptions.AutoAttributes = theController.Attributes
+            oOptions.ShowDialog()
+        End Using
     End Sub
 #End Region   'Hardware options
 
@@ -454,9 +455,10 @@ Partial Public Class ConfigurationWizard
                     Dim aFlags As mcAutoDevAttributeFlags = [option].Flags
                     Dim bAdvanced As Boolean = ((aFlags And mcAutoDevAttributeFlags.mcAutoDevAttributeAdvanced) = mcAutoDevAttributeFlags.mcAutoDevAttributeAdvanced)
                     Dim bIsCOMPort As Boolean = ((aFlags And mcAutoDevAttributeFlags.mcAutoDevAttributeCOMPort) = mcAutoDevAttributeFlags.mcAutoDevAttributeCOMPort)
+                    Dim bTimerProperty As Boolean = ((aFlags And mcAutoDevAttributeFlags.mcAutoDevAttributeTimer) = mcAutoDevAttributeFlags.mcAutoDevAttributeTimer)
                     ' Component port options are recognised by the COMPort flag, whereas
                     ' controller options use IsCOMPortAttribute.
-                    If Not bIsCOMPort And (m_bShowOptional Or Not bAdvanced) Then
+                    If Not bIsCOMPort And Not bTimerProperty And (m_bShowOptional Or Not bAdvanced) Then
 
                         Dim node As New DevComponents.AdvTree.Node
                         node.Tag = [option]
