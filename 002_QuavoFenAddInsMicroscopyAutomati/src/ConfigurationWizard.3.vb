@@ -279,17 +279,17 @@ Partial Public Class ConfigurationWizard
         End If
 
         '' Find the next enabled and available device
-        If Not (m_CaptDevList.GetDeviceInfo(m_CurCalibCamera).Enabled AndAlso m_CaptDevList.GetDeviceInfo(m_CurCalibCamera).Available) Then
-            While Not m_CaptDevList.GetDeviceInfo(m_CurCalibCamera).Enabled _
-                OrElse Not m_CaptDevList.GetDeviceInfo(m_CurCalibCamera).Available _
-                AndAlso m_CurCalibCamera < m_CaptDevList.GetCount
+        If m_CurCalibCamera >= 0 AndAlso Not (m_CaptDevList.GetDeviceInfo(m_CurCalibCamera).Enabled AndAlso m_CaptDevList.GetDeviceInfo(m_CurCalibCamera).Available) Then
+            While m_CurCalibCamera < m_CaptDevList.GetCount _
+                AndAlso (Not m_CaptDevList.GetDeviceInfo(m_CurCalibCamera).Enabled _
+                OrElse Not m_CaptDevList.GetDeviceInfo(m_CurCalibCamera).Available)
                 m_CurCalibCamera = m_CurCalibCamera + 1
             End While
         End If
 
         ' The active capture device is switched, and the camera view refreshed, only when the
         ' search ended inside the device list.
-        If m_CurCalibCamera < m_CaptDevList.GetCount Then
+        If m_CurCalibCamera >= 0 AndAlso m_CurCalibCamera < m_CaptDevList.GetCount Then
             Dim f As IMcCaptureManagerDevices = m_CaptureManager.CaptureDevices
             f.ActiveDevice = f.Item(m_CurCalibCamera)
             UpdateCamera()
@@ -378,6 +378,7 @@ Partial Public Class ConfigurationWizard
                         If CaptureStop() Then
                         Else
                             e.Cancel = True
+                            Exit Sub
                         End If
 
                         Dim doc = IQL.Application.McApplication.ThisApplication.ActiveDocument
@@ -571,6 +572,7 @@ Partial Public Class ConfigurationWizard
 
                 Me.tbReferenceObjectSize.Text = String.Format("{0}", m_ROPixelSize)
             Else
+                Me.Show()
                 Return False
             End If
         Catch ex As System.Exception
@@ -628,6 +630,7 @@ Partial Public Class ConfigurationWizard
                 m_ROPixelSize = m_RefObject.Value(GetMeasurementID())
                 Me.tbReferenceObjectSize.Text = String.Format("{0}", m_ROPixelSize)
             Else
+                Me.Show()
                 Return False
             End If
         Catch ex As System.Exception
@@ -699,6 +702,7 @@ Partial Public Class ConfigurationWizard
                 m_ROPixelSize = m_RefObject.Value(GetMeasurementID())
                 Me.tbReferenceObjectSize.Text = String.Format("{0}", m_ROPixelSize)
             Else
+                Me.Show()
                 Return False
             End If
         Catch ex As System.Exception
