@@ -312,6 +312,7 @@ Partial Public Class ConfigurationWizard
         Dim controllers As McAutoControllers = m_AutoConfiguration.AvailableControllers
         Dim nControllerCount As Integer = controllers.Count
         atControllers.BeginUpdate()
+        ClearTree(atControllers)
         For i As Integer = 0 To nControllerCount - 1
             Dim Cont As McAutoController = controllers(i)
             Dim nodeC As Node = New Node
