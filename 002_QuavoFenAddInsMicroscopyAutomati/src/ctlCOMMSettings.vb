@@ -115,6 +115,11 @@ Public Class ctlCOMMSettings
 
     Private Sub btnApply_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnApply.Click
 
+        If m_Attributes Is Nothing Then
+            RaiseEvent COMMSettingsApplied()
+            Exit Sub
+        End If
+
         Dim attr As IMcAutoDevAttribute
         attr = m_Attributes.Item(mcAutoDevAttributeIDs.mcAutoDevAttributeIDsSerialPortBaudRate)
         Dim item As ComboItem
