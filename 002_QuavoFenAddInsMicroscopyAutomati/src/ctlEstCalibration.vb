@@ -222,6 +222,13 @@ Public Class ctlEstCalibration
         ' culture used to format it.
         m_CouplerMagnification = CDbl(cbCouplers.Text)
     End Sub
+
+    Private Sub cbUnits_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cbUnits.SelectedIndexChanged
+        ' The selected item's Tag holds the enum value of the unit.
+        Dim itmUnit As ComboItem = TryCast(cbUnits.SelectedItem, ComboItem)
+        If itmUnit Is Nothing Then Return
+        m_Units = CType(itmUnit.Tag, mcSpatialUnit)
+    End Sub
 #End Region
 
 End Class
