@@ -60,6 +60,7 @@ Public Class AdvancedOptions
                 m_bIgnoreUpdates = False
             End If
         Catch ex As Exception
+            m_bIgnoreUpdates = False
             MsgBox(Err.Description)
         End Try
     End Sub
@@ -188,6 +189,7 @@ Public Class AdvancedOptions
         Else
             m_MeasurementsAddin = Nothing
             mLocalEvents = Nothing
+            _mcApplication = Nothing
         End If
     End Sub
 
