@@ -19,8 +19,8 @@ Public Class PreDefinedString
     Private Sub New()
 
         ' Default String definitions
-        LT_GREATER_THAN_STRING = "<"     '&amp;lt;"
-        LT_LESS_THAN_STRING = ">"     '&amp;gt;"
+        LT_GREATER_THAN_STRING = ">"     '&amp;gt;"
+        LT_LESS_THAN_STRING = "<"     '&amp;lt;"
         LT_EQUAL_STRING = "="     '&amp;eq;"
         LT_LT_PERCENTAGE_STRING = "%"     '&amp;percent;"
 
@@ -38,8 +38,8 @@ Public Class PreDefinedString
 
 #End Region
 
-    Public LT_GREATER_THAN_STRING As String     '&amp;lt;"
-    Public LT_LESS_THAN_STRING As String     '&amp;gt;"
+    Public LT_GREATER_THAN_STRING As String     '&amp;gt;"
+    Public LT_LESS_THAN_STRING As String     '&amp;lt;"
     Public LT_EQUAL_STRING As String     '&amp;eq;"
 
     Public LT_LT_PERCENTAGE_STRING As String     '&amp;percent;"
