@@ -216,6 +216,7 @@ Partial Public Class AppearanceOptions
             End If
         Catch ex As Exception
             MsgBox(Err.Description)
+            m_bIgnoreUpdates = False
         End Try
 
     End Sub
