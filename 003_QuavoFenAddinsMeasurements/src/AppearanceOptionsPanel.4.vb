@@ -280,6 +280,7 @@ Partial Public Class AppearanceOptionsPanel
                 m_OptionsLoc.Segmentation.UseObjectsAsOutlines = Me.ButtonItemUseAsOutlines.Checked
             End If
         Catch ex As Exception
+            If bSetToDialogElseRead Then m_bIgnoreUpdates = False
         End Try
     End Sub
     Private Sub EnableControls()
@@ -352,6 +353,7 @@ Partial Public Class AppearanceOptionsPanel
         If m_bIgnoreUpdates Then Return
         ' The selected item must be whole-number text, because Integer.Parse throws on anything
         ' else.
+        If comboFontSize.SelectedItem Is Nothing Then Return
         m_OptionsLoc.TextSize = Integer.Parse(comboFontSize.SelectedItem.ToString)
         OptionsCommandFromObject(m_OptionsLoc).RecordProperty(OptionsCommand.Properties.Font)
         ApplyFontChanges()
