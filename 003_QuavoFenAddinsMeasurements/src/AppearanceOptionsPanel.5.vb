@@ -98,6 +98,7 @@ Partial Public Class AppearanceOptionsPanel
             If mcmmD Is Nothing Then Exit Sub
             mcmmD.SetClassToSelectedObjects(m_OptionsLoc.ActiveClass)
         Catch ex As Exception
+            MessageBoxEx.Show(ex.Message)
         End Try
     End Sub
 
@@ -158,6 +159,7 @@ Partial Public Class AppearanceOptionsPanel
             If mcmmD Is Nothing Then Exit Sub
             mcmmD.SetClassToSelectedObjects(m_OptionsLoc.ActiveClass)
         Catch ex As Exception
+            MessageBoxEx.Show(ex.Message)
         End Try
     End Sub
 
