@@ -86,7 +86,7 @@ Public Class AutoClassifyForm
             .RootTable.Columns(1).HeaderImage = QuavoFen.Controls.Common.Vb.Common.ResizeBitmap(My.Resources.ok_32, 16, 16)
             .RootTable.Columns(1).HeaderToolTip = My.Resources.ToggleSelectionOfAllMeasurements
 
-            .AllowEdit = Janus.Windows.GridEX.InheritableBoolean.False
+            .AllowEdit = Janus.Windows.GridEX.InheritableBoolean.True
 
             .RootTable.Columns(2).EditType = Janus.Windows.GridEX.EditType.NoEdit
 
@@ -284,11 +284,10 @@ Public Class AutoClassifyForm
             Dim measdesc As MeasDescriptor = m_OptionsLoc.AllMeasurements(Measureobj.MeasDBName)
 
             m_DataTable = GridEXFilters.DataSource
-            ' The grid row index is used as table row index, which holds only while the grid
-            ' shows rows in table order.
-            bNewValue = m_DataTable.Rows(sender.GetRow().RowIndex()).Item(1)
+            ' The value is read from the grid row itself, so it holds in any sort order.
+            bNewValue = CBool(dRow.Cells(1).Value)
             m_DataTable.AcceptChanges()
-            bNewValue = m_DataTable.Rows(sender.GetRow().RowIndex()).Item(1)
+            bNewValue = CBool(dRow.Cells(1).Value)
             ModifyList(bNewValue, Measureobj)
         End If
     End Sub
