@@ -42,9 +42,9 @@ Public Class CollapseExpandCommand
                 e.Cancel = True
             End If
         End If
-        ' UseStatistics is recomputed from the grid actually present, so OnExecuted targets
-        ' the statistics grid exactly when one exists.
-        Me.UseStatistics = (Not StatsGrid Is Nothing)
+        ' UseStatistics is kept only when a statistics grid is actually present, so OnExecuted
+        ' targets the statistics grid only when one was requested and exists.
+        Me.UseStatistics = Me.UseStatistics AndAlso (Not StatsGrid Is Nothing)
     End Sub
 
     Protected Overrides Sub OnExecuted(ByVal commandSource As ICommandSource, ByVal e As System.EventArgs)
