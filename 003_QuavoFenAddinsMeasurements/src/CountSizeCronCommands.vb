@@ -88,13 +88,24 @@ Public Class CountAllFramesCommand
 
 
     Friend Sub CountSizeCollectDataFromAllFrames()
+        Dim bResumeAutoCollect = Application.Commands("Measure.Data.Collector.AutoCollect").Checked
         PrepareDataCollector()
-        Dim window = CType(Application.Windows(m_md.Image, -1), McWindow)
-        ' Without a window nothing is counted, but the collector has already been cleared and
-        ' synced.
-        If window IsNot Nothing Then
-            MultiFrameProcessing.CollectDataFromAllFrames(AddressOf CountOnActiveFrame, window, False)
-        End If
+        Try
+            Dim window = CType(Application.Windows(m_md.Image, -1), McWindow)
+            ' Without a window nothing is counted, but the collector has already been cleared and
+            ' synced.
+            If window IsNot Nothing Then
+                MultiFrameProcessing.CollectDataFromAllFrames(AddressOf CountOnActiveFrame, window, False)
+            End If
+        Finally
+            ' Automatic collection is switched back on once the frames are counted.
+            If bResumeAutoCollect Then
+                Dim autoCollect As McCommand = Application.Commands("Measure.Data.Collector.AutoCollect").Clone
+                autoCollect.IsRecordable = False
+                autoCollect.Execute("CheckState='1'")
+                autoCollect = Nothing
+            End If
+        End Try
     End Sub
 
 
