@@ -170,7 +170,7 @@ Partial Public Class CountSizeDlg
     Private Sub SetCountButtons()
         If m_actButtonItem Is Nothing Then Exit Sub
 
-        If m_actButtonItem IsNot Nothing Then m_actButtonItem.Checked = False
+        If m_actButtonItem IsNot Nothing Then m_actButtonItem.Checked = True
 
         MySuperTooltip.Title(ButtonItemCount2) = m_actButtonItem.Text
         MySuperTooltip.Body(ButtonItemCount2) = m_actButtonTooltip
