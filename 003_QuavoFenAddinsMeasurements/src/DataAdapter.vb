@@ -347,6 +347,7 @@ Public Class DataAdapter
 
 
         End With
+        g.Dispose()
         g = Nothing
         Return CType(dest, Image)
 
@@ -363,8 +364,9 @@ Public Class DataAdapter
         Dim format As ImageFormat = ImageFormat.Png
         Dim ms As New MemoryStream
         tmp.Save(ms, format)
+        tmp.Dispose()
 
-        Return ms.GetBuffer
+        Return ms.ToArray()
 
     End Function
 
@@ -462,7 +464,7 @@ Public Class DataAdapter
                     measTypeIndex += 1
                     Dim type As TypeCode = preColumnObjectType(measTypeIndex)
                     Dim isValid As Boolean = False
-                    Dim isNumeric As Boolean
+                    Dim isNumeric As Boolean = False
                     If (o IsNot Nothing) Then
                         ' Once a column is known to be Double, later values count as numeric
                         ' without asking the options again.
@@ -531,6 +533,7 @@ Public Class DataAdapter
                 Next [me]
                 rowsOut.Add(r)
             Next
+            If objectImageView IsNot Nothing Then objectImageView.Dispose()
 
         ElseIf TableType = eTableType.Stats Then
 
