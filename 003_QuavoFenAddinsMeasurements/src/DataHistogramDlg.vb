@@ -63,10 +63,11 @@ Partial Public Class DataHistogramDlg
             Next
             value = values
         Catch e As Exception
+            PreviewFilterObject.Values = Nothing
         End Try
 
 
-        ' Any exception above leaves value Nothing, so the preview object keeps its previous data.
+        ' Any exception above leaves value Nothing and clears the preview values, so no data of another measurement is drawn.
         If Not value Is Nothing Then
             basicStat = OMGlobal.McBasicStatistics(value)
             With PreviewFilterObject
@@ -571,6 +572,7 @@ Partial Public Class DataHistogramDlg
                 ' In this path the value array is indexed by each sub-feature's FeatureIndex.
                 For Each SubFt In pp
                     meas = value(SubFt.FeatureIndex)
+                    If OMGlobal.McIsMissingValue(meas) Then Continue For
                     i2 = GetBin(CDbl(meas))
                     If i2 >= 0 AndAlso i2 < nBins Then
 
@@ -727,8 +729,10 @@ Partial Public Class DataHistogramDlg
                 cmd.HistogramColoring = histOpt.HistogramColoring
             End If
 
-            ' CInt(True) is -1 in VB, so a checked box stores -1 and an unchecked box stores 0.
-            histOpt.FilterRangePercent = CInt(FilterRangePercent)
+            ' A checked box keeps the stored percent, or takes the range input when none is stored; an unchecked box stores 0.
+            If FilterRangePercent <> (histOpt.FilterRangePercent <> 0) Then
+                histOpt.FilterRangePercent = CInt(IIf(FilterRangePercent, IntegerInputRange.Value, 0))
+            End If
             If cmd.FilterRangePercent <> histOpt.FilterRangePercent Then
                 cmd.FilterRangePercent = histOpt.FilterRangePercent
             End If
