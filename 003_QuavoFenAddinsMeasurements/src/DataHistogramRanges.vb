@@ -78,6 +78,7 @@ Public Class DataHistogramRanges
             clr = System.Drawing.Color.FromArgb(Palette(clrIndex * 4 + 0), Palette(clrIndex * 4 + 1), Palette(clrIndex * 4 + 2))
             br1 = New System.Drawing.SolidBrush(clr)
             g.FillRectangle(br1, New Rectangle(i, 0, 1, thumbImage.Height))
+            br1.Dispose()
         Next
         g.Dispose()
 
