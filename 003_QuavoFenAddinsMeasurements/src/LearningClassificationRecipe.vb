@@ -90,6 +90,10 @@ Public Class LearningClassificationRecipe
         Dim prevLoadedObjectCount = LoadedObjectCount()
 
         If objectsLoaded > 0 Then
+            Dim measWithData As New List(Of ClassificationMeasure)
+            For Each m In Measures
+                If _parentMD.Statistics(m.Measurement).Count > 0 Then measWithData.Add(m)
+            Next
             For Each m In Measures
                 Dim stats = _parentMD.Statistics(m.Measurement)
                 ' With no statistics the range is forced to 0, which adds no reference objects and
@@ -138,7 +142,13 @@ Public Class LearningClassificationRecipe
                         Dim cl = Classes(i)
                         For Each subFeature In cl.SubFeatures
                             Dim propVal = CDbl(subFeature(m.Measurement))
-                            If Not OMGlobal.McIsMissingValue(propVal) Then
+                            ' An object missing any measure with data is skipped for every measure,
+                            ' so all reference lists hold the same objects in the same order.
+                            Dim anyMissing = False
+                            For Each m2 In measWithData
+                                If OMGlobal.McIsMissingValue(CDbl(subFeature(m2.Measurement))) Then anyMissing = True
+                            Next
+                            If Not anyMissing Then
                                 Dim refObj = New RefClObjStats(i, propVal)
                                 m.ReferenceObjects.Add(refObj)
                             End If
