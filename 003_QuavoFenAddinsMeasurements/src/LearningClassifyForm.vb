@@ -333,12 +333,19 @@ Public Class LearningClassifyForm
             Dim md As MeasDescriptor = Me.m_OptionsLoc.AllMeasurements(entry.MeasDBName)
 
             With DirectCast(GridEXFilters.DataSource, DataTable)
-                sel = CBool(.Rows(sender.GetRow.RowIndex)(1))
+                Dim rowIdx As Integer = 0
+                For k As Integer = 0 To .Rows.Count - 1
+                    If CStr(.Rows(k)(colNameForDB)) = meas Then
+                        rowIdx = k
+                        Exit For
+                    End If
+                Next
+                sel = CBool(.Rows(rowIdx)(1))
 
                 ' AcceptChanges commits the pending checkbox edit, so the value read after it
                 ' decides whether the measure is added or removed.
                 .AcceptChanges()
-                sel = CBool(.Rows(sender.GetRow.RowIndex)(1))
+                sel = CBool(.Rows(rowIdx)(1))
             End With
 
             ModifyList(sel, entry)
