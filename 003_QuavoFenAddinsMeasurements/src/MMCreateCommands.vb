@@ -112,6 +112,7 @@ Public Class MeasDescriptor
             DefaultRange.end = m.Attributes(mcMeasurementAttributeID.mcMeasurementDefaultRangeMax)
             CanFilter = True
         End If
+        If m Is Nothing Then Return
         Me.Categories = m.Attributes(mcMeasurementAttributeID.mcMeasurementCategories)
         Me.NumberOfDimensions = m.Attributes(mcMeasurementAttributeID.mcMeasurementNumberOfDimensions)
     End Sub
@@ -361,9 +362,9 @@ Public Class AddCommand
         Dim bSnapSubFeature As Boolean = False
         Dim bIsFirstMeasure As Boolean = (md.Features.Count = 0)
 
-        md.PushBackupMeasurements(LocalString("Measurement created"), False)
         Dim MMeas As McMMFeature = CreateFromGrObjFeature(md, CType(measType, McMeasurements.enumMMTypes), grobj, bSnapSubFeature)
         If MMeas Is Nothing Then Return Nothing
+        md.PushBackupMeasurements(LocalString("Measurement created"), False)
         md.Add(MMeas)
         ' When bRecord is False, notification, OnAfterCreate and SaveLastValidXML are all
         ' skipped; CreationComplete performs them later.
@@ -667,8 +668,11 @@ Public Class ModifyFeatureCommand
     End Sub
 
     Protected Overrides Sub OnSaveUndoState(ByVal commandSource As DevComponents.DotNetBar.ICommandSource, ByVal e As System.EventArgs)
-
-        m_md.PushBackupMeasurements(LocalString("Measurement moved"), False)
+        If m_md IsNot Nothing Then
+            m_md.PushBackupMeasurements(LocalString("Measurement moved"), False)
+        Else
+            Me.Status = CType(4, McCommand.TaskStatus)
+        End If
     End Sub
 
 End Class
