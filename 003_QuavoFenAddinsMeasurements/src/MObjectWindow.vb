@@ -241,6 +241,12 @@ L0:
                 NumericUpDownObjectN.Value = SelectedSF.GlobalIndex + 1
             Else
                 NumericUpDownObjectN.Value = 1
+                IgnoreObjectNumberChange = False
+                ' Clear grid content
+                GridEXObjectData.DataSource = Nothing
+                GridEXObjectData.RootTable.Columns.Clear()
+                LabelItemObjName.Text = ""
+                AxMcView1.SetImageToDisplay(Nothing)
                 Exit Sub
             End If
         End If
