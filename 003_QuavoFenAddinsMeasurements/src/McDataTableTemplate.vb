@@ -94,6 +94,7 @@ Partial Public Class McDataTableTemplate
         On Error GoTo 0
         Exit Sub
 L0:
+        m_IgnoreButtonChange = False
     End Sub
 #End Region
 
@@ -129,7 +130,7 @@ L0:
             ' on.
             If GridEXStats.DataSource IsNot Nothing Then
                 GridEXStats.Visible = True
-                If bShowStats Then
+                If bShowBoth Then
                     ExpandableSplitterStats.Visible = False
                 Else
                     ExpandableSplitterStats.Expanded = True
@@ -452,7 +453,7 @@ L0:
         If TableOptions.ShowStatistics AndAlso TableOptions.ShowStatisticsOnly Then bData = False
         Select Case TableFormat
             Case modGlobals.enumTableFormat.tfTabDelimited, modGlobals.enumTableFormat.tfCommaDelimited
-                Globals.GridEXTablesToString(IIf(bData, GridEXData, Nothing), IIf(bStats, GridEXStats, Nothing), CChar(IIf(TableFormat = modGlobals.enumTableFormat.tfTabDelimited, vbTab, ","c)))
+                TablesToStr = Globals.GridEXTablesToString(IIf(bData, GridEXData, Nothing), IIf(bStats, GridEXStats, Nothing), CChar(IIf(TableFormat = modGlobals.enumTableFormat.tfTabDelimited, vbTab, ","c)))
             Case Else
                 TablesToStr = GetData(McMeasurements.enumDVTypes.mcmmDataTableActive)
         End Select
