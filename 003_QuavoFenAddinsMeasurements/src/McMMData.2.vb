@@ -425,6 +425,7 @@ CatchAll:
 
     Private Sub oMeasOverlay_ObjectAboutToBeDeleted(ByVal Overlay As QuavoFen.IQL.Display.Overlays.McGraphOverlay, ByVal Object_Renamed As QuavoFen.IQL.Display.Overlays.McGraphObj) Handles oMeasOverlay.ObjectAboutToBeDeleted
         Dim oSubFeat As McMMSubFeature = modGlobals.SubFeatureFromDisplObj(Object_Renamed, -1, -1)
+        Dim bIgnoreSelChange As Boolean = m_IgnoreSelectionChange
 
         On Error GoTo CatchAll
         ' During conversion to a polygon, the overlay selection is cleared before deletion.
@@ -433,7 +434,6 @@ CatchAll:
             ' The selection flag is saved and set so that selecting the sub-feature below does
             ' not trigger the selection handlers. It is restored once the delete command has
             ' run.
-            Dim bIgnoreSelChange As Boolean = m_IgnoreSelectionChange
             m_IgnoreSelectionChange = True
             oSubFeat.SetSelected(True)
             ' Deleting the graphic goes through the delete-selected command, so the
@@ -446,6 +446,7 @@ CatchAll:
         End If
         Exit Sub
 CatchAll:
+        m_IgnoreSelectionChange = bIgnoreSelChange
         g_pApp.ShowError("Error in procedure oMeasOverlay_ObjectAboutToBeDeleted of Class Module McMeasurements", Err(), "", 0, 0)
     End Sub
 
@@ -658,6 +659,7 @@ CatchAll:
 
         Exit Sub
 CatchAll:
+        m_IgnoreSelectionChange = False
         g_pApp.ShowError("Error in procedure oMeasOverlay_ObjectDeselected of Class Module McMeasurements", Err(), "", 0, 0)
     End Sub
 
