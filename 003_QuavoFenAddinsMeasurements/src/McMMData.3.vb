@@ -463,6 +463,7 @@ Handler:
 		Exit Sub
 		
 Handler: 
+		m_IgnoreSelectionChange = False
 		g_pApp.ShowError("Error in procedure oMeasOverlay_ObjectSelected of Class Module McMeasurements", Err)
 	End Sub
 	
@@ -531,6 +532,7 @@ Handler:
 			End If
 Hndl: 
 			' Errors are cleared per item, so one failing sub-feature does not stop the rest.
+			On Error GoTo -1
 			Err.Clear()
 			On Error GoTo 0
 		Next sf
