@@ -344,7 +344,7 @@ Partial Public Class McMMData
                 savActiveClass = -1
                 ' Only done when the classes are not mixed. The saved class is put back after the
                 ' split.
-                If Not bIsFixedClass AndAlso Options.ActiveClass <> fixedClass Then
+                If Not bIsFixedClass AndAlso fixedClass >= 0 AndAlso Options.ActiveClass <> fixedClass Then
                     savActiveClass = Options.ActiveClass
                     Options.ActiveClass = fixedClass
                 End If
