@@ -188,7 +188,7 @@ Partial Public Class McMMData
         ' clearing the flag.
         If Not m_Busy Then
             gManualMeasurements.UpdateDataTable(DirtyFlags)
-            If DirtyFlags Or enumSFDirtyFlags.sfdfAll Then
+            If DirtyFlags And enumSFDirtyFlags.sfdfAll Then
                 RaiseEvent FeatureCountChanged()
             End If
         End If
@@ -442,6 +442,7 @@ Partial Public Class McMMData
             ' so a malformed Feature node yields partial data instead of stopping the import.
             ' ErrHandler only catches errors raised before the loop.
             On Error Resume Next
+            oMFeat = Nothing
             ' Node layout: child 0 is the type id, child 1 the geometry or parent list, child 2
             ' the sub-feature list, and an optional child 3 the feature name.
             xSf = xNode.ChildNodes(CInt(1))
@@ -480,6 +481,8 @@ Partial Public Class McMMData
                 End Select
                 If oFeatures Is Nothing Then
                     QuavoFen.IQL.Application.Globals.MsgBox("Error reading BlobPoints node")
+                    If MyRecorder.Paused Then MyRecorder.Resume()
+                    m_Busy = False
                     m_IgnoreDataTableUpdate = False
                     Exit Sub
                 End If
