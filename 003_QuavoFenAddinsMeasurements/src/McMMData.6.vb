@@ -194,7 +194,7 @@ Partial Public Class McMMData
                 ParentSf = Me.SubFeature(parentCollection(idx))
                 If ParentSf IsNot Nothing Then col.Add(ParentSf)
             Next
-            If col.Count = 0 Then
+            If col.Count < 2 Then
                 Return Nothing
             End If
         Else
@@ -299,12 +299,18 @@ Partial Public Class McMMData
 
         Dim points2
         newSf = Nothing
-        ' Only region 0 becomes the merged subfeature. Any other separate region in the combined
-        ' image is not added.
+        ' Region 0 becomes the merged subfeature. Any other separate region in the combined
+        ' image is added as its own subfeature.
         If regsFinal.Count > 0 Then
             points2 = Nothing
             regsFinal.GetFeaturePoints(0, points2)
             newSf = AddFeatureFromPoints(McMeasurements.enumMMSTypes.mmtsPolygon, points2, sfIndex)
+            For iCount = 1 To regsFinal.Count - 1
+                points2 = Nothing
+                regsFinal.GetFeaturePoints(iCount, points2)
+                idx = -1
+                AddFeatureFromPoints(McMeasurements.enumMMSTypes.mmtsPolygon, points2, idx)
+            Next
         End If
         UpdateDataTable(enumSFDirtyFlags.sfdfAll)
         Return newSf
