@@ -176,6 +176,7 @@ Partial Public Class McMMData
       Exit Sub
 PROC_ERR:
       g_pApp.ShowError("Error in procedure IMcUndoable_Restore of Class Module McMeasurements", Err, "", 0, 0)
+      MyRecorder.Resume()
    End Sub
 
 #End Region
