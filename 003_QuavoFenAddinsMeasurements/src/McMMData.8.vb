@@ -171,12 +171,13 @@ Partial Public Class McMMData
                     For Each obj In disp
                         ' Bitmap overlay objects are always locked.
                         bBitmap = obj.ClassName = "McGraphObjBitmap"
+                        Dim bObjUnlock As Boolean = bUnlock
 
                         If bBitmap Then
-                            bUnlock = False
+                            bObjUnlock = False
                         End If
 
-                        If Not bUnlock Then
+                        If Not bObjUnlock Then
                             ' The mask limits the change to the Sizeable and Unlocked bits.
                             ' Setting them to Null locks the object, and setting both unlocks it.
                             obj.Style(mcGraphObjStyle.mcGraphObjStyleSizeable Or mcGraphObjStyle.mcGraphObjStyleUnlocked) = mcGraphObjStyle.mcGraphObjStyleNull
