@@ -226,7 +226,7 @@ Partial Public Class McMMData
                 valuesCols.Add(nameCol)
             End If
             nameCol = Nothing
-            If Not statsCols Is Nothing Then
+            If Not statsCols Is Nothing AndAlso Not statsCols.Contains(m_FeatureName) Then
                 statsCols.Add(m_FeatureName, GetType(String)).Caption = My.Resources.FeatureName
                 statsCols(statsCols.Count - 1).ReadOnly = True
             End If
@@ -305,6 +305,7 @@ Partial Public Class McMMData
                     End If
                 End If
                 rowColl.Add(row)
+                result += 1
             Next
         Finally
             valuesTable.EndLoadData()
@@ -321,6 +322,7 @@ Partial Public Class McMMData
                     statsRow(l) = colStats(l)(k)
                 Next
                 statsTable.Rows.Add(statsRow)
+                result += 1
             Next
         Finally
             statsTable.EndLoadData()
