@@ -286,6 +286,7 @@ Partial Public Class McMMData
     End Function
 
     Private Sub SetTrackDragging(ByVal feat As McFeatures)
+        If feat Is Nothing Then Return
         ' Only the &H100000 bit is set; the value passed as the index selects which bits change.
         feat.OptionFlags(CType(&H100000, mcOptionFlags)) = CType(&H100000, mcOptionFlags)
     End Sub
@@ -294,7 +295,7 @@ Partial Public Class McMMData
         m_mcPoints = CreateMMFeatures("McPoints")
         m_mcLines = CreateMMFeatures("McLines")
         m_mcRegions = CreateMMFeatures("McRegions")
-        ' SetTrackDragging needs a container that is not Nothing.
+        ' SetTrackDragging skips a container that is Nothing.
         SetTrackDragging(m_mcPoints)
         SetTrackDragging(m_mcLines)
         SetTrackDragging(m_mcRegions)
