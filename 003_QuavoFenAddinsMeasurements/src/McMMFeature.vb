@@ -589,7 +589,7 @@ Imports QuavoFen.Commands.Overlays
                 progress = progress + progressStep
                 If progress > lastProgress + 1 Then
                     lastProgress = CInt(progress)
-                    If busyState.SetProgress(lastProgress) Then Return
+                    If busyState.SetProgress(lastProgress) Then modGlobals.m_IgnoreDataTableUpdate = ignoreUpdate : Return
                 End If
                 AddSubFeature(sfType, pFeatures, i, Flags, pMeasures)
             Next
@@ -1474,7 +1474,7 @@ ShowNegative:
                                 dobs.SetLineEnding(mcGraphObjWhichEnd.mcgoweStartEnd, mcGraphObjLineEnding.mcgolNoLineEnding)
                                 dobs.SetLineEnding(mcGraphObjWhichEnd.mcgoweEndEnd, mcGraphObjLineEnding.mcgolSmallArrow)
                             Case McMMOptions.mcmmlesTypes.mcmmlesLargeArrow
-                                dobs.SetLineEnding(mcGraphObjWhichEnd.mcgoweStartEnd, mcGraphObjLineEnding.mcgolLargeDualArrows)
+                                dobs.SetLineEnding(mcGraphObjWhichEnd.mcgoweStartEnd, mcGraphObjLineEnding.mcgolNoLineEnding)
                                 dobs.SetLineEnding(mcGraphObjWhichEnd.mcgoweEndEnd, mcGraphObjLineEnding.mcgolLargeArrow)
                             Case McMMOptions.mcmmlesTypes.mcmmlesSmallArrows
                                 dobs.SetLineEnding(mcGraphObjWhichEnd.mcgoweStartEnd, mcGraphObjLineEnding.mcgolSmallArrow)
@@ -1592,6 +1592,7 @@ ShowNegative:
 
         Catch ex As Exception
             g_pApp.ShowError("Error in procedure RefreshFeaturesDisplay of Class Module McMMFeature", ex)
+            modGlobals.m_IgnoreOverlayChange = False
         End Try
 
     End Sub
@@ -1815,7 +1816,7 @@ ShowNegative:
                 'relates to the case of when including either the starting first point or an
                 'extra last point - angle takes its 3 points from the line before its subfeature
                 If m_FeatureType = McMeasurements.enumMMTypes.mmttAngle Then
-                    mcL.GetFeaturePoints(SubFeature(0).FeatureIndex - 1, FeaturePositions1)
+                    m_mcLines.GetFeaturePoints(SubFeature(0).FeatureIndex - 1, FeaturePositions1)
                     mcP.SetFeaturePoints(0, FeaturePositions1(0))
                     mcP.SetFeaturePoints(1, FeaturePositions1(1))
                     mcP.SetFeaturePoints(2, FeaturePositions1(2))
@@ -2315,7 +2316,7 @@ Err_:
                     IndexRange = GetRangeForTheFeature(m_mcPoints, nPoints)
                     If IndexRange >= 0 Then
                         mcP.SetFeaturePoints(-1, fPoints)
-                        AppendFeatures(m_mcPoints, mcP, IndexRange, -1, nPoints, False)
+                        AppendFeatures(mcP, m_mcPoints, 0, IndexRange, nPoints, False)
                     End If
                 End If
         End Select
