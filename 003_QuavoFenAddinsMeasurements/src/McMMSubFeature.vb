@@ -910,10 +910,9 @@ ErrHnd:
     End Sub
 
     ''' <summary>
-    ''' Finalize runs Reset on the .NET finalizer thread.
+    ''' Finalize does not run Reset; Reset must be called explicitly on the UI thread.
     ''' </summary>
     Protected Overrides Sub Finalize()
-        Class_Terminate_Renamed()
         MyBase.Finalize()
     End Sub
     Public Function GetFeatures() As McFeatures
@@ -1191,6 +1190,7 @@ ErrHnd:
                     m_Index = m_Features.SelectorFromID(m_Identifier)
                     If m_Index < 0 Then
                         DevComponents.DotNetBar.MessageBoxEx.Show("Sub-feature " & Name & "is already deleted!")
+                        m_IgnoreOverlayChange = False
                         Exit Sub
                     End If
                 End If
@@ -1238,6 +1238,7 @@ ErrHnd:
         Exit Sub
 ErrHnd:
         g_pApp.ShowError("Error in procedure Refresh of Class Module McMMSubFeature", Err)
+        m_IgnoreOverlayChange = False
     End Sub
     ' for private use only - to select the objects of the same 
     Friend Sub SetSelected(ByVal NewVal As Boolean)
