@@ -163,6 +163,7 @@ Partial Public Class McMMData
 NotHere:
             ' The error state is reset for every sub-feature, so one failure does not carry
             ' over to the next.
+            On Error GoTo -1
             Err.Clear()
             On Error GoTo 0
         Next sf
@@ -195,6 +196,7 @@ NotHere:
         Exit Sub
 
 errHand:
+        m_IgnoreSelectionChange = oldIgnoreFlag
         g_pApp.ShowError("Error in procedure DeleteSelected of Class Module McMeasurements", Err, "", 0, 0)
     End Sub
 
@@ -417,7 +419,7 @@ errHand:
         If (CType(m_Options, McMMOptions)).AllowMousewheelScaling Then
             dotNetOvr.OptionFlags(CType(786432, mcGraphOverlayOptionFlags)) = CType(786432, mcGraphOverlayOptionFlags)
         Else
-            dotNetOvr.OptionFlags(CType(262144, mcGraphOverlayOptionFlags)) = CType(0, mcGraphOverlayOptionFlags)
+            dotNetOvr.OptionFlags(CType(786432, mcGraphOverlayOptionFlags)) = CType(0, mcGraphOverlayOptionFlags)
         End If
 
         If (CType(m_Options, McMMOptions)).ShowOnlySelectedLabels Then
