@@ -441,7 +441,8 @@ Public Class MeasurementsCountTests
         _app.Commands("Measure.Measurements.Count").Execute()
         _app.Commands("Measure.Measurements.CountSize").Execute()
         Dim panel As CountSizeDlg = CType(_app.MainForm, QuavoFen.Start.MainWindow).SideDock.Controls.OfType(Of CountSizeDlg)().Single()
-        Dim grid As Janus.Windows.GridEX.GridEX = Nothing
+        Dim rows As Integer = -1
+        Dim hasColumns As Boolean = False
         Dim captions As String() = Nothing
         Dim timer As New Timer With {.Interval = 200}
         AddHandler timer.Tick, Sub()
@@ -450,15 +451,17 @@ Public Class MeasurementsCountTests
                                    timer.Stop()
                                    captions = ShownTexts(f).ToArray()
                                    ItemOf(f, "ButtonItemAddClass").PerformClick()
-                                   grid = CType(f.Controls.Find("GridEXClasses", True)(0), Janus.Windows.GridEX.GridEX)
+                                   Dim grid = CType(f.Controls.Find("GridEXClasses", True)(0), Janus.Windows.GridEX.GridEX)
+                                   rows = grid.RowCount
+                                   hasColumns = {"cClassName", "cClassColor", "cPickSelected", "cDelete", "cReset"}.All(Function(k) grid.RootTable.Columns.Contains(k))
                                    f.DialogResult = DialogResult.Cancel
                                End Sub
         timer.Start()
         ItemOf(panel, "ButtonItemLearningClassification").PerformClick()
         timer.Dispose()
         Assert.True(_app.Errors.Count = 0, String.Join(";", _app.Errors))
-        Assert.Equal(1, grid.RowCount)
-        Assert.True({"cClassName", "cClassColor", "cPickSelected", "cDelete", "cReset"}.All(Function(k) grid.RootTable.Columns.Contains(k)))
+        Assert.Equal(1, rows)
+        Assert.True(hasColumns)
         Assert.DoesNotContain(captions, AddressOf IsAName)
         Using dlg As New OpenFileDialog()
             dlg.Filter = New LoadClassificationCommand().Filter

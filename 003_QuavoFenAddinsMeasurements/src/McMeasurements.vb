@@ -1633,6 +1633,7 @@ err:
          UpdateDataTable()
 
       Catch e As Exception
+         m_IgnoreModifiedNotification = False
          g_pApp.ShowError(
             "Error in procedure m_pImages_Activate of " &
             "Class Module McMeasurements", e
@@ -1696,6 +1697,8 @@ err:
       Exit Sub
 
 err:
+      m_IgnoreDataTableUpdate = False
+      m_IgnoreModifiedNotification = False
       g_pApp.ShowError(
          "Error in procedure m_pImages_Open" &
          " of Class Module McMeasurements", Err)
@@ -1958,7 +1961,7 @@ err:
       End Using ' Dispose() is called and PauseRecording is disposed
       ' After recording has resumed, the whole calibration is recorded as a single command with
       ' the final measurement name and values.
-      If bShowDialog Then
+      If bShowDialog AndAlso bContinue Then
          Dim c As New CalibrateByFeatureCommand()
          If vSubFeature IsNot Nothing Then
             c.FeatureName = sfMM.Name
@@ -2718,6 +2721,7 @@ err:
          SelectRefObjects(form.ActiveClassIndex)
          form.StartPosition = FormStartPosition.Manual
       Loop
+      form.Dispose()
       If ret = DialogResult.OK Then
          ' apply parameters!
          Dim comm = New ApplyClassificationCommand()
