@@ -185,6 +185,7 @@ Public Class McOnImageBar
             If bNewPos = False Then
                 m_MousePositionTimer.Start()
             Else
+                m_MousePositionTimer.Start()
                 SetNewPosition()
             End If
         End If
