@@ -93,7 +93,7 @@ Public Class McSortedObjects
             Dim parentFeatures As McRegions = mmfeature.GetFeatures(McMMFeature.mcmmfTypes.mcmmfRegion)
             If parentFeatures IsNot Nothing Then
                 For Each mmfsubfeature As McMMSubFeature In mmfeature.ListOfSubFeatures
-                    If mmfsubfeature.Show AndAlso (mmfsubfeature.FeatureType Or McMMSubFeature.mcmmsfTypes.mcmmsfRegion) <> 0 Then
+                    If mmfsubfeature.Show AndAlso (mmfsubfeature.FeatureType And McMMSubFeature.mcmmsfTypes.mcmmsfRegion) <> 0 Then
                         ' Progress for this phase runs 0 to 100 over the total sub-feature count,
                         ' and the blending phase continues from 100. For example, with 50
                         ' sub-features, the 10th reported object gives 20.
@@ -137,6 +137,7 @@ Public Class McSortedObjects
         busyState.EndPhase()
 
         If bCancel Then
+            colSortedObjs.Cleanup()
             rgn.CopyFrom(rgnCopy)
             busyState.ShowProgressMeter = False
             busyState = Nothing
@@ -182,9 +183,8 @@ Public Class McSortedObjects
         For Each ssf In colSortedObjs
             itemX = IIf(m_Options.CellSizeFixed, sizeMax.Width, ssf.Width)
             If (locX + itemX + iGapX > iImageWidth) Then
-                ' Only reachable with a zero horizontal gap: an item too wide for an empty row
-                ' ends the layout.
-                If (locX = 0) Then Exit For
+                ' An item too wide for an empty row ends the layout.
+                If (locX = iGapX) Then Exit For
                 locX = iGapX
                 locY = locY + (rowHeight + iGapY)
                 rowHeight = 0
@@ -214,9 +214,10 @@ Public Class McSortedObjects
 
         ' The auto height is the bottom of the last row plus one gap.
         iImageHeight = IIf(m_Options.ImageHeightAuto, locY + rowHeight + iGapY, m_Options.ImageHeight)
-        ' A zero width or height produces no image. Only the progress meter is hidden before
-        ' returning.
+        ' A zero width or height produces no image. The parent AOI is restored and the progress
+        ' meter is hidden before returning.
         If iImageWidth = 0 OrElse iImageHeight = 0 Then
+            rgn.CopyFrom(rgnCopy)
             busyState.ShowProgressMeter = False
             busyState = Nothing
             Return Nothing
