@@ -79,7 +79,7 @@ Public Class MeasurementsListFilter
     End Property
 
     Friend Sub SetDialogType(ByVal bFiltersElseMeas As Boolean, ByVal ParentButton As DevComponents.DotNetBar.BaseItem)
-        m_bFiltersElseMeas = True
+        m_bFiltersElseMeas = bFiltersElseMeas
         Me.m_ParentButton = ParentButton
     End Sub
 
@@ -219,11 +219,12 @@ Public Class MeasurementsListFilter
             If m_OptionsLoc.Segmentation.FilterRanges.ContainsKey(mMeas.CombinedName) Then
                 fr = m_OptionsLoc.Segmentation.FilterRanges.Item(mMeas.CombinedName)
             End If
-            md = m_AvailableMeasurements(mMeas.MeasDBName)
+            md = Nothing
+            If m_AvailableMeasurements.ContainsKey(mMeas.MeasDBName) Then md = m_AvailableMeasurements(mMeas.MeasDBName)
 
             ' The visible name depends on the stats field stored in the entry, so the same
             ' measurement with different stats fields gives separate rows.
-            key = md(mMeas.StatsField2D)
+            If md IsNot Nothing Then key = md(mMeas.StatsField2D) Else key = mMeas.MeasDBName
             If fr IsNot Nothing Then
                 m_DataTable.Rows.Add(New Object() {mMeas.CombinedName, True, key, fr.FilterRange.Start, fr.FilterRange.End})
             Else
@@ -510,7 +511,9 @@ Public Class MeasurementsListFilter
             Dim sMeasKey As New MeasEntry(e.Row.Cells(colNameForDB).Value)
             Dim md As MeasDescriptor = m_AvailableMeasurements.Item(sMeasKey.MeasDBName)
             If Not (md Is Nothing) Then
+                Dim oldImage As Image = e.Row.Cells(2).Image
                 e.Row.Cells(2).Image = GetCartoonWithLabel(md)
+                If oldImage IsNot Nothing Then oldImage.Dispose()
                 ' A measurement that cannot filter gets an icon and a gray background on its
                 ' Filter cell.
                 If Not md.CanFilter Then
@@ -831,7 +834,9 @@ Public Class MeasurementsListFilter
             If Not m_AvailableMeasurements.ContainsKey(sMeasKey) Then Exit Sub
             Dim md As MeasDescriptor = m_AvailableMeasurements.Item(sMeasKey)
             If Not (md Is Nothing) Then
+                Dim oldImage As Image = e.Row.Cells(colMeasurementName).Image
                 e.Row.Cells(colMeasurementName).Image = GetCartoonWithLabel(md)
+                If oldImage IsNot Nothing Then oldImage.Dispose()
                 e.Row.Cells(colMeasurementName).ToolTipText = md.Description
             End If
         Catch ex As Exception
@@ -950,7 +955,7 @@ Public Class MeasurementsListFilter
                     e.TooltipInfo.BodyText = mcd.Descr
                 End If
                 If e.Source Is Me.ComboBoxItemStats Then
-                    e.TooltipInfo.HeaderText = cLocStatsFull(CInt(Me.ComboBoxItemStats.Tag))
+                    e.TooltipInfo.HeaderText = cLocStatsFull(Me.ComboBoxItemStats.SelectedIndex)
                 End If
             End With
 
@@ -991,6 +996,7 @@ Public Class MeasurementsListFilter
     End Function
 
     Private Sub SetRangeByKey(ByVal key As String, ByVal eType As eFilterFromObject, ByRef SelItems As McMMData.CollectionSf)
+        If Not m_OptionsLoc.Segmentation.FilterRanges.ContainsKey(key) Then Exit Sub
         Dim fr As MeasFilterEntry = m_OptionsLoc.Segmentation.FilterRanges.Item(key)
         Dim mdObj As McMMSubFeature
         ' SetMin starts at the largest double and SetMax at the most negative one, so the first
@@ -1063,7 +1069,14 @@ Public Class MeasurementsListFilter
         Dim mFltr As New MeasEntry(sMeasKey)
         Dim md As MeasDescriptor = m_AvailableMeasurements(mFltr.MeasDBName)
         Dim dt As DataTable = CType(Me.GridEXFilters.DataSource, DataTable)
-        bIsMeasFilter = dt.Rows(sender.GetRow.RowIndex).Item(1)
+        Dim rowIdx As Integer = 0
+        For k As Integer = 0 To dt.Rows.Count - 1
+            If CStr(dt.Rows(k)(colNameForDB)) = sMeasKey Then
+                rowIdx = k
+                Exit For
+            End If
+        Next
+        bIsMeasFilter = dt.Rows(rowIdx).Item(1)
         ' A measurement that cannot filter is always removed from the filters, whatever the
         ' checkbox now shows.
         If Not md.CanFilter Then
@@ -1073,7 +1086,7 @@ Public Class MeasurementsListFilter
             ' AcceptChanges commits the pending checkbox edit, so column 1 of the DataTable row
             ' reads the new checked state.
             dt.AcceptChanges()
-            bIsMeasFilter = dt.Rows(sender.GetRow.RowIndex).Item(1)
+            bIsMeasFilter = dt.Rows(rowIdx).Item(1)
         End If
 
         If bIsMeasFilter Then
