@@ -50,6 +50,8 @@ Partial Public Class McMMData
             ra = srcFeatures.AccessMaskedImageData()
         Catch ex As Exception
         End Try
+        Dim bs As McBusyState = Nothing
+        Dim bOldIgnoreDTUpdate As Boolean = m_IgnoreDataTableUpdate
         Try
             ' Features that lack accessible mask data, or whose mask belongs to another image, are
             ' copied into a new container bound to this image. The measurement is then built from
@@ -78,14 +80,14 @@ Partial Public Class McMMData
                 PushBackupMeasurements(LocalString("Measurement created"), False)
             End If
 
-            Dim bs As McBusyState = g_pApp.SetBusyState(mcApplicationCursor.mcHourGlass)
+            bs = g_pApp.SetBusyState(mcApplicationCursor.mcHourGlass)
             bs.SetProgressInfo(LocalString("Adding Measurements"), mcProgressAllowCancel.mcProgressAllowCancelButton, 0, 100)
             bs.BeginPhase()
             oMeasOverlay.Visible = False
 
             ' Per-row table updates are suppressed while the measurement is built. The previous
             ' setting is restored on both normal exits.
-            Dim bOldIgnoreDTUpdate As Boolean = m_IgnoreDataTableUpdate
+            bOldIgnoreDTUpdate = m_IgnoreDataTableUpdate
             m_IgnoreDataTableUpdate = True
             Dim sID As String
             ' The source features draw through the measurement overlay. That overlay stays hidden
@@ -161,6 +163,11 @@ Partial Public Class McMMData
             End If
             bs.Dispose()
         Catch ex As Exception
+            m_IgnoreDataTableUpdate = bOldIgnoreDTUpdate
+            If bs IsNot Nothing Then
+                oMeasOverlay.Visible = True
+                bs.Dispose()
+            End If
             g_pApp.ShowError("Error in procedure AddFeaturesAsManualMeasurements of Class Module McMeasurements", ex)
         End Try
     End Sub
@@ -286,6 +293,7 @@ Partial Public Class McMMData
                                         QuavoFen.IQL.Application.Globals.MsgBox(LocalString("The process is canceled by user"))
                                         oMeasBS.ShowProgressMeter = False
                                         oMeasBS = Nothing
+                                        dc.ReadOnly = bRO
                                         Exit Function
                                     End If
                                 End If
@@ -309,6 +317,7 @@ Partial Public Class McMMData
                                     QuavoFen.IQL.Application.Globals.MsgBox(LocalString("The process is canceled by user"))
                                     oMeasBS.ShowProgressMeter = False
                                     oMeasBS = Nothing
+                                    dc.ReadOnly = bRO
                                     Exit Function
                                 End If
                             End If
