@@ -66,7 +66,8 @@ Public Class OptionsCommand
         Dim newStyle As FontStyle
         ' The FontFamily constructor raises ArgumentException when the name is not an
         ' installed family, so an unknown FontName fails here before any Font is built.
-        With New FontFamily(opt.FontName)
+        Using fam As New FontFamily(opt.FontName)
+        With fam
             If (.IsStyleAvailable(FontStyle.Regular)) Then
                 If (bFirstStyle) Then
                     newStyle += FontStyle.Regular
@@ -108,6 +109,7 @@ Public Class OptionsCommand
                 bFirstStyle = True
             End If
         End With
+        End Using
         ' When the family offers none of the four styles, the two-argument constructor is used
         ' and the style stays at its default. Both constructors take TextSize in points.
         If (Not bFirstStyle) Then
