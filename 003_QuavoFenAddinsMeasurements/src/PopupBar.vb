@@ -288,7 +288,7 @@ Partial Public Class PopupBar
             Try
                 gManualMeasurements.CalibrateByFeature(Nothing, "mLnLength", pMD.Image, True, False)
             Catch ex As Exception
-
+                g_pApp.ShowError("Error in procedure ButtonCalibr_Click of Class PopupBar", ex)
             End Try
             AfterClick()
         End If
@@ -302,7 +302,7 @@ Partial Public Class PopupBar
                 cmd.Execute()
                 cmd = Nothing
             Catch ex As Exception
-
+                g_pApp.ShowError("Error in procedure ButtonSetAsX_Click of Class PopupBar", ex)
             End Try
             AfterClick()
         End If
