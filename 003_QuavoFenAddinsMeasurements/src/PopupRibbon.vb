@@ -234,7 +234,7 @@ Public Class PopupRibbon
         Try
             gManualMeasurements.CalibrateByFeature(Nothing, "mLnLength", pMd.Image, True, False)
         Catch ex As Exception
-
+            g_pApp.ShowError("Error in procedure ButtonCalibr_Click of Class PopupRibbon", ex)
         End Try
 
         If Not m_ContextBar Is Nothing Then
@@ -253,7 +253,8 @@ Public Class PopupRibbon
             pCmd.Execute()
             pCmd = Nothing
         Catch ex As Exception
-
+            g_pApp.ShowError("Error in procedure ButtonSetAsX_Click of Class PopupRibbon", ex)
+            Return
         End Try
         AfterClick()
     End Sub
