@@ -153,7 +153,7 @@ Public Class ResetOptionsCommand
 
         ' Windows and panel controls are refreshed only after the global settings reload, and draw
         ' objects are removed last.
-        UpdateDataWindowsIfNecessary(m_md.Options, McMMData.enumSFDirtyFlags.sfdfFeaturesDisplay)
+        UpdateDataWindowsIfNecessary(If(m_md Is Nothing, m_Options, m_md.Options), McMMData.enumSFDirtyFlags.sfdfFeaturesDisplay)
         gLocalEvents.Fire_UpdateData(Globals.eChangeFlags.PanelControls)
         gManualMeasurements.RemoveDrawObjects()
         MyBase.OnExecuted(commandSource, e)
