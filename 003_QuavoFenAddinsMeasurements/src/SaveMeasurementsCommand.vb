@@ -71,13 +71,14 @@ Public Class SaveTablesCommand
             If FileName.EndsWith("csv", StringComparison.CurrentCultureIgnoreCase) Then separator = ","c
 
             ' With grouping off, the table is wrapped in OnBeforeExport and OnAfterExport.
-            ' Save errors are caught so the after call always follows the before call.
+            ' Save errors are caught and reported so the after call always follows the before call.
             imdt = Not m_md.Options.TableOptions.EnableGrouping
             Dim dt As McMMDataTable = GetDataTable(True)
             If imdt Then dt.OnBeforeExport()
             Try
                 Call Globals.SaveTables(FileName, DataGrid, StatsGrid, separator)
             Catch ex As Exception
+                g_pApp.ShowError("Error in procedure OnExecuted of Class SaveTablesCommand", ex)
             End Try
             If imdt Then dt.OnAfterExport()
         End If
