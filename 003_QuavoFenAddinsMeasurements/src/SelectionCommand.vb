@@ -72,6 +72,7 @@ Public Class SelectionCommand
     End Sub
 
     Public Shared Function SetSelection(ByVal md As McMMData, ByVal iAdd As McMeasurements.enumMMSelTypes, ByVal SelRows As McMMData.CollectionSf, ByVal DataFrom As Globals.eSource, ByVal bRecord As Boolean) As McMMData.CollectionSf
+        Dim bOld As Boolean = m_IgnoreSelectionChange
         Try
             Dim CSF As McMMData.CollectionSf = New McMMData.CollectionSf
             ' The returned collection is filled only when recording and when there are fewer
@@ -89,7 +90,6 @@ Public Class SelectionCommand
                 End If
                 Return CSF
             End If
-            Dim bOld As Boolean = m_IgnoreSelectionChange
             ' Selection-change handling is suppressed while the flags are edited, and restored
             ' before the normal return.
             m_IgnoreSelectionChange = True
@@ -138,6 +138,7 @@ Public Class SelectionCommand
             m_IgnoreSelectionChange = bOld
             Return CSF
         Catch exc As System.Exception
+            m_IgnoreSelectionChange = bOld
             ' After an error is shown, the function returns Nothing, and FromArray then
             ' returns Nothing as well.
             Call g_pApp.ShowError("Error in procedure SetSelection of Class Module McMMData", exc, "", 0, 0)
