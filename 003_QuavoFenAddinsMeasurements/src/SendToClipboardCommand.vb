@@ -46,12 +46,13 @@ Public Class SendToClipboardCommand
         Dim bHierarchy As Boolean = Not m_md.Options.TableOptions.EnableGrouping
         Dim dt As McMMDataTable = Me.GetDataTable(True)
         If bHierarchy Then dt.OnBeforeExport()
-        ' Clipboard errors are swallowed so OnAfterExport still runs and the command
-        ' completes.
+        ' Clipboard errors are caught and reported so OnAfterExport still runs and the
+        ' command completes.
         Try
             ' Tab separators let the text paste into spreadsheet columns.
             Clipboard.SetDataObject(GridEXTablesToString(Me.DataGrid, Me.StatsGrid, vbTab))
         Catch ex As System.Exception
+            g_pApp.ShowError("Error in procedure OnExecuted of Class SendToClipboardCommand", ex)
         End Try
         If bHierarchy Then dt.OnAfterExport()
         MyBase.OnExecuted(commandSource, e)
