@@ -318,6 +318,9 @@ Public Class SingleVariableClassForm
         s.Set("SingleVariableBins", HistogramBins)
 
         s.Set("LogBinScale", LogBinScale)
+        If m_CurMeasName Is Nothing Then
+            Return
+        End If
         SVSettings = m_MMData.SingleVarClassification
         SVSettings.BinRanges = BinRanges.ToArray
         SVSettings.ClassNames = ClassNames.ToArray
