@@ -205,6 +205,7 @@ Public Class SortedObjectsDlg
             reg = image.CreateRegionAccessEx(imgtype, -1, -2, Range, mcRegionAccessMode.mcInplaceRA Or mcRegionAccessMode.mcWriteRA)
 
         Catch ex As Exception
+            Return
         End Try
         ' Scales image values down to 0..255. For example, with RangeMax 4095 the step is about
         ' 16, and 4095 / 16 rounds to 256, which Math.Min then clamps to 255.
