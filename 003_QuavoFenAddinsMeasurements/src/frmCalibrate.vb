@@ -136,7 +136,7 @@ Friend Class frmCalibrate
         m_LastUnitsIndex = Me.ComboBoxExUnits.SelectedIndex + 1
         ' The Tag holds the index into the unit name list, so Pixel gives 0 even though it is the
         ' last item.
-        m_LastUnits = Me.ComboBoxExUnits.Items(Me.ComboBoxExUnits.SelectedIndex).Tag
+        If Me.ComboBoxExUnits.SelectedIndex >= 0 Then m_LastUnits = Me.ComboBoxExUnits.Items(Me.ComboBoxExUnits.SelectedIndex).Tag
         If bAutoCalib Then
             m_DefAutoCalibName = tbCalName.Text
         Else
