@@ -362,6 +362,10 @@ Partial Module modGlobals
             resLines = pIncrDist.value
             ' Reset comes only after value has been read into resLines.
             pFeature.Reset()
+            If pTempRegion IsNot Nothing Then
+                g_pApp.McObject(pTempRegion).KillObjectAndChildren()
+                pTempRegion = Nothing
+            End If
         Catch exc As Exception
             ' After an error, resLines may not have been assigned.
             g_pApp.ShowError("Error in procedure CreateIncrDistMeasurement of Module modGlobals", exc, "", 0, 0)
