@@ -233,10 +233,10 @@ Partial Module modGlobals
                     For i = 0 To NItems - 1
                         lIndexes(i) = StartSrcIndex + i
                     Next i
-                    ' This replaces the caller's destFeatures with a new collection rather than
-                    ' appending to it. With StartSrcIndex 2 and NItems 3, the source indexes taken
+                    ' This appends the selected source features to the caller's destFeatures.
+                    ' With StartSrcIndex 2 and NItems 3, the source indexes taken
                     ' are 2, 3 and 4.
-                    destFeatures = srcFeatures.GetFeatures(lIndexes)
+                    destFeatures.Merge(srcFeatures.GetFeatures(lIndexes))
 
                     AppendFeatures = NItems
                     Exit Function
