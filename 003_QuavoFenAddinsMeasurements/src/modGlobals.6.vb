@@ -184,6 +184,7 @@ EM:
         dlg.SetOptionsForAutoCal(bAutoCal, CalibMeasure, MeasSf)
         vReturn = dlg.ShowDialog() = System.Windows.Forms.DialogResult.OK
         sCalibMeas = dlg.GetCalibMeasure
+        dlg.Dispose()
         ' CalibMeasure keeps its input value when the dialog returns an empty name, including on
         ' Cancel.
         If sCalibMeas.Length > 0 Then CalibMeasure = sCalibMeas
@@ -262,8 +263,8 @@ EM:
         ' option flags are reset in every case.
         If opt.ParentClassName = GetType(McMMData).ToString Then
             ' The first call only checks for data, so SetDirtyMeas runs only when data exist.
-            If Not GetMD(Nothing, False) Is Nothing Then GetMD(Nothing, True).SetDirtyMeas(DirtyFlags)
-            modGlogbals2.UpdateData(Globals.eChangeFlags.View, Globals.eSource.AnyWindow, DirtyFlags)
+            If Not GetMD(Nothing, False) Is Nothing Then GetMD(Nothing, True).SetDirtyMeas(iTotalDirtyFlags)
+            modGlogbals2.UpdateData(Globals.eChangeFlags.View, Globals.eSource.AnyWindow, iTotalDirtyFlags)
         End If
         opt.ResetDirty(McMMData.enumSFDirtyFlags.sfdfAll)
     End Sub
