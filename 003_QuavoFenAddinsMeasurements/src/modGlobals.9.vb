@@ -218,16 +218,21 @@ Partial Module modGlobals
                 If Not opt.Segmentation.ApplyFilters Then
 
                     opt.Segmentation.ApplyFilters = True
-                    OptionsCommandFromObject(opt).Segmentation.RecordProperty(SegmentationOptionsCommand.Properties.ApplyFilters)
+                    Using oc As OptionsCommand = OptionsCommandFromObject(opt)
+                        oc.Segmentation.RecordProperty(SegmentationOptionsCommand.Properties.ApplyFilters)
+                    End Using
                 End If
                 finalResult = True
-                OptionsCommandFromObject(opt).Segmentation.RecordProperty(SegmentationOptionsCommand.Properties.FilterRanges)
+                Using oc As OptionsCommand = OptionsCommandFromObject(opt)
+                    oc.Segmentation.RecordProperty(SegmentationOptionsCommand.Properties.FilterRanges)
+                End Using
 
             Case Else
                 opt.Segmentation.SetFiltersFromString(filtersString)
         End Select
         ' Clears the dialog's references to the app, images and options once it has closed.
         editDlg.SetParent(Nothing, Nothing, Nothing, Nothing, Nothing, False, 0, 0)
+        editDlg.Dispose()
         ' Yes also applies the filter ranges, after the options have been recorded.
         If result = DialogResult.Yes Then
             With New ApplyFilterRangesCommand()
@@ -255,9 +260,10 @@ Partial Module modGlobals
                 .TextControlFlags(mcGraphObjTextControlFlags.mcGraphObjTextCtrlShadow) = True
             End With
         Else
-            ' Only the opaque flag changes here. Other shadow settings on the label are left as
-            ' they are.
+            ' Only the shadow and opaque flags change here. Other shadow settings on the label are
+            ' left as they are.
             txt.TextControlFlags(mcGraphObjTextControlFlags.mcGraphObjTextCtrlOpaque) = False
+            txt.TextControlFlags(mcGraphObjTextControlFlags.mcGraphObjTextCtrlShadow) = False
         End If
     End Sub
 #End Region
