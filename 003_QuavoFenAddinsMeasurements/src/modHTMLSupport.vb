@@ -8,7 +8,7 @@ Module modHTMLSupport
         ' c is in BBGGRR byte order. A hex form starting with "8" is treated as a system colour
         ' index and resolved through GetSysColor.
         s = Hex(c)
-        If Left(s, 1) = "8" Then
+        If Len(s) = 8 And Left(s, 1) = "8" Then
             c = CInt(Val("&H" & Mid(s, 2)))
             c = GetSysColor(c)
             s = Hex(c) ' like "00BBGGRR"
@@ -51,7 +51,7 @@ Module modHTMLSupport
                 End If
                 p = -1
             End If
-            If InStr("0123456789,.", s) = 0 Then
+            If InStr("0123456789,.-", s) = 0 Then
                 Return False
             End If
         Next i
