@@ -155,6 +155,8 @@ Public Class McOffsetCalculator
             ' and Width 41 give 130 - 100 - 20.75 = 9.25, which becomes 9.
             Dim dOffsetX As Integer = result.dx - searchRect.Left - (searchRect.Width + 0.5) / 2
             Dim dOffsetY As Integer = result.dy - searchRect.Top - (searchRect.Height + 0.5) / 2
+            m_iOffsetX = dOffsetX
+            m_iOffsetY = dOffsetY
             RaiseEvent Done(Me, True, m_mcSelectedBitmap, m_iSelectedRefPoint, m_mcNearBitmap, m_iNearRefPoint, dOffsetX, dOffsetY)
             Return True
         Else
