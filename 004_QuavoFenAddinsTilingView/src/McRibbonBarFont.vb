@@ -198,6 +198,7 @@ Public Class McRibbonBarFont
                 bDeleted = OneFont.IsStyleAvailable(Drawing.FontStyle.Strikeout)
                 bUnderline = OneFont.IsStyleAvailable(Drawing.FontStyle.Underline)
             End If
+            OneFont.Dispose()
             OneFont = Nothing
         End If
         biBold.Enabled = bBold
@@ -319,6 +320,7 @@ Public Class McRibbonBarFont
             End If
             found = True
         End If
+        OneFont.Dispose()
         OneFont = Nothing
         Dim oFont As Font = Nothing
         ' If the family reports none of the four styles, the size-only constructor is used.
