@@ -65,6 +65,12 @@ Partial Public Class McTilingDocument
                     End If
                 End If
             ElseIf Not CType(m_mcGORAlignment, IMcGraphObjRect2).UserData Is mcNearBitmap Then
+                If Not m_mcOffsetCalculator Is Nothing Then
+                    RemoveHandler m_mcOffsetCalculator.Done, AddressOf McOffsetCalculator_Done
+                    If m_OffsetCalculatorThread.IsAlive = True Then
+                        m_OffsetCalculatorThread.Abort()
+                    End If
+                End If
                 RemovePatternMatchingRect()
                 SetPatternMatchingArea(mcSelectedBitmap, iSelectedRefPoint, mcNearBitmap, iNearRefPoint, matchRect, m_mcFreeStitching)
 
@@ -146,6 +152,7 @@ Partial Public Class McTilingDocument
                 CType(m_mcGORAlignment, IMcGraphObjRect2).NotifyCreationComplete()
             End If
         Catch ex As Exception
+            RemovePatternMatchingRect()
         End Try
     End Sub
 
