@@ -405,6 +405,7 @@ Partial Public Class McTilingDocument
             Dim ScaleTimes() As Double = Nothing
 
             ProgressMeter = McApplication.ThisApplication.SetBusyState(mcApplicationCursor.mcAppCursorWait)
+            Try
             ProgressMeter.SetProgressInfo("", mcProgressAllowCancel.mcProgressCancel, 0, 100, 2)
             ProgressMeter.ShowProgressMeter = True
             ProgressMeter.BeginPhase()
@@ -437,8 +438,10 @@ Partial Public Class McTilingDocument
             Apply_Equ_ScalingSub(ScaleTimes)
             ProgressMeter.EndPhase()
 
-            ProgressMeter.Dispose()
-            ProgressMeter = Nothing
+            Finally
+                If ProgressMeter IsNot Nothing Then ProgressMeter.Dispose()
+                ProgressMeter = Nothing
+            End Try
         End Sub
 
         Public Sub Measure_RegionsSub(ByRef meanN() As Double, ByRef meanS() As Double, ByRef meanE() As Double, ByRef meanW() As Double)
@@ -477,6 +480,7 @@ Partial Public Class McTilingDocument
             For Each im As McImage In imList.Keys
                 ImageOperators.Aoi(im).Reset()
             Next
+            busyState.Dispose()
         End Sub
 
         Private Sub MeasureSide(ByVal es As eSide, ByRef histList() As Double, Optional ByVal bDirection As Boolean = True)
