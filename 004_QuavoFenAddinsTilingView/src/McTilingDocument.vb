@@ -272,7 +272,7 @@ Partial Public Class McTilingDocument
                 If m_mcROIRect Is Nothing Then
                     Dim mcROIRect As McGraphObjRect = m_mcGraphOverlay.Template("McGraphObjRect")
                     mcROIRect.Style(mcGraphObjStyle.mcObjFillBorder) = 0
-                    mcROIRect.Style(mcGraphObjStyle.mcObjVisible) = 0
+                    mcROIRect.Style(mcGraphObjStyle.mcObjVisible) = mcGraphObjStyle.mcObjVisible
                     mcROIRect.FillStyle = McGraphObjFillStyle.mcFillStyleNone
                     mcROIRect.BorderColor = RGB(0, 255, 0)
                     mcROIRect = Nothing
