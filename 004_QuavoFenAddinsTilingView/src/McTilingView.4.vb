@@ -461,8 +461,10 @@ Partial Public Class McTilingView
         If gcAdd.SubItems.Count = 0 Then
             For index As Integer = 0 To lFrame.Count - 1
                 iIndex2 = iIndex.Clone
-                ' The frame coordinate is set to the position in lFrame.
-                iIndex2(2) = index
+                ' The frame coordinate is set to the location of the frame's source in the set.
+                For Each src As McImageSetSource In imageSet.GetSources(m_mcTilingDocument.ToRegion(imageSet, iIndex), Nothing, mcImageSetLocationMatchTypes.mcImageSetLocationMatchTypeDefault)
+                    If src.Frame Is lFrame(index) Then iIndex2(2) = src.Location(2).Location
+                Next
 
                 button = AddButton(gcAdd, New Object() {doc, iIndex2}, String.Format(My.Resources.sFrameNumberFormat, index + 1), Nothing, _
                                         String.Format("{0}<br/>{1}<br/>{2}", doc.DisplayName, imageSet.Sites(iSite).Name, String.Format(My.Resources.sFrameNumberFormat, index + 1)))
