@@ -772,10 +772,10 @@ End Sub
 
    ''' <summary>
    ''' This timer polls the cursor. The tooltip is hidden only once the cursor, converted to
-   ''' client coordinates, falls outside Me.Bounds; until then, each tick tests again.
+   ''' client coordinates, falls outside Me.ClientRectangle; until then, each tick tests again.
    ''' </summary>
    Private Sub timerHideTooltipNow_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles timerHideTooltipNow.Tick
-     If Not Me.Bounds.Contains(PointToClient(Cursor.Position)) Then
+     If Not Me.ClientRectangle.Contains(PointToClient(Cursor.Position)) Then
        HideTooltipNow(True)
      End If
    End Sub
