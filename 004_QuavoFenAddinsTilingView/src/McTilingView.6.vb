@@ -393,7 +393,8 @@ Partial Public Class McTilingView
 
         timerShowTooltip.Stop()
 
-        If Me.Bounds.Contains(Me.PointToClient(Cursor.Position)) Then
+        If Me.ClientRectangle.Contains(Me.PointToClient(Cursor.Position)) Then
+            Dim stt As SuperTooltipControl = Nothing
 
             Try
                 Dim bitmap = CType(timerShowTooltip.Tag, McGraphObj)
@@ -406,7 +407,7 @@ Partial Public Class McTilingView
 
                 Dim text As String = ""
 
-                Dim stt = New SuperTooltipControl()
+                stt = New SuperTooltipControl()
 
                 ' Frame numbers are shown starting at 1, so index 0 appears as 1.
                 If img.FrameCount > 1 Then text &= String.Format(My.Resources.sFrameNumberFormat, iFrameIndex + 1) & vbCrLf
@@ -434,6 +435,7 @@ Partial Public Class McTilingView
                 timerHideTooltipNow.Start()
 
             Catch ex As Exception
+                If stt IsNot Nothing AndAlso timerHideTooltip.Tag IsNot stt Then stt.Dispose()
                 timerShowTooltip.Tag = Nothing
             End Try
         Else
