@@ -25,7 +25,7 @@ Public Class StitchingOptions
     ''' will treat the real default as a changed value.
     ''' </summary>
     <CommandParameter>
-    <DefaultValue(6)>
+    <DefaultValue(GetType(QuavoFen.IQL.Align.mcTilingPreFilterType), "6")>
     Public Property PreFilterType As QuavoFen.IQL.Align.mcTilingPreFilterType = CType(6, QuavoFen.IQL.Align.mcTilingPreFilterType)
     <CommandParameter>
     Public Property UniformOverlaps As Boolean = False
