@@ -88,6 +88,8 @@ Public Class OpenDevice
 		Call Common.CancelRegionSelection()
 
 		Try
+			m_bSuccess = True
+			m_strLastError = ""
 			' An already open device returns here without opening again, so the shared device
 			' count is never incremented twice for one device.
 			If iCaptureManager.CaptureDevice IsNot Nothing AndAlso iCaptureManager.CaptureDevice.IsOpen Then Exit Sub
@@ -108,7 +110,7 @@ Public Class OpenDevice
 				iErrorCode = iCaptureManager.CaptureErrorCode
 			End If
 			' Success and ErrorString take their values from ParseErrorCode only when Open
-			' throws or leaves the device closed; otherwise Success keeps its initial True.
+			' throws or leaves the device closed; otherwise they stay True and empty from the reset.
 			m_bSuccess = Common.ParseErrorCode(iErrorCode, m_strLastError)
 			' A capture error event is raised only when the error code parses as a failure.
 			If Not m_bSuccess Then
@@ -139,7 +141,7 @@ Public Class CloseDevice
 		Call Common.CancelRegionSelection()
 		' Closing only an open device keeps the decrement paired with an earlier successful
 		' open.
-		If iCaptureManager.CaptureDevice.IsOpen Then
+		If iCaptureManager.CaptureDevice IsNot Nothing AndAlso iCaptureManager.CaptureDevice.IsOpen Then
 			iCaptureManager.Close()
 			Call Common.DecrementDeviceCount()
 			' The event carries the count after the decrement.
