@@ -74,9 +74,11 @@ Public Class Acquire
             err = CaptMgrDevice.Acquire(False, mcImageCreateFlags.mcicfHoldPixelData + mcImageCreateFlags.mcicfHoldSeparators, Nothing)
 
             m_bSuccess = ParseErrorCode(err, m_strLastError)
+            If Not m_bSuccess Then SetAlert(False)
         Catch ex As Exception
             m_bSuccess = False
             m_strLastError = ex.ToString()
+            SetAlert(False)
         End Try
     End Sub
 
