@@ -747,7 +747,7 @@ Partial Public Module Common
             End If
             'Auto Zoom and Sync must work regardless
             'of whether preview is on or not.
-            If CaptDevice.CaptureDevice.IsPreviewOn Then
+            If Not CaptDevice.CaptureDevice.IsPreviewOn Then
                 ''If preview is ON, ZoomNext is already set on PreviewView.
                 ''If Preview is OFF, then need to set it explicitly.
                 SyncZoomForNextWindow(m_PreviewView)
@@ -985,7 +985,10 @@ Partial Public Module Common
         End If
         If m_PreviewView IsNot Nothing Then
             Dim preview As McWindow = CType(m_Application.Windows.Item(CType(m_PreviewView.ImageToDisplay.Name, Object)), McWindow)
-            Dim streamWin As McWindow = CType(m_Application.Windows.Item(CType(im.Name, Object)), McWindow)
+            Dim streamWin As McWindow = Nothing
+            If im IsNot Nothing Then
+                streamWin = CType(m_Application.Windows.Item(CType(im.Name, Object)), McWindow)
+            End If
             If m_bSideBySide And Not m_bPreferedSiteIsSet AndAlso streamWin IsNot Nothing AndAlso preview IsNot Nothing Then
                 Dim vWin As McWindows
                 vWin = m_Application.Windows
@@ -1122,7 +1125,7 @@ Partial Public Module Common
             End If
             SetWindowIcon(m_Application.Windows.Item(m_PreviewView.ImageToDisplay), McWindow.mcIconFlags.miImage)
 
-            StartStopTimer(True, m_PreviewView)
+            StartStopTimer(False, m_PreviewView)
             ' With PreviewNewWindow on, the view is released so the next preview opens a new
             ' window. Otherwise this window is reused.
             m_bPreviewNewWindow = CType(m_Application.Settings("QuavoFen.Addins.Capture", "Startup").Get("PreviewNewWindow", False), Boolean)
@@ -1227,7 +1230,7 @@ Partial Public Module Common
             If imgPreview Is Nothing Then
 
                 'One-Shot Acquire to Disk
-                StartStopTimer(True, m_CaptureView)
+                StartStopTimer(False, m_CaptureView)
                 m_CaptureView = Nothing
 
                 m_viewerWindow.Document.Modified = False
@@ -1250,7 +1253,7 @@ Partial Public Module Common
             End If
 
             'Get rid of Toolbars on Preview Window
-            StartStopTimer(True, m_CaptureView)
+            StartStopTimer(False, m_CaptureView)
             m_CaptureView = Nothing
 
             If (m_viewerWindow Is Nothing = False) Then
@@ -1630,7 +1633,8 @@ Partial Public Module Common
 
             If aRgn_Pvw(0) < 0 Then
                 aRgn_Pvw(0) = 0
-            ElseIf aRgn_Pvw(1) < 0 Then
+            End If
+            If aRgn_Pvw(1) < 0 Then
                 aRgn_Pvw(1) = 0
             Else
                 'leave as is
@@ -2655,7 +2659,7 @@ Partial Public Module Common
 
         'X width Mapping
         If (Coord.Right - 1) > VP.Right - 1 OrElse (Coord.Right - 1) < VP.Left Then
-            NewCoord.Width = ResData(1) - 1
+            NewCoord.Width = ResData(1) - 1 - NewCoord.Left
         ElseIf ResData(3) < 1 AndAlso (Coord.Right - 1) = (VP.Right - 1) Then
             If ResData(3) > 0 Then
                 NewCoord.Width = CInt((Coord.Right - 1) / ResData(3) - ResData(6) + CInt(1 / ResData(3)) - 1 - NewCoord.Left)
