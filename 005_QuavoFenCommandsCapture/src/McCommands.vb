@@ -29,6 +29,8 @@ Public Class McCommands
   End Sub
 
   Public Sub OnDisconnection(ByVal RemoveMode As Extensibility.ext_DisconnectMode, ByRef custom As System.Array) Implements Extensibility.IDTExtensibility2.OnDisconnection
+    RemoveHandler McApplication.ThisApplication.BeforeImportSettings, AddressOf BeforeImportSettings
+    RemoveHandler McApplication.ThisApplication.ImportSettings, AddressOf ImportSettings
   End Sub
 
   Public Sub OnStartupComplete(ByRef custom As System.Array) Implements Extensibility.IDTExtensibility2.OnStartupComplete
@@ -73,15 +75,15 @@ Public Class McCommands
       Try
         strFileName = String.Concat(args.OldPath(mcPathType.mcPTPrivateSettings), cPrivateSettingsFileName)
         If My.Computer.FileSystem.FileExists(strFileName) Then
-          ' CopyFile without an overwrite flag throws if the target already exists. Because both
-          ' copies share one Try, such a failure also skips the CaptureDevices.xml copy.
-          My.Computer.FileSystem.CopyFile(strFileName, String.Concat(args.NewPath(mcPathType.mcPTPrivateSettings), cPrivateSettingsFileName))
+          ' CopyFile overwrites a target that already exists. Because both copies share one Try,
+          ' a failure here also skips the CaptureDevices.xml copy.
+          My.Computer.FileSystem.CopyFile(strFileName, String.Concat(args.NewPath(mcPathType.mcPTPrivateSettings), cPrivateSettingsFileName), True)
         End If
 
         'Copy CaptureDevices.xml
         strFileName = String.Concat(args.OldPath(mcPathType.mcPTPrivateSettings), cCaptureDevices)
         If My.Computer.FileSystem.FileExists(strFileName) Then
-          My.Computer.FileSystem.CopyFile(strFileName, String.Concat(args.NewPath(mcPathType.mcPTPrivateSettings), cCaptureDevices))
+          My.Computer.FileSystem.CopyFile(strFileName, String.Concat(args.NewPath(mcPathType.mcPTPrivateSettings), cCaptureDevices), True)
         End If
       Catch ex As Exception
         ' A failed copy is only logged, so the configure prompt below still appears.
