@@ -118,13 +118,14 @@ Public Class ConfigureDialog
             If Common.IsSupported(Me.CaptureDevice, mcCaptAttrIDs.mcCaptAttrShowCaptureConfigureDialog) Then
                 ' Listeners are told that the UI blocks capture while the dialog is up.
                 ' Writing 1 to the attribute shows the dialog, and CaptureDone is only fired
-                ' after that write returns.
+                ' after that write returns or fails.
                 Common.FireCaptureAcquiring(CaptureEvents.CaptureUIBlocksCapture)
-
-                Dim CaptDev As IMcCaptDevice2 = Common.GetDevice(Me.CaptureDevice)
-                CaptDev.Attributes(mcCaptAttrIDs.mcCaptAttrShowCaptureConfigureDialog).Value = 1
-
-                Common.FireCaptureAcquiring(CaptureEvents.CaptureDone)
+                Try
+                    Dim CaptDev As IMcCaptDevice2 = Common.GetDevice(Me.CaptureDevice)
+                    CaptDev.Attributes(mcCaptAttrIDs.mcCaptAttrShowCaptureConfigureDialog).Value = 1
+                Finally
+                    Common.FireCaptureAcquiring(CaptureEvents.CaptureDone)
+                End Try
             End If
         Catch ex As Exception
         End Try
@@ -154,11 +155,12 @@ Public Class OptionsDialog
                 ' Same sequence as ConfigureDialog, using the capture options dialog
                 ' attribute.
                 Common.FireCaptureAcquiring(CaptureEvents.CaptureUIBlocksCapture)
-
-                Dim CaptDev As IMcCaptDevice2 = Common.GetDevice(Me.CaptureDevice)
-                CaptDev.Attributes(mcCaptAttrIDs.mcCaptAttrShowCaptureDialog).Value = 1
-
-                Common.FireCaptureAcquiring(CaptureEvents.CaptureDone)
+                Try
+                    Dim CaptDev As IMcCaptDevice2 = Common.GetDevice(Me.CaptureDevice)
+                    CaptDev.Attributes(mcCaptAttrIDs.mcCaptAttrShowCaptureDialog).Value = 1
+                Finally
+                    Common.FireCaptureAcquiring(CaptureEvents.CaptureDone)
+                End Try
             End If
         Catch ex As Exception
         End Try
