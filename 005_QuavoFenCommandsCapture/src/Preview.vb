@@ -96,6 +96,8 @@ Public Class Preview
             ' ParseErrorCode is consulted only when PreviewInWindow reports success.
             If m_bSuccess Then m_bSuccess = ParseErrorCode(err, m_strLastError)
         Catch ex As Exception
+            Me.m_strLastError = ex.Message
+            Me.m_bSuccess = False
 
         End Try
     End Sub
