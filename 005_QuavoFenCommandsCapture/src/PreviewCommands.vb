@@ -344,9 +344,9 @@ Public Class SaveSettingsFile
                     bDifferentPaths = True
                 End If
 
-                ' Here the path is stored without the trailing backslash that the comparison
+                ' Here the path is stored with the trailing backslash that the comparison
                 ' above uses.
-                If bDifferentPaths Then iCaptMgr.SettingsPath = Path.GetDirectoryName(Me.FilePath)
+                If bDifferentPaths Then iCaptMgr.SettingsPath = strPath
                 If String.Compare(strFile, SettingsFilename, True) <> 0 Then iCaptMgr.SettingsFilename = strFile
 
                 ' Same counters and keys as OpenSettingsFile, so opens and saves add to one
