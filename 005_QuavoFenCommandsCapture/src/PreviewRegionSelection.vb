@@ -69,8 +69,8 @@ Public Class PreviewRegionSelection
     End Sub
 
     ''' <summary>
-    ''' Which pass runs depends only on m_bSettingRegion. Any exception ends the pass with no
-    ''' message and no cleanup.
+    ''' Which pass runs depends only on m_bSettingRegion. Any exception ends a selection in
+    ''' progress and is reported through Success and ErrorString.
     ''' </summary>
     Private Sub PreviewRegionSelection_Executed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Executed
         Try
@@ -78,7 +78,7 @@ Public Class PreviewRegionSelection
             If Not GetCaptMgrDevice(Me.CaptureDevice, nDriverIndex, CaptMgrDevice) Then Exit Sub
             ' Saves the current regions before anything changes them, so RestoreRegion can put
             ' them back when the selection is cancelled.
-            StoreCurrentRegions(Me.CaptureDevice)
+            If Not m_bSettingRegion Then StoreCurrentRegions(Me.CaptureDevice)
 
             ' The preview is started here only on the first pass, when it is not already running.
             If Not DirectCast(GetDevice(Me.CaptureDevice), IMcCaptDevice2).IsPreviewOn AndAlso Not m_bSettingRegion Then
@@ -223,6 +223,11 @@ Public Class PreviewRegionSelection
                 SetRegionSelectionComplete(True, RectRegion)
             End If
         Catch ex As Exception
+            If m_bSettingRegion OrElse m_GraphOverlay IsNot Nothing Then
+                SetRegionSelectionComplete(False, Rectangle.Empty)
+            End If
+            m_bSuccess = False
+            m_strLastError = ex.Message
         End Try
     End Sub
 
@@ -325,9 +330,11 @@ Public Class PreviewRegionSelection
         Application.RemoveMessageFilter(Me) ' remove message filter
 
         ' hide the warning message
-        Dim ActiveWindow As McWindow = TryCast(m_Application.Windows(m_PreviewView.ImageToDisplay.Name), McWindow)
-        If ActiveWindow IsNot Nothing Then
-            ActiveWindow.HideBalloon()
+        If m_PreviewView IsNot Nothing AndAlso m_PreviewView.ImageToDisplay IsNot Nothing Then
+            Dim ActiveWindow As McWindow = TryCast(m_Application.Windows(m_PreviewView.ImageToDisplay.Name), McWindow)
+            If ActiveWindow IsNot Nothing Then
+                ActiveWindow.HideBalloon()
+            End If
         End If
 
         ' These flags are reset so the next Execute starts a new selection instead of completing
