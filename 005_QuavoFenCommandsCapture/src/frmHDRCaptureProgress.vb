@@ -23,6 +23,9 @@ Public Class frmHDRCaptureProgress
     Protected Overrides Sub OnClosed(e As System.EventArgs)
         CType(McApplication.ThisApplication.Settings("LiveHDRUserInterface", "LiveHDRSetPreviewImageLocation"), IMcSettings).Set("Location", Me.Location)
 
+        ' Pairs with the AddHandler in OnLoad.
+        RemoveHandler btnCancel.Click, AddressOf btnCancel_Click
+
         ' A close by any other route, such as the title bar, still raises btnCancel's Click, so
         ' its other handlers see the cancel.
         If m_bCancelDone = False Then
@@ -30,8 +33,6 @@ Public Class frmHDRCaptureProgress
             m_bCancelDone = True
         End If
 
-        ' Pairs with the AddHandler in OnLoad.
-        RemoveHandler btnCancel.Click, AddressOf btnCancel_Click
         MyBase.OnClosed(e)
     End Sub
 
