@@ -13,6 +13,8 @@ Public Module Globals
 
     'Used to avoid compile dependency (could be removed either ND or Volume file)
     Public Function CreateMcWindow3D(ByVal App As QuavoFen.IQL.Application.McApplication, ByVal Document As QuavoFen.IQL.Application.IMcDocument, Optional ByVal Parent As McSlicerView = Nothing, Optional bColorCompositeView As Boolean = True) As Object
+        Dim thisImage As McImage = Nothing
+        Dim oldAOI As QuavoFen.IQL.Features.McRegions = Nothing
         Try
             Dim file As String = My.Application.Info.DirectoryPath + "\" + "QuavoFen.Viewers.Volume.dll"
             Dim A As Reflection.Assembly = Reflection.Assembly.LoadFrom(file)
@@ -23,8 +25,7 @@ Public Module Globals
             'Since we create a volume new windows all AOIs are cleared
             'Windows 3D requires grayscale images so before AOI is cleared we must backup all information related
             'so we can restore the AOI 
-            Dim thisImage As McImage = TryCast(Document.Data, McImage)
-            Dim oldAOI As QuavoFen.IQL.Features.McRegions = Nothing
+            thisImage = TryCast(Document.Data, McImage)
             If Not thisImage Is Nothing Then
                 oldAOI = BackupAOI(thisImage)
             End If
@@ -37,6 +38,7 @@ Public Module Globals
             ' constructor clear the regions again.
             If Not thisImage Is Nothing Then
                 RestoreAOI(thisImage, oldAOI)
+                oldAOI = Nothing
             End If
 
             If Not obj Is Nothing AndAlso Not Parent Is Nothing Then
@@ -56,6 +58,9 @@ Public Module Globals
             End If
             Return obj
         Catch ex As Exception
+            If Not thisImage Is Nothing Then
+                RestoreAOI(thisImage, oldAOI)
+            End If
         End Try
         Return Nothing
     End Function
