@@ -73,6 +73,7 @@ Public Class ImagePlayCommand
         MyBase.OnExecuted(commandSource, e)
         Dim axView As AxMcView
         Dim seqView As McSeqView = TryCast(_view, McSeqView)
+        If seqView Is Nothing Then Return
         axView = seqView.GetAxMcView()
         If axView Is Nothing Then Return
         ' _playCommand is the backing field of the PlayCommand property.
@@ -90,6 +91,7 @@ Public Class ImagePlayCommand
             Case PlayCommands.FastForward
                 axView.SequenceFastForward()
             Case PlayCommands.FastBackward
+                axView.SequenceFastBackward()
             Case PlayCommands.GoToBeginning
                 PauseView(axView)
                 _framesHost.ActiveFrameIndex = 0

@@ -332,6 +332,12 @@ Namespace QuavoFen.IQL.Display.Viewer
             _playTimer.Interval = Math.Max(1, CInt(500 / _frameRate))
         End Sub
 
+        ''' <summary>Plays backward at twice the rate.</summary>
+        Public Sub SequenceFastBackward()
+            Play(McSequenceDirection.displaySequenceBackwardIter)
+            _playTimer.Interval = Math.Max(1, CInt(500 / _frameRate))
+        End Sub
+
         Public Sub SequencePause()
             If _playTimer IsNot Nothing Then _playTimer.Stop()
             _direction = McSequenceDirection.displaySequenceStop
