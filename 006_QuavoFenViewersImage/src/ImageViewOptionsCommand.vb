@@ -115,11 +115,13 @@ Public Class ImageViewOptionsCommand
             Return Me._view
         End Get
         Set(ByVal value As McViewClassCommand)
-            If Me._view IsNot Nothing Then
+            If value IsNot Nothing Then
                 ' Stores a clone, so later changes to value do not reach this command.
                 Me._view = value.Clone()
-                Me.AddProp(Properties.View)
+            Else
+                Me._view = Nothing
             End If
+            Me.AddProp(Properties.View)
         End Set
     End Property
 
@@ -168,7 +170,7 @@ Public Class ImageViewOptionsCommand
         ' InvalidCastException here.
         Dim framesHost As IMcFramesHost = view
         Dim iv As New ImageViewOptionsCommand(Nothing, framesHost)
-        iv.Input.Value = iv.Application.ActiveWindowEx
+        iv.Input.Value = view
         Return iv
     End Function
 
