@@ -884,6 +884,7 @@ Partial Public Class McColorCompositeDocument
     End Sub
 
     Public Sub BestFitDisplay(ByVal channelsOption As mcColorCompositeBestFitOptions)
+        If m_dcImages.Count = 0 Then Exit Sub
         Select Case channelsOption
             Case mcColorCompositeBestFitOptions.mcccbfoExtremes
                 ' Extremes normalises each image to 0..1, then takes the lowest black and the
@@ -951,6 +952,7 @@ Partial Public Class McColorCompositeDocument
     End Sub
 
     Public Sub TrueRangeDisplay(ByVal channelsOption As mcColorCompositeBestFitOptions)
+        If m_dcImages.Count = 0 Then Exit Sub
         Select Case channelsOption
             Case mcColorCompositeBestFitOptions.mcccbfoExtremes
                 Dim result() As Double = GetTrueRangeExtremesNorm()
