@@ -98,9 +98,11 @@ Public Class McColorCompositeInfo
         End Set
     End Property
     Public Function Clone() As Object Implements System.ICloneable.Clone
-        ' The copy is shallow: calibration references, including the cached derived one, are
-        ' shared with the clone.
-        Return Me.MemberwiseClone()
+        ' The copy is shallow: calibration references are shared with the clone, except the
+        ' cached derived one, which the clone derives again on demand.
+        Dim copy As McColorCompositeInfo = DirectCast(Me.MemberwiseClone(), McColorCompositeInfo)
+        copy.m_SCalibrationBinning = Nothing
+        Return copy
     End Function
 #Region "Update"
     ''' <summary>
