@@ -73,7 +73,9 @@ Public Class McColorTools
     End Sub
 
     Private Sub cbDye_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbDye.SelectedIndexChanged
-        superTooltip.SetSuperTooltip(cbDye, New DevComponents.DotNetBar.SuperTooltipInfo("", "", cbDye.SelectedItem.Text, Nothing, Nothing, DevComponents.DotNetBar.eTooltipColor.Office2003))
+        If cbDye.SelectedItem IsNot Nothing Then
+            superTooltip.SetSuperTooltip(cbDye, New DevComponents.DotNetBar.SuperTooltipInfo("", "", cbDye.SelectedItem.Text, Nothing, Nothing, DevComponents.DotNetBar.eTooltipColor.Office2003))
+        End If
 
         ' Index 0 is None; the emission controls stay usable for Custom and every dye.
         udEmission.Enabled = cbDye.SelectedIndex > 0
@@ -81,7 +83,7 @@ Public Class McColorTools
 
         ' Only dye items carry an McDye tag, so picking None or Custom changes nothing until a
         ' wavelength or hue is set.
-        If Not m_bInit AndAlso TypeOf cbDye.SelectedItem.tag Is McDye Then
+        If Not m_bInit AndAlso cbDye.SelectedItem IsNot Nothing AndAlso TypeOf cbDye.SelectedItem.tag Is McDye Then
             Dim dye As McDye = CType(cbDye.SelectedItem.tag, McDye)
             m_Color.Init(dye)
             RaiseEvent ColorChanged(Me, m_Color)
@@ -254,6 +256,7 @@ Public Class McColorTools
         ci.Tag = dye
         ci.Text = dye.Name
         ci.Image = bmp.GetThumbnailImage(12, 12, Nothing, Nothing)
+        bmp.Dispose()
     End Sub
 
     Private Function GetComboItem(ByVal dye As McDye) As DevComponents.Editors.ComboItem
