@@ -55,6 +55,10 @@ Partial Public Class McGalleryView
                 Exit For
             End If
         Next
+        If mcFrame2 Is Nothing Then
+            e.Effect = DragDropEffects.None
+            Exit Sub
+        End If
         ' Uses squared centre-to-cursor distance, since only the ordering matters. For example, a
         ' centre at (50, 40) and a cursor at (53, 44) give 9 + 16 = 25.
         x = (mcFrame2.Left + mcFrame2.Width / 2 - pt1.X) ^ 2 + (mcFrame2.Top + mcFrame2.Height / 2 - pt1.Y) ^ 2
@@ -447,6 +451,7 @@ Partial Public Class McGalleryView
             SetFramesPanel()
             ShowActiveFrame()
             UpdateButtons()
+            RaiseEvent OptionsChanged(Me)
         End If
     End Sub
 
