@@ -58,6 +58,9 @@ Partial Public Class McGalleryView
 		Next
 		icAdd.SubItems.Add(cbiAddLocation)
 
+		' Items left from a previous opening whose cleanup has not run yet are cleared first.
+		If CleanupTimer.Enabled Then CleanupTimer_Tick(CleanupTimer, EventArgs.Empty)
+
 		' The fixed items are taken out and appended after the per-image items, so they always
 		' end the list.
 		biAdd.SubItems.Remove(biAddAll)
