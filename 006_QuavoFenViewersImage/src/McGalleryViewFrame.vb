@@ -115,7 +115,7 @@ Partial Public Class McGalleryViewFrame
         Else
             Dim mcImage As McImage = DirectCast(Me.m_mcFrame, IMcFrame).ParentImage
 
-            If mcImage IsNot Nothing AndAlso Not DirectCast(mcImage, IMcImage).UseActiveFrameRange Then
+            If mcImage IsNot Nothing AndAlso DirectCast(mcImage, IMcImage).UseActiveFrameRange Then
                 Dim aFramesInRange As Object = DirectCast(mcImage, IMcImage).ActiveFrameRange
                 If IsArray(aFramesInRange) Then
                     ' Array.IndexOf compares with Equals on the boxed FrameIndex, so a range array
@@ -337,9 +337,12 @@ Partial Public Class McGalleryViewFrame
         Dim handlePtr As New System.IntPtr(objImage)
 
         bitmap = System.Drawing.Image.FromHbitmap(handlePtr)
-
-        MyBase.OnPrint(e)
-        e.Graphics.DrawImage(bitmap, Me.m_axMcView.Bounds)
+        Try
+            MyBase.OnPrint(e)
+            e.Graphics.DrawImage(bitmap, Me.m_axMcView.Bounds)
+        Finally
+            bitmap.Dispose()
+        End Try
     End Sub
 
 End Class
