@@ -374,18 +374,21 @@ Public Class McImageController
                                     ' format, the entry matching its current compression takes
                                     ' over.
                                     selectedCompressionValue = McApplication.ThisApplication.Settings("Application", "SaveFileDialog").Get(format & "Compression", CType(0, Object))
+                                    Dim shownCompressionIds As New List(Of Integer)
                                     For compression As Integer = 0 To compressionNames.Length - 1
                                         ' A compression whose "Ignore<format><name>" setting
                                         ' is True is left out of the combo. SelectedIndex
                                         ' counts only the entries that are shown.
                                         If (McApplication.ThisApplication.Settings("Application", "SaveFileDialog").Get("Ignore" & format & compressionNames(compression), False)) = False Then
                                             optionsDescriptor.CompressionControl.Items.Add(New Microsoft.WindowsAPICodePack.Dialogs.Controls.CommonFileDialogComboBoxItem(McApplication.ThisApplication.Localized(compressionNames(compression), "")))
+                                            shownCompressionIds.Add(optionsDescriptor.CompressionIds(compression))
                                             If format = formatStream.Format AndAlso optionsDescriptor.CompressionIds(compression) = formatStream.Compression Then
                                                 selectedCompressionValue = optionsDescriptor.CompressionControl.Items.Count - 1
                                             End If
                                         End If
                                     Next
-                                    If selectedCompressionValue >= 0 AndAlso selectedCompressionValue < compressionNames.Length Then
+                                    optionsDescriptor.CompressionIds = shownCompressionIds.ToArray()
+                                    If selectedCompressionValue >= 0 AndAlso selectedCompressionValue < optionsDescriptor.CompressionControl.Items.Count Then
                                         optionsDescriptor.CompressionControl.SelectedIndex = selectedCompressionValue
                                     Else
                                         optionsDescriptor.CompressionControl.SelectedIndex = 0
@@ -405,10 +408,10 @@ Public Class McImageController
                                     dlg.Controls.Add(optionText)
                                     Try
                                         ' The stored value is looked up under the section
-                                        ' named by the image's current format. If the value
+                                        ' named by this save format. If the value
                                         ' cannot be read or shown, the label stays but no text
                                         ' box is added.
-                                        Dim optionValue As Object = McApplication.ThisApplication.Settings("SaveFileDialog", formatStream.Format).Get(CStr(optionsDescriptor.OptionPropertyId), optionsDescriptor.OptionValueDefault)
+                                        Dim optionValue As Object = McApplication.ThisApplication.Settings("SaveFileDialog", format).Get(CStr(optionsDescriptor.OptionPropertyId), optionsDescriptor.OptionValueDefault)
                                         Select Case optionsDescriptor.OptionGuiType
                                             Case mcsguiGuiRepresentation.mc_gui_spin, mcsguiGuiRepresentation.mc_gui_edit
                                                 optionsDescriptor.OptionControl = New Microsoft.WindowsAPICodePack.Dialogs.Controls.CommonFileDialogTextBox()
@@ -502,15 +505,19 @@ Public Class McImageController
                     If fileExtension.ToLower = ".raw" OrElse Not _allExtensions.Contains("*" & fileExtension, StringComparer.OrdinalIgnoreCase) AndAlso Not Commands.ApplicationCommands.IsAutoRecovered(source) Then
                         Dim tempFileName As String = My.Computer.FileSystem.GetTempFileName()
                         Dim dlg As New LoadRawData(source, tempFileName)
-                        ' The method returns Nothing on cancel. The temp file is deleted only
-                        ' after a successful load, and the Finally below still clears
-                        ' _imageInCreation.
-                        If dlg.ShowDialog(McApplication.ThisApplication.MainForm) = DialogResult.OK Then
-                            img = LoadRawData.LoadImage(source, flags, tempFileName)
-                            My.Computer.FileSystem.DeleteFile(tempFileName)
-                        Else
-                            Return Nothing
-                        End If
+                        ' The method returns Nothing on cancel. The temp file is deleted
+                        ' whether the load succeeds, fails or is cancelled, and the outer
+                        ' Finally still clears _imageInCreation.
+                        Try
+                            If dlg.ShowDialog(McApplication.ThisApplication.MainForm) = DialogResult.OK Then
+                                img = LoadRawData.LoadImage(source, flags, tempFileName)
+                                My.Computer.FileSystem.DeleteFile(tempFileName)
+                            Else
+                                Return Nothing
+                            End If
+                        Finally
+                            If My.Computer.FileSystem.FileExists(tempFileName) Then My.Computer.FileSystem.DeleteFile(tempFileName)
+                        End Try
                     Else
                         img = _application.Images.Open(source, flags)
                     End If
@@ -654,15 +661,17 @@ Public Class McImageController
                     End If
                     opened.Add(doc)
                 Catch e As Exception
+                    My.Application.Log.WriteException(e)
                 End Try
                 If stop_processing Then Exit For
             Next
             busystate.EndPhase()
             Try
-                For Each imggg As McImage In visited
+                For Each imggg As McImage In visited.ToArray()
                     Try
                         If imggg.QuickType = mcImageQuickTypes.mc_Image_Palette Then
                             Dim ImgPalette As McImage = imggg.Convert(mcImageQuickTypes.mc_Image_Typed, mcImageCreateFlags.mc_ImageCreate_UndoBuffer)
+                            visited(visited.IndexOf(imggg)) = ImgPalette
                             imggg.Close()
                             imggg = ImgPalette
                             imggg.Modified = True
@@ -842,6 +851,9 @@ Public Class McImageController
             End Try
         Finally
             visited.Clear()
+            For Each doc As IMcDocument In opened
+                doc.OnClose()
+            Next
             opened.Clear()
             If Not busystate Is Nothing Then busystate.Dispose()
         End Try
@@ -1014,8 +1026,10 @@ Public Class McImageController
                         Dim optionsDescriptor As StreamOptionsDescriptor = _allStreamOptions(imageStream.Format)
                         ' The combo index selects the compression ID, and that index is saved
                         ' as "<format>Compression".
-                        imageStream.Compression = optionsDescriptor.CompressionIds(optionsDescriptor.CompressionControl.SelectedIndex)
-                        McApplication.ThisApplication.Settings("Application", "SaveFileDialog").Set(imageStream.Format & "Compression", optionsDescriptor.CompressionControl.SelectedIndex)
+                        If optionsDescriptor.CompressionControl IsNot Nothing Then
+                            imageStream.Compression = optionsDescriptor.CompressionIds(optionsDescriptor.CompressionControl.SelectedIndex)
+                            McApplication.ThisApplication.Settings("Application", "SaveFileDialog").Set(imageStream.Format & "Compression", optionsDescriptor.CompressionControl.SelectedIndex)
+                        End If
 
                         If optionsDescriptor.OptionNumber >= 0 Then
                             Select Case optionsDescriptor.OptionGuiType
