@@ -350,8 +350,11 @@ Public Class McImageDocument
                             xml = tiffStream.TagValue(mcctSTREAMTAGS.mcctSTREAMTAGS_audittrail)
                         Else
                             tiffStream.Open(, mcfmFileMode.mcfmFileMode_ReadOnly)
-                            xml = tiffStream.TagValue(mcctSTREAMTAGS.mcctSTREAMTAGS_audittrail)
-                            tiffStream.Close()
+                            Try
+                                xml = tiffStream.TagValue(mcctSTREAMTAGS.mcctSTREAMTAGS_audittrail)
+                            Finally
+                                tiffStream.Close()
+                            End Try
                         End If
                     Catch ex As Exception
 
@@ -428,10 +431,10 @@ Public Class McImageDocument
                     SaveAudiTrail(destination.FullPathName & cAuditTrailExtension)
                     _auditTrail.Close()
                 End If
-            End If
 
-            If Not _auditTrail Is Nothing Then
-                My.Computer.FileSystem.DeleteFile(_auditTrail.Filename)
+                If Not _auditTrail Is Nothing Then
+                    My.Computer.FileSystem.DeleteFile(_auditTrail.Filename)
+                End If
             End If
 
         Catch ex As Exception
@@ -721,6 +724,7 @@ Public Class McImageDocument
         cp.EnumConnectionPoints(enumCP)
         Dim pCP(0) As IConnectionPoint
         Dim fetched As IntPtr = Marshal.AllocHGlobal(4)
+        Try
         ' Next returns 0 while it fetched an element. Points and connections are fetched one
         ' at a time into single-element arrays.
         While enumCP.Next(1, pCP, fetched) = 0
@@ -746,6 +750,9 @@ Public Class McImageDocument
                 End Try
             End While
         End While
+        Finally
+            Marshal.FreeHGlobal(fetched)
+        End Try
     End Sub
 
     ''' <summary>
@@ -772,14 +779,18 @@ Public Class McImageDocument
     Friend _tagValues As New Dictionary(Of mcctSTREAMTAGS, Object)
 
     ''' <summary>
-    ''' The writability probe uses OpenOrCreate, so it leaves an empty file behind when the
-    ''' destination did not exist. A null destination becomes "" and fails the probe.
+    ''' The writability probe uses OpenOrCreate, and a file that the probe created is removed
+    ''' again. A null destination becomes "" and fails the probe.
     ''' </summary>
     Function CanWrite(ByVal source As Object, ByVal destination As Object, ByVal flags As mcDocumentWritingFlags) As Object Implements IMcDocumentWriter.CanWrite
         Try
+            Dim existed As Boolean = System.IO.File.Exists(CStr(destination))
             Dim fileStream As FileStream = New FileStream(CStr(destination), FileMode.OpenOrCreate, FileAccess.Write)
             fileStream.Close()
             fileStream.Dispose()
+            If Not existed Then
+                System.IO.File.Delete(CStr(destination))
+            End If
         Catch e As Exception
             Return False
         End Try
