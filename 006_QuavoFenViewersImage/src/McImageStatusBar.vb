@@ -243,7 +243,7 @@ Public Class McImageStatusBar
         m_biZoomIn = New DevComponents.DotNetBar.ButtonItem
         With m_biZoomIn
             .BeginGroup = True
-            .Name = Me.GetType.Name & "m_biZoomToHeight"
+            .Name = Me.GetType.Name & "m_biZoomIn"
             .Shortcuts.Add(Keys.Control Or Keys.Add)
             .Shortcuts.Add(Keys.Control Or Keys.Oemplus)
             .Text = "m_biZoomIn"
@@ -860,7 +860,11 @@ Public Class McImageStatusBar
                 Next
 
                 m_mcspFrameNumber.Text = strNumber
-                m_mcspFrameTime.Text = Controls.Common.Vb.Common.FormatTime(mcImage.Frame(-2).Date.ToLocalTime())
+                If mcImage IsNot Nothing Then
+                    m_mcspFrameTime.Text = Controls.Common.Vb.Common.FormatTime(mcImage.Frame(-2).Date.ToLocalTime())
+                Else
+                    m_mcspFrameTime.Text = Nothing
+                End If
             Else
                 If mcImage IsNot Nothing AndAlso mcImage.FrameCount > 0 AndAlso _
                     Ribbon.Adjust.ShFns.IsInRange(mcImage.ActiveFrameIndex, 0, mcImage.FrameCount - 1) Then
@@ -1056,8 +1060,8 @@ Public Class McImageStatusBar
                 ' Subtracting the requested rectangle's left and top makes the cursor relative to
                 ' the cached result. For example, cursor x 500 in a window starting at 400 reads
                 ' column 100.
-                pointMouseResults.x = pointMouseImage.x - cachedResultRectCalculate.Left
-                pointMouseResults.y = pointMouseImage.y - cachedResultRectCalculate.Top
+                pointMouseResults.x = pointMouseImage.x - CType(cachedResultRectCalculate, Integer())(0)
+                pointMouseResults.y = pointMouseImage.y - CType(cachedResultRectCalculate, Integer())(1)
                 varPixelValue = GetPixelValue(cachedResult, 0, pointMouseResults, sizeRatio, nValues)
                 If varPixelValue IsNot Nothing Then listPixelValues.Add(New ImagePixelValueClass(cachedResult, varPixelValue, nValues))
                 cachedResult = Nothing
