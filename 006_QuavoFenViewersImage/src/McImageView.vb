@@ -105,7 +105,7 @@ Public Class McImageView
 			' A new press needs Y below -100 and either a change beyond 100 or a rate over 1000
 			' per second.
 			If Not _KnobDown AndAlso Translation.Y < -100 Then   'Down
-				If dyDeltat < -100 OrElse dyRate > 1000 Then
+				If dyDeltat > 100 OrElse dyRate > 1000 Then
 					_KnobDown = True
 					_KnobDownValues = New SpaceNavigatorData()
 					_KnobDownValues.SetValues(Translation, Rotation, dtReadout)
@@ -232,7 +232,6 @@ Public Class McImageView
                     If Not _document Is Nothing Then
                         m_Image = _document.Data
                         If Not m_Image Is Nothing Then
-							MsgBox("Set Image 1")
                         End If
                     End If
                 End If
@@ -621,7 +620,6 @@ Public Class McImageView
         End Get
         Set(ByVal value As Long)
             _captStreaming.ActiveFrameIndex = value
-			MsgBox("Set frame " & value.ToString)
         End Set
     End Property
 
@@ -788,7 +786,6 @@ Public Class McImageView
 		' Single-frame images ignore change events.
 		If FrameCount < 2 Then Exit Sub
 		'Look at the image
-		MsgBox("Image changed")
 		SetToolbar()
 
 	End Sub
