@@ -152,10 +152,10 @@ Public Class McOffsetTools
         bxDown.Enabled = (m_Offset.Y > udY.Minimum)
 
         'Set maximum frame according to tag input
-        udFrame.Value = m_Offset.Frame
         ' Tag(1) must be an McImage here; with a FrameCount of 1 the frame label and spin box are
         ' disabled.
         udFrame.Maximum = CType(Me.Tag(1), McImage).FrameCount
+        udFrame.Value = m_Offset.Frame
         lxFrame.Enabled = (udFrame.Maximum > 1)
         udFrame.Enabled = (udFrame.Maximum > 1)
 
