@@ -173,10 +173,10 @@ Partial Public Class McOnScreenSeqToolbar
     End Sub
 
     ''' <summary>
-    ''' Any slider movement ends live following.
+    ''' Any slider movement not made from code ends live following.
     ''' </summary>
     Private Sub HScrollBarAdv1_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles HScrollBarFrames.ValueChanged
-        m_bIsLive = False
+        If Not m_IgnoreChange Then m_bIsLive = False
         SetActiveFrameIndex(1)
     End Sub
 
@@ -236,6 +236,7 @@ Partial Public Class McOnScreenSeqToolbar
             Else
                 _view.SequencePlayForward()
             End If
+            SetButtonState()
         End If
     End Sub
 
@@ -253,6 +254,8 @@ Partial Public Class McOnScreenSeqToolbar
                 End If
             Catch ex As Exception
 
+            Finally
+                m_IgnoreChange = False
             End Try
         End If
         ' A range set on the view is copied onto the slider, which is then redrawn to show it.
