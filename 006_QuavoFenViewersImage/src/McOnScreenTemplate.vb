@@ -269,7 +269,7 @@ Partial Public Class McOnScreenTemplate
 			Dim pos As Point = New Point(CType((winsize.Left + (winsize.Width - Me.Width) / 2), Integer), CType((winsize.Bottom - Me.Height), Integer))
 			Me.Location = pos
             If Not Rect.Contains(Me.Location) Then
-                Me.Location = pos
+                Me.Location = New Point(Math.Max(Rect.Left, Math.Min(pos.X, Rect.Right - Me.Width)), Math.Max(Rect.Top, Math.Min(pos.Y, Rect.Bottom - Me.Height)))
             End If
 
             ' The position is computed only on the first show; later shows keep wherever the user
