@@ -130,11 +130,11 @@ Public Class McSaveFileDialog
                     End If
                 End If
             Next
-            If selectedIndex >= 0 Then
+            If selectedIndex >= 0 AndAlso selectedIndex < cbCompressions.Items.Count Then
                 ' Clearing the items leaves no selection, so this assignment raises
                 ' SelectedIndexChanged, which applies and stores the compression.
                 cbCompressions.SelectedIndex = selectedIndex
-            Else
+            ElseIf cbCompressions.Items.Count > 0 Then
                 cbCompressions.SelectedIndex = 0
             End If
             ' If the value is still -1 after the query, the format has no additional option and
@@ -145,6 +145,7 @@ Public Class McSaveFileDialog
             iiValue.Visible = False
             diValue.Visible = False
             sldValue.Visible = False
+            btnSelectFile.Visible = False
 
             _stream.GetAdditionalOptions(_optionNumber, _stream.Format, mcfmFileMode.fmSave, _description, _valueType, _gui, _valueMin, _valueMax, _valueDefault, _propertyID)
             If _optionNumber <> -1 Then
@@ -192,8 +193,9 @@ Public Class McSaveFileDialog
     End Sub
 
     Private Sub btnSelectFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelectFile.Click
-        OpenFileDialog1.ShowDialog(McApplication.ThisApplication.MainForm)
-        _valueCurrent = OpenFileDialog1.FileName
+        If OpenFileDialog1.ShowDialog(McApplication.ThisApplication.MainForm) = System.Windows.Forms.DialogResult.OK Then
+            SetOptionValue(OpenFileDialog1.FileName)
+        End If
     End Sub
 
     Private Sub SetOptionValue(ByVal value As Object)
