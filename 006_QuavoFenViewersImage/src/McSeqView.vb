@@ -430,9 +430,9 @@ Partial Public Class McSeqView
         End If
 
         If projectedImage Is Nothing Then
+            Dim regions As McRegions = Globals.BackupAOI(Image)
+            Dim pImage As McImage = Image
             Try
-                Dim regions As McRegions = Globals.BackupAOI(Image)
-                Dim pImage As McImage = Image
                 Dim imt As McImageType = Image.Type
                 ' These organizations are converted to packed, keeping data type, bit depth and
                 ' channel count, before the axes are reordered. A Lab interpretation becomes RGB.
@@ -457,7 +457,7 @@ Partial Public Class McSeqView
                 Globals.RestoreAOI(pImage, regions)
                 If m_useCachedImages Then m_ImageCache.Add(pImage, projectedImage)
             Catch ex As Exception
-
+                Globals.RestoreAOI(pImage, regions)
             End Try
         End If
         ' The active frame is set only when the cross position lies inside the projected image's
@@ -780,6 +780,7 @@ Partial Public Class McSeqView
 
         Me.m_mcContextBar = New McContextBar(_application, Me)
         Me.m_SeqViewerType = ViewerType
+        SetXYScale(ZScale)
         If m_SeqViewerType = SeqViewerType.SingleView Then
             Me.AxMcView.ViewerGroup = mcViewGroupEnum.mcViewGroupSeq
             ' Calling the settings handler with empty names applies the current background
@@ -1287,7 +1288,9 @@ Partial Public Class McSeqView
         If e.lPropertyDispID = dispid.DISPID_IMCVIEW_MAGNIFICATION Or e.lPropertyDispID = dispid.DISPID_IMCVIEW_AUTOZOOMMODE Then
             If Not Me.m_IgnoreChange Then
                 If e.lPropertyDispID = dispid.DISPID_IMCVIEW_AUTOZOOMMODE Then
-                    ImageViewOptionsCommand.FromDocumentView(Me).View.RecordProperty(McViewClassCommand.Properties.AutoZoomMode)
+                    Dim vsc As ImageViewOptionsCommand = ImageViewOptionsCommand.FromDocumentView(Me)
+                    vsc.View.RecordProperty(McViewClassCommand.Properties.AutoZoomMode)
+                    vsc.Dispose()
                 End If
                 ' In auto zoom modes the viewer changes magnification itself, so magnification is
                 ' recorded only in mode None.
@@ -2203,6 +2206,7 @@ Partial Public Class McSeqView
                 For Each src As McImageSetSource In extracted
                     Dim srcIm As McImage = GetImageAlongDimensionFromSet(imSet, src.Location)
                     Dim dstIm As McImage = CreateProjectionImage(srcIm)
+                    If dstIm Is Nothing Then Continue For
                     dstLoc(McImageSetDimensions.mcImageSetDimensionColor).Location = src.Location(McImageSetDimensions.mcImageSetDimensionColor).Location
                     Dim dstExtents As New McImageSetExtents
                     dstExtents.Add(ViewerDisplayDimensions(0), dstIm.FrameCount)
