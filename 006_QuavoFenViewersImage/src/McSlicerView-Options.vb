@@ -34,12 +34,12 @@ Public Class McSlicerViewOptionsCommand : Inherits BaseObjectCommand(Of Properti
     End Property
 
     ''' <summary>
-    ''' Input is taken from the active window, while obj only becomes the base object; the
+    ''' Input is taken from obj, which also becomes the base object; the
     ''' constructor reads no settings when obj is given.
     ''' </summary>
     Public Shared Function FromObject(ByVal obj As McSlicerView) As McSlicerViewOptionsCommand
         Dim cmd As New McSlicerViewOptionsCommand(Nothing, obj)
-        cmd.Input.Value = cmd.Application.ActiveWindowEx
+        cmd.Input.Value = obj
         Return cmd
     End Function
 
