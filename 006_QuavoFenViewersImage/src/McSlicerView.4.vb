@@ -157,7 +157,7 @@ Public Partial Class McSlicerView
         If bChangingDocument Then
             ' m_ZScale not saved.  If the value is higher than we've not already calc'd it, 
             ' then force a change.
-            m_ZScale = CDbl(fScale = m_ZScale)
+            m_ZScale = CalcZScale(m_VoxelSize)
             m_PanScrollZoom = ppz
             m_SlicerPosition = slicerpos
             m_SliceThickness = sliceThickness
