@@ -261,6 +261,7 @@ Partial Public Class McSlicerView
                 McSeqViewCenter.SetColorCompositePanel(Nothing)
                 _mcCCPanel.Dispose()
                 _mcCCPanel = Nothing
+                _esCCPanel.Dispose()
                 _esCCPanel = Nothing
             End If
         End If
