@@ -653,7 +653,7 @@ Partial Class McSlicerView
         Me.DoubleInputVoxelZ.DecimalPlaces = 2
         Me.DoubleInputVoxelZ.Increment = 1
         resources.ApplyResources(Me.DoubleInputVoxelZ, "DoubleInputVoxelZ")
-        Me.DoubleInputVoxelZ.Maximum = 100
+        Me.DoubleInputVoxelZ.Maximum = Double.MaxValue
         Me.DoubleInputVoxelZ.Minimum = 0.0!
         Me.DoubleInputVoxelZ.Name = "DoubleInputVoxelZ"
         Me.DoubleInputVoxelZ.ShowSlider = False
