@@ -117,6 +117,7 @@ Public Class SeqOptions
 
     Private Sub ButtonItemSetStart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonItemSetStart.Click
 
+        If _image Is Nothing Then Return
         SetFrameRange(_image.ActiveFrameIndex, -1)
         SetButtonState()
 
@@ -124,6 +125,7 @@ Public Class SeqOptions
 
     Private Sub ButtonItemSetEnd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonItemSetEnd.Click
 
+        If _image Is Nothing Then Return
         SetFrameRange(-1, _image.ActiveFrameIndex)
         SetButtonState()
 
@@ -151,6 +153,7 @@ Public Class SeqOptions
 
     Private Sub ComboBoxItemLoop_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxItemLoop.SelectedIndexChanged
         If m_Busy = True Then Return
+        If _view Is Nothing Then Return
         _view.SequenceEndBehavior = ComboBoxItemLoop.SelectedIndex
     End Sub
 
