@@ -159,6 +159,8 @@ Partial Public Class SeqToolbarDecoration
                 SetButtonState()
                 m_IgnoreChange = False
             Catch ex As Exception
+            Finally
+                m_IgnoreChange = False
             End Try
         End If
         If (lPropertyDispID = mcViewPropertyDispID.mcViewPropertyDispIDSequenceFrameTo) Then
@@ -200,6 +202,7 @@ Partial Public Class SeqToolbarDecoration
     End Sub
 
     Private Sub ButtonPlayBack_Click(sender As Object, e As System.EventArgs) Handles ButtonPlayBack.Click
+        If _view Is Nothing Then Exit Sub
         Dim lPlaying As Boolean = Globals.IsViewPlaying(_view, False)
         If lPlaying Then
             Globals.PauseView(_view)
