@@ -456,10 +456,11 @@ Partial Public Class SeqToolbarDialog
                     SetFrameLabel()
                     'check if in playback + toggle buttons
                     SetButtonState()
-                    m_IgnoreChange = False
                 End If
             Catch ex As Exception
 
+            Finally
+                m_IgnoreChange = False
             End Try
         End If
 
