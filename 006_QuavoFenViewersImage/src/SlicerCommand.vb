@@ -41,6 +41,7 @@ Public Class SlicerViewCommand
             e.Cancel = True
             Return
         End If
+        _slicerView = Nothing
         If TypeOf Input.Value Is McWindow Then
             Dim win As McWindow = TryCast(Input.Value, McWindow)
             ' A slicer document's view wraps the slicer view. sv is declared As Object so that
@@ -126,6 +127,7 @@ Public Class CreateSlicerViewImageCommand
         MyBase.OnExecuted(commandSource, e)
         ' Pane picks which viewer of the slicer is copied. If there is no such viewer, the method
         ' ends with no output, and no window is added.
+        Me.Output.Value = Nothing
         Dim v As McSeqView = _slicerView.ViewerByType(Me.Pane)
         If v Is Nothing Then Return
         Me.Output.Value = v.DuplicateImage(False)
