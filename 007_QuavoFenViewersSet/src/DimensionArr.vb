@@ -383,8 +383,9 @@ Public Class DimensionArr
                             Return False
                         End If
                     Case Else
-                        ' An array counts as all active only when its upper bound equals trackMax.
-                        If UBound(LONGRANGE) = trackMax Then
+                        ' An array counts as all active when its upper bound equals trackMax, or
+                        ' when it is a single range covering trackMin to trackMax.
+                        If UBound(LONGRANGE) = trackMax OrElse (TypeOf LONGRANGE Is IQL.ObjectManager.LONGRANGE() AndAlso UBound(LONGRANGE) = 0 AndAlso DirectCast(LONGRANGE, IQL.ObjectManager.LONGRANGE())(0).start <= trackMin AndAlso DirectCast(LONGRANGE, IQL.ObjectManager.LONGRANGE())(0).end >= trackMax) Then
                             Return True
                         Else
                             Return False
@@ -563,6 +564,7 @@ Public Class DimensionArr
                                                                System.Drawing.SystemColors.ControlDark, _
                                                                LinearGradientMode.Vertical)
                     g.FillRectangle(customBrush, r)
+                    customBrush.Dispose()
                     g.DrawRectangle(framePen, r)
                 Else
                     g.FillRectangle(selB, r)
@@ -574,6 +576,7 @@ Public Class DimensionArr
                                                            System.Drawing.SystemColors.ControlDark, _
                                                            LinearGradientMode.Vertical)
                 g.FillRectangle(customBrush, r)
+                customBrush.Dispose()
                 g.DrawRectangle(framePen, r)
             Else
                 g.DrawRectangle(emptyPen, r)
@@ -593,11 +596,18 @@ Public Class DimensionArr
                        System.Drawing.SystemColors.ActiveCaptionText, _
                        LinearGradientMode.Vertical)
                 g.FillRectangle(customBrush, r)
+                customBrush.Dispose()
             Else
                 g.FillRectangle(hotB, r)
             End If
             g.DrawRectangle(framePen, r)
         End If
+        backB.Dispose()
+        hotB.Dispose()
+        selB.Dispose()
+        framePen.Dispose()
+        emptyPen.Dispose()
+        disabledB.Dispose()
     End Sub
 
 
