@@ -233,7 +233,7 @@ Public Class ImageSetViewOptionsCommand
 
     Public Shared Function FromDocumentView(ByVal view As QuavoFen.IQL.Application.IMcDocumentView) As QuavoFen.Viewers.[Set].ImageSetViewOptionsCommand
         Dim command = New ImageSetViewOptionsCommand(Nothing, view)
-        command.Input.Value = command.Application.ActiveWindowEx
+        command.Input.Value = view
         Return command
     End Function
 
