@@ -69,7 +69,9 @@ Public Class McSetView
 
             ' Width follows the magnified image. At a magnification of 1.5, an image 200 pixels
             ' wide makes the control 300 pixels wide.
-            Me.Width = AxMcView1.Magnification * AxMcView1.ImageToDisplay.Width
+            If AxMcView1.ImageToDisplay IsNot Nothing Then
+                Me.Width = AxMcView1.Magnification * AxMcView1.ImageToDisplay.Width
+            End If
 
         Finally
         End Try
@@ -110,11 +112,15 @@ Public Class McSetView
 
         If _document IsNot Nothing Then
             Dim data As McImageSet = TryCast(_document.Data, McImageSet)
-            Dim theLocation As McImageSetLocations = data.GetCurrentLocation()
-            Dim src As McImageSetSource = data.GetSourceAtLocation(theLocation, mcImageSetLocationMatchTypes.msmAll)
-            ' Matches UpdateView: the frame is chosen before the image is handed to the engine.
-            src.Image.ActiveFrameIndex = src.FrameIndex
-            _application.Engine.ActiveImage = src.Image
+            If data IsNot Nothing Then
+                Dim theLocation As McImageSetLocations = data.GetCurrentLocation()
+                Dim src As McImageSetSource = data.GetSourceAtLocation(theLocation, mcImageSetLocationMatchTypes.msmAll)
+                If src IsNot Nothing AndAlso src.Image IsNot Nothing Then
+                    ' Matches UpdateView: the frame is chosen before the image is handed to the engine.
+                    src.Image.ActiveFrameIndex = src.FrameIndex
+                    _application.Engine.ActiveImage = src.Image
+                End If
+            End If
             m_bCreating = False
         End If
         m_IsActive = True
@@ -203,6 +209,7 @@ Public Class McSetView
             RemoveHandler sl.SelectNotify, AddressOf HandleSelect
             RemoveHandler sl.SelectRangeNotify, AddressOf HandleSelectRange
             Me.Controls.Remove(sl)
+            sl.Dispose()
         Next
         listSliders.Clear()
     End Sub
