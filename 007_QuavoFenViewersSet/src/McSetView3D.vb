@@ -143,16 +143,18 @@ Public Class McSetView3D
                 ' m_Location's values.
                 count = TryCast(_document.Data, McImageSet).GetDimensionLength(mcImageSetDimensions.mcImageSetDimensionTime, m_Location)
                 locs = m_Location
-                ' VB bounds are inclusive, so this array holds count elements. A count of 0 gives
-                ' an empty array and the loop is skipped.
-                Dim frames(count - 1) As Object
+                ' One entry per time point that has a source; time points without one are left
+                ' out. A count of 0 gives an empty range and the loop is skipped.
+                Dim frames As New List(Of Object)
                 For iTP = 0 To count - 1
                     locs(mcImageSetDimensions.mcImageSetDimensionTime).Location = iTP
                     Dim src2 As McImageSetSource = TryCast(_document.Data, McImageSet).GetSourceAtLocation(locs, mcImageSetLocationMatchTypes.mcImageSetLocationMatchSame)
-                    frames(iTP) = src2.FrameIndex
+                    If src2 IsNot Nothing Then
+                        frames.Add(src2.FrameIndex)
+                    End If
                 Next iTP
                 ' This applies to source.Image, which was made the engine's active image above.
-                _application.Engine.ActiveImage.ActiveFrameRange = frames
+                _application.Engine.ActiveImage.ActiveFrameRange = frames.ToArray()
                 AxMcView3D1.SourceImage = source.Image
                 AxMcView3D1.Refresh()
             End If
@@ -167,8 +169,10 @@ Public Class McSetView3D
             Dim set1 As McImageSet = DirectCast(_document.Data, McImageSet)
             Dim loc As McImageSetLocations = set1.GetCurrentLocation()
             Dim source As McImageSetSource = set1.GetSourceAtLocation(loc, mcImageSetLocationMatchTypes.mcImageSetLocationMatchSame)
-            DirectCast(source.Image, IMcImage).ActiveFrameIndex = source.FrameIndex
-            _application.Engine.ActiveImage = source.Image
+            If source IsNot Nothing Then
+                DirectCast(source.Image, IMcImage).ActiveFrameIndex = source.FrameIndex
+                _application.Engine.ActiveImage = source.Image
+            End If
             m_bCreating = False
         End If
         m_IsActive = True
