@@ -462,7 +462,7 @@ Public Class SetController
                             ' open the experiment file and create the corresponding experiment object
                             Dim experimentP As New KeyValuePair(Of String, IMcExperimentFiles)(source, MultiDocFilesEx)
                             Dim firstDoc As IMcDocument = _application.Controllers.CreateDocument(experimentP)
-                            Return New McExperiment(System.IO.Path.GetFileNameWithoutExtension(source), source, "", New IMcDocument() {firstDoc})
+                            Return New McExperiment(System.IO.Path.GetFileNameWithoutExtension(source), "", source, New IMcDocument() {firstDoc})
                         End If
                     End If
                 Catch ex As Exception
