@@ -227,6 +227,18 @@ Public Class SetDocument
         ' after this.
         _theSet = Nothing
         _location = Nothing
+        If Not _auditTrail Is Nothing Then
+            Try
+                _auditTrail.Close()
+                ' Only the temporary file is removed; a trail kept beside the set file stays.
+                If Not _auditTrail.Filename.EndsWith(cAuditTrailExtension) Then
+                    My.Computer.FileSystem.DeleteFile(_auditTrail.Filename)
+                End If
+            Catch ex As Exception
+                My.Application.Log.WriteException(ex)
+            End Try
+            _auditTrail = Nothing
+        End If
         Dim theimagesetcycount As Integer = ImageSets.Count
 
         Dim theSourcecount As Integer = _application.Engine.Images.Count
@@ -339,7 +351,7 @@ Public Class SetDocument
                 Dim extentionDot As Integer = fileName2.LastIndexOf(".")
                 ' The base name is the file name cut at its last dot, so "Cells.v2.mcs" gives
                 ' "Cells.v2".
-                Dim newNameBase As String = fileName2.Remove(extentionDot)
+                Dim newNameBase As String = If(extentionDot >= 0, fileName2.Remove(extentionDot), fileName2)
                 Dim startingNameBase As String = _theSet.Name
 
                 Dim canSaveAsOption As Boolean = newNameBase = startingNameBase
