@@ -81,8 +81,10 @@ Partial Public Class SetNavPanel
 
         ' The command is instantiated before its Command object is bound to the button. The text
         ' is cleared so only the image shows.
-        _application.Commands("Adjust.ImageSet.ExtractDimension").Instantiate()
-        ButtonExtract.Command = _application.Commands("Adjust.ImageSet.ExtractDimension").Command
+        If _application IsNot Nothing Then
+            _application.Commands("Adjust.ImageSet.ExtractDimension").Instantiate()
+            ButtonExtract.Command = _application.Commands("Adjust.ImageSet.ExtractDimension").Command
+        End If
         ButtonExtract.Text = ""
     End Sub
 
@@ -218,7 +220,7 @@ Partial Public Class SetNavPanel
             End If
             m_PlayAll = _application.Settings("Application", "Images").Get("SetPlayAll", True)
             m_ShowExpTime = _application.Settings("Application", "ImageSets").Get("SetShowExpTime", False)
-            If m_ShowExpTime And _set.TimePoints.Count > 1 Then
+            If _set.TimePoints.Count > 1 Then
                 ' The integer part of ToOADate is a day count, so 1.5 means one day and twelve
                 ' hours. Once the last time point reaches a whole day, the day count is shown as
                 ' well.
@@ -226,15 +228,16 @@ Partial Public Class SetNavPanel
             End If
             m_NavDisplayPos = _application.Settings("Application", "Images").Get("SetNavPosition", setNavPosition.displayWindow)
 
+            If bActiveHidden Then
+                m_ActiveDimension = listSliders(0).DimensionType
+                _set.ActiveDimension = m_ActiveDimension
+            End If
+
             UpdateNavPanel()
 
             ComboBoxItemLoop.SelectedIndex = m_LoopType
             CheckBoxPlayAll.Checked = m_PlayAll
             PlayRate.Value = m_fFramesPerSec
-
-            If bActiveHidden Then
-                _set.ActiveDimension = listSliders(0).DimensionType
-            End If
 
             _SuperTooltip.AddSuperTooltip(ButtonOptions, My.Resources.sOptionsTitle, My.Resources.gear_32, My.Resources.sOptionsText, My.Resources._sModule)
             _SuperTooltip.AddSuperTooltip(ButtonColor, My.Resources.sColorTitle, My.Resources.lighting_32, My.Resources.sColorText, My.Resources._sModule)
@@ -474,6 +477,7 @@ Partial Public Class SetNavPanel
             RemoveHandler currSlider.SelectNotify, AddressOf HandleSelect
             RemoveHandler currSlider.SelectRangeNotify, AddressOf HandleSelectRange
             PanelSubSliders.Controls.Remove(currSlider)
+            currSlider.Dispose()
         Next
         listSliders.Clear()
     End Sub
@@ -1067,7 +1071,7 @@ Partial Public Class SetNavPanel
         If _document.Data Is Nothing Then Return False
         ' At least two play locations are needed. m_playLocations must already be filled by
         ' UpdatePlayLocations.
-        Return (m_playLocations.Length > 1)
+        Return (m_playLocations IsNot Nothing AndAlso m_playLocations.Length > 1)
     End Function
 
     Private Sub UpdateVCRControls()
@@ -1249,9 +1253,8 @@ Partial Public Class SetNavPanel
                     Dim expTime As Date = theSet.TimePoints(rawt).Date
 
                     If _bShowExpDays Then
-                        ' CInt rounds to the nearest whole number, so 1.25 gives 1 and 1.75 gives
-                        ' 2.
-                        tempExpTime = String.Format(My.Resources.sExpTimeFormat, CInt(expTime.ToOADate()), expTime.ToString("HH:mm:ss.fff"))
+                        ' Fix drops the fraction, so 1.25 and 1.75 both give 1.
+                        tempExpTime = String.Format(My.Resources.sExpTimeFormat, CInt(Fix(expTime.ToOADate())), expTime.ToString("HH:mm:ss.fff"))
                     Else
                         tempExpTime = expTime.ToString("HH:mm:ss.fff")
                     End If
@@ -1352,7 +1355,7 @@ Partial Public Class SetNavPanel
             Select Case _set.UseActiveRegion
                 Case McImageSetActivePortionTypes.McImageSetActiveWhole
                     idx = 0
-                Case McImageSetActivePortionTypes.McImageSetActiveRegion
+                Case McImageSetActivePortionTypes.McImageSetActiveRegion, McImageSetActivePortionTypes.McImageSetActiveSurface
                     idx = 1
                 Case McImageSetActivePortionTypes.McImageSetActiveCrossSection
                     idx = 2
