@@ -165,6 +165,7 @@ Partial Public Class DlgEditBinning
         End If
 
         Dim j As Integer
+        Dim iPrevX As Integer, iPrevY As Integer
         If m_bMultiLocked Then
             ' The first pass is always j = vMin(0), which fills lpsMinSupport before the hole
             ' check reads it; vMax(0) must be reached by the step and differ from vMin(0) for
@@ -193,20 +194,23 @@ Partial Public Class DlgEditBinning
                     lpsMaxSupport = vBin
                     m_MaxXBin = iValue
                     m_MaxYBin = iOtherValue
-                Else
+                End If
+                If j <> vMin(0) Then
                     '-- Gestione Min/Max 
-                    If iValue - lpsMinSupport(0) > j Then
+                    If iValue - iPrevX > 1 Then
                         '-- Elimina tutti gli elementi tra Value_avg e IndexMin incluso se
                         '-- incontra un "false" senza altri true intermedi
-                        For i = iValue - lpsMinSupport(0) - 1 To j
-                            ' With minimum exponent 0 (value 1), j = 3 gives 8, so indices 3 to 6
-                            ' (values 4 to 7) are cleared and index 7 (value 8) stays.
+                        For i = iValue - lpsMinSupport(0) - 1 To iPrevX - lpsMinSupport(0) + 1 Step -1
+                            ' With minimum exponent 0 (value 1), j = 3 gives 8 after 4, so indices
+                            ' 4 to 6 (values 5 to 7) are cleared and indices 3 and 7 (values 4 and
+                            ' 8) stay.
                             m_BinXSupport(i) = False
                             m_BinYSupport(i) = False
                         Next
                         '-- Questa ottimizzazione toglie alcune inizializzazioni al loop successivo
                     End If
                 End If
+                iPrevX = iValue
             Next j
         Else
             Dim k As Integer
@@ -238,27 +242,29 @@ Partial Public Class DlgEditBinning
                         lpsMaxSupport = vBin
                         m_MaxXBin = iValue
                         m_MaxYBin = yValue
-                    Else
+                    ElseIf k <> lpsminValue Then
                         '-- Gestione Min/Max 
-                        If yValue - lpsMinSupport(1) > k Then
+                        If yValue - iPrevY > 1 Then
                             '-- Elimina tutti gli elementi tra Value_avg e IndexMin incluso se
                             '-- incontra un "false" senza altri true intermedi
-                            For i = yValue - lpsMinSupport(1) - 1 To k
+                            For i = yValue - lpsMinSupport(1) - 1 To iPrevY - lpsMinSupport(1) + 1 Step -1
                                 m_BinYSupport(i) = False
                             Next
                             '-- Questa ottimizzazione toglie alcune inizializzazioni al loop successivo
                         End If
                     End If
+                    iPrevY = yValue
                 Next k
                 '-- Gestione Min/Max 
-                If iValue - lpsMinSupport(0) > j Then
+                If j <> vMin(0) AndAlso iValue - iPrevX > 1 Then
                     '-- Elimina tutti gli elementi tra Value_avg e IndexMin incluso se
                     '-- incontra un "false" senza altri true intermedi
-                    For i = iValue - lpsMinSupport(0) - 1 To j
+                    For i = iValue - lpsMinSupport(0) - 1 To iPrevX - lpsMinSupport(0) + 1 Step -1
                         m_BinXSupport(i) = False
                     Next
                     '-- Questa ottimizzazione toglie alcune inizializzazioni al loop successivo
                 End If
+                iPrevX = iValue
             Next j
         End If
 
