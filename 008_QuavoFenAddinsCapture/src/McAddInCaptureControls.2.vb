@@ -42,7 +42,7 @@ Partial Public Class McAddInCaptureControls
         If Not GetCaptDevice(CaptDevice, lListIndex, CaptDevInfo) Then
             Return False
         End If
-        CaptDev = m_Capture.Devices(lListIndex)
+        CaptDev = FindCaptDevice(m_DeviceInfoList(lListIndex))
 
         CaptDevStatus.CaptDevice = CaptDev
         CaptDevStatus.bStatusFlag = True
@@ -52,7 +52,7 @@ Partial Public Class McAddInCaptureControls
         ' to find and remove this entry.
         lIndex = m_AcquiringCaptDevices.Add(CaptDevStatus)
         ' iListIndex takes the ListIndex from CaptDevInfo, while iInfoIndex takes the index used
-        ' to look up m_Capture.Devices.
+        ' into m_DeviceInfoList.
         CaptDevStatus.iListIndex = CaptDevInfo.ListIndex
         CaptDevStatus.iInfoIndex = lListIndex
         ' The FPS timer is stopped for the duration of the acquisition, and m_bRestartFPSTimer
@@ -129,6 +129,13 @@ Partial Public Class McAddInCaptureControls
                 ' a snap that never started.
                 CType(CaptDev, IMcCaptDevice2).BeginSnap(ImageFlags, Chnl)
             Catch ex As Exception
+                If Not IsNothing(m_ExposureTimeDlg) Then
+                    m_ExposureTimeDlg.Close()
+                    m_ExposureTimeDlg = Nothing
+                End If
+                If m_bRestartFPSTimer AndAlso Not IsNothing(m_FPSTimer) Then
+                    m_FPSTimer.Start()
+                End If
                 m_AcquiringCaptDevices.RemoveAt(lIndex)
                 Return False
             End Try
@@ -162,7 +169,7 @@ Partial Public Class McAddInCaptureControls
         If Not GetCaptDevice(CaptDevice, lListIndex) Then
             Return False
         End If
-        CaptDev = m_Capture.Devices(lListIndex)
+        CaptDev = FindCaptDevice(m_DeviceInfoList(lListIndex))
 
         ' Devices are matched by DevName, and only the first matching entry is cancelled.
         For Each CaptDevStatus In m_AcquiringCaptDevices
@@ -342,7 +349,7 @@ Partial Public Class McAddInCaptureControls
         End If
 
         If Not m_Capture Is Nothing Then
-            CaptDevice1 = m_Capture.Devices(lListIndex)
+            CaptDevice1 = FindCaptDevice(m_DeviceInfoList(lListIndex))
         End If
 
         ' Overlays are backed up before the preview stops, so RestoreOverlays can put them back
@@ -414,11 +421,11 @@ Partial Public Class McAddInCaptureControls
                 End Try
                 Preview(CaptDevice, False, m_CaptureView, CType(1, mcCaptPreviewWinType))
 
-                If m_CaptureView.ImageToDisplay.Properties.Exists("PreviewImage", "_Capture") Then
+                If Not m_CaptureView.ImageToDisplay Is Nothing AndAlso m_CaptureView.ImageToDisplay.Properties.Exists("PreviewImage", "_Capture") Then
                     m_CaptureView.ImageToDisplay.Properties.Item("PreviewImage", "_Capture") = 0
                 End If
 
-                If Not m_CaptureView.ImageToDisplay.Properties.Exists("CaptureDevice", "_Capture") Then
+                If Not m_CaptureView.ImageToDisplay Is Nothing AndAlso Not m_CaptureView.ImageToDisplay.Properties.Exists("CaptureDevice", "_Capture") Then
                     m_CaptureView.ImageToDisplay.Properties.Add("CaptureDevice", Nothing, "_Capture")
                 End If
 
@@ -456,7 +463,7 @@ Partial Public Class McAddInCaptureControls
             Return False
         End If
 
-        CaptDev = m_Capture.Devices(iIndex)
+        CaptDev = FindCaptDevice(m_DeviceInfoList(iIndex))
         If CaptDev Is Nothing Then
             Return False
         End If
@@ -540,6 +547,9 @@ Partial Public Class McAddInCaptureControls
 
         Catch ex As Exception
             ' Any exception during the store or load makes the method return False.
+            If bPreviewOn Then
+                TurnPreviewOffOn(CaptDev, True)
+            End If
             Return False
         End Try
         Return True
