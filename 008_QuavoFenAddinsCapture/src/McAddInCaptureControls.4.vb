@@ -161,7 +161,7 @@ Partial Public Class McAddInCaptureControls
         Try
             ' If this throws, bPreviewState stays False, and the restore call after the panel
             ' change then leaves preview off.
-            bPreviewState = TurnPreviewOffOn(m_Capture.Devices(iDevIndex), False)
+            bPreviewState = TurnPreviewOffOn(FindCaptDevice(CaptDevInfo), False)
         Catch ex As Exception
         End Try
 
@@ -184,7 +184,7 @@ Partial Public Class McAddInCaptureControls
         End If
 
         Try
-            TurnPreviewOffOn(m_Capture.Devices(iDevIndex), bPreviewState)
+            TurnPreviewOffOn(FindCaptDevice(CaptDevInfo), bPreviewState)
         Catch ex As Exception
         End Try
 
@@ -418,12 +418,21 @@ Partial Public Class McAddInCaptureControls
         ' The device object is filled only when the caller passes a non-Nothing reference. With
         ' the default Nothing, this output is never set.
         If CaptDevObject IsNot Nothing Then
-            ' iDevIndex is a position in m_DeviceInfoList but is used here to index
-            ' m_Capture.Devices.
-            CaptDevObject = m_Capture.Devices.Item(iDevIndex)
+            ' The device object is located in m_Capture.Devices by device name and source.
+            CaptDevObject = FindCaptDevice(CaptDevInfo1)
         End If
 
         Return True
+    End Function
+
+    Private Function FindCaptDevice(ByVal CaptDevInfo As CaptureDeviceInfo) As McCaptDevice
+        If CaptDevInfo Is Nothing Then Return Nothing
+        For Each Cdev As McCaptDevice In m_Capture.Devices
+            If Cdev.DevName = CaptDevInfo.DeviceName AndAlso Cdev.Source = CaptDevInfo.SourceNum Then
+                Return Cdev
+            End If
+        Next
+        Return Nothing
     End Function
 #End Region
 
@@ -653,12 +662,12 @@ Partial Public Class McAddInCaptureControls
         Else
             ':::::::::::::PREVIEW:::::::::::
             On Error Resume Next
-            bppItem = attribs.Item(mcCaptAttrIDs.mcCaptAttrBitsPerPixel).PvwValue
+            bppItem = attribs.Item(mcCaptAttrIDs.mcCaptAttrBitsPerPixel)
             On Error GoTo 0
             If bppItem Is Nothing Then _
                 Return GetMcImageType
 
-            bit = bppItem.Value
+            bit = bppItem.PvwValue
             If bit <= -1 Then _
                 Return GetMcImageType
 
@@ -669,7 +678,7 @@ Partial Public Class McAddInCaptureControls
             'Get value from list by passing an index 
             If IsArray(fontdict) Then
                 On Error Resume Next
-                bit = fontdict.Item(bit)
+                bit = fontdict(bit)
                 On Error GoTo 0
             End If
 
