@@ -114,11 +114,13 @@ Partial Public Class McAddInCaptureControls
                 m_FileFormat = "tif"
                 m_FileCompression = mcscCompression.mcscCompressNone
             End If
-            Strm.Format = m_FileFormat
-            Strm.Compression = m_FileCompression
+            If Not Strm Is Nothing Then
+                Strm.Format = m_FileFormat
+                Strm.Compression = m_FileCompression
+            End If
 
             iStrmImageType = New McImageType
-            If Not (Strm.SupportsImageType(iImageType)) Then
+            If Not Strm Is Nothing AndAlso Not (Strm.SupportsImageType(iImageType)) Then
                 iStrmImageType.Initialize(mcOrganization.mcOrganizationPlanar, mcPixelDataType.mcTypeUInt, iImageType.Interpretation, 8, iImageType.NumberOfChannels)
                 pInputImage = pImage.ConvertEx(iStrmImageType, mcImageConversionFlags.mcImgConvertFillOutputImage, , , mcImageCreateFlags.mcImageCreateAlloc)
                 bAcquire = True
@@ -127,7 +129,7 @@ Partial Public Class McAddInCaptureControls
             End If
 
             ' Set Compression Quality
-            If Not Strm.SubClass Is Nothing Then
+            If Not Strm Is Nothing AndAlso Not Strm.SubClass Is Nothing Then
                 ' Some formats take "CompressionQuality" and others "CompressionLevel". If neither
                 ' is accepted, the stream's default is kept.
                 Try
@@ -194,6 +196,9 @@ Partial Public Class McAddInCaptureControls
             End If
             pInputImage = Nothing
         Catch ex As Exception
+            If pInputImage IsNot Nothing AndAlso pInputImage IsNot pImage Then
+                pInputImage.Close()
+            End If
             McApplication.ThisApplication.ShowError(String.Format(My.Resources.sFailedToSave, FilePath), ex)
         End Try
 
@@ -375,7 +380,7 @@ Partial Public Class McAddInCaptureControls
         Try
             ' Drawing is suspended while the panel redraws and resumed afterwards. Errors from
             ' either call are ignored so the refresh still runs.
-            m_Capture.Devices(index).SuspendPreview = mcCaptPvwSuspendCmd.mcCaptPvwSuspendCmdDraw
+            FindCaptDevice(m_DeviceInfoList(index)).SuspendPreview = mcCaptPvwSuspendCmd.mcCaptPvwSuspendCmdDraw
         Catch ex As Exception
 
         End Try
@@ -386,7 +391,7 @@ Partial Public Class McAddInCaptureControls
             dev.Refresh()
         End If
         Try
-            m_Capture.Devices(index).SuspendPreview = mcCaptPvwSuspendCmd.mcCaptPvwSuspendCmdResume
+            FindCaptDevice(m_DeviceInfoList(index)).SuspendPreview = mcCaptPvwSuspendCmd.mcCaptPvwSuspendCmdResume
         Catch ex As Exception
 
         End Try
@@ -473,15 +478,15 @@ Partial Public Class McAddInCaptureControls
             Exit Function
         End If
 
-        numFramesInBuffer = m_Capture.Devices(DevIndex).NumAvailFrames(mcCaptFrameType.mcCaptFrameTypeCaptured)
+        numFramesInBuffer = FindCaptDevice(m_DeviceInfoList(DevIndex)).NumAvailFrames(mcCaptFrameType.mcCaptFrameTypeCaptured)
 
         If numFramesInBuffer <= 0 Then
             FastFramesCount = 0 'default
             Exit Function
         End If
 
-        bitsPerPixel = m_Capture.Devices(DevIndex).Attributes(mcCaptAttrIDs.mcCaptAttrBitsPerPixel).Value
-        interpretation = m_Capture.Devices(DevIndex).Attributes(mcCaptAttrIDs.mcCaptAttrFrameInterpretation).Value
+        bitsPerPixel = FindCaptDevice(m_DeviceInfoList(DevIndex)).Attributes(mcCaptAttrIDs.mcCaptAttrBitsPerPixel).Value
+        interpretation = FindCaptDevice(m_DeviceInfoList(DevIndex)).Attributes(mcCaptAttrIDs.mcCaptAttrFrameInterpretation).Value
 
         ' RGB8 and RGB555 frames are counted as 3 channels and every other interpretation as 1.
         bitsPerPixel_Interpretation = IIf(interpretation = mcInterpretation.mcInterpretationRGB8 OrElse interpretation = mcInterpretation.mcInterpretationRGB555, 3, 1)
@@ -493,10 +498,10 @@ Partial Public Class McAddInCaptureControls
             binning(1) = 1
         End If
 
-        If m_Capture.Devices(DevIndex).Attributes.IsSupported(mcCaptAttrIDs.mcCaptAttrRegionOfInterestWindow) = mcCaptRes.mcCaptRes_OK Then
+        If FindCaptDevice(m_DeviceInfoList(DevIndex)).Attributes.IsSupported(mcCaptAttrIDs.mcCaptAttrRegionOfInterestWindow) = mcCaptRes.mcCaptRes_OK Then
 
             Dim roi() As Integer
-            roi = m_Capture.Devices(DevIndex).Attributes(mcCaptAttrIDs.mcCaptAttrRegionOfInterestWindow).Value
+            roi = FindCaptDevice(m_DeviceInfoList(DevIndex)).Attributes(mcCaptAttrIDs.mcCaptAttrRegionOfInterestWindow).Value
 
 
             ' ROI corners are inclusive, so 0..1023 is 1024 pixels, or 512 with binning 2.
@@ -505,8 +510,8 @@ Partial Public Class McAddInCaptureControls
             newHeight = (roi(3) - roi(1) + 1.0) / binning(1)
         Else
 
-            newWidth = m_Capture.Devices(DevIndex).Attributes(mcCaptAttrIDs.mcCaptAttrWidth).Value
-            newHeight = m_Capture.Devices(DevIndex).Attributes(mcCaptAttrIDs.mcCaptAttrHeight).Value
+            newWidth = FindCaptDevice(m_DeviceInfoList(DevIndex)).Attributes(mcCaptAttrIDs.mcCaptAttrWidth).Value
+            newHeight = FindCaptDevice(m_DeviceInfoList(DevIndex)).Attributes(mcCaptAttrIDs.mcCaptAttrHeight).Value
         End If
 
 
