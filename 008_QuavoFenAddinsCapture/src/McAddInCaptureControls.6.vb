@@ -59,6 +59,9 @@ Partial Public Class McAddInCaptureControls
             End If
             iIndex = iIndex + 1
         Next status
+        If Not bFound Then
+            status = New CaptureDeviceStatus
+        End If
 
         ' Handlers run before EndSnap, so the image is not yet available to them.
         RaiseEvent SnapComplete(CaptDevice)
@@ -194,10 +197,12 @@ Partial Public Class McAddInCaptureControls
         End Try
 
         If m_CaptureView IsNot Nothing Then
-            Dim w As McWindow
+            Dim w As McWindow = Nothing
             ' The window is found by image name, so a rename from the database prompt changes
             ' which window is looked up.
-            w = m_App.Windows.Item(status.SnapImage.Name)
+            If status.SnapImage IsNot Nothing Then
+                w = m_App.Windows.Item(status.SnapImage.Name)
+            End If
 
             If w IsNot Nothing Then
                 ' The first docked snap creates a bar on the right side. Later snaps are handed
