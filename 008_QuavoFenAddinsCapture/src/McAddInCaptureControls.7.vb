@@ -54,6 +54,7 @@ Partial Public Class McAddInCaptureControls
                 i_SIndex += 1
             End If
         Next
+        If Not bIsSynchronous Then CaptureDeviceStatus1 = New CaptureDeviceStatus
 
         'fire StreamCompleted event
         RaiseEvent StreamComplete(CaptDevice, CaptFrames)
@@ -70,8 +71,8 @@ Partial Public Class McAddInCaptureControls
 
         'Get newly acquired image
         Try
-            ' Any exception from here through the naming is caught and dropped, so the later
-            ' steps run with whatever SnapImage and sName hold at that point.
+            ' Any exception from here through the naming is caught. The status dialog is closed; a
+            ' failed EndStream is reported and leaves no image, and a failed naming keeps the image.
             objImg = CaptDevice.EndStream(m_CaptFrames, False, bCancel)
 
             'create image from frames
@@ -111,6 +112,13 @@ Partial Public Class McAddInCaptureControls
 
         Catch ex As Exception
             Dim sMessage As String = ex.Message
+            If objImg Is Nothing Then CaptureDeviceStatus1.SnapImage = Nothing
+            If Not m_MultiStatusDlg Is Nothing Then
+                RemoveHandler m_MultiStatusDlg.MultiFrameStatusControl.btnCancel.Click, AddressOf MultiFrameCancel
+                m_MultiStatusDlg.Close()
+                m_MultiStatusDlg = Nothing
+            End If
+            If objImg Is Nothing Then MsgBox(sMessage, MsgBoxStyle.OkOnly, My.Resources.sCapture)
         End Try
 
         'Update Monitors that device is no longer snapping (synchronous capture only)
@@ -202,7 +210,7 @@ Partial Public Class McAddInCaptureControls
         End Try
 
         'Dock preview view window of captured image 
-        If Not m_CaptureView Is Nothing Then
+        If Not m_CaptureView Is Nothing AndAlso Not CaptureDeviceStatus1.SnapImage Is Nothing Then
             ' The window is found by image name, so any renaming by the prompts above must
             ' happen before this lookup.
             Dim SnapWindow As QuavoFen.IQL.Application.McWindow = CType(m_App.Windows.Item(CaptureDeviceStatus1.SnapImage.Name), QuavoFen.IQL.Application.McWindow)
