@@ -142,6 +142,12 @@ Partial Public Class McAddInCaptureControls
                 CaptDev.BeginSnap(rtfOpt, LateBindStatTimer)
             Catch ex As Exception
                 ' A failed snap removes this device's entry and abandons the whole sequence.
+                If msTimeSpan > 0 Then
+                    StatTimer.Dispose()
+                End If
+                RemoveHandler m_MultiStatusDlg.MultiFrameStatusControl.btnCancel.Click, AddressOf Me.MultiFrameCancel
+                m_MultiStatusDlg.Close()
+                m_MultiStatusDlg = Nothing
                 m_AcquiringCaptDevices.RemoveAt(AcqDevIndex)
                 Return
             End Try
@@ -154,7 +160,7 @@ Partial Public Class McAddInCaptureControls
                 StartTickCount = Now.Ticks / 10000
                 EndTickCount = Now.Ticks + TotalTicks
                 Do While Not m_bTimedWaitComplete AndAlso Now.Ticks < EndTickCount
-                    m_MultiStatusDlg.MultiFrameStatusControl.pbarBetweenFrames.Value = Now.Ticks / 10000 - StartTickCount
+                    m_MultiStatusDlg.MultiFrameStatusControl.pbarBetweenFrames.Value = Math.Min(Now.Ticks / 10000 - StartTickCount, m_MultiStatusDlg.MultiFrameStatusControl.pbarBetweenFrames.Maximum)
                     ' OADate values are fractions of a day, so dividing ms by 86,400,000 turns
                     ' elapsed time into a clock value. For example, 1500 ms shows as
                     ' "00:00:01.500".
@@ -230,13 +236,13 @@ Partial Public Class McAddInCaptureControls
                     AcquireSaveToFile(Img, Img.Name, CaptDev, m_AcquiringCaptDevices(AcqDevIndex).iInfoIndex)
 
                     ' Do not prompt user to save again
-                    m_AcquiringCaptDevices(AcqDevIndex).SnapImage.Modified = False
+                    Img.Modified = False
                 End If
             End If
             If m_bPromptFilename AndAlso m_bAcquireFile Then
                 If sFilename <> "" Then
                     AcquireSaveToFile(Img, sFilename, CaptDev, m_AcquiringCaptDevices(AcqDevIndex).iInfoIndex)
-                    m_AcquiringCaptDevices(AcqDevIndex).SnapImage.Modified = False
+                    Img.Modified = False
                 End If
 
             End If
@@ -253,11 +259,11 @@ Partial Public Class McAddInCaptureControls
                             sImgName = Replace(sImgName, "/", "")
                             MsgBox(My.Resources.cLocAvoidFunkyCharas, vbOKOnly, My.Resources.sCapture)
                         End If
-                        m_AcquiringCaptDevices(AcqDevIndex).SnapImage.Name = sImgName
+                        Img.Name = sImgName
                     End If
                 End If
 
-                AcquireSaveToDB(m_AcquiringCaptDevices(AcqDevIndex).SnapImage)
+                AcquireSaveToDB(Img)
             End If
         End If
 
