@@ -111,10 +111,10 @@ Partial Public Class McAddInCaptureControls
                     sResult = Format(dateToUse, sFormat)
                 End If
                 If boolAddNumberSuffix <> 0 Then
-                    ' This tests m_MinDigitsSuffix, not nDigits. Below 1, " #" gives no zero
-                    ' padding. Otherwise nDigits 3 with value 5 gives " 005". The leading space
-                    ' separates the suffix from the date.
-                    If m_MinDigitsSuffix < 1 Then
+                    ' This tests nDigits, which is m_MinDigitsSuffix when omitted. Below 1, " #"
+                    ' gives no zero padding. Otherwise nDigits 3 with value 5 gives " 005". The
+                    ' leading space separates the suffix from the date.
+                    If nDigits < 1 Then
                         sNumberFormat = " #"
                     Else
                         sNumberFormat = " " & New String("0"c, nDigits)
