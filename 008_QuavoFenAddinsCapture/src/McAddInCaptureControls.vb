@@ -455,7 +455,7 @@ Partial Public Class McAddInCaptureControls
             ' When the device being closed is the tracked active one, the active index goes back
             ' to -1 and the open flag is cleared. -1 means no active device, which is why the
             ' index is tested with >= 0.
-            CType(CType(m_Capture, IMcCapture).Devices(iCaptDeviceIndex), IMcCaptDevice2).Close()
+            CType(FindCaptDevice(m_DeviceInfoList(iCaptDeviceIndex)), IMcCaptDevice2).Close()
             m_bActiveCaptDevOpen = False
             m_iActiveCaptDeviceIndex = -1
             ' m_DeviceInfoList is an untyped ArrayList, so DeviceOpen is bound late.
@@ -464,9 +464,11 @@ Partial Public Class McAddInCaptureControls
         Else  'Closing a device asynchronously
             ' Another device is being closed here, so only its entry in the info list changes and
             ' the active device tracking stays as it is.
-            CType(CType(m_Capture, IMcCapture).Devices(iCaptDeviceIndex), IMcCaptDevice2).Close()
+            CType(FindCaptDevice(m_DeviceInfoList(iCaptDeviceIndex)), IMcCaptDevice2).Close()
             m_DeviceInfoList(iCaptDeviceIndex).DeviceOpen = False
         End If
+
+        bClosingCaptDevice = True
 
         'Update the UI
         UpdateCommands()
