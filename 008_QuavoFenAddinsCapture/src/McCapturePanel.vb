@@ -89,6 +89,10 @@ Public Class McCapturePanel
             If bxCaptFileOptions.Visible Then bxCaptFileOptions_Click(bxCaptFileOptions, New EventArgs)
         End If
 
+        If mcSettings.Get("CaptDBOptionsCollapsed", True) Then
+            If bxCaptDBOptions.Visible Then bxCaptDBOptions_Click(bxCaptDBOptions, New EventArgs)
+        End If
+
         If mcSettings.Get("DateTimeOptionsCollapsed", True) Then
             If bxDateTimeOptions.Visible Then bxDateTimeOptions_Click(bxDateTimeOptions, New EventArgs)
         End If
@@ -425,6 +429,8 @@ Public Class McCapturePanel
             ' current.
             btnLive.Command = mcNewApplication.Commands("CameraPreview")
             btnSnap.Command = mcNewApplication.Commands("CameraSnap")
+            btnLive.Visible = True
+            btnSnap.Visible = True
 
             ' Both start hidden and are shown again only when no device matches.
             lxMessage.Visible = False
