@@ -215,9 +215,9 @@ Partial Public Class ctlCaptCustom
           ReadOutPortControl.Items.Clear()
           ' Only values 0 to 3 produce entries, and any other value in Min..Max is skipped. Each
           ' item's Tag is its attribute value, but its list position is the order it was added,
-          ' and the selection below uses the raw value as a position. The two agree only when Min
-          ' is 0 and Max is 3 or less. With Min 1 and Max 3, the items sit at positions 0 to 2
-          ' with Tags 1 to 3, and a value of 3 points past the end. A SelectedIndex outside -1 to
+          ' and the selection below uses the value less Min as a position. The two agree when Min
+          ' is 0 or more and Max is 3 or less. With Min 1 and Max 3, the items sit at positions 0
+          ' to 2 with Tags 1 to 3, and a value of 3 selects position 2. A SelectedIndex outside -1 to
           ' Items.Count - 1 throws ArgumentOutOfRangeException. When Max is below Min the loop
           ' does not run and the list stays empty.
           For j = CInt(CType(m_CaptAttrs("ReadOutPort"), IMcCaptDevAttribute2).Min) To CInt(CType(m_CaptAttrs("ReadOutPort"), IMcCaptDevAttribute2).Max)
@@ -267,7 +267,7 @@ Partial Public Class ctlCaptCustom
           End If
 
           'Set value
-          ReadOutPortControl.SelectedIndex = CType(m_CaptAttrs("ReadOutPort"), IMcCaptDevAttribute2).Value 'ReadOutPort
+          ReadOutPortControl.SelectedIndex = CInt(CType(m_CaptAttrs("ReadOutPort"), IMcCaptDevAttribute2).Value - CType(m_CaptAttrs("ReadOutPort"), IMcCaptDevAttribute2).Min) 'ReadOutPort
 
           'Update top
           lsTop += ReadOutPortControl.Height + 6
@@ -307,8 +307,7 @@ Partial Public Class ctlCaptCustom
         End If
 
         SpeedTableControl.Items.Clear()
-        ' Entries exist only for values 0 to 3. The selection below needs Min to be 0, the same as
-        ' for the readout port.
+        ' Entries exist only for values 0 to 3. The selection below uses the value less Min.
         For j = CInt(CType(m_CaptAttrs("SpeedTableEntry"), IMcCaptDevAttribute2).Min) To CInt(CType(m_CaptAttrs("SpeedTableEntry"), IMcCaptDevAttribute2).Max)
           Select Case j
 
@@ -350,7 +349,7 @@ Partial Public Class ctlCaptCustom
         End If
 
         'Set value
-        SpeedTableControl.SelectedIndex = CType(m_CaptAttrs("SpeedTableEntry"), IMcCaptDevAttribute2).Value 'SpeedTableEntry
+        SpeedTableControl.SelectedIndex = CInt(CType(m_CaptAttrs("SpeedTableEntry"), IMcCaptDevAttribute2).Value - CType(m_CaptAttrs("SpeedTableEntry"), IMcCaptDevAttribute2).Min) 'SpeedTableEntry
 
         'Update top
         lsTop += SpeedTableControl.Height + 6
@@ -388,7 +387,7 @@ Partial Public Class ctlCaptCustom
 
         PModeControl.Items.Clear()
         ' Parallel clocking accepts values 0 to 7. Values in Min..Max outside that range add no
-        ' entry, and the selection below still uses the raw value as a list position.
+        ' entry, and the selection below uses the value less Min as a list position.
         For j = CInt(CType(m_CaptAttrs("PMode"), IMcCaptDevAttribute2).Min) To CInt(CType(m_CaptAttrs("PMode"), IMcCaptDevAttribute2).Max)
           Select Case j
 
@@ -454,7 +453,7 @@ Partial Public Class ctlCaptCustom
         End If
 
         'Set value
-        PModeControl.SelectedIndex = CType(m_CaptAttrs("PMode"), IMcCaptDevAttribute2).Value 'PModeEntry
+        PModeControl.SelectedIndex = CInt(CType(m_CaptAttrs("PMode"), IMcCaptDevAttribute2).Value - CType(m_CaptAttrs("PMode"), IMcCaptDevAttribute2).Min) 'PModeEntry
 
         'Update top
         lsTop += PModeControl.Height + 6
@@ -557,7 +556,7 @@ Partial Public Class ctlCaptCustom
         End If
 
         'Set value
-        ClearModeControl.SelectedIndex = CType(m_CaptAttrs("ClearMode"), IMcCaptDevAttribute2).Value 'ClearModeEntry
+        ClearModeControl.SelectedIndex = CInt(CType(m_CaptAttrs("ClearMode"), IMcCaptDevAttribute2).Value - CType(m_CaptAttrs("ClearMode"), IMcCaptDevAttribute2).Min) 'ClearModeEntry
 
         'Update top
         lsTop += ClearModeControl.Height + 6
@@ -660,7 +659,7 @@ Partial Public Class ctlCaptCustom
         End If
 
         'Set value
-        ShutterModeControl.SelectedIndex = CType(m_CaptAttrs("ShutterOpenMode"), IMcCaptDevAttribute2).Value 'ShutterModeEntry
+        ShutterModeControl.SelectedIndex = CInt(CType(m_CaptAttrs("ShutterOpenMode"), IMcCaptDevAttribute2).Value - CType(m_CaptAttrs("ShutterOpenMode"), IMcCaptDevAttribute2).Min) 'ShutterModeEntry
 
         'Update top
         lsTop += ShutterModeControl.Height + 6
@@ -763,7 +762,7 @@ Partial Public Class ctlCaptCustom
         End If
 
         'Set value
-        ShutterStateControl.SelectedIndex = CType(m_CaptAttrs("ShutterState"), IMcCaptDevAttribute2).Value 'ShutterStateEntry
+        ShutterStateControl.SelectedIndex = CInt(CType(m_CaptAttrs("ShutterState"), IMcCaptDevAttribute2).Value - CType(m_CaptAttrs("ShutterState"), IMcCaptDevAttribute2).Min) 'ShutterStateEntry
 
         'Update top
         lsTop += ShutterStateControl.Height + 6
@@ -1051,7 +1050,7 @@ NextSkip2:
         End If
 
         'Set value
-        ReadoutSpeedControl.SelectedIndex = CType(m_CaptAttrs("ReadoutSpeed"), IMcCaptDevAttribute2).Value 'ReadoutSpeedEntry
+        ReadoutSpeedControl.SelectedIndex = CInt(CType(m_CaptAttrs("ReadoutSpeed"), IMcCaptDevAttribute2).Value - CType(m_CaptAttrs("ReadoutSpeed"), IMcCaptDevAttribute2).Min) 'ReadoutSpeedEntry
 
         'Update top
         lsTop += ReadoutSpeedControl.Height + 6
@@ -1062,7 +1061,7 @@ NextSkip2:
       End If
 
       'Shutter Mode Control
-      If m_CaptAttrs.IsSupported("ShutterMode") = 1 Then
+      If m_CaptAttrs.IsSupported("ShutterMode") = 1 AndAlso m_CaptAttrs.IsSupported("ShutterOpenMode") <> 1 Then
         If ShutterModeControl Is Nothing Then
           ShutterModeLabel = New LabelX
           ShutterModeLabel.Size = New System.Drawing.Size(100, 21)
@@ -1154,7 +1153,7 @@ NextSkip2:
         End If
 
         'Set value
-        ShutterModeControl.SelectedIndex = CType(m_CaptAttrs("ShutterMode"), IMcCaptDevAttribute2).Value 'ShutterModeEntry
+        ShutterModeControl.SelectedIndex = CInt(CType(m_CaptAttrs("ShutterMode"), IMcCaptDevAttribute2).Value - CType(m_CaptAttrs("ShutterMode"), IMcCaptDevAttribute2).Min) 'ShutterModeEntry
 
         'Update top
         lsTop += ShutterModeControl.Height + 6
@@ -1346,7 +1345,7 @@ NextSkip2:
         End If
 
         'Set value
-        SyncBControl.SelectedIndex = CType(m_CaptAttrs("SyncB"), IMcCaptDevAttribute2).Value 'SyncBEntry
+        SyncBControl.SelectedIndex = CInt(CType(m_CaptAttrs("SyncB"), IMcCaptDevAttribute2).Value - CType(m_CaptAttrs("SyncB"), IMcCaptDevAttribute2).Min) 'SyncBEntry
 
         'Update top
         lsTop += SyncBControl.Height + 6
@@ -1425,7 +1424,7 @@ NextSkip2:
         End If
 
         'Set value
-        FilterExposureControl.SelectedIndex = CType(m_CaptAttrs("FilterExposure"), IMcCaptDevAttribute2).Value 'FilterExposureEntry
+        FilterExposureControl.SelectedIndex = CInt(CType(m_CaptAttrs("FilterExposure"), IMcCaptDevAttribute2).Value - CType(m_CaptAttrs("FilterExposure"), IMcCaptDevAttribute2).Min) 'FilterExposureEntry
 
         'Update top
         lsTop += FilterExposureControl.Height + 6
@@ -1504,7 +1503,7 @@ NextSkip2:
         End If
 
         'Set value
-        FilterExposureModeControl.SelectedIndex = CType(m_CaptAttrs("FilterExposureMode"), IMcCaptDevAttribute2).Value 'FilterExposureModeEntry
+        FilterExposureModeControl.SelectedIndex = CInt(CType(m_CaptAttrs("FilterExposureMode"), IMcCaptDevAttribute2).Value - CType(m_CaptAttrs("FilterExposureMode"), IMcCaptDevAttribute2).Min) 'FilterExposureModeEntry
 
         'Update top
         lsTop += FilterExposureModeControl.Height + 6
