@@ -25,13 +25,20 @@ Partial Public Class ctlCaptCustom
 		' The Tag must hold the attribute ID. This one handler serves every combo box and uses the
 		' Tag to pick which device attribute to write.
 		Dim AttrID As mcCaptAttrIDs = cmbControl.Tag
-		' The list index is written as the value, so item order must match the device's value
-		' order. An empty selection writes -1.
+		' The list index plus Min is written as the value, so item order must match the device's
+		' value order. An empty selection writes -1.
 		Dim iValue As Integer = cmbControl.SelectedIndex
 		Try
+			If iValue >= 0 Then iValue += CInt(m_CaptAttrs(AttrID).Min)
 			m_CaptAttrs(AttrID).Value = iValue
 		Catch Ex As Exception
-
+			m_bIgnoreControlEvents = True
+			Try
+				cmbControl.SelectedIndex = CInt(m_CaptAttrs(AttrID).Value - m_CaptAttrs(AttrID).Min)
+			Finally
+				m_bIgnoreControlEvents = False
+			End Try
+			System.Windows.Forms.MessageBox.Show(Ex.Message)
 		End Try
 	End Sub
 
@@ -50,7 +57,13 @@ Partial Public Class ctlCaptCustom
 		Try
 			m_CaptAttrs(AttrID).Value = iValue
 		Catch Ex As Exception
-
+			m_bIgnoreControlEvents = True
+			Try
+				cbx.Checked = (m_CaptAttrs(AttrID).Value <> 0)
+			Finally
+				m_bIgnoreControlEvents = False
+			End Try
+			System.Windows.Forms.MessageBox.Show(Ex.Message)
 		End Try
 	End Sub
 
@@ -63,6 +76,13 @@ Partial Public Class ctlCaptCustom
 		Try
 			m_CaptAttrs(AttrID).Value = nud.Value
 		Catch Ex As Exception
+			m_bIgnoreControlEvents = True
+			Try
+				nud.Value = m_CaptAttrs(AttrID).Value
+			Finally
+				m_bIgnoreControlEvents = False
+			End Try
+			System.Windows.Forms.MessageBox.Show(Ex.Message)
 		End Try
 	End Sub
 	Private Sub ImageFilePathButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
@@ -113,21 +133,21 @@ Partial Public Class ctlCaptCustom
 					m_bIgnoreControlEvents = True
 					Select Case CaptAttribute.AttrID
 						Case m_ReadOutPortAttrID
-							' The device value is used directly as the index, so it must lie
+							' The device value less Min is used as the index, so it must lie
 							' within the combo box's item range.
-							ReadOutPortControl.SelectedIndex = m_CaptAttrs(m_ReadOutPortAttrID).Value
+							ReadOutPortControl.SelectedIndex = CInt(m_CaptAttrs(m_ReadOutPortAttrID).Value - m_CaptAttrs(m_ReadOutPortAttrID).Min)
 						Case m_SpeedTableAttrID
-							SpeedTableControl.SelectedIndex = m_CaptAttrs(m_SpeedTableAttrID).Value
+							SpeedTableControl.SelectedIndex = CInt(m_CaptAttrs(m_SpeedTableAttrID).Value - m_CaptAttrs(m_SpeedTableAttrID).Min)
 						Case m_PModeAttrID
-							PModeControl.SelectedIndex = m_CaptAttrs(m_PModeAttrID).Value
+							PModeControl.SelectedIndex = CInt(m_CaptAttrs(m_PModeAttrID).Value - m_CaptAttrs(m_PModeAttrID).Min)
 						Case m_ClearModeAttrID
-							ClearModeControl.SelectedIndex = m_CaptAttrs(m_ClearModeAttrID).Value
+							ClearModeControl.SelectedIndex = CInt(m_CaptAttrs(m_ClearModeAttrID).Value - m_CaptAttrs(m_ClearModeAttrID).Min)
 						Case m_ShutterModeAttrID
-							ShutterModeControl.SelectedIndex = m_CaptAttrs(m_ShutterModeAttrID).Value
+							ShutterModeControl.SelectedIndex = CInt(m_CaptAttrs(m_ShutterModeAttrID).Value - m_CaptAttrs(m_ShutterModeAttrID).Min)
 						Case m_ShutterStateAttrID
-							ShutterStateControl.SelectedIndex = m_CaptAttrs(m_ShutterStateAttrID).Value
+							ShutterStateControl.SelectedIndex = CInt(m_CaptAttrs(m_ShutterStateAttrID).Value - m_CaptAttrs(m_ShutterStateAttrID).Min)
 						Case m_ReadoutSpeedAttrID
-							ReadoutSpeedControl.SelectedIndex = m_CaptAttrs(m_ReadoutSpeedAttrID).Value
+							ReadoutSpeedControl.SelectedIndex = CInt(m_CaptAttrs(m_ReadoutSpeedAttrID).Value - m_CaptAttrs(m_ReadoutSpeedAttrID).Min)
 						Case m_CoolerAttrID
 							' Any nonzero value counts as checked, mirroring the 1/0 written by
 							' CheckBoxXControl_CheckedChanged.
@@ -137,11 +157,11 @@ Partial Public Class ctlCaptCustom
 						Case m_HighSensitivityModeAttrID
 							HighSensitivityModeControl.Checked = (m_CaptAttrs(m_HighSensitivityModeAttrID).Value <> 0)
 						Case m_SyncBAttrID
-							SyncBControl.SelectedIndex = m_CaptAttrs(m_SyncBAttrID).Value
+							SyncBControl.SelectedIndex = CInt(m_CaptAttrs(m_SyncBAttrID).Value - m_CaptAttrs(m_SyncBAttrID).Min)
 						Case m_FilterExposureAttrID
-							FilterExposureControl.SelectedIndex = m_CaptAttrs(m_FilterExposureAttrID).Value
+							FilterExposureControl.SelectedIndex = CInt(m_CaptAttrs(m_FilterExposureAttrID).Value - m_CaptAttrs(m_FilterExposureAttrID).Min)
 						Case m_FilterExposureModeAttrID
-							FilterExposureModeControl.SelectedIndex = m_CaptAttrs(m_FilterExposureModeAttrID).Value
+							FilterExposureModeControl.SelectedIndex = CInt(m_CaptAttrs(m_FilterExposureModeAttrID).Value - m_CaptAttrs(m_FilterExposureModeAttrID).Min)
 						Case m_FanControlAttrID
 							FanControlControl.Checked = (m_CaptAttrs(m_FanControlAttrID).Value <> 0)
 						Case m_WSAccelerationAttrID
