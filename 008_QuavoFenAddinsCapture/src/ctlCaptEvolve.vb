@@ -80,6 +80,7 @@ Partial Public Class ctlCaptEvolve
         ' Layout stays suspended until the end, so adding and moving many controls causes only one
         ' layout pass.
         SuspendLayout()
+        m_bIgnoreControlEvents = True
 
         ' When Max is 0 there is only one value and nothing to choose, so no ring function row is
         ' shown.
@@ -433,6 +434,7 @@ Partial Public Class ctlCaptEvolve
         ' below the last row: 6 \ 2 is 3 by integer division.
         Me.Size = New System.Drawing.Size(Width, TopPos + UIControlPadding \ 2)
 
+        m_bIgnoreControlEvents = False
         ResumeLayout()
 
     End Sub
@@ -451,10 +453,13 @@ Partial Public Class ctlCaptEvolve
         AttrID = CType(AttrItem.Tag, mcCaptAttrIDs)
         NewValue = AttrItem.SelectedIndex
         Try
-            ' Exceptions from the device write are caught and dropped, and the control is not set
-            ' back to its old state.
+            ' Exceptions from the device write are caught, and the control is set back to the
+            ' value the device holds.
             CType(m_CaptAttrs.Item(AttrID), IMcCaptDevAttribute2).Value = NewValue
         Catch ex As System.Exception
+            m_bIgnoreControlEvents = True
+            AttrItem.SelectedIndex = CType(m_CaptAttrs.Item(AttrID), IMcCaptDevAttribute2).Value
+            m_bIgnoreControlEvents = False
         End Try
 
     End Sub
@@ -480,6 +485,9 @@ Partial Public Class ctlCaptEvolve
         Try
             CType(m_CaptAttrs.Item(AttrID), IMcCaptDevAttribute2).Value = NewValue
         Catch ex As System.Exception
+            m_bIgnoreControlEvents = True
+            AttrItem.Checked = (CType(m_CaptAttrs.Item(AttrID), IMcCaptDevAttribute2).Value <> 0)
+            m_bIgnoreControlEvents = False
         End Try
 
     End Sub
@@ -576,11 +584,11 @@ Partial Public Class ctlCaptEvolve
            CaptAttrs.IsSupported("Quant View") = McTriState.mcTrue OrElse _
            CaptAttrs.IsSupported("Electrons") = McTriState.mcTrue OrElse _
            CaptAttrs.IsSupported("Bias") = McTriState.mcTrue OrElse _
-           CaptAttrs.IsSupported("Black lock") = McTriState.mcTrue OrElse _
+           CaptAttrs.IsSupported("Black Lock") = McTriState.mcTrue OrElse _
            CaptAttrs.IsSupported("Black clip") = McTriState.mcTrue OrElse _
-           CaptAttrs.IsSupported("Top lock") = McTriState.mcTrue OrElse _
+           CaptAttrs.IsSupported("Top Lock") = McTriState.mcTrue OrElse _
            CaptAttrs.IsSupported("White clip") = McTriState.mcTrue OrElse _
-           CaptAttrs.IsSupported("De-speckle") = McTriState.mcTrue OrElse _
+           CaptAttrs.IsSupported("Despeckle") = McTriState.mcTrue OrElse _
            CaptAttrs.IsSupported("Threshold") = McTriState.mcTrue Then
             Return True
         Else
