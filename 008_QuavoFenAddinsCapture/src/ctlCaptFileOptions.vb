@@ -378,7 +378,7 @@ Inherits CaptureSubPanel
         If m_bIgnoreUI Then Exit Sub
 
         Try
-            Dim dlgFolder As New FolderBrowserDialog
+            Using dlgFolder As New FolderBrowserDialog
             With dlgFolder
                 .Description = My.Resources.sAcqFileFolderPath
                 .SelectedPath = m_CaptControls.FilePath(False)
@@ -400,6 +400,7 @@ Inherits CaptureSubPanel
             lblFilePath.Text = m_CaptControls.FilePath(False)
             m_TooltipFilePath.SetToolTip(lblFilePath, m_CaptControls.FilePath(False))
             m_bIgnoreUI = False
+            End Using
 
         Catch ex As Exception
         End Try
@@ -455,12 +456,14 @@ Inherits CaptureSubPanel
         Dim sFileFormat As String = m_CaptControls.FileFormat(True)
         Dim index As Integer = 0
         ' Counts items until the first one whose Tag equals the default format.
-        For Each chItem As DevComponents.Editors.ComboItem In cmbFormat.Items
-            If chItem.Tag = sFileFormat Then
+        For Each oFmtItem As Object In cmbFormat.Items
+            Dim chItem As DevComponents.Editors.ComboItem = TryCast(oFmtItem, DevComponents.Editors.ComboItem)
+            If chItem IsNot Nothing AndAlso chItem.Tag = sFileFormat Then
                 Exit For
             End If
             index = index + 1
         Next
+        If index >= cmbFormat.Items.Count Then index = 0
         ' This fires cmbFormat_SelectedIndexChanged, which stores a compression for the old
         ' setting. The default compression must therefore be stored after this line and before the
         ' compressor list is reloaded.
