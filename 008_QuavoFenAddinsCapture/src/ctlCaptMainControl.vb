@@ -355,10 +355,10 @@ Public Class ctlCaptMainControl
         dDef = Nothing
 
         If CaptResAttr Is Nothing Then
-            m_BitDepthRange.min = 1
-            m_BitDepthRange.max = 1
-            m_BitDepthRange.inc = 1
-            m_BitDepthRange.def = 1
+            m_ResRange.min = 1
+            m_ResRange.max = 1
+            m_ResRange.inc = 1
+            m_ResRange.def = 1
             Return
         End If
 
@@ -391,13 +391,13 @@ Public Class ctlCaptMainControl
         If (m_ResRange.inc = 0) Or (m_ResRange.inc > m_ResRange.max) Then
             '.inc must be less or equal to (.max-.min)
             m_pIQApp.ShowError("McCaptureDevice::Attributes!" & Me.m_ResAttrID & ".Step = 0 or > .Max", Err, "McDlgCaptExposure", 0, Err.Number)
-            m_BitDepthRange.inc = 1
+            m_ResRange.inc = 1
         End If
 
         If (m_ResRange.def > m_ResRange.max) Or (m_ResRange.def < m_ResRange.min) Then
             'Default is between min and max inclusive.
             m_pIQApp.ShowError("McCaptureDevice::Attributes!" & Me.m_ResAttrID & ".Default < .Min or > .Max", Err, "McDlgCaptExposure", 0, Err.Number)
-            m_BitDepthRange.def = m_BitDepthRange.min
+            m_ResRange.def = m_ResRange.min
         End If
 
         If bPreview AndAlso m_bIsDigital Then
@@ -457,9 +457,9 @@ Public Class ctlCaptMainControl
         If m_CaptAttrs.IsSupported(m_ExpBinAdjAttrID) = 1 Then
             'Exposure binning adjust
             Me.chkBinAdjust.Visible = True
-            ' The bin-adjust check box shares a row with btnCalcAE, so the button is placed here
-            ' too. The row height is added only once below, if either is shown.
-            Me.btnCalcAE.Top = lTotalMoveUp + Me.btnCalcAE.Margin.Top
+            ' The bin-adjust check box shares a row with btnCalcAE, so it is placed at the same
+            ' top. The row height is added only once below, if either is shown.
+            Me.chkBinAdjust.Top = lTotalMoveUp + Me.chkBinAdjust.Margin.Top
             m_bBinAdjSupport = True
             Me.chkBinAdjust.Tag = m_ExpBinAdjAttrID
             If CType(m_CaptAttrs(m_ExpBinAdjAttrID), IMcCaptDevAttribute2).Value = 1 Then
@@ -510,8 +510,9 @@ Public Class ctlCaptMainControl
                 lTotalMoveUp += Me.EasyEMBlockControl.Margin.Top + Me.EasyEMBlockControl.Height + Me.EasyEMBlockControl.Margin.Bottom
                 SetSuperToolTip(EasyEMBlockControl.sldEMGain, My.Resources.SuperToolTips.sEMGain, My.Resources.Resources.fade_in_32, My.Resources.SuperToolTips.sEMGainInfo, Nothing)
             Else
-                ' When Initialize fails the reference is dropped, so the next InitControls creates
-                ' a new block.
+                ' When Initialize fails the block leaves Controls and the reference is dropped, so
+                ' the next InitControls creates a new block.
+                Me.Controls.Remove(EasyEMBlockControl)
                 EasyEMBlockControl = Nothing
             End If
         Else
@@ -1031,6 +1032,7 @@ Public Class ctlCaptMainControl
         Me.m_bIgnoreControls = True
 
         cmbBinning.Items.Clear()
+        m_iCustomBinIndex = -1
         If bBinTableSup Then
             '================================================================
             '  Beware of safe sets
@@ -1124,7 +1126,7 @@ Public Class ctlCaptMainControl
                 If b Then
                     b = False
                     For lBinY = lCounter1 To lCounter2 Step lBinStep
-                        If lBinVal2 = vTableVal(0, lBinY) Then
+                        If lBinVal2 = vTableVal(1, lBinY) Then
                             b = True
                             Exit For
                         End If
@@ -1148,6 +1150,7 @@ Public Class ctlCaptMainControl
                 ' The custom entry goes after the generated sizes and before "Edit...".
                 lCustomBinIndex = cmbBinning.Items.Add(ComboItemBin)
                 m_CustomBinIdx = lCustomBinIndex
+                m_iCustomBinIndex = lCustomBinIndex
 
                 If lBinX = lCurValX AndAlso lBinY = lCurValY Then
                     lDefBinIndex = lCustomBinIndex
@@ -1239,6 +1242,8 @@ Public Class ctlCaptMainControl
                 ' sizes to attribute indexes.
                 If av(0) <= 8 AndAlso av(0) = av(1) Then
                     Me.ConvertBinValues(av, bv)
+                    BinValX = bv(0)
+                    BinValY = bv(1)
                     iNewIndex = Me.GetIndexAssociatedWithData(Me.cmbBinning, bv(0), bv(1))
                     Me.cmbBinning.SelectedIndex = iNewIndex
                 Else
@@ -1247,6 +1252,8 @@ Public Class ctlCaptMainControl
                     cb.Text = sName
                     Me.ConvertBinValues(av, bv)
                     cb.Tag = bv
+                    BinValX = bv(0)
+                    BinValY = bv(1)
 
                     'set up iQ with binning values selected in the combo
                     m_iCustomBinValues(0) = av(0)
@@ -1267,6 +1274,7 @@ Public Class ctlCaptMainControl
                 End If
             Else
                 Me.cmbBinning.SelectedIndex = m_iCurBinSel
+                Return
             End If
 
         End If
@@ -1671,6 +1679,7 @@ Public Class ctlCaptMainControl
         Me.m_CaptExpUnits = CaptExpUnits.ceuMSec
         Me.cmbExpTimeUnits.SelectedIndex = 0
         Me.m_dExpUnitsFactor = 1
+        Me.SetExpControlRange()
         Me.m_bIgnoreControls = False
         ResetAttr(m_ExpAttrID)
         ResetAttr(m_BinAttrID)
