@@ -105,7 +105,7 @@ Public Class ctlCaptNameOptions
                                     CInt(chkNumSuffix.Checked), True)
         Else
             lblExample.Text = _
-                m_CaptControls.FormattedName(CStr(cmbFormat.SelectedItem), _
+                m_CaptControls.FormattedName(m_CaptControls.AutoNameFormat(False), _
                                     CInt(NumUpDnDigits.Value), NumUpDnStart.Value, sPrefix, Date.MinValue, _
                                     CInt(chkNumSuffix.Checked), True)
         End If
@@ -236,6 +236,8 @@ Public Class ctlCaptNameOptions
     Private Sub ctlCaptNameOptions_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
 
         m_CaptControls = Nothing
+        m_ExampleTimer.Stop()
+        m_ExampleTimer.Dispose()
         m_ExampleTimer = Nothing
 
     End Sub
