@@ -82,13 +82,13 @@ Partial Public Class ctlCaptRegions
         If sender Is nudROILeft Then
             m_CurValue(0) = nudROILeft.Value
             ' Moving the left edge keeps the width: left 0 to 50 with width 100 moves right from
-            ' 99 to 149. Right is only moved while the old right minus the new left is within the
-            ' width range; otherwise right stays and the width shown follows.
-            If m_CurValue(2) - m_CurValue(0) <= m_ControlRange(2).max Then m_CurValue(2) = m_CurValue(0) + nudROIWidth.Value - 1
+            ' 99 to 149. Right is only moved while the new right stays within its range;
+            ' otherwise right stays and the width shown follows.
+            If m_CurValue(0) + nudROIWidth.Value - 1 <= m_ControlRange(2).max Then m_CurValue(2) = m_CurValue(0) + nudROIWidth.Value - 1
             nudROIWidth.Value = m_CurValue(2) - m_CurValue(0) + 1
         ElseIf sender Is nudROITop Then
             m_CurValue(1) = nudROITop.Value
-            If m_CurValue(3) - m_CurValue(1) <= m_ControlRange(3).max Then m_CurValue(3) = m_CurValue(1) + nudROIHeight.Value - 1
+            If m_CurValue(1) + nudROIHeight.Value - 1 <= m_ControlRange(3).max Then m_CurValue(3) = m_CurValue(1) + nudROIHeight.Value - 1
             nudROIHeight.Value = m_CurValue(3) - m_CurValue(1) + 1
         ElseIf sender Is nudROIWidth Then
             m_CurValue(2) = m_CurValue(0) + nudROIWidth.Value - 1
@@ -773,7 +773,7 @@ Partial Public Class ctlCaptRegions
         XBin = 1
         YBin = 1
 
-        If m_CaptAttrs.IsSupported(mcCaptAttrIDs.mcCaptAttrCameraBinning) Then
+        If m_CaptAttrs.IsSupported(mcCaptAttrIDs.mcCaptAttrCameraBinning) <> 1 Then
             Exit Sub
         End If
 
