@@ -125,7 +125,7 @@ Public Class ctlCaptSettingFiles
     ' Saves a settings file
     Private Sub btnSaveSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveSettings.Click
 
-        Dim sdlgSaveSettings As New SaveFileDialog
+        Using sdlgSaveSettings As New SaveFileDialog
         Dim drMsg As DialogResult
         Dim sFileName As String
 
@@ -144,6 +144,7 @@ Public Class ctlCaptSettingFiles
             m_CaptControls.SettingsFileName = Path.GetFileName(sFileName)
 
         End If
+        End Using
 
         ' Runs on cancel too, so the list is re-read from disk either way.
         UpdateFileList()
@@ -151,7 +152,7 @@ Public Class ctlCaptSettingFiles
 
     'Loads a settings file
     Private Sub btnLoadSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLoadSettings.Click
-        Dim dlgLoadSettings As New OpenFileDialog
+        Using dlgLoadSettings As New OpenFileDialog
         Dim drMsg As DialogResult
         Dim sFileName As String
 
@@ -171,6 +172,7 @@ Public Class ctlCaptSettingFiles
             m_CaptControls.SettingsPath = Path.GetDirectoryName(dlgLoadSettings.FileName)
             UpdateFileList()
         End If
+        End Using
 
     End Sub
 
@@ -202,7 +204,7 @@ Public Class ctlCaptSettingFiles
 
     ' Selects another settings directory
     Private Sub btnChangeDir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnChangeDir.Click
-        Dim dlgChangeDir As New FolderBrowserDialog
+        Using dlgChangeDir As New FolderBrowserDialog
         Dim drMsg As DialogResult
 
         dlgChangeDir.Description = "Select a folder for the settings files"
@@ -213,6 +215,7 @@ Public Class ctlCaptSettingFiles
         If drMsg = DialogResult.OK Then
             m_CaptControls.SettingsPath = dlgChangeDir.SelectedPath
         End If
+        End Using
         UpdateFileList() ' Updates the list
     End Sub
 
