@@ -150,6 +150,8 @@ Public Class ctlCaptSliderGroup
                 End If
             End If
         Catch ex As System.Exception
+            Me.m_App.ShowError("McCaptureDevice::Attributes!" & m_AttrID & ".Value - Write failed", Err, _
+                                                                "ctlCaptSliderGroup", 0, Err.Number)
         End Try
 
         If m_bStopPreview Then m_CaptControls.TurnPreviewOffOn(m_CaptDevice, bStopPreview)
@@ -412,14 +414,14 @@ Public Class ctlCaptSliderGroup
             If CaptAttribute.AttrID = Me.m_AttrID Then
 
                 ' Capture value and range changes matter only when not previewing. Preview value
-                ' and target changes matter only in preview.
+                ' and range changes matter only in preview.
                 If PropChanged = 13201 And Not Me.m_bPreview Then
                     Me.RefreshControl()
                 ElseIf PropChanged = 13213 And Me.m_bPreview Then
                     Me.RefreshControl()
                 ElseIf PropChanged = 13207 And Not Me.m_bPreview Then
                     Me.SetControlRange(Me.m_CaptAttrs(m_AttrID), Me.m_bPreview)
-                ElseIf PropChanged = 13217 And Me.m_bPreview Then
+                ElseIf PropChanged = 13211 And Me.m_bPreview Then
                     Me.SetControlRange(Me.m_CaptAttrs(m_AttrID), Me.m_bPreview)
                 End If
 
@@ -436,6 +438,8 @@ Public Class ctlCaptSliderGroup
         Me.m_Capture = Nothing
         Me.m_CaptDevice = Nothing
         Me.m_CaptAttrs = Nothing
+        Me.WaitTimer.Stop()
+        Me.WaitTimer.Dispose()
         Me.WaitTimer = Nothing
 
     End Sub
