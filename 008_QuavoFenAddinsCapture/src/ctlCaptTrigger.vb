@@ -68,11 +68,13 @@ Public Class ctlCaptTrigger
 
             ' Only a value of exactly 1 counts as enabled; every other value leaves the box
             ' unchecked.
+            m_bIgnoreControlEvents = True
             If m_CaptAttrs(m_TriggerAttrID).Value = 1 Then
                 Me.chkTrigger.Checked = True
             Else
                 Me.chkTrigger.Checked = False
             End If
+            m_bIgnoreControlEvents = False
 
             ' add control height and padding
             ncontrolYPos += chkTrigger.Height + UIControlPadding
@@ -119,6 +121,7 @@ Public Class ctlCaptTrigger
 
             ' The list is rebuilt from the device's current Min and Max on every pass, so a
             ' changed range shows up after Refresh.
+            m_bIgnoreControlEvents = True
             Me.TriggerTypeControl.Items.Clear()
 
             Dim nAttrMin As Integer = m_CaptAttrs("TriggerType").Min
@@ -181,7 +184,11 @@ Public Class ctlCaptTrigger
             End If
 
             ' Assign the value to the control
-            Me.TriggerTypeControl.SelectedIndex = m_CaptAttrs("TriggerType").Value
+            Dim nValue As Integer = m_CaptAttrs("TriggerType").Value
+            If (0 <= nValue) And (nValue < Me.TriggerTypeControl.Items.Count) Then
+                Me.TriggerTypeControl.SelectedIndex = nValue
+            End If
+            m_bIgnoreControlEvents = False
 
             ' add control height and padding
             ncontrolYPos += TriggerTypeControl.Height + UIControlPadding
@@ -222,6 +229,7 @@ Public Class ctlCaptTrigger
                 bGroupCreated = False
             End If
 
+            m_bIgnoreControlEvents = True
             Me.TriggerModeControl.Items.Clear()
 
             Dim nAttrMin As Integer = m_CaptAttrs("TriggerMode").Min
@@ -305,7 +313,11 @@ Public Class ctlCaptTrigger
             End If
 
             ' Assign the value to the control
-            Me.TriggerModeControl.SelectedIndex = m_CaptAttrs("TriggerMode").Value
+            Dim nValue As Integer = m_CaptAttrs("TriggerMode").Value
+            If (0 <= nValue) And (nValue < Me.TriggerModeControl.Items.Count) Then
+                Me.TriggerModeControl.SelectedIndex = nValue
+            End If
+            m_bIgnoreControlEvents = False
 
             ' add control height and padding
             ncontrolYPos += TriggerModeControl.Height + UIControlPadding
