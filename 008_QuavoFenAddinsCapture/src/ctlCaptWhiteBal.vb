@@ -336,7 +336,11 @@ Public Class ctlCaptWhiteBal
                 PropChanged = 13207
         End Select
 
-        If CaptDevice Is m_CaptDevice AndAlso PropChanged = 13201 Then
+        If CaptDevice Is m_CaptDevice AndAlso (PropChanged = 13201 _
+                                               OrElse PropChanged = 13207 _
+                                               OrElse PropChanged = 13205 _
+                                               OrElse PropChanged = 13215 _
+                                               OrElse PropChanged = 13217) Then
 
             m_bIgnoreControlEvents = True
             Select Case CType(CaptAttribute, IMcCaptDevAttribute2).AttrID
@@ -402,13 +406,13 @@ Public Class ctlCaptWhiteBal
 
         If sender Is Me.nudROILeft Then
 
-            m_CurValue(0) = CInt(Me.nudROILeft.Value)
-            If m_CurValue(2) - m_CurValue(0) <= m_ControlRange(2).max Then m_CurValue(2) = CInt(m_CurValue(0) + Me.nudROIWidth.Value - 1)
+            m_CurValue(0) = CInt(Me.nudROILeft.Value) + m_SubRegion(0)
+            If m_CurValue(0) + Me.nudROIWidth.Value - 1 <= m_ControlRange(2).max Then m_CurValue(2) = CInt(m_CurValue(0) + Me.nudROIWidth.Value - 1)
 
         ElseIf sender Is Me.nudROITop Then
 
-            m_CurValue(1) = CInt(Me.nudROITop.Value)
-            If m_CurValue(3) - m_CurValue(1) <= m_ControlRange(3).max Then m_CurValue(3) = CInt(m_CurValue(1) + Me.nudROIHeight.Value - 1)
+            m_CurValue(1) = CInt(Me.nudROITop.Value) + m_SubRegion(1)
+            If m_CurValue(1) + Me.nudROIHeight.Value - 1 <= m_ControlRange(3).max Then m_CurValue(3) = CInt(m_CurValue(1) + Me.nudROIHeight.Value - 1)
 
         ElseIf sender Is Me.nudROIWidth Then
 
@@ -1353,21 +1357,21 @@ Public Class ctlCaptWhiteBal
     ''' <summary>
     ''' Shows or hides the white balance and ROI controls. With no white balance command, everything
     ''' is hidden. Otherwise the sliders and the calculate button appear when the colour filter is
-    ''' supported and on, or when IsSupported returns 0 for the filter. Assumes the three slider
-    ''' groups exist.
+    ''' supported and on, or when IsSupported returns 0 for the filter. Slider groups that were
+    ''' not created are skipped.
     ''' </summary>
     Private Sub RefreshControls()
 
         If Not m_CaptAttrs.IsSupported(m_WhiteBalCmdAttrID) = McTriState.mcTriStateTrue Then
 
-            Me.WBRedControl.Enabled = False
-            Me.WBGreenControl.Enabled = False
-            Me.WBBlueControl.Enabled = False
+            If Not Me.WBRedControl Is Nothing Then Me.WBRedControl.Enabled = False
+            If Not Me.WBGreenControl Is Nothing Then Me.WBGreenControl.Enabled = False
+            If Not Me.WBBlueControl Is Nothing Then Me.WBBlueControl.Enabled = False
 
 
-            Me.WBRedControl.Visible = False
-            Me.WBGreenControl.Visible = False
-            Me.WBBlueControl.Visible = False
+            If Not Me.WBRedControl Is Nothing Then Me.WBRedControl.Visible = False
+            If Not Me.WBGreenControl Is Nothing Then Me.WBGreenControl.Visible = False
+            If Not Me.WBBlueControl Is Nothing Then Me.WBBlueControl.Visible = False
 
             Me.btnCalculateWB.Enabled = False
 
@@ -1392,25 +1396,25 @@ Public Class ctlCaptWhiteBal
         If (m_CaptAttrs.IsSupported(m_ColorFilterAttrID) = McTriState.mcTriStateTrue AndAlso m_CaptAttrs(m_ColorFilterAttrID).Value = 1) _
            OrElse (m_CaptAttrs.IsSupported(m_ColorFilterAttrID) = 0 AndAlso m_CaptAttrs.IsSupported(m_WhiteBalCmdAttrID) = McTriState.mcTriStateTrue) _
         Then
-            Me.WBRedControl.Enabled = True
-            Me.WBGreenControl.Enabled = True
-            Me.WBBlueControl.Enabled = True
+            If Not Me.WBRedControl Is Nothing Then Me.WBRedControl.Enabled = True
+            If Not Me.WBGreenControl Is Nothing Then Me.WBGreenControl.Enabled = True
+            If Not Me.WBBlueControl Is Nothing Then Me.WBBlueControl.Enabled = True
 
-            Me.WBRedControl.Visible = True
-            Me.WBGreenControl.Visible = True
-            Me.WBBlueControl.Visible = True
+            If Not Me.WBRedControl Is Nothing Then Me.WBRedControl.Visible = True
+            If Not Me.WBGreenControl Is Nothing Then Me.WBGreenControl.Visible = True
+            If Not Me.WBBlueControl Is Nothing Then Me.WBBlueControl.Visible = True
 
             Me.btnCalculateWB.Enabled = True
             Me.btnCalculateWB.Visible = True
 
         Else
-            Me.WBRedControl.Enabled = False
-            Me.WBGreenControl.Enabled = False
-            Me.WBBlueControl.Enabled = False
+            If Not Me.WBRedControl Is Nothing Then Me.WBRedControl.Enabled = False
+            If Not Me.WBGreenControl Is Nothing Then Me.WBGreenControl.Enabled = False
+            If Not Me.WBBlueControl Is Nothing Then Me.WBBlueControl.Enabled = False
 
-            Me.WBRedControl.Visible = False
-            Me.WBGreenControl.Visible = False
-            Me.WBBlueControl.Visible = False
+            If Not Me.WBRedControl Is Nothing Then Me.WBRedControl.Visible = False
+            If Not Me.WBGreenControl Is Nothing Then Me.WBGreenControl.Visible = False
+            If Not Me.WBBlueControl Is Nothing Then Me.WBBlueControl.Visible = False
 
             Me.btnCalculateWB.Enabled = False
             Me.btnCalculateWB.Visible = False
@@ -1644,7 +1648,7 @@ Public Class ctlCaptWhiteBal
                 ' This grows the right edge until the width reaches MININUM_WB_ROI, then pushes
                 ' the corrected rectangle back to the preview so the drawing matches. With a
                 ' sub-region origin of 0 and left 10, right becomes 14, a width of 5.
-                nCoords(2) = CInt(MININUM_WB_ROI + nCoords(0) + m_SubRegion(0) - 1)
+                nCoords(2) = CInt(MININUM_WB_ROI + nCoords(0) - 1)
                 Try
                     m_bIgnoreOvlEvents = True
                     m_GraphOvlyRectObj.SetPosition(nCoords(0), nCoords(1), False, False)
@@ -1656,7 +1660,7 @@ Public Class ctlCaptWhiteBal
 
             If nCoords(3) - nCoords(1) + 1 < MININUM_WB_ROI Then
                 ' Same minimum rule for the height, applied to the bottom edge.
-                nCoords(3) = CInt(MININUM_WB_ROI + nCoords(1) + m_SubRegion(1) - 1)
+                nCoords(3) = CInt(MININUM_WB_ROI + nCoords(1) - 1)
                 Try
                     m_bIgnoreOvlEvents = True
                     m_GraphOvlyRectObj.SetPosition(nCoords(0), nCoords(1), False, False)
@@ -1725,7 +1729,7 @@ Public Class ctlCaptWhiteBal
         XBin = 1
         YBin = 1
 
-        If m_CaptAttrs.IsSupported(CType(91, mcCaptAttrIDs)) Then Exit Sub
+        If Not m_CaptAttrs.IsSupported(m_BinningAttrID) = McTriState.mcTriStateTrue Then Exit Sub
 
         Try
             cBinningAttr = m_CaptAttrs(m_BinningAttrID)
