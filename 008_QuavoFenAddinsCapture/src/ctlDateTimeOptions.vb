@@ -232,7 +232,7 @@ Partial Public Class ctlDateTimeOptions
 
         ' Any of the three size buttons flips between auto and fixed size.
         btnFontAutoSize.Checked = Not btnFontAutoSize.Checked
-        If btnFontAutoSize.Checked Then
+        If Not btnFontAutoSize.Checked Then
             m_CaptControls.DateTimeAutoTextSize(False) = fpFontSize.Value
         Else
             m_CaptControls.DateTimeTextSize(False) = fpFontSize.Value
@@ -256,6 +256,7 @@ Partial Public Class ctlDateTimeOptions
             fpFontSize.Minimum = 1
             fpFontSize.Maximum = 100
         End If
+        SaveTextSize()
     End Sub
 
     Private Sub btnTextColor_SelectedColorChanged( _
