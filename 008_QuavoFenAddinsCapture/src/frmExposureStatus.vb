@@ -42,7 +42,7 @@ Public Class frmExposureStatus
             If (m_dElapsedTime >= m_dExpTime) Then
                 m_dElapsedTime = m_dExpTime
             Else
-                m_dElapsedTime += TimerInterval
+                m_dElapsedTime = Math.Min(m_dElapsedTime + TimerInterval, m_dExpTime)
             End If
 
             ' convert time value to DateTime
