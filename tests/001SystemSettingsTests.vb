@@ -528,4 +528,19 @@ Public Class SystemSettingsTests
         _app.AddIns("QuavoFen.Addins.SystemSettings.McSystemSettings").Connect = True
         _app.Lenses.Open(kept)
     End Sub
+
+    ' Job 11: after the add-in is disconnected and connected again, a settings import offers "Lenses" once.
+    <Fact>
+    Public Sub SettingsImportAfterAReconnectOffersLensesOnce()
+        Dim kept As String = Path.Combine(_temp, "kept.xml")
+        _app.Lenses.Save(kept)
+        Dim old As String = Path.Combine(_temp, "old")
+        Directory.CreateDirectory(old)
+        File.WriteAllText(Path.Combine(old, "Lenses.xml"), "<Lenses><Lens Name=""Test imported lens"" Magnification=""7"" /></Lenses>")
+        _app.AddIns("QuavoFen.Addins.SystemSettings.McSystemSettings").Connect = False
+        _app.AddIns("QuavoFen.Addins.SystemSettings.McSystemSettings").Connect = True
+        Dim categories As List(Of String) = _app.ImportSettingsFrom(old)
+        Assert.Equal(1, categories.Where(Function(c) c = "Lenses").Count())
+        _app.Lenses.Open(kept)
+    End Sub
 End Class
