@@ -67,6 +67,24 @@ Public Class MicroscopyAutomationTests
     End Sub
 
     ''' <summary>
+    ''' Job 9b (predictive calibration data): the unit the user picks in the list is the unit read back.
+    ''' </summary>
+    <Fact>
+    Public Sub PredictiveDataKeepsThePickedUnit()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Try
+            Using est As New ctlEstCalibration()
+                est.InitForm()
+                Dim units As ComboBox = CType(est.Controls("cbUnits"), ComboBox)
+                units.SelectedIndex = 1
+                Assert.Equal(QuavoFen.IQL.Calibrations.mcSpatialUnit.mcSpatialUnitmicrometer, est.Units)
+            End Using
+        Finally
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Clicks the Configure button of the hardware configuration ribbon group in the main window and
     ''' drives the wizard it shows (not modal) with the action, then closes it if the action did not.
     ''' </summary>
