@@ -68,6 +68,14 @@ Public Class ViewersSetTests
     End Sub
 
     <Fact>
+    Public Sub SaveAsWritesAFileNamedWithoutExtension()
+        Dim doc As New SetDocument(_app, MakeFolder())
+        Dim file As String = Path.Combine(_dir, "saved")
+        doc.SaveAs(file)
+        Assert.True(System.IO.File.Exists(file))
+    End Sub
+
+    <Fact>
     Public Sub OpeningReloadsTheAuditTrailBesideTheSetFile()
         Dim doc As New SetDocument(_app, MakeFolder())
         Dim file As String = Path.Combine(_dir, "trail.mcs")
