@@ -247,4 +247,15 @@ Public Class MeasurementsDataTests
         Assert.True(Clipboard.ContainsImage())
         Assert.Null(Record.Exception(Sub() Clipboard.GetImage()))
     End Sub
+
+    ' Job 13: exporting the open data table as CSV writes the table's text (its header line first) to the file.
+    <Fact>
+    Public Sub ExportDataWritesTheTableAsCsv()
+        OpenMeasuredImage()
+        _app.Commands("Measure.Measurements.Gadgets.DataTable").Execute()
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "MeasurementsExportTest.csv")
+        If IO.File.Exists(file) Then IO.File.Delete(file)
+        McMeasurements.ThisAddin.ExportData(file, McMeasurements.mcDataExportFlags.mcdeCSV)
+        Assert.StartsWith("Feature name", IO.File.ReadAllText(file))
+    End Sub
 End Class
