@@ -354,6 +354,16 @@ Public Class MeasurementsCountTests
         Assert.Equal({0, 0, 1, 1, 1}, data.Tables("Measurements").Rows.Cast(Of System.Data.DataRow)().Select(frameOf))
     End Sub
 
+    ' Job 8: Count all frames switches automatic data collection off while it counts, and on again afterwards.
+    <Fact>
+    Public Sub CountAllFramesLeavesAutoCollectOn()
+        OpenImage()
+        _app.Commands("Measure.Data.Collector.AutoCollect").Clone.Execute("CheckState='1'")
+        _app.Commands("Measure.Measurements.SegmentBright").Execute()
+        _app.Commands("Measure.Measurements.CountAllFrames").Execute()
+        Assert.True(_app.Commands("Measure.Data.Collector.AutoCollect").Checked)
+    End Sub
+
     ' Jobs 8 and 13: stepping a two-frame image's window to its second frame measures again (the view's frame id, 6513,
     ' reaches the add-in, which fills the data table anew), and a Count there leaves that frame's outlines alone on the
     ' image (the first frame's stayed) and its rows in the open data table (it went blank).
