@@ -36,6 +36,23 @@ Public Class MeasurementsDataTests
         Assert.Equal(3, lines.Length)
     End Sub
 
+    ' Job 13: saving the table into a folder that does not exist tells the user the save failed.
+    <Fact>
+    Public Sub SaveTablesToAMissingFolderReportsTheError()
+        OpenImage()
+        _app.Commands("Measure.Measurements.SegmentBright").Execute()
+        _app.Commands("Measure.Measurements.Count").Execute()
+        _app.Commands("Measure.Measurements.Gadgets.DataTable").Execute()
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "NoSuchFolder" & Guid.NewGuid().ToString("N"), "MeasurementsDataTest.csv")
+        Dim errors As Integer = _app.Errors.Count
+        Dim save As SaveTablesCommand = CType(_app.Commands("Measure.Measurements.DataTable.Save").Instantiate(), SaveTablesCommand)
+        save.Interactive = False
+        save.FileName = file
+        save.Execute()
+        Assert.False(IO.File.Exists(file))
+        Assert.Equal(errors + 1, _app.Errors.Count)
+    End Sub
+
     ' Job 13: the data table's grid fills the panel under its bar, a row per measurement (its .resx lays them out).
     <Fact>
     Public Sub DataTableGridFillsThePanelUnderItsBar()
