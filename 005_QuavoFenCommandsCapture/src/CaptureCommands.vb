@@ -122,6 +122,7 @@ Asynchronous()> Public Class Record
                 m_imgS2DPreview = CaptDevice.StreamPreviewImage
                 Dim eError As mcCaptureErrorCodes = CaptDevice.AcquireToDisk(False, eFlags, m_imgS2DPreview)
                 m_bSuccess = ParseErrorCode(eError, m_strLastError)
+                If Not m_bSuccess Then SetAlert(False)
                 If m_bSuccess Then ' Display it, but do not let it change attributes.
                     StreamInWindow(CaptDevice, True, m_imgS2DPreview, m_strFileName)
                 End If
@@ -146,11 +147,13 @@ Asynchronous()> Public Class Record
 
                 Dim eError As mcCaptureErrorCodes = CaptDevice.Acquire(False, eFlags)
                 m_bSuccess = ParseErrorCode(eError, m_strLastError)
+                If Not m_bSuccess Then SetAlert(False)
             End If
 
         Catch ex As System.Exception
             m_bSuccess = False
             m_strLastError = ex.ToString
+            SetAlert(False)
         End Try
 
     End Sub
@@ -240,6 +243,7 @@ Asynchronous()> Public Class Record
         m_bSuccess = ParseErrorCode(eError, m_strLastError)
         If Not m_bSuccess Then
             FireCaptureError(eError)
+            SetAlert(False)
         End If
     End Sub
 
