@@ -595,4 +595,38 @@ Public Class TilingViewTests
         Assert.Equal(1, doc.BitmapCount)
         Assert.Equal("left.png", CType(CType(doc.GetGraphObjBitmaps()(0), McGraphObj).UserData, McUserData).Image.Name)
     End Sub
+
+    <Fact>
+    Public Sub AFrameChosenInTheGalleryOfASiteWithAFrameAlreadyAddedBecomesThatTile()
+        ' A set of one site with three frames along its frame coordinate, the first already a tile.
+        Dim tiles As New QuavoFen.IQL.Sets.McImageSet()
+        tiles.Name = "site.set"
+        Dim images As New List(Of McImage)
+        For i As Integer = 0 To 2
+            Dim img As New McImage("scan" & i & ".tif", _scene.Clone(New Rectangle(i * 50, 0, 50, 50), Imaging.PixelFormat.Format32bppArgb))
+            _app.Images.Add(img)
+            images.Add(img)
+            tiles.AddSource(img, New Integer() {0, 0, i, 0, 0, 0, 0})
+        Next
+        Dim setDoc As New QuavoFen.Viewers.Set.SetDocument(_app, tiles)
+        _app.Documents.Add(setDoc)
+        Dim doc As McTilingDocument = NewTiling()
+        Dim first As Integer() = doc.ToSelection(tiles.GetCurrentLocation())
+        first(3) = 0
+        first(2) = 0
+        doc.AddFrames(setDoc, first)
+        Assert.Equal(1, doc.BitmapCount)
+        Dim add As ButtonItem = Item(Of ButtonItem)("biAdd")
+        add.Popup()
+        Dim setButton As ButtonItem = add.SubItems.OfType(Of ButtonItem)().Last(Function(b) b.Text = tiles.Name)
+        setButton.Popup()
+        Dim siteButton As ButtonItem = setButton.SubItems(0).SubItems.OfType(Of ButtonItem)().Single()
+        siteButton.Popup()
+        Dim frameButtons As List(Of ButtonItem) = siteButton.SubItems(0).SubItems.OfType(Of ButtonItem)().ToList()
+        Assert.Equal(2, frameButtons.Count)
+        ' The second button of the gallery is the third frame.
+        frameButtons(1).PerformClick()
+        Assert.Equal(2, doc.BitmapCount)
+        Assert.Contains(images(2), doc.GetGraphObjBitmaps().Cast(Of McGraphObj)().Select(Function(o) CType(o.UserData, McUserData).Image))
+    End Sub
 End Class
