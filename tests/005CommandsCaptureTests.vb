@@ -270,6 +270,19 @@ Public Class CommandsCaptureTests
         Finish(app)
     End Sub
 
+    <Fact>
+    Public Sub RegionDrawnPastTheLeftAndTopEdgesIsClampedToBoth()
+        Dim app As McApplication = StartWithSimulation()
+        Dim region As PreviewRegionSelection = CType(app.Commands("Capture.PreviewRegionSelection").Instantiate(), PreviewRegionSelection)
+        region.RegionAttrID = mcCaptAttrIDs.mcCaptAttrFrameRegion
+        region.DoneAfterCreation = True
+        region.Execute()
+        Dim overlay As McGraphOverlay = CType(Device().CreatePreviewOverlay(), McGraphOverlay)
+        overlay.DrawWithTool(-20, -10, 199, 99)
+        Assert.Equal(New Integer() {0, 0, 199, 99}, CType(Attr(mcCaptAttrIDs.mcCaptAttrFrameRegion).Value, Integer()))
+        Finish(app)
+    End Sub
+
     ''' <summary>The Region button starts a region, which is seen on the dark preview (its stripes); a press on the button (the mouse on it, outside the preview) writes it, as the ribbon hands the button to the command.</summary>
     <Fact>
     Public Sub RibbonRegionButtonWritesTheFrameRegionOnItsSecondPressAndEscapeCancels()
