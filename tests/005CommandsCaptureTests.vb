@@ -501,6 +501,39 @@ Public Class CommandsCaptureTests
     End Sub
 
     <Fact>
+    Public Sub SettingsImportReplacesCaptureFilesAlreadyInTheNewFolder()
+        Dim app As McApplication = StartWithSimulation()
+        Dim oldDir As String = IO.Path.Combine(IO.Path.GetTempPath(), "p005-" & Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
+        Dim newDir As String = app.Path(mcPathType.Settings)
+        IO.Directory.CreateDirectory(oldDir)
+        IO.File.WriteAllText(oldDir & "LastCapture.icqs", "<CaptureSettings/>")
+        IO.File.WriteAllText(oldDir & "CaptureDevices.xml", "<Devices/>")
+        ' The program's own files of these names are put back afterwards.
+        Dim kept As New Dictionary(Of String, Byte())
+        For Each f As String In {"LastCapture.icqs", "CaptureDevices.xml"}
+            If IO.File.Exists(newDir & f) Then kept(f) = IO.File.ReadAllBytes(newDir & f)
+            IO.File.WriteAllText(newDir & f, "<Older/>")
+        Next
+        ' The question that follows the copy is answered by closing it.
+        Dim closer As New Windows.Forms.Timer With {.Interval = 200}
+        AddHandler closer.Tick, Sub()
+                                    For Each f As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToList()
+                                        If f.Modal Then f.Close()
+                                    Next
+                                End Sub
+        closer.Start()
+        app.ImportSettingsFrom(oldDir)
+        closer.Stop()
+        Dim copied As String() = {IO.File.ReadAllText(newDir & "LastCapture.icqs"), IO.File.ReadAllText(newDir & "CaptureDevices.xml")}
+        For Each f As String In {"LastCapture.icqs", "CaptureDevices.xml"}
+            IO.File.Delete(newDir & f)
+            If kept.ContainsKey(f) Then IO.File.WriteAllBytes(newDir & f, kept(f))
+        Next
+        Assert.Equal({"<CaptureSettings/>", "<Devices/>"}, copied)
+        Finish(app)
+    End Sub
+
+    <Fact>
     Public Sub SettingsCommandWritesAcquisitionOrPreviewValues()
         Dim app As McApplication = StartWithSimulation()
         Dim settings As Settings = CType(app.Commands("Capture.Settings").Instantiate(), Settings)
