@@ -41,6 +41,20 @@ Public Class ViewersImageTests
         QuavoFen.Start.Program.Shutdown(app)
     End Sub
 
+    ''' <summary>Job 5, colour composite: best fit and true range on a composite with no channels leave it as it is.</summary>
+    <Fact>
+    Public Sub ColourCompositeWithoutChannelsTakesBestFitAndTrueRange()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Try
+            Dim doc As New McColorCompositeDocument()
+            doc.BestFitDisplay(mcColorCompositeBestFitOptions.mcccbfoExtremes)
+            doc.TrueRangeDisplay(mcColorCompositeBestFitOptions.mcccbfoAverage)
+            Assert.Empty(doc.Images.Keys)
+        Finally
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
     ''' <summary>Job 6, active data overlay: with the time stamp on, the overlay on the viewed image shows the time of the frame the viewer moves to.</summary>
     <Fact>
     Public Sub ActiveDataOverlayStampsTheShownFramesTime()
