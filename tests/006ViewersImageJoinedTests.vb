@@ -227,6 +227,23 @@ Public Class ViewersImageJoinedTests
         End Try
     End Sub
 
+    ''' <summary>Job 9: the view-options command made from a view that is not in the active window moves that view to its frame.</summary>
+    <Fact>
+    Public Sub ViewOptionsCommandFromAViewSetsThatViewsFrame()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Try
+            Dim view As McSeqView = Assert.IsType(Of McSeqView)(Show(app, Sequence(3), "McSeqView").DocumentView)
+            Dim other As McSeqView = Assert.IsType(Of McSeqView)(Show(app, Sequence(3), "McSeqView").DocumentView)
+            Dim cmd As ImageViewOptionsCommand = ImageViewOptionsCommand.FromDocumentView(view)
+            cmd.ActiveFrameIndex = 2
+            cmd.Execute()
+            Assert.Equal(2L, view.ActiveFrameIndex)
+            Assert.Equal(0L, other.ActiveFrameIndex)
+        Finally
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
     ''' <summary>Job 9: the mouse over a sequence shows the on-screen toolbar (its buttons in a row), whose play button runs ImagePlayCommand on the view: it plays, and pauses on the next click; its Options button drops down the sequence options, where they fit on the screen, until a click elsewhere.</summary>
     <Fact>
     Public Sub OnScreenPlayButtonRunsThePlayCommand()
