@@ -506,6 +506,23 @@ Public Class ViewersImageJoinedTests
         End Try
     End Sub
 
+    ''' <summary>Job 7: with the image's active frame range in use, the gallery shows the frames in that range in the range colour.</summary>
+    <Fact>
+    Public Sub GalleryShowsTheFramesInTheActiveRangeInTheRangeColour()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Try
+            Dim img As McImage = Sequence(4)
+            img.ActiveFrameRange = New Integer() {1, 2}
+            img.UseActiveFrameRange = True
+            Dim view As McGalleryView = Assert.IsType(Of McGalleryView)(Show(app, img, "McGalleryView").DocumentView)
+            Dim tiles As McGalleryViewFrame() = view.Controls.Find("pFrames", True).Single().Controls.OfType(Of McGalleryViewFrame)().ToArray()
+            Assert.Equal(view.ActiveRangeColor, tiles(2).BackColor)
+            Assert.Equal(Color.Transparent, tiles(3).BackColor)
+        Finally
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
     ''' <summary>Job 7: with no frame selected the ribbon's Left and Right are disabled; Right moves the clicked frame one place on, where it stays selected, and Left moves it back.</summary>
     <Fact>
     Public Sub GalleryRightAndLeftMoveTheSelectedFrame()
