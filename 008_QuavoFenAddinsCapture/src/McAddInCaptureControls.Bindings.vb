@@ -32,9 +32,9 @@ Partial Public Class McAddInCaptureControls
 
             If GetCaptDevice(CaptDevice, nDevice, IDSI, Dev) = False Then Return Nothing
 
-            ' The device comes from the collection at the index that GetCaptDevice found, not
-            ' from its Dev output.
-            Return m_Capture.Devices.Item(nDevice)
+            ' The device is looked up by the name and source of the info entry that GetCaptDevice
+            ' found, not taken from its Dev output.
+            Return FindCaptDevice(CType(m_DeviceInfoList(nDevice), CaptureDeviceInfo))
         End Get
     End Property
     Public ReadOnly Property CurrentDevicesInfo() As ArrayList
@@ -62,7 +62,7 @@ Partial Public Class McAddInCaptureControls
             ' Devices are matched by DevName and the first match wins. A device never entered
             ' in m_AcquiringCaptDevices reports False.
             For Each sd In m_AcquiringCaptDevices
-                If m_Capture.Devices(nDevice).DevName = sd.CaptDevice.DevName Then
+                If FindCaptDevice(CType(m_DeviceInfoList(nDevice), CaptureDeviceInfo)).DevName = sd.CaptDevice.DevName Then
                     Return sd.bStatusFlag
                 End If
             Next
@@ -79,7 +79,7 @@ Partial Public Class McAddInCaptureControls
             IDSI = Nothing
             Dev = Nothing
             If GetCaptDevice(CaptDevice, nDevice, IDSI, Dev) = False Then Return False
-            Device = m_Capture.Devices.Item(nDevice)
+            Device = FindCaptDevice(CType(m_DeviceInfoList(nDevice), CaptureDeviceInfo))
             ' A closed device reports every attribute as unsupported, so callers cannot query
             ' support before opening it.
             If Device.IsOpen Then
@@ -215,7 +215,7 @@ Partial Public Class McAddInCaptureControls
         IDSI = Nothing
         Dev = Nothing
         If GetCaptDevice(CaptDevice, nDevice, IDSI, Dev) = False Then Return False
-        vDevice = m_Capture.Devices.Item(nDevice)
+        vDevice = FindCaptDevice(CType(m_DeviceInfoList(nDevice), CaptureDeviceInfo))
 
         ' High-demand processing follows the requested state on every call, even when the
         ' device is already in that state or the device lookup later fails to start anything.
