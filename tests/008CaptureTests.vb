@@ -718,4 +718,53 @@ Public Class CaptureTests
             QuavoFen.Start.Program.Shutdown(app)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub CloseDeviceReportsThatItClosedTheCamera()
+        Dim addin As McAddInCaptureControls = Nothing
+        Dim app As McApplication = StartWithCamera(addin)
+        Try
+            Assert.True(addin.OpenDevice(-1, True))
+            Assert.True(addin.CloseDevice(-1))
+            Assert.False(addin.GetDevice(-1).IsOpen)
+        Finally
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SnapNameSuffixHasTheDigitsTheCallerAsksFor()
+        Dim addin As McAddInCaptureControls = Nothing
+        Dim app As McApplication = StartWithCamera(addin)
+        Try
+            addin.MinDigitsSuffix(False) = 0
+            Assert.Equal("Img2020 005", addin.FormattedName("yyyy", 3, 5, "Img", New Date(2020, 1, 2), 1))
+        Finally
+            addin.MinDigitsSuffix(False) = addin.MinDigitsSuffix(True)
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CapturePanelRegionsLeftEdgeKeepsTheRegionOnTheSensor()
+        Dim addin As McAddInCaptureControls = Nothing
+        Dim app As McApplication = StartWithCamera(addin)
+        Try
+            Assert.True(addin.OpenDevice(-1, True))
+            Dim panel As McCapturePanel = ShowCapturePanel(app)
+            app.MainForm.Show()
+            Find(Of Button)(panel, "bxRegions").PerformClick()
+            Dim regions As Control = Find(Of ctlCaptRegions)(panel, "mcRegions")
+            Dim nud As Func(Of String, QuavoFen.Controls.Common.Vb.McNumericUpDownForm) = Function(n) Find(Of QuavoFen.Controls.Common.Vb.McNumericUpDownForm)(regions, n)
+            Assert.Equal(640.0, nud("nudROIWidth").Value)
+            nud("nudROILeft").Value = 10
+            Dim region As McCaptDevAttribute = addin.GetDevice(-1).Attributes(mcCaptAttrIDs.mcCaptAttrFrameRegion)
+            Assert.True(WaitFor(Function() CType(region.Value, Integer())(0) = 10), String.Join(",", CType(region.Value, Integer())))
+            Assert.Equal(639, CType(region.Value, Integer())(2))
+            Assert.Equal(630.0, nud("nudROIWidth").Value)
+        Finally
+            app.MainForm.Close()
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
 End Class
