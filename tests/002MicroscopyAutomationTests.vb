@@ -164,7 +164,7 @@ Public Class MicroscopyAutomationTests
         Dim lenses As ComboBox = Find(Of ComboBox)(w, "cbLenses")
         lenses.SelectedIndex = lenses.Items.Cast(Of DevComponents.Editors.ComboItem)().ToList().FindIndex(Function(i) i.Tag Is app.Lenses(lens))
         NextPage(w)
-        ' (issue 48) The Cameras tab's Simulation button brings the camera panel that the capture step opened to the front.
+        ' The Cameras tab's Simulation button brings the camera panel that the capture step opened to the front.
         Dim panel As Control = app.Panels.Control("Simulation")
         app.Commands("Simulation").Execute()
         Assert.Same(panel, app.Panels.Control("Simulation"))

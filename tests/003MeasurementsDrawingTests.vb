@@ -365,7 +365,7 @@ Public Class MeasurementsDrawingTests
         Assert.Equal(30.0F, PointsOf(Md().SubFeature(0)).Max(Function(p) p.X))
     End Sub
 
-    ' Issue 51: after the Image tab's Gallery then Sequence, a line dragged on the new view is measured and the status bar's
+    ' After the Image tab's Gallery then Sequence, a line dragged on the new view is measured and the status bar's
     ' X/Y follows the mouse (the host stand-in told neither of the view put in the active window's place).
     <Fact>
     Public Sub LineDrawsAndStatusBarFollowsTheMouseAfterAViewSwitch()

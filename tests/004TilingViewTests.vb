@@ -197,15 +197,15 @@ Public Class TilingViewTests
         _app.MainForm.Close()
     End Sub
 
-    ' Job 2 (issue 40): each click back from an image window activates the tiling window (the view's bar and the status
-    ' bar's values), also when a ribbon button had the focus as the tiling window was left; and (issue 44) when the pointer
+    ' Job 2: each click back from an image window activates the tiling window (the view's bar and the status
+    ' bar's values), also when a ribbon button had the focus as the tiling window was left; and when the pointer
     ' rested on a tile between, whose tooltip shows beside the pointer, sized to its text, and goes as the pointer leaves.
     <Fact>
     Public Sub EveryReturnFromAnImageWindowShowsTheTilingBarAndStatus()
         ' The pointer starts off the windows: X tells the views of moves at its first place as windows are raised.
         Windows.Forms.Cursor.Position = Point.Empty
         _app.MainForm.Show()
-        ' (issue 48) The window opened first is not the one returned to: Mono's selection of the next control activates it.
+        ' The window opened first is not the one returned to: Mono's selection of the next control activates it.
         OpenTile(New Rectangle(60, 0, 100, 100), "first")
         Dim image As McWindow = _app.Windows(OpenTile(New Rectangle(0, 0, 100, 100), "left"))
         Dim imageShown As String = OnScreen(image)
@@ -241,9 +241,9 @@ Public Class TilingViewTests
                 Windows.Forms.Application.DoEvents()
             Loop Until Not tip.Visible OrElse Date.Now > until
             Assert.False(tip.Visible)
-            ' (issue 48) Or a button of the view's own bar, which leaves the ribbon with the window, to the window of a tile.
+            ' Or a button of the view's own bar, which leaves the ribbon with the window, to the window of a tile.
             _app.MainForm.ActiveControl = If(i Mod 2 = 0, _app.MainForm.Controls.Find("TilingView.AutoStitching", True).Single(), Item(Of ButtonItem)("biRow").ItemControl)
-            ' (issue 51) Or with a tiling window dragged aside past the area's corner, as the area shows its scroll bars.
+            ' Or with a tiling window dragged aside past the area's corner, as the area shows its scroll bars.
             tilings(0).Top = tilings(0).Parent.ClientSize.Height - 300
             tilings(0).Left = tilings(0).Parent.ClientSize.Width - 300
             image.Activate()
@@ -432,7 +432,7 @@ Public Class TilingViewTests
         Assert.NotEqual(before, Shown(doc))
     End Sub
 
-    ' Job 1 (issue 40): Best fit spreads the tiles' greys (60 to 200 in steps, the darkest and brightest narrow) from near
+    ' Job 1: Best fit spreads the tiles' greys (60 to 200 in steps, the darkest and brightest narrow) from near
     ' black to near white, each step a grey of its own, and Reset restores them.
     <Fact>
     Public Sub BestFitSpreadsTheTilesGreysOverTheDisplayAndResetRestoresThem()

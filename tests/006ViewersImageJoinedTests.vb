@@ -382,7 +382,7 @@ Public Class ViewersImageJoinedTests
         End Try
     End Sub
 
-    ''' <summary>Issue 39 job 6: the pointer resting on an icon-only button of the docked toolbar shows its tooltip (though no window manager makes the main window active), which says what the button does: the first, step and last buttons' their frame, the play button's its play (with no "DefName" title).</summary>
+    ''' <summary>The pointer resting on an icon-only button of the docked toolbar shows its tooltip (though no window manager makes the main window active), which says what the button does: the first, step and last buttons' their frame, the play button's its play (with no "DefName" title).</summary>
     <Fact>
     Public Sub DockedToolbarIconButtonsShowTheirTooltipsUnderThePointer()
         WithDockedToolbar(Sub(view)

@@ -92,7 +92,7 @@ Public Class ViewersSetJoinedTests
         Assert.Equal("cells_w1_t1.png", CType(window.DocumentView.Control, QuavoFen.IQL.Display.Viewer.McView).ImageToDisplay.Name)
     End Sub
 
-    ' Issue 39: after a T step the composite panel lists that time point's channels (it kept the first ones, and a click
+    ' After a T step the composite panel lists that time point's channels (it kept the first ones, and a click
     ' on one's visibility box ended the program), and the box hides that channel in the picture.
     <Fact>
     Public Sub CompositePanelFollowsATStepAndItsVisibilityBoxHidesAChannel()
@@ -106,7 +106,7 @@ Public Class ViewersSetJoinedTests
         Assert.Equal(0, CType(window.DocumentView.Control, QuavoFen.IQL.Display.Viewer.McView).ImageToDisplay.Bitmaps(0).GetPixel(1, 1).R)
     End Sub
 
-    ' Issue 39: a set window at its opening size shows its image beside the composite panel (the panel took the window's
+    ' A set window at its opening size shows its image beside the composite panel (the panel took the window's
     ' whole width, and the status bar read Zoom 0%).
     <Fact>
     Public Sub SetWindowShowsItsImageBesideTheCompositePanelAtItsOpeningSize()

@@ -129,7 +129,7 @@ Public Class CaptureTests
         End Try
     End Sub
 
-    ''' <summary>Issue 39 job 5: the Cameras bar's Snap button, whose own text is left empty, reads the text that the bar gives its "CameraSnap" command once the camera is on.</summary>
+    ''' <summary>The Cameras bar's Snap button, whose own text is left empty, reads the text that the bar gives its "CameraSnap" command once the camera is on.</summary>
     <Fact>
     Public Sub SnapButtonReadsItsCommandsText()
         Dim addin As McAddInCaptureControls = Nothing
@@ -469,7 +469,7 @@ Public Class CaptureTests
             panel = CType(app.Panels.Control("Simulation"), McCapturePanel)
             Assert.False(Find(Of Label)(panel, "lxMessage").Visible)
             Assert.True(Find(Of Control)(panel, "btnLive").Visible)
-            ' (issue 48) A second and a third click keep the camera's working panel in front.
+            ' A second and a third click keep the camera's working panel in front.
             app.Commands("Simulation").Execute()
             app.Commands("Simulation").Execute()
             Assert.Same(panel, CType(app.MainForm, QuavoFen.Start.MainWindow).SideDock.Controls(0))
@@ -675,7 +675,7 @@ Public Class CaptureTests
         End Try
     End Sub
 
-    ''' <summary>Issue 45: preview frames slower than the preview's interval leave the message queue idle between them, so a DoEvents returns after one frame (it never returned on a slow machine; here the tenth frame suspends the preview's drawing).</summary>
+    ''' <summary>Preview frames slower than the preview's interval leave the message queue idle between them, so a DoEvents returns after one frame (it never returned on a slow machine; here the tenth frame suspends the preview's drawing).</summary>
     <Fact>
     Public Sub SlowPreviewFramesLetDoEventsReturn()
         Dim addin As McAddInCaptureControls = Nothing
