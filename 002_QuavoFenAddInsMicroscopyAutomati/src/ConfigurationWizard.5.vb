@@ -208,9 +208,11 @@ Partial Public Class ConfigurationWizard
                 End Select
 
                 ' Unit lists are filled only on first display, so later visits keep the existing
-                ' items.
+                ' items and select the unit in use (the intro sets micrometers for each lens).
                 If cbUnits.Items.Count = 0 Then
                     FillUnits(cbUnits)
+                Else
+                    cbUnits.SelectedIndex = m_Units - mcSpatialUnit.mcUnitNanometer
                 End If
 
 
@@ -219,6 +221,8 @@ Partial Public Class ConfigurationWizard
                 lblCalMeasTitle.Text = My.Resources.sCalMeasTitle
                 If cbMeasUnits.Items.Count = 0 Then
                     FillUnits(cbMeasUnits)
+                Else
+                    cbMeasUnits.SelectedIndex = m_Units - mcSpatialUnit.mcUnitNanometer
                 End If
 
                 mcnMeasSize.Value = m_dfFeatureSize
