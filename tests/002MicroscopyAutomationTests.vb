@@ -556,6 +556,45 @@ Public Class MicroscopyAutomationTests
     End Sub
 
     ''' <summary>
+    ''' Job 9 (micrometer), millimeters picked for one lens, then "Continue with next lens": the next
+    ''' lens's data step shows the unit that its calibration is made in.
+    ''' </summary>
+    <Fact>
+    Public Sub MicrometerNextLensShowsTheUnitItCalibratesIn()
+        Dim app As McApplication = StartWithLens("Test unit lens", 40)
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "002unit25.png")
+        Using bmp As New Drawing.Bitmap(400, 120)
+            For x As Integer = 0 To 399
+                For y As Integer = 0 To 119
+                    bmp.SetPixel(x, y, If(x Mod 25 < 3, Drawing.Color.Black, Drawing.Color.White))
+                Next
+            Next
+            bmp.Save(file, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Dim cals As QuavoFen.Addins.SystemSettings.LensCalibrations = QuavoFen.Addins.SystemSettings.McSystemSettings.ThisAddin().LensCalibs()
+        Try
+            RunWizard(app, Sub(w)
+                               ChooseMethod(w, "rbMicrometer")
+                               ChooseLensAndOpen(app, w, "Test unit lens", file)
+                               Dim units As ComboBox = Find(Of ComboBox)(w, "cbUnits")
+                               units.SelectedIndex = 2
+                               Find(Of QuavoFen.Controls.Common.Vb.McNumericUpDownForm)(w, "mcnSize").Value = 0.01
+                               NextPage(w)
+                               Assert.Equal(QuavoFen.IQL.Calibrations.mcSpatialUnit.mcUnitMillimeter, cals.GetCal(app.Lenses("Test unit lens")).Unit)
+                               Find(Of RadioButton)(w, "rbContinueLens").Checked = True
+                               NextPage(w)
+                               ChooseLensAndOpen(app, w, "Test unit lens", file)
+                               Dim shown As Object = CType(units.SelectedItem, DevComponents.Editors.ComboItem).Tag
+                               NextPage(w)
+                               Assert.Equal(shown, cals.GetCal(app.Lenses("Test unit lens")).Unit)
+                           End Sub)
+        Finally
+            RemoveLenses(app, "Test unit lens")
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Job 9 (measured reference object), up to part 003's Analysis tier: Measure draws the reference
     ''' line on the captured image through 003's AddCommand and selects it; without the tier the line's
     ''' length is missing, so the review reports no calibration, the lens keeps none and the line stays.
