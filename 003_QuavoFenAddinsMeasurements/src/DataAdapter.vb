@@ -68,6 +68,9 @@ Public Class DataAdapter
             End If
 
         End If
+        ' Without a template, the statistics tables have no columns to compute, so only Data is
+        ' filled, with the selected measurements.
+        If (dtf Is Nothing) AndAlso (TableType <> eTableType.Data) Then Return 0
 
         Dim tblTargetName As String = Nothing
         If (Me.ContainsKey("FromTablename")) Then _
@@ -268,11 +271,11 @@ Public Class DataAdapter
                 Dim rows As Integer = src.Count
                 If (src.Count <= 0) Then Continue For
                 ' The output table is created on the first image that has objects, so no table is
-                ' added when none has. It is named after the template table, which requires dtf to
-                ' be set by then. MinimumCapacity is taken from that first image only.
+                ' added when none has. It is named after the template table, or Measurements
+                ' without a template. MinimumCapacity is taken from that first image only.
                 If (dtOut Is Nothing) Then
                     Dim dtOutCols As DataTableCollection = dataSetOut.Tables
-                    Dim dtOutName As String = dtf.TemplateTable.TableName
+                    Dim dtOutName As String = If(dtf Is Nothing, _Measurements, dtf.TemplateTable.TableName)
                     If dtOutCols.Contains(dtOutName) Then
                         dtOut = dtOutCols(dtOutName)
                     Else
@@ -411,7 +414,7 @@ Public Class DataAdapter
 
             ' An inclusive template takes every known measurement it asks for, in place of the
             ' user's selection.
-            If (dtf.Inclusive) Then
+            If (dtf IsNot Nothing) AndAlso (dtf.Inclusive) Then
                 measCollection = New MeasCollection
                 measCollection.Clear()
                 For Each kvp As KeyValuePair(Of String, MeasDescriptor) In opt.AllMeasurements
