@@ -414,11 +414,12 @@ Public Class CountSizeOptionsDlg
 
     ''' <summary>
     ''' The side buttons check themselves on click. The first call reads the new checked state into
-    ''' CleanBorders. The second call redraws the combined icon and caption from it.
+    ''' CleanBorders, which is recorded. The second call redraws the combined icon and caption from it.
     ''' </summary>
     Private Sub ButtonItemCleanEast_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonItemCleanSouth.Click, ButtonItemCleanWest.Click, ButtonItemCleanNorth.Click, ButtonItemCleanEast.Click
         If m_bIgnoreUpdates Then Return
         Me.UpdateControls(False)
+        OptionsCommandFromObject(Me.m_OptionsLoc).Segmentation.RecordProperty(SegmentationOptionsCommand.Properties.CleanBorders)
         Me.UpdateControls(True)
     End Sub
 
