@@ -209,7 +209,8 @@ Public Class MeasurementsDataTests
         Assert.Equal(0, md.Count)
     End Sub
 
-    ' Job 21: the data provider's adapter fills the collector's Measurements table, a row per measurement.
+    ' Job 21: the data provider's adapter fills the collector's Measurements table, a row per measurement; without a
+    ' template (that threw) the statistics tables, whose columns only a template names, get nothing.
     <Fact>
     Public Sub DataAdapterFillsTheMeasurementsTable()
         OpenMeasuredImage()
@@ -222,6 +223,8 @@ Public Class MeasurementsDataTests
         Dim ds As New System.Data.DataSet()
         adapter.Fill(ds)
         Assert.Equal(2, ds.Tables("Measurements").Rows.Count)
+        Dim plain As DataAdapter = CType(provider.DataAdapter, DataAdapter)
+        Assert.Equal(0, plain.FillDataOrStats(ds, DataAdapter.eTableType.Stats) + plain.FillDataOrStats(ds, DataAdapter.eTableType.ClassStats))
     End Sub
 
     ' Job 22: the measurement tools bar (which the image view shows in its context bar) joins the application when it is placed.
