@@ -106,6 +106,23 @@ Public Class MeasurementsCountTests
         Assert.DoesNotContain(ShownTexts(panel), AddressOf IsAName)
     End Sub
 
+    ' Job 12: the count/size options (in the options panel's segmentation group, shown with the Analysis tier) show the
+    ' auto-threshold method under the bias method (a percent method's caption threw, the list stayed unset); a side
+    ' button of Clean borders sets its side (it set none) and is recorded for the script, as All and None are.
+    <Fact>
+    Public Sub CountSizeOptionsShowAndRecordTheirSettings()
+        OpenImage()
+        _app.Commands("Measure.Measurements.Gadgets.Options").Execute()
+        Dim panel As AppearanceOptionsPanel = _app.Panels.Keys.Select(Function(k) _app.Panels.Control(k)).OfType(Of AppearanceOptionsPanel)().Single()
+        Dim dlg As CountSizeOptionsDlg = CType(GetType(AppearanceOptionsPanel).GetField("m_CountSizeOptionsDlg", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(panel), CountSizeOptionsDlg)
+        Dim methods As DevComponents.DotNetBar.ComboBoxItem = CType(ItemOf(dlg, "ComboBoxItemAutoThrehold"), DevComponents.DotNetBar.ComboBoxItem)
+        Assert.Equal(dlg.Options.Segmentation.AutoThresholdMethod, CType(CType(methods.SelectedItem, DevComponents.Editors.ComboItem).Tag, eAutoThresholdMethod))
+        Dim recorded As Integer = _app.Commands.Recorded.Count
+        ItemOf(dlg, "ButtonItemCleanEast").PerformClick()
+        Assert.Equal(QuavoFen.IQL.Features.McRegionBorders.mcBorderRight, dlg.Options.Segmentation.CleanBorders)
+        Assert.Equal(recorded + 1, _app.Commands.Recorded.Count)
+    End Sub
+
     ''' <summary>The captions that a control and those in sight under it show: buttons, labels, group and sub-panel titles.</summary>
     Private Shared Function ShownTexts(ByVal c As Control) As IEnumerable(Of String)
         Dim inSight As Control() = c.Controls.Cast(Of Control)().Where(Function(x) x.Visible AndAlso c.ClientRectangle.IntersectsWith(x.Bounds)).ToArray()
