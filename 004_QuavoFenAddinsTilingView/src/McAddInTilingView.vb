@@ -418,10 +418,12 @@ Public Class McAddInTilingView
 
 
         Dim props As McProperties = CType(img.Properties, McProperties)
-        ' Only the overlap flags are cleared here, so an image without overlap hints keeps the
-        ' default Overlap and Gap values.
+        ' The overlap and flip flags are cleared here, so an image without these hints keeps the
+        ' default Overlap and Gap values and is not flipped.
         _SetXOverlap = False
         _SetYOverlap = False
+        _FlipTB = False
+        _FlipLR = False
 
 
         If img.Properties.Exists(c_TilingHintXOverlap) Then
@@ -501,7 +503,7 @@ Public Class McAddInTilingView
         ' Align the tiles per the direction
         With New Align
             ' The alignment uses the stage XYZ positions, and the flip settings come from the
-            ' last hints that were read.
+            ' image's hints.
             .Mode = McAlignMode.mcaiXYZ
             .FlipLeftRight = _FlipLR
             .FlipTopBottom = _FlipTB
