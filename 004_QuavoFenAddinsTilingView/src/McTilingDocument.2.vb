@@ -92,9 +92,9 @@ Partial Public Class McTilingDocument
 
             For Each obj In GetGraphObjBitmaps()
                 Dim gridText As IMcGraphObjTextEx = DirectCast(obj.LabelObject, IMcGraphObjTextEx)
-                ' Sets or clears text control flag 2 on every label, following FontShadow.
-                gridText.TextControlFlags(CType(2, mcGraphObjTextControlFlags)) =
-                    CType(IIf(m_FontShadow, CType(2, mcGraphObjTextControlFlags),
+                ' Sets or clears the shadow flag on every label, following FontShadow.
+                gridText.TextControlFlags(mcGraphObjTextControlFlags.mcGraphObjTextCtrlShadow) =
+                    CType(IIf(m_FontShadow, mcGraphObjTextControlFlags.mcGraphObjTextCtrlShadow,
                              CType(0, mcGraphObjTextControlFlags)), mcGraphObjTextControlFlags)
             Next obj
             RaiseEvent FontChanged(Me)

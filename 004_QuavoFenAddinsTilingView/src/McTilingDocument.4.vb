@@ -290,9 +290,9 @@ Partial Class McTilingDocument
         rect.LabelObject.FillStyle = mcGraphObjFillStyle.mcGraphObjFillStyleBoundaryAndFill
 
         rect.LabelObject.TextColor = System.Drawing.ColorTranslator.ToOle(m_FontColor)
-        ' The shadow option drives the word-wrap flag on the label; when it is off the flag is
+        ' The shadow option drives the shadow flag on the label; when it is off the flag is
         ' cleared to zero.
-        CType(rect.LabelObject, IMcGraphObjTextEx).TextControlFlags(mcGraphObjTextControlFlags.mcGraphObjTextWordWrap) = CType(IIf(m_FontShadow, mcGraphObjTextControlFlags.mcGraphObjTextWordWrap, 0), mcGraphObjTextControlFlags)
+        CType(rect.LabelObject, IMcGraphObjTextEx).TextControlFlags(mcGraphObjTextControlFlags.mcGraphObjTextCtrlShadow) = CType(IIf(m_FontShadow, mcGraphObjTextControlFlags.mcGraphObjTextCtrlShadow, 0), mcGraphObjTextControlFlags)
 
     End Sub
 

@@ -206,7 +206,7 @@ Partial Public Class McTilingDocument
             .Font = McCOMFontSupport.GetCOMFont(m_Font)
             .FillStyle = McGraphObjFillStyle.mcFillTransparent Or McGraphObjFillStyle.mcFillMaskObjectDisp
             .TextColor = ColorTranslator.ToOle(m_FontColor)
-            CType(mcBitmap.LabelObject, IMcGraphObjTextEx).TextControlFlags(McGraphObjTextControlFlags.mcTxtNoPopupMenu) = IIf(m_FontShadow, McGraphObjTextControlFlags.mcTxtNoPopupMenu, 0)
+            CType(mcBitmap.LabelObject, IMcGraphObjTextEx).TextControlFlags(McGraphObjTextControlFlags.mcGraphObjTextCtrlShadow) = IIf(m_FontShadow, McGraphObjTextControlFlags.mcGraphObjTextCtrlShadow, 0)
         End With
     End Sub
 
