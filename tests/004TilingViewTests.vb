@@ -629,4 +629,57 @@ Public Class TilingViewTests
         Assert.Equal(2, doc.BitmapCount)
         Assert.Contains(images(2), doc.GetGraphObjBitmaps().Cast(Of McGraphObj)().Select(Function(o) CType(o.UserData, McUserData).Image))
     End Sub
+
+    ' The font bar's shadow button shadows the labels of the tiles there, of the tiles added later and of those that an undo puts back, until a second click.
+    <Fact>
+    Public Sub TheShadowButtonShadowsTheTileLabels()
+        OpenTile(New Rectangle(0, 0, 100, 100), "left")
+        OpenTile(New Rectangle(60, 0, 100, 100), "right")
+        Dim doc As McTilingDocument = NewTiling()
+        Dim add As ButtonItem = Item(Of ButtonItem)("biAdd")
+        Dim shadowed As Func(Of Boolean()) = Function() doc.GetGraphObjBitmaps().Cast(Of McGraphObj)().Select(Function(o) CType(o.LabelObject, IMcGraphObjTextEx).TextControlFlags(mcGraphObjTextControlFlags.mcGraphObjTextCtrlShadow) <> 0).ToArray()
+        add.Popup()
+        add.SubItems.OfType(Of ButtonItem)().First(Function(b) b.Text = "left.png").PerformClick()
+        Item(Of CheckBoxItem)("cbiShowInfo").PerformClick()
+        Item(Of ButtonItem)("biShadow").PerformClick()
+        Assert.Equal({True}, shadowed())
+        Item(Of ButtonItem)("biAddAll").PerformClick()
+        Assert.Equal({True, True}, shadowed())
+        Item(Of ButtonItem)("biDelAll").PerformClick()
+        doc.UndoStack.Undo()
+        Assert.Equal({True, True}, shadowed())
+        Item(Of ButtonItem)("biShadow").PerformClick()
+        Assert.Equal({False, False}, shadowed())
+    End Sub
+
+    ' A set whose view's image carries the auto-tile hint is tiled and arranged at once; one without flip hints is not flipped, though the one before was.
+    <Fact>
+    Public Sub AnAutoTiledSetWithoutFlipHintsIsNotFlippedAfterAFlippedOne()
+        Dim flipped As New List(Of Boolean)
+        _app.MainForm.Show()
+        For Each flip As Boolean In {True, False}
+            ' A set of two images in its window, whose view gives its first image to the engine.
+            Dim tiles As New QuavoFen.IQL.Sets.McImageSet()
+            tiles.Name = "scan" & flip.ToString() & ".set"
+            For i As Integer = 0 To 1
+                Dim img As New McImage(tiles.Name & i & ".tif", _scene.Clone(New Rectangle(i * 50, 0, 50, 50), Imaging.PixelFormat.Format32bppArgb))
+                _app.Images.Add(img)
+                tiles.AddSource(img, New Integer() {0, 0, i, 0, 0, 0, 0})
+            Next
+            Dim setDoc As New QuavoFen.Viewers.Set.SetDocument(_app, tiles)
+            _app.Documents.Add(setDoc)
+            _app.WindowsEx.Add(setDoc)
+            _app.ActiveImage = tiles.Sources(0).Image
+            _app.ActiveImage.Properties.Add("_MCTilingHintAutoTile", True)
+            If flip Then _app.ActiveImage.Properties.Add("_MCTilingHintFlipLeftRight", True)
+            _app.SelectedData.OnDataChanged(IMcData.DataTypes.Image)
+            Dim until As Date = Now.AddSeconds(5)
+            While Not TypeOf _app.ActiveDocument Is McTilingDocument AndAlso Now < until
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+            End While
+            flipped.Add(CType(_app.ActiveDocument, McTilingDocument).FlipLR)
+        Next
+        Assert.Equal({True, False}, flipped)
+    End Sub
 End Class
