@@ -82,9 +82,9 @@ Public Class PreviewCaptureMatchWarning
         Dim RecordCmd As McCommandSource = TryCast(sender, McCommandSource)
         If RecordCmd Is Nothing OrElse Not IsArray(RecordCmd.CommandParameter) Then Exit Sub
         Dim Param As Array = CType(RecordCmd.CommandParameter, Array)
-        ' Unlike the region-selection warning, the third element's value is not checked. An
-        ' array of three or more elements always disables the warning.
-        If Param.Length >= 3 Then
+        ' As with the region-selection warning, the setting is only written when the third
+        ' element is the link's text. Other values just close the warning.
+        If Param.Length >= 3 AndAlso Param(2) IsNot Nothing AndAlso Param(2).ToString() = "DoNotShowCantCopyMeasurementsToCapture" Then
             'user is saying do not show this message anymore.
             CType(Common.m_Application.Settings(My.Resources._sModule, "PreviewCaptureMatch"), Interop.IMcSettings).Set("EnableWarning", False)
         End If
