@@ -392,11 +392,12 @@ Public Class HDRCapture
 
       Select Case Me._SetExpMethod
         Case HDRCaptureSetExpMethod.LowHighExposure
-          dblFirstOutputExp = dblHDRLowExposure
+          ' The bracket starts at the lower of the two, whichever order they were confirmed in.
+          dblFirstOutputExp = System.Math.Min(dblHDRLowExposure, dblHDRHighExposure)
           ' The implicit conversion rounds to the nearest integer. For example, low 10 ms, high
           ' 160 ms and factor 2 give log(16)/log(2) = 4 images: 10, 20, 40 and 80 ms. The high
-          ' exposure itself is not captured.
-          nNumImages = System.Math.Log(dblHDRHighExposure / dblHDRLowExposure) / System.Math.Log(Me.ExpTimeFactor)
+          ' exposure itself is not captured; two exposures less than a factor apart give one image.
+          nNumImages = System.Math.Max(1, System.Math.Abs(System.Math.Log(dblHDRHighExposure / dblHDRLowExposure) / System.Math.Log(Me.ExpTimeFactor)))
         Case HDRCaptureSetExpMethod.LowExposure
           dblFirstOutputExp = dblHDRLowExposure
           nNumImages = Me._NumImages
@@ -490,11 +491,11 @@ Public Class HDRCapture
           System.Threading.Thread.Sleep(0)
         Loop
 
-        ' The output is read before the cancel check. A cancelled frame is discarded together
-        ' with the whole sequence.
+        ' The output is read before the cancel check. A cancelled frame, or a Cancel on the
+        ' progress dialog, discards the whole sequence.
         imgAcquired = iAcqI.Output.Value
         'Check for user cancel of capture
-        If _bCaptureCancelled Then
+        If _bCaptureCancelled OrElse _bHDRCaptureProgressDlgClosed Then
           RemoveHandler Common.CaptureAcquiring, AddressOf OnCaptureAcquiring
           RemoveHandler mcHDRProgressDlg.btnCancel.Click, AddressOf HDRCaptureProgressButton_Click
           mcHDRProgressDlg.Close()
