@@ -256,6 +256,52 @@ Public Class CommandsCaptureTests
     End Sub
 
     <Fact>
+    Public Sub HdrProgressCancelStopsTheBracket()
+        Dim app As McApplication = StartWithSimulation()
+        Dim hdr As HDRCapture = CType(app.Commands("Capture.HDRCapture").Instantiate(), HDRCapture)
+        ' The user clicks Cancel on the progress dialog as the first image of the bracket arrives.
+        Dim snaps As Integer = 0
+        AddHandler Common.GetCaptureManager().SnapComplete, Sub(d)
+                                                                snaps += 1
+                                                                If snaps = 1 Then CType(Windows.Forms.Application.OpenForms.OfType(Of frmHDRCaptureProgress)().First().Controls.Find("btnCancel", True)(0), Windows.Forms.Button).PerformClick()
+                                                            End Sub
+        hdr.Execute()
+        Assert.Equal(1, snaps)
+        Assert.Null(hdr.Output.Value)
+        Assert.Empty(Windows.Forms.Application.OpenForms.OfType(Of frmHDRCaptureProgress)())
+        Finish(app)
+    End Sub
+
+    ''' <summary>HDR in low-and-high mode: the user confirms the low exposure, sets the high one in the capture panel and confirms it.</summary>
+    Private Shared Function LowHighBracket(ByVal app As McApplication, ByVal high As Double) As List(Of Double)
+        Dim hdr As HDRCapture = CType(app.Commands("Capture.HDRCapture").Instantiate(), HDRCapture)
+        hdr.SetExpMethod = HDRCaptureSetExpMethod.LowHighExposure
+        Dim prompts As New List(Of HDRCaptureBalloon), exposures As New List(Of Double)
+        Dim user As New Windows.Forms.Timer With {.Interval = 100}
+        AddHandler user.Tick, Sub()
+                                  For Each f As HDRCaptureBalloon In Windows.Forms.Application.OpenForms.OfType(Of HDRCaptureBalloon).Where(Function(b) b.Visible).ToList()
+                                      If Not prompts.Contains(f) Then prompts.Add(f) : If prompts.Count = 2 Then CType(app.Panels.Control("Simulation").Controls.Find("nudExpTime", True)(0), QuavoFen.Controls.Common.Vb.McNumericUpDownForm).Value = CDec(high)
+                                      If prompts.Count = 1 OrElse CDbl(Attr(mcCaptAttrIDs.mcCaptAttrExposure).PvwValue) = high Then CType(f.Controls.Find("btnOk", True)(0), Windows.Forms.Button).PerformClick()
+                                  Next
+                              End Sub
+        AddHandler Common.GetCaptureManager().SnapComplete, Sub(d) exposures.Add(CDbl(Attr(mcCaptAttrIDs.mcCaptAttrExposure).Value))
+        user.Start()
+        hdr.Execute()
+        user.Stop()
+        Assert.StartsWith("HDR Acquire", hdr.Output.Value.DisplayName)
+        Return exposures
+    End Function
+
+    <Fact>
+    Public Sub HdrLowAndHighLessThanAFactorApartOrReversedStillBracket()
+        Dim app As McApplication = StartWithSimulation()
+        ' The same exposure confirmed twice gives one image; a high end below the low one brackets up from it.
+        Assert.Equal(New Double() {20.0}, LowHighBracket(app, 20.0))
+        Assert.Equal(New Double() {5.0, 10.0}, LowHighBracket(app, 5.0))
+        Finish(app)
+    End Sub
+
+    <Fact>
     Public Sub RegionDrawnOnThePreviewLandsInTheDeviceAttribute()
         Dim app As McApplication = StartWithSimulation()
         Dim region As PreviewRegionSelection = CType(app.Commands("Capture.PreviewRegionSelection").Instantiate(), PreviewRegionSelection)
@@ -381,6 +427,19 @@ Public Class CommandsCaptureTests
         WaitFor(Function() acquire.Status = McCommand.TaskStatus.Completed)
         Assert.InRange(MeanLevel(acquire.Output.Value), 118.0, 138.0)
         Finish(app)
+    End Sub
+
+    <Fact>
+    Public Sub CaptureMatchWarningIsTurnedOffOnlyByItsLink()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Dim warn As Interop.McSettings = app.Settings("QuavoFen.Addins.Capture", "PreviewCaptureMatch")
+        ' The balloon closed without the link keeps the warning; its "do not show again" link turns it off.
+        app.Commands("Capture.PreviewCaptureMatchWarning").Execute(New McCommandSource With {.CommandParameter = New Object() {Nothing, Nothing, ""}})
+        Assert.True(CBool(warn.Get("EnableWarning", True)))
+        app.Commands("Capture.PreviewCaptureMatchWarning").Execute(New McCommandSource With {.CommandParameter = New Object() {Nothing, Nothing, "DoNotShowCantCopyMeasurementsToCapture"}})
+        Assert.False(CBool(warn.Get("EnableWarning", True)))
+        warn.Set("EnableWarning", True)
+        QuavoFen.Start.Program.Shutdown(app)
     End Sub
 
     <Fact>
