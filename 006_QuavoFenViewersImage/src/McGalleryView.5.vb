@@ -146,7 +146,7 @@ Partial Public Class McGalleryView
 
         ' Captures the frames panel as currently drawn into a 24-bit bitmap. parms is not used.
         img = New Bitmap(pFrames.Width, pFrames.Height, System.Drawing.Imaging.PixelFormat.Format24bppRgb)
-        pFrames.DrawToBitmap(img, pFrames.Bounds())
+        pFrames.DrawToBitmap(img, New Rectangle(0, 0, pFrames.Width, pFrames.Height))
         Return (img)
 
     End Function
