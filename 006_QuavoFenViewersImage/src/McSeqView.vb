@@ -526,10 +526,14 @@ Partial Public Class McSeqView
             Select Case Comp
                 Case SeqViewerComposition.Minimum
                     CreateSliceCompositionImage = op.MinFrames(imArray, Flags:=mcImageCreateFlags.mcImageCreateFlagDontConvertLUT Or mcImageCreateFlags.mcImageCreateFlagDontConvertAOI)
-                ' Sum takes the same path as Maximum. For Slices no case matches and the result
-                ' stays Nothing.
-                Case SeqViewerComposition.Maximum, SeqViewerComposition.Sum
+                ' For Slices no case matches and the result stays Nothing.
+                Case SeqViewerComposition.Maximum
                     CreateSliceCompositionImage = op.MaxFrames(imArray, Flags:=mcImageCreateFlags.mcImageCreateFlagDontConvertLUT Or mcImageCreateFlags.mcImageCreateFlagDontConvertAOI)
+                Case SeqViewerComposition.Sum
+                    ' The sum is the frames' average times their number.
+                    Dim frs As List(Of McFrame) = If(bUseMappedFrame, srcIm.Frames(_mappedFrameRange.GetFrameRange), srcIm.Frames())
+                    CreateSliceCompositionImage = op.AvgFrames(frs.ToArray, flags:=mcImageCreateFlags.mcImageCreateFlagDontConvertLUT Or mcImageCreateFlags.mcImageCreateFlagDontConvertAOI)
+                    op.Mult(frs.Count, CreateSliceCompositionImage.Frame(0))
             End Select
         Else
 
@@ -547,8 +551,12 @@ Partial Public Class McSeqView
             Select Case Comp
                 Case SeqViewerComposition.Minimum
                     CreateSliceCompositionImage = op.MinFrames(srcIm.Frames(z), Flags:=mcImageCreateFlags.mcImageCreateFlagDontConvertLUT Or mcImageCreateFlags.mcImageCreateFlagDontConvertAOI)
-                Case SeqViewerComposition.Maximum, SeqViewerComposition.Sum
+                Case SeqViewerComposition.Maximum
                     CreateSliceCompositionImage = op.MaxFrames(srcIm.Frames(z), Flags:=mcImageCreateFlags.mcImageCreateFlagDontConvertLUT Or mcImageCreateFlags.mcImageCreateFlagDontConvertAOI)
+                Case SeqViewerComposition.Sum
+                    Dim frs As McFrames = srcIm.Frames(z)
+                    CreateSliceCompositionImage = op.AvgFrames(frs.ToArray, flags:=mcImageCreateFlags.mcImageCreateFlagDontConvertLUT Or mcImageCreateFlags.mcImageCreateFlagDontConvertAOI)
+                    op.Mult(frs.Count, CreateSliceCompositionImage.Frame(0))
             End Select
         End If
         Globals.RestoreAOI(srcIm, regions)
