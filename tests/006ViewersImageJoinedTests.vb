@@ -151,6 +151,26 @@ Public Class ViewersImageJoinedTests
         End Try
     End Sub
 
+    ''' <summary>With all slices and the Sum composition, the slicer's centre pane shows the pixelwise sum of the slices.</summary>
+    <Fact>
+    Public Sub SlicerSumCompositionAddsTheSlices()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Dim images As Interop.McSettings = app.Settings("Application", "Images")
+        Dim view As McSlicerView = Nothing
+        Try
+            images.Set("DefaultViewType", 2)
+            view = Assert.IsType(Of McSlicerView)(Show(app, Sequence(3)).DocumentView)
+            view.UseAllSlices = True
+            view.Composition = McSeqView.SeqViewerComposition.Sum
+            CType(GetType(McSlicerView).GetProperty("ButtonCreateImage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(view), DevComponents.DotNetBar.ButtonItem).PerformClick()
+            Assert.Equal(Color.FromArgb(120, 120, 120).ToArgb(), CType(app.Windows.ActiveWindow.Document.Data, McImage).Bitmaps(0).GetPixel(4, 3).ToArgb())
+        Finally
+            If view IsNot Nothing Then view.UseAllSlices = False : view.Composition = McSeqView.SeqViewerComposition.Maximum
+            images.Set("DefaultViewType", 0)
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
     ''' <summary>Job 11: the status bar shows the opened image's size and the value of the pixel under the mouse.</summary>
     <Fact>
     Public Sub StatusBarReadsTheSizeAndThePixelUnderTheMouse()
@@ -518,6 +538,24 @@ Public Class ViewersImageJoinedTests
             Dim tiles As McGalleryViewFrame() = view.Controls.Find("pFrames", True).Single().Controls.OfType(Of McGalleryViewFrame)().ToArray()
             Assert.Equal(view.ActiveRangeColor, tiles(2).BackColor)
             Assert.Equal(Color.Transparent, tiles(3).BackColor)
+        Finally
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    ''' <summary>Job 12: the gallery's image is its frames panel from its top left corner, wherever the panel sits in the view.</summary>
+    <Fact>
+    Public Sub GalleryImageIsTheFramesPanelWhereverItSits()
+        Dim app As McApplication = QuavoFen.Start.Program.Start()
+        Try
+            Dim view As McGalleryView = Assert.IsType(Of McGalleryView)(Show(app, Sequence(4), "McGalleryView").DocumentView)
+            Dim frames As Control = view.Controls.Find("pFrames", True).Single()
+            Dim atOrigin As Bitmap = CType(view.GetImage(Nothing), Bitmap)
+            frames.Location = New Point(30, 20)
+            Dim moved As Bitmap = CType(view.GetImage(Nothing), Bitmap)
+            For Each p As Point In {New Point(2, 2), New Point(frames.Width - 3, frames.Height - 3)}
+                Assert.Equal(atOrigin.GetPixel(p.X, p.Y), moved.GetPixel(p.X, p.Y))
+            Next
         Finally
             QuavoFen.Start.Program.Shutdown(app)
         End Try
