@@ -77,7 +77,7 @@ Partial Public Class McAddInCaptureControls
         m_bDateTimeAutoTextSize = m_bDateTimeAutoTextSizeDefault
         m_DateTimeTextColor = RGB(0, 255, 0)
         m_DateTimeFontName = m_DateTimeFontNameDefault
-        m_dDateTimeAutoTextSize = m_dDateTimeAutoTextSize
+        m_dDateTimeAutoTextSize = m_dDateTimeAutoTextSizeDefault
         m_DateTimeTextPosition = m_DateTimeTextPositionDefault
 
         ' m_NumStreamFrames is reset above before this call, so the MultiFrameAcquire event raised

@@ -615,7 +615,7 @@ Partial Public Class McAddInCaptureControls
     End Property
     Public Property DateTimeAutoTextSize(Optional bDefault As Boolean = False) As Double Implements IMcAddInCaptureControls.DateTimeAutoTextSize
         Get
-            If bDefault = True Then Return m_dDateTimeAutoTextSize Else Return m_dDateTimeAutoTextSize
+            If bDefault = True Then Return m_dDateTimeAutoTextSizeDefault Else Return m_dDateTimeAutoTextSize
         End Get
         Set(ByVal value As Double)
             m_dDateTimeAutoTextSize = value
