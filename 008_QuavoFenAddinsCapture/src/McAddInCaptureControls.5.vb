@@ -231,6 +231,7 @@ Partial Public Class McAddInCaptureControls
                 If (DBMgr.TargetDataNodes.Current.Node Is Nothing) Then
                     'target node is not selected. Give a message to user that image will be saved to root folder.
                     Dim dr As MsgBoxResult = MsgBox(My.Resources.sWarnTarget, MsgBoxStyle.OkOnly, My.Resources.sCapture)
+                    DBMgr.TargetDataNodes.Current.Node = DBMgr.Databases(0).Root
                 End If
                 sType = "TargetDataNodes"
                 DataNodes = DBMgr.TargetDataNodes
