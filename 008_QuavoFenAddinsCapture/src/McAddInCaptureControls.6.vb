@@ -194,6 +194,7 @@ Partial Public Class McAddInCaptureControls
                 End If
             End If
         Catch ex As Exception
+            m_App.ShowError(My.Resources.sCapture, ex)
         End Try
 
         If m_CaptureView IsNot Nothing Then

@@ -207,6 +207,7 @@ Partial Public Class McAddInCaptureControls
                 AcquireSaveToDB(CaptureDeviceStatus1.SnapImage)
             End If
         Catch ex As Exception
+            m_App.ShowError(My.Resources.sCapture, ex)
         End Try
 
         'Dock preview view window of captured image 
