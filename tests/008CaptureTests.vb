@@ -550,6 +550,66 @@ Public Class CaptureTests
     End Sub
 
     <Fact>
+    Public Sub SnapsWithoutATargetFolderGoToTheDatabaseRootAndAFailedDatabaseSaveIsReported()
+        Dim addin As McAddInCaptureControls = Nothing
+        Dim app As McApplication = StartWithCamera(addin)
+        Dim root As McAddInData.McDataNode = app.DataManager.Databases(0).Root
+        Dim blockedFile As String = IO.Path.Combine(root.Database.Folder, "Blocked")
+        ' Closes the warning that no target folder is selected, as the user's OK does.
+        Dim closer As New Timer With {.Interval = 100, .Enabled = True}
+        AddHandler closer.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso f.Text = "Capture Panel").ToList().ForEach(Sub(f) f.Close())
+        Try
+            Assert.True(addin.OpenDevice(-1, True))
+            Find(Of CheckBox)(ShowCapturePanel(app), "chkSaveToDB").Checked = True
+            app.DataManager.TargetDataNodes.Current.Node = Nothing
+            Dim count As Integer = root.Children.Count
+            SnapToWindow(app, addin)
+            Assert.Equal(count + 1, root.Children.Count)
+            ' A target folder whose place on disk is taken by a file: the snap and the stream are not
+            ' stored, and each failure is reported.
+            IO.Directory.CreateDirectory(root.Database.Folder)
+            IO.File.WriteAllText(blockedFile, "")
+            app.DataManager.TargetDataNodes.Current.Node = New McAddInData.McDataNode(root.Database, root, "Blocked", McAddInData.McDataNode.FolderType)
+            SnapToWindow(app, addin)
+            Assert.Single(app.Errors, Function(e) e.StartsWith("Capture Panel: "))
+            addin.Frames = 2
+            addin.CaptOption("HiSpeedStream") = True
+            app.Commands("CameraMovie").Execute()
+            Assert.True(addin.Acquire(-1, False))
+            Assert.True(WaitFor(Function() app.Errors.Where(Function(e) e.StartsWith("Capture Panel: ")).Count() = 2 AndAlso Not addin.IsAcquiring(-1)))
+        Finally
+            closer.Dispose()
+            addin.CaptOption("AcquireDB") = False
+            addin.CaptOption("HiSpeedStream") = False
+            If addin.CaptOption("Movie") Then app.Commands("CameraMovie").Execute()
+            app.DataManager.TargetDataNodes.Current.Node = root
+            IO.File.Delete(blockedFile)
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ResetsRestoreTheDefaultDateTimeAutoTextSize()
+        Dim addin As McAddInCaptureControls = Nothing
+        Dim app As McApplication = StartWithCamera(addin)
+        Try
+            Assert.True(addin.OpenDevice(-1, True))
+            addin.DateTimeAutoTextSize = 5.5
+            app.Commands("CameraReset").Execute()
+            Assert.Equal(3.0, addin.DateTimeAutoTextSize)
+            addin.DateTimeAutoTextSize = 5.5
+            Dim panel As McCapturePanel = ShowCapturePanel(app)
+            app.MainForm.Show()
+            Find(Of Button)(panel, "bxDateTimeOptions").PerformClick()
+            Find(Of Button)(Find(Of ctlDateTimeOptions)(panel, "mcDateTimeOptions"), "btnReset").PerformClick()
+            Assert.Equal(3.0, addin.DateTimeAutoTextSize)
+        Finally
+            app.MainForm.Close()
+            QuavoFen.Start.Program.Shutdown(app)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub SettingsProfileComboLoadsTheChosenProfileAndNoneTheLastCapture()
         Dim addin As McAddInCaptureControls = Nothing
         Dim app As McApplication = StartWithCamera(addin)
